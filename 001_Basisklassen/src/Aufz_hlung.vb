@@ -1,0 +1,69 @@
+Option Strict On
+Option Explicit On
+Option Infer On
+
+Public Class Aufzählung
+
+#Region "Felder und Eigenschaften"
+ Private _Trennzeichen As String = ", "
+
+ Private _Wert As String = ""
+ Public Property Wert() As String
+   Get
+     Return _Wert
+   End Get
+   Set(ByVal value As String)
+     _Wert = value
+   End Set
+ End Property
+
+#End Region
+
+ Public Sub New(Optional ByVal Trennzeichen As String = ", ")
+   _Trennzeichen = Trennzeichen
+ End Sub
+
+#Region "Öffentliche Methoden"
+
+
+ Public Sub Hinzufügen(ByVal Text As String)
+   Try
+     ' Empty or whitespace-only text is ignored, so no empty entries or doubled separators
+     ' appear.
+     If Trim(Text) = "" Then Return
+     ' No separator goes before the first entry: adding "A" then "B" gives "A, B".
+     If _Wert <> "" Then
+       _Wert = _Wert & _Trennzeichen & Text
+     Else
+       _Wert = Text
+     End If
+   Catch ex As Exception
+     Fehlermeldung(ex, "Aufzählung", "Hinzufügen")
+   End Try
+ End Sub
+
+ Public Sub Entfernen(ByVal Text As String)
+   Try
+     ' CChar keeps only the first character of the separator, so ", " splits on the comma alone.
+     For Each Element In Text.Split(CChar(_Trennzeichen))
+       If Element <> "" Then
+         If _Wert.Contains(Element & _Trennzeichen) Then
+           _Wert = _Wert.Replace(Element & _Trennzeichen, "")
+         Else
+           _Wert = _Wert.Replace(Element, "")
+         End If
+       End If
+     Next
+   Catch ex As Exception
+     Fehlermeldung(ex, "Aufzählung", "Entfernen")
+   End Try
+ End Sub
+
+ Public Function IstLeer() As Boolean
+   If _Wert = "" Then Return True
+   Return False
+ End Function
+
+#End Region
+
+End Class

@@ -1,0 +1,55 @@
+''' <summary>
+''' SplitContainer that always draws a full rectangular border in BorderColor with pen width
+''' BorderSize.
+''' </summary>
+Public Class ErweiterterSplitContainer : Inherits System.Windows.Forms.SplitContainer
+    Private m_BorderColor As Color
+    Private m_BorderSize As Integer = 1
+
+    Public Property BorderColor() As Color
+        Get
+            Return m_BorderColor
+        End Get
+        Set(ByVal value As Color)
+            m_BorderColor = value
+            Me.Refresh()
+        End Set
+    End Property
+
+
+    Public Property BorderSize() As Integer
+        Get
+            Return m_BorderSize
+        End Get
+        Set(ByVal value As Integer)
+            m_BorderSize = value
+            Me.Refresh()
+        End Set
+    End Property
+
+    Sub New()
+        m_BorderColor = Color.Black
+        ' The panels are stacked top and bottom unless Orientation is set otherwise afterwards.
+        Orientation = Windows.Forms.Orientation.Horizontal
+
+    End Sub
+
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+        MyBase.OnPaint(e)
+        Dim p As New Pen(m_BorderColor, m_BorderSize)
+        Dim r As Rectangle
+        r = Me.ClientRectangle
+        ' Shrunk by one so that the right and bottom edges drawn by DrawRectangle stay inside the
+        ' client area.
+        r.Width -= 1
+        r.Height -= 1
+        e.Graphics.DrawRectangle(p, r)
+    End Sub
+
+    Protected Overrides Sub OnResize(ByVal eventargs As System.EventArgs)
+        MyBase.OnResize(eventargs)
+        ' Aktualisieren beim Bewegen
+        Me.Refresh()
+    End Sub
+
+End Class

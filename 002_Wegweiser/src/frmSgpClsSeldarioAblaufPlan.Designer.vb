@@ -1,0 +1,49 @@
+Partial Class frmSgpClsSeldarioAblaufPlan
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MainPanel As System.Windows.Forms.Panel
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents IconList As System.Windows.Forms.ImageList
+    Friend WithEvents HintLabel As System.Windows.Forms.Label
+    Friend WithEvents HelpToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents ScrollPanel As System.Windows.Forms.Panel
+    Friend WithEvents SettingsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents DescriptionLabel As System.Windows.Forms.Label
+    Friend WithEvents CaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents DetailsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents RadioOne As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioTwo As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioThree As System.Windows.Forms.RadioButton
+    Friend WithEvents StepLabel As System.Windows.Forms.Label
+    Friend WithEvents DateLabel As System.Windows.Forms.Label
+    Friend WithEvents TimeLabel As System.Windows.Forms.Label
+    Friend WithEvents ZoomTrackBar As System.Windows.Forms.TrackBar
+    Friend WithEvents HelpButton As System.Windows.Forms.Button
+    Friend WithEvents PrevButton As System.Windows.Forms.Button
+    Friend WithEvents ActionGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents AddButton As System.Windows.Forms.Button
+    Friend WithEvents EditButton As System.Windows.Forms.Button
+    Friend WithEvents DeleteButton As System.Windows.Forms.Button
+    Friend WithEvents NameLabel As System.Windows.Forms.Label
+    Friend WithEvents DurationLabel As System.Windows.Forms.Label
+    Friend WithEvents ListPanel As System.Windows.Forms.Panel
+    Friend WithEvents InfoButton As System.Windows.Forms.Button
+    Public WithEvents btnDummyNachUnten As System.Windows.Forms.Button
+    Public WithEvents btnDummyNachOben As System.Windows.Forms.Button
+    Public WithEvents btnDummyEntfernen As System.Windows.Forms.Button
+    Public WithEvents cboDummyGewerk As System.Windows.Forms.ComboBox
+    Public WithEvents lblDummyBalken As System.Windows.Forms.Label
+    Public WithEvents lblDummyZeileNr As System.Windows.Forms.Label
+    Friend WithEvents ErrorLabel As System.Windows.Forms.Label
+    Friend WithEvents WarningLabel As System.Windows.Forms.Label
+    Friend WithEvents RowContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents EditMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PasteMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FooterSeparator As System.Windows.Forms.ToolStripSeparator
+End Class

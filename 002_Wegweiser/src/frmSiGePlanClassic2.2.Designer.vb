@@ -1,0 +1,50 @@
+Partial Class frmSiGePlanClassic2
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
+    Friend WithEvents SubtitleLabel As System.Windows.Forms.Label
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents DetailsPanel As System.Windows.Forms.Panel
+    Friend WithEvents DescriptionLabel As System.Windows.Forms.Label
+    Friend WithEvents NoteLabel As System.Windows.Forms.Label
+    Friend WithEvents FooterPanel As System.Windows.Forms.Panel
+    Friend WithEvents FirstValueLabel As System.Windows.Forms.Label
+    Friend WithEvents SecondValueLabel As System.Windows.Forms.Label
+    Friend WithEvents ThirdValueLabel As System.Windows.Forms.Label
+    Friend WithEvents ContentPanel As System.Windows.Forms.Panel
+    Friend WithEvents FooterLabel As System.Windows.Forms.Label
+    Friend WithEvents PlanScrollBar As System.Windows.Forms.VScrollBar
+    Friend WithEvents LeftPanel As System.Windows.Forms.Panel
+    Friend WithEvents RightPanel As System.Windows.Forms.Panel
+    Friend WithEvents ButtonPanel As System.Windows.Forms.Panel
+    Friend WithEvents PlanNameLabel As System.Windows.Forms.Label
+    Friend WithEvents PlanDateLabel As System.Windows.Forms.Label
+    Friend WithEvents PlanOwnerLabel As System.Windows.Forms.Label
+    Friend WithEvents OkButton As System.Windows.Forms.Button
+    Friend WithEvents ErrorLabel As System.Windows.Forms.Label
+    Friend WithEvents HintToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents OptionsGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents ApplyButton As System.Windows.Forms.Button
+    Friend WithEvents DetailsGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents HelpButton As System.Windows.Forms.Button
+    Friend WithEvents CloseButton As System.Windows.Forms.Button
+    Friend WithEvents TimelineScrollBar As System.Windows.Forms.HScrollBar
+    Friend WithEvents ZoomScrollBar As System.Windows.Forms.HScrollBar
+    Friend WithEvents ItemContextMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FirstSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SecondSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PrintMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPreviewMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThirdSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExitMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FourthSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FifthSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AboutMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmSigeSeldarioAlternative
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OptionsPanel As System.Windows.Forms.Panel
+    Friend WithEvents PagesGroup As GroupBox
+    Friend WithEvents ConfirmButton As Button
+    Friend WithEvents CancelButton As Button
+    Friend WithEvents ApplyButton As Button
+    Friend WithEvents SettingsGroup As GroupBox
+    Friend WithEvents BrowseButton As Button
+    Friend WithEvents TitleLabel As Label
+    Friend WithEvents DescriptionLabel As Label
+    Friend WithEvents StatusLabel As Label
+    Friend WithEvents EnableCheck As CheckBox
+    Friend WithEvents ContentPanel As Panel
+    Friend WithEvents VolumeTrack As TrackBar
+    Friend WithEvents ValueLabel As Label
+    Friend WithEvents ResetButton As Button
+    Friend WithEvents HelpButton As Button
+    Friend WithEvents ProfileCombo As ComboBox
+    Friend WithEvents HeaderPanel As Panel
+    Friend WithEvents FooterPanel As Panel
+    Friend WithEvents NameLabel As Label
+    Friend WithEvents PathLabel As Label
+    Friend WithEvents SizeLabel As Label
+    Friend WithEvents DateLabel As Label
+    Friend WithEvents TypeLabel As Label
+    Friend WithEvents ClearButton As Button
+    Friend WithEvents IconList As ImageList
+    Friend WithEvents ShowHiddenCheck As CheckBox
+    Friend WithEvents CompressCheck As CheckBox
+    Friend WithEvents VerticalScroll As VScrollBar
+    Friend WithEvents HorizontalScroll As HScrollBar
+    Friend WithEvents HintTip As ToolTip
+    Friend WithEvents ItemMenu As ContextMenuStrip
+    Friend WithEvents OpenMenuItem As ToolStripMenuItem
+    Friend WithEvents SaveMenuItem As ToolStripMenuItem
+    Friend WithEvents ExitMenuItem As ToolStripMenuItem
+    Friend WithEvents UndoMenuItem As ToolStripMenuItem
+    Friend WithEvents RedoMenuItem As ToolStripMenuItem
+    Friend WithEvents CopyMenuItem As ToolStripMenuItem
+    Friend WithEvents PasteMenuItem As ToolStripMenuItem
+    Friend WithEvents CaptionOneLabel As Label
+    Friend WithEvents CaptionTwoLabel As Label
+    Friend WithEvents CaptionThreeLabel As Label
+    Friend WithEvents CaptionFourLabel As Label
+    Friend WithEvents CaptionFiveLabel As Label
+    Friend WithEvents RefreshTimer As Timer
+    Friend WithEvents ColorPicker As ColorDialog
+    Friend WithEvents NoteLabel As Label
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmSqlServerAuswahl
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ServerLabel As Label
+    Friend WithEvents DatabaseLabel As Label
+    Friend WithEvents ServerTextBox As TextBox
+    Friend WithEvents UserLabel As Label
+    Friend WithEvents DatabaseTextBox As TextBox
+    Friend WithEvents ConnectionGroup As GroupBox
+    Friend WithEvents TestButton As Button
+    Friend WithEvents DatabaseGrid As DataGridView
+    Friend WithEvents InfoLabel As Label
+    Friend WithEvents CancelButton As Button
+    Friend WithEvents OkButton As Button
+    Friend WithEvents AuthGroup As GroupBox
+    Friend WithEvents PasswordTextBox As TextBox
+    Friend WithEvents PasswordLabel As Label
+    Friend WithEvents UserNameTextBox As TextBox
+    Friend WithEvents UserNameLabel As Label
+    Friend WithEvents RefreshButton As Button
+    Friend WithEvents BrowseButton As Button
+    Friend WithEvents LogoPictureBox As PictureBox
+    Friend WithEvents ToolTipHelp As ToolTip
+    Friend WithEvents OptionsTabs As TabControl
+    Friend WithEvents ServerTabPage As TabPage
+    Friend WithEvents ServerHintLabel As Label
+    Friend WithEvents AuthTabPage As TabPage
+    Friend WithEvents ResultsGrid As DataGridView
+    Friend WithEvents ResultsGroup As GroupBox
+    Friend WithEvents ClearButton As Button
+    Friend WithEvents StatusLabel As Label
+    Friend WithEvents HostLabel As Label
+    Friend WithEvents PortLabel As Label
+    Friend WithEvents TimeoutLabel As Label
+    Friend WithEvents DetailsTabPage As TabPage
+    Friend WithEvents DetailsGroup As GroupBox
+    Friend WithEvents VersionLabel As Label
+    Friend WithEvents SecurityGroup As GroupBox
+    Friend WithEvents HelpButton As Button
+    Friend WithEvents DescriptionLabel As Label
+    Friend WithEvents ExitButton As Button
+    Friend WithEvents FooterLabel As Label
+    Friend WithEvents FilterLabel As Label
+    Friend WithEvents DatabaseNameLabel As Label
+    Friend WithEvents PortTextBox As TextBox
+    Friend WithEvents TimeoutTextBox As TextBox
+    Friend WithEvents FilterTextBox As TextBox
+    Friend WithEvents HostTextBox As TextBox
+    Friend WithEvents NameTextBox As TextBox
+    Friend WithEvents NoteLabel As Label
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmWwDebug
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents HelpToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents FileOpenDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ChoicePanel As jvLicense.jvZweiButtons
+    Friend WithEvents ClickArea As System.Windows.Forms.Panel
+    Friend WithEvents FirstActionButton As System.Windows.Forms.Button
+    Friend WithEvents OptionsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents SecondActionButton As System.Windows.Forms.Button
+    Friend WithEvents ThirdActionButton As System.Windows.Forms.Button
+    Friend WithEvents FourthActionButton As System.Windows.Forms.Button
+    Friend WithEvents TitleLabel As System.Windows.Forms.Label
+    Friend WithEvents SubtitleLabel As System.Windows.Forms.Label
+    Friend WithEvents StatusLabel As System.Windows.Forms.Label
+    Friend WithEvents DetailLabel As System.Windows.Forms.Label
+    Friend WithEvents FifthActionButton As System.Windows.Forms.Button
+    Friend WithEvents SixthActionButton As System.Windows.Forms.Button
+    Friend WithEvents DetailsGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents HeaderLabel As System.Windows.Forms.Label
+    Friend WithEvents ListGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents SeventhActionButton As System.Windows.Forms.Button
+    Friend WithEvents EighthActionButton As System.Windows.Forms.Button
+    Friend WithEvents NinthActionButton As System.Windows.Forms.Button
+    Friend WithEvents FooterLabel As System.Windows.Forms.Label
+    Friend WithEvents TenthActionButton As System.Windows.Forms.Button
+    Friend WithEvents NameTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PathTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ValueTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents NoteTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents NameLabel As System.Windows.Forms.Label
+    Friend WithEvents PathLabel As System.Windows.Forms.Label
+    Friend WithEvents ValueLabel As System.Windows.Forms.Label
+    Friend WithEvents CommentTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents TagTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents FirstFilterGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents SecondFilterGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents EleventhActionButton As System.Windows.Forms.Button
+    Friend WithEvents TwelfthActionButton As System.Windows.Forms.Button
+    Friend WithEvents ThirteenthActionButton As System.Windows.Forms.Button
+    Friend WithEvents ThirdFilterGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents FourteenthActionButton As System.Windows.Forms.Button
+    Friend WithEvents FifteenthActionButton As System.Windows.Forms.Button
+    Friend WithEvents SixteenthActionButton As System.Windows.Forms.Button
+    Friend WithEvents SeventeenthActionButton As System.Windows.Forms.Button
+    Friend WithEvents FourthFilterGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents FifthFilterGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents EighteenthActionButton As System.Windows.Forms.Button
+    Friend WithEvents SixthFilterGroup As System.Windows.Forms.GroupBox
+End Class

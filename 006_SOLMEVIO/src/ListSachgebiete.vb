@@ -1,0 +1,195 @@
+Imports CYRENO.OR.Interfaces
+Imports CYRENO.OR.Classes
+Imports System.Collections.Generic
+
+''' <summary>
+''' Subject areas keyed by string, normally the Kuerzel. Integer positions follow the dictionary's
+''' enumeration order, so an index is only meaningful until the next change.
+''' </summary>
+Public Class ListSachgebiete : Inherits TELRIRIXDataEntity : Implements IListSachgebiete
+
+    Private m_dict As Dictionary(Of String, ISachgebiet)
+
+    ''' <summary>
+    ''' Fügt ein Element zur Liste hinzu
+    ''' </summary>
+    ''' <param name="Element">Das neue Element</param>
+    Public Sub Add(ByVal Element As ISachgebiet) Implements IListSachgebiete.Add
+
+        ' A duplicate Kuerzel throws ArgumentException, and a Nothing Kuerzel throws
+        ' NullReferenceException.
+        m_dict.Add(Element.Kuerzel.ToString(), Element)
+
+    End Sub
+
+    Public Sub Add(ByVal Element As ISachgebiet, ByVal Key As String) Implements IListSachgebiete.Add
+
+        ' Remove(Element) looks up by Kuerzel, so it finds this entry only when Key equals the
+        ' Kuerzel. A Nothing Key throws ArgumentNullException.
+        m_dict.Add(Key, Element)
+
+    End Sub
+
+    ''' <summary>
+    ''' Leert die Liste
+    ''' </summary>
+    Public Sub Clear() Implements IListSachgebiete.Clear
+
+        m_dict.Clear()
+
+    End Sub
+
+    ''' <summary>
+    ''' Überprüft, ob ein Element schon enthalten ist
+    ''' </summary>
+    ''' <param name="Element">das zu prüfende Element</param>
+    ''' <returns>True/False</returns>
+    Public Function Contains(ByVal Element As ISachgebiet) As Boolean Implements IListSachgebiete.Contains
+
+        ' This is a linear search using Equals over the values.
+        Return m_dict.Values.Contains(Element)
+
+    End Function
+
+    ''' <summary>
+    ''' Überprüft, ob ein Element schon enthalten ist
+    ''' </summary>
+    ''' <param name="Key">der Key des zu prüfende Element</param>
+    ''' <returns>True/False</returns>
+    Public Function Contains(ByVal Key As String) As Boolean Implements IListSachgebiete.Contains
+
+        Return m_dict.Keys.Contains(Key)
+
+    End Function
+
+    ''' <summary>
+    ''' Gibt die Anzahl der Elemente in der Liste zurück
+    ''' </summary>
+    Public ReadOnly Property Count() As Integer Implements IListSachgebiete.Count
+
+        Get
+            Return m_dict.Count
+        End Get
+
+    End Property
+
+    Public Function GetEnumerator() As System.Collections.IEnumerator Implements IListSachgebiete.GetEnumerator
+
+        Return New ListSachgebieteEnum(m_dict)
+
+    End Function
+
+    ''' <summary>
+    ''' Der Element-Indexer für die Liste
+    ''' </summary>
+    ''' <returns>Das angeforderte Element</returns>
+    ''' <param name="Key">Der Key des gesuchten Elements</param>
+    Public ReadOnly Property Item(ByVal Key As String) As ISachgebiet Implements IListSachgebiete.Item
+
+        Get
+            ' An unknown key throws KeyNotFoundException.
+            Return m_dict.Item(Key)
+        End Get
+
+    End Property
+
+    ''' <summary>
+    ''' Der Element-Indexer für die Liste
+    ''' </summary>
+    ''' <returns>Das angeforderte Element</returns>
+    ''' <param name="Index">Der Index des gesuchten Elements</param>
+    Public ReadOnly Property Item(ByVal Index As Integer) As ISachgebiet Implements IListSachgebiete.Item
+
+        Get
+            ' Throws ArgumentOutOfRangeException outside 0 to Count - 1.
+            Return m_dict.Values.ElementAt(Index)
+        End Get
+
+    End Property
+
+    ''' <summary>
+    ''' Entfernt ein Element aus der Liste
+    ''' </summary>
+    ''' <param name="Index">Der Index des gesuchten Elements</param>
+    Public Sub Remove(ByVal Index As Integer) Implements IListSachgebiete.Remove
+
+        ' The position is mapped to its key first, since the dictionary cannot remove by position.
+        Dim key As String = m_dict.Keys.ElementAt(Index)
+        m_dict.Remove(key)
+
+    End Sub
+
+    ''' <summary>
+    ''' Entfernt ein Element aus der Liste
+    ''' </summary>
+    ''' <param name="Element">Das zu entfernende Element</param>
+    Public Sub Remove(ByVal Element As ISachgebiet) Implements IListSachgebiete.Remove
+
+        ' Removes the entry stored under this Kuerzel, even if it holds another object. A missing
+        ' key is ignored.
+        m_dict.Remove(Element.Kuerzel.ToString())
+
+    End Sub
+
+    ''' <summary>
+    ''' Entfernt ein Element aus der Liste
+    ''' </summary>
+    ''' <param name="Key">Der Key des gesuchten Elements</param>
+    Public Sub Remove(ByVal Key As String) Implements IListSachgebiete.Remove
+
+        m_dict.Remove(Key)
+
+    End Sub
+
+    ''' <summary>
+    ''' Walks the live dictionary, with Count read on every MoveNext.
+    ''' </summary>
+    Private Class ListSachgebieteEnum
+        Implements System.Collections.IEnumerator
+
+
+        Private m_dicMyElements As Dictionary(Of String, ISachgebiet)
+        Private m_Position As Integer = -1
+
+        Public Sub New(ByVal list As Dictionary(Of String, ISachgebiet))
+            m_dicMyElements = list
+            Exit Sub
+        End Sub
+
+        Public Function MoveNext() As Boolean Implements System.Collections.IEnumerator.MoveNext
+            m_Position = m_Position + 1
+            If m_Position < m_dicMyElements.Count Then
+                Return True
+            Else
+                Return False
+            End If
+        End Function
+
+        Public Sub Reset() Implements System.Collections.IEnumerator.Reset
+            m_Position = -1
+        End Sub
+
+        Public ReadOnly Property Current() As Object Implements System.Collections.IEnumerator.Current
+            Get
+                Try
+                    ' ElementAtOrDefault returns Nothing before the first MoveNext or past the end
+                    ' instead of throwing.
+                    Return m_dicMyElements.Values.ElementAtOrDefault(m_Position)
+                Catch IndexOutOfRangeException As IndexOutOfRangeException
+                    ' Das Ende der Sammlung ist erreicht
+                    Throw New InvalidOperationException
+                End Try
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' Konstruktor
+    ''' </summary>
+    Public Sub New()
+
+        m_dict = New Dictionary(Of String, ISachgebiet)
+
+    End Sub
+
+End Class
