@@ -1,0 +1,2 @@
+' Stand-in for Excel automation (namespace Microsoft.Office.Interop.Excel), which can't be had here.
+' A plain stand-in: only the members the parts call, doing the plain work that they expect.

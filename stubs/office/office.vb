@@ -1,0 +1,2 @@
+' Stand-in for Office shared types (namespace Microsoft.Office.Core), which can't be had here.
+' A plain stand-in: only the members the parts call, doing the plain work that they expect.
