@@ -1,0 +1,23 @@
+''' <summary>
+''' Main window. Its labels Exp_MC, Exp_OC, Exp_RC, Exp_Po and Exp_BA turn blue for each module
+''' IsTrialValid finds run out. On load it reads the registry state, checks the modules, shows
+''' SppCheckForm and, once that closes, starts what RequestedAction asks for.
+''' </summary>
+Public Class FEchazoBG
+
+    Private Sub FEchazoBG_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' LoadRegistryState throws on a registry value it cannot convert; the message is shown and
+        ' the check runs with what was read up to there.
+        Try
+            Call TrialTracker.LoadRegistryState()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+        Call TrialTracker.IsTrialValid()
+
+        Dim sppCheck As New braveRioZen.SppCheckForm
+        sppCheck.ShowDialog()
+        Call TrialTracker.LaunchRequestedProgram()
+    End Sub
+
+End Class
