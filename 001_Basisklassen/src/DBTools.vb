@@ -275,7 +275,7 @@ Public Class DBTools
                     If Tabelle.ZielTabelle.TabellenName = AsTabelle.Organisationseinheit Then
                         ' Organisational units are cleared through the hierarchical data class,
                         ' using "ÜbergeordneteOE" as the parent column.
-                        Dim OrgaDaten As DatenbankDaten = New HierarchischeDatenbankDaten(Globales.Datenbank, Tabelle.ZielTabelleName, "ÜbergeordneteOE", Nothing)
+                        Dim OrgaDaten As DatenbankDaten = New HierarchischeDatenbankDaten(Globales.Datenbank, Tabelle.ZielTabelleName, "ÜbergeordneteOE")
                         LeerenGeglückt = OrgaDaten.Leeren(True)
                         'Unternehmen???
                     ElseIf Tabelle.ZielTabelleName = AsTabelle.Unternehmen Then

@@ -124,7 +124,7 @@ Public Class DBVerbindungAdo
 
             ' Compaction only happens once the backup copy has been made. Both connections were
             ' closed before, because Jet needs the file free.
-            If SicherungsKopieErstellen(Datenbank.DBNameOhnePassword) Then
+            If DBTools.SicherungsKopieErstellen(Datenbank.DBNameOhnePassword) Then
 
                 Dim DateinameAlt As String = Datenbank.DBNameOhnePassword.Replace(".mdb", "_Alt.mdb")
                 Dim DateinameNeu As String = Datenbank.DBNameOhnePassword.Replace(".mdb", "_Komprimiert.mdb")

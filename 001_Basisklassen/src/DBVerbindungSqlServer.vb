@@ -176,7 +176,7 @@ Public Class DBVerbindungSqlServer
             Me.Trennen()
 
             ' Compaction only happens once the backup copy has been made.
-            If SicherungsKopieErstellen(Datenbank.DBNameOhnePassword) Then
+            If DBTools.SicherungsKopieErstellen(Datenbank.DBNameOhnePassword) Then
 
                 Dim DateinameAlt As String = Datenbank.DBNameOhnePassword.Replace(".mdb", "_Alt.mdb")
                 Dim DateinameNeu As String = Datenbank.DBNameOhnePassword.Replace(".mdb", "_Komprimiert.mdb")

@@ -539,7 +539,7 @@ Public Class DatenFensterNurTabelle
         Try
             ' The list holds all values of the column joined with commas, plus a trailing comma so
             ' every entry ends in one.
-            Dim Liste As String = DBDaten.WerteListe(Spalte, Nothing) & ","
+            Dim Liste As String = DBDaten.WerteListe(Spalte) & ","
             Dim TmpListenEintrag As String
 
             For Each Zeile As DataGridViewRow In dgvDaten.Rows

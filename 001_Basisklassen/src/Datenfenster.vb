@@ -283,11 +283,11 @@ Public MustInherit Class Datenfenster
                 ' The second rule overrides the first. The inner Try ignores grids with fewer
                 ' columns than these checks read.
                 Try
-                    If SichtbareSpalten.Item(0).DBSpaltenName = "Auswahl" Then
-                        bds.Sort = SichtbareSpalten.Item(1).DBSpaltenName
+                    If SichtbareSpalten(0).DBSpaltenName = "Auswahl" Then
+                        bds.Sort = SichtbareSpalten(1).DBSpaltenName
                     End If
-                    If SichtbareSpalten.Item(1).DBSpaltenName = "Erfolgreich" Then
-                        bds.Sort = SichtbareSpalten.Item(2).DBSpaltenName
+                    If SichtbareSpalten(1).DBSpaltenName = "Erfolgreich" Then
+                        bds.Sort = SichtbareSpalten(2).DBSpaltenName
                     End If
                 Catch ex As Exception
                 End Try
@@ -446,7 +446,7 @@ Public MustInherit Class Datenfenster
 
                 ' Defaults to the first visible column, and that choice is kept for later
                 ' searches.
-                If _SuchSpalte = "" Then _SuchSpalte = SichtbareSpalten.Item(0).DBSpaltenName
+                If _SuchSpalte = "" Then _SuchSpalte = SichtbareSpalten(0).DBSpaltenName
 
                 Dim Zelle As String
                 Dim Text As String = Suchtext.Text.ToLower
@@ -479,8 +479,8 @@ Public MustInherit Class Datenfenster
                     If _FilterSpalte = "" Then
                         ' Example: column Name and input ab gives Name like '*ab*', a substring
                         ' match.
-                        DatenFiltern(SichtbareSpalten.Item(0).DBSpaltenName & " like '*" & FilterWertMaskieren(FilterText.Text) & "*'")
-                        dgvDaten.Sort(dgvDaten.Columns(SichtbareSpalten.Item(0).DBSpaltenName), ListSortDirection.Ascending)
+                        DatenFiltern(SichtbareSpalten(0).DBSpaltenName & " like '*" & FilterWertMaskieren(FilterText.Text) & "*'")
+                        dgvDaten.Sort(dgvDaten.Columns(SichtbareSpalten(0).DBSpaltenName), ListSortDirection.Ascending)
                     Else
                         DatenFiltern(_FilterSpalte & " like '*" & FilterWertMaskieren(FilterText.Text) & "*'")
                         dgvDaten.Sort(dgvDaten.Columns(_FilterSpalte), ListSortDirection.Ascending)               'OK
@@ -495,7 +495,7 @@ Public MustInherit Class Datenfenster
                 bds.RemoveFilter()
                 FilterText.Text = ""
                 btnFiltern.Text = "filtern"
-                dgvDaten.Sort(dgvDaten.Columns(SichtbareSpalten.Item(0).DBSpaltenName), ListSortDirection.Ascending)
+                dgvDaten.Sort(dgvDaten.Columns(SichtbareSpalten(0).DBSpaltenName), ListSortDirection.Ascending)
             End If
         Catch ex As Exception
             Fehlermeldung(ex, "DatenfensterMitDetail", "Filtern")

@@ -631,7 +631,7 @@ Public MustInherit Class DatenfensterMitDetail
 
             Else
                 Dim DatensatzGeändert As Boolean
-                DatensatzGeändert = DBDaten.DatensatzAktualisieren(bds.Current, Nothing) 'Wenn Neuer Datensatz dann Insert else Update
+                DatensatzGeändert = DBDaten.DatensatzAktualisieren(bds.Current) 'Wenn Neuer Datensatz dann Insert else Update
                 ' Buttons return to Grundstellung only when the update succeeded. The result of
                 ' the function is the update result.
                 If DatensatzGeändert Then

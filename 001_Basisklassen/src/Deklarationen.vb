@@ -18,6 +18,7 @@ Public Enum DatenbankTyp
     ODBC
     ADO
     ExcelTabelle
+    Access = OleDb
 End Enum
 
 Public Enum DBSpaltenTyp
@@ -150,7 +151,7 @@ Public Class WeitereBindung
                 ' takes the update path.
                 _NeuerDatensatz = False
             Else
-                Erfolg = _DBDaten.DatensatzAktualisieren(_bds.Current, Nothing)
+                Erfolg = _DBDaten.DatensatzAktualisieren(_bds.Current)
             End If
         Catch ex As Exception
             Fehlermeldung(ex, "ZweiteBindung", "Speichern")

@@ -66,7 +66,7 @@ Public Class Drucken
     Private Sub btnVorschau_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVorschau.Click
         Try
             ' Trial versions only get a notice here, and the preview still runs.
-            If IstTestVersion Then MsgBox("Dies ist eine zeitlich begrenzte Testversion.", MsgBoxStyle.Information)
+            If Programm.IstTestVersion Then MsgBox("Dies ist eine zeitlich begrenzte Testversion.", MsgBoxStyle.Information)
             _Bericht.Vorschau = True
             ' Output runs only when the override reports its data ready. An empty Boolean function
             ' returns False, so without an override nothing is ever output.
@@ -83,7 +83,7 @@ Public Class Drucken
     Private Sub btnDrucken_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDrucken.Click
         Try
             ' Trial versions may not print at all, and the dialog stays open.
-            If IstTestVersion Then
+            If Programm.IstTestVersion Then
                 MsgBox("Mit dieser Testversion können keine Berichte gedruckt werden.", MsgBoxStyle.Information)
                 Exit Sub
             End If

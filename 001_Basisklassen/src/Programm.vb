@@ -162,7 +162,7 @@ Public Class Programm
             Get
                 If _TestVersionBis <> "" Then
                     If Year(Today) = _TestVersionBis.Substring(2) Then
-                        If Month(Today) > _TestVersionBis.Substring(0, 2) Then
+                        If DateAndTime.Month(Today) > _TestVersionBis.Substring(0, 2) Then
                             Return True
                         Else
                             Return False
