@@ -1,15 +1,15 @@
 Public Class ListUndLabelBericht
-    Private WithEvents _Bericht As combit.ListLabel16.ListLabel
+    Private WithEvents _Bericht As New combit.ListLabel16.ListLabel
     Private _ReportName As String
     Private _Vorschau As Boolean
     Private _DesignMode As Boolean
     Private _AlsPdf As Boolean
     Private _MitDruckMenu As Boolean
     Private _PdfFileName As String
-    Private _ReportTitel As ÜbergabeVariable
+    Private _ReportTitel As New ÜbergabeVariable("ReportTitel")
     Private _Daten As DatenbankDaten
     Private _ReportDataset As DataSet
-    Private _ÜbergabeVariablen As List(Of ÜbergabeVariable)
+    Private _ÜbergabeVariablen As New List(Of ÜbergabeVariable)
     Private _DatenSindGebunden As Boolean
     Private _AutoMasterMode As combit.ListLabel16.LlAutoMasterMode
     Private _Sortierung As String
