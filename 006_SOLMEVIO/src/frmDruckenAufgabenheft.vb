@@ -29,4 +29,8 @@ Public Class frmDruckenAufgabenheft
     Private Sub btnDrucken_Click(sender As Object, e As EventArgs) Handles btnDrucken.Click
         Me.PrintPreviewControl1.Document.Print()
     End Sub
+
+    Private Sub MenDateiSchlieszen_Click(sender As Object, e As EventArgs) Handles MenDateiSchlieszen.Click
+        Me.Close()
+    End Sub
 End Class
