@@ -42,7 +42,6 @@ Namespace combit.ListLabel18
     End Enum
 
     Public Enum LlButtonState
-        Hidden
         Visible
         All
     End Enum
@@ -210,7 +209,7 @@ Namespace combit.ListLabel18
     Public Class ListLabelPreviewControl
         Inherits Control
 
-        Public Const ExitButtonID As Integer = 114
+        Private Const ExitButtonID As Integer = 114
 
         Private ReadOnly m_Buttons As New ToolbarButtonStates
         Private ReadOnly m_Text As New TextBox
@@ -255,13 +254,12 @@ Namespace combit.ListLabel18
             Set(value As String)
                 m_FileName = value
                 m_Text.Text = File.ReadAllText(value)
-                m_Exit.Visible = m_Buttons.Exit <> LlButtonState.Hidden
             End Set
         End Property
     End Class
 
     Public Class ToolbarButtonStates
-        Public Property [Exit] As LlButtonState = LlButtonState.Visible
+        Public Property [Exit] As LlButtonState
         Public Property GotoFirst As LlButtonState
         Public Property GotoLast As LlButtonState
         Public Property GotoNext As LlButtonState
