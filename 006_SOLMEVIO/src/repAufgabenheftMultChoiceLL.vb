@@ -119,7 +119,7 @@ Public Class repAufgabenheftMultChoiceLL
     Private Sub m_LL_DrawTableField(sender As Object, e As DrawTableFieldEventArgs) Handles m_LL.DrawTableField
         ' Fields 1 to 4 of data lines get a 400x400 circle centered in the cell, e.g. a clip width
         ' of 1000 gives an X offset of (1000-400)\2 = 300.
-        If e.FieldIndex > 0 AndAlso e.FieldIndex < 5 AndAlso e.LineType = LlTableLineType.Body Then
+        If e.FieldIndex > 0 AndAlso e.FieldIndex < 5 AndAlso e.LineType = LlTableLineType.Data Then
             With e
                 Dim antwortPen As New Pen(Color.Black, 50.0F)
                 Dim ellipse As Rectangle
@@ -132,7 +132,7 @@ Public Class repAufgabenheftMultChoiceLL
         End If
         ' From field 5 onward, a box is drawn. It is centered in a fixed 538-unit span from the
         ' cell's left edge rather than in the cell width, e.g. an offset of (538-400)\2 = 69.
-        If e.FieldIndex > 4 AndAlso e.LineType = LlTableLineType.Body Then
+        If e.FieldIndex > 4 AndAlso e.LineType = LlTableLineType.Data Then
             With e
                 Dim antwortPen As New Pen(Color.Black, 50.0F)
                 Dim viereck As Rectangle

@@ -89,7 +89,7 @@ Public Class repGesamtkatalogLLLoesungen
         Seitenumbruch.GroupName = "Formatierung"
         Seitenumbruch.MinimalParameters = 2
         Seitenumbruch.MaximumParameters = 2
-        Seitenumbruch.ResultType = LlParamType.Boolean
+        Seitenumbruch.ResultType = LlParamType.Bool
 
         InhaltAuswahlSpalte.FunctionName = "InhaltAuswahlSpalte"
         InhaltAuswahlSpalte.GroupName = "Formatierung"
@@ -101,7 +101,7 @@ Public Class repGesamtkatalogLLLoesungen
         Trennlinie.GroupName = "Formatierung"
         Trennlinie.MinimalParameters = 1
         Trennlinie.MaximumParameters = 1
-        Trennlinie.ResultType = LlParamType.Boolean
+        Trennlinie.ResultType = LlParamType.Bool
 
     End Sub
 

@@ -28,6 +28,7 @@ Namespace combit.ListLabel18
     Public Enum LlParamType
         [String]
         [Boolean]
+        Bool = [Boolean]
     End Enum
 
     Public Enum LlExportOption
@@ -39,6 +40,7 @@ Namespace combit.ListLabel18
 
     Public Enum LlTableLineType
         Body
+        Data = Body
     End Enum
 
     Public Enum LlButtonState
