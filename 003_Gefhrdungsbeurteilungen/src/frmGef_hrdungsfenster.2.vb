@@ -101,7 +101,7 @@ Partial Public Class frmGefährdungsfenster
             ' The path is chosen before any thread starts. Cancelling or a locked file ends the
             ' export with nothing started.
             If Not ChooseSaveFile(TenoCopy.Gefname) Then Exit Sub
-            Dim objthread As New Thread(New ParameterizedThreadStart(AddressOf WordAusgabe))
+            Dim objthread As New Thread(New ParameterizedThreadStart(AddressOf GefGlobales.WordAusgabe))
             'Start Thread
             objthread.Start(TenoCopy1)
             ' The priority is lowered after Start, so the worker may begin at normal priority.
@@ -319,9 +319,9 @@ Partial Public Class frmGefährdungsfenster
 
     End Sub
     ''' <summary>
-    ''' This handles MouseUp, so selection logic runs after the button is released.
+    ''' This handles MouseDown, so the selection logic runs before the tree selects the clicked node.
     ''' </summary>
-    Private Sub OnTreeViewMouseDown(sender As Object, e As MouseEventArgs) Handles HazardTree.MouseUp
+    Private Sub OnTreeViewMouseDown(sender As Object, e As MouseEventArgs) Handles HazardTree.MouseDown
 
         HandleTreeClick(e)
 
@@ -514,10 +514,10 @@ Partial Public Class frmGefährdungsfenster
                 If Not bMehrfach Then
 
                     MeasureGroup.Enabled = False
-                    ReviewCommentsCheckBox.Enabled = False
-                    ReviewCommentsCheckBox.Checked = False
-                    FollowUpCheckBox.Enabled = False
-                    FollowUpCheckBox.Checked = False
+                    cbZuStraft.Enabled = False
+                    cbZuStraft.Checked = False
+                    cbUnfall.Enabled = False
+                    cbUnfall.Checked = False
 
                     MeasureDetailsPanel.Visible = False
                 End If

@@ -497,8 +497,8 @@ Partial Public Class frmGefährdungsfenster
         Try
             ' Tag 1 records that a box was checked from the stored row. Both tags start at 0 on
             ' every load.
-            EliminationCheckBox.Tag = 0
-            ImplementationCheckBox.Tag = 0
+            chkUnterw.Tag = 0
+            chkBetriebsa.Tag = 0
             Dim mga As Integer = (CType(aNode.Tag, ClKnotenInhalt).SoderA)
             Dim mdb As DataTable
             If mga = 0 Then
@@ -524,8 +524,8 @@ Partial Public Class frmGefährdungsfenster
                 If mdb.Rows.Count = 1 Then
                     AdditionalRegulationsTextBox.Text = mdb.Rows(0).Item(StringTable.aya(6073)).ToString
                 Else
-                    EliminationCheckBox.Checked = False
-                    ImplementationCheckBox.Checked = False
+                    chkUnterw.Checked = False
+                    chkBetriebsa.Checked = False
                 End If
             End If
 
@@ -537,16 +537,16 @@ Partial Public Class frmGefährdungsfenster
                 If mdb.Rows(0).Item(StringTable.aya(6095)) Is DBNull.Value Then ckrb = False Else ckrb = CBool(mdb.Rows(0).Item(StringTable.aya(6095)))
 
                 If ckrb Then
-                    EliminationCheckBox.Checked = True : EliminationCheckBox.Tag = 1
+                    chkUnterw.Checked = True : chkUnterw.Tag = 1
                 Else
-                    EliminationCheckBox.Checked = False
+                    chkUnterw.Checked = False
                 End If
 
                 If mdb.Rows(0).Item(StringTable.aya(6143)) Is DBNull.Value Then ckrb = False Else ckrb = CBool(mdb.Rows(0).Item(StringTable.aya(6143)))
                 If ckrb Then
-                    ImplementationCheckBox.Checked = True : ImplementationCheckBox.Tag = 1
+                    chkBetriebsa.Checked = True : chkBetriebsa.Tag = 1
                 Else
-                    ImplementationCheckBox.Checked = False
+                    chkBetriebsa.Checked = False
                 End If
             End If
 

@@ -61,7 +61,7 @@ Partial Public Class frmGefährdungsfenster
                 Else
                     ' CStr of the major version inserts only the whole number, for example 5,
                     ' never a minor part.
-                    ssql = StringTable.aya(56015) & GefGlobales.DATBAUNEU.Servername & StringTable.aya(54575) & CStr(AppHost.Application2.Info.Version.Major) & StringTable.aya(54565)
+                    ssql = StringTable.aya(56015) & GefGlobales.DATBAUNEU.Servername & StringTable.aya(54575) & CStr(My.Application.Info.Version.Major) & StringTable.aya(54565)
                 End If
                 ssql = ssql & StringTable.aya(54624) & Eintrag.Name
 
@@ -388,7 +388,7 @@ Partial Public Class frmGefährdungsfenster
                 If String.Equals(DatenB.Verbindung.DBType.ToUpper, StringTable.aya(4737)) Then
                     ssql = StringTable.aya(56015) & GefGlobales.DATBAUNEU.Verbindung.DataSource & StringTable.aya(54554)
                 Else
-                    ssql = StringTable.aya(56015) & GefGlobales.DATBAUNEU.Servername & StringTable.aya(54575) & CStr(AppHost.Application2.Info.Version.Major) & StringTable.aya(54565)
+                    ssql = StringTable.aya(56015) & GefGlobales.DATBAUNEU.Servername & StringTable.aya(54575) & CStr(My.Application.Info.Version.Major) & StringTable.aya(54565)
                 End If
                 ssql = ssql & StringTable.aya(54624) & Eintrag.Name
 

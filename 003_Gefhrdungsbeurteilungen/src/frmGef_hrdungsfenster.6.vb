@@ -4,8 +4,8 @@ Imports lorreVel
 Partial Public Class frmGefährdungsfenster
     Inherits Form
 
-    Private Event MitarbeiterBearbeiten As MitarbeiterBearbeitenEventHandler
-    Private Event NachunternehmerBearbeiten As NachunternehmerBearbeitenEventHandler
+    Public Event MitarbeiterBearbeiten As MitarbeiterBearbeitenEventHandler
+    Public Event NachunternehmerBearbeiten As NachunternehmerBearbeitenEventHandler
 
 
     ''' <summary>
@@ -516,15 +516,15 @@ Partial Public Class frmGefährdungsfenster
     ''' </summary>
     Private Sub FinishNachunternehmerEdit(sender As Object, e As EventArgs)
         Try
-            Dim txFeld As String = cbxNachunternehmer.Text
+            Dim txFeld As String = SubcontractorComboBox.Text
             RaiseEvent NachunternehmerBearbeiten()
 
             txtSuchFeld()
             RefreshNachunternehmerList()
             If GefGlobales.txtMaNuNeu = "" Then
-                cbxNachunternehmer.Text = txFeld
+                SubcontractorComboBox.Text = txFeld
             Else
-                cbxNachunternehmer.Text = GefGlobales.txtMaNuNeu
+                SubcontractorComboBox.Text = GefGlobales.txtMaNuNeu
                 GefGlobales.txtMaNuNeu = ""
             End If
             FarbeSubunternehmer()
@@ -558,15 +558,15 @@ Partial Public Class frmGefährdungsfenster
     ''' </summary>
     Private Sub RefreshNachunternehmerList()
         Try
-            Dim x As String = cbxNachunternehmer.Text
-            cbxNachunternehmer.DataSource = Nothing
+            Dim x As String = SubcontractorComboBox.Text
+            SubcontractorComboBox.DataSource = Nothing
             If rbNuAlle.Checked Then
-                cbxNachunternehmer.DataSource = _codeList
+                SubcontractorComboBox.DataSource = _codeList
             Else
-                cbxNachunternehmer.DataSource = _labelList
+                SubcontractorComboBox.DataSource = _labelList
             End If
-            cbxNachunternehmer.DisplayMember = "Unternehmen"
-            cbxNachunternehmer.Text = x
+            SubcontractorComboBox.DisplayMember = "Unternehmen"
+            SubcontractorComboBox.Text = x
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ClEinstellungen.DefaultFehler)
         End Try

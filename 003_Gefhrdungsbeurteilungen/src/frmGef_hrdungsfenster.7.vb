@@ -274,15 +274,15 @@ Partial Public Class frmGefährdungsfenster
             ' Handlers are detached so clearing the fields does not run the TextChanged handlers.
             ' They are attached again at the end.
             RemoveHandler EmployeeComboBox.TextChanged, AddressOf Massnahmeverantwortlich_TextChanged
-            RemoveHandler cboSub.TextChanged, AddressOf MassnahmeSubunternehmer_TextChanged
+            RemoveHandler SubcontractorComboBox.TextChanged, AddressOf MassnahmeSubunternehmer_TextChanged
             RemoveHandler cbRegelmäßigkeit.TextChanged, AddressOf MassnahmeRegelmäßigkeit_TextChanged
 
             EmployeeComboBox.SelectedIndex = -1
             EmployeeComboBox.Text = ""
             EmployeeComboBox.BackColor = Color.White
-            cboSub.SelectedIndex = -1
-            cboSub.Text = ""
-            cboSub.BackColor = Color.White
+            SubcontractorComboBox.SelectedIndex = -1
+            SubcontractorComboBox.Text = ""
+            SubcontractorComboBox.BackColor = Color.White
             datRealisierung.Datum.Format = DateTimePickerFormat.Custom
             ' A single-space custom format makes the date picker appear empty.
             datRealisierung.Datum.CustomFormat = " "
@@ -301,7 +301,7 @@ Partial Public Class frmGefährdungsfenster
             _isEditing2 = False
 
             AddHandler EmployeeComboBox.TextChanged, AddressOf Massnahmeverantwortlich_TextChanged
-            AddHandler cboSub.TextChanged, AddressOf MassnahmeSubunternehmer_TextChanged
+            AddHandler SubcontractorComboBox.TextChanged, AddressOf MassnahmeSubunternehmer_TextChanged
             AddHandler cbRegelmäßigkeit.TextChanged, AddressOf MassnahmeRegelmäßigkeit_TextChanged
 
         Catch ex As Exception
@@ -314,17 +314,17 @@ Partial Public Class frmGefährdungsfenster
             ' Handlers are detached while the merged values are written into the controls, so this
             ' loading does not count as a user edit.
             RemoveHandler EmployeeComboBox.TextChanged, AddressOf Massnahmeverantwortlich_TextChanged
-            RemoveHandler cboSub.TextChanged, AddressOf MassnahmeSubunternehmer_TextChanged
+            RemoveHandler SubcontractorComboBox.TextChanged, AddressOf MassnahmeSubunternehmer_TextChanged
 
             RemoveHandler cbRegelmäßigkeit.TextChanged, AddressOf MassnahmeRegelmäßigkeit_TextChanged
 
             MassnahmeAnzeigeVorbereiten()
             EmployeeComboBox.Text = _measureValues.Verantwortlich
-            cboSub.Text = _measureValues.Subunternehmer
+            SubcontractorComboBox.Text = _measureValues.Subunternehmer
             GemeinsamkeitenAktivieren()
 
             EmployeeComboBox.DropDownStyle = ComboBoxStyle.DropDown
-            cboSub.DropDownStyle = ComboBoxStyle.DropDown
+            SubcontractorComboBox.DropDownStyle = ComboBoxStyle.DropDown
 
             txtKommentar.Text = _measureValues.Kommentar
             Try
@@ -408,7 +408,7 @@ Partial Public Class frmGefährdungsfenster
             ApplyToolTips()
 
             AddHandler EmployeeComboBox.TextChanged, AddressOf Massnahmeverantwortlich_TextChanged
-            AddHandler cboSub.TextChanged, AddressOf MassnahmeSubunternehmer_TextChanged
+            AddHandler SubcontractorComboBox.TextChanged, AddressOf MassnahmeSubunternehmer_TextChanged
             AddHandler cbRegelmäßigkeit.TextChanged, AddressOf MassnahmeRegelmäßigkeit_TextChanged
 
             AdditionalRegulationsTextBox.ReadOnly = True
@@ -423,7 +423,7 @@ Partial Public Class frmGefährdungsfenster
         If Not bMehrfach Then
             HelpTooltip.SetToolTip(EmployeeComboBox, "Eingabe oder Auswahl des verantwortlichen Mitarbeiters (Mandant)")
 
-            HelpTooltip.SetToolTip(cboSub, "Eingabe oder Auswahl des verantwortlichen Mitarbeiters eines Subunternehmers")
+            HelpTooltip.SetToolTip(SubcontractorComboBox, "Eingabe oder Auswahl des verantwortlichen Mitarbeiters eines Subunternehmers")
             datRealisierung.Tooltiptext = "Löschen durch Eingabe eines Leerzeichens möglich"
             HelpTooltip.SetToolTip(cbRegelmäßigkeit, "Auswahl der Regelmäßigkeit der Wiederholung")
             HelpTooltip.SetToolTip(txtKommentar, "Eingabe des Maßnahmengrundes und der Wirkung, das muss nicht in Imperativ-Form erfolgen!")
@@ -438,7 +438,7 @@ Partial Public Class frmGefährdungsfenster
                 HelpTooltip.SetToolTip(EmployeeComboBox, "Für mehrere ausgewählte Punkte: " + vbNewLine + _measureValues.Verantwortlich_Tool)
             End If
             If Not _measureValues.Subunternehmer_Tool = "" Then
-                HelpTooltip.SetToolTip(cboSub, "Für mehrere ausgewählte Punkte: " + vbNewLine + _measureValues.Subunternehmer_Tool)
+                HelpTooltip.SetToolTip(SubcontractorComboBox, "Für mehrere ausgewählte Punkte: " + vbNewLine + _measureValues.Subunternehmer_Tool)
             End If
             If Not _measureValues.Realisierungssoll_Tool = "" Then
                 datRealisierung.Tooltiptext = "Für mehrere ausgewählte Punkte: " + vbNewLine + _measureValues.Realisierungssoll_Tool

@@ -66,12 +66,12 @@ Partial Public Class frmGefährdungsfenster
                         GebzufTabZ("gebzufSoderA") = CType(dieZeile.Tag, ClKnotenInhalt).SoderA
                         dbU.Tabelle.Rows.Add(GebzufTabZ)
 
-                        If tbxRealisierungssoll.Datum.Text.Length < 3 Then
+                        If datRealisierung.Datum.Text.Length < 3 Then
                             dbU.Tabelle.Rows(0).Item("realisierungssoll_datum") = DBNull.Value
                         Else
-                            dbU.Tabelle.Rows(0).Item("realisierungssoll_datum") = tbxRealisierungssoll.Datum.Text
+                            dbU.Tabelle.Rows(0).Item("realisierungssoll_datum") = datRealisierung.Datum.Text
                         End If
-                        dbU.Tabelle.Rows(0).Item("massnahme") = tbxMaßnahme.Text
+                        dbU.Tabelle.Rows(0).Item("massnahme") = txtKommentar.Text
 
                         If Not _firstFieldCodes.Keys.Contains(EmployeeComboBox.Text) Then
                             dbU.Tabelle.Rows(0).Item("baustein") = DBNull.Value
@@ -81,12 +81,12 @@ Partial Public Class frmGefährdungsfenster
                             dbU.Tabelle.Rows(0).Item("baustein") = _firstFieldCodes(EmployeeComboBox.Text)
                             dbU.Tabelle.Rows(0).Item("realisierungssoll") = EmployeeComboBox.Text
                         End If
-                        If Not _codeIndex.Keys.Contains(cbxResultate.Text) Then
+                        If Not _codeIndex.Keys.Contains(SubcontractorComboBox.Text) Then
                             dbU.Tabelle.Rows(0).Item("resultat") = DBNull.Value
-                            dbU.Tabelle.Rows(0).Item("realisierungist") = cbxResultate.Text
+                            dbU.Tabelle.Rows(0).Item("realisierungist") = SubcontractorComboBox.Text
                         Else
-                            dbU.Tabelle.Rows(0).Item("resultat") = _codeIndex(cbxResultate.Text)
-                            dbU.Tabelle.Rows(0).Item("realisierungist") = cbxResultate.Text
+                            dbU.Tabelle.Rows(0).Item("resultat") = _codeIndex(SubcontractorComboBox.Text)
+                            dbU.Tabelle.Rows(0).Item("realisierungist") = SubcontractorComboBox.Text
                         End If
                         dbU.Tabelle.Rows(0).Item("gwertnr_organisation") = CType(dieZeile.Parent.Tag, ClKnotenInhalt).StammNr
                         dbU.Tabelle.Rows(0).Item("realisierungssoll_text") = cbRegelmäßigkeit.Text
@@ -128,35 +128,35 @@ Partial Public Class frmGefährdungsfenster
                             End If
                         End If
 
-                        alt = cbxResultate.Text.Replace(StringTable.aya(14525), StringTable.aya(14515))
-                        If bMehrfach And alt = "" And HelpTooltip.GetToolTip(cbxResultate) <> "nicht übernehmen" Then
+                        alt = SubcontractorComboBox.Text.Replace(StringTable.aya(14525), StringTable.aya(14515))
+                        If bMehrfach And alt = "" And HelpTooltip.GetToolTip(SubcontractorComboBox) <> "nicht übernehmen" Then
                         Else
 
-                            If Not _codeIndex.Keys.Contains(cbxResultate.Text) Then
+                            If Not _codeIndex.Keys.Contains(SubcontractorComboBox.Text) Then
                                 HilfsString &= "realisierungist = '" & alt & "', "
                                 HilfsString &= "resultat = Null, "
                             Else
                                 HilfsString &= "realisierungist = '" & alt & "', "
-                                HilfsString &= "resultat = " & CStr(_codeIndex(cbxResultate.Text)) & ", "
+                                HilfsString &= "resultat = " & CStr(_codeIndex(SubcontractorComboBox.Text)) & ", "
                             End If
                         End If
                         If Not bMehrfach Then
-                            If tbxRealisierungssoll.Datum.Text <> _measureValues.Realisierungssoll Then
-                                If tbxRealisierungssoll.Datum.Text.Length < 3 Then
+                            If datRealisierung.Datum.Text <> _measureValues.Realisierungssoll Then
+                                If datRealisierung.Datum.Text.Length < 3 Then
                                     'altes sdatum kann so weit in die Zukunft gewesen sein, dass es nicht dargestellt werden kann oder ungültig ist und deshalb nicht ins Feld rein passt
                                     HilfsString &= "realisierungssoll_datum = Null, "
                                 Else
-                                    HilfsString &= "realisierungssoll_datum = '" & tbxRealisierungssoll.Datum.Text.Replace("'", "''") & "', "
+                                    HilfsString &= "realisierungssoll_datum = '" & datRealisierung.Datum.Text.Replace("'", "''") & "', "
                                 End If
                             End If
                         Else
-                            If tbxRealisierungssoll.Datum.Text.Length < 3 Then
+                            If datRealisierung.Datum.Text.Length < 3 Then
                                 'Wie vorstehend
                                 If _measureValues.Realisierungssoll_Tool = "" Then
                                     HilfsString &= "realisierungssoll_datum = Null, "
                                 End If
                             Else
-                                HilfsString &= "realisierungssoll_datum = '" & tbxRealisierungssoll.Datum.Text.Replace("'", "''") & "', "
+                                HilfsString &= "realisierungssoll_datum = '" & datRealisierung.Datum.Text.Replace("'", "''") & "', "
                             End If
                         End If
 
@@ -167,8 +167,8 @@ Partial Public Class frmGefährdungsfenster
                             HilfsString = HilfsString & "realisierungssoll_text = '" & alt & "', "
                         End If
 
-                        alt = tbxMaßnahme.Text.Replace("'", "''").Replace("\n", StringTable.aya(14515))
-                        If bMehrfach And alt = "" And HelpTooltip.GetToolTip(tbxMaßnahme) <> "nicht übernehmen" Then
+                        alt = txtKommentar.Text.Replace("'", "''").Replace("\n", StringTable.aya(14515))
+                        If bMehrfach And alt = "" And HelpTooltip.GetToolTip(txtKommentar) <> "nicht übernehmen" Then
                         Else
                             HilfsString = HilfsString & "massnahme = '" & alt & "', "
                         End If
@@ -221,15 +221,15 @@ Partial Public Class frmGefährdungsfenster
                             Dim dialog As New RisikoFenster
                             If dialog.ShowDialog = DialogResult.OK Then
                                 dasRisiko = dialog.Risiko
-                                RisikoeinesOrdners(CType(hilfsknoten.Tag, ClKnotenInhalt).StammNr, dasRisiko, CType(hilfsknoten.Tag, ClKnotenInhalt).SoderA, True, nummerDerGebzufSQLatz)
+                                SaveRiskAssessment(CType(hilfsknoten.Tag, ClKnotenInhalt).StammNr, dasRisiko, CType(hilfsknoten.Tag, ClKnotenInhalt).SoderA, True, nummerDerGebzufSQLatz)
                             Else
                                 dasRisiko = Risiko.KeineAngabe
-                                RisikoeinesOrdners(CType(hilfsknoten.Tag, ClKnotenInhalt).StammNr, Risiko.KeineAngabe, CType(hilfsknoten.Tag, ClKnotenInhalt).SoderA, True, nummerDerGebzufSQLatz)
+                                SaveRiskAssessment(CType(hilfsknoten.Tag, ClKnotenInhalt).StammNr, Risiko.KeineAngabe, CType(hilfsknoten.Tag, ClKnotenInhalt).SoderA, True, nummerDerGebzufSQLatz)
                             End If ' Ende Kästchen angekreuzt?
 
                         Else
                             dasRisiko = Risiko.KeineAngabe
-                            RisikoeinesOrdners(CType(hilfsknoten.Tag, ClKnotenInhalt).StammNr, Risiko.KeineAngabe, CType(hilfsknoten.Tag, ClKnotenInhalt).SoderA, True, nummerDerGebzufSQLatz)
+                            SaveRiskAssessment(CType(hilfsknoten.Tag, ClKnotenInhalt).StammNr, Risiko.KeineAngabe, CType(hilfsknoten.Tag, ClKnotenInhalt).SoderA, True, nummerDerGebzufSQLatz)
                         End If 'Ende gRisikoBewerten
                         Select Case dasRisiko
                             Case Risiko.KeineAngabe
@@ -470,10 +470,10 @@ Partial Public Class frmGefährdungsfenster
 
     Private Sub OnSecondFieldKeyDown(sender As Object, e As KeyEventArgs)
         If bMehrfach Then
-            If e.KeyCode = Keys.Delete And HelpTooltip.GetToolTip(cbxResultate) <> "nicht übernehmen" Then
+            If e.KeyCode = Keys.Delete And HelpTooltip.GetToolTip(SubcontractorComboBox) <> "nicht übernehmen" Then
                 If MsgBox(StringTable.aya(64967),
                       MsgBoxStyle.OkCancel, "Achtung") <> MsgBoxResult.Ok Then Exit Sub
-                HelpTooltip.SetToolTip(cbxResultate, "nicht übernehmen")
+                HelpTooltip.SetToolTip(SubcontractorComboBox, "nicht übernehmen")
                 chkMassnahmeinBearbeitung.Checked = True
             End If
         End If
@@ -484,7 +484,7 @@ Partial Public Class frmGefährdungsfenster
             If e.KeyCode = Keys.Delete And _measureValues.Realisierungssoll_Tool <> "" Then
                 If MsgBox("Wollen Sie das Feld 'Realisierungssoll-Datum'  leeren?" _
                                , MsgBoxStyle.OkCancel, "Achtung") = MsgBoxResult.Ok Then
-                    tbxRealisierungssoll.Tooltiptext = "nicht übernehmen"
+                    datRealisierung.Tooltiptext = "nicht übernehmen"
 
                     _measureValues.Realisierungssoll_Tool = ""
                     chkMassnahmeinBearbeitung.Checked = True
@@ -506,33 +506,33 @@ Partial Public Class frmGefährdungsfenster
 
     Private Sub OnNoteTextKeyDown(sender As Object, e As KeyEventArgs)
         If e.KeyCode = Keys.A And e.Control = True Then
-            tbxMaßnahme.SelectAll()
+            txtKommentar.SelectAll()
         End If
         If e.KeyCode = Keys.X And e.Control = True Then
-            If tbxMaßnahme.SelectedText <> "" Then
-                My.Computer.Clipboard.SetText(tbxMaßnahme.SelectedText)
-                tbxMaßnahme.Text = tbxMaßnahme.Text.Replace(tbxMaßnahme.SelectedText, "")
+            If txtKommentar.SelectedText <> "" Then
+                My.Computer.Clipboard.SetText(txtKommentar.SelectedText)
+                txtKommentar.Text = txtKommentar.Text.Replace(txtKommentar.SelectedText, "")
             End If
         End If
         If e.KeyCode = Keys.V And e.Control = True Then
             Dim CB As String
             CB = My.Computer.Clipboard.GetText
             If CB <> "" Then
-                tbxMaßnahme.Paste(CB)
+                txtKommentar.Paste(CB)
 
             End If
         End If
         If e.KeyCode = Keys.C And e.Control = True Then
-            If tbxMaßnahme.SelectedText <> "" Then
-                My.Computer.Clipboard.SetText(tbxMaßnahme.SelectedText)
+            If txtKommentar.SelectedText <> "" Then
+                My.Computer.Clipboard.SetText(txtKommentar.SelectedText)
             End If
         End If
 
         If bMehrfach Then
-            If e.KeyCode = Keys.Delete And HelpTooltip.GetToolTip(tbxMaßnahme) <> "nicht übernehmen" Then
+            If e.KeyCode = Keys.Delete And HelpTooltip.GetToolTip(txtKommentar) <> "nicht übernehmen" Then
                 If MsgBox("Wollen Sie den Eingabeinhalt löschen?" _
                                , MsgBoxStyle.OkCancel, "Achtung") <> MsgBoxResult.Ok Then Exit Sub
-                HelpTooltip.SetToolTip(tbxMaßnahme, "nicht übernehmen")
+                HelpTooltip.SetToolTip(txtKommentar, "nicht übernehmen")
                 chkMassnahmeinBearbeitung.Checked = True
             End If
         End If

@@ -42,17 +42,17 @@ Partial Public Class frmGefährdungsfenster
                 _hasPendingMeasureUpdate = True
 
                 EmployeeComboBox.Text = _currentContent.Ma
-                tbCpNu.Text = _currentContent.Nu
+                SubcontractorComboBox.Text = _currentContent.Nu
 
                 If _currentContent.Dat <> "@" Then
-                    ucDatum.Datum.CustomFormat = GefGlobales.HoleDatumsFormat()
-                    ucDatum.Datum.Value = CDate(_currentContent.Dat)
+                    datRealisierung.Datum.CustomFormat = GefGlobales.HoleDatumsFormat()
+                    datRealisierung.Datum.Value = CDate(_currentContent.Dat)
                 End If
 
                 cbRegelmäßigkeit.Text = _currentContent.Snstg
-                tbKommentar.Text = _currentContent.Kmmnt
-                cbUnterw.Checked = _currentContent.bUntrwg
-                cbBehandlungsanw.Checked = _currentContent.bBAnwg
+                txtKommentar.Text = _currentContent.Kmmnt
+                chkUnterw.Checked = _currentContent.bUntrwg
+                chkBetriebsa.Checked = _currentContent.bBAnwg
 
                 _measureContents.Clear()
 
@@ -77,20 +77,20 @@ Partial Public Class frmGefährdungsfenster
                 If DirectCast(e, Control).Tag.ToString.Contains("cod") Then
 
                     EmployeeComboBox.Text = _currentContent.Ma
-                    tbCpNu.Text = _currentContent.Nu
+                    SubcontractorComboBox.Text = _currentContent.Nu
 
                     If _currentContent.Dat = "@" Then
-                        ucDatum.Datum.Format = DateTimePickerFormat.Custom
-                        ucDatum.Datum.CustomFormat = "@"
+                        datRealisierung.Datum.Format = DateTimePickerFormat.Custom
+                        datRealisierung.Datum.CustomFormat = "@"
                     Else
-                        ucDatum.Datum.CustomFormat = GefGlobales.HoleDatumsFormat()
-                        ucDatum.Datum.Value = CDate(_currentContent.Dat)
+                        datRealisierung.Datum.CustomFormat = GefGlobales.HoleDatumsFormat()
+                        datRealisierung.Datum.Value = CDate(_currentContent.Dat)
                     End If
 
                     cbRegelmäßigkeit.Text = _currentContent.Snstg
-                    tbKommentar.Text = _currentContent.Kmmnt
-                    cbUnterw.Checked = _currentContent.bUntrwg
-                    cbBehandlungsanw.Checked = _currentContent.bBAnwg
+                    txtKommentar.Text = _currentContent.Kmmnt
+                    chkUnterw.Checked = _currentContent.bUntrwg
+                    chkBetriebsa.Checked = _currentContent.bBAnwg
 
                 Else
 
@@ -98,25 +98,25 @@ Partial Public Class frmGefährdungsfenster
                         EmployeeComboBox.Text = _currentContent.Ma
                     End If
                     If _currentContent.Nu <> "" Then
-                        tbCpNu.Text = _currentContent.Nu
+                        SubcontractorComboBox.Text = _currentContent.Nu
                     End If
 
                     If _currentContent.Dat <> "@" Then
-                        ucDatum.Datum.CustomFormat = GefGlobales.HoleDatumsFormat()
-                        ucDatum.Datum.Value = CDate(_currentContent.Dat)
+                        datRealisierung.Datum.CustomFormat = GefGlobales.HoleDatumsFormat()
+                        datRealisierung.Datum.Value = CDate(_currentContent.Dat)
                     End If
 
                     If _currentContent.Snstg <> "" Then
                         cbRegelmäßigkeit.Text = _currentContent.Snstg
                     End If
                     If _currentContent.Kmmnt <> "" Then
-                        tbKommentar.Text = _currentContent.Kmmnt
+                        txtKommentar.Text = _currentContent.Kmmnt
                     End If
                     If _currentContent.bUntrwg = True Then
-                        cbUnterw.Checked = _currentContent.bUntrwg
+                        chkUnterw.Checked = _currentContent.bUntrwg
                     End If
                     If _currentContent.bBAnwg = True Then
-                        cbBehandlungsanw.Checked = _currentContent.bBAnwg
+                        chkBetriebsa.Checked = _currentContent.bBAnwg
                     End If
 
                 End If
@@ -193,14 +193,14 @@ Partial Public Class frmGefährdungsfenster
                 .idMas = DirectCast(HazardTree.SelectedNode.Tag, ClKnotenInhalt).StammNr
                 .fkModId = FindParentModuleId(HazardTree.SelectedNode)
                 .Ma = EmployeeComboBox.Text
-                .Nu = tbCpNu.Text
+                .Nu = SubcontractorComboBox.Text
                 .Snstg = cbRegelmäßigkeit.Text
-                .Kmmnt = tbKommentar.Text
-                .bUntrwg = cbUnterw.Checked
-                .bBAnwg = cbBehandlungsanw.Checked
+                .Kmmnt = txtKommentar.Text
+                .bUntrwg = chkUnterw.Checked
+                .bBAnwg = chkBetriebsa.Checked
 
-                If ucDatum.Datum.CustomFormat <> "@" Then
-                    .Dat = ucDatum.Datum.Value.ToShortDateString()
+                If datRealisierung.Datum.CustomFormat <> "@" Then
+                    .Dat = datRealisierung.Datum.Value.ToShortDateString()
                 End If
 
             End With

@@ -84,7 +84,7 @@ Partial Public Class frmGefährdungsfenster
             Dim mandant As String = ""
 
             C1SpellChecker1.UserDictionary.FileName = gStrMisc & StringTable.aya(38677)
-            C1SpellChecker1.MainDictionary.FileName = AppHost.Application2.Info.DirectoryPath & "\De-de.C1D"
+            C1SpellChecker1.MainDictionary.FileName = My.Application.Info.DirectoryPath & "\De-de.C1D"
 
             _searchTerms.Add(StringTable.aya(38693))
             _searchTerms.Add(StringTable.aya(38742))
@@ -122,14 +122,14 @@ Partial Public Class frmGefährdungsfenster
 
             ' Stored size convention: -1 x -1 means maximized, width 0 means no saved size, so
             ' the designer size is kept and only centered.
-            Me.Size = AppConfig.UserSettings.frmGefährdungsfensterSize
+            Me.Size = My.Settings.frmGefährdungsfensterSize
 
-            If AppConfig.UserSettings.frmGefährdungsfensterSize.Width = -1 And AppConfig.UserSettings.frmGefährdungsfensterSize.Height = -1 Then
+            If My.Settings.frmGefährdungsfensterSize.Width = -1 And My.Settings.frmGefährdungsfensterSize.Height = -1 Then
                 WindowState = FormWindowState.Maximized
             Else
-                If AppConfig.UserSettings.frmGefährdungsfensterSize.Width <> 0 Then
+                If My.Settings.frmGefährdungsfensterSize.Width <> 0 Then
 
-                    Me.Size = AppConfig.UserSettings.frmGefährdungsfensterSize
+                    Me.Size = My.Settings.frmGefährdungsfensterSize
 
                     ' When pfcCenterFrm returns False the form falls back to centering on its
                     ' parent.
@@ -176,7 +176,7 @@ Partial Public Class frmGefährdungsfenster
             lvwMasns.Columns.Add("Maßnahmen-Bibliothek")
             lvwMasns.Columns.Item(0).Width = CInt(205 * gScale)
 
-            AddHandler jvDatum1.aktualisiert, AddressOf CheckDefaultOption
+            AddHandler datRealisierung.aktualisiert, AddressOf CheckDefaultOption
 
             _rootNode = Nothing
 
@@ -198,7 +198,7 @@ Partial Public Class frmGefährdungsfenster
             Gefährdungsname = ""
 
             LogoDatei = ""
-            SymboleVerzeichnis = AppHost.Application2.Info.DirectoryPath & "\Symbole\"
+            SymboleVerzeichnis = My.Application.Info.DirectoryPath & "\Symbole\"
 
             ' GefZeilen must be refilled before the tree is loaded or created below.
             GefZeilen = New Dictionary(Of Integer, ZeilenTypInhalt)
@@ -284,7 +284,7 @@ Partial Public Class frmGefährdungsfenster
 
             bkiTBAnsehen.Checked = True
 
-            ListeallLevelDef()
+            txtSuchFeld()
 
             RefreshMitarbeiterList()
             RefreshNachunternehmerList()
@@ -302,7 +302,7 @@ Partial Public Class frmGefährdungsfenster
             txtName.Text = HazardTree.Nodes(0).Text
 
             ' Initalbearbeitungsobjekt Mandant
-            SelectedLabel = mandantLabel
+            SelectedLabel = lblBeurteilung
 
             ' Und den hinterlegen
             SelectedLabel.BackColor = Color.Yellow
@@ -335,7 +335,7 @@ Partial Public Class frmGefährdungsfenster
             ' The module notice only appears when IsOldVersionInstalled returns True and the
             ' user setting gShowModChanged is on.
             If IsOldVersionInstalled() Then
-                If AppConfig.UserSettings.gShowModChanged Then
+                If My.Settings.gShowModChanged Then
                     Dim myModHinw As New frmHinweisModule
 
                     myModHinw.ShowDialog()
@@ -363,7 +363,7 @@ Partial Public Class frmGefährdungsfenster
 
             AlignControls()
 
-            Maßnahmenliste()
+            ShowOldMassSelection()
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, StringTable.aya(6526))
@@ -613,7 +613,7 @@ Partial Public Class frmGefährdungsfenster
         Dim result As Boolean = True
 
         Try
-            Dim version As Integer = AppHost.Application2.Info.Version.Major
+            Dim version As Integer = My.Application.Info.Version.Major
             Dim keyPrefix As String = StringTable.aya(37554)
             Dim keySuffix As String = StringTable.aya(37577)
             Dim foundVersion As Integer = 0

@@ -310,7 +310,7 @@ Partial Public Class frmGefährdungsfenster
             Dim id As Integer = 0
             For Each datarow As DataRow In GefOrtBeurDatTemp.Tabelle.Rows
                 ebeneid = Int32.Parse(datarow.Item(StringTable.GetString(41378)).ToString)
-                Dim ereugteID As Integer = funkGebeNeueID(ebeneid, id, 0)               'damit es immer korrespondiert eine funktion zur idError proof aller relevanten events
+                Dim ereugteID As Integer = EinheitinsBaum(ebeneid, id, 0)               'damit es immer korrespondiert eine funktion zur idError proof aller relevanten events
                 id += 1
                 miSubKnoten = New TreeNode
                 miSubKnoten.Text = datarow.Item(StringTable.GetString(6286)).ToString
@@ -390,7 +390,7 @@ Partial Public Class frmGefährdungsfenster
         End Try
     End Sub
 
-    Private Sub OnNodeSelected(sender As Object, e As EventArgs) Handles tscAddAut.Click
+    Private Sub OnNodeSelected(sender As Object, e As EventArgs) Handles AddButton.Click
         UpdateNodeView()
     End Sub
     Private Sub UpdateNodeView()
@@ -420,7 +420,7 @@ Partial Public Class frmGefährdungsfenster
         End Select
     End Sub
 
-    Private Sub OnDeleteClick(sender As Object, e As EventArgs) Handles tscLöschen.Click
+    Private Sub OnDeleteClick(sender As Object, e As EventArgs) Handles DeleteButton.Click
 
         DeleteSelectedNode()
 
