@@ -124,10 +124,10 @@ Public Class DBDaten
                     If dbVerbindung.IstVerbunden Then
 
                         ' Verschiedene Typen von Datenadaptern
-                        datenAdapter = dbVerbindung.iq.ik(dbVerbindung.DBType)
+                        datenAdapter = dbVerbindung.sqlFac.reDA(dbVerbindung.DBType)
                         ' Datenadapter mit SQL-Kommando initialisieren
 
-                        datenAdapter.SelectCommand = dbVerbindung.iq.ij(dbVerbindung.DBType)
+                        datenAdapter.SelectCommand = dbVerbindung.sqlFac.reCommand(dbVerbindung.DBType)
                         datenAdapter.SelectCommand.CommandText = Kommando
                         Dim i As Integer = 1
                         For Each datum As Date In DateFilter
@@ -144,7 +144,7 @@ Public Class DBDaten
                         datenAdapter.SelectCommand.Connection = dbVerbindung.Verbindung
                         ' !!!! Wichtig: Command auch für alle anderen setzen!
                         ' !!!! Ansonsten gehen alle anderen ins Gehege
-                        dbVerbindung.iq.il(dbVerbindung.DBType).DataAdapter = datenAdapter
+                        dbVerbindung.sqlFac.reBuilder(dbVerbindung.DBType).DataAdapter = datenAdapter
 
                         ' Verhindern, daß Timestamps geandert werden---
                         datenAdapter.AcceptChangesDuringFill = True
@@ -198,7 +198,7 @@ Public Class DBDaten
                             commandBuilder = Nothing
                         Else
                             ' Datenbank Commandobuilder
-                            commandBuilder = dbVerbindung.iq.il(dbVerbindung.DBType)
+                            commandBuilder = dbVerbindung.sqlFac.reBuilder(dbVerbindung.DBType)
 
                             ' Datenadapter festlegen
                             commandBuilder.DataAdapter = datenAdapter
@@ -474,7 +474,7 @@ Public Class DBDaten
                     Dim p1 As Integer = pos1 + dbVerbindung.Servername.Length + 2
                     Dim p2 As Integer = sql.IndexOf(My.u.me(14908), p1)
                     Dim DBNme As String = sql.Substring(p1, p2 - p1)
-                    If Not String.Equals(DBNme.ToUpper, My.u.me(22809)) AndAlso dbVerbindung.iq.ii.Contains(DBNme) Then
+                    If Not String.Equals(DBNme.ToUpper, My.u.me(22809)) AndAlso dbVerbindung.sqlFac.mereadstringList.Contains(DBNme) Then
                         Dim m As String = dbVerbindung.Servername & My.u.me(21928)
                         ' Replace changes every occurrence of server name plus suffix, not only
                         ' the one that was checked.
@@ -716,7 +716,7 @@ Public Class DBDaten
                 ' Neuer Autoincrement-Wert aktualisieren
 
                 If e.Status = UpdateStatus.Continue And e.StatementType = StatementType.Insert Then
-                    Dim command As DbCommand = dbVerbindung.iq.ij(dbVerbindung.DBType)
+                    Dim command As DbCommand = dbVerbindung.sqlFac.reCommand(dbVerbindung.DBType)
                     command.CommandText = My.u.me(21862)
                     command.Connection = dbVerbindung.Verbindung
                     e.Row(datenTabelle.Columns(0).ColumnName) = command.ExecuteScalar()
@@ -741,7 +741,7 @@ Public Class DBDaten
             If datenTabelle.Columns(0).AutoIncrement Then
                 If e.Status = UpdateStatus.Continue And e.StatementType = StatementType.Insert Then
 
-                    Dim command As DbCommand = dbVerbindung.iq.ij(dbVerbindung.DBType)
+                    Dim command As DbCommand = dbVerbindung.sqlFac.reCommand(dbVerbindung.DBType)
                     command.CommandText = My.u.me(21862)
                     command.Connection = dbVerbindung.Verbindung
                     ' AddWithKey marks identity columns ReadOnly, and assigning to such a column
@@ -776,7 +776,7 @@ Public Class DBDaten
 
             End If
 
-            Com = dbVerbindung.iq.ij(dbVerbindung.DBType)
+            Com = dbVerbindung.sqlFac.reCommand(dbVerbindung.DBType)
 
             Com.CommandText = strSelect
             Com.Connection = dbVerbindung.Verbindung

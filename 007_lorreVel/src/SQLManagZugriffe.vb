@@ -155,7 +155,6 @@ Public Class SQLManagZugriffe
 
             DBDettach = False
             Dim sc As New Microsoft.SqlServer.Management.Smo.Server(SQLWerte.exCfgSqlInstServername)
-            Dim DBName As String = dbname
 
             sc.DetachDatabase(DBName, False, False)
 

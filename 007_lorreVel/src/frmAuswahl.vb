@@ -118,7 +118,7 @@ Public Class frmAuswahl
 
     Private Sub lblShop_Click(sender As Object, e As EventArgs) Handles lblShop.Click
         If Not OpenDoc("https://shop.example/app/shop?utm_source=app&utm_medium=click&utm_campaign=download") Then
-            MsgBox("galvimex.python: Shop kann nicht geöffnet werden", MsgBoxStyle.Critical, rv.msgCap)
+            MsgBox("galvimex.python: Shop kann nicht geöffnet werden", MsgBoxStyle.Critical, rv.gMsgBoxCaption)
         End If
     End Sub
 End Class

@@ -505,6 +505,19 @@ Public Module modShared
         Return strResult
 
     End Function
+    ''' <summary>
+    ''' Checks before an export that Office can be used: 0 when pfcChkMsOffice accepts offApp (Word
+    ''' when Nothing or ""), 2 when it does not, 9 when the check itself fails. msg shows the messages.
+    ''' </summary>
+    Public Function pfcChkOffVersion(ByVal offApp As String, Optional ByVal msg As Boolean = True) As Short
+        Try
+            If pfcChkMsOffice(If(offApp, ""), msg) = 0 Then Return 0
+            Return 2
+        Catch ex As Exception
+            clsJvErr.jvErr(ex, True, "", "", Not msg, u.me(14835))
+            Return 9
+        End Try
+    End Function
     Public Function getWwVer() As String
         Dim verCur As Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version
 
@@ -1537,7 +1550,7 @@ Public Module modShared
                 ' Sizes scale with gFntScaleFactor, e.g. 22 * 1.5 = 33 pixels for the icon.
                 Dim iPicSize As Integer = CInt(22 * gFntScaleFactor)
 
-                frm.sb.Visible = True
+                frm.lblShop.Visible = True
                 frm.showChk = bCanDeactivate
                 frm.strHelp = frm.Name & u.me(48207)
                 frm.Text = strTitle
@@ -1557,7 +1570,7 @@ Public Module modShared
                 frm.ShowDialog()
 
                 ' This only clears the module flag. Nothing in this method stores it.
-                If frm.rz.Checked Then
+                If frm.chkHinweisAus.Checked Then
                     gUsrBoolShowAppAge = False
                 End If
 

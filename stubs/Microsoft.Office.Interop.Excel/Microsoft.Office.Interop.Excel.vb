@@ -1,2 +1,42 @@
 ' Stand-in for Excel automation (namespace Microsoft.Office.Interop.Excel), which can't be had here.
-' A plain stand-in: only the members the parts call, doing the plain work that they expect.
+' A plain stand-in for the host program: there is no Excel behind it, so it reports no name, version or
+' build, is never visible, and Quit only marks it as ended.
+Namespace Microsoft.Office.Interop.Excel
+
+    Partial Public Class Application
+        Private _quit As Boolean
+
+        ''' <summary>The application object itself, as the host gives it.</summary>
+        Public ReadOnly Property Application As Application
+            Get
+                Return If(_quit, Nothing, Me)
+            End Get
+        End Property
+
+        Public ReadOnly Property Name As String
+            Get
+                Return String.Empty
+            End Get
+        End Property
+
+        Public ReadOnly Property Version As String
+            Get
+                Return String.Empty
+            End Get
+        End Property
+
+        Public ReadOnly Property Build As String
+            Get
+                Return String.Empty
+            End Get
+        End Property
+
+        Public Property Visible As Boolean
+
+        Public Sub Quit()
+            _quit = True
+            Visible = False
+        End Sub
+    End Class
+
+End Namespace
