@@ -2,12 +2,19 @@ Public Enum EditMode
 	Undefiniert
 	Neu
 	Bearbeiten
+	' Names the callers in 002 and the hazard window use for the same two modes.
+	eNew = Neu
+	[New] = Neu
+	Edit = Bearbeiten
+	Aendern = Bearbeiten
 End Enum
 
 Public Enum Bestimmungsart
 	Garnicht
 	Kurz
 	Lang
+	' Short form R8: the Word output then has no note column.
+	R8
 End Enum
 
 ''' <summary>
@@ -28,4 +35,6 @@ Public Enum GefBuAusgabeTyp
 	Mitarbeiter
 	Subunternehmer
 	Alle
+	' Filtered by the assessment alone, with no employee or subcontractor.
+	Basis
 End Enum

@@ -194,7 +194,7 @@ Public Class GefGlobales
                 Return ""
             End If
         Catch ex As Exception
-            Basisklassen.Globales.Fehlermeldung(ex, , "LogoDateiErstellen")
+            Basisklassen.Globales.Fehlermeldung(ex, "", "LogoDateiErstellen")
             Return ""
         End Try
     End Function
@@ -870,7 +870,7 @@ Public Class GefGlobales
             '    ** use this function when handling form activate event
             If frmName = "" Then frmName = frm.Name.ToString
             If getGlobCenterParent() Then Return False
-            Dim obj As Object = AppConfig.UserSettings(frmName)
+            Dim obj As Object = My.Settings(frmName)
             Dim settpos As Point = CType(obj, Point)
             ' A missing setting converts to Point (0,0), so X = 0 means no stored position. A
             ' dialog saved exactly at X 0 is therefore not restored either.

@@ -412,16 +412,16 @@ Partial Public Class WordGefährdung
 			' The template file depends on IstGef and s_MitMatrix, giving four combinations.
 			If IstGef Then
 				If s_MitMatrix Then
-					zauOutfile = AppHost.Application2.Info.DirectoryPath + StringTable.aya(70903)
+					zauOutfile = My.Application.Info.DirectoryPath + StringTable.aya(70903)
 				Else
-					zauOutfile = AppHost.Application2.Info.DirectoryPath + StringTable.aya(71475)
+					zauOutfile = My.Application.Info.DirectoryPath + StringTable.aya(71475)
 				End If
 
 			Else
 				If s_MitMatrix Then
-					zauOutfile = AppHost.Application2.Info.DirectoryPath + StringTable.aya(71548)
+					zauOutfile = My.Application.Info.DirectoryPath + StringTable.aya(71548)
 				Else
-					zauOutfile = AppHost.Application2.Info.DirectoryPath + StringTable.aya(71604)
+					zauOutfile = My.Application.Info.DirectoryPath + StringTable.aya(71604)
 				End If
 			End If
 
@@ -614,7 +614,7 @@ Partial Public Class WordGefährdung
 
 			wordDok.SetSeekView(WdSeekView.wdSeekCurrentPageFooter)
 			' Einfügen der Versionsnummer
-			wordDok.Dokument.Sections(1).Footers(WdHeaderFooterIndex.wdHeaderFooterPrimary).Range.Tables(1).Cell(1, 2).Range.Columns(1).Cells(1).Range.Text = StringTable.aya(71265) & AppHost.Application2.Info.Version.Major.ToString()
+			wordDok.Dokument.Sections(1).Footers(WdHeaderFooterIndex.wdHeaderFooterPrimary).Range.Tables(1).Cell(1, 2).Range.Columns(1).Cells(1).Range.Text = StringTable.aya(71265) & My.Application.Info.Version.Major.ToString()
 
 			Datenbankzugriffe.LieszugeordneteEinheit(GefGlobales.GefVerbindung, _zauEinheitsName)
 

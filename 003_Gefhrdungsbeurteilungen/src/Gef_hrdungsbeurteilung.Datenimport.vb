@@ -403,7 +403,7 @@ Public Class Datenimport
                 Dim gbu5db As Basisklassen.DatenbankDaten = Nothing
                 ' This connection to a database in the application directory is optional. If it
                 ' fails to connect, the question filter further down is bypassed.
-                Dim gbu5 As New Basisklassen.DBVerbindung(Basisklassen.DatenbankTyp.Access, AppHost.Application2.Info.DirectoryPath & StringTable.aya(5821), False, False)
+                Dim gbu5 As New Basisklassen.DBVerbindung(Basisklassen.DatenbankTyp.Access, My.Application.Info.DirectoryPath & StringTable.aya(5821), False, False)
 
                 If gbu5.IstVerbunden Then
                     Dim Lookupg5Eigen As New Basisklassen.LookupTable(gbu5, StringTable.aya(5979))
@@ -685,9 +685,9 @@ Public Class Datenimport
             Dim rgwAlt As New Basisklassen.DatenbankSpalte(StringTable.aya(4545), "", Data.DbType.String)
             Dim GefährdungenLinkTab As New Basisklassen.DatenbankDaten(GefBUTabelle.RgwLinkAnwMaßnahme)
             Dim RLink As New Basisklassen.DatenbankDaten(DbConstants.RegelwerkLink, DbConstants.DB, False)
-            Dim Lookup3 As New Basisklassen.LookupTable(_AltDaten.QuellDatenbank, AnwenderDB.Alt.Maßnahmen, StringTable.aya(4601))
-            Dim GMAufteten As New Basisklassen.DatenbankDaten(AnwenderDB.Alt.GelbeMappeVerweise, _AltDaten.QuellDatenbank, Lookup3, False)
-            Dim RgwAltTexte As New Basisklassen.DatenbankDaten(AnwenderDB.Alt.RegelwerkVerweise, _AltDaten.QuellDatenbank, Lookup3, False)
+            Dim Lookup3 As New Basisklassen.LookupTable(_AltDaten.QuellDatenbank, DbConstants.Alt.Maßnahmen, StringTable.aya(4601))
+            Dim GMAufteten As New Basisklassen.DatenbankDaten(DbConstants.Alt.ZugeordneteGelbeMappeVerweise, _AltDaten.QuellDatenbank, Lookup3, False)
+            Dim RgwAltTexte As New Basisklassen.DatenbankDaten(DbConstants.Alt.ZugeordneteRegelwerksVerweise, _AltDaten.QuellDatenbank, Lookup3, False)
             MappingDaten2 = New Basisklassen.DatenbankDaten(DbConstants.AltDatenMapping2, DbConstants.DB, False)
             ' The filter is switched before the second loop so the search covers the other kind of
             ' link.

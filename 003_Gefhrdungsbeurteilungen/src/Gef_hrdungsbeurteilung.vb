@@ -666,8 +666,8 @@ Public Class Gefährdungsbeurteilung
 
 	Friend Shared Function BuildValueTable() As DataTable
 		Try
-			Dim BereichsListe As String = _hierarchy.WerteListe("ID", Nothing)
-			Dim MassnahmenListe As String = _hierarchy.WerteListe("Verweis", Nothing)
+			Dim BereichsListe As String = _hierarchy.WerteListe("ID")
+			Dim MassnahmenListe As String = _hierarchy.WerteListe("Verweis")
 			Dim bedingungStandard As String
 			Dim bedingungAnwender As String
 			Dim standardDaten As DatenbankDaten = New DatenbankDaten(DbConstants.Modul, DbConstants.DB, New LookupTable(DbConstants.DB, DbConstants.Stammzeile), False)

@@ -89,6 +89,14 @@ Friend Enum [Step] As Integer
 	Late
 	Final
 	Done
+	' Tree levels of the hazard window (TreeNode.Level 0 to 5), and no level at all.
+	Root = Idle
+	Category = Start
+	Section = Middle
+	Hazard = Late
+	Question = Final
+	Measure = Done
+	None = -1
 
 End Enum
 

@@ -74,7 +74,7 @@ Friend MustInherit Class ItemBase
             CurrentRow(StringTable.aya(6286)) = _label
             CurrentRow(StringTable.aya(5550)) = _number
 
-            Return ModulEditor.HierarchyDatabase.DatensatzAktualisieren(CurrentRow, Nothing)
+            Return ModulEditor.HierarchyDatabase.DatensatzAktualisieren(CurrentRow)
 
         Catch ex As Exception
             Globales.Fehlermeldung(ex, StringTable.aya(7910), StringTable.aya(26690))

@@ -62,7 +62,7 @@ Public Class Maßnahmen
             If Not IsNothing(Gefährdungsbeurteilung.Hierarchy) Then
                 Gefährdungsbeurteilung.CurrentRows.DatenLesen("", "")
 
-                Dim bgIn As String = Gefährdungsbeurteilung.CurrentRows.WerteListe(StringTable.aya(4352), Nothing)
+                Dim bgIn As String = Gefährdungsbeurteilung.CurrentRows.WerteListe(StringTable.aya(4352))
 
                 ' An empty list would leave the filter without a value, so a fixed default is
                 ' used instead.

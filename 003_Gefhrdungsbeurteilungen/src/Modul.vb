@@ -64,15 +64,15 @@ Public Class Modul : Inherits GefBUZeile
             cBasisProg.mDateipfad()
             ' Symbols and report templates both sit under the same base directory. They are stored
             ' globally before the report runs.
-            Dim strSymboleVerzeichnis As String = JvsDatei.Info.DirectoryPath + "\gefaehrdungsbeurteilung\Symbole\"
+            Dim strSymboleVerzeichnis As String = My.Application.Info.DirectoryPath + "\gefaehrdungsbeurteilung\Symbole\"
             GefGlobales.SymboleVerzeichnis = strSymboleVerzeichnis
-            Dim strReportVerzeichnis As String = JvsDatei.Info.DirectoryPath + "\gefaehrdungsbeurteilung\reports\"
+            Dim strReportVerzeichnis As String = My.Application.Info.DirectoryPath + "\gefaehrdungsbeurteilung\reports\"
             GefGlobales.ReportVerzeichnis = strReportVerzeichnis
             ModulFensterErstellen(Me.mFirma, Me.mDatbauNeu)
             ' Both lists are set to -1 so that neither starts with a choice. The check on
             ' SelectedIndex below relies on this.
-            mAuswahlFenster.cboKategorie.SelectedValue = -1
-            mAuswahlFenster.cboIhreKategorie.SelectedValue = -1
+            mAuswahlFenster.lbStandardModule.SelectedValue = -1
+            mAuswahlFenster.lbAnwenderModule.SelectedValue = -1
             FensteranzeigenDrucken()
         Catch ex As System.Exception
             Globales.Fehlermeldung(ex, 12227, 45385)
@@ -84,21 +84,21 @@ Public Class Modul : Inherits GefBUZeile
         Cursor.Current = Cursors.WaitCursor
         Try
             mAuswahlFenster = New ModulAuswahlFenster(Neudatenbank, DATBAUNEU)
-            Dim dbKat As New Basisklassen.DatenbankSpalte(11421, CStr(2) + 45377, DbType.String, "")
+            Dim dbKat As New Basisklassen.DatenbankSpalte(CStr(11421), CStr(CStr(2) + 45377), DbType.String, "")
             Dim KategorienNEU As lorreVel.DBDaten
             KategorienNEU = New lorreVel.DBDaten(DATBAUNEU)
             KategorienNEU.HoleDaten(45426 + CStr(2) + 45241, True, False)
             mKategorien = KategorienNEU.Tabelle
-            mAuswahlFenster.cboKategorie.DataSource = mKategorien
-            mAuswahlFenster.cboKategorie.DisplayMember = 11459
-            mAuswahlFenster.cboKategorie.ValueMember = 10978
+            mAuswahlFenster.lbStandardModule.DataSource = mKategorien
+            mAuswahlFenster.lbStandardModule.DisplayMember = 11459
+            mAuswahlFenster.lbStandardModule.ValueMember = 10978
             Dim IhreKategorienNeu As lorreVel.DBDaten
             IhreKategorienNeu = New lorreVel.DBDaten(Neudatenbank)
             IhreKategorienNeu.HoleDaten(45127 + CStr(2) + 45104, True, False)
             mIhreKategorien = IhreKategorienNeu.Tabelle
-            mAuswahlFenster.cboIhreKategorie.DataSource = mIhreKategorien
-            mAuswahlFenster.cboIhreKategorie.DisplayMember = 11459
-            mAuswahlFenster.cboIhreKategorie.ValueMember = 10978
+            mAuswahlFenster.lbAnwenderModule.DataSource = mIhreKategorien
+            mAuswahlFenster.lbAnwenderModule.DisplayMember = 11459
+            mAuswahlFenster.lbAnwenderModule.ValueMember = 10978
             mAuswahlFenster.StartPosition = FormStartPosition.CenterParent
         Catch ex As System.Exception
             Globales.Fehlermeldung(ex, 12227, 46026)
@@ -119,19 +119,19 @@ Public Class Modul : Inherits GefBUZeile
                 ' A report is built only when exactly one of the two lists has a selection. With
                 ' both or neither chosen, the Else branch reopens the dialog instead of guessing
                 ' which category was meant.
-                UseVatergef = mAuswahlFenster.cboIhreKategorie.SelectedIndex = -1 And mAuswahlFenster.cboKategorie.SelectedIndex <> -1
+                UseVatergef = mAuswahlFenster.lbAnwenderModule.SelectedIndex = -1 And mAuswahlFenster.lbStandardModule.SelectedIndex <> -1
                 If UseVatergef Then
                     neuerinhalt.SoderA = 0
-                    neuerinhalt.StammNr = Integer.Parse(mAuswahlFenster.cboKategorie.SelectedValue.ToString)
+                    neuerinhalt.StammNr = Integer.Parse(mAuswahlFenster.lbStandardModule.SelectedValue.ToString)
                     neuerinhalt.TypNr = ZeilenTyp.Kategorie
                     Neuerknoten.Name = 47209
-                    Neuerknoten.Text = mAuswahlFenster.cboKategorie.Text
-                ElseIf mAuswahlFenster.cboIhreKategorie.SelectedIndex <> -1 And mAuswahlFenster.cboKategorie.SelectedIndex = -1 Then
+                    Neuerknoten.Text = mAuswahlFenster.lbStandardModule.Text
+                ElseIf mAuswahlFenster.lbAnwenderModule.SelectedIndex <> -1 And mAuswahlFenster.lbStandardModule.SelectedIndex = -1 Then
                     neuerinhalt.SoderA = 1
-                    neuerinhalt.StammNr = Integer.Parse(mAuswahlFenster.cboIhreKategorie.SelectedValue.ToString)
+                    neuerinhalt.StammNr = Integer.Parse(mAuswahlFenster.lbAnwenderModule.SelectedValue.ToString)
                     neuerinhalt.TypNr = ZeilenTyp.Kategorie
                     Neuerknoten.Name = 47209
-                    Neuerknoten.Text = mAuswahlFenster.cboIhreKategorie.Text
+                    Neuerknoten.Text = mAuswahlFenster.lbAnwenderModule.Text
                 Else
                     ' This reopens the dialog for a selection that is not valid. Cancelling the
                     ' dialog ends the loop without printing.
@@ -144,7 +144,7 @@ Public Class Modul : Inherits GefBUZeile
                 UeberGef = New ClWordUeber
                 UeberGef.Ausgabe = GefBuAusgabeTyp.Alle
                 UeberGef.Filter = ""
-                If mAuswahlFenster.chkMitMatrix.Checked Then
+                If mAuswahlFenster.chkRisikoBewertung.Checked Then
                     UeberGef.MitMatrix = True
                 Else
                     UeberGef.MitMatrix = False
@@ -364,7 +364,7 @@ Public Class Modul : Inherits GefBUZeile
             ' This is reached only when SchreibeBericht returns without throwing.
             AusgabeDataSet.Relations.Clear()
         Catch ex As System.Exception
-            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, 10624)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, CStr(10624))
         End Try 'Try...Catch
     End Sub
 

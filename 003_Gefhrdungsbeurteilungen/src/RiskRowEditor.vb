@@ -30,7 +30,7 @@ Friend Class RiskRowEditor
             ' it is skipped and no TypNr filter is set on the table.
             Do Until AktualisierungVonServerErzwingen = True
 
-                Dim whereBedingungen = Gefährdungsbeurteilung.Hierarchy.WerteListe(GefBUSp.ZeilenTyp, Nothing)
+                Dim whereBedingungen = Gefährdungsbeurteilung.Hierarchy.WerteListe(GefBUSp.ZeilenTyp)
 
                 Dim wo As String
                 Select Case whereBedingungen
@@ -58,7 +58,7 @@ Friend Class RiskRowEditor
             Return True
 
         Catch ex As Exception
-            Fehlermeldung(ex, NameOf(LoadDatabase))
+            Fehlermeldung(ex, "RiskRowEditor", NameOf(LoadDatabase))
             Return False
         End Try
 
@@ -104,7 +104,7 @@ Friend Class RiskRowEditor
                     _Risiko = Risiko.Leer
             End Select
         Catch ex As Exception
-            Fehlermeldung(ex, NameOf(EditRisk))
+            Fehlermeldung(ex, "RiskRowEditor", NameOf(EditRisk))
         End Try
     End Sub
 
@@ -157,7 +157,7 @@ Friend Class RiskRowEditor
 
             Return True
         Catch ex As Exception
-            Fehlermeldung(ex, NameOf(RemoveMeasures))
+            Fehlermeldung(ex, "RiskRowEditor", NameOf(RemoveMeasures))
             Return False
         End Try
 
@@ -178,7 +178,7 @@ Friend Class RiskRowEditor
             Next
             Return True
         Catch ex As Exception
-            Fehlermeldung(ex, NameOf(ValidateNodes))
+            Fehlermeldung(ex, "RiskRowEditor", NameOf(ValidateNodes))
         End Try
     End Function
 
