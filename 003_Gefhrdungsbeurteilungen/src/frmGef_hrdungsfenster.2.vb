@@ -514,10 +514,10 @@ Partial Public Class frmGefährdungsfenster
                 If Not bMehrfach Then
 
                     MeasureGroup.Enabled = False
-                    cbZuStraft.Enabled = False
-                    cbZuStraft.Checked = False
-                    cbUnfall.Enabled = False
-                    cbUnfall.Checked = False
+                    chkUnterw.Enabled = False
+                    chkUnterw.Checked = False
+                    chkBetriebsa.Enabled = False
+                    chkBetriebsa.Checked = False
 
                     MeasureDetailsPanel.Visible = False
                 End If

@@ -94,12 +94,12 @@ Partial Public Class frmGefährdungsfenster
                         dbU.Tabelle.Rows(0).Item("gwertnr_maßnahme") = CType(derGefährdungsknoten.Tag, ClKnotenInhalt).StammNr
                         dbU.Tabelle.Rows(0).Item("erledigt") = True
                         dbU.Tabelle.Rows(0).Item("erledigt_datum") = False
-                        If _isDirty Then
+                        If chkUnterw.Checked Then
                             dbU.Tabelle.Rows(0).Item("zuStraf") = True
                         Else
                             dbU.Tabelle.Rows(0).Item("zuStraf") = False
                         End If
-                        If _isEditing2 Then
+                        If chkBetriebsa.Checked Then
                             dbU.Tabelle.Rows(0).Item("xUnfallort") = True
                         Else
                             dbU.Tabelle.Rows(0).Item("xUnfallort") = False
@@ -173,10 +173,10 @@ Partial Public Class frmGefährdungsfenster
                             HilfsString = HilfsString & "massnahme = '" & alt & "', "
                         End If
 
-                        If bMehrfach And _isDirty = False And HelpTooltip.GetToolTip(cbZuStraft).Contains("ack") Then
+                        If bMehrfach And chkUnterw.Checked = False And HelpTooltip.GetToolTip(chkUnterw).Contains("ack") Then
 
                         Else
-                            If _isDirty Then
+                            If chkUnterw.Checked Then
                                 HilfsString &= "zuStraf = -1, "
                             Else
                                 HilfsString &= "zuStraf = 0, "
@@ -184,10 +184,10 @@ Partial Public Class frmGefährdungsfenster
                         End If
 
 
-                        If bMehrfach And _isEditing2 = False And HelpTooltip.GetToolTip(cbUnfall).Contains("ack") Then
+                        If bMehrfach And chkBetriebsa.Checked = False And HelpTooltip.GetToolTip(chkBetriebsa).Contains("ack") Then
 
                         Else
-                            If _isEditing2 Then
+                            If chkBetriebsa.Checked Then
                                 HilfsString &= "xUnfallort = -1, "
                             Else
                                 HilfsString &= "xUnfallort = 0, "
@@ -437,10 +437,10 @@ Partial Public Class frmGefährdungsfenster
             ' Alle Felder im PAnel zurücksetzen
 
             MeasureGroup.Enabled = False
-            cbZuStraft.Enabled = False
-            cbZuStraft.Checked = False
-            cbUnfall.Enabled = False
-            cbUnfall.Checked = False
+            chkUnterw.Enabled = False
+            chkUnterw.Checked = False
+            chkBetriebsa.Enabled = False
+            chkBetriebsa.Checked = False
         End If
         HazardTree.Refresh()
         MeasureGroup.Text = "Bearb. beenden"

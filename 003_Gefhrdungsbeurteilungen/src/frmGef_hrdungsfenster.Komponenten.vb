@@ -55,6 +55,9 @@ Partial Class frmGefährdungsfenster
     Friend WithEvents EmployeeComboBoxBorder As System.Windows.Forms.Panel
     Friend WithEvents SubcontractorComboBoxBorder As System.Windows.Forms.Panel
     Friend WithEvents SubcontractorComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents NachunternehmerLabel As System.Windows.Forms.Label
+    Friend WithEvents RealisierungLabel As System.Windows.Forms.Label
+    Friend WithEvents RegelmaessigkeitLabel As System.Windows.Forms.Label
     Friend WithEvents datRealisierung As lorreVel.jvDatum
     Friend WithEvents btnDatumListe As System.Windows.Forms.Button
     Friend WithEvents txtKommentar As System.Windows.Forms.TextBox
@@ -62,8 +65,6 @@ Partial Class frmGefährdungsfenster
     Friend WithEvents btnListeErgebnisse As System.Windows.Forms.Button
     Friend WithEvents chkUnterw As System.Windows.Forms.CheckBox
     Friend WithEvents chkBetriebsa As System.Windows.Forms.CheckBox
-    Friend WithEvents cbZuStraft As System.Windows.Forms.CheckBox
-    Friend WithEvents cbUnfall As System.Windows.Forms.CheckBox
     Friend WithEvents chkMaßnBeendet As System.Windows.Forms.CheckBox
     Friend WithEvents chkMassnahmeinBearbeitung As System.Windows.Forms.CheckBox
     Friend WithEvents btnMassnahmeBearbeitung As System.Windows.Forms.Button
@@ -145,6 +146,9 @@ Partial Class frmGefährdungsfenster
         Me.rbAmsAlle = New System.Windows.Forms.RadioButton()
         Me.SubcontractorComboBoxBorder = New System.Windows.Forms.Panel()
         Me.SubcontractorComboBox = New System.Windows.Forms.ComboBox()
+        Me.NachunternehmerLabel = New System.Windows.Forms.Label()
+        Me.RealisierungLabel = New System.Windows.Forms.Label()
+        Me.RegelmaessigkeitLabel = New System.Windows.Forms.Label()
         Me.SubcontractorOptionPanel = New System.Windows.Forms.Panel()
         Me.rbNuAlle = New System.Windows.Forms.RadioButton()
         Me.datRealisierung = New lorreVel.jvDatum()
@@ -157,8 +161,6 @@ Partial Class frmGefährdungsfenster
         Me.btnListeErgebnisse = New System.Windows.Forms.Button()
         Me.chkUnterw = New System.Windows.Forms.CheckBox()
         Me.chkBetriebsa = New System.Windows.Forms.CheckBox()
-        Me.cbZuStraft = New System.Windows.Forms.CheckBox()
-        Me.cbUnfall = New System.Windows.Forms.CheckBox()
         Me.chkMaßnBeendet = New System.Windows.Forms.CheckBox()
         Me.chkMassnahmeinBearbeitung = New System.Windows.Forms.CheckBox()
         Me.btnMassnahmeBearbeitung = New System.Windows.Forms.Button()
@@ -641,10 +643,13 @@ Partial Class frmGefährdungsfenster
         Me.MeasureGroup.Controls.Add(Me.EmployeeComboBoxBorder)
         Me.MeasureGroup.Controls.Add(Me.rbStandard)
         Me.MeasureGroup.Controls.Add(Me.rbAmsAlle)
+        Me.MeasureGroup.Controls.Add(Me.NachunternehmerLabel)
         Me.MeasureGroup.Controls.Add(Me.SubcontractorComboBoxBorder)
         Me.MeasureGroup.Controls.Add(Me.SubcontractorOptionPanel)
+        Me.MeasureGroup.Controls.Add(Me.RealisierungLabel)
         Me.MeasureGroup.Controls.Add(Me.datRealisierung)
         Me.MeasureGroup.Controls.Add(Me.btnDatumListe)
+        Me.MeasureGroup.Controls.Add(Me.RegelmaessigkeitLabel)
         Me.MeasureGroup.Controls.Add(Me.cbRegelmäßigkeit)
         Me.MeasureGroup.Controls.Add(Me.lblKommentar)
         Me.MeasureGroup.Controls.Add(Me.txtKommentar)
@@ -653,8 +658,6 @@ Partial Class frmGefährdungsfenster
         Me.MeasureGroup.Controls.Add(Me.btnListeErgebnisse)
         Me.MeasureGroup.Controls.Add(Me.chkUnterw)
         Me.MeasureGroup.Controls.Add(Me.chkBetriebsa)
-        Me.MeasureGroup.Controls.Add(Me.cbZuStraft)
-        Me.MeasureGroup.Controls.Add(Me.cbUnfall)
         Me.MeasureGroup.Controls.Add(Me.chkMaßnBeendet)
         Me.MeasureGroup.Controls.Add(Me.chkMassnahmeinBearbeitung)
         Me.MeasureGroup.Controls.Add(Me.btnMassnahmeBearbeitung)
@@ -722,6 +725,33 @@ Partial Class frmGefährdungsfenster
         Me.rbAmsAlle.TabStop = True
         Me.rbAmsAlle.Text = "Alle"
         Me.rbAmsAlle.UseVisualStyleBackColor = True
+        '
+        'NachunternehmerLabel
+        '
+        Me.NachunternehmerLabel.AutoSize = True
+        Me.NachunternehmerLabel.Location = New System.Drawing.Point(10, 57)
+        Me.NachunternehmerLabel.Name = "NachunternehmerLabel"
+        Me.NachunternehmerLabel.Size = New System.Drawing.Size(104, 15)
+        Me.NachunternehmerLabel.TabIndex = 31
+        Me.NachunternehmerLabel.Text = "Nachunternehmer:"
+        '
+        'RealisierungLabel
+        '
+        Me.RealisierungLabel.AutoSize = True
+        Me.RealisierungLabel.Location = New System.Drawing.Point(10, 92)
+        Me.RealisierungLabel.Name = "RealisierungLabel"
+        Me.RealisierungLabel.Size = New System.Drawing.Size(100, 15)
+        Me.RealisierungLabel.TabIndex = 32
+        Me.RealisierungLabel.Text = "Realisierung bis:"
+        '
+        'RegelmaessigkeitLabel
+        '
+        Me.RegelmaessigkeitLabel.AutoSize = True
+        Me.RegelmaessigkeitLabel.Location = New System.Drawing.Point(10, 126)
+        Me.RegelmaessigkeitLabel.Name = "RegelmaessigkeitLabel"
+        Me.RegelmaessigkeitLabel.Size = New System.Drawing.Size(95, 15)
+        Me.RegelmaessigkeitLabel.TabIndex = 33
+        Me.RegelmaessigkeitLabel.Text = "Regelmäßigkeit:"
         '
         'SubcontractorComboBoxBorder
         '
@@ -848,30 +878,10 @@ Partial Class frmGefährdungsfenster
         Me.chkBetriebsa.Text = "Betriebsanweisung"
         Me.chkBetriebsa.UseVisualStyleBackColor = True
         '
-        'cbZuStraft
-        '
-        Me.cbZuStraft.AutoSize = True
-        Me.cbZuStraft.Location = New System.Drawing.Point(120, 276)
-        Me.cbZuStraft.Name = "cbZuStraft"
-        Me.cbZuStraft.Size = New System.Drawing.Size(76, 19)
-        Me.cbZuStraft.TabIndex = 16
-        Me.cbZuStraft.Text = "zu prüfen"
-        Me.cbZuStraft.UseVisualStyleBackColor = True
-        '
-        'cbUnfall
-        '
-        Me.cbUnfall.AutoSize = True
-        Me.cbUnfall.Location = New System.Drawing.Point(260, 276)
-        Me.cbUnfall.Name = "cbUnfall"
-        Me.cbUnfall.Size = New System.Drawing.Size(75, 19)
-        Me.cbUnfall.TabIndex = 17
-        Me.cbUnfall.Text = "Unfallort"
-        Me.cbUnfall.UseVisualStyleBackColor = True
-        '
         'chkMaßnBeendet
         '
         Me.chkMaßnBeendet.AutoSize = True
-        Me.chkMaßnBeendet.Location = New System.Drawing.Point(120, 300)
+        Me.chkMaßnBeendet.Location = New System.Drawing.Point(120, 276)
         Me.chkMaßnBeendet.Name = "chkMaßnBeendet"
         Me.chkMaßnBeendet.Size = New System.Drawing.Size(128, 19)
         Me.chkMaßnBeendet.TabIndex = 18
@@ -881,7 +891,7 @@ Partial Class frmGefährdungsfenster
         'chkMassnahmeinBearbeitung
         '
         Me.chkMassnahmeinBearbeitung.AutoSize = True
-        Me.chkMassnahmeinBearbeitung.Location = New System.Drawing.Point(260, 300)
+        Me.chkMassnahmeinBearbeitung.Location = New System.Drawing.Point(260, 276)
         Me.chkMassnahmeinBearbeitung.Name = "chkMassnahmeinBearbeitung"
         Me.chkMassnahmeinBearbeitung.Size = New System.Drawing.Size(103, 19)
         Me.chkMassnahmeinBearbeitung.TabIndex = 19
@@ -890,7 +900,7 @@ Partial Class frmGefährdungsfenster
         '
         'btnMassnahmeBearbeitung
         '
-        Me.btnMassnahmeBearbeitung.Location = New System.Drawing.Point(120, 326)
+        Me.btnMassnahmeBearbeitung.Location = New System.Drawing.Point(120, 306)
         Me.btnMassnahmeBearbeitung.Name = "btnMassnahmeBearbeitung"
         Me.btnMassnahmeBearbeitung.Size = New System.Drawing.Size(130, 26)
         Me.btnMassnahmeBearbeitung.TabIndex = 20
@@ -899,7 +909,7 @@ Partial Class frmGefährdungsfenster
         '
         'btnMassnahmeReset
         '
-        Me.btnMassnahmeReset.Location = New System.Drawing.Point(256, 326)
+        Me.btnMassnahmeReset.Location = New System.Drawing.Point(256, 306)
         Me.btnMassnahmeReset.Name = "btnMassnahmeReset"
         Me.btnMassnahmeReset.Size = New System.Drawing.Size(130, 26)
         Me.btnMassnahmeReset.TabIndex = 21
@@ -908,7 +918,7 @@ Partial Class frmGefährdungsfenster
         '
         'btnAuswahl
         '
-        Me.btnAuswahl.Location = New System.Drawing.Point(392, 326)
+        Me.btnAuswahl.Location = New System.Drawing.Point(392, 306)
         Me.btnAuswahl.Name = "btnAuswahl"
         Me.btnAuswahl.Size = New System.Drawing.Size(66, 26)
         Me.btnAuswahl.TabIndex = 22

@@ -215,7 +215,7 @@ Partial Public Class frmGefährdungsfenster
         Me.Close()
     End Sub
 
-    Private Sub OnFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub frmGefährdungsfenster_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         RaiseEvent WirdGeschlossen(AktuelleGefBUNr)
     End Sub
 #End Region

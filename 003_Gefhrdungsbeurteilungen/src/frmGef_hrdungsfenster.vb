@@ -122,7 +122,6 @@ Partial Public Class frmGefährdungsfenster
 
             ' Stored size convention: -1 x -1 means maximized, width 0 means no saved size, so
             ' the designer size is kept and only centered.
-            Me.Size = My.Settings.frmGefährdungsfensterSize
 
             If My.Settings.frmGefährdungsfensterSize.Width = -1 And My.Settings.frmGefährdungsfensterSize.Height = -1 Then
                 WindowState = FormWindowState.Maximized

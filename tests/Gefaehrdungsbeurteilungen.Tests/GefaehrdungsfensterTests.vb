@@ -9,15 +9,28 @@ Imports Gefährdungsbeurteilungen
 Public Class GefaehrdungsfensterTests
 
     ''' <summary>
-    ''' Wie 002: mit der Verbindung der Beurteilungen und der der Bausteine, beide hier ohne Datenbank.
+    ''' Wie 002: beim Start Maßstab und Knopfgröße, dann das Fenster mit der Verbindung der Beurteilungen
+    ''' und der der Bausteine, beide hier ohne Datenbank.
     ''' </summary>
     Private Shared Function NeuesFenster(Optional berechtigung As Integer = 2) As frmGefährdungsfenster
-        Dim frm As New frmGefährdungsfenster(New lorreVel.DatenbankVerbindung("SQL"), New lorreVel.DatenbankVerbindung("SQL"))
+        GefGlobales.gScale = 1
+        GefGlobales.gBtnSz = 24
+        Dim frm As New frmGefährdungsfenster(New lorreVel.DatenbankVerbindung("SQLCLIENT"), New lorreVel.DatenbankVerbindung("SQLCLIENT"))
         frm.GefBerechtigung = berechtigung
         frm.ObjAction = EditMode.Edit
         frm.ObjId = 7
         Return frm
     End Function
+
+    ''' <summary>
+    ''' Zeigt das Fenster und wartet, bis sein Laden zu Ende ist.
+    ''' </summary>
+    Private Shared Sub Zeigen(frm As Form)
+        Dim gezeigt As Boolean = False
+        AddHandler frm.Shown, Sub() gezeigt = True
+        frm.Show()
+        Warten(Function() gezeigt)
+    End Sub
 
     Private Shared Function Element(Of T As Control)(frm As Form, name As String) As T
         Return CType(frm.Controls.Find(name, True).Single(), T)
@@ -73,13 +86,13 @@ Public Class GefaehrdungsfensterTests
 
     <Fact>
     Public Sub OeffnetWie002MitBaumUndMassnahmenfeldernUndMeldetDasEndeDesLadens()
-        Using meldungen As New FensterMeldungen, frm As frmGefährdungsfenster = NeuesFenster()
+        Using meldungen As New Meldungen, frm As frmGefährdungsfenster = NeuesFenster()
             Dim freigegeben As Integer = 0
             AddHandler frm.WirdGeschlossen, Sub(nr) freigegeben = nr
 
-            frm.Show()
-            meldungen.Warten(Function() meldungen.Texte.Count > 0)
+            Zeigen(frm)
 
+            Assert.False(frm.IsDisposed)
             Assert.True(Element(Of TreeView)(frm, "HazardTree").Visible)
             Assert.True(Element(Of GroupBox)(frm, "MeasureGroup").Visible)
             Assert.NotEmpty(meldungen.Texte)
@@ -118,9 +131,8 @@ Public Class GefaehrdungsfensterTests
     ''' </summary>
     <Fact>
     Public Sub ModuleVerschiebenBleibtVorDenFestenKnoten()
-        Using meldungen As New FensterMeldungen, frm As frmGefährdungsfenster = NeuesFenster()
-            frm.Show()
-            meldungen.Warten(Function() meldungen.Texte.Count > 0)
+        Using meldungen As New Meldungen, frm As frmGefährdungsfenster = NeuesFenster()
+            Zeigen(frm)
             Dim baum As TreeView = Element(Of TreeView)(frm, "HazardTree")
             Dim tiefer As Button = Element(Of Button)(frm, "btnTiefer")
             Dim höher As Button = Element(Of Button)(frm, "btnHöher")
@@ -149,9 +161,8 @@ Public Class GefaehrdungsfensterTests
     ''' </summary>
     <Fact>
     Public Sub BereichsauswahlNimmtNurMassnahmen()
-        Using meldungen As New FensterMeldungen, frm As frmGefährdungsfenster = NeuesFenster()
-            frm.Show()
-            meldungen.Warten(Function() meldungen.Texte.Count > 0)
+        Using meldungen As New Meldungen, frm As frmGefährdungsfenster = NeuesFenster()
+            Zeigen(frm)
             Dim baum As TreeView = Element(Of TreeView)(frm, "HazardTree")
             frm.liSelKnoten = New List(Of TreeNode)
             baum.Nodes.Clear()
@@ -168,24 +179,33 @@ Public Class GefaehrdungsfensterTests
 
     ''' <summary>
     ''' Mehrfachauswahl mit der Tastatur: Pfeil nach unten nimmt die gewählte und die nächste Maßnahme auf;
-    ''' beim Loslassen von Strg fallen Knoten, die keine Maßnahmen sind, aus der Auswahl.
+    ''' beim Loslassen von Strg fallen Knoten, die keine Maßnahmen sind, aus der Auswahl, und die
+    ''' Maßnahmenfelder öffnen sich für die gewählten Maßnahmen gemeinsam.
     ''' </summary>
     <Fact>
     Public Sub MehrfachauswahlMitPfeilenUndStrg()
-        Using meldungen As New FensterMeldungen, frm As frmGefährdungsfenster = NeuesFenster()
+        Using meldungen As New Meldungen, frm As frmGefährdungsfenster = NeuesFenster()
+            Zeigen(frm)
             Dim baum As TreeView = Element(Of TreeView)(frm, "HazardTree")
-            Dim k() As TreeNode = BaumMitMassnahmen(baum)
             frm.liSelKnoten = New List(Of TreeNode)
+            baum.Nodes.Clear()
+            Dim k() As TreeNode = BaumMitMassnahmen(baum)
             frm.bMehrfach = True
+            baum.Select()
             baum.SelectedNode = k(0)
 
             Taste(baum, Keys.Down)
             Assert.Same(k(1), baum.SelectedNode)
             Assert.Equal({"M1", "M2"}, frm.liSelKnoten.Select(Function(n) n.Text).ToArray())
 
+            ' Die Frage fällt heraus; der Fokus geht in die Maßnahmenfelder, die nach Rückfrage für beide
+            ' Maßnahmen gemeinsam offen sind.
+            meldungen.Bedienen = Sub(f) f.DialogResult = DialogResult.OK
             frm.liSelKnoten.Insert(0, k(2))
             Taste(baum, Keys.ControlKey)
             Assert.Equal({"M1", "M2"}, frm.liSelKnoten.Select(Function(n) n.Text).ToArray())
+            Assert.True(frm.bMehrfach)
+            Assert.True(Element(Of GroupBox)(frm, "MeasureGroup").Enabled)
         End Using
     End Sub
 
@@ -203,30 +223,10 @@ Public Class GefaehrdungsfensterTests
         End Using
     End Sub
 
-    Private Shared Sub Taste(baum As TreeView, taste As Keys)
-        GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(baum, {New KeyEventArgs(taste)})
-    End Sub
-
-End Class
-
-''' <summary>
-''' Schließt jedes modale Fenster (Meldung, Dialog), das der geprüfte Code öffnet, solange das Objekt lebt,
-''' und merkt sich Titel und Text.
-''' </summary>
-Friend NotInheritable Class FensterMeldungen
-    Implements IDisposable
-
-    Private WithEvents _Uhr As New Timer With {.Interval = 30}
-    Public ReadOnly Texte As New List(Of String)
-
-    Public Sub New()
-        _Uhr.Start()
-    End Sub
-
     ''' <summary>
     ''' Lässt die Nachrichten laufen, bis bedingung gilt, höchstens zehn Sekunden.
     ''' </summary>
-    Public Sub Warten(bedingung As Func(Of Boolean))
+    Private Shared Sub Warten(bedingung As Func(Of Boolean))
         Dim ende As Date = Now.AddSeconds(10)
         Do
             Application.DoEvents()
@@ -235,18 +235,8 @@ Friend NotInheritable Class FensterMeldungen
         Application.DoEvents()
     End Sub
 
-    Private Sub Uhr_Tick(sender As Object, e As EventArgs) Handles _Uhr.Tick
-        For Each Fenster As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Fenster.Modal Then
-                Dim Feld = Fenster.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                Texte.Add(Fenster.Text & ": " & If(Feld Is Nothing, "", CStr(Feld.GetValue(Fenster))))
-                Fenster.Close()
-            End If
-        Next
+    Private Shared Sub Taste(baum As TreeView, taste As Keys)
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(baum, {New KeyEventArgs(taste)})
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _Uhr.Stop()
-        _Uhr.Dispose()
-    End Sub
 End Class
