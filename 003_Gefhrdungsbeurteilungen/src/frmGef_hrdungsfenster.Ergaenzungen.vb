@@ -233,6 +233,7 @@ Partial Public Class frmGefährdungsfenster
                 p.Value = werte(i)
                 cmd.Parameters.Add(p)
             Next
+            If verbindung.Verbindung.State <> ConnectionState.Open Then verbindung.Verbindung.Open()
             Return cmd.ExecuteNonQuery()
         End Using
     End Function
