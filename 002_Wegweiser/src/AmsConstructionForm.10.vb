@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class AmsConstructionForm
     Inherits frmParGrand
@@ -127,7 +127,7 @@ Partial Public Class AmsConstructionForm
                         End If
                         ' A failed rename is ignored, and the record below is updated either way.
                         Try
-                            AppContext.vox.FileSystem.RenameFile(orgP, dstP & ResourceStrings.LookupString(34798) & r.Item(ResourceStrings.LookupString(80282)).ToString)
+                            My.Computer.FileSystem.RenameFile(orgP, dstP & ResourceStrings.LookupString(34798) & r.Item(ResourceStrings.LookupString(80282)).ToString)
                         Catch ex As Exception
                         End Try
                         ' The row is fetched again by id, so the write goes through its own query

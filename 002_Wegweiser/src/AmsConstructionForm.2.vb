@@ -54,7 +54,7 @@ Partial Public Class AmsConstructionForm : Inherits frmParGrand
     Private _remarkLabels As New List(Of Label)
     Private _stepIndexes As New List(Of Integer)
     Private _stepCounts As New List(Of Integer)
-    Private _databases As New List(Of AppGlobals2.DBDaten)
+    Private _databases As New List(Of lorreVel.DBDaten)
     Private _pathOne As String = ResourceStrings.LookupString(34787)
     Friend PhotoFolderName As String = ResourceStrings.LookupString(68116)
     Friend FirstSubfolderName As String = ResourceStrings.LookupString(68099)

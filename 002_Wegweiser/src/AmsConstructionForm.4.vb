@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports System.IO
 
 
@@ -444,18 +444,18 @@ Partial Public Class AmsConstructionForm
             End If
             If TxtPfad = ResourceStrings.LookupString(121995) Then
                 MsgBox(ResourceStrings.LookupString(122103), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
-                IpvService.startIpv(ResourceStrings.LookupString(121898), True)
+                clsIpv.startIpv(ResourceStrings.LookupString(121898), True)
             End If
             If TxtPfad = ResourceStrings.LookupString(121876) Then
                 MsgBox(ResourceStrings.LookupString(121887), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
-                IpvService.startIpv(ResourceStrings.LookupString(122297), True)
+                clsIpv.startIpv(ResourceStrings.LookupString(122297), True)
             End If
             If TxtPfad = ResourceStrings.LookupString(122282) Then
                 MsgBox(ResourceStrings.LookupString(122262))
             End If
             If TxtPfad = ResourceStrings.LookupString(122334) Then
                 MsgBox(ResourceStrings.LookupString(122330), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
-                IpvService.startIpv(ResourceStrings.LookupString(122221), False)
+                clsIpv.startIpv(ResourceStrings.LookupString(122221), False)
             End If
             If TxtPfad = ResourceStrings.LookupString(122207) Then
                 Dim mfImp As New frmAushang

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports AppGlobals2
+Imports lorreVel
 Imports Basisklassen
 Partial Public Class AmsConstructionForm
     Inherits Wegweiser.frmParGrand
@@ -34,13 +34,13 @@ Partial Public Class AmsConstructionForm
                     End If
                 Case 25
                     If MsgBox(ResourceStrings.LookupString(122103), vbOKCancel, ResourceStrings.LookupString(29299)) = MsgBoxResult.Ok Then
-                        IpvService.startIpv(ResourceStrings.LookupString(121898), True)
+                        clsIpv.startIpv(ResourceStrings.LookupString(121898), True)
                     End If
                 Case 35
                     MsgBox(ResourceStrings.LookupString(122262))
                 Case 37
                     If MsgBox(ResourceStrings.LookupString(122330), vbOKCancel, ResourceStrings.LookupString(29299)) = MsgBoxResult.Ok Then
-                        IpvService.startIpv(ResourceStrings.LookupString(122221), False)
+                        clsIpv.startIpv(ResourceStrings.LookupString(122221), False)
                     End If
                 Case 41 ' Aushang
                     Dim aushang As New frmAushang
@@ -49,7 +49,7 @@ Partial Public Class AmsConstructionForm
                     RefreshPhotoStatus()
                     FadeEffect.BeginFadeOut(Me)
                 Case 42
-                    Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
                     DB.HoleDaten(ResourceStrings.LookupString(115493), False, False)
                     ' Without a row the filter below cannot be built, so the step stops with a
                     ' message.
@@ -96,7 +96,7 @@ Partial Public Class AmsConstructionForm
                     RefreshStatusFor71()
                 Case 73
                     If MsgBox(ResourceStrings.LookupString(121887), vbOKCancel, ResourceStrings.LookupString(29299)) = MsgBoxResult.Ok Then
-                        IpvService.startIpv(ResourceStrings.LookupString(122297), True)
+                        clsIpv.startIpv(ResourceStrings.LookupString(122297), True)
                     End If
             End Select
 
@@ -117,7 +117,7 @@ Partial Public Class AmsConstructionForm
             Dim co As String = ""
             Dim uplU As AmsControl = FindControlByName(e)
             Dim eExt As String = ComposeExtCode(e)
-            Dim ds As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim ds As New lorreVel.DBDaten(AppGlobals.FDB)
             ds.HoleDaten(ResourceStrings.LookupString(114830) & eExt, True, False)
             ' Any other case (existing rows, or zero or several templates) opens the document
             ' manager instead of copying directly.
@@ -230,7 +230,7 @@ Partial Public Class AmsConstructionForm
 
 
             Dim eExt As String = ComposeExtCode(e)
-            Dim ds As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim ds As New lorreVel.DBDaten(AppGlobals.FDB)
             ds.HoleDaten(ResourceStrings.LookupString(115181) & eExt, True, False)
             If ds.AnzahlZeilen = 0 And uplU.LiMusterDocs.Count = 1 Then ' Wenn die Daten für den neuen Dokumentennummern nicht bereits existieren und ein Musterdokument vorgeschlagen wuerde
                 If ProcessState = 2 Then
@@ -356,7 +356,7 @@ Partial Public Class AmsConstructionForm
             ' The flag is always reset to False; nothing in this method sets it to True.
             blnDummy = False
 
-            Dim ds As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim ds As New lorreVel.DBDaten(AppGlobals.FDB)
             ds.HoleDaten(ResourceStrings.LookupString(36818) & eExtSeldario, True, False)
             ' Existing protocol rows open the document manager. Otherwise a new protocol is
             ' generated, and only while ProcessState is 2.

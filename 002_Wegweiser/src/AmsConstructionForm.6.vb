@@ -1,12 +1,12 @@
 Imports System.Text
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class AmsConstructionForm
     Inherits frmParGrand
 
     Private Sub ShowSelectionAndExport(sender As Object, e As EventArgs)
 
-        Dim f2 As New AppGlobals2.SelectionForm
+        Dim f2 As New lorreVel.frmAuswahl
         With f2
             .Text = ResourceStrings.LookupString(117555)
             .lblAuswahl.Text = ResourceStrings.LookupString(117525)

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class AmsConstructionForm
     Inherits frmParGrand

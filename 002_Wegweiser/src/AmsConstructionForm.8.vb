@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.ComponentModel
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class AmsConstructionForm
     Inherits frmParGrand
@@ -36,22 +36,22 @@ Partial Public Class AmsConstructionForm
                 End Try
             End If
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             CreateSubfolders = False
         End Try
         Return CreateSubfolders
     End Function
 
     Private Sub ShowFirstNotice()
-        MsgBox(StringResources.LookupString(112202), , StringResources.LookupString(29299))
+        MsgBox(ResourceStrings.LookupString(112202), , ResourceStrings.LookupString(29299))
     End Sub
 
     Private Sub ShowSecondNotice()
-        MsgBox(StringResources.LookupString(111769), , StringResources.LookupString(29299))
+        MsgBox(ResourceStrings.LookupString(111769), , ResourceStrings.LookupString(29299))
     End Sub
 
     Private Sub ShowThirdNotice()
-        MsgBox(StringResources.LookupString(111826), , StringResources.LookupString(29299))
+        MsgBox(ResourceStrings.LookupString(111826), , ResourceStrings.LookupString(29299))
     End Sub
 
     Private Sub OnCopyDocumentsClick(sender As Object, e As EventArgs) Handles CopyDocumentsButton.Click
@@ -62,7 +62,7 @@ Partial Public Class AmsConstructionForm
             If DocumentImporter.ShowCompletionNotice() Then Exit Sub
 
             Dim fAbfrage As frmAMSFrage = New frmAMSFrage
-            Dim PfaMangDB As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
+            Dim PfaMangDB As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim result As DialogResult
             Dim pfad As String = InputBox.Text
             Dim pfadNeu As String = ""
@@ -80,19 +80,19 @@ Partial Public Class AmsConstructionForm
                 Dim di As DirectoryInfo = New DirectoryInfo(pfad)
                 lgProjektDaten = CountExistingDocuments()
             End If
-            If AppContext2.AlreadyResolved Then
+            If DatabaseUpdater.AlreadyResolved Then
                 Dim msgAdd As String = ""
                 If SQLWerte.locMacIsWwServer And InputBox.Text = "" Then
-                    msgAdd = StringResources.LookupString(112017)
+                    msgAdd = ResourceStrings.LookupString(112017)
                 End If
                 If msgAdd <> "" Then
-                    msgAdd = msgAdd & StringResources.LookupString(113337)
+                    msgAdd = msgAdd & ResourceStrings.LookupString(113337)
                 End If
-                msgAdd = msgAdd & StringResources.LookupString(113316)
+                msgAdd = msgAdd & ResourceStrings.LookupString(113316)
                 MsgBox(msgAdd)
             End If
             FolderDialog.Reset()
-            FolderDialog.Description = StringResources.LookupString(113211)
+            FolderDialog.Description = ResourceStrings.LookupString(113211)
             If pfad <> "" Then FolderDialog.SelectedPath = pfad
 
             result = FolderDialog.ShowDialog()
@@ -103,18 +103,18 @@ Partial Public Class AmsConstructionForm
 
             If dummyb Then
                 Dim PDIN As DirectoryInfo = New DirectoryInfo(pfadNeu)
-                lgMitarbeiterDatenAuftrageber = AppContext2.GetFolderSize(PDIN)
+                lgMitarbeiterDatenAuftrageber = DatabaseUpdater.GetFolderSize(PDIN)
                 ' A chosen folder that already holds data (size above zero) is refused; only an
                 ' empty folder can become the new document folder.
                 If lgMitarbeiterDatenAuftrageber > 0 Then
-                    MsgBox(StringResources.LookupString(113166), MsgBoxStyle.Information, StringResources.LookupString(29299))
+                    MsgBox(ResourceStrings.LookupString(113166), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     dummyb = False
                 End If
             End If
             If dummyb Then
                 If bPathOK = False Then
                     If CountExistingDocuments() > 0 Then
-                        If MsgBox(StringResources.LookupString(113245), MsgBoxStyle.OkCancel, StringResources.LookupString(29299)) = MsgBoxResult.Cancel Then
+                        If MsgBox(ResourceStrings.LookupString(113245), MsgBoxStyle.OkCancel, ResourceStrings.LookupString(29299)) = MsgBoxResult.Cancel Then
                             dummyb = False
                         End If
                     End If
@@ -157,14 +157,14 @@ Partial Public Class AmsConstructionForm
     Private Function CountExistingDocuments() As Integer
         CountExistingDocuments = 0
         Try
-            Dim PfaMangDB As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
-            Dim strCmd As String = StringResources.LookupString(118411)
+            Dim PfaMangDB As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim strCmd As String = ResourceStrings.LookupString(118411)
             PfaMangDB.HoleDaten(strCmd, True, False)
             CountExistingDocuments = PfaMangDB.Tabelle.Rows.Count
-            PfaMangDB.HoleDaten(StringResources.LookupString(111090), True, False)
+            PfaMangDB.HoleDaten(ResourceStrings.LookupString(111090), True, False)
             CountExistingDocuments = CountExistingDocuments + PfaMangDB.Tabelle.Rows.Count
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -176,8 +176,8 @@ Partial Public Class AmsConstructionForm
             Dim strNur As String = GetUniformValue(False)
             ' The marker 21510 from either list means the stored paths differ, and it wins over
             ' everything else.
-            If strAlle = StringResources.LookupString(21510) Or strNur = StringResources.LookupString(21510) Then
-                GetCommonValue = StringResources.LookupString(21510)
+            If strAlle = ResourceStrings.LookupString(21510) Or strNur = ResourceStrings.LookupString(21510) Then
+                GetCommonValue = ResourceStrings.LookupString(21510)
                 bfertig = True
             End If
             If bfertig = False Then
@@ -193,18 +193,18 @@ Partial Public Class AmsConstructionForm
             ' remaining separator, leaving the parent part. If no separator remains, LastIndexOf
             ' gives -1, Substring throws, and the handler runs with the result still empty.
             If strAlle <> "" Then
-                If strAlle.EndsWith(StringResources.LookupString(22235)) Then
+                If strAlle.EndsWith(ResourceStrings.LookupString(22235)) Then
                     strAlle = strAlle.Substring(0, strAlle.Length - 1)
                 End If
 
-                strAlle = strAlle.Substring(0, strAlle.LastIndexOf(StringResources.LookupString(22235)))
+                strAlle = strAlle.Substring(0, strAlle.LastIndexOf(ResourceStrings.LookupString(22235)))
             End If
             If strNur <> "" Then
-                If strNur.EndsWith(StringResources.LookupString(22235)) Then
+                If strNur.EndsWith(ResourceStrings.LookupString(22235)) Then
                     strNur = strNur.Substring(0, strNur.Length - 1)
                 End If
 
-                strNur = strNur.Substring(0, strNur.LastIndexOf(StringResources.LookupString(22235)))
+                strNur = strNur.Substring(0, strNur.LastIndexOf(ResourceStrings.LookupString(22235)))
             End If
             ' Both empty gives "", one empty gives the other's parent, equal parents give that
             ' parent, and different parents give the marker.
@@ -216,11 +216,11 @@ Partial Public Class AmsConstructionForm
                 If strNur = strAlle Then
                     GetCommonValue = strNur
                 Else
-                    GetCommonValue = StringResources.LookupString(21510)
+                    GetCommonValue = ResourceStrings.LookupString(21510)
                 End If
             End If
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -235,27 +235,27 @@ Partial Public Class AmsConstructionForm
             Dim frueherePfadMit As String = ""
             Dim strTitNr As String = ""
             If alle = True Then
-                strTitNr = StringResources.LookupString(118411)
+                strTitNr = ResourceStrings.LookupString(118411)
             Else
-                strTitNr = StringResources.LookupString(111090)
+                strTitNr = ResourceStrings.LookupString(111090)
             End If
 
-            Dim PfaAMSAdatenVonTabelleOKDB As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
+            Dim PfaAMSAdatenVonTabelleOKDB As New lorreVel.DBDaten(AppGlobals.FDB)
             PfaAMSAdatenVonTabelleOKDB.HoleDaten(strTitNr, True, False)
             If PfaAMSAdatenVonTabelleOKDB.Tabelle.Rows.Count > 0 Then
-                frueherePfadMit = PfaAMSAdatenVonTabelleOKDB.Tabelle.Rows(0)(StringResources.LookupString(59683)).ToString
+                frueherePfadMit = PfaAMSAdatenVonTabelleOKDB.Tabelle.Rows(0)(ResourceStrings.LookupString(59683)).ToString
                 For Each zeile As DataRow In PfaAMSAdatenVonTabelleOKDB.Tabelle.Rows
-                    If frueherePfadMit <> zeile(StringResources.LookupString(59683)).ToString Then
-                        GetUniformValue = StringResources.LookupString(21510)
+                    If frueherePfadMit <> zeile(ResourceStrings.LookupString(59683)).ToString Then
+                        GetUniformValue = ResourceStrings.LookupString(21510)
                     End If
-                    If GetUniformValue = StringResources.LookupString(21510) Then Exit For
+                    If GetUniformValue = ResourceStrings.LookupString(21510) Then Exit For
                 Next
-                If GetUniformValue <> StringResources.LookupString(21510) Then
+                If GetUniformValue <> ResourceStrings.LookupString(21510) Then
                     GetUniformValue = frueherePfadMit
                 End If
             End If
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -271,7 +271,7 @@ Partial Public Class AmsConstructionForm
 
     Private Shared Function ConfirmAction() As Boolean
         ConfirmAction = False
-        If MsgBox(StringResources.LookupString(113426), MsgBoxStyle.OkCancel, StringResources.LookupString(112722)) = MsgBoxResult.Ok Then
+        If MsgBox(ResourceStrings.LookupString(113426), MsgBoxStyle.OkCancel, ResourceStrings.LookupString(112722)) = MsgBoxResult.Ok Then
             ConfirmAction = True
         End If
     End Function
@@ -279,10 +279,10 @@ Partial Public Class AmsConstructionForm
     Private Sub OnOkClick(sender As Object, e As EventArgs) Handles OkButton.Click
         ' Toggles only between 2015 and 2022; any other value stays as it is, but the form still
         ' closes with Retry.
-        If AppContext2.AmsVersion = 2015 Then
-            AppContext2.AmsVersion = 2022
+        If DatabaseUpdater.AmsVersion = 2015 Then
+            DatabaseUpdater.AmsVersion = 2022
         Else
-            If AppContext2.AmsVersion = 2022 Then AppContext2.AmsVersion = 2015
+            If DatabaseUpdater.AmsVersion = 2022 Then DatabaseUpdater.AmsVersion = 2015
         End If
         Me.DialogResult = DialogResult.Retry
         Close()
@@ -297,7 +297,7 @@ Partial Public Class AmsConstructionForm
     Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Button visibility is only adjusted for version 2015; for other versions it stays as it
         ' was.
-        If AppContext2.AmsVersion = 2015 Then
+        If DatabaseUpdater.AmsVersion = 2015 Then
             FifthButton.Visible = False
             If MainTabControl.SelectedIndex = 0 Then
                 FourthButton.Visible = True
@@ -309,8 +309,8 @@ Partial Public Class AmsConstructionForm
         ' Every other tab page must contain a grid named with prefix 122522 plus its index, or the
         ' lookup yields Nothing.
         If MainTabControl.SelectedIndex > 0 Then
-            Dim oldGrid As DataGridView = DirectCast(MainTabControl.TabPages(iTabNr).Controls(StringResources.LookupString(122522) & iTabNr), DataGridView)
-            Dim newGrid As DataGridView = DirectCast(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(StringResources.LookupString(122522) & MainTabControl.SelectedIndex), DataGridView)
+            Dim oldGrid As DataGridView = DirectCast(MainTabControl.TabPages(iTabNr).Controls(ResourceStrings.LookupString(122522) & iTabNr), DataGridView)
+            Dim newGrid As DataGridView = DirectCast(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & MainTabControl.SelectedIndex), DataGridView)
 
             ' iTabNr is 0 when the controls were last on tab 0 or never placed. In that case
             ' Controls.Add below still takes them from their previous grid, because a Windows
@@ -338,19 +338,19 @@ Partial Public Class AmsConstructionForm
         LoadStoredFolderName = ""
         Try
             Dim ordner As String = ""
-            Dim ordnerDB As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
-            ordnerDB.HoleDaten(StringResources.LookupString(112716), True, False)
+            Dim ordnerDB As New lorreVel.DBDaten(AppGlobals.FDB)
+            ordnerDB.HoleDaten(ResourceStrings.LookupString(112716), True, False)
             If ordnerDB.Tabelle.Rows.Count > 0 Then
                 ' Only the first row is read. A stored value equal to ProjectFolderName is treated
                 ' as relative to AppDirectory; any other value is returned as stored.
-                ordner = ordnerDB.Tabelle.Rows(0)(StringResources.LookupString(112216)).ToString
+                ordner = ordnerDB.Tabelle.Rows(0)(ResourceStrings.LookupString(112216)).ToString
                 If ordner <> "" Then
-                    If ordner = ProjectFolderName Then ordner = AppContext2.AppDirectory & ordner
+                    If ordner = ProjectFolderName Then ordner = DatabaseUpdater.AppDirectory & ordner
                 End If
             End If
             LoadStoredFolderName = ordner
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             LoadStoredFolderName = ""
         End Try
     End Function
@@ -359,10 +359,10 @@ Partial Public Class AmsConstructionForm
         FolderExists = False
         Try
             ' Plain concatenation, so AppDirectory must end with a separator.
-            Dim di As DirectoryInfo = New DirectoryInfo(AppContext2.AppDirectory & DefaultFolderName)
+            Dim di As DirectoryInfo = New DirectoryInfo(DatabaseUpdater.AppDirectory & DefaultFolderName)
             If di.Exists Then FolderExists = True
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             FolderExists = False
         End Try
     End Function
@@ -374,14 +374,14 @@ Partial Public Class AmsConstructionForm
             ' An empty TemplatesPath falls back to AppDirectory plus ProjectFolderName. The same
             ' rule is repeated in CreateProjectFolder, CountFiles, ShowFileSelection,
             ' ShowFolderPath and CheckProjectFolder, so they must change together.
-            If AppContext2.TemplatesPath = "" Then
-                di = New DirectoryInfo(AppContext2.AppDirectory & ProjectFolderName)
+            If DatabaseUpdater.TemplatesPath = "" Then
+                di = New DirectoryInfo(DatabaseUpdater.AppDirectory & ProjectFolderName)
             Else
-                di = New DirectoryInfo(AppContext2.TemplatesPath)
+                di = New DirectoryInfo(DatabaseUpdater.TemplatesPath)
             End If
             If di.Exists Then ProjectFolderExists = True
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             ProjectFolderExists = False
         End Try
     End Function
@@ -389,26 +389,26 @@ Partial Public Class AmsConstructionForm
     Private Function CreateDefaultFolder() As Boolean
         CreateDefaultFolder = True
         Try
-            Dim di As DirectoryInfo = New DirectoryInfo(AppContext2.AppDirectory & DefaultFolderName)
+            Dim di As DirectoryInfo = New DirectoryInfo(DatabaseUpdater.AppDirectory & DefaultFolderName)
             di.Create()
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             CreateDefaultFolder = False
         End Try
     End Function
 
     Private Function SaveFolderName(ordnerName As String) As Boolean
         SaveFolderName = True
-        Dim ordnerDB As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
+        Dim ordnerDB As New lorreVel.DBDaten(AppGlobals.FDB)
         Try
-            ordnerDB.HoleDaten(StringResources.LookupString(112716), True, False)
+            ordnerDB.HoleDaten(ResourceStrings.LookupString(112716), True, False)
             ' An empty name is stored as DefaultFolderName. The settings table must already have a
             ' row, since Rows(0) on an empty table throws and the method returns False.
             If ordnerName = "" Then ordnerName = DefaultFolderName
-            ordnerDB.Tabelle.Rows(0)(StringResources.LookupString(112216)) = ordnerName
+            ordnerDB.Tabelle.Rows(0)(ResourceStrings.LookupString(112216)) = ordnerName
             ordnerDB.Speichern("", Nothing)
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             SaveFolderName = False
         End Try
     End Function
@@ -417,14 +417,14 @@ Partial Public Class AmsConstructionForm
         CreateProjectFolder = True
         Try
             Dim di As DirectoryInfo
-            If AppContext2.TemplatesPath = "" Then
-                di = New DirectoryInfo(AppContext2.AppDirectory & ProjectFolderName)
+            If DatabaseUpdater.TemplatesPath = "" Then
+                di = New DirectoryInfo(DatabaseUpdater.AppDirectory & ProjectFolderName)
             Else
-                di = New DirectoryInfo(AppContext2.TemplatesPath)
+                di = New DirectoryInfo(DatabaseUpdater.TemplatesPath)
             End If
             di.Create()
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             CreateProjectFolder = False
         End Try
     End Function
@@ -433,16 +433,16 @@ Partial Public Class AmsConstructionForm
         CountFiles = 0
         Try
             Dim di As DirectoryInfo
-            If AppContext2.TemplatesPath = "" Then
-                di = New DirectoryInfo(AppContext2.AppDirectory & ProjectFolderName)
+            If DatabaseUpdater.TemplatesPath = "" Then
+                di = New DirectoryInfo(DatabaseUpdater.AppDirectory & ProjectFolderName)
             Else
-                di = New DirectoryInfo(AppContext2.TemplatesPath)
+                di = New DirectoryInfo(DatabaseUpdater.TemplatesPath)
             End If
             ' Counts files directly in the resolved template folder; files in subfolders are not
             ' included.
             CountFiles = di.GetFiles().Count()
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             CountFiles = 0
         End Try
     End Function
@@ -450,27 +450,27 @@ Partial Public Class AmsConstructionForm
     Private Sub ShowFileSelection(Optional zusatz As String = "")
         Dim di As DirectoryInfo
         Dim meldung As String
-        Dim auswahl As SelectionForm
-        If AppContext2.TemplatesPath = "" Then
-            di = New DirectoryInfo(AppContext2.AppDirectory & ProjectFolderName)
+        Dim auswahl As frmAuswahl
+        If DatabaseUpdater.TemplatesPath = "" Then
+            di = New DirectoryInfo(DatabaseUpdater.AppDirectory & ProjectFolderName)
         Else
-            di = New DirectoryInfo(AppContext2.TemplatesPath)
+            di = New DirectoryInfo(DatabaseUpdater.TemplatesPath)
         End If
-        meldung = StringResources.LookupString(113062) & di.FullName & StringResources.LookupString(14645)
-        If zusatz <> "" Then meldung = meldung & StringResources.LookupString(29612) & zusatz & StringResources.LookupString(29612)
-        meldung &= StringResources.LookupString(112994)
-        auswahl = New SelectionForm
+        meldung = ResourceStrings.LookupString(113062) & di.FullName & ResourceStrings.LookupString(14645)
+        If zusatz <> "" Then meldung = meldung & ResourceStrings.LookupString(29612) & zusatz & ResourceStrings.LookupString(29612)
+        meldung &= ResourceStrings.LookupString(112994)
+        auswahl = New frmAuswahl
         With auswahl
-            .strHelp = StringResources.LookupString(114343)
-            .Text = StringResources.LookupString(114346)
+            .strHelp = ResourceStrings.LookupString(114343)
+            .Text = ResourceStrings.LookupString(114346)
             .lblAuswahl.Text = meldung
             .btn1.Visible = False
             .btn2.Visible = False
-            .btn3.Text = StringResources.LookupString(603)
-            .btn3.Image = My.Resources.vug.GetThumbnailImage(CInt(AppContext2.ThumbnailSize), CInt(AppContext2.ThumbnailSize), ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
-            .btn3.Image.Tag = StringResources.LookupString(29917)
-            .Width = CInt(600 * AppContext2.UiScale)
-            .frmHeight = CInt(220 * AppContext2.UiScale)
+            .btn3.Text = ResourceStrings.LookupString(603)
+            .btn3.Image = My.Resources.vug.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            .btn3.Image.Tag = ResourceStrings.LookupString(29917)
+            .Width = CInt(600 * DatabaseUpdater.UiScale)
+            .frmHeight = CInt(220 * DatabaseUpdater.UiScale)
             .ShowDialog()
         End With
     End Sub
@@ -478,18 +478,18 @@ Partial Public Class AmsConstructionForm
     Private Sub ShowFolderPath()
         Dim di As DirectoryInfo
         Dim meldung As String
-        If AppContext2.TemplatesPath = "" Then
-            di = New DirectoryInfo(AppContext2.AppDirectory & ProjectFolderName)
+        If DatabaseUpdater.TemplatesPath = "" Then
+            di = New DirectoryInfo(DatabaseUpdater.AppDirectory & ProjectFolderName)
         Else
-            di = New DirectoryInfo(AppContext2.TemplatesPath)
+            di = New DirectoryInfo(DatabaseUpdater.TemplatesPath)
         End If
-        meldung = StringResources.LookupString(114306) & di.FullName
-        MsgBox(meldung, , StringResources.LookupString(114252))
+        meldung = ResourceStrings.LookupString(114306) & di.FullName
+        MsgBox(meldung, , ResourceStrings.LookupString(114252))
     End Sub
 
     Private Sub ShowDefaultFolderMessage()
-        Dim meldung As String = StringResources.LookupString(114576) & DefaultFolderName
-        MsgBox(meldung, , StringResources.LookupString(29299))
+        Dim meldung As String = ResourceStrings.LookupString(114576) & DefaultFolderName
+        MsgBox(meldung, , ResourceStrings.LookupString(29299))
     End Sub
 
     Private Function EnsureStoredFolder() As Boolean
@@ -507,7 +507,7 @@ Partial Public Class AmsConstructionForm
                 If Not FolderExists() Then ShowDefaultFolderMessage()
             End If
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             EnsureStoredFolder = False
         End Try
     End Function
@@ -516,10 +516,10 @@ Partial Public Class AmsConstructionForm
         CheckProjectFolder = False
         Try
             Dim di As DirectoryInfo
-            If AppContext2.TemplatesPath = "" Then
-                di = New DirectoryInfo(AppContext2.AppDirectory & ProjectFolderName)
+            If DatabaseUpdater.TemplatesPath = "" Then
+                di = New DirectoryInfo(DatabaseUpdater.AppDirectory & ProjectFolderName)
             Else
-                di = New DirectoryInfo(AppContext2.TemplatesPath)
+                di = New DirectoryInfo(DatabaseUpdater.TemplatesPath)
             End If
             ' A folder that cannot be created only shows its path; a newly created one opens the
             ' file selection.
@@ -532,57 +532,57 @@ Partial Public Class AmsConstructionForm
             Else
                 ' The template folder is expected to hold exactly 89 files; any other count opens
                 ' the selection with the expected and the found count.
-                If CountFiles(di.ToString) <> 89 Then ShowFileSelection(StringResources.LookupString(114432) & 89 & StringResources.LookupString(114531) & CountFiles(AppContext2.TemplatesPath))
+                If CountFiles(di.ToString) <> 89 Then ShowFileSelection(ResourceStrings.LookupString(114432) & 89 & ResourceStrings.LookupString(114531) & CountFiles(DatabaseUpdater.TemplatesPath))
             End If
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             CheckProjectFolder = False
         End Try
     End Function
 
     Private Sub OnHelpLinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles HelpLinkLabel.LinkClicked
-        AppContext2.ShowHelp(StringResources.LookupString(114517))
+        DatabaseUpdater.ShowHelp(ResourceStrings.LookupString(114517))
     End Sub
 
     Private Sub OnFormClosing(sender As Object, e As CancelEventArgs)
         ' The appointments of type Ams are reloaded before the size is saved; the day display is
         ' refreshed only when Tagesanzeige is set.
-        AppContext2.DayAppointments.TagesTermineholen(AppContext2.DayAppointments.DicTAms, AppContext2.DayAppointments.AnzahlTAms, AppState.AppSettings.TagesAmsAnfang, AppState.AppSettings.TagesAmsEnde, AppState.AppSettings.TagesAmsVoraus, TerminArt.Ams)
-        If AppState.AppSettings.Tagesanzeige Then
-            AppContext2.DayAppointments.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.DayAppointments.TagesTermineholen(DatabaseUpdater.DayAppointments.DicTAms, DatabaseUpdater.DayAppointments.AnzahlTAms, My.Settings.TagesAmsAnfang, My.Settings.TagesAmsEnde, My.Settings.TagesAmsVoraus, TerminArt.Ams)
+        If My.Settings.Tagesanzeige Then
+            DatabaseUpdater.DayAppointments.gTgsTrmAnzeigeSetzen()
         End If
-        AppState.AppSettings.frmAmsSize = Size
+        My.Settings.frmAmsSize = Size
     End Sub
 
     Private Sub OnHelpRequested(sender As Object, e As EventArgs) Handles FifthButton.Click
         ' In resolved mode or with version 2015, only the message is shown and no choice is
         ' offered.
-        If AppContext2.AlreadyResolved Or AppContext2.AmsVersion = 2015 Then
-            MsgBox(GetMessageText(0), , StringResources.LookupString(29299))
+        If DatabaseUpdater.AlreadyResolved Or DatabaseUpdater.AmsVersion = 2015 Then
+            MsgBox(GetMessageText(0), , ResourceStrings.LookupString(29299))
             Exit Sub
         End If
-        Dim auswahl As New SelectionForm
+        Dim auswahl As New frmAuswahl
         With auswahl
-            .Text = StringResources.LookupString(113907)
-            .lblAuswahl.Text = StringResources.LookupString(113716)
-            .btn1.Text = StringResources.LookupString(50757)
-            .btn2.Text = StringResources.LookupString(113772)
-            .btn3.Text = StringResources.LookupString(546)
-            .strTool1 = StringResources.LookupString(113757)
-            .strTool2 = StringResources.LookupString(114095)
-            .strTool3 = StringResources.LookupString(8446)
-            .btn1.Image = My.Resources.vug.GetThumbnailImage(CInt(AppContext2.ThumbnailSize), CInt(AppContext2.ThumbnailSize), ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
-            .btn1.Image.Tag = StringResources.LookupString(29917)
-            .btn2.Image = My.Resources.vug.GetThumbnailImage(CInt(AppContext2.ThumbnailSize), CInt(AppContext2.ThumbnailSize), ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
-            .btn2.Image.Tag = StringResources.LookupString(29917)
-            .btn3.Image = My.Resources.vug.GetThumbnailImage(CInt(AppContext2.ThumbnailSize), CInt(AppContext2.ThumbnailSize), ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
-            .btn3.Image.Tag = StringResources.LookupString(29917)
+            .Text = ResourceStrings.LookupString(113907)
+            .lblAuswahl.Text = ResourceStrings.LookupString(113716)
+            .btn1.Text = ResourceStrings.LookupString(50757)
+            .btn2.Text = ResourceStrings.LookupString(113772)
+            .btn3.Text = ResourceStrings.LookupString(546)
+            .strTool1 = ResourceStrings.LookupString(113757)
+            .strTool2 = ResourceStrings.LookupString(114095)
+            .strTool3 = ResourceStrings.LookupString(8446)
+            .btn1.Image = My.Resources.vug.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            .btn1.Image.Tag = ResourceStrings.LookupString(29917)
+            .btn2.Image = My.Resources.vug.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            .btn2.Image.Tag = ResourceStrings.LookupString(29917)
+            .btn3.Image = My.Resources.vug.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            .btn3.Image.Tag = ResourceStrings.LookupString(29917)
             auswahl.ShowDialog()
             ' Choice 0 shows the message and 1 selects the template folder; 2 and above do
             ' nothing.
             If auswahl.iAuswahl < 2 Then
                 If auswahl.iAuswahl = 0 Then
-                    MsgBox(GetMessageText(0), , StringResources.LookupString(29299))
+                    MsgBox(GetMessageText(0), , ResourceStrings.LookupString(29299))
                 ElseIf auswahl.iAuswahl = 1 Then
                     SelectTemplateFolder()
                 End If
@@ -591,12 +591,12 @@ Partial Public Class AmsConstructionForm
     End Sub
 
     Private Function GetMessageText(index As Integer) As String
-        GetMessageText = StringResources.LookupString(114060)
+        GetMessageText = ResourceStrings.LookupString(114060)
         ' Only index 1 adds text 107415 in front; every other index returns the base text.
         Select Case index
             Case 0
             Case 1
-                GetMessageText = StringResources.LookupString(107415) & GetMessageText
+                GetMessageText = ResourceStrings.LookupString(107415) & GetMessageText
             Case 2
         End Select
     End Function
@@ -606,7 +606,7 @@ Partial Public Class AmsConstructionForm
         Try
             ' Any error is swallowed and gives False.
             If ProjectFolderExists() Then
-                If CountFiles(AppContext2.TemplatesPath) > 0 Then HasProjectFiles = True
+                If CountFiles(DatabaseUpdater.TemplatesPath) > 0 Then HasProjectFiles = True
             End If
         Catch ex As Exception
 
@@ -616,9 +616,9 @@ Partial Public Class AmsConstructionForm
     Private Sub OnSettingsClicked(sender As Object, e As EventArgs) Handles SettingsButton.Click
         ' In resolved mode, only admins reach the server dialog; others leave before
         ' UpdateAmsButton runs.
-        If AppContext2.AlreadyResolved Then
+        If DatabaseUpdater.AlreadyResolved Then
             If Not clsLicense.checkUserIsAdmin(False) Then
-                MsgBox(StringResources.LookupString(107478))
+                MsgBox(ResourceStrings.LookupString(107478))
                 Exit Sub
             End If
             Dim sqlAuswahl As New frmSqlServerAuswahl

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class AmsConstructionForm
     Inherits Wegweiser.frmParGrand
@@ -71,7 +71,7 @@ Partial Public Class AmsConstructionForm
 
     Private Sub ExportSelectionToCsv(sender As System.Object, e As System.EventArgs) Handles wrw.Click
         Try
-            Dim vfrm As New SelectionForm
+            Dim vfrm As New frmAuswahl
             With vfrm
                 .strHelp = ResourceStrings.LookupString(106881)
                 .Text = ResourceStrings.LookupString(106996)

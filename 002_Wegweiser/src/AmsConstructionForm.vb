@@ -151,8 +151,8 @@ Partial Public Class AmsConstructionForm
 
 #Region "Variablen"
 
-    Dim _databaseOne As AppGlobals2.DBDaten
-    Dim _databaseTwo As AppGlobals2.DBDaten
+    Dim _databaseOne As lorreVel.DBDaten
+    Dim _databaseTwo As lorreVel.DBDaten
     Dim _selectedFolder As String
 
     ''' <summary>
@@ -168,8 +168,8 @@ Partial Public Class AmsConstructionForm
     ''' </summary>
     Public ProcessState As Integer
     Private _pendingCount As Integer
-    Private _activeDatabase As AppGlobals2.DBDaten
-    Private DateField As AppGlobals2.jvDatum
+    Private _activeDatabase As lorreVel.DBDaten
+    Private DateField As lorreVel.jvDatum
 
 #End Region
 

@@ -1,7 +1,7 @@
 Option Explicit On
 Option Strict On
 
-Imports AppGlobals2
+Imports lorreVel
 Imports System.IO
 
 Module AppGlobals
@@ -299,7 +299,7 @@ Module AppGlobals
 
                 Dim intDBid As Integer = CInt(dtbTable.Tabelle.Rows(0)("ID").ToString)
 
-                dtbTable.pfcSqlCmd("DELETE FROM ObjObjektSperre WHERE DBDateiID_fk = " & intDBid.ToString & " AND UserID_fk = " & CStr(DatabaseSession.gSQLAktUserID), False)
+                dtbTable.pfcSqlCmd("DELETE FROM ObjObjektSperre WHERE DBDateiID_fk = " & intDBid.ToString & " AND UserID_fk = " & CStr(JVDB.gSQLAktUserID), False)
 
             End If
         Catch ex As Exception
@@ -906,7 +906,7 @@ Module AppGlobals
             CurrentData = dtbAlbum
 
             ' A UserID of 0 means the logged-in user.
-            If UserID = 0 Then UserID = DatabaseSession.gSQLAktUserID
+            If UserID = 0 Then UserID = JVDB.gSQLAktUserID
 
             'Datenbanknummer ermitteln
             If lngDBnr = 0 Then
@@ -944,9 +944,9 @@ Module AppGlobals
 
             ' Any row makes the user a database admin for this session; no row clears the flag.
             If dt1.AnzahlZeilen > 0 Then
-                DatabaseSession.gAktUserIsDbAdm = True
+                JVDB.gAktUserIsDbAdm = True
             Else
-                DatabaseSession.gAktUserIsDbAdm = False
+                JVDB.gAktUserIsDbAdm = False
             End If
 
             If strInsertString = "" Then
@@ -1018,7 +1018,7 @@ Module AppGlobals
             End If
 
             ' Datenbankadministrator hat immer alle Rechte
-            If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktOwnerID = DatabaseSession.gSQLAktUserID Or DatabaseSession.gAktUserIsSrvAdm Or DatabaseSession.gAktUserIsDbAdm Then
+            If JVDB.gSQLAktUserID = 1 Or JVDB.gAktOwnerID = JVDB.gSQLAktUserID Or JVDB.gAktUserIsSrvAdm Or JVDB.gAktUserIsDbAdm Then
                 My.Forms.frmMain.AdminPanel.Visible = True
                 vem = 2
                 Return vem
@@ -1046,7 +1046,7 @@ Module AppGlobals
             ' Lokaler Datenbankadministrator
             Dim dtbAdmin As New DBDaten(DataConnection)
             Dim strAdmini As String = "SELECT * FROM DBAdmini"
-            strAdmini = strAdmini + " WHERE DBName = '" + Replace(FDB.AnwenderDBName, "'", "''") + "' AND UserID_fk = " + CStr(DatabaseSession.gSQLAktUserID) + ";"
+            strAdmini = strAdmini + " WHERE DBName = '" + Replace(FDB.AnwenderDBName, "'", "''") + "' AND UserID_fk = " + CStr(JVDB.gSQLAktUserID) + ";"
 
             dtbAdmin.HoleDaten(strAdmini, True, False)
 
@@ -1231,7 +1231,7 @@ Module AppGlobals
         Dim vem As Integer
         Try
             ' Sb und der Datenbankbesitzer bzw. ein Datenbankadministrator hat immer volle Rechte
-            If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktOwnerID = DatabaseSession.gSQLAktUserID Or DatabaseSession.gAktUserIsSrvAdm Or DatabaseSession.gAktUserIsDbAdm Then
+            If JVDB.gSQLAktUserID = 1 Or JVDB.gAktOwnerID = JVDB.gSQLAktUserID Or JVDB.gAktUserIsSrvAdm Or JVDB.gAktUserIsDbAdm Then
                 vem = 2
             Else
                 ' Rights are looked up under the form's own Name.
@@ -1271,7 +1271,7 @@ Module AppGlobals
         Try
             ' An empty name skips all checks and returns 0.
             If strSQLAktUserName <> "" Then
-                If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktOwnerID = DatabaseSession.gSQLAktUserID Or DatabaseSession.gAktUserIsSrvAdm Or DatabaseSession.gAktUserIsDbAdm Then
+                If JVDB.gSQLAktUserID = 1 Or JVDB.gAktOwnerID = JVDB.gSQLAktUserID Or JVDB.gAktUserIsSrvAdm Or JVDB.gAktUserIsDbAdm Then
                     vem = 2
                 Else
                     vem = GetHighestCurrentValue(strFormName)
@@ -1317,7 +1317,7 @@ Module AppGlobals
         Dim vem As Integer
 
         Try
-            If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktOwnerID = DatabaseSession.gSQLAktUserID Or DatabaseSession.gAktUserIsSrvAdm Or DatabaseSession.gAktUserIsDbAdm Then
+            If JVDB.gSQLAktUserID = 1 Or JVDB.gAktOwnerID = JVDB.gSQLAktUserID Or JVDB.gAktUserIsSrvAdm Or JVDB.gAktUserIsDbAdm Then
                 vem = 2
             Else
                 vem = GetHighestCurrentValue("sgpMasksListFefaehrdVorlage")
@@ -1388,7 +1388,7 @@ Module AppGlobals
 
                 ' Unlike the first check, a database admin is not included here and goes through
                 ' the rights table.
-                If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktOwnerID = DatabaseSession.gSQLAktUserID Or DatabaseSession.gAktUserIsSrvAdm Then
+                If JVDB.gSQLAktUserID = 1 Or JVDB.gAktOwnerID = JVDB.gSQLAktUserID Or JVDB.gAktUserIsSrvAdm Then
                     vem = 2
                 Else
                     vem = GetHighestCurrentValue(strFormToolname)
@@ -1487,14 +1487,14 @@ Module AppGlobals
             If Not FDB.IstVerbunden Then Return 0
 
             ' Hat der Benutzer volle Rechte
-            If DatabaseSession.gAktUserHasFullRights Then Return 2
+            If JVDB.gAktUserHasFullRights Then Return 2
 
             ' Names in GrantedFormNames skip the rights table. Admin entries are open to server
             ' and user admins before the table is consulted.
             If GrantedFormNames.Contains(strFormTool) Then Return 2
 
             If strFormTool.Contains(ResourceStrings.LookupString(290652)) Then
-                If DatabaseSession.gAktUserIsSrvAdm Or DatabaseSession.gAktUserIsUsrAdm Then Return 2
+                If JVDB.gAktUserIsSrvAdm Or JVDB.gAktUserIsUsrAdm Then Return 2
             End If
 
             ' Zugriff prüfen
@@ -1555,17 +1555,17 @@ Module AppGlobals
             vem = 1
             Dim dtb1 As New DBDaten(DataConnection)
 
-            If DatabaseSession.gSQLAktUserID = 1 Then vem = 2
+            If JVDB.gSQLAktUserID = 1 Then vem = 2
 
             If vem = 1 Then
-                dtb1.HoleDaten("SELECT  * FROM DBAdmini WHERE UserID_fk = " & CStr(DatabaseSession.gSQLAktUserID), True, False)
+                dtb1.HoleDaten("SELECT  * FROM DBAdmini WHERE UserID_fk = " & CStr(JVDB.gSQLAktUserID), True, False)
                 If dtb1.AnzahlZeilen = 1 Then
                     If CBool(dtb1.Tabelle.Rows(0)("IstDBAdmin")) Or CBool(dtb1.Tabelle.Rows(0)("IstDBUser")) Then vem = 2
                 End If
             End If
 
             If vem = 1 Then
-                dtb1.HoleDaten("SELECT  * FROM BenutzerDBAdmin WHERE Ist_DB_Admini=1 AND UserID_fk = " & CStr(DatabaseSession.gSQLAktUserID), True, False)
+                dtb1.HoleDaten("SELECT  * FROM BenutzerDBAdmin WHERE Ist_DB_Admini=1 AND UserID_fk = " & CStr(JVDB.gSQLAktUserID), True, False)
                 If dtb1.AnzahlZeilen = 1 Then
                     If dtb1.Tabelle.Rows(0)(ResourceStrings.LookupString(723966)) IsNot System.DBNull.Value Then
                         If CBool(dtb1.Tabelle.Rows(0)(ResourceStrings.LookupString(723966))) Then vem = 2
@@ -1578,7 +1578,7 @@ Module AppGlobals
                 strAdminService += ResourceStrings.LookupString(723928)
                 strAdminService += ResourceStrings.LookupString(723760)
                 strAdminService += ResourceStrings.LookupString(723836)
-                strAdminService = strAdminService + ResourceStrings.LookupString(723788) + CStr(DatabaseSession.gSQLAktUserID) + ResourceStrings.LookupString(364197)
+                strAdminService = strAdminService + ResourceStrings.LookupString(723788) + CStr(JVDB.gSQLAktUserID) + ResourceStrings.LookupString(364197)
                 dtb1.HoleDaten(strAdminService, True, False)
                 ' The first cell must hold a number. An empty result throws and leaves 1.
                 If Integer.Parse(dtb1.Tabelle.Rows(0)(0).ToString) > 0 Then vem = 2
@@ -1636,14 +1636,14 @@ Module AppGlobals
 
         Try
             ' A negative user ID means nobody is logged in and gives 0.
-            If DatabaseSession.gSQLAktUserID < 0 Then
+            If JVDB.gSQLAktUserID < 0 Then
                 vem = 0
                 Return vem
             End If
 
             Dim dtb1 As New DBDaten(DataConnection)
 
-            dtb1.HoleDaten("SELECT  * FROM DBAdmini WHERE UserID_fk = " & CStr(DatabaseSession.gSQLAktUserID), True, False)
+            dtb1.HoleDaten("SELECT  * FROM DBAdmini WHERE UserID_fk = " & CStr(JVDB.gSQLAktUserID), True, False)
             ' Exactly one DBAdmini row is required; several rows for the user count as none.
             If dtb1.AnzahlZeilen = 1 Then
                 If CBool(dtb1.Tabelle.Rows(0)("IstDBAdmin")) Then vem = 2
@@ -1651,13 +1651,13 @@ Module AppGlobals
             End If
 
             Dim strAdminService As String = ResourceStrings.LookupString(723095)
-            strAdminService = strAdminService + ResourceStrings.LookupString(723150) + CStr(DatabaseSession.gSQLAktUserID)
+            strAdminService = strAdminService + ResourceStrings.LookupString(723150) + CStr(JVDB.gSQLAktUserID)
 
             dtb1.HoleDaten(strAdminService, True, False)
             If dtb1.AnzahlZeilen > 0 Then vem = 2
 
             ' User 1 ends at 2 whenever the queries above do not throw.
-            If DatabaseSession.gSQLAktUserID = 1 Then vem = 2
+            If JVDB.gSQLAktUserID = 1 Then vem = 2
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, "nein")
@@ -1734,7 +1734,7 @@ Module AppGlobals
 
         Try
             ' User 1, server and database admins and the database owner always have access.
-            If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktUserIsSrvAdm Or DatabaseSession.gAktUserIsDbAdm Or DatabaseSession.gSQLAktUserID = DatabaseSession.gAktOwnerID Then bBool = True
+            If JVDB.gSQLAktUserID = 1 Or JVDB.gAktUserIsSrvAdm Or JVDB.gAktUserIsDbAdm Or JVDB.gSQLAktUserID = JVDB.gAktOwnerID Then bBool = True
 
             ' Hat der Benutzer bereits ein Recht auf der aktuellen DB
             If Not bBool Then
@@ -1795,7 +1795,7 @@ Module AppGlobals
                 ' checks.
                 miJvMDIFensterAuswahl.Enabled = True
 
-                If DatabaseSession.gAktUserHasFullRights Then
+                If JVDB.gAktUserHasFullRights Then
                     ApplyMenuItemRights(miJvMDIFensterAuswahl.DropDownItems, True)
                 Else
                     If String.Equals(ResourceStrings.LookupString(288752), miJvMDIFensterAuswahl.Name) Then
@@ -1852,7 +1852,7 @@ Module AppGlobals
 
                     If String.Equals(CType(msg, ToolStripMenuItem).Name, ResourceStrings.LookupString(282971)) Then
                         ' Enabled only for a logged-in user, that is, an ID above 0.
-                        If DatabaseSession.gSQLAktUserID > 0 Then
+                        If JVDB.gSQLAktUserID > 0 Then
                             CType(msg, ToolStripMenuItem).Enabled = True
                         Else
                             CType(msg, ToolStripMenuItem).Enabled = False
@@ -1860,7 +1860,7 @@ Module AppGlobals
                     ElseIf String.Equals("KontrolleGefahrenbereiche", msgName) Or String.Equals("Lagerverwaltung", msgName) Then
                         ' Shown only to user 1 and server admins; for everyone else it is hidden,
                         ' not just disabled.
-                        If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktUserIsSrvAdm Then
+                        If JVDB.gSQLAktUserID = 1 Or JVDB.gAktUserIsSrvAdm Then
                             CType(msg, ToolStripMenuItem).Visible = True
                             CType(msg, ToolStripMenuItem).Enabled = True
                         Else
@@ -1872,15 +1872,15 @@ Module AppGlobals
                         ' Other users see it when they have a MobilerBenutzer row or a
                         ' DBBenutzerRechte row flagged Mobiler_Nutzer.
                         Dim bShowModulMobileArbeit As Boolean = False   ' nicht sichtbar für normale Nutzer
-                        If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktUserIsSrvAdm Then
+                        If JVDB.gSQLAktUserID = 1 Or JVDB.gAktUserIsSrvAdm Then
                             bShowModulMobileArbeit = True
                         Else
                             Dim dBen1 As New DBDaten(DataConnection)
-                            dBen1.HoleDaten("select * from MobilerBenutzer where UserID_fk = " + CStr(DatabaseSession.gSQLAktUserID), True, False)
+                            dBen1.HoleDaten("select * from MobilerBenutzer where UserID_fk = " + CStr(JVDB.gSQLAktUserID), True, False)
 
                             If dBen1.Tabelle.Rows.Count > 0 Then bShowModulMobileArbeit = True
 
-                            dBen1.HoleDaten("SELECT * FROM DBBenutzerRechte WHERE Mobiler_Nutzer = 1 AND UserID_fk = " + CStr(DatabaseSession.gSQLAktUserID) + ";", True, False)
+                            dBen1.HoleDaten("SELECT * FROM DBBenutzerRechte WHERE Mobiler_Nutzer = 1 AND UserID_fk = " + CStr(JVDB.gSQLAktUserID) + ";", True, False)
 
                             If dBen1.Tabelle.Rows.Count > 0 Then bShowModulMobileArbeit = True
                         End If
@@ -1906,7 +1906,7 @@ Module AppGlobals
                                 If msgName.Contains(ResourceStrings.LookupString(290652)) Then
                                     CType(msg, ToolStripMenuItem).Visible = False
 
-                                    If String.Equals("WEGWEISER", DatabaseSession.gSQLAktName.ToUpper) Or DatabaseSession.gAktUserIsUsrAdm Then
+                                    If String.Equals("WEGWEISER", JVDB.gSQLAktName.ToUpper) Or JVDB.gAktUserIsUsrAdm Then
                                         CType(msg, ToolStripMenuItem).Visible = True
                                     End If
 

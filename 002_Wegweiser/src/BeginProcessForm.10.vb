@@ -1,6 +1,6 @@
-Imports AppGlobals2
-Imports AppGlobals2.clsMeld
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.clsMeld
+Imports lorreVel.clsJvErr
 Imports C1.Win.C1FlexGrid
 
 Partial Public Class BeginProcessForm

@@ -4,10 +4,10 @@ Imports C1.Win.C1List
 Imports System.Reflection
 Imports System.Runtime.InteropServices
 
-Imports AppGlobals2.Formate
+Imports lorreVel.Formate
 Imports C1.Win.C1FlexGrid
 Imports Basisklassen
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class BeginProcessForm
     Inherits frmParGrand

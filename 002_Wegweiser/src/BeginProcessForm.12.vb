@@ -1,5 +1,5 @@
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 Imports Gefährdungsbeurteilungen
 
 Partial Public Class BeginProcessForm
@@ -105,7 +105,7 @@ Partial Public Class BeginProcessForm
                         Dim tsg1 As New DBDaten(AppGlobals.FDB)
                         tsg1.HoleDaten(ResourceStrings.LookupString(95339) + pBpr.ToString, True, False)
                         For Each dre1 As DataRow In tsg1.Tabelle.Rows
-                            IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dre1.Item(ResourceStrings.LookupString(40357)).ToString), rgwText, isStatus, isTyp, False, False)
+                            clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dre1.Item(ResourceStrings.LookupString(40357)).ToString), rgwText, isStatus, isTyp, False, False)
                             retWert = retWert + rgwText + ResourceStrings.LookupString(221902)
                         Next
                         ' This is the same two-character trim, for the separator appended

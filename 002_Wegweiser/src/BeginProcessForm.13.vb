@@ -1,5 +1,5 @@
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class BeginProcessForm
     Inherits frmParGrand
@@ -596,7 +596,7 @@ Partial Public Class BeginProcessForm
             db.Speichern("", Nothing)
 
             Dim gefName As String = _recordData.Tabelle.Rows(0)(ResourceStrings.LookupString(13887)).ToString
-            MobileSync.updateJson2(DatabaseUpdater.AlreadyResolved, JVNrZustMA, gefName, _basePath, AppGlobals.FDB)
+            clsMbl.updateJson2(DatabaseUpdater.AlreadyResolved, JVNrZustMA, gefName, _basePath, AppGlobals.FDB)
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, Hinweis31)

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports AppGlobals2
+Imports lorreVel
 Imports C1.Win.C1FlexGrid
 
 Partial Public Class BeginProcessForm
@@ -115,7 +115,7 @@ Partial Public Class BeginProcessForm
 
         ' When entry 0 reports success, entries 1 to 3 are read by every web call below, so the
         ' list must hold at least four entries.
-        _cloudSettings = MobileSync.mblChkCloud(AppGlobals.FDB, False)
+        _cloudSettings = clsMbl.mblChkCloud(AppGlobals.FDB, False)
         If Not _cloudSettings(0).StartsWith(ResourceStrings.LookupString(603)) Then
             Me.Cursor = Cursors.Default
             Return
@@ -151,8 +151,8 @@ Partial Public Class BeginProcessForm
                             Dim dbFile As String = MySaveSqlBackup
                             Dim sqLite As New clsJvSqLite(Paths(2))
                             Dim dbName As String = sqLite.slGetDBName()
-                            Dim backupName As String = ResourceStrings.LookupString(223908) & CStr(AppContext.AppInfo.Info.Version.Major) & _
-                                ResourceStrings.LookupString(34798) & CStr(AppContext.AppInfo.Info.Version.Minor) & ResourceStrings.LookupString(223124)
+                            Dim backupName As String = ResourceStrings.LookupString(223908) & CStr(My.Application.Info.Version.Major) & _
+                                ResourceStrings.LookupString(34798) & CStr(My.Application.Info.Version.Minor) & ResourceStrings.LookupString(223124)
                             dbFile = dbFile.Replace(backupName, dbName)
                             If File.Exists(dbFile) Then File.Delete(dbFile)
                         Else
@@ -177,8 +177,8 @@ Partial Public Class BeginProcessForm
 
                         ' Paths is otherwise assigned only in CheckCustomerStatus. It is reloaded
                         ' here because DownloadCustomerFile reads Paths(1) in this branch.
-                        Paths = MobileSync.mblFillLiCust(_currentCustomerId, AppGlobals.FDB)
-                        _cloudSettings = MobileSync.mblChkCloud(AppGlobals.FDB, False)
+                        Paths = clsMbl.mblFillLiCust(_currentCustomerId, AppGlobals.FDB)
+                        _cloudSettings = clsMbl.mblChkCloud(AppGlobals.FDB, False)
 
                         ' Only dialog answers 1 and 2 are handled. Any other answer leaves the
                         ' result from BuildDirectoryTree to be shown.
@@ -280,7 +280,7 @@ Partial Public Class BeginProcessForm
             iResult = CInt(_recordData.Tabelle.Rows(0)(ResourceStrings.LookupString(144341)))
         End If
 
-        _cloudSettings = MobileSync.mblChkCloud(AppGlobals.FDB, False)
+        _cloudSettings = clsMbl.mblChkCloud(AppGlobals.FDB, False)
         If Not _cloudSettings(0).StartsWith(ResourceStrings.LookupString(603)) Then
             Me.Cursor = Cursors.Default
             Return
@@ -309,8 +309,8 @@ Partial Public Class BeginProcessForm
                             Dim dbFile As String = mySaveSqlBackup
                             Dim sqLite As New clsJvSqLite(Paths(2))
                             Dim dbName As String = sqLite.slGetDBName()
-                            Dim backupName As String = ResourceStrings.LookupString(223908) & CStr(AppContext.AppInfo.Info.Version.Major) & _
-                                ResourceStrings.LookupString(34798) & CStr(AppContext.AppInfo.Info.Version.Minor) & ResourceStrings.LookupString(223124)
+                            Dim backupName As String = ResourceStrings.LookupString(223908) & CStr(My.Application.Info.Version.Major) & _
+                                ResourceStrings.LookupString(34798) & CStr(My.Application.Info.Version.Minor) & ResourceStrings.LookupString(223124)
                             dbFile = dbFile.Replace(backupName, dbName)
                         Else
                             RsltCloudConnection = ResourceStrings.LookupString(223905)
@@ -331,8 +331,8 @@ Partial Public Class BeginProcessForm
                                     ResourceStrings.LookupString(22239), True, False)
                         _remotePrefix = myTblBL1.Tabelle.Rows(0)(ResourceStrings.LookupString(222952)).ToString
 
-                        Paths = MobileSync.mblFillLiCust(_currentCustomerId, AppGlobals.FDB)
-                        _cloudSettings = MobileSync.mblChkCloud(AppGlobals.FDB, False)
+                        Paths = clsMbl.mblFillLiCust(_currentCustomerId, AppGlobals.FDB)
+                        _cloudSettings = clsMbl.mblChkCloud(AppGlobals.FDB, False)
 
                         Dim folderState As Integer = DetectFolderState(_currentCustomerId)
                         Select Case folderState
@@ -471,7 +471,7 @@ Partial Public Class BeginProcessForm
     ''' caption and the btn2 tooltip, while kinds 1 and 2 change only the label.
     ''' </summary>
     Private Function ShowSelectionDialog(ByVal dialogKind As Integer) As Integer
-        Dim frm As New SelectionForm
+        Dim frm As New frmAuswahl
         With frm
             .Text = ResourceStrings.LookupString(223641)
             .btn1.Visible = False

@@ -7,7 +7,7 @@ Partial Class BeginProcessForm
     Friend WithEvents SecondaryLabel As System.Windows.Forms.Label
     Friend WithEvents PathTextBox As System.Windows.Forms.TextBox
     Friend WithEvents StatusLabel As System.Windows.Forms.Label
-    Friend WithEvents DataItemValue As AppGlobals2.jvDatum
+    Friend WithEvents DataItemValue As lorreVel.jvDatum
     Friend WithEvents HintLabel As System.Windows.Forms.Label
     Friend WithEvents NameTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ContentPanel As System.Windows.Forms.Panel

@@ -54,7 +54,7 @@ Partial Public Class BeginProcessForm
         Catch ex As Exception
             ' An exception is reported through jvErr. Columns after the failing one keep their
             ' previous captions and widths.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     ''' <summary>
@@ -97,7 +97,7 @@ Partial Public Class BeginProcessForm
             DataGrid.Cols(11).Caption = ResourceStrings.LookupString(33046)
             DataGrid.Cols(11).Width = DatabaseUpdater.UiScale * _maxColumnWidth + 90
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     ''' <summary>
@@ -211,7 +211,7 @@ Partial Public Class BeginProcessForm
             DataGrid.SetCellStyle(row.Index, 12, DataGrid.Styles(ResourceStrings.LookupString(164199)))
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub LoadTree()
@@ -224,13 +224,13 @@ Partial Public Class BeginProcessForm
             DataGrid.MergedRanges.Clear()
             Dim row As C1.Win.C1FlexGrid.Row
             Dim rg As C1.Win.C1FlexGrid.CellRange
-            Dim dbKoordination As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim dbKoordination As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Dim drAuswahl() As DataRow
             Dim koordListe As List(Of Integer)
-            Dim dbGefaehrdung As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbZuordnung As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbGefaehrdung As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbZuordnung As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim bereitsEingefuegt As New List(Of Integer)
-            Dim dbReserve As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbReserve As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim filterZusatz As String = ""
             DetailLabel.Text = ResourceStrings.LookupString(58101)
             Dim sql As String
@@ -297,7 +297,7 @@ Partial Public Class BeginProcessForm
                         dbGefaehrdung.HoleDaten(sql, True, False)
                         filterZusatz = ger()
                         Dim dtAbgleich As New DataTable
-                        dtAbgleich = AppContext.MainContext.vpm.HilfsfunktionRTFAbgleichDB(dbGefaehrdung)
+                        dtAbgleich = My.Forms.vpm.HilfsfunktionRTFAbgleichDB(dbGefaehrdung)
                         Dim filter As String = ""
                         If dtAbgleich.Rows.Count > 0 Then
                             ' Zustaendig and Sonstiges narrow the query to the IDs found in the
@@ -374,7 +374,7 @@ Partial Public Class BeginProcessForm
             ' This is set after EndUpdate and is in unscaled pixels.
             DataGrid.Rows(0).Height = 40
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 End Class

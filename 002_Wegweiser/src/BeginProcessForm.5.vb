@@ -1,12 +1,12 @@
 Imports System.DirectoryServices
 Imports System.IO
 Imports System.Data.SqlClient
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.clsPics
-Imports AppGlobals2.clsJvSqLite
-Imports AppGlobals2.clsDok
+Imports lorreVel.clsJvErr
+Imports lorreVel.clsPics
+Imports lorreVel.clsJvSqLite
+Imports lorreVel.clsDok
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 
 
 Partial Public Class BeginProcessForm
@@ -23,7 +23,7 @@ Partial Public Class BeginProcessForm
             Dim lstStrings = New List(Of String)
 
             ' Paths must hold at least three entries; index 2 is handed to the SQLite helper.
-            Dim lte As New AppGlobals2.clsJvSqLite(Paths(2))
+            Dim lte As New lorreVel.clsJvSqLite(Paths(2))
 
             For Each jp As KeyValuePair(Of String, String) In dicPers
 
@@ -51,7 +51,7 @@ Partial Public Class BeginProcessForm
 
             Dim lstStrings = New List(Of String)
 
-            Dim lte As New AppGlobals2.clsJvSqLite(Paths(2))
+            Dim lte As New lorreVel.clsJvSqLite(Paths(2))
 
             For Each jp As KeyValuePair(Of String, String) In dicNachunternehmer
 
@@ -78,14 +78,14 @@ Partial Public Class BeginProcessForm
 
             Dim lstStrings = New List(Of String)
 
-            Dim lte As New AppGlobals2.clsJvSqLite(Paths(2))
+            Dim lte As New lorreVel.clsJvSqLite(Paths(2))
 
             ' Needs at least one row in the record data; an empty table throws and the catch below
             ' reports it.
             Dim stMand = _recordData.Tabelle.Rows(0)(ResourceStrings.LookupString(13887)).ToString
 
-            lstStrings.Add(ResourceStrings.LookupString(167706) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(167876))
-            lstStrings.Add(ResourceStrings.LookupString(167774) & AppContext.AppInfo.Info.Version.Minor & ResourceStrings.LookupString(167876))
+            lstStrings.Add(ResourceStrings.LookupString(167706) & My.Application.Info.Version.Major & ResourceStrings.LookupString(167876))
+            lstStrings.Add(ResourceStrings.LookupString(167774) & My.Application.Info.Version.Minor & ResourceStrings.LookupString(167876))
             lstStrings.Add(ResourceStrings.LookupString(167057) & DocumentTools.GetFileNamePart(AppGlobals.BackupSourcePath, False) & ResourceStrings.LookupString(167876))
             lstStrings.Add(ResourceStrings.LookupString(167123) & stMand.Replace("'", "''") & ResourceStrings.LookupString(167876))
             lstStrings.Add(ResourceStrings.LookupString(166933) & HauptNr & ResourceStrings.LookupString(167876))
@@ -120,8 +120,8 @@ Partial Public Class BeginProcessForm
 
             Dim lstStrings = New List(Of String)
 
-            Dim lte As New AppGlobals2.clsJvSqLite(Paths(2))
-            Dim addressData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim lte As New lorreVel.clsJvSqLite(Paths(2))
+            Dim addressData As New lorreVel.DBDaten(AppGlobals.FDB)
 
             ' Logo scale in percent: 100 by default, 50 or 75 by option. The second button is
             ' tested first.
@@ -207,12 +207,12 @@ Partial Public Class BeginProcessForm
             If File.Exists(ext) Then
 
                 Dim dimsReduction As System.Drawing.Bitmap = CType(System.Drawing.Image.FromFile(ext), System.Drawing.Bitmap)
-                dimsReduction = AppGlobals2.clsPics.bmpScaleByPercent(dimsReduction, fPercent)
+                dimsReduction = lorreVel.clsPics.bmpScaleByPercent(dimsReduction, fPercent)
 
                 Dim imgImage As Image = dimsReduction
                 ' The scaled bitmap is re-encoded as JPEG at quality 85 before it is turned into
                 ' Base64.
-                imgImage = AppGlobals2.clsPics.imgCompressJpg(imgImage, 85)
+                imgImage = lorreVel.clsPics.imgCompressJpg(imgImage, 85)
 
                 Dim converter = New ImageConverter
                 Dim byteImage = CType(converter.ConvertTo(imgImage, GetType(Byte())), Byte())
@@ -250,7 +250,7 @@ Partial Public Class BeginProcessForm
 
     Private Sub EnumerateRows(ByRef tblTmp As DataTable)
 
-        Dim lte As New AppGlobals2.clsJvSqLite(Paths(2))
+        Dim lte As New lorreVel.clsJvSqLite(Paths(2))
         Dim stTabName As String = DocumentTools.GetFileNamePart(AppGlobals.BackupSourcePath, False)
         Dim stMand = _recordData.Tabelle.Rows(0)(ResourceStrings.LookupString(13887)).ToString
 
@@ -268,7 +268,7 @@ Partial Public Class BeginProcessForm
             If command = "" Then
 
 
-                Dim lte As New AppGlobals2.clsJvSqLite(Paths(2))
+                Dim lte As New lorreVel.clsJvSqLite(Paths(2))
                 Dim stTabName = _recordData.Tabelle.Rows(0)(ResourceStrings.LookupString(13887)).ToString
                 ' The database is located from HauptNr, a separator and the first row's field
                 ' value, together with the backup source file name and the current highlight mode.

@@ -16,24 +16,24 @@ Partial Public Class BeginProcessForm
 
         Try
             _idMapping.Clear()
-            Dim moduleSites As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim moduleSites As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim measureSql As String = ""
             Dim preparationSql As String = ""
 
             Dim companyTable, subTable, preparationTable As DataTable
-            Dim companyMeasureData As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim editedData As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-            Dim currentData As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim editedPreparationData As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-            Dim currentPreparationData As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim conditionData As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim companyMeasureData As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim editedData As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+            Dim currentData As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim editedPreparationData As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+            Dim currentPreparationData As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim conditionData As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Dim measureRows() As DataRow
             Dim moduleName As String
             Dim found As Boolean
             Dim status As Integer
             Dim siteRows() As DataRow
-            Dim timeData As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim durationData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim timeData As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim durationData As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sortedRows As New SortedDictionary(Of Integer, DataRow)
             Dim moduleCounter As Integer = 0
             Dim siteCounter As Integer = 0
@@ -625,7 +625,7 @@ Partial Public Class BeginProcessForm
         Catch ex As Exception
             ' Any exception, including the empty-selection and duplicate-key cases, stops the
             ' fill here and is reported. Rows added before the failure remain in the grid.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

@@ -149,14 +149,14 @@ Partial Public Class BeginProcessForm
         Catch ex As Exception
             ' Each failure is reported and swallowed. Fields already written in the same case keep
             ' their new values.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
         End Try
     End Sub
     ''' <summary>
     ''' Same idea as SaveGridEdit for tables with a single integer key. UserData must hold that id,
     ''' and the columns sit at different indexes. This method never sets _hasPendingChanges.
     ''' </summary>
-    Private Sub SaveRowToTable(ByVal gridRow As Row, ByVal colIndex As Integer, ByVal targetData As AppGlobals2.DBDaten)
+    Private Sub SaveRowToTable(ByVal gridRow As Row, ByVal colIndex As Integer, ByVal targetData As lorreVel.DBDaten)
         'Updaten der bearbeiteten Datensätze
         Try
             Dim rowId As Integer = gridRow.UserData
@@ -224,7 +224,7 @@ Partial Public Class BeginProcessForm
 
             End Select
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
         End Try
     End Sub
     ''' <summary>
@@ -232,7 +232,7 @@ Partial Public Class BeginProcessForm
     ''' an empty text becomes DBNull. Otherwise every capital "X" is removed, e.g. "AXBX" is stored
     ''' as "AB", and a lone "X" is stored as an empty string rather than DBNull.
     ''' </summary>
-    Private Sub SaveRowFields(ByVal gridRow As Row, ByVal colIndex As Integer, ByVal targetData As AppGlobals2.DBDaten)
+    Private Sub SaveRowFields(ByVal gridRow As Row, ByVal colIndex As Integer, ByVal targetData As lorreVel.DBDaten)
         'Updaten der bearbeiteten Datensätze
         Try
             Dim rowId As Integer = gridRow.UserData
@@ -296,7 +296,7 @@ Partial Public Class BeginProcessForm
                 End If
             End Select
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
         End Try
     End Sub
     ''' <summary>
@@ -424,7 +424,7 @@ Partial Public Class BeginProcessForm
                 End Select
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
         End Try
     End Sub
 
@@ -449,7 +449,7 @@ Partial Public Class BeginProcessForm
             ColorizeRow(selRow)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "Fehler bei Umwandlung der Werte für den Update des Systems.Sie werden diesen Datensatz nicht abspeichern können.")
         End Try
     End Sub
 End Class

@@ -5,7 +5,7 @@ Imports System.String
 Imports System.ComponentModel
 Imports combit.ListLabel26
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 Partial Public Class BeginProcessForm
     Inherits frmParGrand
 

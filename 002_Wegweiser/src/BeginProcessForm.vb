@@ -43,7 +43,7 @@ Partial Public Class BeginProcessForm
             ' The mobile footer group is shown only for defect lists, and only when the setting
             ' allows it.
             If _mode = DatabaseUpdater.HighlightKind.iMangel Then
-                If SettingsHolder.AppSettings.showGbMobi Then FooterGroup.Visible = True
+                If My.Settings.showGbMobi Then FooterGroup.Visible = True
             End If
 
             Icon = My.Resources._32P1

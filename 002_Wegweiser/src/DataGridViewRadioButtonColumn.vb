@@ -10,7 +10,7 @@ Public Class DataGridViewRadioButtonColumn
         Me.ReadOnly = True
         ToolTipText = ""
     End Sub
-    Public Shared radioButtonSize As [Integer] = 14
+    Public Shared radioButtonSize As Integer = 14
     Public Shared Sub Painta(ByVal g As Graphics, ByVal cellBounds As Rectangle, ByVal state As [Boolean], ByVal bGrau As Boolean)
         Try
             ' Shrinking by one pixel keeps the grid lines visible.
@@ -27,7 +27,7 @@ Public Class DataGridViewRadioButtonColumn
             fillBrush.Dispose()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False)
         End Try
     End Sub
 

@@ -166,7 +166,7 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
             ' Every exception from any step ends up here. Steps that finished before the error are
             ' not repeated.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             vx = False
         End Try
         Return vx

@@ -18,7 +18,7 @@ Partial Module DatabaseMaintenance
 
             ' DBKorr only sends the correction commands of the two regions below; it never loads a
             ' table.
-            Dim DBKorr As New AppGlobals2.DBDaten(FDB)
+            Dim DBKorr As New lorreVel.DBDaten(FDB)
             Dim sLeer As String = ""
             Dim s As String = ""
 
@@ -90,7 +90,7 @@ Partial Module DatabaseMaintenance
 
 #End Region
 
-            Dim ADODB As New AppGlobals2.DBDaten(FDB)
+            Dim ADODB As New lorreVel.DBDaten(FDB)
             Dim Assembly As Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
             Dim AssemblyName As System.Reflection.AssemblyName = Assembly.GetName()
             Dim Version As Version = AssemblyName.Version
@@ -115,7 +115,7 @@ Partial Module DatabaseMaintenance
 
             'Das neue Update einbauen :
             System.Windows.Forms.Application.DoEvents()
-            Dim DBStandardeinstellungen As New AppGlobals2.DBDaten(FDB)
+            Dim DBStandardeinstellungen As New lorreVel.DBDaten(FDB)
             ' This loads the table the 67 rows are added to. The same object is reloaded with
             ' another query further down.
             DBStandardeinstellungen.HoleDaten(LookupString(558469), False, False)
@@ -691,12 +691,12 @@ Partial Module DatabaseMaintenance
             '-----------------------------
 
             'Freiwilligkeit raus:
-            Dim db As New AppGlobals2.DBDaten(FDB)
+            Dim db As New lorreVel.DBDaten(FDB)
             Dim EntfernteSpalten As New Dictionary(Of String, Integer)
             ' NeuKeyDaten holds the mapping table read further down. It is kept separate from db
             ' so that db can be reloaded inside the mapping loop while NeuKeyDaten's rows are
             ' being iterated.
-            Dim NeuKeyDaten As New AppGlobals2.DBDaten(FDB)
+            Dim NeuKeyDaten As New lorreVel.DBDaten(FDB)
             Dim s18 = LookupString(558395)
             db.pfcSqlCmd(s18, False)
             ' Each copy loop below needs a fresh HoleDaten first. A loaded DataTable keeps the
@@ -916,7 +916,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
             ' The exception is reported and not rethrown, so a caller sees only the False result.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
             bRet = False
         Finally
             ' Closes the progress window on both success and failure.

@@ -1,5 +1,5 @@
 Imports System.Data.SqlClient
-Imports AppGlobals2
+Imports lorreVel
 Imports System.IO
 Imports System.Threading
 
@@ -195,7 +195,7 @@ Partial Friend Module DatabaseMaintenance
         ' The search text is the fragment followed by the current major version, e.g. the fragment
         ' & "12" when Major is 12. String.Replace is case-sensitive. If the name lacks that text,
         ' jki equals kan and the upgrade runs in place with nothing deleted.
-        jki = kan.Replace(ResourceStrings.LookupString(34798) & AppContext.AppInfo.Info.Version.Major.ToString(),
+        jki = kan.Replace(ResourceStrings.LookupString(34798) & My.Application.Info.Version.Major.ToString(),
                           ResourceStrings.LookupString(618607))
 
         Dim erg As Boolean
@@ -211,7 +211,7 @@ Partial Friend Module DatabaseMaintenance
                 ' keeps the window responsive meanwhile. After the last try Delete runs anyway; no
                 ' Try is around it, so an exception there goes to the caller.
                 For inx = 1 To 50
-                    If AppGlobals2.modShared.IsFileInUse(kan) Then
+                    If lorreVel.modShared.IsFileInUse(kan) Then
                         System.Threading.Thread.Sleep(200)
                         System.Windows.Forms.Application.DoEvents()
                     Else
@@ -424,9 +424,9 @@ Partial Friend Module DatabaseMaintenance
             Next
             dbMain.Speichern("", Nothing)
 
-            Dim versionMajor As Integer = AppContext.AppInfo.Info.Version.Major
-            Dim versionMinor As Integer = AppContext.AppInfo.Info.Version.Minor
-            Dim versionRevision As Integer = AppContext.AppInfo.Info.Version.MinorRevision
+            Dim versionMajor As Integer = My.Application.Info.Version.Major
+            Dim versionMinor As Integer = My.Application.Info.Version.Minor
+            Dim versionRevision As Integer = My.Application.Info.Version.MinorRevision
 
             db.HoleDaten(ResourceStrings.LookupString(218251), True, False)
             ' Copy the old version value into its own column before overwriting it; swapping these

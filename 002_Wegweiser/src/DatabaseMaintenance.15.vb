@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 ''' <summary>
 ''' Migrationstool für Datenbank Ressourcen und weiterer Anwendung

@@ -27,8 +27,8 @@ Partial Module DatabaseMaintenance
             ' block closes it on success and failure alike.
             ProgressForm.Show()
 
-            Dim AD As AppGlobals2.DBDaten
-            AD = New AppGlobals2.DBDaten(FDB)
+            Dim AD As lorreVel.DBDaten
+            AD = New lorreVel.DBDaten(FDB)
 
             '#################################################################
             ' Statistik-Zähler herausnehmen
@@ -104,8 +104,8 @@ Partial Module DatabaseMaintenance
             AD.pfcSqlCmd(Sql, False)
 
             ' neue Einträge in tStammKrisenStab, tVerwaltung
-            Dim SD As AppGlobals2.DBDaten
-            SD = New AppGlobals2.DBDaten(FDB)
+            Dim SD As lorreVel.DBDaten
+            SD = New lorreVel.DBDaten(FDB)
 
             SD.HoleDaten(ResourceStrings.LookupString(558469), False, False)
 
@@ -680,11 +680,11 @@ Partial Module DatabaseMaintenance
             '----------------------------------
             Dim VorhandeneAnsprechpartner As New Dictionary(Of String, Integer)
 
-            Dim AN As AppGlobals2.DBDaten
-            AN = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim AN As lorreVel.DBDaten
+            AN = New lorreVel.DBDaten(AppGlobals.FDB)
 
-            Dim BD As AppGlobals2.DBDaten
-            BD = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim BD As lorreVel.DBDaten
+            BD = New lorreVel.DBDaten(AppGlobals.FDB)
             Dim BZ As DataRow
 
             ' Each block below follows the same order. A schema statement runs, then a fresh load
@@ -890,7 +890,7 @@ Partial Module DatabaseMaintenance
             '#########################################
 
 
-            Dim ADSNR As New AppGlobals2.DBDaten(FDB)
+            Dim ADSNR As New lorreVel.DBDaten(FDB)
             BD.HoleDaten(ResourceStrings.LookupString(602551), True, False)
             If BD.AnzahlZeilen = 1 Then
                 BD.HoleDaten(ResourceStrings.LookupString(602608), True, False)
@@ -929,11 +929,11 @@ Partial Module DatabaseMaintenance
 
             ' BAK ab VCN
             '------------------------------------------
-            Dim ADvcn As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+            Dim ADvcn As New lorreVel.DBDaten(AppGlobals.DataConnection)
             ' ADvcn and ADUp work on DataConnection while ADAdr works on FDB. The rows built below
             ' therefore read addresses through one connection and are saved through the other.
-            Dim ADAdr As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim ADUp As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+            Dim ADAdr As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim ADUp As New lorreVel.DBDaten(AppGlobals.DataConnection)
 
             ' This load only supplies the target table's columns. New rows stay in memory until
             ' the single save at 912.
@@ -996,7 +996,7 @@ Partial Module DatabaseMaintenance
             ' Serialisierung der Datenbank (Datenbankakte 6.3)
             '----------------------------------------------------
 
-            Dim DACT As New AppGlobals2.DBDaten(FDB)
+            Dim DACT As New lorreVel.DBDaten(FDB)
             Dim DAME As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
             Dim DNA As System.Reflection.AssemblyName = DAME.GetName
             Dim DV As System.Version = DNA.Version
@@ -1031,7 +1031,7 @@ Partial Module DatabaseMaintenance
 
             ' Every failure from any step lands here. Nothing in this routine undoes statements
             ' that ran before the failure.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             RunSetup = False
 
         Finally

@@ -1,8 +1,8 @@
 Option Explicit On
 Option Strict On
 
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.clsJvErr
 Imports ResourceStrings
 
 Partial Module DatabaseMaintenance
@@ -397,7 +397,7 @@ Partial Module DatabaseMaintenance
             ' levels stay empty or only partly filled.
             AppGlobals.MenuAccessLevels.Clear()
             Dim vc_users As New List(Of String)
-            Dim jvc As New AppGlobals2.DatenbankVerbindung(LookupString(33196))
+            Dim jvc As New lorreVel.DatenbankVerbindung(LookupString(33196))
             Dim joc As Boolean = jvc.Verbinden(LookupString(270585), "", False, True, True)
             Dim ds As New DBDaten(jvc)
             Dim ok As Boolean = ds.HoleDaten(LookupString(419621), True, False)

@@ -1,9 +1,9 @@
 Imports System.IO
 Imports System.Text
 Imports System.Threading
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.clsJvErr
+Imports lorreVel.modShared
 
 Partial Module DatabaseMaintenance
 
@@ -224,7 +224,7 @@ Partial Module DatabaseMaintenance
             Dim sql As String = ResourceStrings.LookupString(639791)
             sql = sql & ResourceStrings.LookupString(639757)
             ' The check is limited to the current user's id.
-            sql = sql & ResourceStrings.LookupString(639830) & Bezeichng & ResourceStrings.LookupString(639821) & CStr(DatabaseSession.gSQLAktUserID)
+            sql = sql & ResourceStrings.LookupString(639830) & Bezeichng & ResourceStrings.LookupString(639821) & CStr(JVDB.gSQLAktUserID)
             Dim rs As DBDaten = New DBDaten(AppGlobals.DataConnection)
             rs.HoleDaten(sql, True, False)
             ' Any returned row blocks the drop, and nothing is changed.
@@ -350,7 +350,7 @@ Partial Module DatabaseMaintenance
         Dim erfolg As Boolean = True
         Try
             ' A negative user id stops before any database is touched.
-            If DatabaseSession.gSQLAktUserID < 0 Then
+            If JVDB.gSQLAktUserID < 0 Then
                 Return False
             End If
             ' An existing entry with the same name must be confirmed and deleted first. Declining
@@ -433,7 +433,7 @@ Partial Module DatabaseMaintenance
         ' This only runs under a debugger when the major version exceeds 26. It shows a message
         ' and then continues filling the map.
         If Debugger.IsAttached Then
-            If AppContext.AppInfo.Info.Version.Major > 26 Then
+            If My.Application.Info.Version.Major > 26 Then
                 Debug.Print(ResourceStrings.LookupString(639477))
                 MsgBox(ResourceStrings.LookupString(639274))
             End If

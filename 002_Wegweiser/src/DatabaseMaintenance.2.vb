@@ -56,7 +56,7 @@ Partial Module DatabaseMaintenance
     ''' and two into 274060.
     ''' </summary>
     Public Function SeedTablesAndRecords() As Boolean
-        Dim dben = New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dben = New lorreVel.DBDaten(AppGlobals.FDB)
         Dim hatText = False
         Try
             dben.HoleDaten(ResourceStrings.LookupString(274060), True, False)
@@ -119,7 +119,7 @@ Partial Module DatabaseMaintenance
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
         Return hatText
@@ -415,12 +415,12 @@ Partial Module DatabaseMaintenance
                     End If
 
                 Catch ex As Exception
-                    AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                    lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                 End Try
             Next
         Catch ex As Exception
             ' A failure outside a single row returns False and skips the second pass.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
 
@@ -452,13 +452,13 @@ Partial Module DatabaseMaintenance
                         k1suche.DatensatzAktualisieren(ddm, Nothing)
                     End If
                 Catch ex As Exception
-                    AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                    lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                 End Try
             Next
             ' True even if some rows failed and were skipped above.
             Return True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return False

@@ -8,7 +8,7 @@ Partial Module DatabaseMaintenance
     ''' early return passes back whatever DropObsoleteColumns returned, and any exception gives
     ''' False.
     ''' </summary>
-    Private Function CopyTableData(Db As AppGlobals2.DBDaten, DBNeu As AppGlobals2.DBDaten, dic As Dictionary(Of String, String),
+    Private Function CopyTableData(Db As lorreVel.DBDaten, DBNeu As lorreVel.DBDaten, dic As Dictionary(Of String, String),
                                    pfrmProgBar As Wegweiser.frmProgBar) As Boolean
         Dim s As String = ResourceStrings.LookupString(547276)
         Dim bImportOrdner As Boolean = False
@@ -251,7 +251,7 @@ Partial Module DatabaseMaintenance
             ' × 200 ms = 10 s for the file to be released, and then deletes it either way.
             If Not bImportOrdner Then
                 For iVersuch As Integer = 1 To 50
-                    If AppGlobals2.modShared.IsFileInUse(sFile) Then
+                    If lorreVel.modShared.IsFileInUse(sFile) Then
                         Thread.Sleep(200)
                         Application.DoEvents()
                     Else
@@ -271,7 +271,7 @@ Partial Module DatabaseMaintenance
             bDSVorhanden = False
 
             ' s holds the current table name, so the log shows which table failed.
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(641828) & s, "", False, Environment.StackTrace)
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(641828) & s, "", False, Environment.StackTrace)
         End Try
         Return bDSVorhanden
     End Function
@@ -281,7 +281,7 @@ Partial Module DatabaseMaintenance
     ''' separate connection of the same type as Db. It returns True once every table has been
     ''' processed. A failure in the closing update does not change that.
     ''' </summary>
-    Public Function ApplySchemaUpdates(ByVal Db As AppGlobals2.DBDaten, ByVal DBNeu As AppGlobals2.DBDaten, ByVal Bwv As String, ByVal dic As Dictionary(Of String, String),
+    Public Function ApplySchemaUpdates(ByVal Db As lorreVel.DBDaten, ByVal DBNeu As lorreVel.DBDaten, ByVal Bwv As String, ByVal dic As Dictionary(Of String, String),
                                        pfrmProgBar As Wegweiser.frmProgBar) As Boolean
         Dim sSQL As String
         Dim s As String = ResourceStrings.LookupString(547276)
@@ -289,15 +289,15 @@ Partial Module DatabaseMaintenance
         Dim bSQLS As Boolean = Db.Verbindung.DBType.ToUpper = ResourceStrings.LookupString(33196)
 
         ' Verbindung herstellen
-        Dim DBOld As AppGlobals2.DatenbankVerbindung
+        Dim DBOld As lorreVel.DatenbankVerbindung
         If bSQLS Then
-            DBOld = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+            DBOld = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
         Else
-            DBOld = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(36317))
+            DBOld = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(36317))
         End If
 
         Try
-            Dim DBKapI As New AppGlobals2.DBDaten(DBOld)
+            Dim DBKapI As New lorreVel.DBDaten(DBOld)
             Dim pZ As Integer = 0
             ' zu kopierende Tabellen durchgehen
             pfrmProgBar.lblStps.Text = dic.Count.ToString
@@ -439,7 +439,7 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
             bErfolg = False
             MsgBox(ResourceStrings.LookupString(641259) & s)
-            AppGlobals2.clsJvErr.jvErr(ex, True, sSQL, "", False, Environment.StackTrace)
+            lorreVel.clsJvErr.jvErr(ex, True, sSQL, "", False, Environment.StackTrace)
         Finally
             ' DBOld is disconnected on success and on failure.
             If DBOld.IstVerbunden Then DBOld.Trennen()
@@ -452,13 +452,13 @@ Partial Module DatabaseMaintenance
     ''' the joined list to three commands. It returns True when the version differs or no rows come
     ''' back.
     ''' </summary>
-    Private Function DropObsoleteColumns(Db As AppGlobals2.DBDaten) As Boolean
+    Private Function DropObsoleteColumns(Db As lorreVel.DBDaten) As Boolean
         Dim bOK As Boolean = True
         Dim iVersion As Integer
         Dim sListe As String
 
         Try
-            iVersion = AppContext.AppInfo.Info.Version.Major
+            iVersion = My.Application.Info.Version.Major
             If iVersion = 25 Then
                 Db.HoleDaten(ResourceStrings.LookupString(641074), True, False)
                 If Db.Tabelle.Rows.Count > 0 Then
@@ -479,7 +479,7 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
             ' bOK keeps its last assigned value. That is True if the exception came before any
             ' command ran.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return bOK
     End Function

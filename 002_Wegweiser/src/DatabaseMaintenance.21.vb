@@ -1,6 +1,6 @@
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.clsJvErr
+Imports lorreVel.modShared
 Imports System.Data.OleDb
 Imports System.Text.RegularExpressions
 Imports C1.Win.C1List
@@ -104,7 +104,7 @@ Partial Module DatabaseMaintenance
             Dim NeueZeile As DataRow = DTemp.Tabelle.NewRow
 
             NeueZeile(ResourceStrings.LookupString(414128)) = FirmaFilterWert
-            NeueZeile(ResourceStrings.LookupString(218578)) = DatabaseSession.gSQLAktUserID
+            NeueZeile(ResourceStrings.LookupString(218578)) = JVDB.gSQLAktUserID
             DTemp.Tabelle.Rows.Add(NeueZeile)
             DTemp.Speichern("", Nothing)
             ' The ID is read from row 0, so the query above has to return no rows for the new row
@@ -134,7 +134,7 @@ Partial Module DatabaseMaintenance
             Dim FilterSql As String = If(Filter, "").Replace("'", "''")
             ' User ID 1 or a server admin sees every registered database. Exit Try skips all three
             ' queries.
-            Dim SysAdm As Boolean = (DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktUserIsSrvAdm)
+            Dim SysAdm As Boolean = (JVDB.gSQLAktUserID = 1 Or JVDB.gAktUserIsSrvAdm)
             If SysAdm Then
                 For Each kvp As KeyValuePair(Of String, Integer) In AppGlobals.MenuAccessLevels
                     ' MenuAccessLevels maps name to ID, and LvData maps ID to name. The
@@ -147,7 +147,7 @@ Partial Module DatabaseMaintenance
 
             DTemp = New DBDaten(AppGlobals.DataConnection)
 
-            Call DTemp.HoleDaten(ResourceStrings.LookupString(643023) & DatabaseSession.gSQLAktUserID, True, False) 'Projekte und SQLBenIDs, o für die ich verantwortlich bin
+            Call DTemp.HoleDaten(ResourceStrings.LookupString(643023) & JVDB.gSQLAktUserID, True, False) 'Projekte und SQLBenIDs, o für die ich verantwortlich bin
 
             If DTemp.AnzahlZeilen > 0 Then
 
@@ -173,7 +173,7 @@ Partial Module DatabaseMaintenance
             ' This and the next query run whether or not the first query found rows. When an ID
             ' appears in several sources, the name found first wins.
             mSQL = ResourceStrings.LookupString(642186)
-            mSQL &= ResourceStrings.LookupString(515524) & DatabaseSession.gSQLAktUserID & ResourceStrings.LookupString(2337) &  'über Kunden/Prospekte
+            mSQL &= ResourceStrings.LookupString(515524) & JVDB.gSQLAktUserID & ResourceStrings.LookupString(2337) &  'über Kunden/Prospekte
                     FilterSql & ResourceStrings.LookupString(642051)
 
             Call DTemp.HoleDaten(mSQL, True, False)
@@ -184,7 +184,7 @@ Partial Module DatabaseMaintenance
             Next
 
             'jetzt kommt die Abfrage, ob ID auch über Einzelvergabe in Art vorkommt:
-            mSQL = ResourceStrings.LookupString(642062) & DatabaseSession.gSQLAktUserID
+            mSQL = ResourceStrings.LookupString(642062) & JVDB.gSQLAktUserID
 
             Call DTemp.HoleDaten(mSQL, True, False)
 
@@ -265,7 +265,7 @@ Partial Module DatabaseMaintenance
         Dim SQLPath As String = ""
         Try
             ' A user ID below 1 means no login yet. Cancelling the login returns an empty path.
-            If DatabaseSession.gSQLAktUserID < 1 Then
+            If JVDB.gSQLAktUserID < 1 Then
                 Dim f As New frmSQLLogin
                 If f.ShowDialog <> DialogResult.OK Then Exit Try
             End If
@@ -282,8 +282,8 @@ Partial Module DatabaseMaintenance
                 Dim BenIDSql As String = UsedSQLBenID.Replace("'", "''")
                 'herausfinden, ob User auf Kunden may hat:
                 'BenID_Pfad einschränken:
-                DTemp.HoleDaten(ResourceStrings.LookupString(420417) & DatabaseSession.gSQLAktUserID & ResourceStrings.LookupString(635852) & BenIDSql & ResourceStrings.LookupString(635708), True, False)
-                DTemp2.HoleDaten(ResourceStrings.LookupString(635692) & BenIDSql & ResourceStrings.LookupString(219880) & DatabaseSession.gSQLAktUserID & ResourceStrings.LookupString(54824), True, False)
+                DTemp.HoleDaten(ResourceStrings.LookupString(420417) & JVDB.gSQLAktUserID & ResourceStrings.LookupString(635852) & BenIDSql & ResourceStrings.LookupString(635708), True, False)
+                DTemp2.HoleDaten(ResourceStrings.LookupString(635692) & BenIDSql & ResourceStrings.LookupString(219880) & JVDB.gSQLAktUserID & ResourceStrings.LookupString(54824), True, False)
             End If
             Dim SQLWahl As New frmSQLAuswahl
             For Each kvp As KeyValuePair(Of String, Integer) In AppGlobals.FormAccessLevels
@@ -291,11 +291,11 @@ Partial Module DatabaseMaintenance
                 If UsedSQLBenID.Length > 0 Then
 
                     Dim DTemp3 As New DBDaten(AppGlobals.DataConnection)
-                    DTemp3.HoleDaten(ResourceStrings.LookupString(635762) & DatabaseSession.gSQLAktUserID, True, False) 'defprml_projekte_benid und defprml_projekte_angeleg
+                    DTemp3.HoleDaten(ResourceStrings.LookupString(635762) & JVDB.gSQLAktUserID, True, False) 'defprml_projekte_benid und defprml_projekte_angeleg
                     Dim ErlaubtAnzeigen As Boolean = False
                     ' Access is granted at the first matching check: admin, then own project, then
                     ' the DTemp rows, then the DTemp2 rows.
-                    If DatabaseSession.gSQLAktUserID = 1 Or DatabaseSession.gAktUserIsSrvAdm Then ErlaubtAnzeigen = True
+                    If JVDB.gSQLAktUserID = 1 Or JVDB.gAktUserIsSrvAdm Then ErlaubtAnzeigen = True
                     ' DataRowCollection.Contains looks up by primary key, so the table DTemp3
                     ' fills must carry one, or a MissingPrimaryKeyException ends the listing in
                     ' the Catch.
@@ -363,7 +363,7 @@ Partial Module DatabaseMaintenance
                     ' Only a positive user ID counts as a held lock. ReleaseLock writes -1, and 0
                     ' or any negative value is treated as free, so the current user takes the lock
                     ' in the Else branch.
-                    If iSQLAktUserID > 0 And Not iSQLAktUserID = DatabaseSession.gSQLAktUserID Then
+                    If iSQLAktUserID > 0 And Not iSQLAktUserID = JVDB.gSQLAktUserID Then
                         Dim ADaten As New DBDaten(AppGlobals.DataConnection)
                         ADaten.HoleDaten(ResourceStrings.LookupString(84325) & iSQLAktUserID, True, False)
                         Dim KurzName As String
@@ -391,11 +391,11 @@ Partial Module DatabaseMaintenance
                         End If
 
                     Else
-                        PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)) = DatabaseSession.gSQLAktUserID 'immer überschreiben, damit der aktuelle Zeitstempel vorhanden ist
+                        PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)) = JVDB.gSQLAktUserID 'immer überschreiben, damit der aktuelle Zeitstempel vorhanden ist
                         PDaten.Speichern("", Nothing)
                     End If
                 Else
-                    PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)) = DatabaseSession.gSQLAktUserID
+                    PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)) = JVDB.gSQLAktUserID
                     PDaten.Speichern("", Nothing)
                 End If
             End If
@@ -416,7 +416,7 @@ Partial Module DatabaseMaintenance
                 If Not (PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)) Is DBNull.Value) Then
                     Dim iSQLAktUserID As Integer = CType(PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)), Integer)
                     ' Only the lock holder clears the lock. Another user's lock stays as it is.
-                    If iSQLAktUserID = DatabaseSession.gSQLAktUserID Then
+                    If iSQLAktUserID = JVDB.gSQLAktUserID Then
                         PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)) = -1
                         PDaten.Speichern("", Nothing)
                     End If

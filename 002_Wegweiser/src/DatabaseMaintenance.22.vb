@@ -7,9 +7,9 @@ Partial Friend Module DatabaseMaintenance
     ''' Prüft ob alle Fremdschlüssel sowie die Primärschlüssel gesetzt wurden und legt fehlende an
     ''' </summary>
     ''' <param name="DBV"></param>
-    Private Sub EnsureDatabaseSchema(DBV As AppGlobals2.DatenbankVerbindung)
+    Private Sub EnsureDatabaseSchema(DBV As lorreVel.DatenbankVerbindung)
         Try
-            Dim DB As New AppGlobals2.DBDaten(DBV)
+            Dim DB As New lorreVel.DBDaten(DBV)
             Dim restr() As String = New String() {Nothing, Nothing, ResourceStrings.LookupString(640996), Nothing}
             ' The third restriction narrows the schema rows to one table. tbl is read once here
             ' and reused by the next check, so a key created in the first block is not seen by the
@@ -35,7 +35,7 @@ Partial Friend Module DatabaseMaintenance
             If Not _gefunden Then
                 DB.HoleDaten(ResourceStrings.LookupString(636325), True, False)
                 ' DBF issues the per-row commands while DB.Tabelle is being enumerated.
-                Dim DBF As New AppGlobals2.DBDaten(DBV)
+                Dim DBF As New lorreVel.DBDaten(DBV)
                 For Each row As DataRow In DB.Tabelle.Rows
                     DBF.pfcSqlCmd(ResourceStrings.LookupString(636355) & row(ResourceStrings.LookupString(636184)).ToString, False)
                 Next
@@ -58,7 +58,7 @@ Partial Friend Module DatabaseMaintenance
             Next
             If Not _gefunden Then
                 DB.HoleDaten(ResourceStrings.LookupString(637686), True, False)
-                Dim DBF As New AppGlobals2.DBDaten(DBV)
+                Dim DBF As New lorreVel.DBDaten(DBV)
                 For Each row As DataRow In DB.Tabelle.Rows
                     DBF.pfcSqlCmd(ResourceStrings.LookupString(636355) & row(ResourceStrings.LookupString(636184)).ToString, False)
                 Next
@@ -85,7 +85,7 @@ Partial Friend Module DatabaseMaintenance
             Next
             If Not _gefunden Then
                 DB.HoleDaten(ResourceStrings.LookupString(637883), True, False)
-                Dim DBF As New AppGlobals2.DBDaten(DBV)
+                Dim DBF As New lorreVel.DBDaten(DBV)
                 For Each row As DataRow In DB.Tabelle.Rows
                     DBF.pfcSqlCmd(ResourceStrings.LookupString(637895) & row(ResourceStrings.LookupString(637721)).ToString, False)
                 Next
@@ -108,7 +108,7 @@ Partial Friend Module DatabaseMaintenance
             Next
             If Not _gefunden Then
                 DB.HoleDaten(ResourceStrings.LookupString(637060), True, False)
-                Dim DBF As New AppGlobals2.DBDaten(DBV)
+                Dim DBF As New lorreVel.DBDaten(DBV)
                 For Each row As DataRow In DB.Tabelle.Rows
                     DBF.pfcSqlCmd(ResourceStrings.LookupString(637895) & row(ResourceStrings.LookupString(637721)).ToString, False)
                 Next
@@ -135,7 +135,7 @@ Partial Friend Module DatabaseMaintenance
             Next
             If Not _gefunden Then
                 DB.HoleDaten(ResourceStrings.LookupString(637373), True, False)
-                Dim DBF As New AppGlobals2.DBDaten(DBV)
+                Dim DBF As New lorreVel.DBDaten(DBV)
                 For Each row As DataRow In DB.Tabelle.Rows
                     DBF.pfcSqlCmd(ResourceStrings.LookupString(637404) & row(ResourceStrings.LookupString(641012)).ToString, False)
                 Next
@@ -158,7 +158,7 @@ Partial Friend Module DatabaseMaintenance
             Next
             If Not _gefunden Then
                 DB.HoleDaten(ResourceStrings.LookupString(638639), True, False)
-                Dim DBF As New AppGlobals2.DBDaten(DBV)
+                Dim DBF As New lorreVel.DBDaten(DBV)
                 For Each row As DataRow In DB.Tabelle.Rows
                     DBF.pfcSqlCmd(ResourceStrings.LookupString(637404) & row(ResourceStrings.LookupString(641012)).ToString, False)
                 Next
@@ -167,18 +167,18 @@ Partial Friend Module DatabaseMaintenance
         Catch ex As Exception
             ' One Try covers all six checks, so a failure is reported here and every check after
             ' it is skipped.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Public Sub UpdateForeignKeyNames(dbPath As String)
         Try
-            Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim fkName As String = ""
             Dim tbl As DataTable
             Dim restr() As String
             Dim row As DataRow
-            Dim DBF As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DBF As New lorreVel.DBDaten(AppGlobals.FDB)
 
             If Not AppGlobals.FDB.IstVerbunden Then
                 AppGlobals.FDB.Verbinden(dbPath, ResourceStrings.LookupString(177854), False, True, False)
@@ -226,7 +226,7 @@ Partial Friend Module DatabaseMaintenance
             End If
 
             DBF.HoleDaten(ResourceStrings.LookupString(638934), True, False)
-            Dim DBD As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DBD As New lorreVel.DBDaten(AppGlobals.FDB)
             ' The per-row commands go through DBD while DBF.Tabelle is being enumerated.
             For Each row In DBF.Tabelle.Rows
                 DBD.pfcSqlCmd(ResourceStrings.LookupString(638721) & row(ResourceStrings.LookupString(65337)).ToString, False)
@@ -260,14 +260,14 @@ Partial Friend Module DatabaseMaintenance
                 AppGlobals.FDB.Trennen()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Public Sub RemoveNonNumericEntries()
         Try
-            Dim DBL As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim DBT As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DBL As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim DBT As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim _numbers As New List(Of String)
             DBL.HoleDaten(ResourceStrings.LookupString(218251), True, False)
 
@@ -311,13 +311,13 @@ Partial Friend Module DatabaseMaintenance
                 DBL.pfcSqlCmd(ResourceStrings.LookupString(631322), False)
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Public Sub ReleaseRecordLock(lockKey As String)
         Try
-            Dim DB As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+            Dim DB As New lorreVel.DBDaten(AppGlobals.DataConnection)
             ' Single quotes in lockKey are doubled so the key stays one SQL string literal.
             DB.HoleDaten(ResourceStrings.LookupString(631382) & lockKey.Replace("'", "''") & ResourceStrings.LookupString(22239), True, False)
             ' Zero or duplicate matches do nothing. For a single match the three commands run in
@@ -330,7 +330,7 @@ Partial Friend Module DatabaseMaintenance
                 DB.pfcSqlCmd(ResourceStrings.LookupString(631709) & CStr(id), False)
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -349,7 +349,7 @@ Partial Friend Module DatabaseMaintenance
         Try
             Dim lockOwner As String
             Dim lockUserId As Integer
-            Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sql As String = ResourceStrings.LookupString(186556) & tableName & ResourceStrings.LookupString(77895) & keyField & ResourceStrings.LookupString(631804) & CStr(recordId)
             DB.HoleDaten(sql, True, False)
             ' With zero or several matching rows no lock is written and the result stays Editable.
@@ -366,8 +366,8 @@ Partial Friend Module DatabaseMaintenance
                     lockUserId = CInt(DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)).ToString)
                     ' A value of 0 or below, such as the -1 written by ClearRecordLock, means the
                     ' record is free. A lock held by the current user is simply taken again.
-                    If lockUserId > 0 And Not lockUserId = AppGlobals2.DatabaseSession.gSQLAktUserID Then
-                        Dim DBU As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+                    If lockUserId > 0 And Not lockUserId = lorreVel.JVDB.gSQLAktUserID Then
+                        Dim DBU As New lorreVel.DBDaten(AppGlobals.DataConnection)
                         DBU.HoleDaten(ResourceStrings.LookupString(84325) & CStr(lockUserId), True, False)
                         ' The name falls back to the second column when the first is DBNull.
                         ' Rows(0) assumes the user row exists.
@@ -390,18 +390,18 @@ Partial Friend Module DatabaseMaintenance
                         End If
                     Else
                         ' The lock is taken by writing the current user id and saving.
-                        DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)) = AppGlobals2.DatabaseSession.gSQLAktUserID
+                        DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)) = lorreVel.JVDB.gSQLAktUserID
                         DB.Speichern("", Nothing)
                     End If
                 Else
-                    DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)) = AppGlobals2.DatabaseSession.gSQLAktUserID
+                    DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)) = lorreVel.JVDB.gSQLAktUserID
                     DB.Speichern("", Nothing)
                 End If
             End If
         Catch ex As Exception
             ' After an exception the result keeps its current value, which is Editable unless it
             ' was already changed.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -412,7 +412,7 @@ Partial Friend Module DatabaseMaintenance
             ' Other database types always get an empty name.
             If String.Equals(AppGlobals.FDB.DBType.ToUpper, ResourceStrings.LookupString(33196)) Then
                 Dim lockUserId As Integer
-                Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
                 DB.HoleDaten(ResourceStrings.LookupString(186556) & tableName & ResourceStrings.LookupString(77895) & keyField & ResourceStrings.LookupString(631804) & CStr(recordId), True, False)
                 ' An empty name is also returned when the record is unlocked, locked by the
                 ' current user, or not matched exactly once.
@@ -420,8 +420,8 @@ Partial Friend Module DatabaseMaintenance
                     If Not DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)) Is DBNull.Value Then
                         If CInt(DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338))) > 0 Then
                             lockUserId = CInt(DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)).ToString)
-                            If lockUserId > 0 And Not lockUserId = AppGlobals2.DatabaseSession.gSQLAktUserID Then
-                                Dim DBU As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+                            If lockUserId > 0 And Not lockUserId = lorreVel.JVDB.gSQLAktUserID Then
+                                Dim DBU As New lorreVel.DBDaten(AppGlobals.DataConnection)
                                 DBU.HoleDaten(ResourceStrings.LookupString(84325) & CStr(lockUserId), True, False)
                                 If DBU.Tabelle.Rows(0)(ResourceStrings.LookupString(84290)) Is DBNull.Value Then
                                     ownerName = DBU.Tabelle.Rows(0)(ResourceStrings.LookupString(85685)).ToString
@@ -434,7 +434,7 @@ Partial Friend Module DatabaseMaintenance
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return ownerName
     End Function
@@ -442,7 +442,7 @@ Partial Friend Module DatabaseMaintenance
     Public Sub ClearRecordLock(tableName As String, keyField As String, keyValue As String)
         Try
             If String.Equals(AppGlobals.FDB.DBType.ToUpper, ResourceStrings.LookupString(33196)) Then
-                Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
                 DB.HoleDaten(ResourceStrings.LookupString(186556) & tableName & ResourceStrings.LookupString(77895) & keyField & ResourceStrings.LookupString(11567) & keyValue, True, False)
                 If DB.AnzahlZeilen = 1 Then
                     ' -1 marks the record free. Another user's lock is left in place, but the row
@@ -450,7 +450,7 @@ Partial Friend Module DatabaseMaintenance
                     If DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)) Is DBNull.Value Then
                         DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)) = -1
                     Else
-                        If AppGlobals2.DatabaseSession.gSQLAktUserID = CInt(DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338))) Then
+                        If lorreVel.JVDB.gSQLAktUserID = CInt(DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338))) Then
                             DB.Tabelle.Rows(0)(ResourceStrings.LookupString(84338)) = -1
                         End If
                     End If
@@ -458,13 +458,13 @@ Partial Friend Module DatabaseMaintenance
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Public Function HasExistingLock(tableName As String, keyField As String, keyValue As String) As Boolean
         Try
-            Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
             DB.HoleDaten(ResourceStrings.LookupString(631679) & tableName & ResourceStrings.LookupString(77895) & keyField & ResourceStrings.LookupString(11567) & keyValue, True, False)
             ' Only exactly one row counts. Duplicates report no lock, and so does an exception.
             If DB.AnzahlZeilen = 1 Then
@@ -473,7 +473,7 @@ Partial Friend Module DatabaseMaintenance
                 HasExistingLock = False
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             HasExistingLock = False
         End Try
     End Function
@@ -483,13 +483,13 @@ Partial Friend Module DatabaseMaintenance
             ' Starting at False means an exception before any grant, such as a failed menu lookup,
             ' returns False.
             HasEditRight = False
-            Dim DB As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+            Dim DB As New lorreVel.DBDaten(AppGlobals.DataConnection)
             RefreshCachedKeys()
             DB.HoleDaten(ResourceStrings.LookupString(631648) & CStr(AppGlobals.MenuAccessLevels(menuKey)), True, False)
             If DB.AnzahlZeilen = 1 Then
                 If Not DB.Tabelle.Rows(0)(ResourceStrings.LookupString(218578)) Is DBNull.Value Then
                     ' Integer.Parse throws on a non-integer value, which ends in the handler.
-                    If Integer.Parse(DB.Tabelle.Rows(0)(ResourceStrings.LookupString(218578)).ToString) = AppGlobals2.DatabaseSession.gSQLAktUserID Then
+                    If Integer.Parse(DB.Tabelle.Rows(0)(ResourceStrings.LookupString(218578)).ToString) = lorreVel.JVDB.gSQLAktUserID Then
                         HasEditRight = True
                     End If
                 End If
@@ -497,19 +497,19 @@ Partial Friend Module DatabaseMaintenance
             ' The second query runs only when the first did not grant. Any returned row grants the
             ' right.
             If Not HasEditRight Then
-                DB.HoleDaten(ResourceStrings.LookupString(631630) & CStr(AppGlobals.MenuAccessLevels(menuKey)) & ResourceStrings.LookupString(218392) & CStr(AppGlobals2.DatabaseSession.gSQLAktUserID) & ResourceStrings.LookupString(630953), True, False)
+                DB.HoleDaten(ResourceStrings.LookupString(631630) & CStr(AppGlobals.MenuAccessLevels(menuKey)) & ResourceStrings.LookupString(218392) & CStr(lorreVel.JVDB.gSQLAktUserID) & ResourceStrings.LookupString(630953), True, False)
                 If DB.AnzahlZeilen > 0 Then
                     HasEditRight = True
                 End If
             End If
             ' This check always runs and can only grant, never revoke. If the user row is missing,
             ' Rows(0) throws and the result found so far is kept.
-            DB.HoleDaten(ResourceStrings.LookupString(630920) & CStr(AppGlobals2.DatabaseSession.gSQLAktUserID), True, False)
+            DB.HoleDaten(ResourceStrings.LookupString(630920) & CStr(lorreVel.JVDB.gSQLAktUserID), True, False)
             If CBool(DB.Tabelle.Rows(0)(ResourceStrings.LookupString(362594))) Then
                 HasEditRight = True
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -529,7 +529,7 @@ Partial Friend Module DatabaseMaintenance
             End If
         Catch ex As Exception
             ' On an exception the count found so far is returned.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return count
     End Function

@@ -1,8 +1,8 @@
 #Region "Imports"
 
 Imports System.IO
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.clsJvErr
 
 #End Region
 
@@ -245,8 +245,8 @@ Partial Module DatabaseMaintenance
         Dim ret As New DataTable
         success = True
         Try
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim db2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim db2 As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim vorhandene() As DataRow
             Dim hole As Boolean = True
             Dim sql As String
@@ -330,8 +330,8 @@ Partial Module DatabaseMaintenance
         Dim ret As New DataTable
         success = True
         Try
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim db2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim db2 As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim vorhandene() As DataRow
             Dim hole As Boolean = True
             Dim sql As String
@@ -400,8 +400,8 @@ Partial Module DatabaseMaintenance
         Dim ret As New DataTable
         success = True
         Try
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim db2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim db2 As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim vorhandene() As DataRow
             Dim hole As Boolean = True
             Dim sql As String
@@ -490,8 +490,8 @@ Partial Module DatabaseMaintenance
         Dim ret As New DataTable
         success = True
         Try
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim db2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim db2 As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim vorhandene() As DataRow
             Dim hole As Boolean = True
             Dim sql As String

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Module DatabaseMaintenance
 
@@ -10,10 +10,10 @@ Partial Module DatabaseMaintenance
             For Each row As DataRow In .Tabelle.Rows
                 ' The cell value is converted to text and then to Integer, so a non-numeric value
                 ' throws here.
-                AppContext.MainContext.frmMain.LöscheKnotenmitUorgNr(CInt(row(LookupString(81310)).ToString))
+                My.Forms.frmMain.LöscheKnotenmitUorgNr(CInt(row(LookupString(81310)).ToString))
             Next
             ' The tree is rebuilt once, after all nodes are removed, not once per row.
-            AppContext.MainContext.frmMain.BuildTree()
+            My.Forms.frmMain.BuildTree()
         End With
     End Sub
 

@@ -13,13 +13,13 @@ Partial Module DatabaseMaintenance
     Public Sub DeleteSelectedRows2(ByVal dgv As DataGridView, ByVal bolUeber As Boolean)
         Dim intAntwort As Wegweiser.enumLöschAuswahl
         Dim bolMehrfachauswahl As Boolean = False
-        Dim dbUtm As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbUtm As New lorreVel.DBDaten(AppGlobals.FDB)
         ' dbStatus holds the summary queries of the deletion phase. dbLie holds the linked rows
         ' that are deleted one by one. dbMismatch holds the existence checks of the counting
         ' phase.
-        Dim dbStatus As New AppGlobals2.DBDaten(AppGlobals.FDB)
-        Dim dbLie As New AppGlobals2.DBDaten(AppGlobals.FDB)
-        Dim dbMismatch As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbStatus As New lorreVel.DBDaten(AppGlobals.FDB)
+        Dim dbLie As New lorreVel.DBDaten(AppGlobals.FDB)
+        Dim dbMismatch As New lorreVel.DBDaten(AppGlobals.FDB)
         ' Number of selected records found to have linked data. It is only shown in the batch
         ' dialog and never stops a deletion by itself. Most tabs add at most 1 per row, so 3
         ' selected rows of which 2 are linked give 2.
@@ -50,9 +50,9 @@ Partial Module DatabaseMaintenance
             End If
 
             If bolUeber = True Then
-                AppContext.MainContext.frmUeber.Cursor = Cursors.WaitCursor
+                My.Forms.frmUeber.Cursor = Cursors.WaitCursor
             Else
-                AppContext.MainContext.frmMain.Cursor = Cursors.WaitCursor
+                My.Forms.frmMain.Cursor = Cursors.WaitCursor
             End If
 
             ' Counting phase. Each case sets strModul and strMsg for the dialog text and adds to
@@ -111,7 +111,7 @@ Partial Module DatabaseMaintenance
                     ' Prüfe, ob es zugeordnete Mitarbeiterqualifikationen gibt
                     strModul = LookupString(143157)
                     strMsg = LookupString(143157)
-                    Dim dbQuali As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dbQuali As New lorreVel.DBDaten(AppGlobals.FDB)
                     For i = 0 To dgv.SelectedRows.Count - 1
                         Dim row As DataGridViewRow = dgv.SelectedRows(i)
                         Dim strVorname As String = row.Cells(LookupString(12576)).Value.ToString
@@ -125,19 +125,19 @@ Partial Module DatabaseMaintenance
                                 intAnz = intAnz + 1
                             Else
                                 ' Abfrage, ob es Gefahrstoffverantwortliche sind
-                                Dim dbVera As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                Dim dbVera As New lorreVel.DBDaten(AppGlobals.FDB)
                                 dbVera.HoleDaten(LookupString(623283) + lngID.ToString, True, False)
                                 If dbVera.AnzahlZeilen > 0 Then
                                     intAnz = intAnz + 1
                                 Else
                                     ' Abfrage, ob es Vorfälle/Unfälle für diesen Mitarbeiter gibt
-                                    Dim dbVorf As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                    Dim dbVorf As New lorreVel.DBDaten(AppGlobals.FDB)
                                     dbVorf.HoleDaten(LookupString(623261) + lngID.ToString, True, False)
                                     If dbVorf.AnzahlZeilen > 0 Then
                                         intAnz = intAnz + 1
                                     Else
                                         ' Abfrage, ob es Gefährdungsbeurteilungen für diesen Mitarbeiter gibt
-                                        Dim dbGef As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                        Dim dbGef As New lorreVel.DBDaten(AppGlobals.FDB)
                                         dbGef.HoleDaten(LookupString(623340) + lngID.ToString, True, False)
                                         If dbGef.AnzahlZeilen > 0 Then
                                             intAnz = intAnz + 1
@@ -194,7 +194,7 @@ Partial Module DatabaseMaintenance
                     ' Prüft, ob es Mitarbeiter mit dem gewählten Nachunternehmer gibt
                     strModul = LookupString(143231)
                     strMsg = LookupString(143231)
-                    Dim dbVerantw As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dbVerantw As New lorreVel.DBDaten(AppGlobals.FDB)
                     For i = 0 To dgv.SelectedRows.Count - 1
                         lngID = dgv.SelectedRows(i).Cells(LookupString(85257)).Value.ToString
                         dbMismatch.HoleDaten(LookupString(330600) + lngID.ToString, True, False)
@@ -383,9 +383,9 @@ Partial Module DatabaseMaintenance
             ' The cursor is reset before any dialog, so the wait cursor is not shown while a modal
             ' window waits for input.
             If bolUeber = True Then
-                AppContext.MainContext.frmUeber.Cursor = Cursors.Default
+                My.Forms.frmUeber.Cursor = Cursors.Default
             Else
-                AppContext.MainContext.frmMain.Cursor = Cursors.Default
+                My.Forms.frmMain.Cursor = Cursors.Default
             End If
 
             ' Batch dialog. Its text is built from the number of selected rows, strModul and
@@ -433,9 +433,9 @@ Partial Module DatabaseMaintenance
             ' per-record mode stops at a message box for each record.
             If intAntwort = Wegweiser.enumLöschAuswahl.LoOhneAbfrage Then
                 If bolUeber = True Then
-                    AppContext.MainContext.frmUeber.Cursor = Cursors.WaitCursor
+                    My.Forms.frmUeber.Cursor = Cursors.WaitCursor
                 Else
-                    AppContext.MainContext.frmMain.Cursor = Cursors.WaitCursor
+                    My.Forms.frmMain.Cursor = Cursors.WaitCursor
                 End If
             End If
 
@@ -533,7 +533,7 @@ Partial Module DatabaseMaintenance
                                     If MsgBox(strZus, MsgBoxStyle.YesNo, LookupString(623978)) = MsgBoxResult.Yes Then
 
                                         'prüfen ob automatische Archivablage durchgeführt wurde
-                                        Dim dbABL As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                        Dim dbABL As New lorreVel.DBDaten(AppGlobals.FDB)
                                         ' After Yes the steps run in this order: print the
                                         ' archived records, optionally remove related records,
                                         ' then ValidateAndUpdate. The print loop uses the IDs
@@ -569,7 +569,7 @@ Partial Module DatabaseMaintenance
 
                                 Else
                                     'automatischen Drucken ohne Meldung erst drucken dann Löschen
-                                    Dim dbABL As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                    Dim dbABL As New lorreVel.DBDaten(AppGlobals.FDB)
                                     dbABL.HoleDaten(LookupString(627394) + lngID.ToString, True, False)
                                     If dbABL.AnzahlZeilen > 0 Then
                                         Dim fma As New Wegweiser.frmAmvVorKarteiMaLoeschen
@@ -669,7 +669,7 @@ Partial Module DatabaseMaintenance
                                         Wegweiser.frmUeber.gbTasteFertig = True
                                     End If
                                     If MsgBox(strZus, MsgBoxStyle.YesNo, LookupString(623978)) = MsgBoxResult.Yes Then
-                                        Dim dbAMV2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                        Dim dbAMV2 As New lorreVel.DBDaten(AppGlobals.FDB)
                                         dbAMV2.HoleDaten(LookupString(385060) + lngID.ToString, True, False)
                                         ValidateAndUpdate(LookupString(80345), lngID, LookupString(626313))
                                     End If
@@ -694,7 +694,7 @@ Partial Module DatabaseMaintenance
                                     ' wrapper after the loop.
                                     intAnzSuccess = intAnzSuccess + 1
                                 Else
-                                    Dim dbAMV2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                    Dim dbAMV2 As New lorreVel.DBDaten(AppGlobals.FDB)
                                     dbAMV2.HoleDaten(LookupString(385060) + lngID.ToString, True, False)
                                     ValidateAndUpdate(LookupString(80345), lngID, LookupString(626313))
                                 End If
@@ -758,7 +758,7 @@ Partial Module DatabaseMaintenance
                             If intAntwort = Wegweiser.enumLöschAuswahl.LoMitAbfrage Then
 
                                 Dim strZus As String
-                                Dim dbPSAP As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                Dim dbPSAP As New lorreVel.DBDaten(AppGlobals.FDB)
                                 Dim strPSAP As String = dgv.SelectedRows(i).Cells(LookupString(78865)).Value.ToString  'strPSAP gleich Beschreibung der PSA
                                 Dim strQuery As String = LookupString(626104)
                                 strQuery = strQuery + LookupString(626153) + lngID.ToString
@@ -779,7 +779,7 @@ Partial Module DatabaseMaintenance
                                 End If
                                 If MsgBox(strZus, MsgBoxStyle.YesNo, LookupString(623978)) = MsgBoxResult.Yes Then
 
-                                    Dim pdbSPA As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                    Dim pdbSPA As New lorreVel.DBDaten(AppGlobals.FDB)
                                     pdbSPA.HoleDaten(LookupString(386699) + lngID.ToString, True, False)
                                     ValidateAndUpdate(LookupString(80200), lngID, LookupString(684683))
                                 End If
@@ -788,7 +788,7 @@ Partial Module DatabaseMaintenance
                                 End If
                             Else
                                 'Automatisches löschen
-                                Dim pdbSPA2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                Dim pdbSPA2 As New lorreVel.DBDaten(AppGlobals.FDB)
                                 pdbSPA2.HoleDaten(LookupString(386699) + lngID.ToString, True, False)
                                 ValidateAndUpdate(LookupString(80200), lngID, LookupString(684683))
 
@@ -1661,7 +1661,7 @@ Partial Module DatabaseMaintenance
                     ' use AppGlobals.FDB.
                     Case AppGlobals.SelectedTabNames.Benutzer
                         lngID = 0
-                        Dim dbCHNR As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+                        Dim dbCHNR As New lorreVel.DBDaten(AppGlobals.DataConnection)
                         For i = 0 To dgv.SelectedRows.Count - 1
                             lngID = dgv.SelectedRows(i).Cells(LookupString(241915)).Value
                             ' The row with ID 1 is never deleted in either mode. A message is
@@ -1689,7 +1689,7 @@ Partial Module DatabaseMaintenance
                     ' two copies identical.
                     Case AppGlobals.SelectedTabNames.Benutzergruppe
                         lngID = 0
-                        Dim dbCHNR2 As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+                        Dim dbCHNR2 As New lorreVel.DBDaten(AppGlobals.DataConnection)
                         For i = 0 To dgv.SelectedRows.Count - 1
                             lngID = dgv.SelectedRows(i).Cells(LookupString(516176)).Value
                             Dim strZus As String = LookupString(683955)
@@ -1708,7 +1708,7 @@ Partial Module DatabaseMaintenance
                         Dim strMsgBP, strMsgO As String
                         Dim bolDel As Boolean
 
-                        Dim dbCHNR3 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim dbCHNR3 As New lorreVel.DBDaten(AppGlobals.FDB)
                         For i = 0 To dgv.SelectedRows.Count - 1
                             ' bolDel is reset to True for every row, so only an explicit No in
                             ' per-record mode keeps a record. Silent mode deletes every selected
@@ -1742,7 +1742,7 @@ Partial Module DatabaseMaintenance
                             ' and deletes only if the returned text does not start with the 462
                             ' text. Silent mode deletes without that call.
                             If intAntwort = Wegweiser.enumLöschAuswahl.LoMitAbfrage Then
-                                Dim hand As String = AppGlobals2.clsWeb.mblBreakHands(AppGlobals.FDB, lngID, False, False)
+                                Dim hand As String = lorreVel.clsWeb.mblBreakHands(AppGlobals.FDB, lngID, False, False)
                                 If hand.StartsWith(LookupString(462)) = False Then
                                     ValidateAndUpdate(LookupString(573699), lngID, LookupString(573699))
                                 End If
@@ -1783,14 +1783,14 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
             ' Errors outside the inner Try, such as an ID that fails to convert during counting,
             ' go to the application's error handler instead.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
         End Try
         ' Reached after normal completion and after either Catch. Return and Exit Sub above leave
         ' the method without passing here.
         If bolUeber = True Then
-            AppContext.MainContext.frmUeber.Cursor = Cursors.Default
+            My.Forms.frmUeber.Cursor = Cursors.Default
         Else
-            AppContext.MainContext.frmMain.Cursor = Cursors.Default
+            My.Forms.frmMain.Cursor = Cursors.Default
         End If
     End Sub
 

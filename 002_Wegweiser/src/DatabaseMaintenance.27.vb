@@ -1,6 +1,6 @@
 Option Explicit On
 Option Strict On
-Imports AppGlobals2
+Imports lorreVel
 Imports System.Text.RegularExpressions
 
 Partial Module DatabaseMaintenance
@@ -141,7 +141,7 @@ Partial Module DatabaseMaintenance
 
             'Hinweis, wenn nicht alle Zeilen übernommen werden
             If ListeZeilen.Count < mdg.Rows.Count Then
-                If SettingsHolder.AppSettings.showGStfHinweis Then
+                If My.Settings.showGStfHinweis Then
                     Dim Hinweis = New Wegweiser.frmArbKophinweis
                     Hinweis.txtText = ResourceStrings.LookupString(683117)
                     Hinweis.txtTitle = ResourceStrings.LookupString(683456)
@@ -333,7 +333,7 @@ Partial Module DatabaseMaintenance
             DictTitel.Add(ResourceStrings.LookupString(16294), Foot)
 
             'Status einfügen
-            AppContext.MainContext.frmUeber.StatusFuerAusdruck(DictTitel, Wegweiser.frmUeber.Variante.Variante2, ReportmitHG, Zustand)
+            My.Forms.frmUeber.StatusFuerAusdruck(DictTitel, Wegweiser.frmUeber.Variante.Variante2, ReportmitHG, Zustand)
 
             DictTitel.Add(ResourceStrings.LookupString(235468), ResourceStrings.LookupString(676512))
             DictTitel.Add(ResourceStrings.LookupString(374982), "")

@@ -1,5 +1,5 @@
-Imports AppGlobals2
-Imports AppGlobals2.clsWeb
+Imports lorreVel
+Imports lorreVel.clsWeb
 Imports Wegweiser.clsVerschl
 
 Partial Module DatabaseMaintenance
@@ -295,7 +295,7 @@ Partial Module DatabaseMaintenance
                     dbdPfad.Tabelle.Rows(0)(ResourceStrings.LookupString(144181)) = Today
                     dbdPfad.Speichern("", Nothing)
                 End If
-                MobileSync.updateJson2(DatabaseUpdater.AlreadyResolved, strNachname, strVorname, adr, AppGlobals.FDB)
+                clsMbl.updateJson2(DatabaseUpdater.AlreadyResolved, strNachname, strVorname, adr, AppGlobals.FDB)
             End If
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))

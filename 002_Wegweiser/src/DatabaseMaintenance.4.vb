@@ -1,6 +1,6 @@
 Imports System.Data.Common
 Imports System.Data.OleDb
-Imports AppGlobals2.clsJvErr
+Imports lorreVel.clsJvErr
 Imports Gefährdungsbeurteilungen
 
 Partial Module DatabaseMaintenance

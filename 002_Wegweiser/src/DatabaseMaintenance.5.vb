@@ -80,7 +80,7 @@ Partial Module DatabaseMaintenance
             Next
             SyncRecordNames = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
     End Function
@@ -140,7 +140,7 @@ Partial Module DatabaseMaintenance
             UpgradeDatabase = True
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -169,7 +169,7 @@ Partial Module DatabaseMaintenance
                 End Select
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -177,14 +177,14 @@ Partial Module DatabaseMaintenance
         Try
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Public Function ReadSettingValue() As String
         ReadSettingValue = ""
         Try
-            Dim We As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim We As New lorreVel.DBDaten(AppGlobals.FDB)
             We.HoleDaten(ResourceStrings.LookupString(43247), True, False)
             ' Only the first row is read. The result is an empty string when there is no row or an
             ' error occurs.
@@ -195,7 +195,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577496), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577496), "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -266,7 +266,7 @@ Partial Module DatabaseMaintenance
                 Return True
             Catch ex As Exception
                 DatabaseUpdater.HelpFileMissing = True
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                 Return False
             Finally
                 ' Runs on every path, so the table is released even when the write fails.
@@ -302,7 +302,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -411,7 +411,7 @@ Partial Module DatabaseMaintenance
             If Not DatabaseGateway.pfcSqlCmd(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570136)) Then Throw New Exception(ResourceStrings.LookupString(570198))
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         Finally
             If SW IsNot Nothing Then SW.Close()
@@ -529,7 +529,7 @@ Partial Module DatabaseMaintenance
                 DatabaseGateway.pfcSqlCmd(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569394) & Fall)
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
     End Function
@@ -560,7 +560,7 @@ Partial Module DatabaseMaintenance
                 Next
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 End Module

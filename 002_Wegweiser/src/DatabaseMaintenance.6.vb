@@ -124,7 +124,7 @@ Partial Module DatabaseMaintenance
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -184,7 +184,7 @@ Partial Module DatabaseMaintenance
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
 
@@ -201,7 +201,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(322051) & ID.ToString, False, False)
 
@@ -217,7 +217,7 @@ Partial Module DatabaseMaintenance
             Return GetNameAndCode
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(569764), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(569764), "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -233,7 +233,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim dbMittel As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbMittel As New lorreVel.DBDaten(AppGlobals.FDB)
 
             dbMittel.HoleDaten(ResourceStrings.LookupString(322051) & ID.ToString, False, False)
 
@@ -244,7 +244,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(569764), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(569764), "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -260,7 +260,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim dbInspektion As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbInspektion As New lorreVel.DBDaten(AppGlobals.FDB)
 
             dbInspektion.HoleDaten(ResourceStrings.LookupString(569743) & ID, False, False)
 
@@ -282,7 +282,7 @@ Partial Module DatabaseMaintenance
             GetDisplayLabel = Bezeichnung
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -297,7 +297,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim dbInspektion As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbInspektion As New lorreVel.DBDaten(AppGlobals.FDB)
 
             dbInspektion.HoleDaten(ResourceStrings.LookupString(569833) & ID.ToString, False, False)
 
@@ -315,7 +315,7 @@ Partial Module DatabaseMaintenance
             GetCombinedLabel = Bezeichnung
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(569650), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(569650), "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -343,7 +343,7 @@ Partial Module DatabaseMaintenance
 
             Else
 
-                Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
                 ' Three known keys are remapped to another column and get fixed text placed before
                 ' and after the looked-up values. Spalte is ByVal, so the remap stays inside this
@@ -409,7 +409,7 @@ Partial Module DatabaseMaintenance
             BuildCompositeValue = Text
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -420,7 +420,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(315477) & ID.ToString, False, False)
 
@@ -429,7 +429,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -446,7 +446,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim dbArbeitsmittel As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbArbeitsmittel As New lorreVel.DBDaten(AppGlobals.FDB)
 
             dbArbeitsmittel.HoleDaten(ResourceStrings.LookupString(34587) & ID.ToString, False, False)
 
@@ -456,7 +456,7 @@ Partial Module DatabaseMaintenance
 
                 ArbeitsmittelSichtbar = 2
 
-                Dim dbArbeitsmittelTyp As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim dbArbeitsmittelTyp As New lorreVel.DBDaten(AppGlobals.FDB)
 
                 dbArbeitsmittelTyp.HoleDaten(ResourceStrings.LookupString(353152) & dbArbeitsmittel.Tabelle.Rows(0)(ResourceStrings.LookupString(78626)).ToString, True, False)
 
@@ -464,7 +464,7 @@ Partial Module DatabaseMaintenance
                 ' (searched at all levels) match. Any other count leaves the value at 2.
                 If dbArbeitsmittelTyp.AnzahlZeilen = 1 Then
 
-                    Dim nds() As TreeNode = AppContext.MainContext.frmMain.zcz.Nodes.Find(dbArbeitsmittelTyp.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
+                    Dim nds() As TreeNode = My.Forms.frmMain.zcz.Nodes.Find(dbArbeitsmittelTyp.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
 
                     If nds.Length = 1 Then
 
@@ -487,7 +487,7 @@ Partial Module DatabaseMaintenance
             Return GetNodeStatus
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -498,7 +498,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(319136) & ID.ToString, False, False)
 
@@ -507,7 +507,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -518,7 +518,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(319136) & ID.ToString, False, False)
 
@@ -527,7 +527,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -538,7 +538,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(569685) & ID.ToString, False, False)
 
@@ -547,7 +547,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -567,7 +567,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(571046) & KippSchwenkverbindungID.ToString, False, False)
 
@@ -583,7 +583,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -594,7 +594,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(571008) & ID.ToString, False, False)
 
@@ -603,7 +603,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -614,7 +614,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(571088) & ID.ToString, False, False)
 
@@ -623,7 +623,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -641,7 +641,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(570916) & ID.ToString, False, False)
 
@@ -656,7 +656,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -667,7 +667,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(15233) & ID.ToString, False, False)
 
@@ -683,7 +683,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -694,7 +694,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(320722) & ID.ToString, False, False)
 
@@ -703,7 +703,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -714,7 +714,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(570889) & ID.ToString, False, False)
 
@@ -723,7 +723,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -734,7 +734,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(171054) & ID.ToString, False, False)
 
@@ -743,7 +743,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -754,7 +754,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(318731) & ID.ToString, False, False)
 
@@ -763,7 +763,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -774,7 +774,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(84433) & ID.ToString, False, False)
 
@@ -783,7 +783,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -794,7 +794,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(35563) & ID.ToString, False, False)
 
@@ -803,7 +803,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -814,7 +814,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(570964) & ID.ToString, False, False)
 
@@ -823,7 +823,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -834,7 +834,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(571296) & ID.ToString, False, False)
 
@@ -843,7 +843,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -857,7 +857,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(171073) & ID.ToString, False, False)
 
@@ -868,7 +868,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -883,7 +883,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(571277) & ID.ToString, False, False)
 
@@ -892,7 +892,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -906,7 +906,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
             db.HoleDaten(ResourceStrings.LookupString(171073) & ID.ToString, False, False)
 
@@ -915,7 +915,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function

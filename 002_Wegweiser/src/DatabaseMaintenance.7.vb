@@ -1,5 +1,5 @@
-Imports AppGlobals2
-Imports AppGlobals2.DatabaseSession
+Imports lorreVel
+Imports lorreVel.JVDB
 
 Partial Module DatabaseMaintenance
     ''' <summary>
@@ -12,7 +12,7 @@ Partial Module DatabaseMaintenance
 
         Try
             'Wenn Datensatz-Typ = Arbeitsverfahren, Tätigkeit oder Arbeitsschutzmaßnahme
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(320722) + id.ToString, False, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -35,7 +35,7 @@ Partial Module DatabaseMaintenance
                     'gelbe Markierung
                 ElseIf (Object.Equals(MDDaten.Tabelle.Rows(0)(ResourceStrings.LookupString(80362)), ResourceStrings.LookupString(78720))) _
                 Or Object.Equals(MDDaten.Tabelle.Rows(0)(ResourceStrings.LookupString(80362)), ResourceStrings.LookupString(270314)) Then
-                    Dim MD2Daten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim MD2Daten As New lorreVel.DBDaten(AppGlobals.FDB)
                     Dim iTastaturSumtelMDID As Integer = -1
                     'Ist der Eintrag bei Baustellentastatur oder Vorbereitung1 vorhanden?
                     MD2Daten.HoleDaten(ResourceStrings.LookupString(548577) + MDDaten.Tabelle.Rows(0)(ResourceStrings.LookupString(114733)).ToString, True, False)
@@ -82,7 +82,7 @@ Partial Module DatabaseMaintenance
     Public Sub UpdateRecordText(ByVal id As Integer, ByVal strText As String)
         'Funktion speichert die Notiz zu einem vorhandenen Hinweis ab
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(171073) + id.ToString, True, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -109,7 +109,7 @@ Partial Module DatabaseMaintenance
             If String.Equals(AppGlobals.FDB.DBType.ToUpper, ResourceStrings.LookupString(33196)) Then
                 iID = gSQLAktUserID
             Else
-                Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
                 MDDaten.HoleDaten(ResourceStrings.LookupString(43247), True, False)
 
                 If MDDaten.AnzahlZeilen > 0 Then
@@ -132,7 +132,7 @@ Partial Module DatabaseMaintenance
     Public Function FormatPersonName(ByVal lAnl As Integer, Optional ByVal bVornName As Boolean = True) As String
         Dim strKommentar As String = ""
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(569833) + lAnl.ToString, True, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -170,7 +170,7 @@ Partial Module DatabaseMaintenance
         Dim iResult As Integer = 0
 
         Try
-            Dim GMDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim GMDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             GMDDaten.HoleDaten(ResourceStrings.LookupString(315477) & iGefMDID, True, False)
 
             If GMDDaten.AnzahlZeilen > 0 Then
@@ -230,7 +230,7 @@ Partial Module DatabaseMaintenance
 
             ' This copy reads and saves through AppGlobals.DataConnection, not through
             ' AppGlobals.FDB as most of the other copy routines do.
-            Dim GMDDaten As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+            Dim GMDDaten As New lorreVel.DBDaten(AppGlobals.DataConnection)
             GMDDaten.HoleDaten(ResourceStrings.LookupString(571162) & iGefMDID.ToString, True, False)
 
             If GMDDaten.AnzahlZeilen > 0 Then
@@ -269,7 +269,7 @@ Partial Module DatabaseMaintenance
         Dim iResult As Integer = 0
 
         Try
-            Dim GMDDaten As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+            Dim GMDDaten As New lorreVel.DBDaten(AppGlobals.DataConnection)
             GMDDaten.HoleDaten(ResourceStrings.LookupString(571238) & iGefMDID.ToString, True, False)
 
             If GMDDaten.AnzahlZeilen > 0 Then
@@ -309,7 +309,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(571210) & iGefMDID.ToString, True, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -349,7 +349,7 @@ Partial Module DatabaseMaintenance
         Dim iResult As Integer = 0
 
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(317776) & iGefMDID, True, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -384,7 +384,7 @@ Partial Module DatabaseMaintenance
         Dim iResult As Integer = 0
 
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(570515) & iGefMDID.ToString, True, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -425,7 +425,7 @@ Partial Module DatabaseMaintenance
                 formarbkophinweis.ShowDialog()
             End If
 
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(570600) & iGefMDID.ToString, True, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -462,7 +462,7 @@ Partial Module DatabaseMaintenance
         Dim iResult As Integer = 0
 
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(570418) & iGefMDID.ToString, True, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -497,7 +497,7 @@ Partial Module DatabaseMaintenance
     Public Sub CloneRecord(ByVal id As Integer)
         'Funktion kopiert vorhandener Eintrag und hinterlegt die Kopie als neuen Eintrag
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
 
             MDDaten.HoleDaten(ResourceStrings.LookupString(570916) & id.ToString, True, False)
             If MDDaten.AnzahlZeilen > 0 Then
@@ -529,7 +529,7 @@ Partial Module DatabaseMaintenance
         Dim iResult As Integer = 0
 
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
             MDDaten.HoleDaten(ResourceStrings.LookupString(570479) & iGefMDID.ToString, True, False)
 
             If MDDaten.AnzahlZeilen > 0 Then
@@ -560,7 +560,7 @@ Partial Module DatabaseMaintenance
 
     Public Sub CloneRecordSecondary(ByVal id As Integer)
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
 
             MDDaten.HoleDaten(ResourceStrings.LookupString(320722) & id.ToString, True, False)
             If MDDaten.AnzahlZeilen > 0 Then
@@ -588,7 +588,7 @@ Partial Module DatabaseMaintenance
         Dim iResult As Integer
 
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
 
             MDDaten.HoleDaten(ResourceStrings.LookupString(200241) & id.ToString, True, False)
             If MDDaten.AnzahlZeilen > 0 Then
@@ -658,7 +658,7 @@ Partial Module DatabaseMaintenance
             ' Only a False from the input checks above skips the copy; iResult then stays 0.
             If bFristFehler Then
                 Dim DOKRowt As DataRow, DOKRown As DataRow
-                Dim DOKDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim DOKDaten As New lorreVel.DBDaten(AppGlobals.FDB)
                 DOKDaten.HoleDaten(ResourceStrings.LookupString(319136) & id.ToString, True, False)
 
                 If DOKDaten.AnzahlZeilen > 0 Then
@@ -697,7 +697,7 @@ Partial Module DatabaseMaintenance
                     ' Runs only after the main copy has been saved and iResult set, so an error
                     ' here is logged by the Catch and the new id is still returned.
                     If bCopyAGs Then
-                        Dim AGDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim AGDaten As New lorreVel.DBDaten(AppGlobals.FDB)
                         AGDaten.HoleDaten(ResourceStrings.LookupString(570627) & id.ToString, True, False)
 
                         Dim AGNRowt As DataRow
@@ -727,7 +727,7 @@ Partial Module DatabaseMaintenance
     Public Sub CloneRecordTertiary(ByVal id As Integer)
         'Funktion kopiert vorhandener Eintrag in die neue Tätigkeit / Arbeitsverfahren und hinterlegt Kopie als neuen Hinweis
         Try
-            Dim MDDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
 
             MDDaten.HoleDaten(ResourceStrings.LookupString(569685) & id.ToString, True, False)
             If MDDaten.AnzahlZeilen > 0 Then

@@ -3,7 +3,7 @@ Partial Module DatabaseMaintenance
 
         Try
             Dim newRow, sourceRow As DataRow
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim loaded As Boolean = data.HoleDaten(ResourceStrings.LookupString(349467) + recordId.ToString, True, False)
 
             If data.AnzahlZeilen > 0 Then
@@ -29,7 +29,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
             ' Errors are reported and swallowed. Nothing is saved if they occur before Speichern.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -63,7 +63,7 @@ Partial Module DatabaseMaintenance
 
             If proceed Then
                 Dim newRow, sourceRow As DataRow
-                Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
 
                 data.HoleDaten(ResourceStrings.LookupString(320936) + sourceId.ToString, True, False)
 
@@ -93,7 +93,7 @@ Partial Module DatabaseMaintenance
                     ' Linked entries are copied only for a date-shifted copy. Each new link keeps
                     ' just one column from its source and points at the new record.
                     If shiftDates Then
-                        Dim links As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim links As New lorreVel.DBDaten(AppGlobals.FDB)
                         Dim linkRow As DataRow
                         links.HoleDaten(ResourceStrings.LookupString(570711) + sourceId.ToString, True, False)
                         For index = 0 To links.Tabelle.Rows.Count - 1
@@ -107,7 +107,7 @@ Partial Module DatabaseMaintenance
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return newId
@@ -118,7 +118,7 @@ Partial Module DatabaseMaintenance
 
         Try
             Dim newRow, sourceRow As DataRow
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim loaded As Boolean = data.HoleDaten(ResourceStrings.LookupString(469373) + recordId.ToString, True, False)
 
             If data.AnzahlZeilen > 0 Then
@@ -134,7 +134,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -143,7 +143,7 @@ Partial Module DatabaseMaintenance
 
         Try
             Dim newRow, sourceRow As DataRow
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim loaded As Boolean = data.HoleDaten(ResourceStrings.LookupString(162347) + recordId.ToString, True, False)
 
             If data.AnzahlZeilen > 0 Then
@@ -160,7 +160,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -170,7 +170,7 @@ Partial Module DatabaseMaintenance
         Dim newId As Integer = -1
         Try
             Dim newRow, sourceRow As DataRow
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim loaded As Boolean = data.HoleDaten(ResourceStrings.LookupString(572075) + recordId.ToString, True, False)
 
             If data.AnzahlZeilen > 0 Then
@@ -197,7 +197,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return newId
@@ -213,14 +213,14 @@ Partial Module DatabaseMaintenance
             newId = noId
 
             Dim newRow, sourceRow, dependentRow As DataRow
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim loaded As Boolean = data.HoleDaten(ResourceStrings.LookupString(318731) + recordId.ToString, True, False)
 
             If data.AnzahlZeilen > 0 Then
                 Dim copiedId As Integer
                 sourceRow = data.Tabelle.Rows(0)
                 newRow = data.Tabelle.NewRow
-                Dim dependents, dependentTarget As AppGlobals2.DBDaten
+                Dim dependents, dependentTarget As lorreVel.DBDaten
                 For col As Integer = 2 To data.Tabelle.Columns.Count - 1
                     newRow(col) = sourceRow(col)
                 Next
@@ -236,8 +236,8 @@ Partial Module DatabaseMaintenance
                 copiedId = Integer.Parse(data.Tabelle.Rows(1).Item(ResourceStrings.LookupString(325182)).ToString)
                 newId = copiedId
 
-                dependents = New AppGlobals2.DBDaten(AppGlobals.FDB)
-                dependentTarget = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                dependents = New lorreVel.DBDaten(AppGlobals.FDB)
+                dependentTarget = New lorreVel.DBDaten(AppGlobals.FDB)
                 dependentTarget.HoleDaten(ResourceStrings.LookupString(572134), True, False)
                 ' Dependents are found by a value from the source row, not by recordId.
                 dependents.HoleDaten(ResourceStrings.LookupString(572110) + sourceRow(ResourceStrings.LookupString(571924)).ToString + ResourceStrings.LookupString(571933), False, False)
@@ -256,7 +256,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -265,7 +265,7 @@ Partial Module DatabaseMaintenance
 
         Try
             Dim newRow, sourceRow As DataRow
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim loaded As Boolean = data.HoleDaten(ResourceStrings.LookupString(571916) & recordId, True, False)
 
             If data.AnzahlZeilen > 0 Then
@@ -282,7 +282,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -292,7 +292,7 @@ Partial Module DatabaseMaintenance
         Dim newName As String = ""
         Try
             Dim sourceRow As DataRow
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             data.HoleDaten(ResourceStrings.LookupString(318806) & recordId, True, False)
             If data.AnzahlZeilen > 0 Then
                 sourceRow = data.Tabelle.Rows(0)
@@ -314,12 +314,12 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
 
-    Public Function BuildUniqueVersionName(table As AppGlobals2.DBDaten, columnName As String, value As String, Optional filterByParent As Boolean = False, Optional parentId As Integer = 0, Optional useMainConnection As Boolean = True) As String
+    Public Function BuildUniqueVersionName(table As lorreVel.DBDaten, columnName As String, value As String, Optional filterByParent As Boolean = False, Optional parentId As Integer = 0, Optional useMainConnection As Boolean = True) As String
 
         Dim result As String = ""
         Try
@@ -330,12 +330,12 @@ Partial Module DatabaseMaintenance
             Dim fragment As String = ""
             Dim baseName As String
             Dim useBaseName As Boolean
-            Dim lookup As AppGlobals2.DBDaten
+            Dim lookup As lorreVel.DBDaten
 
             If useMainConnection Then
-                lookup = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                lookup = New lorreVel.DBDaten(AppGlobals.FDB)
             Else
-                lookup = New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+                lookup = New lorreVel.DBDaten(AppGlobals.DataConnection)
             End If
 
             maxLength = table.Tabelle.Columns(columnName).MaxLength
@@ -446,7 +446,7 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
             ' Any failure is reported and yields an empty string, which callers write into the
             ' column.
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(572403), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(572403), "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return result

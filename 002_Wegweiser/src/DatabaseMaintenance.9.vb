@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Friend Module DatabaseMaintenance
 
@@ -180,7 +180,7 @@ Partial Friend Module DatabaseMaintenance
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(572445), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(572445), "", False, ResourceStrings.LookupString(29313))
         End Try
         Return summaries
     End Function
@@ -201,7 +201,7 @@ Partial Friend Module DatabaseMaintenance
             If dbs.AnzahlZeilen > 0 Then
                 ' Searches the whole tree including children. More than one match is treated like
                 ' no match.
-                nodes = AppContext.MainContext.frmMain.zcz.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(273717)).ToString, True)
+                nodes = My.Forms.frmMain.zcz.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(273717)).ToString, True)
                 If nodes.Length = 1 Then
                     If nodes(0).ForeColor = DatabaseUpdater.urj Then state = 1
                     If nodes(0).ForeColor = DatabaseUpdater.urk Then state = 0
@@ -216,7 +216,7 @@ Partial Friend Module DatabaseMaintenance
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(572865), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(572865), "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -231,7 +231,7 @@ Partial Friend Module DatabaseMaintenance
             ' when there is no row.
             If dbs.AnzahlZeilen > 0 Then result = dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(12576)).ToString
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(565940), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(565940), "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -250,7 +250,7 @@ Partial Friend Module DatabaseMaintenance
             Dim dbs As New DBDaten(AppGlobals.FDB)
             dbs.HoleDaten(ResourceStrings.LookupString(353152) & id.ToString, False, False)
             If dbs.AnzahlZeilen > 0 Then
-                Dim nodes As TreeNode() = AppContext.MainContext.frmMain.zcz.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
+                Dim nodes As TreeNode() = My.Forms.frmMain.zcz.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
                 If nodes.Length = 1 Then
                     If nodes(0).ForeColor = DatabaseUpdater.urj Then state = 1
                     If nodes(0).ForeColor = DatabaseUpdater.urk Then state = 0
@@ -265,7 +265,7 @@ Partial Friend Module DatabaseMaintenance
 
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -282,7 +282,7 @@ Partial Friend Module DatabaseMaintenance
 
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
 
@@ -299,7 +299,7 @@ Partial Friend Module DatabaseMaintenance
 
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
 
@@ -316,7 +316,7 @@ Partial Friend Module DatabaseMaintenance
 
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -333,7 +333,7 @@ Partial Friend Module DatabaseMaintenance
 
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -349,7 +349,7 @@ Partial Friend Module DatabaseMaintenance
                 result = dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(12669)).ToString
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -378,7 +378,7 @@ Partial Friend Module DatabaseMaintenance
             dbs.Tabelle.Dispose()
             result = count
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -429,7 +429,7 @@ Partial Friend Module DatabaseMaintenance
                         ' stays responsive. After the last try it goes ahead anyway, and a file
                         ' that is still locked makes the delete throw.
                         For intZ = 1 To 35
-                            If AppGlobals2.modShared.IsFileInUse(tempFile) Then
+                            If lorreVel.modShared.IsFileInUse(tempFile) Then
                                 Threading.Thread.Sleep(200)
                                 System.Windows.Forms.Application.DoEvents()
                             Else
@@ -439,7 +439,7 @@ Partial Friend Module DatabaseMaintenance
                         System.IO.File.Delete(tempFile)
                     Catch ex As Exception
                         If showMessages = True Then MsgBox(ResourceStrings.LookupString(42800) & tempFile & ResourceStrings.LookupString(17918), MsgBoxStyle.Information, ResourceStrings.LookupString(15202))
-                        AppGlobals2.clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
+                        lorreVel.clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
                         ' Each early failure returns False before the reconnect step, so a
                         ' connection that was closed above stays closed.
                         Return result
@@ -447,7 +447,7 @@ Partial Friend Module DatabaseMaintenance
                 End If
                 Try
                     For intZ = 1 To 35
-                        If AppGlobals2.modShared.IsFileInUse(sourceFile) Or AppGlobals2.modShared.IsFileInUse(tempFile) Then
+                        If lorreVel.modShared.IsFileInUse(sourceFile) Or lorreVel.modShared.IsFileInUse(tempFile) Then
                             Threading.Thread.Sleep(200)
                             System.Windows.Forms.Application.DoEvents()
                         Else
@@ -457,14 +457,14 @@ Partial Friend Module DatabaseMaintenance
                     System.IO.File.Copy(sourceFile, tempFile)
                 Catch ex As Exception
                     If showMessages = True Then MsgBox(ResourceStrings.LookupString(42800) & sourceFile & ResourceStrings.LookupString(566029), MsgBoxStyle.Information, ResourceStrings.LookupString(15202))
-                    AppGlobals2.clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
+                    lorreVel.clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
                     Return result
                 End Try
 
                 If System.IO.File.Exists(targetFile) Then
                     Try
                         For intZ = 1 To 35
-                            If AppGlobals2.modShared.IsFileInUse(targetFile) Then
+                            If lorreVel.modShared.IsFileInUse(targetFile) Then
 
                                 Threading.Thread.Sleep(200)
                                 System.Windows.Forms.Application.DoEvents()
@@ -475,7 +475,7 @@ Partial Friend Module DatabaseMaintenance
                         System.IO.File.Delete(targetFile)
                     Catch ex As Exception
                         If showMessages = True Then MsgBox(ResourceStrings.LookupString(42800) & targetFile & ResourceStrings.LookupString(566112), MsgBoxStyle.Information, ResourceStrings.LookupString(15202))
-                        AppGlobals2.clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
+                        lorreVel.clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
                         Return result
                     End Try
                 End If
@@ -498,7 +498,7 @@ Partial Friend Module DatabaseMaintenance
                     GC.Collect()
                     System.Windows.Forms.Application.DoEvents()
                     For intZ = 1 To 35
-                        If AppGlobals2.modShared.IsFileInUse(tempFile) Then
+                        If lorreVel.modShared.IsFileInUse(tempFile) Then
 
                             Threading.Thread.Sleep(200)
                             System.Windows.Forms.Application.DoEvents()
@@ -514,7 +514,7 @@ Partial Friend Module DatabaseMaintenance
                     System.IO.File.Move(targetFile, dataSource)
 
                 Catch ex As Exception
-                    AppGlobals2.clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
+                    lorreVel.clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
                     Return result
                 End Try
 
@@ -522,7 +522,7 @@ Partial Friend Module DatabaseMaintenance
                 ' with the same 7 s limit.
                 If wasConnected = True Then
                     For intZ = 1 To 35
-                        If AppGlobals2.modShared.IsFileInUse(cmtSource) Or AppGlobals2.modShared.IsFileInUse(cmtTarget) Then
+                        If lorreVel.modShared.IsFileInUse(cmtSource) Or lorreVel.modShared.IsFileInUse(cmtTarget) Then
                             Threading.Thread.Sleep(200)
                             System.Windows.Forms.Application.DoEvents()
                         Else
@@ -538,7 +538,7 @@ Partial Friend Module DatabaseMaintenance
                 If tempFile.Length > 0 Then
                     If System.IO.File.Exists(tempFile) Then
                         For intZ = 1 To 35
-                            If AppGlobals2.modShared.IsFileInUse(tempFile) Then
+                            If lorreVel.modShared.IsFileInUse(tempFile) Then
                                 Threading.Thread.Sleep(200)
                                 System.Windows.Forms.Application.DoEvents()
                             Else
@@ -548,14 +548,14 @@ Partial Friend Module DatabaseMaintenance
 
                         ' The file is deleted only if it is no longer in use, so cleanup never
                         ' throws merely because the file is still locked.
-                        If AppGlobals2.modShared.IsFileInUse(tempFile) = False Then System.IO.File.Delete(tempFile)
+                        If lorreVel.modShared.IsFileInUse(tempFile) = False Then System.IO.File.Delete(tempFile)
 
                     End If
                 End If
                 If targetFile.Length > 0 Then
                     If System.IO.File.Exists(targetFile) Then
                         For intZ = 1 To 35
-                            If AppGlobals2.modShared.IsFileInUse(targetFile) Then
+                            If lorreVel.modShared.IsFileInUse(targetFile) Then
                                 Threading.Thread.Sleep(200)
                                 System.Windows.Forms.Application.DoEvents()
                             Else
@@ -563,13 +563,13 @@ Partial Friend Module DatabaseMaintenance
                             End If
                         Next
 
-                        If AppGlobals2.modShared.IsFileInUse(targetFile) = False Then System.IO.File.Delete(targetFile)
+                        If lorreVel.modShared.IsFileInUse(targetFile) = False Then System.IO.File.Delete(targetFile)
 
                     End If
                 End If
 
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         Finally
         End Try

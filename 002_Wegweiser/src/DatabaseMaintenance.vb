@@ -3,8 +3,8 @@ Imports System.Data.OleDb
 Imports System.IO
 Imports System.Net
 Imports Basisklassen
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.clsJvErr
 
 Partial Module DatabaseMaintenance
     Public PendingStepIds1 As New List(Of Integer)
@@ -92,14 +92,14 @@ Partial Module DatabaseMaintenance
             Dim baseName As String = sourceInfo.Name
             Dim newPath As String
             Dim saveResult As Integer = version
-            versionFileName = Replace(targetFileName, ResourceStrings.LookupString(270590), ResourceStrings.LookupString(34798) + CStr(AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(270590))
+            versionFileName = Replace(targetFileName, ResourceStrings.LookupString(270590), ResourceStrings.LookupString(34798) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(270590))
             versionFileName = versionFileName.Replace(ResourceStrings.LookupString(579770), "")
             DatabaseChanged = False
             ' With createNew the target name is built without asking the user, and no password is
             ' requested, so password stays empty.
             If createNew Then
                 targetFileName = folderPath + ResourceStrings.LookupString(22235) + targetFileName
-                targetPath = Replace(targetFileName, ResourceStrings.LookupString(270590), ResourceStrings.LookupString(34798) + CStr(AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(270590))
+                targetPath = Replace(targetFileName, ResourceStrings.LookupString(270590), ResourceStrings.LookupString(34798) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(270590))
                 success = True
             Else
                 targetPath = Replace(databasePath, targetFileName, "")
@@ -110,7 +110,7 @@ Partial Module DatabaseMaintenance
                     UpgradeDatabase = saveResult
                     Exit Function
                 ElseIf saveResult = 0 Then
-                    success = AppGlobals.ShowPasswordDialog(targetPath, password, AppContext.MainContext.frmMain)
+                    success = AppGlobals.ShowPasswordDialog(targetPath, password, My.Forms.frmMain)
                     If success = False Then
                         UpgradeDatabase = 2
                         Exit Function
@@ -138,12 +138,12 @@ Partial Module DatabaseMaintenance
             ' then follows that file.
             If success And version = 11 Then
                 Dim pathParts() As String = Split(targetPath, ResourceStrings.LookupString(22235))
-                pathParts(pathParts.Count - 1) = pathParts(pathParts.Count - 1).Replace(AppContext.AppInfo.Info.Version.Major.ToString, ResourceStrings.LookupString(2666))
+                pathParts(pathParts.Count - 1) = pathParts(pathParts.Count - 1).Replace(My.Application.Info.Version.Major.ToString, ResourceStrings.LookupString(2666))
                 newPath = pathParts(0)
                 For partIndex As Integer = 1 To pathParts.Count - 1
                     newPath = newPath + ResourceStrings.LookupString(22235) + pathParts(partIndex)
                 Next
-                newPath = newPath.Replace(ResourceStrings.LookupString(34798) + AppContext.AppInfo.Info.Version.Major.ToString, ResourceStrings.LookupString(579722))
+                newPath = newPath.Replace(ResourceStrings.LookupString(34798) + My.Application.Info.Version.Major.ToString, ResourceStrings.LookupString(579722))
                 success = RestoreDatabaseCopy(newPath, databasePath, password)
                 databasePath = newPath
                 ' RestoreDatabaseCopy leaves Globales.Datenbank connected to the new file, so it
@@ -154,13 +154,13 @@ Partial Module DatabaseMaintenance
             ' Versions 13 and 15 are never a start or end point. These steps jump from 12 to 14
             ' and from 14 to 16.
             If success And version = 12 Then
-                newPath = targetPath.Replace(ResourceStrings.LookupString(34798) + AppContext.AppInfo.Info.Version.Major.ToString, ResourceStrings.LookupString(579830))
+                newPath = targetPath.Replace(ResourceStrings.LookupString(34798) + My.Application.Info.Version.Major.ToString, ResourceStrings.LookupString(579830))
                 success = SwapDatabaseFile(newPath, databasePath)
                 databasePath = newPath
                 version = 14
             End If
             If success And version = 14 Then
-                newPath = targetPath.Replace(ResourceStrings.LookupString(34798) + AppContext.AppInfo.Info.Version.Major.ToString, ResourceStrings.LookupString(579826))
+                newPath = targetPath.Replace(ResourceStrings.LookupString(34798) + My.Application.Info.Version.Major.ToString, ResourceStrings.LookupString(579826))
                 success = SwapDatabaseFileAlt(newPath, databasePath)
                 version = 16
                 databasePath = newPath
@@ -242,7 +242,7 @@ Partial Module DatabaseMaintenance
             End If
             If success Then
                 DatabaseChanged = True
-                Dim versionData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim versionData As New lorreVel.DBDaten(AppGlobals.FDB)
                 versionData.HoleDaten(ResourceStrings.LookupString(218251), True, False)
                 ' The password is stored encrypted in the version table, including an empty one
                 ' from the createNew path.
@@ -283,7 +283,7 @@ Partial Module DatabaseMaintenance
     Private Function ShowSaveDialog(ByVal fileName As String, ByRef folderPath As String) As Integer
         ShowSaveDialog = 0
         Try
-            Dim saveDialog As System.Windows.Forms.SaveFileDialog = AppContext.MainContext.frmMain.zdo
+            Dim saveDialog As System.Windows.Forms.SaveFileDialog = My.Forms.frmMain.zdo
             Dim connection As OleDbConnection = Nothing
             Dim connectionString As String
 
@@ -304,7 +304,7 @@ Partial Module DatabaseMaintenance
             ' prompt is turned off.
             saveDialog.OverwritePrompt = False
             saveDialog.Title = ResourceStrings.LookupString(313582)
-            saveDialog.FileName = Replace(fileName, ResourceStrings.LookupString(270590), ResourceStrings.LookupString(34798) + CStr(AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(270590))
+            saveDialog.FileName = Replace(fileName, ResourceStrings.LookupString(270590), ResourceStrings.LookupString(34798) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(270590))
             saveDialog.Filter = ResourceStrings.LookupString(313947)
             Dim answer As System.Windows.Forms.DialogResult = DialogResult.No
             answer = saveDialog.ShowDialog
@@ -314,7 +314,7 @@ Partial Module DatabaseMaintenance
             End If
             ' Choosing the source file itself is refused, because the upgrade must not write over
             ' its own input.
-            If String.Equals(AppContext.MainContext.frmMain.zdo.FileName, fileName) Then
+            If String.Equals(My.Forms.frmMain.zdo.FileName, fileName) Then
                 Dim message As String = ResourceStrings.LookupString(579599)
                 message = message & ResourceStrings.LookupString(580012)
                 MsgBox(message, MsgBoxStyle.Exclamation, ResourceStrings.LookupString(29299))
@@ -344,7 +344,7 @@ Partial Module DatabaseMaintenance
             saveDialog = Nothing
             If answer = DialogResult.OK Then
                 ShowSaveDialog = 0
-                folderPath = AppContext.MainContext.frmMain.zdo.FileName
+                folderPath = My.Forms.frmMain.zdo.FileName
             End If
         Catch ex As Exception
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -575,7 +575,7 @@ Partial Module DatabaseMaintenance
             If hasNoVersion Then
                 Return False
             End If
-            appVersion = AppContext.AppInfo.Info.Version
+            appVersion = My.Application.Info.Version
             fileVersion = versionInfo.Id.ToString + ResourceStrings.LookupString(22237) + versionInfo.Width.ToString + ResourceStrings.LookupString(22237) + versionInfo.Height.ToString
             ' Files with this suffix are compared against the build number. All others are
             ' compared against the revision number.

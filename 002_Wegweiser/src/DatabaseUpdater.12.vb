@@ -22,7 +22,7 @@ Partial Module DatabaseUpdater
             ' calls return at the first check.
             If ResolvedPath = "" Then
                 UseCustomDataPath = False
-                SettingsHolder.AppSettings.Save()
+                My.Settings.Save()
                 Return
             End If
 

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports C1.Win.C1FlexGrid
 Imports C1.Win.C1List
 Imports System.Math
-Imports AppGlobals2
+Imports lorreVel
 
 
 Partial Module DatabaseUpdater

@@ -7,7 +7,7 @@ Imports System.Data.SqlClient
 Imports System.Security
 Imports c1SpellChecker.C1SpellCheckerForm
 Imports combit.ListLabel26
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Module DatabaseUpdater
 

@@ -1,6 +1,6 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
 
 
 Partial Friend Module DatabaseUpdater
@@ -63,7 +63,7 @@ Partial Friend Module DatabaseUpdater
             Catch ex As Exception
             End Try
 
-            Dim frm As New SelectionForm
+            Dim frm As New frmAuswahl
             With frm
                 .lblAuswahl.Text = "Druckausgabe oder Mail-Versand?"
                 .Text = "Dokument drucken oder per Mail versenden"
@@ -238,7 +238,7 @@ Partial Friend Module DatabaseUpdater
         Try
 
             Dim iDruck As Boolean = True
-            Dim frm As New SelectionForm
+            Dim frm As New frmAuswahl
             ' The body always leaves on its first pass, through Exit Sub or Exit While, so the
             ' loop never repeats.
             While True

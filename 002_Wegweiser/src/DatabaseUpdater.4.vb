@@ -1,6 +1,6 @@
 Imports System.IO
-Imports AppGlobals2
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.modShared
 
 Partial Module DatabaseUpdater
 #Region "Deklarationen"
@@ -232,7 +232,7 @@ Partial Module DatabaseUpdater
     End Sub
     Sub CheckNewVersion()
         Try
-            IpvService.jvToGoVers(False)
+            clsIpv.jvToGoVers(False)
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
         End Try
@@ -424,7 +424,7 @@ LblUseDefault:          ' Or Use... Defauld Startup-Path AMS-Vorlagen Default
         If AlreadyResolved Then
             ' In this mode only a server admin without a debugger is asked. Everyone else takes
             ' the stored appGTrack value.
-            If DatabaseSession.gAktUserIsSrvAdm = False Or Debugger.IsAttached Then
+            If JVDB.gAktUserIsSrvAdm = False Or Debugger.IsAttached Then
                 DebugMode = My.Settings.appGTrack
                 Exit Sub
             Else
@@ -492,7 +492,7 @@ LblUseDefault:          ' Or Use... Defauld Startup-Path AMS-Vorlagen Default
         Dim showWarning As Boolean = My.Settings.showTestDBWarning And warnEnabled
 
         If showWarning Then
-            Dim aFrm As New SelectionForm
+            Dim aFrm As New frmAuswahl
             sMsg = LookupString(661291) & uCopy & LookupString(661253)
             aFrm.strHelp = LookupString(660761)
             aFrm.Text = LookupString(660751)

@@ -1,5 +1,5 @@
-Imports AppGlobals2.DBDaten
-Imports AppGlobals2.clsJvErr
+Imports lorreVel.DBDaten
+Imports lorreVel.clsJvErr
 
 Imports System.IO
 Imports System.Text
@@ -27,10 +27,10 @@ Partial Module DatabaseUpdater
     Public Sub ResetNewsSettings()
         Dim checkDebug As Boolean = False
 
-        If SettingsHolder.AppSettings.showNews = "" Then
+        If My.Settings.showNews = "" Then
             Try
                 Dim cnter As Integer = 1
-                Dim checkAppVersion As Integer = AppContext.AppInfo.Info.Version.Major
+                Dim checkAppVersion As Integer = My.Application.Info.Version.Major
                 ' Keeps ExecutablePath up to and including its last separator, then appends the
                 ' registry path part. For "C:\A\B\x.exe" the kept part is "C:\A\B\".
                 Dim strPath3 As String = ExecutablePath.Remove(ExecutablePath.LastIndexOf(ResourceStrings.LookupString(22235)) + 1, Len(ExecutablePath) - ExecutablePath.LastIndexOf(ResourceStrings.LookupString(22235)) - 1) & ResourceStrings.LookupString(667617)
@@ -38,7 +38,7 @@ Partial Module DatabaseUpdater
                 Dim bRegSuccess As Boolean = False
                 ' The same version marker that enables the licence check in RunStartupValidation
                 ' selects a different key suffix here.
-                If SettingsHolder.AppSettings.appProgramVersion.Contains(ResourceStrings.LookupString(869)) Then
+                If My.Settings.appProgramVersion.Contains(ResourceStrings.LookupString(869)) Then
                     strRegAppInstDir = ResourceStrings.LookupString(659626)
                 End If
                 ' Probes the three previous major versions, newest first. With major 12 it tries
@@ -48,12 +48,12 @@ Partial Module DatabaseUpdater
                     If Not IsNothing(regApp) Then
                         ' A previous installation counts as an update. The four info flags are
                         ' cleared so that only the news is shown.
-                        SettingsHolder.AppSettings.showNews = ResourceStrings.LookupString(23764)
-                        SettingsHolder.AppSettings.showOrgInfo = False
-                        SettingsHolder.AppSettings.showAsoInfo = False
-                        SettingsHolder.AppSettings.showGbuInfo = False
-                        SettingsHolder.AppSettings.showSgpInfo = False
-                        SettingsHolder.AppSettings.Save()
+                        My.Settings.showNews = ResourceStrings.LookupString(23764)
+                        My.Settings.showOrgInfo = False
+                        My.Settings.showAsoInfo = False
+                        My.Settings.showGbuInfo = False
+                        My.Settings.showSgpInfo = False
+                        My.Settings.Save()
                         bRegSuccess = True
                         ' checkDebug is fixed at False, so this message appears only under a
                         ' debugger.
@@ -66,8 +66,8 @@ Partial Module DatabaseUpdater
                 ' With no earlier version found, a different value is stored. Either branch saves,
                 ' so later starts skip the probe.
                 If Not bRegSuccess Then
-                    SettingsHolder.AppSettings.showNews = ResourceStrings.LookupString(29313)
-                    SettingsHolder.AppSettings.Save()
+                    My.Settings.showNews = ResourceStrings.LookupString(29313)
+                    My.Settings.Save()
                     If Debugger.IsAttached Or checkDebug Then
                         MsgBox(ResourceStrings.LookupString(662215))
                     End If
@@ -162,9 +162,9 @@ Partial Module DatabaseUpdater
                     End Try
                 End If
             End If
-            AppContext.MainContext.frmMain.Text = ResourceStrings.LookupString(661745) & AppGlobals.VersionString & ResourceStrings.LookupString(661716)
-            AppContext.MainContext.frmMain.SetupControl.Visible = False
-            AppContext.MainContext.frmMain.MainControl.Visible = True
+            My.Forms.frmMain.Text = ResourceStrings.LookupString(661745) & AppGlobals.VersionString & ResourceStrings.LookupString(661716)
+            My.Forms.frmMain.SetupControl.Visible = False
+            My.Forms.frmMain.MainControl.Visible = True
 
         Catch ex As Exception
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -300,7 +300,7 @@ Partial Module DatabaseUpdater
             If bRet Then
                 System.IO.File.Delete(strFileName)
             Else
-                AppGlobals2.modShared.OpenDoc(strFileName)
+                lorreVel.modShared.OpenDoc(strFileName)
             End If
         Catch ex As Exception
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -313,10 +313,10 @@ Partial Module DatabaseUpdater
     ''' constructed.
     ''' </summary>
     Private Sub CreateDatabaseConnections()
-        If SettingsHolder.AppSettings.appProgramVersion.Contains(ResourceStrings.LookupString(29323)) Then
+        If My.Settings.appProgramVersion.Contains(ResourceStrings.LookupString(29323)) Then
             DatabaseConnectionsCreated = True
-            AppGlobals.ImportConnection = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(36317))
-            AppGlobals.BackupConnection = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(36317))
+            AppGlobals.ImportConnection = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(36317))
+            AppGlobals.BackupConnection = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(36317))
         End If
     End Sub
     ''' <summary>
@@ -325,7 +325,7 @@ Partial Module DatabaseUpdater
     ''' </summary>
     Public Function RunStartupValidation() As Boolean
         Try
-            Dim bSkipLicCheck As Boolean = Not SettingsHolder.AppSettings.appProgramVersion.Contains(ResourceStrings.LookupString(869))
+            Dim bSkipLicCheck As Boolean = Not My.Settings.appProgramVersion.Contains(ResourceStrings.LookupString(869))
             ' Builds without this version marker skip the whole check. They return before any
             ' database connection is created and before the keyword list and message table are
             ' loaded. TryCopyProgramFile then does its copy because AlreadyResolved is False.
@@ -335,9 +335,9 @@ Partial Module DatabaseUpdater
             End If
 
             AlreadyResolved = True
-            AppGlobals2.clsJvErr.jvErrAppEdt(ResourceStrings.LookupString(21867))
+            lorreVel.clsJvErr.jvErrAppEdt(ResourceStrings.LookupString(21867))
             If Debugger.IsAttached Then
-                AppContext.MainContext.frmMain.DebugControl.Visible = True
+                My.Forms.frmMain.DebugControl.Visible = True
             End If
             ' The executable path must end in the digit 2. Any non-digit last character makes CInt
             ' throw, which is reported and returns False.
@@ -345,55 +345,55 @@ Partial Module DatabaseUpdater
                 MsgBox(ResourceStrings.LookupString(663240))
                 Return False
             End If
-            AppGlobals2.modShared.setSqlIniEraseValues(EraseIniValues)
-            AppGlobals2.modShared.setSqlExeConfigEraseValues(EraseExeConfigValues)
+            lorreVel.modShared.setSqlIniEraseValues(EraseIniValues)
+            lorreVel.modShared.setSqlExeConfigEraseValues(EraseExeConfigValues)
 
             clsLicense.setLocMacType()
 
-            AppGlobals2.SQLWerte.holeSqlWerte()
-            If Not AppGlobals2.SQLWerte.locMacIsWwServer Then
-                If Not AppGlobals2.SQLWerte.iniPath.StartsWith(ResourceStrings.LookupString(23079)) Then
+            lorreVel.SQLWerte.holeSqlWerte()
+            If Not lorreVel.SQLWerte.locMacIsWwServer Then
+                If Not lorreVel.SQLWerte.iniPath.StartsWith(ResourceStrings.LookupString(23079)) Then
                     Dim drives As New List(Of String)
                     Dim bCheckCurDriveOk As Boolean = False
-                    AppGlobals2.modShared.getDrivesByType(4, drives)
+                    lorreVel.modShared.getDrivesByType(4, drives)
                     For Each val In drives
                         ' The comparison is case-sensitive. It throws if the ini path is shorter
                         ' than the drive string, and that also ends start-up with False.
-                        If val.ToString = AppGlobals2.SQLWerte.iniPath.Substring(0, val.ToString.Length) Then
+                        If val.ToString = lorreVel.SQLWerte.iniPath.Substring(0, val.ToString.Length) Then
                             bCheckCurDriveOk = True
                         End If
                     Next
                     ' A path outside the listed drives blocks start-up only while appCheckServer
                     ' is set.
                     If Not bCheckCurDriveOk Then
-                        If SettingsHolder.AppSettings.appCheckServer Then
+                        If My.Settings.appCheckServer Then
                             MsgBox(ResourceStrings.LookupString(17097))
                             Return False
                         End If
                     End If
                 End If
             End If
-            If Not AppGlobals2.SQLWerte.iniExt Then
-                MsgBox(ResourceStrings.LookupString(663065) & AppGlobals2.modShared.clsIni.getBraveRioIniPath & ResourceStrings.LookupString(663041), MsgBoxStyle.Information, ResourceStrings.LookupString(108788))
+            If Not lorreVel.SQLWerte.iniExt Then
+                MsgBox(ResourceStrings.LookupString(663065) & lorreVel.modShared.clsIni.getBraveRioIniPath & ResourceStrings.LookupString(663041), MsgBoxStyle.Information, ResourceStrings.LookupString(108788))
                 Return False
             End If
 
-            If Not AppGlobals2.SQLWerte.iniWrtbl Then
-                MsgBox(ResourceStrings.LookupString(663483) & AppGlobals2.modShared.clsIni.getBraveRioIniPath & ResourceStrings.LookupString(663444), MsgBoxStyle.Information, ResourceStrings.LookupString(663516))
+            If Not lorreVel.SQLWerte.iniWrtbl Then
+                MsgBox(ResourceStrings.LookupString(663483) & lorreVel.modShared.clsIni.getBraveRioIniPath & ResourceStrings.LookupString(663444), MsgBoxStyle.Information, ResourceStrings.LookupString(663516))
                 Return False
             End If
-            If Not AppGlobals2.SQLWerte.gibRechteMeldung() Then
+            If Not lorreVel.SQLWerte.gibRechteMeldung() Then
                 ' StartupPath is upper-cased, so the folder text built here must be upper-case to
                 ' match. For example, major 12 must appear with "12" between the two strings.
-                If Not Application.StartupPath.ToUpper.Contains(ResourceStrings.LookupString(663497) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(663353)) Then
+                If Not Application.StartupPath.ToUpper.Contains(ResourceStrings.LookupString(663497) & My.Application.Info.Version.Major & ResourceStrings.LookupString(663353)) Then
                     Return False
                 End If
             End If
 
-            AppGlobals.DataConnection = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+            AppGlobals.DataConnection = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
 
-            AppGlobals.ExportConnection = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
-            AppGlobals.ReportConnection = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+            AppGlobals.ExportConnection = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+            AppGlobals.ReportConnection = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
 
             ' True here means the licence data failed validation, not that it passed.
             If ValidateLicenseKey() Then
@@ -413,17 +413,17 @@ Partial Module DatabaseUpdater
                 End If
             End If
 
-            AppGlobals.LicenseInfo.myName = AppContext.ComputerInfo.Name
+            AppGlobals.LicenseInfo.myName = My.Computer.Name
 
-            AppGlobals.LicenseInfo.cpuId = AppGlobals2.modShared.clsIds.getCPU_ID()
+            AppGlobals.LicenseInfo.cpuId = lorreVel.modShared.clsIds.getCPU_ID()
             If AppGlobals.LicenseInfo.cpuId = ResourceStrings.LookupString(29313) Then
                 MsgBox(ResourceStrings.LookupString(663369), MsgBoxStyle.Exclamation, ResourceStrings.LookupString(29299))
                 Dim dlgs As Boolean = True
                 Return False
             End If
 
-            AppGlobals.LicenseInfo.mac = AppGlobals2.modShared.clsIds.getMacAddress()
-            AppGlobals.LicenseInfo.myIniPath = AppGlobals2.SQLWerte.iniPath
+            AppGlobals.LicenseInfo.mac = lorreVel.modShared.clsIds.getMacAddress()
+            AppGlobals.LicenseInfo.myIniPath = lorreVel.SQLWerte.iniPath
             ' When the SQL Server setup check fails, start-up ends if AbortOnFailure is set.
             ' Otherwise an administrator may choose another server. Each abort here also resets
             ' the active login.
@@ -444,12 +444,12 @@ Partial Module DatabaseUpdater
             If Not clsLicense.chkDbIntgrty() Then
                 Return False
             End If
-            Dim strMsg As String = AppGlobals2.DBDaten.checkServerName()
+            Dim strMsg As String = lorreVel.DBDaten.checkServerName()
             If strMsg <> "" Then
                 Dim newServerNameDlg = ResourceStrings.LookupString(662748)
-                Dim result As MsgBoxResult = MsgBox(ResourceStrings.LookupString(662591) & strMsg & ResourceStrings.LookupString(662643) & AppGlobals2.SQLWerte.exCfgSqlInstServername & ResourceStrings.LookupString(662638), MsgBoxStyle.YesNo, newServerNameDlg)
+                Dim result As MsgBoxResult = MsgBox(ResourceStrings.LookupString(662591) & strMsg & ResourceStrings.LookupString(662643) & lorreVel.SQLWerte.exCfgSqlInstServername & ResourceStrings.LookupString(662638), MsgBoxStyle.YesNo, newServerNameDlg)
                 If result = MsgBoxResult.Yes Then
-                    If Not AppGlobals2.DBDaten.setServerName() Then
+                    If Not lorreVel.DBDaten.setServerName() Then
                         MsgBox(ResourceStrings.LookupString(662990), MsgBoxStyle.OkOnly, newServerNameDlg)
                         Return False
                     End If
@@ -458,7 +458,7 @@ Partial Module DatabaseUpdater
                     Return False
                 End If
             End If
-            AppGlobals2.SQLWerte.sqlInstBackupPath = AppGlobals2.SQLWerte.getSqlBcpDirFromSysInfo()
+            lorreVel.SQLWerte.sqlInstBackupPath = lorreVel.SQLWerte.getSqlBcpDirFromSysInfo()
             ' A result of 4 stops start-up and 1 passes. Any other value shows the three-way
             ' choice, and a 3 additionally blocks the first option.
             Dim iCheckClientLic As Integer = clsLicense.checkClientLic(False)
@@ -467,7 +467,7 @@ Partial Module DatabaseUpdater
             ElseIf iCheckClientLic = 1 Then
             Else
                 Dim iAuswahl As Integer
-                Dim dlg As New AppGlobals2.SelectionForm
+                Dim dlg As New lorreVel.frmAuswahl
                 With dlg
                     .showI = True
                     .Text = ResourceStrings.LookupString(655908)
@@ -544,29 +544,29 @@ Partial Module DatabaseUpdater
         Dim bRes As Boolean = False
 
         Try
-            If AppGlobals2.SQLWerte.iniKD = "" Then
+            If lorreVel.SQLWerte.iniKD = "" Then
                 bRes = True
             End If
-            If AppGlobals2.SQLWerte.iniKD.Length <> 6 Or Not IsNumeric(AppGlobals2.SQLWerte.iniKD) Then
+            If lorreVel.SQLWerte.iniKD.Length <> 6 Or Not IsNumeric(lorreVel.SQLWerte.iniKD) Then
                 bRes = True
             End If
-            If AppGlobals2.SQLWerte.iniLcKey = "" Then
+            If lorreVel.SQLWerte.iniLcKey = "" Then
                 bRes = True
             End If
-            If AppGlobals2.SQLWerte.iniLcKey.Length <> 16 Or Not IsNumeric(AppGlobals2.SQLWerte.iniLcKey) Then
+            If lorreVel.SQLWerte.iniLcKey.Length <> 16 Or Not IsNumeric(lorreVel.SQLWerte.iniLcKey) Then
                 bRes = True
             End If
             ' The first two characters of the key version must equal the running major version.
             ' With major 12, a key version starting "12" passes and one starting "11" fails.
-            If CInt(AppGlobals2.SQLWerte.iniLcKeyVer.Substring(0, 2)) <> AppContext.AppInfo.Info.Version.Major Then
+            If CInt(lorreVel.SQLWerte.iniLcKeyVer.Substring(0, 2)) <> My.Application.Info.Version.Major Then
                 bRes = True
             End If
             ' An older key version also flags an update in progress. This flag is set here but
             ' never cleared here.
-            If CInt(AppGlobals2.SQLWerte.iniLcKeyVer.Substring(0, 2)) < AppContext.AppInfo.Info.Version.Major Then
-                AppGlobals2.SQLWerte.bInUpdate = True
+            If CInt(lorreVel.SQLWerte.iniLcKeyVer.Substring(0, 2)) < My.Application.Info.Version.Major Then
+                lorreVel.SQLWerte.bInUpdate = True
             End If
-            If AppGlobals2.SQLWerte.iniLcKeyKD <> AppGlobals2.SQLWerte.iniKD Then
+            If lorreVel.SQLWerte.iniLcKeyKD <> lorreVel.SQLWerte.iniKD Then
                 bRes = True
             End If
         Catch Exp As Exception

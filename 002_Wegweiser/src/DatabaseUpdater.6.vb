@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Xml
 Imports Microsoft.Win32
 
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Module DatabaseUpdater
 
@@ -35,8 +35,8 @@ Partial Module DatabaseUpdater
                 Else
                     ' The not-reachable message is shown only when a server name is configured.
                     ' With no name set the failure is silent.
-                    If Not SettingsHolder.AppSettings.appSqlServerName = "" Then
-                        MsgBox(ResourceStrings.LookupString(657125) & SettingsHolder.AppSettings.appSqlServerName & ResourceStrings.LookupString(657128), vbInformation, ResourceStrings.LookupString(29299))
+                    If Not My.Settings.appSqlServerName = "" Then
+                        MsgBox(ResourceStrings.LookupString(657125) & My.Settings.appSqlServerName & ResourceStrings.LookupString(657128), vbInformation, ResourceStrings.LookupString(29299))
                     End If
                 End If
             Else
@@ -72,7 +72,7 @@ Partial Module DatabaseUpdater
             If aForm.ShowDialog() = DialogResult.OK Then
                 ' The report tag is set only when the dialog is confirmed, and it carries the
                 ' major application version.
-                AppGlobals.ReportTag = ResourceStrings.LookupString(18190) & AppContext.AppInfo.Info.Version.Major
+                AppGlobals.ReportTag = ResourceStrings.LookupString(18190) & My.Application.Info.Version.Major
                 bOk = True
             End If
 
@@ -87,9 +87,9 @@ Partial Module DatabaseUpdater
         If Not AppGlobals.DataConnection Is Nothing Then
             If AppGlobals.DataConnection.IstVerbunden Then
                 ' A user ID of -1 means nobody is logged in, so no database access happens.
-                If DatabaseSession.gSQLAktUserID > -1 Then
+                If JVDB.gSQLAktUserID > -1 Then
                     Dim aDa As New DBDaten(AppGlobals.DataConnection)
-                    aDa.HoleDaten(ResourceStrings.LookupString(296468) & DatabaseSession.gSQLAktUserID, True, False)
+                    aDa.HoleDaten(ResourceStrings.LookupString(296468) & JVDB.gSQLAktUserID, True, False)
                     ' The flag is cleared only when exactly one row comes back. With zero or
                     ' several rows nothing is written.
                     If aDa.AnzahlZeilen = 1 Then
@@ -147,7 +147,7 @@ Partial Module DatabaseUpdater
                         ' If the option is already on, the user is only told and the check passes.
                         ' Otherwise the settings form is limited to that one option, and the
                         ' result is whatever the option holds after the form closes.
-                        If SettingsHolder.AppSettings.gUsrSqlStart Then
+                        If My.Settings.gUsrSqlStart Then
                             MsgBox(ResourceStrings.LookupString(23762) & strMsg & ResourceStrings.LookupString(23605), vbOKOnly, ResourceStrings.LookupString(29299))
                             ValidateLicensePath = True
                         Else
@@ -155,7 +155,7 @@ Partial Module DatabaseUpdater
                                 Dim aFrm As New frmWwEinstellungen
                                 aFrm.bOnlygUsrSqlStart = True
                                 aFrm.ShowDialog()
-                                ValidateLicensePath = SettingsHolder.AppSettings.gUsrSqlStart
+                                ValidateLicensePath = My.Settings.gUsrSqlStart
                             Else
                                 ValidateLicensePath = False
                             End If
@@ -379,8 +379,8 @@ Partial Module DatabaseUpdater
             ' SettingsHolder. Callers writing several keys pass False until the last one, so the
             ' reload happens once.
             If bReload Then
-                SettingsHolder.AppSettings.Save()
-                SettingsHolder.AppSettings.Reload()
+                My.Settings.Save()
+                My.Settings.Reload()
             End If
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -513,7 +513,7 @@ Partial Module DatabaseUpdater
                 RemoveTab(aForm.DetailsTabPage)
                 RemoveTab(aForm.TabPage4)
 
-                aForm.ServerHintLabel.Text = ResourceStrings.LookupString(658273) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(658240)
+                aForm.ServerHintLabel.Text = ResourceStrings.LookupString(658273) & My.Application.Info.Version.Major & ResourceStrings.LookupString(658240)
                 aForm.ServerLabel.Visible = False
                 aForm.ConnectionGroup.Enabled = False
                 ' The stored server value is split at the first separator: the part before it is
@@ -526,9 +526,9 @@ Partial Module DatabaseUpdater
                 aForm.ServerNameLabel.Text = strCfgServer
                 aForm.CancelButton.Text = ResourceStrings.LookupString(546)
                 aForm.OkButton.Text = strFirma
-                aForm.ToolTipHelp.SetToolTip(aForm.OkButton, ResourceStrings.LookupString(658273) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(658240))
+                aForm.ToolTipHelp.SetToolTip(aForm.OkButton, ResourceStrings.LookupString(658273) & My.Application.Info.Version.Major & ResourceStrings.LookupString(658240))
                 aForm.OkButton.Select()
-                MsgBox(ResourceStrings.LookupString(657585) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(657581), vbOKOnly, ResourceStrings.LookupString(657663))
+                MsgBox(ResourceStrings.LookupString(657585) & My.Application.Info.Version.Major & ResourceStrings.LookupString(657581), vbOKOnly, ResourceStrings.LookupString(657663))
                 If aForm.ShowDialog() = DialogResult.OK Then
                     Dim fiVerlauDB As New FileInfo(strAppConfigPath)
                     If fiVerlauDB.Exists Then

@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.IO
 Imports System.Reflection
 Imports Microsoft.Win32
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Module DatabaseUpdater
 
@@ -87,7 +87,7 @@ Partial Module DatabaseUpdater
                 errorLevel = 4
             End If
 
-            appVersion = AppContext.AppInfo.Info.Version
+            appVersion = My.Application.Info.Version
 
             ' A target with Row 0 is filled from the application version. Row takes the major,
             ' Column the minor and Page the build, matching Id, Width and Height of the record.

@@ -1,5 +1,5 @@
 Imports combit.ListLabel26
-Imports AppGlobals2
+Imports lorreVel
 Imports C1.Win.C1List
 Imports C1.Win.C1FlexGrid
 
@@ -230,7 +230,7 @@ Partial Module DatabaseUpdater
                     If bok = True Then
 
                         ''Auswahlfenster anzeigen, ob neu oder Vorhandene öffnen.
-                        Dim fStart As New SelectionForm
+                        Dim fStart As New frmAuswahl
                         fStart.strHelp = fStart.Name & ResourceStrings.LookupString(664886)
                         fStart.Text = ResourceStrings.LookupString(664895)
                         fStart.lblAuswahl.Text = ResourceStrings.LookupString(664832) & stxt & ResourceStrings.LookupString(11561)
@@ -429,7 +429,7 @@ Partial Module DatabaseUpdater
                     ate = ResourceStrings.LookupString(665742) & fnallRtftxt
                 End If
 
-                Dim fStart As New SelectionForm
+                Dim fStart As New frmAuswahl
                 fStart.strHelp = fStart.Name & ResourceStrings.LookupString(664886)
                 fStart.Text = at & ResourceStrings.LookupString(665816)
                 fStart.lblAuswahl.Text = ate

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports System.IO
 
 ''' <summary>
@@ -19,7 +19,7 @@ Module DocumentOpener
             Dim basis As String = "http://www.vendor.example/downloads/"
             If DatabaseUpdater.AlreadyResolved Then basis = ResourceStrings.LookupString(724446)
             ' Version numbers go into the path. For example, version 5.3 appends "50113" to basis.
-            Dim generalneu As String = basis & AppContext.AppInfo.Info.Version.Major & "011" & AppContext.AppInfo.Info.Version.Minor
+            Dim generalneu As String = basis & My.Application.Info.Version.Major & "011" & My.Application.Info.Version.Minor
             Dim dateiname As String = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6) & ".ver"
             ' The .ver file is skipped while a debugger is attached. Each of its lines needs at
             ' least two parts after the split. A shorter line throws, and the outer handler then
@@ -49,7 +49,7 @@ Module DocumentOpener
 
                 End Try
             End If
-            modShared.OpenDoc(SettingsHolder.AppSettings.sppUrl & generalneu)
+            modShared.OpenDoc(My.Settings.sppUrl & generalneu)
 
             ' Month and day are zero-padded to form yyyyMMdd. A month of 3 and day of 7 become
             ' "0307" after the year.

@@ -42,7 +42,7 @@ Module DocumentTools
         '####################################################################################
         Dim erg As Boolean = True
         Try
-            Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim SQL As String
 
             'Gesamten Datensatz selektieren 
@@ -54,7 +54,7 @@ Module DocumentTools
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             erg = True
 
         End Try
@@ -208,7 +208,7 @@ Module DocumentTools
         '#################################################################################
         Dim LogoByteArr As Byte() = Nothing
         Dim LogoBitmap As Image
-        Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim Erfolgreich As Boolean = False
 
         LogoBitmap = Nothing
@@ -241,7 +241,7 @@ Module DocumentTools
 
         Catch ex As Exception
             LogoBitmap = Nothing
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return LogoBitmap
@@ -301,7 +301,7 @@ Module DocumentTools
                 Return DName
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return ""
         End Try
     End Function
@@ -334,7 +334,7 @@ Module DocumentTools
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return ""
         End Try
 
@@ -358,7 +358,7 @@ Module DocumentTools
             res = True
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return res
@@ -439,7 +439,7 @@ Module DocumentTools
         Dim MaxImageSize As Integer
         Try
             MaxImageSize = 0
-            Dim gr As Graphics = AppContext.MainContext.frmMain.CreateGraphics()
+            Dim gr As Graphics = My.Forms.frmMain.CreateGraphics()
             Dim f As Drawing.Font
             Dim dstrength As SizeF
             Dim fStyle As FontStyle
@@ -460,7 +460,7 @@ Module DocumentTools
             f.Dispose()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return MaxImageSize
@@ -470,7 +470,7 @@ Module DocumentTools
     ''' Löscht Zeilen, deren übergeordneter Pfad dem Vergleichsfeld entspricht, und speichert die Änderung
     ''' </summary>
     ''' <param name="DB">DB-Objekt (wird als ByRef übergeben)</param>
-    Public Sub RemoveStaleRows(ByRef DB As AppGlobals2.DBDaten)
+    Public Sub RemoveStaleRows(ByRef DB As lorreVel.DBDaten)
         '###################################################################################
         ' Löscht Zeilen, deren übergeordneter Pfad dem Vergleichsfeld entspricht
         '
@@ -499,7 +499,7 @@ Module DocumentTools
 
         Catch ex As Exception
             If Not DB.Tabelle Is Nothing AndAlso DB.Tabelle.Rows.Count <> 0 Then DB.Tabelle.Clear()
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -581,7 +581,7 @@ Module DocumentTools
                 End With
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -632,7 +632,7 @@ Module DocumentTools
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             iret = 0
         End Try
 
@@ -664,7 +664,7 @@ Module DocumentTools
         Dim Liste As New List(Of DocumentEntry)
 
         Dim strSQL As String = ""
-        Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
 
         Try
             Dim LitListGR As New List(Of DocumentEntry)
@@ -756,7 +756,7 @@ Module DocumentTools
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -796,7 +796,7 @@ Module DocumentTools
                 End If
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -836,7 +836,7 @@ Module DocumentTools
                 End If
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -880,7 +880,7 @@ Module DocumentTools
                 End If
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -950,7 +950,7 @@ Module DocumentTools
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return strReturn
@@ -987,7 +987,7 @@ Module DocumentTools
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 

@@ -3,7 +3,7 @@
 Imports System.Data.OleDb
 Imports System.Data.SqlClient
 Imports System.IO
-Imports AppGlobals2
+Imports lorreVel
 Imports ResourceStrings
 
 #End Region

@@ -30,7 +30,7 @@ Partial Public Class InspectionLogForm
             ' differ from the others.
             Dim htBericht As New Hashtable
 
-            Dim b As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim b As New lorreVel.DBDaten(AppGlobals.FDB)
 
             Dim lcolrowkey As New Specialized.NameValueCollection
 
@@ -462,7 +462,7 @@ Partial Public Class InspectionLogForm
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -544,7 +544,7 @@ Partial Public Class InspectionLogForm
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -589,7 +589,7 @@ Partial Public Class InspectionLogForm
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -636,7 +636,7 @@ Partial Public Class InspectionLogForm
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 

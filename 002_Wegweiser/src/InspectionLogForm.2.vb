@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.clsJvErr
 Imports C1.Win.C1FlexGrid
 Imports System.Linq
 

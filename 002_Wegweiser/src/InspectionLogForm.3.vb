@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports C1.Win.C1FlexGrid
 
 Partial Public Class InspectionLogForm

@@ -1,5 +1,5 @@
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class InspectionLogForm
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports Basisklassen
 Imports C1.Win.C1FlexGrid
 

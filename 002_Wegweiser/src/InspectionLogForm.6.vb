@@ -1,5 +1,5 @@
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class InspectionLogForm
     Inherits Form
@@ -40,7 +40,7 @@ Partial Public Class InspectionLogForm
                             End If
                         End If
                         If hasTermine Then
-                            Dim auswahl As New SelectionForm
+                            Dim auswahl As New frmAuswahl
                             With auswahl
                                 .Text = ResourceStrings.LookupString(58800)
                                 .lblAuswahl.Text = ResourceStrings.LookupString(58763)

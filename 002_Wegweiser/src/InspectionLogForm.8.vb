@@ -1,6 +1,6 @@
 Imports C1.Win.C1FlexGrid
 Imports Gefaehrdungsbeurteilung
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class InspectionLogForm
     Inherits Form

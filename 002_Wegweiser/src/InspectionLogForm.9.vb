@@ -1,6 +1,6 @@
 Imports System.Security.Cryptography
 Imports combit.Reporting
-Imports AppGlobals2.wwSystem
+Imports lorreVel.wwSystem
 Imports Microsoft.VisualBasic.FileIO
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports System.Security.Policy
@@ -165,7 +165,7 @@ Partial Public Class InspectionLogForm
 
             IsProgrammaticEdit = False
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -212,7 +212,7 @@ Partial Public Class InspectionLogForm
             DataGrid.Styles(ResourceStrings.LookupString(65219)).ComboList = ComboListText
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -264,7 +264,7 @@ Partial Public Class InspectionLogForm
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -283,7 +283,7 @@ Partial Public Class InspectionLogForm
             FirstGroupBox.Enabled = False
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -359,7 +359,7 @@ Partial Public Class InspectionLogForm
 
             TryBeginEdit = xok
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
             Exit Function
         End Try
 
@@ -472,7 +472,7 @@ Partial Public Class InspectionLogForm
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 End Class

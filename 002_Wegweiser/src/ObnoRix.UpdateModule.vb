@@ -9,7 +9,7 @@ Partial Module DatabaseMaintenance
 
         ok = rc
 
-        Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
         Try
 
             ok = db.pfcSqlCmd(ResourceStrings.LookupString(653602), False)
@@ -61,7 +61,7 @@ Partial Module DatabaseMaintenance
             ok = RunMaintenanceScript(False)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             ok = False
         End Try
 
@@ -74,7 +74,7 @@ Partial Module DatabaseMaintenance
 
         Try
 
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sql As String
 
             Try
@@ -130,7 +130,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
         Return (rc)
@@ -142,8 +142,8 @@ Partial Module DatabaseMaintenance
 
 
             Dim strSQL As String
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim s1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim s1 As New lorreVel.DBDaten(AppGlobals.FDB)
 
             ' Command results are ignored here, so a failing statement does not stop the later
             ' ones.
@@ -188,7 +188,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
             Return False
 
@@ -219,7 +219,7 @@ Partial Module DatabaseMaintenance
             ' The script's result is ignored, and the version is stamped even if it failed.
             Call RunMaintenanceScript(False)
 
-            Dim sww As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim sww As New lorreVel.DBDaten(AppGlobals.FDB)
             sww.HoleDaten(ResourceStrings.LookupString(218251), True, False)
             sww.Tabelle.Rows(0)(ResourceStrings.LookupString(21859)) = ResourceStrings.LookupString(647570)
             ' The old date moves to the previous-date field, and the date field gets a fixed value
@@ -232,7 +232,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -255,7 +255,7 @@ Partial Module DatabaseMaintenance
             If Not AppGlobals.FDB.IstVerbunden = True Then AppGlobals.FDB.Verbinden(datP, ResourceStrings.LookupString(177854), False, True, False)
 
 
-            Dim sww As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim sww As New lorreVel.DBDaten(AppGlobals.FDB)
             sww.HoleDaten(ResourceStrings.LookupString(218251), True, False)
             sww.Tabelle.Rows(0)(ResourceStrings.LookupString(21859)) = ResourceStrings.LookupString(647552)
             sww.Tabelle.Rows(0)(ResourceStrings.LookupString(614602)) = sww.Tabelle.Rows(0)(ResourceStrings.LookupString(496959))
@@ -267,7 +267,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -290,7 +290,7 @@ Partial Module DatabaseMaintenance
             If Not AppGlobals.FDB.IstVerbunden = True Then AppGlobals.FDB.Verbinden(datP, ResourceStrings.LookupString(177854), False, True, False)
             Dim v As String = ""
 
-            Dim sww As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim sww As New lorreVel.DBDaten(AppGlobals.FDB)
 
             sww.pfcSqlCmd(ResourceStrings.LookupString(647678), False)
             sww.pfcSqlCmd(ResourceStrings.LookupString(647616), False)
@@ -308,7 +308,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -331,7 +331,7 @@ Partial Module DatabaseMaintenance
             If Not AppGlobals.FDB.IstVerbunden = True Then AppGlobals.FDB.Verbinden(datP, ResourceStrings.LookupString(177854), False, True, False)
             Dim v As String = ""
 
-            Dim sww As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim sww As New lorreVel.DBDaten(AppGlobals.FDB)
 
             sww.HoleDaten(ResourceStrings.LookupString(218251), True, False)
 
@@ -345,7 +345,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -367,8 +367,8 @@ Partial Module DatabaseMaintenance
 
             If Not AppGlobals.FDB.IstVerbunden = True Then AppGlobals.FDB.Verbinden(datP, ResourceStrings.LookupString(177854), False, True, False)
 
-            Dim swd As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim sww As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim swd As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim sww As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sql As String
 
             sww.pfcSqlCmd(ResourceStrings.LookupString(647545), False)
@@ -403,7 +403,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
             ' On failure this returns directly. rc is only reached when every step finished.
             Return (False)
@@ -420,7 +420,7 @@ Partial Module DatabaseMaintenance
         Try
 
             Dim rc As Boolean = False
-            Dim s1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim s1 As New lorreVel.DBDaten(AppGlobals.FDB)
 
             sql = ResourceStrings.LookupString(649158)
             s1.pfcSqlCmd(sql, False)
@@ -473,7 +473,7 @@ Partial Module DatabaseMaintenance
                 sql = ResourceStrings.LookupString(648644)
                 s1.pfcSqlCmd(sql, False)
 
-                Dim sw As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim sw As New lorreVel.DBDaten(AppGlobals.FDB)
                 Dim dtr As DataRow
 
                 sw.HoleDaten(ResourceStrings.LookupString(228619), True, False)
@@ -562,7 +562,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
             Return (False)
 
@@ -608,7 +608,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -641,7 +641,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -658,13 +658,13 @@ Partial Module DatabaseMaintenance
 
             Dim rc As Boolean = False
 
-            Dim snn As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim snn As New lorreVel.DBDaten(AppGlobals.FDB)
 
             Dim dtrn As DataRow
 
-            Dim sda As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim sfc As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim sva As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim sda As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim sfc As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim sva As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim dd As Dictionary(Of Integer, Integer) = New Dictionary(Of Integer, Integer)
 
             snn.pfcSqlCmd(ResourceStrings.LookupString(644536), False)
@@ -784,7 +784,7 @@ Partial Module DatabaseMaintenance
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
             Return (False)
 

@@ -3,7 +3,7 @@ Imports System.Threading
 Imports System.Drawing.Printing
 Imports System.Runtime.InteropServices
 Imports Microsoft.Win32
-Imports AppGlobals2
+Imports lorreVel
 Imports Res = ResourceStrings
 
 ''' <summary>
@@ -724,7 +724,7 @@ Friend Module PrintHelpers
             ' The editor right is 2, lowered to 1 when the selected tree node has
             ' DatabaseUpdater.InheritedNodeColor. OrgTreeView.SelectedNode must not be Nothing.
             orgRight = 2
-            If AppContext.MainContext.frmMain.OrgTreeView.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Then orgRight = 1
+            If My.Forms.frmMain.OrgTreeView.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Then orgRight = 1
             Dim seenIds = New List(Of Integer)
             Dim lookupData = New DBDaten(AppGlobals.FDB)
             Select Case AppGlobals.ActiveTab
@@ -734,18 +734,18 @@ Friend Module PrintHelpers
                     ' the current result grid.
                     DatabaseUpdater.ReadOnlyIds.Clear()
                     CType(editor, frmMitarbeiter_II).OrgRecht = orgRight
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         ' seenIds keeps one navigation entry per id. When the grid lists an id
                         ' several times, the first row's label is used.
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(14053)).Value.ToString)) = False Then
                             CType(editor, frmMitarbeiter_II).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(14053)).Value.ToString), row.Cells(Res.LookupString(12576)).Value.ToString & Res.LookupString(10201) & row.Cells(Res.LookupString(12600)).Value.ToString))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(14053)).Value.ToString))
                         End If
-                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelOne.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(81017)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(81017)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(14053)).Value.ToString))
+                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelOne.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(81017)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(81017)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(14053)).Value.ToString))
                     Next
                     ' Edit passes ObjAction 2 with recordId, and Neu passes 1 with no id. Any
                     ' other objAction leaves the editor's defaults.
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmMitarbeiter_II).ObjAction = 2
                             CType(editor, frmMitarbeiter_II).ObjID = recordId
@@ -757,7 +757,7 @@ Friend Module PrintHelpers
                     editor = New frmArbeitsmittel(orgUnitKey)
                     CType(editor, frmArbeitsmittel).OrgRecht = orgRight
                     DatabaseUpdater.ReadOnlyIds.Clear()
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(49221)).Value.ToString)) = False Then
                             If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Arbeitsmittel Or AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Arbeitsmittel2 Or AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Arbeitsmittelpruefung Then
                                 CType(editor, frmArbeitsmittel).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(49221)).Value.ToString), row.Cells(Res.LookupString(77981)).Value.ToString & Res.LookupString(29325) & row.Cells(Res.LookupString(268272)).Value.ToString))
@@ -766,9 +766,9 @@ Friend Module PrintHelpers
                             End If
                             seenIds.Add(CInt(row.Cells(Res.LookupString(49221)).Value.ToString))
                         End If
-                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelTwo.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(49221)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(49221)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(49221)).Value.ToString))
+                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelTwo.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(49221)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(49221)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(49221)).Value.ToString))
                     Next
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmArbeitsmittel).ObjAction = 2
                             CType(editor, frmArbeitsmittel).ObjID = recordId
@@ -780,14 +780,14 @@ Friend Module PrintHelpers
                     editor = New PsaForm()
                     CType(editor, PsaForm).OrgRecht = orgRight
                     DatabaseUpdater.ReadOnlyIds.Clear()
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(49557)).Value.ToString)) = False Then
                             CType(editor, PsaForm).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(49557)).Value.ToString), row.Cells(Res.LookupString(78865)).Value.ToString & Res.LookupString(29325) & row.Cells(Res.LookupString(268532)).Value.ToString))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(49557)).Value.ToString))
                         End If
-                        If row.Cells(Res.LookupString(1783)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelTwo.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(49557)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(49557)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(49557)).Value.ToString))
+                        If row.Cells(Res.LookupString(1783)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelTwo.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(49557)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(49557)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(49557)).Value.ToString))
                     Next
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, PsaForm).ObjAction = 2
                             CType(editor, PsaForm).ObjID = recordId
@@ -799,7 +799,7 @@ Friend Module PrintHelpers
                     editor = New frmUnfallstatistik
                     DatabaseUpdater.ReadOnlyIds.Clear()
                     CType(editor, frmUnfallstatistik).OrgRecht = orgRight
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(325323)).Value.ToString)) = False Then
                             Dim dateText As String
                             ' The date part is used only when the cell text is longer than one
@@ -809,10 +809,10 @@ Friend Module PrintHelpers
                             CType(editor, frmUnfallstatistik).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(325323)).Value.ToString), row.Cells(Res.LookupString(533754)).Value.ToString & Res.LookupString(365220) & dateText))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(325323)).Value.ToString))
                         End If
-                        If row.Cells(Res.LookupString(1783)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelEighteen.Visible = True Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(325323)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(325323)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(325323)).Value.ToString))
+                        If row.Cells(Res.LookupString(1783)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelEighteen.Visible = True Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(325323)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(325323)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(325323)).Value.ToString))
                     Next
                     CType(editor, frmUnfallstatistik).OrgRecht = orgRight
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmUnfallstatistik).ObjID = recordId
                             CType(editor, frmUnfallstatistik).ObjAction = 2
@@ -824,16 +824,16 @@ Friend Module PrintHelpers
                     DatabaseUpdater.ReadOnlyIds.Clear()
                     editor = New frmNachunternehmer(orgUnitKey)
                     CType(editor, frmNachunternehmer).OrgRecht = orgRight
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(85257)).Value.ToString)) = False Then
                             CType(editor, frmNachunternehmer).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(85257)).Value.ToString), row.Cells(Res.LookupString(13887)).Value.ToString))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(85257)).Value.ToString))
                             ' Here the read-only decision sits inside the first-occurrence check,
                             ' so only the first grid row for each id counts.
-                            If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelFive.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(85257)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(85257)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(85257)).Value.ToString))
+                            If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelFive.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(85257)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(85257)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(85257)).Value.ToString))
                         End If
                     Next
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmNachunternehmer).ObjAction = 2
                             CType(editor, frmNachunternehmer).ObjID = recordId
@@ -851,7 +851,7 @@ Friend Module PrintHelpers
                     If Not unitData.Tabelle.Rows(0)(Res.LookupString(1747)) Is System.DBNull.Value Then
                         CType(editor, frmUnterlage).CategoryId = CShort(unitData.Tabelle.Rows(0)(Res.LookupString(1747)).ToString)
                     End If
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmUnterlage).ObjAction = 2
                             CType(editor, frmUnterlage).ObjID = recordId
@@ -861,23 +861,23 @@ Friend Module PrintHelpers
                     End Select
                     ' The read-only downgrade from the selected row or label applies only when the
                     ' selected tree node is a root node.
-                    If AppContext.MainContext.frmMain.OrgTreeView.SelectedNode.Parent Is Nothing Then
-                        If AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelNine.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmUnterlage).OrgRecht = 1
+                    If My.Forms.frmMain.OrgTreeView.SelectedNode.Parent Is Nothing Then
+                        If My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelNine.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmUnterlage).OrgRecht = 1
                     End If
                 Case AppGlobals.SelectedTabNames.DokumenteFirma
                     ' objID compared with Nothing is also true for 0 or "", depending on its type.
-                    If AppContext.MainContext.frmMain.objID = Nothing Then MsgBox(Res.LookupString(579087), , Res.LookupString(579153)) : Return result
+                    If My.Forms.frmMain.objID = Nothing Then MsgBox(Res.LookupString(579087), , Res.LookupString(579153)) : Return result
                     Dim fileName As String = ""
-                    If AppContext.MainContext.frmMain.objAction = frmMain.objActionEnum.Neu Then
-                        Dim fileDialog = AppContext.MainContext.frmMain.FileOpenDialog
+                    If My.Forms.frmMain.objAction = frmMain.objActionEnum.Neu Then
+                        Dim fileDialog = My.Forms.frmMain.FileOpenDialog
                         fileDialog.Filter = Res.LookupString(216645)
                         fileDialog.Multiselect = False
                         fileDialog.CheckFileExists = True
                         fileDialog.Title = Res.LookupString(217008)
                         fileDialog.FileName = Nothing
-                        FadeEffect.BeginFadeIn(AppContext.MainContext.frmMain, False)
+                        FadeEffect.BeginFadeIn(My.Forms.frmMain, False)
                         fileDialog.ShowDialog()
-                        FadeEffect.BeginFadeOut(AppContext.MainContext.frmMain)
+                        FadeEffect.BeginFadeOut(My.Forms.frmMain)
                         fileName = fileDialog.FileName
                         ' When the file dialog is cancelled, the empty file name returns OK
                         ' without opening an editor.
@@ -901,15 +901,15 @@ Friend Module PrintHelpers
                     Else
                         DatabaseUpdater.ReadOnlyIds.Clear()
                         editor = New frmDokumente
-                        For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                        For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                             If seenIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value)) = False Then
                                 CType(editor, frmDokumente).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(52189)).Value.ToString), row.Cells(Res.LookupString(80282)).Value.ToString))
                                 seenIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
-                                If row.Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelFour.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
+                                If row.Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelFour.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
                             End If
                         Next
                     End If
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmDokumente).ObjAction = 2
                             CType(editor, frmDokumente).ObjID = recordId
@@ -928,9 +928,9 @@ Friend Module PrintHelpers
                         CType(editor, frmGefahrstoffMenge).Orgrecht = orgRight
                         ' A selected row with no assignment value shows a message and returns
                         ' before the amount editor opens.
-                        If AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(273717)).Value Is System.DBNull.Value Then MsgBox(Res.LookupString(579150), MsgBoxStyle.Information, Res.LookupString(15202)) : Return result
-                        If AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelThree.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmGefahrstoffMenge).Orgrecht = 1 Else CType(editor, frmGefahrstoffMenge).Orgrecht = 2
-                        CType(editor, frmGefahrstoffMenge).UorgZugeordnet = CInt(AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(273717)).Value.ToString)
+                        If My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(273717)).Value Is System.DBNull.Value Then MsgBox(Res.LookupString(579150), MsgBoxStyle.Information, Res.LookupString(15202)) : Return result
+                        If My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelThree.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmGefahrstoffMenge).Orgrecht = 1 Else CType(editor, frmGefahrstoffMenge).Orgrecht = 2
+                        CType(editor, frmGefahrstoffMenge).UorgZugeordnet = CInt(My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(273717)).Value.ToString)
                         CType(editor, frmGefahrstoffMenge).ObjAction = 2
                         CType(editor, frmGefahrstoffMenge).ObjID = recordId
                     End If
@@ -945,10 +945,10 @@ Friend Module PrintHelpers
                     ' opens the form with right 1.
                     If lockState = 2 Then Return result
                     If lockState = 1 Then accessRight = 1
-                    If AppContext.MainContext.frmMain.ReleaseFilterCheck.Checked Then
+                    If My.Forms.frmMain.ReleaseFilterCheck.Checked Then
                         ' With the release filter checked, a matching selected row or tab label
                         ' limits the assessment to right 1.
-                        If AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(587569)) Or AppContext.MainContext.frmMain.LabelSix.Text.Contains(Res.LookupString(30952)) Then accessRight = 1
+                        If My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(587569)) Or My.Forms.frmMain.LabelSix.Text.Contains(Res.LookupString(30952)) Then accessRight = 1
                     End If
                     HazardAssessmentActions.ActiveAssessmentForm.GefBerechtigung = accessRight
                     HazardAssessmentActions.ActiveAssessmentForm.MassLoe = AppGlobals.TableNames.IsGridEditable
@@ -962,7 +962,7 @@ Friend Module PrintHelpers
                     HazardAssessmentActions.ActiveAssessmentForm.UserDataPath = DatabaseUpdater.DataFolderPath
                     HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                     HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
-                    HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = SettingsHolder.AppSettings.Rechtschreib
+                    HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = My.Settings.Rechtschreib
                     HazardAssessmentActions.ActiveAssessmentForm.OrgUnit = CInt(orgUnitKey)
                     ' The AMS flag and logo are set only when the AMS number check passes.
                     ' Otherwise the form keeps its defaults.
@@ -972,7 +972,7 @@ Friend Module PrintHelpers
                     End If
                     HazardAssessmentActions.ActiveAssessmentForm.Editorrecht = AppGlobals.GetAccessRight(Res.LookupString(310))
                     HazardAssessmentActions.ActiveAssessmentForm.EditorLoeFrage = AppGlobals.TableNames.IsImportEnabled
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             HazardAssessmentActions.ActiveAssessmentForm.ObjAction = Gefährdungsbeurteilungen.EditMode.Edit
                             HazardAssessmentActions.ActiveAssessmentForm.ObjId = Integer.Parse(recordId)
@@ -980,27 +980,27 @@ Friend Module PrintHelpers
                             HazardAssessmentActions.ActiveAssessmentForm.ObjAction = Gefährdungsbeurteilungen.EditMode.Neu
                             HazardAssessmentActions.ActiveAssessmentForm.ObjId = -1
                     End Select
-                    FadeEffect.BeginFadeIn(AppContext.MainContext.frmMain, False)
+                    FadeEffect.BeginFadeIn(My.Forms.frmMain, False)
                     result = CType(HazardAssessmentActions.ActiveAssessmentForm, Form).ShowDialog()
-                    FadeEffect.BeginFadeOut(AppContext.MainContext.frmMain)
+                    FadeEffect.BeginFadeOut(My.Forms.frmMain)
                 Case AppGlobals.SelectedTabNames.Betriebsanweisung
-                    If AppContext.MainContext.frmMain.objID = Nothing Then MsgBox(Res.LookupString(579087), , Res.LookupString(579153)) : Return result
+                    If My.Forms.frmMain.objID = Nothing Then MsgBox(Res.LookupString(579087), , Res.LookupString(579153)) : Return result
                     Dim fileName As String = ""
                     ' For Neu no editor is built in this branch. Only Edit fills the document
                     ' navigation list.
-                    If AppContext.MainContext.frmMain.objAction = frmMain.objActionEnum.Neu Then
+                    If My.Forms.frmMain.objAction = frmMain.objActionEnum.Neu Then
                     Else
                         DatabaseUpdater.ReadOnlyIds.Clear()
                         editor = New frmDokumente
-                        For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                        For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                             If seenIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value)) = False Then
                                 CType(editor, frmDokumente).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(52189)).Value.ToString), row.Cells(Res.LookupString(80282)).Value.ToString))
                                 seenIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
-                                If row.Cells(Res.LookupString(579554)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelFour.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
+                                If row.Cells(Res.LookupString(579554)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelFour.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
                             End If
                         Next
                     End If
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmDokumente).ObjAction = 2
                             CType(editor, frmDokumente).ObjID = recordId
@@ -1011,8 +1011,8 @@ Friend Module PrintHelpers
                 Case AppGlobals.SelectedTabNames.SiGePlanAlternative
                     editor = New frmSigeAlternativeStart
                     CType(editor, frmSigeAlternativeStart).OrgRecht = orgRight
-                    If AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelEight.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmSigeAlternativeStart).OrgRecht = 1
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    If My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelEight.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmSigeAlternativeStart).OrgRecht = 1
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmSigeAlternativeStart).ObjID = Integer.Parse(recordId)
                         Case frmMain.objActionEnum.Neu
@@ -1021,8 +1021,8 @@ Friend Module PrintHelpers
                 Case AppGlobals.SelectedTabNames.SiGePlanClassic
                     editor = New frmSigePlanStart()
                     CType(editor, frmSigePlanStart).OrgRecht = orgRight
-                    If AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelSeven.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmSigePlanStart).OrgRecht = 1
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    If My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelSeven.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmSigePlanStart).OrgRecht = 1
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmSigePlanStart).ObjID = Integer.Parse(recordId)
                         Case frmMain.objActionEnum.Neu
@@ -1031,8 +1031,8 @@ Friend Module PrintHelpers
                 Case AppGlobals.SelectedTabNames.SiGePlanNeu
                     editor = New frmSgpClsStart()
                     CType(editor, frmSgpClsStart).OrgRecht = orgRight
-                    If AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelSeven.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmSgpClsStart).OrgRecht = 1
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    If My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelSeven.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmSgpClsStart).OrgRecht = 1
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmSgpClsStart).ObjID = Integer.Parse(recordId)
                         Case frmMain.objActionEnum.Neu
@@ -1041,8 +1041,8 @@ Friend Module PrintHelpers
                 Case AppGlobals.SelectedTabNames.SiGePlanDirekt
                     editor = New frmSigeDirektstart()
                     CType(editor, frmSigeDirektstart).OrgRecht = orgRight
-                    If AppContext.MainContext.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelSeven.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmSigeDirektstart).OrgRecht = 1
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    If My.Forms.frmMain.ResultGrid.SelectedRows(0).Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelSeven.Text.Contains(Res.LookupString(30952)) Then CType(editor, frmSigeDirektstart).OrgRecht = 1
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmSigeDirektstart).ObjID = Integer.Parse(recordId)
                         Case frmMain.objActionEnum.Neu
@@ -1052,14 +1052,14 @@ Friend Module PrintHelpers
                     editor = New frmSchulungen
                     CType(editor, frmSchulungen).ParameterState = orgRight
                     DatabaseUpdater.ReadOnlyIds.Clear()
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(79908)).Value.ToString)) = False Then
                             CType(editor, frmSchulungen).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(79908)).Value.ToString), row.Cells(Res.LookupString(53036)).Value.ToString))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(79908)).Value.ToString))
                         End If
-                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.SecondLabel2.Visible = True Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(79908)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(79908)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(79908)).Value.ToString))
+                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.SecondLabel2.Visible = True Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(79908)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(79908)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(79908)).Value.ToString))
                     Next
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmSchulungen).ObjAction = 2
                             CType(editor, frmSchulungen).ObjID = recordId
@@ -1071,14 +1071,14 @@ Friend Module PrintHelpers
                     editor = New frmUnterweisung
                     CType(editor, frmUnterweisung).Mode = orgRight
                     DatabaseUpdater.ReadOnlyIds.Clear()
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(81071)).Value.ToString)) = False Then
                             CType(editor, frmUnterweisung).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(81071)).Value.ToString), row.Cells(Res.LookupString(53036)).Value.ToString))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(81071)).Value.ToString))
                         End If
-                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.FourthLabel.Visible = True Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(81071)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(81071)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(81071)).Value.ToString))
+                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.FourthLabel.Visible = True Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(81071)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(81071)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(81071)).Value.ToString))
                     Next
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmUnterweisung).ObjAction = 2
                             CType(editor, frmUnterweisung).ObjID = recordId
@@ -1090,14 +1090,14 @@ Friend Module PrintHelpers
                     editor = New frmAushang
                     CType(editor, frmAushang).PrmSt = orgRight
                     DatabaseUpdater.ReadOnlyIds.Clear()
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(149081)).Value.ToString)) = False Then
                             CType(editor, frmAushang).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(149081)).Value.ToString), row.Cells(Res.LookupString(13887)).Value.ToString & Res.LookupString(579564) & row.Cells(Res.LookupString(149081)).Value.ToString))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(149081)).Value.ToString))
                         End If
-                        If row.Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.FourthLabel.Visible = True Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(149081)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(149081)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(149081)).Value.ToString))
+                        If row.Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.FourthLabel.Visible = True Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(149081)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(149081)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(149081)).Value.ToString))
                     Next
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmAushang).ObjID = recordId
                         Case frmMain.objActionEnum.Neu
@@ -1111,14 +1111,14 @@ Friend Module PrintHelpers
                     DatabaseUpdater.ReadOnlyIds.Clear()
                     editor = New frmDokumente
                     CType(editor, frmDokumente).PrmSt = docRight
-                    For Each row As DataGridViewRow In AppContext.MainContext.frmMain.ResultGrid.Rows
+                    For Each row As DataGridViewRow In My.Forms.frmMain.ResultGrid.Rows
                         If seenIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value)) = False Then
                             CType(editor, frmDokumente).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(52189)).Value.ToString), row.Cells(Res.LookupString(80282)).Value.ToString))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
-                            If row.Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or AppContext.MainContext.frmMain.LabelFour.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
+                            If row.Cells(Res.LookupString(53167)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelFour.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(52189)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(52189)).Value.ToString))
                         End If
                     Next
-                    Select Case AppContext.MainContext.frmMain.objAction
+                    Select Case My.Forms.frmMain.objAction
                         Case frmMain.objActionEnum.Edit
                             CType(editor, frmDokumente).ObjAction = 2
                             CType(editor, frmDokumente).ObjID = recordId
@@ -1130,7 +1130,7 @@ Friend Module PrintHelpers
             ' DetailViewIsActive is set in its own Try so that a failure there does not stop the
             ' editor from opening.
             Try
-                AppContext.MainContext.frmMain.DetailViewIsActive = True
+                My.Forms.frmMain.DetailViewIsActive = True
             Catch ex As Exception
             End Try
             If Not editor Is Nothing Then
@@ -1140,7 +1140,7 @@ Friend Module PrintHelpers
                 If Not AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung Then result = CType(editor, Form).ShowDialog()
                 FadeEffect.BeginFadeOut(owner)
             End If
-            If AppContext.MainContext.frmMain.objAction = frmMain.objActionEnum.Neu And AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Gefahrstoff Then
+            If My.Forms.frmMain.objAction = frmMain.objActionEnum.Neu And AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Gefahrstoff Then
                 ' This cast requires the substance editor from the createNew branch. With
                 ' objAction Neu and createNew False the editor is frmGefahrstoffMenge, the cast
                 ' throws, and the outer Catch handles it.
@@ -1567,7 +1567,7 @@ Friend Module PrintHelpers
             End If
 
         Catch ex As System.Threading.ThreadAbortException
-            AppContext.AppInfo.DoEvents()
+            My.Application.DoEvents()
         Catch ex As Exception
             Call clsJvErr.jvErr(ex)
         Finally

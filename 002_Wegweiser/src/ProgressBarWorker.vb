@@ -1,4 +1,4 @@
-Imports AppGlobals2.clsJvErr
+Imports lorreVel.clsJvErr
 
 ''' <summary>
 ''' Runs on its own thread, which owns the window; the loop ends only when that thread is aborted.
@@ -40,10 +40,10 @@ Module ProgressBarWorker
 
         Catch ex2 As System.Threading.ThreadAbortException
             ' The abort is raised again after this handler; the Finally still closes the window.
-            AppContext.AppInfo.DoEvents()
+            My.Application.DoEvents()
             jvErr(ex2, True, "", "", True, "Beim Ausführen der Prozedur aufgetreten!")
         Catch ex2 As Exception
-            AppContext.AppInfo.DoEvents()
+            My.Application.DoEvents()
             jvErr(ex2, True, "", "", False, "Beim Ausführen der Prozedur aufgetreten!")
         Finally
             Try
@@ -82,10 +82,10 @@ Module ProgressBarWorker
             Loop
 
         Catch ex2 As System.Threading.ThreadAbortException
-            AppContext.AppInfo.DoEvents()
+            My.Application.DoEvents()
             jvErr(ex2, True, "", "", True, "Beim Ausführen der Prozedur aufgetreten!")
         Catch ex2 As Exception
-            AppContext.AppInfo.DoEvents()
+            My.Application.DoEvents()
             jvErr(ex2, True, "", "", False, "Beim Ausführen der Prozedur aufgetreten!")
         Finally
             Try

@@ -36,7 +36,7 @@ Partial Class PsaForm
     Friend WithEvents TenthButton As System.Windows.Forms.Button
     Friend WithEvents TenthCaptionLabel As System.Windows.Forms.Label
     Friend WithEvents EleventhCaptionLabel As System.Windows.Forms.Label
-    Friend WithEvents DatumHolder As AppGlobals2.jvDatum
+    Friend WithEvents DatumHolder As lorreVel.jvDatum
     Friend WithEvents ThirdGrid As System.Windows.Forms.DataGridView
     Public WithEvents JvCboNavII1 As jvCboNavII
     Friend WithEvents FifthInputBox As System.Windows.Forms.TextBox

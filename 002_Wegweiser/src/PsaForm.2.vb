@@ -12,7 +12,7 @@ Partial Public Class PsaForm
         ' This value is returned if an exception is raised before the minimum is taken.
         Dim result As Integer = 2
         Dim rightsLevel, editLevel As Integer
-        Dim rightsData As AppGlobals2.DBDaten
+        Dim rightsData As lorreVel.DBDaten
         Try
             rightsLevel = 2
             editLevel = 2
@@ -31,7 +31,7 @@ Partial Public Class PsaForm
                             editLevel = 1
                     End Select
                 End If
-                rightsData = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                rightsData = New lorreVel.DBDaten(AppGlobals.FDB)
                 rightsData.HoleDaten(ResourceStrings.LookupString(387300) & objectKey, True, False)
                 rightsLevel = DatabaseUpdater.ClassifyRowIds(rightsData.Tabelle)
             End If
@@ -65,7 +65,7 @@ Partial Public Class PsaForm
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -74,13 +74,13 @@ Partial Public Class PsaForm
         ' The sender must be a Button, or CType throws. Its picture is swapped for the variant
         ' selected by the True or False flag.
         With CType(sender, Button)
-            .Image = AppGlobals2.modShared.btnPics.getBtnPic(.Image, True)
+            .Image = lorreVel.modShared.btnPics.getBtnPic(.Image, True)
         End With
     End Sub
 
     Private Sub HideButtonPicture(sender As Object, e As EventArgs)
         With CType(sender, Button)
-            .Image = AppGlobals2.modShared.btnPics.getBtnPic(.Image, False)
+            .Image = lorreVel.modShared.btnPics.getBtnPic(.Image, False)
         End With
     End Sub
 
@@ -145,7 +145,7 @@ Partial Public Class PsaForm
             ThirdGrid.Refresh()
             UpdateButtonState()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -223,7 +223,7 @@ Partial Public Class PsaForm
                 .Columns(ResourceStrings.LookupString(79486)).Width = unit * 40
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -246,7 +246,7 @@ Partial Public Class PsaForm
                 .Columns(ResourceStrings.LookupString(151589)).Width = unit * 44
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -344,7 +344,7 @@ Partial Public Class PsaForm
             ' one DataSet, so without this the next report's Tables.Add of ReportRows would throw.
             reportSet.Tables.Clear()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -409,7 +409,7 @@ Partial Public Class PsaForm
             ' can join the DataSet built for the next report.
             reportSet.Tables.Clear()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -431,7 +431,7 @@ Partial Public Class PsaForm
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -456,7 +456,7 @@ Partial Public Class PsaForm
                 Dim selectedIds As New List(Of Integer)
                 Dim selection As String
                 Dim selectedParts() As String
-                Dim assignments As AppGlobals2.DBDaten
+                Dim assignments As lorreVel.DBDaten
                 Dim i As Integer
                 For i = 0 To PruefGrid.Rows.Count - 1
                     ' Ids already assigned are handed to the selection dialog. An empty id cell
@@ -470,7 +470,7 @@ Partial Public Class PsaForm
                 ' anything.
                 If selection = Nothing Then Return
                 selectedParts = Split(selection, ResourceStrings.LookupString(58150))
-                assignments = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                assignments = New lorreVel.DBDaten(AppGlobals.FDB)
                 assignments.HoleDaten(ResourceStrings.LookupString(325946), False, False)
                 Dim partIndex As Integer
                 Dim newRow As DataRow
@@ -498,7 +498,7 @@ Partial Public Class PsaForm
                     If PruefGrid.Rows(j).Cells(ResourceStrings.LookupString(2835)).Value.ToString() = selection Then PruefGrid.Rows(j).Selected = True
                 Next
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         Finally
             ' Finally runs on every exit from the outer Try, including the Return when the dialog
@@ -512,7 +512,7 @@ Partial Public Class PsaForm
     ''' Opens the edit dialog for the entry that links this record to testId.
     ''' </summary>
     Private Sub EditTestEntry(testId As Integer)
-        Dim lookup As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim lookup As New lorreVel.DBDaten(AppGlobals.FDB)
         lookup.HoleDaten(ResourceStrings.LookupString(388974) & ObjID & ResourceStrings.LookupString(388276) & CStr(testId) & ResourceStrings.LookupString(388270), True, False)
         ' When no matching row exists, nothing opens and the grid is not reloaded.
         If lookup.Tabelle.Rows.Count > 0 Then

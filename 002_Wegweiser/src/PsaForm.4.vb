@@ -365,9 +365,9 @@ Partial Public Class PsaForm
     Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
 
         ' Position and height are stored even if the close is cancelled below.
-        SettingsHolder.AppSettings.frmPsa = Me.Location
-        SettingsHolder.AppSettings.frmPsaHgt = Me.Height
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmPsa = Me.Location
+        My.Settings.frmPsaHgt = Me.Height
+        My.Settings.Save()
 
         ' CloseNachricht returning False keeps the form open.
         If Not ZweiButtonPanel.CloseNachricht Then e.Cancel = True
@@ -413,9 +413,9 @@ Partial Public Class PsaForm
 
         ' Reloads the daily protective-equipment appointments so that changes made here show in
         ' the reminders.
-        DatabaseUpdater.DailySchedule.TagesTermineholen(DatabaseUpdater.DailySchedule.DicTPSAH, DatabaseUpdater.DailySchedule.AnzahlTPSAH, SettingsHolder.AppSettings.TagesPSAAnfang, False, SettingsHolder.AppSettings.TagesPSAVoraus, TerminArt.PersSicherArb)
+        DatabaseUpdater.DailySchedule.TagesTermineholen(DatabaseUpdater.DailySchedule.DicTPSAH, DatabaseUpdater.DailySchedule.AnzahlTPSAH, My.Settings.TagesPSAAnfang, False, My.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
 
-        If SettingsHolder.AppSettings.Tagesanzeige = True Then
+        If My.Settings.Tagesanzeige = True Then
             DatabaseUpdater.DailySchedule.gTgsTrmAnzeigeSetzen()
         End If
 

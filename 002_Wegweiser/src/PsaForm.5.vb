@@ -1,5 +1,5 @@
 Option Explicit On
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class PsaForm
     Inherits frmParGrand
@@ -108,7 +108,7 @@ Partial Public Class PsaForm
     End Sub
 
     Private Sub OpenHelp(ByVal e As Object, ByVal g As System.EventArgs)
-        IpvService.startIpv(ResourceStrings.LookupString(382688), True)
+        clsIpv.startIpv(ResourceStrings.LookupString(382688), True)
     End Sub
 
     Private Sub ResizeHeight(ByVal e As Object, ByVal g As System.EventArgs)
@@ -278,7 +278,7 @@ Partial Public Class PsaForm
             varBericht.Add(ResourceStrings.LookupString(16319), datum)
             varBericht.Add(ResourceStrings.LookupString(15608), DatabaseMaintenance.ReadSettingValue())
 
-            Hauptnode = Global.AppContext.MainContext.frmMain.NavigationTree.Nodes(0)
+            Hauptnode = Global.My.Forms.frmMain.NavigationTree.Nodes(0)
             Dim BerichtKopf As String = Hauptnode.Text
             Dim tbl As DataTable = Nothing
             ' CreateReportTable fills tbl through ByRef. The column names must match the ones

@@ -37,7 +37,7 @@ Partial Public Class PsaForm
         Me.ThirdRadioButton = New System.Windows.Forms.RadioButton()
         Me.NinthButton = New System.Windows.Forms.Button()
         Me.TenthButton = New System.Windows.Forms.Button()
-        Me.DatumHolder = New AppGlobals2.jvDatum()
+        Me.DatumHolder = New lorreVel.jvDatum()
         Me.FifthInputBox = New System.Windows.Forms.[TextBox]()
         Me.GridContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
         Me.FirstMenuItem = New System.Windows.Forms.ToolStripMenuItem()

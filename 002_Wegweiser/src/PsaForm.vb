@@ -68,7 +68,7 @@ Partial Public Class PsaForm
     Friend WithEvents btnAddPsaUsr As System.Windows.Forms.Button
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents jedPSAHerstelldatum As AppGlobals2.jvDatum
+    Friend WithEvents jedPSAHerstelldatum As lorreVel.jvDatum
     Friend WithEvents dgvPsaUser As System.Windows.Forms.DataGridView
     Friend WithEvents txtPSASonstiges As System.Windows.Forms.TextBox
     Friend WithEvents SpellContextMenü As System.Windows.Forms.ContextMenuStrip
@@ -108,11 +108,11 @@ Partial Public Class PsaForm
     ''' </summary>
     Private _selectedIds As List(Of Integer)
     Private _statusText As String
-    Private SettingsData As AppGlobals2.DBDaten
-    Private PsaData As AppGlobals2.DBDaten
-    Private GridData As AppGlobals2.DBDaten
-    Private CaseData As AppGlobals2.DBDaten
-    Private SecondaryCaseData As AppGlobals2.DBDaten
+    Private SettingsData As lorreVel.DBDaten
+    Private PsaData As lorreVel.DBDaten
+    Private GridData As lorreVel.DBDaten
+    Private CaseData As lorreVel.DBDaten
+    Private SecondaryCaseData As lorreVel.DBDaten
     Private ReportRows As DataTable
     Private _contextMenuHandled As Boolean
     ''' <summary>

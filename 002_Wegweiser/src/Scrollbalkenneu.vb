@@ -1,7 +1,7 @@
 #Region "Imports"
 
 Imports System.Windows.Forms
-Imports AppGlobals2
+Imports lorreVel
 
 #End Region
 

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 ''' <summary>
 ''' Holds the user settings as module-wide variables. LoadSettings fills them from the user settings
@@ -93,7 +93,7 @@ Module SettingsStore
                 ' If the setting is missing, the error is logged and arrWerte stays {""}, so the
                 ' defaults above are kept. For example, "grpArb|2" gives FilePath "grpArb" and
                 ' Offset 2.
-                arrWerte = SettingsHolder.AppSettings(z).ToString().Split(CType("|", Char))
+                arrWerte = My.Settings(z).ToString().Split(CType("|", Char))
             Catch ex As Exception
                 clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(724382) & z, "", True, "0")
             End Try
@@ -144,7 +144,7 @@ Module SettingsStore
             End If
 
             Try
-                SettingsHolder.AppSettings(key) = strWert
+                My.Settings(key) = strWert
             Catch ex As Exception
                 clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(724382) & key, "", True, "0")
             End Try
@@ -163,31 +163,31 @@ Module SettingsStore
         Try
 
             ' The enum allows 0..5. It is stored as Short.
-            SettingsHolder.AppSettings.gAktZeitspanne = CShort(TimeSpanValue)
-            SettingsHolder.AppSettings.Kalendarisch = gKalendarisch
-            SettingsHolder.AppSettings.Terminanfang = StartAppointment
-            SettingsHolder.AppSettings.TerminArbeitsmittel = gTerminArbeitsmittel
-            SettingsHolder.AppSettings.TerminPSA = PsaReminder
-            SettingsHolder.AppSettings.TerminUNachweis = UNachweisReminder
-            SettingsHolder.AppSettings.TerminSchulungen = TrainingReminder
-            SettingsHolder.AppSettings.TerminUnterweisungen = InstructionReminder
-            SettingsHolder.AppSettings.TerminBaustellen = SiteReminder
-            SettingsHolder.AppSettings.TerminSigeClassic = SigeClassicReminder
-            SettingsHolder.AppSettings.TerminSigealternative = SigeAlternativeReminder
-            SettingsHolder.AppSettings.TerminObjekte = ObjectReminder
-            SettingsHolder.AppSettings.TerminQualifikationen = QualificationReminder
-            SettingsHolder.AppSettings.TerminArbmed = ArbmedReminder
-            SettingsHolder.AppSettings.TerminDokumente = DocumentReminder
-            SettingsHolder.AppSettings.TerminEignung = SuitabilityReminder
-            SettingsHolder.AppSettings.docpath = DocPath
-            SettingsHolder.AppSettings.dbpath = DbPath
+            My.Settings.gAktZeitspanne = CShort(TimeSpanValue)
+            My.Settings.Kalendarisch = gKalendarisch
+            My.Settings.Terminanfang = StartAppointment
+            My.Settings.TerminArbeitsmittel = gTerminArbeitsmittel
+            My.Settings.TerminPSA = PsaReminder
+            My.Settings.TerminUNachweis = UNachweisReminder
+            My.Settings.TerminSchulungen = TrainingReminder
+            My.Settings.TerminUnterweisungen = InstructionReminder
+            My.Settings.TerminBaustellen = SiteReminder
+            My.Settings.TerminSigeClassic = SigeClassicReminder
+            My.Settings.TerminSigealternative = SigeAlternativeReminder
+            My.Settings.TerminObjekte = ObjectReminder
+            My.Settings.TerminQualifikationen = QualificationReminder
+            My.Settings.TerminArbmed = ArbmedReminder
+            My.Settings.TerminDokumente = DocumentReminder
+            My.Settings.TerminEignung = SuitabilityReminder
+            My.Settings.docpath = DocPath
+            My.Settings.dbpath = DbPath
 
             If AppGlobals.BackupSourcePath <> Nothing Then
-                SettingsHolder.AppSettings.lastdb = AppGlobals.BackupSourcePath
-                SettingsHolder.AppSettings.LetzteDB0 = AppGlobals.BackupSourcePath
+                My.Settings.lastdb = AppGlobals.BackupSourcePath
+                My.Settings.LetzteDB0 = AppGlobals.BackupSourcePath
             Else
-                SettingsHolder.AppSettings.lastdb = AppGlobals.BackupSourcePath
-                SettingsHolder.AppSettings.LetzteDB0 = AppGlobals.BackupSourcePath
+                My.Settings.lastdb = AppGlobals.BackupSourcePath
+                My.Settings.LetzteDB0 = AppGlobals.BackupSourcePath
             End If
 
             ' DB-Liste ablegen
@@ -197,17 +197,17 @@ Module SettingsStore
             If DatabaseList.Count < MaxDatabases Then anzahl = DatabaseList.Count
 
             For ii As Integer = 0 To anzahl - 1
-                SettingsHolder.AppSettings("Datenbank" & CStr(ii)) = DatabaseList(ii)
+                My.Settings("Datenbank" & CStr(ii)) = DatabaseList(ii)
             Next
 
-            SettingsHolder.AppSettings.globUserDataPath = DatabaseUpdater.DataFolderPath
-            SettingsHolder.AppSettings.globUserDocPath = DatabaseUpdater.ReportFolderPath
-            SettingsHolder.AppSettings.globUserImpExPath = DatabaseUpdater.BackupFolderPath
-            SettingsHolder.AppSettings.gUsrBoolShowAppAge = modShared.gUsrBoolShowAppAge
+            My.Settings.globUserDataPath = DatabaseUpdater.DataFolderPath
+            My.Settings.globUserDocPath = DatabaseUpdater.ReportFolderPath
+            My.Settings.globUserImpExPath = DatabaseUpdater.BackupFolderPath
+            My.Settings.gUsrBoolShowAppAge = modShared.gUsrBoolShowAppAge
 
             ' Persists only when every assignment above succeeded. Any exception is only shown in
             ' a message box.
-            SettingsHolder.AppSettings.Save()
+            My.Settings.Save()
 
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -237,27 +237,27 @@ Module SettingsStore
         Try
 
             ' A stored 0 is not loaded, so TimeSpanValue keeps its current value in that case.
-            If SettingsHolder.AppSettings.gAktZeitspanne > 0 Then TimeSpanValue = SettingsHolder.AppSettings.gAktZeitspanne
-            gKalendarisch = SettingsHolder.AppSettings.Kalendarisch
-            StartAppointment = SettingsHolder.AppSettings.Terminanfang
-            gTerminArbeitsmittel = SettingsHolder.AppSettings.TerminArbeitsmittel
-            PsaReminder = SettingsHolder.AppSettings.TerminPSA
-            UNachweisReminder = SettingsHolder.AppSettings.TerminUNachweis
-            TrainingReminder = SettingsHolder.AppSettings.TerminSchulungen
-            InstructionReminder = SettingsHolder.AppSettings.TerminUnterweisungen
-            SiteReminder = SettingsHolder.AppSettings.TerminBaustellen
-            SigeClassicReminder = SettingsHolder.AppSettings.TerminSigeClassic
-            SigeAlternativeReminder = SettingsHolder.AppSettings.TerminSigealternative
-            ObjectReminder = SettingsHolder.AppSettings.TerminObjekte
-            QualificationReminder = SettingsHolder.AppSettings.TerminQualifikationen
-            ArbmedReminder = SettingsHolder.AppSettings.TerminArbmed
-            SuitabilityReminder = SettingsHolder.AppSettings.TerminEignung
-            DocPath = SettingsHolder.AppSettings.docpath
-            DbPath = SettingsHolder.AppSettings.dbpath
+            If My.Settings.gAktZeitspanne > 0 Then TimeSpanValue = My.Settings.gAktZeitspanne
+            gKalendarisch = My.Settings.Kalendarisch
+            StartAppointment = My.Settings.Terminanfang
+            gTerminArbeitsmittel = My.Settings.TerminArbeitsmittel
+            PsaReminder = My.Settings.TerminPSA
+            UNachweisReminder = My.Settings.TerminUNachweis
+            TrainingReminder = My.Settings.TerminSchulungen
+            InstructionReminder = My.Settings.TerminUnterweisungen
+            SiteReminder = My.Settings.TerminBaustellen
+            SigeClassicReminder = My.Settings.TerminSigeClassic
+            SigeAlternativeReminder = My.Settings.TerminSigealternative
+            ObjectReminder = My.Settings.TerminObjekte
+            QualificationReminder = My.Settings.TerminQualifikationen
+            ArbmedReminder = My.Settings.TerminArbmed
+            SuitabilityReminder = My.Settings.TerminEignung
+            DocPath = My.Settings.docpath
+            DbPath = My.Settings.dbpath
 
             ' Die lastdb aus den Settings nutzen, oder (falls diese noch LEER ist) den Wert aus der Registry
             If AppGlobals.ReportTag = "" Then
-                AppGlobals.ReportTag = SettingsHolder.AppSettings.lastdb
+                AppGlobals.ReportTag = My.Settings.lastdb
                 If AppGlobals.ReportTag = Nothing Then AppGlobals.ReportTag = DatabaseUpdater.ReadRegistryValue()
             End If
 
@@ -269,16 +269,16 @@ Module SettingsStore
             ' DB-Liste ermitteln
             Dim idb As Integer
             Dim strDBListe As String
-            Dim pDatenbank As AppGlobals2.DatenbankVerbindung = Nothing
-            Dim dbDB As AppGlobals2.DBDaten = Nothing
+            Dim pDatenbank As lorreVel.DatenbankVerbindung = Nothing
+            Dim dbDB As lorreVel.DBDaten = Nothing
 
             ' In this mode the known databases come from the table user_datenbank. If the
             ' connection fails, dbDB stays Nothing.
             If DatabaseUpdater.AlreadyResolved Then
                 ' DB-Liste aus Daten in Datenbank holen
-                pDatenbank = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+                pDatenbank = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
                 If pDatenbank.Verbinden(ResourceStrings.LookupString(270585), "", False, False, True) Then
-                    dbDB = New AppGlobals2.DBDaten(pDatenbank)
+                    dbDB = New lorreVel.DBDaten(pDatenbank)
                     dbDB.HoleDaten("Select * from user_datenbank", True, False)
                 End If
             End If
@@ -289,7 +289,7 @@ Module SettingsStore
             Dim Zeile() As DataRow
 
             For idb = 0 To MaxDatabases - 1
-                strDBListe = SettingsHolder.AppSettings("Datenbank" & CStr(idb)).ToString
+                strDBListe = My.Settings("Datenbank" & CStr(idb)).ToString
                 If strDBListe.Length > 0 Then
                     If Not DatabaseList.Contains(strDBListe) Then
 

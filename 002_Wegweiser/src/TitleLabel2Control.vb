@@ -16,7 +16,7 @@ Public Class TitleLabel2Control
             ' Colour and font from the shared settings replace the designer font when the control
             ' loads.
             .ForeColor = AppGlobals.ButtonColor
-            .Font = AppGlobals2.modShared.gFntTtl2
+            .Font = lorreVel.modShared.gFntTtl2
         End With
     End Sub
 

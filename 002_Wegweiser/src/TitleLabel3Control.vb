@@ -14,7 +14,7 @@ Public Class TitleLabel3Control
         With Me.TitleLabel3
             ' Colour and font come from the shared settings on Load, overriding the designer font.
             .ForeColor = AppGlobals.TabColor
-            .Font = AppGlobals2.modShared.gFntTtl3
+            .Font = lorreVel.modShared.gFntTtl3
         End With
     End Sub
 

@@ -1,5 +1,5 @@
-Imports AppGlobals2.ModFunk
-Imports AppGlobals2
+Imports lorreVel.ModFunk
+Imports lorreVel
 Imports csp = Wegweiser.clsSigePlanTools
 Imports System.Runtime.InteropServices
 
@@ -300,7 +300,7 @@ Partial Public Class TreeForm
                         Dim lstItem As AppGlobals.ComboItem = CType(ItemsCheckedList.SelectedItem, AppGlobals.ComboItem)
 
                         Dim Ursprungdok As Integer = CType(lstItem.Value.ToString, Integer)
-                        IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, Ursprungdok)
+                        clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, Ursprungdok)
                 End Select
         End Select
     End Sub
@@ -323,7 +323,7 @@ Partial Public Class TreeForm
                 _isHovering = True
                 If ItemsCheckedList.Items.Count > 0 And ItemsCheckedList.SelectedIndex > -1 Then
                     Dim x As AppGlobals.ComboItem = CType(ItemsCheckedList.SelectedItem, AppGlobals.ComboItem)
-                    IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CType(x.Value.ToString, Integer))
+                    clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CType(x.Value.ToString, Integer))
                 End If
         End Select
     End Sub
@@ -414,7 +414,7 @@ Partial Public Class TreeForm
 
     Private Sub OnHelpKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         If e.KeyCode = Keys.F1 Then
-            AppGlobals2.Hilfe.pdfNamedDest(Name, "")
+            lorreVel.Hilfe.pdfNamedDest(Name, "")
         End If
     End Sub
 
@@ -422,7 +422,7 @@ Partial Public Class TreeForm
     Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
 
         TitleLabel.ForeColor = AppGlobals.ButtonColor
-        TitleLabel.Font = AppGlobals2.modShared.gFntTtl2
+        TitleLabel.Font = lorreVel.modShared.gFntTtl2
 
         'Einrichten der Schaltflächen
         'Zukünftig größere Fenster mit (17 statt 15 pix
@@ -460,14 +460,14 @@ Partial Public Class TreeForm
     Handles HoverActionButton.MouseHover, HoverButton.MouseHover, ExtraHoverButton.MouseHover
         With CType(sender, Button)
             ' Hover swaps in the highlighted picture; leaving swaps it back with False.
-            .Image = AppGlobals2.modShared.btnPics.getBtnPic(.Image, True)
+            .Image = lorreVel.modShared.btnPics.getBtnPic(.Image, True)
         End With
     End Sub
 
     Private Sub OnButtonLeave(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles HoverActionButton.MouseLeave, HoverButton.MouseLeave, ExtraHoverButton.MouseLeave
         With CType(sender, Button)
-            .Image = AppGlobals2.modShared.btnPics.getBtnPic(.Image, False)
+            .Image = lorreVel.modShared.btnPics.getBtnPic(.Image, False)
         End With
     End Sub
 

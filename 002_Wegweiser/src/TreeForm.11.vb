@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports Gefährdungsbeurteilungen
 Imports Gefährdungsbeurteilungen.GefGlobales
 
@@ -11,11 +11,11 @@ Partial Public Class TreeForm
         Try
 
 
-            Dim dbKopf As AppGlobals2.DBDaten
-            dbKopf = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbKopf As lorreVel.DBDaten
+            dbKopf = New lorreVel.DBDaten(AppGlobals.FDB)
 
-            Dim dbDet As AppGlobals2.DBDaten
-            dbDet = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbDet As lorreVel.DBDaten
+            dbDet = New lorreVel.DBDaten(AppGlobals.FDB)
 
 
             Dim dr As DataRow
@@ -44,8 +44,8 @@ Partial Public Class TreeForm
                 Exit Sub
             End If
 
-            Dim dbTaetigkeiten As AppGlobals2.DBDaten
-            dbTaetigkeiten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbTaetigkeiten As lorreVel.DBDaten
+            dbTaetigkeiten = New lorreVel.DBDaten(AppGlobals.FDB)
             dbTaetigkeiten.HoleDaten(ResourceStrings.LookupString(191212) & iSgpKnotenVaterNr.ToString(), True, False)
 
             If dbTaetigkeiten.AnzahlZeilen = 0 Then
@@ -127,7 +127,7 @@ Partial Public Class TreeForm
                 bFertigstellen = True
                 If dlgerg = MsgBoxResult.Yes Then
 
-                    Dim dbW As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dbW As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
 
                     For Each dw As DataRow In dbDet.Tabelle.Rows
                         If dw.RowState = DataRowState.Deleted Then
@@ -151,8 +151,8 @@ Partial Public Class TreeForm
             ' the copy still runs.
             If dlgerg = MsgBoxResult.Cancel Then Exit Sub
 
-            Dim dbZI As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbZq As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbZI As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbZq As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
 
             [cStr] = ResourceStrings.LookupString(192007) & iSgpKnotenVaterNr
             dbKopf.HoleDaten([cStr], True, False)
@@ -211,7 +211,7 @@ Partial Public Class TreeForm
 
         Catch ex As Exception
             ' Errors are reported and swallowed, and writes made up to that point are not undone.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -228,11 +228,11 @@ Partial Public Class TreeForm
         Try
 
 
-            Dim dbKopf As AppGlobals2.DBDaten
-            dbKopf = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbKopf As lorreVel.DBDaten
+            dbKopf = New lorreVel.DBDaten(AppGlobals.FDB)
 
-            Dim dbDet As AppGlobals2.DBDaten
-            dbDet = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbDet As lorreVel.DBDaten
+            dbDet = New lorreVel.DBDaten(AppGlobals.FDB)
 
 
             Dim dr As DataRow
@@ -263,8 +263,8 @@ Partial Public Class TreeForm
                 Exit Sub
             End If
 
-            Dim dbTaetigkeiten As AppGlobals2.DBDaten
-            dbTaetigkeiten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbTaetigkeiten As lorreVel.DBDaten
+            dbTaetigkeiten = New lorreVel.DBDaten(AppGlobals.FDB)
 
             dbTaetigkeiten.HoleDaten(ResourceStrings.LookupString(191212) & iSgpKnotenVaterNr.ToString() & ResourceStrings.LookupString(192392) & CStr(iSgpGefmdNr), True, False)
 
@@ -326,7 +326,7 @@ Partial Public Class TreeForm
                 dlgerg = MsgBox(cmeld, vbYesNoCancel, ResourceStrings.LookupString(15481))
                 If dlgerg = MsgBoxResult.Yes Then
 
-                    Dim dbW As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dbW As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
 
                     For Each dw As DataRow In dbDet.Tabelle.Rows
                         If dw.RowState = DataRowState.Deleted Then
@@ -353,8 +353,8 @@ Partial Public Class TreeForm
                 Exit Sub
             End If
 
-            Dim dbZI As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbZq As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbZI As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbZq As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
 
             [cStr] = ResourceStrings.LookupString(192007) & iSgpKnotenVaterNr
             dbKopf.HoleDaten([cStr], True, False)
@@ -390,7 +390,7 @@ Partial Public Class TreeForm
             bOK = True
 
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 

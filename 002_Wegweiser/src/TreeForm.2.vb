@@ -5,7 +5,7 @@ Imports Basisklassen.clsCopyVorl
 Imports C1.Win.C1List
 Imports C1.Win.C1SpellChecker
 Imports Gefaehrdungsbeurteilung.clsErstelleGbu
-Imports AppGlobals2
+Imports lorreVel
 Imports Gefaehrdungsbeurteilung.clsErstelleGbu.Gbu
 
 Partial Public Class TreeForm
@@ -16,7 +16,7 @@ Partial Public Class TreeForm
         Dim dr As DataRow
         Try
             Dim berechtigtweiter As Boolean = False
-            Dim tmpaddDaten As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim tmpaddDaten As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             tmpaddDaten.HoleDaten(ResourceStrings.LookupString(133822) & gbuId.ToString, False, False)
             ' Rows(0) assumes the query returns a row. An empty result throws, the Catch reports
             ' it and the function returns False.
@@ -38,10 +38,10 @@ Partial Public Class TreeForm
                 ' throws here.
                 DirectCast(Me.MdiParent, frmSgpClsStart).bGanzanders = True
             End If
-            Dim AddDaten As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim AddDaten As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             AddDaten.HoleDaten(ResourceStrings.LookupString(133760) & CStr(gbuId) & ResourceStrings.LookupString(44548), True, False)
-            Dim dbGSeldario As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-            Dim dbMass As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbGSeldario As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+            Dim dbMass As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             Dim wertMass As Integer = -1
             For Each dataR As DataRow In AddDaten.Tabelle.Rows
                 ' Rows of this type take their caption from the block table on the secondary
@@ -65,17 +65,17 @@ Partial Public Class TreeForm
             ' abort.
             RebuildMeasureNodes = True
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 #Region "TreeView: Events/Tools"
     Private Function AddHazardNodes(parentNode As System.Windows.Forms.TreeNode, tradeId As Integer, oeId As Integer, apsId As Integer, processId As Integer, withCheck As Boolean) As Integer
         Dim result As Integer = 0
         Dim childNode, placeholderNode As System.Windows.Forms.TreeNode
-        Dim oeData, hazardData As AppGlobals2.DBDaten
+        Dim oeData, hazardData As lorreVel.DBDaten
         Try
-            oeData = New AppGlobals2.DBDaten(AppGlobals.FDB)
-            hazardData = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            oeData = New lorreVel.DBDaten(AppGlobals.FDB)
+            hazardData = New lorreVel.DBDaten(AppGlobals.FDB)
             oeData.HoleDaten(ResourceStrings.LookupString(132969) & processId.ToString & ResourceStrings.LookupString(132261), False, False)
             For Each row As System.Data.DataRow In oeData.Tabelle.Rows
                 childNode = New System.Windows.Forms.TreeNode()
@@ -116,7 +116,7 @@ Partial Public Class TreeForm
                 childNode.Nodes.Add(placeholderNode)
             Next
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
     End Function
@@ -125,7 +125,7 @@ Partial Public Class TreeForm
 
         Try
             Dim measureNode, tradeNode As System.Windows.Forms.TreeNode
-            Dim tradeData As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim tradeData As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
             measureNode = New System.Windows.Forms.TreeNode()
             With measureNode
@@ -155,17 +155,17 @@ Partial Public Class TreeForm
             tradeNode.Nodes.Add(measureNode)
             AddChildNodes(measureNode, groupId, blockId, itemId, tradeId, bAnzeigen)
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
     Private Sub AddChildNodes(parentNode As System.Windows.Forms.TreeNode, groupId As System.Int32, blockId As System.Int32, itemId As System.Int32, tradeId As System.Int32, withCheck As System.Boolean)
         Try
-            Dim tradeData As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim tradeData As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Dim qs As String = ResourceStrings.LookupString(132120)
             qs &= ResourceStrings.LookupString(132508) & blockId.ToString & ResourceStrings.LookupString(132606)
             Dim childNode, placeholderNode As System.Windows.Forms.TreeNode
-            Dim hazardData As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim hazardData As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             tradeData.HoleDaten(qs, False, False)
 
             For Each row As System.Data.DataRow In tradeData.Tabelle.Rows
@@ -205,7 +205,7 @@ Partial Public Class TreeForm
                 End If
             Next
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub UpdateTreeControls()
@@ -260,7 +260,7 @@ Partial Public Class TreeForm
             _allowDuplicate = True
             Me.DetailsGroupBox.Enabled = False
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -271,8 +271,8 @@ Partial Public Class TreeForm
             Dim newGewName As String
             Dim newGewDataId As Integer
             Dim newNode As System.Windows.Forms.TreeNode
-            Dim oeData As AppGlobals2.DBDaten
-            oeData = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim oeData As lorreVel.DBDaten
+            oeData = New lorreVel.DBDaten(AppGlobals.FDB)
 
             oeData.HoleDaten(ResourceStrings.LookupString(84433) & CStr(Me.SgpId), True, False)
             Dim fa As frmMAFunktionzuOE = New frmMAFunktionzuOE(Me.SgpId, oeData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(58040)).ToString, Me._viewMode)
@@ -283,9 +283,9 @@ Partial Public Class TreeForm
             AppGlobals.ActiveTab = CType(32, AppGlobals.SelectedTabNames)
             Dim functionResult As DialogResult = fa.ShowDialog()
             AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.SiGePlanNeu
-            Dim blockData, assignData As AppGlobals2.DBDaten
-            blockData = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-            assignData = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim blockData, assignData As lorreVel.DBDaten
+            blockData = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+            assignData = New lorreVel.DBDaten(AppGlobals.FDB)
 
             ' Nodes are created for every entry in DicNeu whatever the dialog returned. An empty
             ' dictionary adds nothing.
@@ -322,15 +322,15 @@ Partial Public Class TreeForm
             Next
 
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 #End Region 'Kategorien einfügen
     Public Sub GefMasSucheGewHinz(_gewerk As String)
         Dim newGewId, newGewDataId As Integer
         Dim newNode As System.Windows.Forms.TreeNode
-        Dim blockData As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-        Dim assignData As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim blockData As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+        Dim assignData As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
         newGewId = clsSigePlanTools.FreieGewIdErmitteln()
         newGewDataId = DirectCast(Me.MdiParent, frmSgpClsStart).GewEinfuegenDaten(newGewId, _gewerk, 0)
         newNode = New System.Windows.Forms.TreeNode
@@ -427,7 +427,7 @@ Partial Public Class TreeForm
             If String.Equals(nodeType, ResourceStrings.LookupString(11629)) Then MassnahmeClick(ClickKnoten, False)
             UpdateMoveButtons()
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub ShowTradeDetails(tradeNode As System.Windows.Forms.TreeNode)
@@ -466,7 +466,7 @@ Partial Public Class TreeForm
             HelpToolTip.SetToolTip(MoveUpButton, ResourceStrings.LookupString(133633))
             DetailsGroup.Enabled = False
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub ResetHazardSelection(node As System.Windows.Forms.TreeNode)
@@ -497,7 +497,7 @@ Partial Public Class TreeForm
             MoveUpButton.Text = ResourceStrings.LookupString(133660)
             HelpToolTip.SetToolTip(MoveUpButton, ResourceStrings.LookupString(133633))
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Public Sub Gefaehrdclick(Gefknoten As System.Windows.Forms.TreeNode)
@@ -521,7 +521,7 @@ Partial Public Class TreeForm
             MoveUpButton.Text = ResourceStrings.LookupString(134133)
             HelpToolTip.SetToolTip(MoveUpButton, ResourceStrings.LookupString(131537))
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 #End Region 'TreeView: Events/Tools

@@ -1,5 +1,5 @@
 Imports System.Data.OleDb
-Imports AppGlobals2
+Imports lorreVel
 Imports Basisklassen.clsDatenGlobalSgpSeldario
 Imports Gefaehrdungsbeurteilung.frmGefaehrdungsBeurtPrint
 Imports Gefaehrdungsbeurteilung.modStartveraenderung
@@ -453,7 +453,7 @@ Partial Public Class TreeForm
                 neuerKnoten.SelectedImageKey = "aWuerfel"
                 ' The size follows the global standard font. The underline sets the Bausteine node
                 ' apart.
-                Dim myFont As New Font("Arial", AppGlobals2.modShared.gFntStd.Size, FontStyle.Underline, GraphicsUnit.Point, CType(0, Byte))
+                Dim myFont As New Font("Arial", lorreVel.modShared.gFntStd.Size, FontStyle.Underline, GraphicsUnit.Point, CType(0, Byte))
                 neuerKnoten.NodeFont = myFont
                 ClassTree.Nodes.Add(neuerKnoten)
 

@@ -27,7 +27,7 @@ Partial Public Class TreeForm
 
 
         If aufnode.Tag.ToString.Contains(ResourceStrings.LookupString(134058)) Then
-          Dim adrgsgp As New AppGlobals2.DBDaten(AppGlobals.FDB)
+          Dim adrgsgp As New lorreVel.DBDaten(AppGlobals.FDB)
           adrgsgp.HoleDaten(ResourceStrings.LookupString(134363) & MasTyp & ResourceStrings.LookupString(134181) & SgpId & ResourceStrings.LookupString(134157), True, False)
           MasId = CInt(adrgsgp.Tabelle.Rows(0).Item(ResourceStrings.LookupString(57365)).ToString)
         Else
@@ -40,11 +40,11 @@ Partial Public Class TreeForm
         Dim SgpMasId As Integer = CInt(aufnode.Name.Substring(vz + 1, hz - 1))
 
         If String.Equals(Mid(aufnode.Parent.Tag.ToString, 4, 4), ResourceStrings.LookupString(132966)) Then
-          Dim al As New AppGlobals2.DBDaten(AppGlobals.FDB)
+          Dim al As New lorreVel.DBDaten(AppGlobals.FDB)
           al.HoleDaten(ResourceStrings.LookupString(134269) & SgpMasId & ResourceStrings.LookupString(134223), True, False)
           For Each adr As DataRow In al.Tabelle.Rows
             dtmp = New TreeNode
-            Dim im As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim im As New lorreVel.DBDaten(AppGlobals.FDB)
             im.HoleDaten(ResourceStrings.LookupString(134589) & MasId & ResourceStrings.LookupString(134532) & adr(ResourceStrings.LookupString(59192)).ToString, True, False)
 
             If im.AnzahlZeilen = 0 Then
@@ -65,8 +65,8 @@ Partial Public Class TreeForm
         Else
 
 
-          Dim be As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-          Dim fr As New AppGlobals2.DBDaten(AppGlobals.FDB)
+          Dim be As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+          Dim fr As New lorreVel.DBDaten(AppGlobals.FDB)
           Dim fvrb As Boolean = False
           Dim GefVerhaltensBausteine As DataRow() = NodeData.Tabelle.Select(ResourceStrings.LookupString(132555) & SgpMasId.ToString)
 
@@ -113,7 +113,7 @@ Partial Public Class TreeForm
         End If
       End If
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -144,7 +144,7 @@ Partial Public Class TreeForm
 
       End If
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -232,7 +232,7 @@ Partial Public Class TreeForm
 
       CType(MdiParent, frmSgpClsStart).bGanzanders = True
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
     End Try
 
@@ -243,7 +243,7 @@ Partial Public Class TreeForm
     Dim iebn As Integer
     Try
       Dim tmpTNode As TreeNode
-      Dim sda As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim sda As New lorreVel.DBDaten(AppGlobals.FDB)
       Dim Masname As String = ResourceStrings.LookupString(29313)
       Dim iMastId As Integer = 0
       Dim bAbbruch As Boolean = Not (MsgBox(ResourceStrings.LookupString(193050), vbYesNo, ResourceStrings.LookupString(193443)) = vbYes)
@@ -308,7 +308,7 @@ Partial Public Class TreeForm
 
       UpdateGroupBox(False)
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
 
   End Sub
@@ -318,7 +318,7 @@ Partial Public Class TreeForm
     Dim iEbnId As Integer
     Dim iAspId As Integer
     Try
-      Dim vonDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim vonDB As New lorreVel.DBDaten(AppGlobals.FDB)
       Dim liPdwn As Integer
 
       ParseNodeTag(iEbnId, iAspId, Cursor)
@@ -328,7 +328,7 @@ Partial Public Class TreeForm
         bStop = False
       Else
         If Not bGefMasVerkn Then
-          Dim TxtAuswahl As New AppGlobals2.SelectionForm
+          Dim TxtAuswahl As New lorreVel.frmAuswahl
           With TxtAuswahl
             .Text = ResourceStrings.LookupString(193373)
             .lblAuswahl.Text = ResourceStrings.LookupString(192660)
@@ -348,7 +348,7 @@ Partial Public Class TreeForm
           If TxtAuswahl.iAuswahl = 0 Then bStop = False
           If TxtAuswahl.iAuswahl = 1 Then bStop = True
         Else
-          Dim GefMasAuswBox As New AppGlobals2.SelectionForm
+          Dim GefMasAuswBox As New lorreVel.frmAuswahl
           With GefMasAuswBox
             .Text = ResourceStrings.LookupString(193373)
             .lblAuswahl.Text = ResourceStrings.LookupString(192887)
@@ -390,8 +390,8 @@ Partial Public Class TreeForm
 
       Else
 
-        Dim cData As New AppGlobals2.DBDaten(AppGlobals.FDB)
-        Dim eData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim cData As New lorreVel.DBDaten(AppGlobals.FDB)
+        Dim eData As New lorreVel.DBDaten(AppGlobals.FDB)
 
         vonDB.HoleDaten(ResourceStrings.LookupString(134363) & iAspId, True, False)
         Dim BaustId As String = vonDB.Tabelle.Rows(0).Item(ResourceStrings.LookupString(36576)).ToString
@@ -473,7 +473,7 @@ Partial Public Class TreeForm
       End If
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       rc = False
     End Try
     Return rc
@@ -483,7 +483,7 @@ Partial Public Class TreeForm
     Dim iAsp As Integer
     Dim iGrp As Integer
     Try
-      Dim sAd As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim sAd As New lorreVel.DBDaten(AppGlobals.FDB)
       Dim cNode As TreeNode = Cursor
       ParseNodeTag(iGrp, iAsp, cNode)
       Dim bGeladen As Boolean = sAd.HoleDaten(ResourceStrings.LookupString(134363) & iGrp, True, False)
@@ -504,7 +504,7 @@ Partial Public Class TreeForm
 
       CType(MdiParent, frmSgpClsStart).bGanzanders = True
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -541,14 +541,14 @@ Partial Public Class TreeForm
 
         ClassTree.SelectedNode = cur
 
-        Dim y As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim y As New lorreVel.DBDaten(AppGlobals.FDB)
         y.pfcSqlCmd(ResourceStrings.LookupString(193744) & g & ResourceStrings.LookupString(194527) & s, False)
 
 
       End If
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
 
   End Sub

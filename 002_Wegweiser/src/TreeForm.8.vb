@@ -9,7 +9,7 @@ Partial Public Class TreeForm
     ''' </summary>
     Public Sub GefahrDaten(SGPId As Integer, bGefNeu As Boolean, EigeneID As Integer)
         Try
-            Dim dbLes3 As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim dbLes3 As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             With Me
                 ._isGewerkSelected = False
 SetzeDaten:
@@ -28,7 +28,7 @@ SetzeDaten:
                     .ReloadDateRows(EigeneID, -1)
 
                     .ContentPanel.Enabled = True
-                    Dim dbLes As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dbLes As New lorreVel.DBDaten(AppGlobals.FDB)
                     dbLes.HoleDaten(ResourceStrings.LookupString(196409) & SGPId.ToString, False, False)
                     ' When no row comes back, execution falls through to the reset block below.
                     ' The Exit Sub at the end of this branch keeps the two paths apart.
@@ -127,14 +127,14 @@ SetzeDaten:
                 End With
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Private Sub SyncCheckedItems(mSGPid As Integer)
         Try
-            Dim dbLes As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbLes2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbLes As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbLes2 As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim dr As DataRow()
             Dim csItem As AppGlobals.ComboItem
 
@@ -177,7 +177,7 @@ SetzeDaten:
                 End If
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -185,8 +185,8 @@ SetzeDaten:
         Dim bTyp As Boolean
         Dim bGesperrt As Boolean
         Try
-            Dim dbles As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-            Dim dbles2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbles As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+            Dim dbles2 As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim gText As String = ""
             Dim lstAlle As New List(Of NodeInfo)
             Dim ni As NodeInfo
@@ -195,7 +195,7 @@ SetzeDaten:
             Dim lstItems As New List(Of NodeInfo)
             Dim SelectStr As String = ""
             Dim sId As String
-            Dim dbles4 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbles4 As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sIds As String = ""
 
             Me.ItemsCheckedList.Items.Clear()
@@ -204,7 +204,7 @@ SetzeDaten:
             ' Case numbers below 100000 are resolved through a class id on SecondaryConnection;
             ' higher numbers are read directly from FDB.
             If mmCaseNr < 100000 Then
-                Dim dbles5 As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                Dim dbles5 As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                 dbles5.HoleDaten(ResourceStrings.LookupString(195833) & CStr(mmCaseNr), True, False)
                 If dbles5.AnzahlZeilen > 0 Then
                     If dbles5.Tabelle.Rows(0)(ResourceStrings.LookupString(195788)) IsNot System.DBNull.Value Then
@@ -217,7 +217,7 @@ SetzeDaten:
 
                 dbles.HoleDaten(ResourceStrings.LookupString(195643) & iKlasseId.ToString & ResourceStrings.LookupString(195695), False, False)
                 For Each dr As DataRow In dbles.Tabelle.Rows
-                    AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(40357))), gText, bTyp, bGesperrt, True, True)
+                    lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(40357))), gText, bTyp, bGesperrt, True, True)
                     ni = New NodeInfo()
                     ni.RowId = CInt(dr(ResourceStrings.LookupString(40357)).ToString)
                     sId = dr(ResourceStrings.LookupString(40357)).ToString
@@ -248,7 +248,7 @@ SetzeDaten:
                     SelectStr = ResourceStrings.LookupString(195653) & CStr(mSGPid) & ResourceStrings.LookupString(196013) & sIds
                     dbles4.HoleDaten(SelectStr, True, False)
                     For Each dr As DataRow In dbles4.Tabelle.Rows
-                        AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(195993))), gText, bTyp, bGesperrt, True, True)
+                        lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(195993))), gText, bTyp, bGesperrt, True, True)
                         ni = New NodeInfo()
                         ni.RowId = CInt(dr(ResourceStrings.LookupString(195993)).ToString)
                         sId = dr(ResourceStrings.LookupString(195993)).ToString
@@ -265,7 +265,7 @@ SetzeDaten:
                     SelectStr = ResourceStrings.LookupString(195970) & CStr(mSGPid) & ResourceStrings.LookupString(196075) & sIds
                     dbles4.HoleDaten(SelectStr, True, False)
                     For Each dr As DataRow In dbles4.Tabelle.Rows
-                        AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(94746))), gText, bTyp, bGesperrt, True, True)
+                        lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(94746))), gText, bTyp, bGesperrt, True, True)
                         ni = New NodeInfo()
                         ni.RowId = CInt(dr(ResourceStrings.LookupString(94746)).ToString)
                         sId = dr(ResourceStrings.LookupString(94746)).ToString
@@ -280,10 +280,10 @@ SetzeDaten:
                     Next
                 End If
             Else
-                Dim dbles6 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim dbles6 As New lorreVel.DBDaten(AppGlobals.FDB)
                 dbles6.HoleDaten(ResourceStrings.LookupString(196039) & CStr(mmCaseNr), True, False)
                 For Each dr As DataRow In dbles6.Tabelle.Rows
-                    AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(40357))), gText, bTyp, bGesperrt, True, True)
+                    lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(40357))), gText, bTyp, bGesperrt, True, True)
                     ni = New NodeInfo()
                     ni.RowId = CInt(dr(ResourceStrings.LookupString(40357)).ToString)
                     sId = dr(ResourceStrings.LookupString(40357)).ToString
@@ -300,7 +300,7 @@ SetzeDaten:
 
                 dbles6.HoleDaten(ResourceStrings.LookupString(195885) & CStr(mmCaseNr), True, False)
                 For Each dr As DataRow In dbles6.Tabelle.Rows
-                    AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(95280))), gText, bTyp, bGesperrt, True, True)
+                    lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dr(ResourceStrings.LookupString(95280))), gText, bTyp, bGesperrt, True, True)
                     ni = New NodeInfo()
                     ' The text is looked up by one column while RowId comes from another.
                     ' SyncCheckedItems matches against RowId.
@@ -320,7 +320,7 @@ SetzeDaten:
             FillCheckList(lstExtra, Me.ExtraCheckedList)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -337,7 +337,7 @@ SetzeDaten:
                 mClb.Items.Add(New AppGlobals.ComboItem(ni.RowId, sPrefix & ni.Remark), ni.IsActive)
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -354,7 +354,7 @@ SetzeDaten:
         Try
             _isDirty = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -394,7 +394,7 @@ SetzeDaten:
             End With
 ende:
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -409,7 +409,7 @@ ende:
             UpdateMoveButtons()
 ende:
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -450,7 +450,7 @@ ende:
 
             Me.UpdateMoveButtons()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -520,7 +520,7 @@ ende:
 
             Me.UpdateMoveButtons()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -557,7 +557,7 @@ ende:
                 Me.ClassTree.SelectedNode.Expand()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -573,7 +573,7 @@ ende:
             Else
                 tn = tnStart.Parent.Nodes(0)
             End If
-            Dim dbLes As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbLes As New lorreVel.DBDaten(AppGlobals.FDB)
             ' Numbers the siblings 1, 2, 3 from the first node, stopping at the node with the
             ' looked-up name or at the end. After B, A, C this writes 1 to B, 2 to A and 3 to C.
             Do While tn IsNot Nothing AndAlso tn.Name <> ResourceStrings.LookupString(133664)
@@ -591,7 +591,7 @@ ende:
             Loop
             CType(MdiParent, frmSgpClsStart).bGanzanders = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

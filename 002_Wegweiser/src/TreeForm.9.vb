@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports System.Globalization
 
 Partial Public Class TreeForm
@@ -166,7 +166,7 @@ Partial Public Class TreeForm
             ' with a real selection opens the item.
             If ExtraCheckedList.Items.Count > 0 And ExtraCheckedList.SelectedIndex > -1 Then
                 Dim cv As AppGlobals.ComboItem = CType(ExtraCheckedList.SelectedItem, AppGlobals.ComboItem)
-                IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(cv.Value.ToString))
+                clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(cv.Value.ToString))
             End If
         Else
             CheckRevertPending = False
@@ -178,7 +178,7 @@ Partial Public Class TreeForm
         If e.KeyCode = Keys.Enter Then
             If ItemsCheckedList.SelectedItems.Count <> 0 Then
                 Dim i As Integer = CInt(CType(ItemsCheckedList.SelectedItem, AppGlobals.ComboItem).Value.ToString)
-                IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, i)
+                clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, i)
             End If
             Exit Sub
         End If

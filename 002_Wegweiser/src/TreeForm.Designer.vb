@@ -65,7 +65,7 @@ Partial Class TreeForm
     Friend WithEvents Label18 As System.Windows.Forms.Label
     Friend WithEvents Label19 As System.Windows.Forms.Label
     Friend WithEvents btnSprung As System.Windows.Forms.Button
-    Friend WithEvents JvReal2 As AppGlobals2.jvDatum
+    Friend WithEvents JvReal2 As lorreVel.jvDatum
     Friend WithEvents grpGewImp As GroupBox
     Friend WithEvents btnBericht As Button
     Friend WithEvents btnTochterdel As Button
@@ -95,11 +95,11 @@ Partial Class TreeForm
     Private _hasEdits As Boolean
     Private ActiveParentNode As System.Windows.Forms.TreeNode
     Private _rootNode As System.Windows.Forms.TreeNode
-    Private NodeData As AppGlobals2.DBDaten
-    Private _secondaryDatabase As AppGlobals2.DBDaten
+    Private NodeData As lorreVel.DBDaten
+    Private _secondaryDatabase As lorreVel.DBDaten
     Private _allowDuplicate As Boolean
     Private _isPrinting As Boolean
-    Private _cachedData As AppGlobals2.DBDaten
+    Private _cachedData As lorreVel.DBDaten
     Private _searchForm As frmSgpClsGefMasSuche
     Private RowCount As Integer
     Public Event DatumVerlassen As DatumVerlassenEventHandler

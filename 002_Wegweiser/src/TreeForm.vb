@@ -1,11 +1,11 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class TreeForm
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents TitleLabel2 As System.Windows.Forms.Label
     Friend WithEvents ConfirmButton2 As System.Windows.Forms.Button
-    Friend WithEvents DateSelector As AppGlobals2.jvDatum
+    Friend WithEvents DateSelector As lorreVel.jvDatum
     Friend WithEvents OptionsGroup As System.Windows.Forms.GroupBox
     Friend WithEvents HoverButton As System.Windows.Forms.Button
     Friend WithEvents CancelButton2 As System.Windows.Forms.Button

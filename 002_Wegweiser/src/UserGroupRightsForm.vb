@@ -1,7 +1,7 @@
-Imports AppGlobals2.KernModule
-Imports AppGlobals2.GlobUtils
+Imports lorreVel.KernModule
+Imports lorreVel.GlobUtils
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 Imports System.DirectoryServices
 Imports Wegweiser.XARRECHTE
 Imports C1.Win.C1List

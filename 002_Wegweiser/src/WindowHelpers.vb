@@ -67,7 +67,7 @@ Module WindowHelpers
             End With
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

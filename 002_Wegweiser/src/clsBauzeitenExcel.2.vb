@@ -1,5 +1,5 @@
 Imports Microsoft.Office.Interop
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class clsBauzeitenExcel
 

@@ -32,7 +32,7 @@ Partial Public Class clsBauzeitenExcel
             Next
             bRetVal = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         FormatAllSheets = bRetVal
     End Function
@@ -64,7 +64,7 @@ Partial Public Class clsBauzeitenExcel
             Next
             bRetVal = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         DrawBorders = bRetVal
     End Function
@@ -78,7 +78,7 @@ Partial Public Class clsBauzeitenExcel
         Dim oRange As Microsoft.Office.Interop.Excel.Range
         Dim eintrag As ScheduleEntry2
         Dim j As Integer
-        Dim ds As AppGlobals2.DBDaten
+        Dim ds As lorreVel.DBDaten
 
         Try
             ' Cleared first so repeated calls do not keep entries from an earlier run.
@@ -88,7 +88,7 @@ Partial Public Class clsBauzeitenExcel
 
             _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 3) & CStr(_currentRow2)).Value = ""
 
-            ds = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            ds = New lorreVel.DBDaten(AppGlobals.FDB)
             ds.HoleDaten(ResourceStrings.LookupString(44594) & _projectId.ToString & ResourceStrings.LookupString(44548), True, False)
             For Each r As DataRow In ds.Tabelle.Rows
                 ' Counts the date ranges written for this work, which mode 0 uses for the row
@@ -139,8 +139,8 @@ Partial Public Class clsBauzeitenExcel
 
                 End Select
                 oRange.Value = r(ResourceStrings.LookupString(9775))
-                Dim ds1 As AppGlobals2.DBDaten
-                ds1 = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim ds1 As lorreVel.DBDaten
+                ds1 = New lorreVel.DBDaten(AppGlobals.FDB)
                 Dim iJahr As Integer = CInt(r(ResourceStrings.LookupString(44659)).ToString)
                 ds1.HoleDaten(ResourceStrings.LookupString(44666) & r(ResourceStrings.LookupString(44659)).ToString, True, False)
                 For Each r1 As DataRow In ds1.Tabelle.Rows
@@ -197,7 +197,7 @@ Partial Public Class clsBauzeitenExcel
             ' The last row comes from _blockCount, not from the number of rows written above.
             _lastRow2 = _startRow + _blockCount - 1
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             bRetVal = False
         End Try
         FillSchedule = bRetVal

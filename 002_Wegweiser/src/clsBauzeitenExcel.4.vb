@@ -541,7 +541,7 @@ Partial Public Class clsBauzeitenExcel
                             If String.Equals(_entries(entryIndex).ItemType, ResourceStrings.LookupString(37564)) Then
                                 Dim link As ScheduleEntry
                                 Dim sourceId As Integer = _entries(entryIndex).ParentId
-                                Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
                                 ' The first query fills the outgoing links keyed by ParentId.
                                 ' The same DBDaten object is reused for the incoming links
                                 ' below.
@@ -736,7 +736,7 @@ Partial Public Class clsBauzeitenExcel
         Catch ex As Exception
             ' Any exception is logged and the result set to False. Sheets, copies and shapes
             ' created so far are left in place.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             ExportScheduleToExcel = False
         End Try
     End Function

@@ -1,7 +1,7 @@
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Core
 Imports Microsoft.Office.Interop.Excel
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class clsBauzeitenExcel
 

@@ -10,7 +10,7 @@ Partial Public Class clsBauzeitenExcel
     'Beginn der Blattteile
     Private _startRow As Integer = 10
     Private _marginRows As Integer = 3
-    Private _dataStore As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Private _dataStore As New lorreVel.DBDaten(AppGlobals.FDB)
 
     Private _richText As New RtfText
 
@@ -89,7 +89,7 @@ Partial Public Class clsBauzeitenExcel
             tt = tt.Trim
             result = tt
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return result
 
@@ -177,7 +177,7 @@ Partial Public Class clsBauzeitenExcel
             End Select
             result = lineCount
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return result
@@ -239,19 +239,19 @@ Partial Public Class clsBauzeitenExcel
             _errorCount = 0
             ' All six tables are loaded once here. Each section then filters them in memory with
             ' DataTable.Select, so no query runs inside the loops.
-            Dim phaseData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim phaseData As New lorreVel.DBDaten(AppGlobals.FDB)
             phaseData.HoleDaten(ResourceStrings.LookupString(39693), True, False)
-            Dim sectionData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim sectionData As New lorreVel.DBDaten(AppGlobals.FDB)
             sectionData.HoleDaten(ResourceStrings.LookupString(44594) & _projectId.ToString() & ResourceStrings.LookupString(44548), True, False)
-            Dim mainData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim mainData As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim mainSql As String = ResourceStrings.LookupString(39778) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(39061)
             mainData.HoleDaten(mainSql, True, False)
-            Dim extraData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim extraData As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim extraSql As String = ResourceStrings.LookupString(39039)
             extraData.HoleDaten(extraSql, True, False)
-            Dim mainDetailData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim mainDetailData As New lorreVel.DBDaten(AppGlobals.FDB)
             mainDetailData.HoleDaten(ResourceStrings.LookupString(39213) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(39252), True, False)
-            Dim extraDetailData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim extraDetailData As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim extraDetailSql As String = ResourceStrings.LookupString(40688)
             extraDetailData.HoleDaten(extraDetailSql, True, False)
 
@@ -560,7 +560,7 @@ Partial Public Class clsBauzeitenExcel
             Next
         Catch ex As Exception
             ' The exception is logged and the run ends with False. Later sections are not written.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             result = False
         End Try
         Return result

@@ -1,5 +1,5 @@
 Imports Microsoft.Office.Interop.Excel
-Imports AppGlobals2
+Imports lorreVel
 
 
 Partial Public Class clsBauzeitenExcel
@@ -53,7 +53,7 @@ Partial Public Class clsBauzeitenExcel
                 If artInfo.AnzahlZeilen > 0 Then
                     Dim artRow As DataRow = artInfo.Tabelle.Rows(0)
                     HilfsString = artRow.Item(ResourceStrings.LookupString(40212)).ToString
-                    HilfsString = IpvService.rgwTextNeueSystematik(HilfsString)
+                    HilfsString = clsIpv.rgwTextNeueSystematik(HilfsString)
                     ' When this flag is set, the raw text is used with the prefix and the
                     ' converted text is discarded.
                     If CBool(artRow.Item(ResourceStrings.LookupString(40220))) Then
@@ -123,7 +123,7 @@ Partial Public Class clsBauzeitenExcel
             ' and the row is still written.
             Try
                 For Each BemerkungsRow As DataRow In BemerkungRaus.Tabelle.Rows
-                    IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(BemerkungsRow.Item(ResourceStrings.LookupString(33315)).ToString), hilfstxt, istVormerkTermin, dgv, True, True)
+                    clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(BemerkungsRow.Item(ResourceStrings.LookupString(33315)).ToString), hilfstxt, istVormerkTermin, dgv, True, True)
                     art = hilfstxt
                     BemerkungHilfsstring = BemerkungHilfsstring & art & ResourceStrings.LookupString(10201)
                 Next

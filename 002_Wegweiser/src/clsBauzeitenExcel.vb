@@ -57,7 +57,7 @@ Partial Public Class clsBauzeitenExcel
             Dim BausteinKatalogTyp As AppGlobals.LogLevel = ExcelAuswahlpara
 
             ' A non-zero result aborts before any Excel instance is started.
-            If AppGlobals2.modShared.pfcChkMsOffice(ResourceStrings.LookupString(42733), True) <> 0 Then Exit Sub
+            If lorreVel.modShared.pfcChkMsOffice(ResourceStrings.LookupString(42733), True) <> 0 Then Exit Sub
 
             _excelApp = New Microsoft.Office.Interop.Excel.Application
             ' Screen updating stays off while cells are filled and is switched back on only after
@@ -271,7 +271,7 @@ Partial Public Class clsBauzeitenExcel
             AppActivate(_excelApp.Caption)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, AppGlobals2.modShared.pfcGetOfficeVersion(2), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, lorreVel.modShared.pfcGetOfficeVersion(2), "", False, ResourceStrings.LookupString(29313))
             ShowErrorAndReset()
 
         Finally
@@ -498,7 +498,7 @@ Partial Public Class clsBauzeitenExcel
             If ExcelNr = 14 Then ExcelVersion = ResourceStrings.LookupString(42042)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return ExcelVersion
     End Function
@@ -518,7 +518,7 @@ Partial Public Class clsBauzeitenExcel
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -557,7 +557,7 @@ Partial Public Class clsBauzeitenExcel
             _blockCount = AnzGewaehlt + AnzMassnahmen + AnzGefaehrungen
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             CalculateTotalsStandard = False
         End Try
     End Function
@@ -584,7 +584,7 @@ Partial Public Class clsBauzeitenExcel
             _blockCount = AnzGewaehlt + AnzMassnahmen + AnzGefaehrungen
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             CalculateTotalsNew = False
         End Try
     End Function

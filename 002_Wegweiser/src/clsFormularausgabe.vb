@@ -1,8 +1,8 @@
 Imports Basisklassen
 Imports Gefaehrdungsbeurteilung
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Core
 Imports System.Runtime.InteropServices.Marshal
@@ -61,11 +61,11 @@ Partial Public Class clsFormularausgabe
     Private Sub subFormularoeffnenunterDoc(ByVal info As Integer, ByVal getfile As FileInfo, Optional ByVal dirName As String = "", Optional ByVal index As Integer = 0, Optional ByRef Dateiname As String = "")
         Dim FileSave As String = Nothing
         Dim ausschluss As Integer = 0
-        Dim uaDaten As AppGlobals2.DBDaten
+        Dim uaDaten As lorreVel.DBDaten
         Dim Mitarbeiterauswahl As Integer
         Dim Untersuchungsauftrag As Integer
 
-        uaDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+        uaDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
         uaDaten.HoleDaten(ResourceStrings.LookupString(34318) & info, True, False)
 
         Select Case info
@@ -132,7 +132,7 @@ Partial Public Class clsFormularausgabe
                             Select Case Untersuchungsauftrag
 
                                 Case 1
-                                    FileSave = AppContext.MainContext.frmMain.MitarbeiterAuswählen(False)
+                                    FileSave = My.Forms.frmMain.MitarbeiterAuswählen(False)
 
                                 Case 6
                                     '   Standort
@@ -144,7 +144,7 @@ Partial Public Class clsFormularausgabe
 
                                 Case 8
                                     '   Standort und Mitarbeiter
-                                    FileSave = AppContext.MainContext.frmMain.MitarbeiterAuswählen(False)
+                                    FileSave = My.Forms.frmMain.MitarbeiterAuswählen(False)
                                     Dim itr As Boolean = Integer.TryParse(PrintHelpers.ShowSimpleSelection(AppGlobals.SelectedTabNames.Baustellen, True, False), ausschluss)
 
                             End Select
@@ -206,10 +206,10 @@ Partial Public Class clsFormularausgabe
     ''' <remarks></remarks>
     Private Sub CreateHyperlink(ByVal info As Integer, ByVal getfile As FileInfo, Optional ByVal dirName As String = "", Optional ByVal index As Integer = 0, Optional ByRef Dateiname As String = "")
 
-        Dim guDaten As AppGlobals2.DBDaten
+        Dim guDaten As lorreVel.DBDaten
         Dim wordapp As Word.Application
 
-        guDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+        guDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
         guDaten.HoleDaten(ResourceStrings.LookupString(34318) & info, True, False)
 
         wordapp = New Word.Application
@@ -435,14 +435,14 @@ Partial Public Class clsFormularausgabe
     Public Function setFirmenLogo(ByRef woAppAd As Word.Document, ByRef woApp As Word.Application, ByVal info As Integer) As Boolean
 
         Dim picBreite As Drawing.Rectangle
-        Dim uaDaten As AppGlobals2.DBDaten
+        Dim uaDaten As lorreVel.DBDaten
         Dim ergbol As Integer
 
         setFirmenLogo = False
 
         Try
 
-            uaDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            uaDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
             ergbol = 0
 
@@ -550,7 +550,7 @@ Partial Public Class clsFormularausgabe
 
         datVorhanden = True
 
-        Dim uaDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim uaDaten As New lorreVel.DBDaten(AppGlobals.FDB)
 
         Try
 
@@ -602,7 +602,7 @@ Partial Public Class clsFormularausgabe
     ''' <remarks></remarks>
     Public Function setAmsLogo(ByRef woApp As Word.Document, ByVal info As Integer) As Boolean
 
-        Dim uDaten As AppGlobals2.DBDaten
+        Dim uDaten As lorreVel.DBDaten
 
         setAmsLogo = False
 
@@ -632,7 +632,7 @@ Partial Public Class clsFormularausgabe
 
         Try
 
-            uDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            uDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
             uDaten.HoleDaten(ResourceStrings.LookupString(34318) & info, True, False)
 

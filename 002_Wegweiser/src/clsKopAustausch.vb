@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class clsKopAustausch
 
@@ -215,7 +215,7 @@ Public Class clsKopAustausch
     ''' </summary>
     Public Sub KopiereSigeClassic(ByVal QuellSigeID As Integer, ByVal name As String, ByVal QuellDB As DatenbankVerbindung, ByVal ZielDB As DatenbankVerbindung, ByVal bMitImport As Boolean, ByVal bVonAndererDB As Boolean, ByRef ZielSigeID As Integer, ByVal Sigetyp As Integer)
 
-        AppContext.MainContext.frmMain.Cursor = Cursors.WaitCursor
+        My.Forms.frmMain.Cursor = Cursors.WaitCursor
 
         Dim iKorr As Integer = 0
         Try
@@ -656,7 +656,7 @@ Public Class clsKopAustausch
         Finally
             ' Finally also runs after the Exit Sub at 189 and after errors handled above, so
             ' the cursor is restored on those paths too.
-            AppContext.MainContext.frmMain.Cursor = Cursors.Default
+            My.Forms.frmMain.Cursor = Cursors.Default
         End Try
 
     End Sub

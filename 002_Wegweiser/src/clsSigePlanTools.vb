@@ -1,9 +1,9 @@
 Imports System.IO
 Imports System.Text.RegularExpressions
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.modShared
-Imports AppGlobals2.DatabaseSession
+Imports lorreVel
+Imports lorreVel.clsJvErr
+Imports lorreVel.modShared
+Imports lorreVel.JVDB
 
 Public Class clsSigePlanTools
 

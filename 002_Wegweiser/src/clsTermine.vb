@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 ''' <summary>
 ''' Collects appointment entries of one category within a date range. The range is kept both as Date

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Security.Cryptography
-Imports AppGlobals2.clsJvErr
+Imports lorreVel.clsJvErr
 
 Public Class clsVerschl
   Public Shared Wandelstring As String = "Dieser Stringstring wird als Glarouste Basis zur Verschlüsselung von DBen verwendet"
@@ -231,7 +231,7 @@ Public Class clsVerschl
     If eingabe = "" Then Return ""
     TextVerschluesseln = ""
     Dim schlüssel As String
-    schlüssel = SettingsHolder.AppSettings.gUnserHashWort
+    schlüssel = My.Settings.gUnserHashWort
     Try
       Dim rc As Boolean = String.Equals(eingabe, "")
       If rc Then Return ""
@@ -272,7 +272,7 @@ Public Class clsVerschl
     If eingabe = "" Then Return ""
     TextEntschluesseln = ""
     Dim schlüssel As String
-    schlüssel = SettingsHolder.AppSettings.gUnserHashWort
+    schlüssel = My.Settings.gUnserHashWort
     Dim rc As Boolean = String.Equals(eingabe, "")
     If rc Then Exit Function
     Try
@@ -307,7 +307,7 @@ Public Class clsVerschl
     textVerschluesseln2 = ""
     'Quelle: Vorlage Newsletter
     Try
-      Dim Key As String = SettingsHolder.AppSettings.gUnserHashWort
+      Dim Key As String = My.Settings.gUnserHashWort
       Dim Bytes() As Byte = {&H12, &H34, &H56, &H78, &H90, &HAB, &HCD, &HEF}
       Try
         Dim DESIn() As Byte = System.Text.UTF8Encoding.UTF8.GetBytes(Microsoft.VisualBasic.Left(Key, 8))
@@ -333,7 +333,7 @@ Public Class clsVerschl
     textEntschluesseln2 = ""
     Dim Bytes() As Byte = {&H12, &H34, &H56, &H78, &H90, &HAB, &HCD, &HEF}
     Try
-      Dim Key As String = SettingsHolder.AppSettings.gUnserHashWort
+      Dim Key As String = My.Settings.gUnserHashWort
       Dim DESIn() As Byte = System.Text.UTF8Encoding.UTF8.GetBytes(Key.Substring(0, 8))
       Dim DESCrypt As New DESCryptoServiceProvider 'DES-Instanz
       Dim CryptoText() As Byte = Convert.FromBase64String(eingabe)

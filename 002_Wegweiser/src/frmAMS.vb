@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Public Class frmAMS
     ''' <summary>
     ''' Computed once when the object is built, before the designer sets the size, so later resizes
@@ -16,7 +16,7 @@ Public Class frmAMS
     Private Sub frmAMS_Load(ByVal sender As System.Object, _
                             ByVal e As System.EventArgs) Handles MyBase.Load
         Dim rtff As System.Drawing.Font
-        rtff = AppGlobals2.modShared.gFntStd
+        rtff = lorreVel.modShared.gFntStd
         ' This replaces the designer font at load. Controls with their own font, such as the
         ' internet buttons and the third group, keep theirs.
         Me.Font = rtff

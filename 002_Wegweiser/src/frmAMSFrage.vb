@@ -1,6 +1,6 @@
 #Region "Imports"
 
-Imports AppGlobals2.modShared
+Imports lorreVel.modShared
 
 #End Region
 

@@ -37,7 +37,7 @@ Public Class frmAmvMaZuordng
     Private Sub frmAmvMaZuordng_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Try
             With Me
-                .Font = AppGlobals2.modShared.gFntStd
+                .Font = lorreVel.modShared.gFntStd
                 ' Scales the top offset by UiScale. CShort rounds half to even, so at 1.25 the
                 ' value 62.5 becomes 62.
                 .offTop = CShort(50 * DatabaseUpdater.UiScale)
@@ -131,7 +131,7 @@ Public Class frmAmvMaZuordng
             NamesGrid.Focus()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub JvCboNavII1_IndexChanged()
@@ -187,14 +187,14 @@ Public Class frmAmvMaZuordng
             AmvAnzeigen()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub AmvAnzeigen()
         Try
-            Dim tmpDb As AppGlobals2.DBDaten
+            Dim tmpDb As lorreVel.DBDaten
             Dim sqlcmd As String
-            Dim dbAdrDaten As AppGlobals2.DBDaten
+            Dim dbAdrDaten As lorreVel.DBDaten
 
             'Verantwortliche(r) im Combo
             If JvCboNavII1.NavComboBox.SelectedItem Is Nothing Then
@@ -214,14 +214,14 @@ Public Class frmAmvMaZuordng
             End If
             ToolTip.SetToolTip(JvCboNavII1.NavComboBox, DirectCast(JvCboNavII1.NavComboBox.SelectedItem, clsJvGlobe.clsDtNavLst).Text)
 
-            tmpDb = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            tmpDb = New lorreVel.DBDaten(AppGlobals.FDB)
 
             ' Unbinding first lets the grid rebuild its columns from the new table.
             NamesGrid.DataSource = Nothing
 
             If varID <> Nothing Then
                 'füllen des gb datagridviews
-                dbAdrDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                dbAdrDaten = New lorreVel.DBDaten(AppGlobals.FDB)
                 sqlcmd = ResourceStrings.LookupString(102952)
 
                 ' CInt makes a non-numeric varID throw here instead of entering the SQL text.
@@ -268,17 +268,17 @@ Public Class frmAmvMaZuordng
                 ReportButton.Enabled = False
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Private Sub btn_MouseEnter(sender As Object, e As System.EventArgs) Handles ReportButton.MouseHover, CloseButton.MouseHover
         Dim btn As Button = CType(sender, Button)
-        btn.Image = AppGlobals2.modShared.btnPics.getBtnPic(btn.Image, True)
+        btn.Image = lorreVel.modShared.btnPics.getBtnPic(btn.Image, True)
     End Sub
     Private Sub btn_MouseLeave(sender As Object, e As System.EventArgs) Handles ReportButton.MouseLeave, CloseButton.MouseLeave
         Dim btn As Button = CType(sender, Button)
-        btn.Image = AppGlobals2.modShared.btnPics.getBtnPic(btn.Image, False)
+        btn.Image = lorreVel.modShared.btnPics.getBtnPic(btn.Image, False)
     End Sub
 
     ''' <summary>
@@ -303,9 +303,9 @@ Public Class frmAmvMaZuordng
             ' Vorsorge uses the form name as the help target, and the other mode adds "_Design".
             ' PhotoBox_Click makes the same split.
             If bVorsorge = True Then
-                AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+                lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
             Else
-                AppGlobals2.Hilfe.pdfNamedDest(Me.Name & "_Design", "")
+                lorreVel.Hilfe.pdfNamedDest(Me.Name & "_Design", "")
             End If
 
         ElseIf e.KeyCode = Keys.Delete Then
@@ -349,7 +349,7 @@ Public Class frmAmvMaZuordng
 
             ber.DesignMitTable(dslst, groupby, "", ResourceStrings.LookupString(29313))
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     ''' <summary>
@@ -403,7 +403,7 @@ Public Class frmAmvMaZuordng
             dts.Tables.Add(dtt)
             tobe.SchreibeBericht(dts, ResourceStrings.LookupString(103259), hshPara, True, True, False, "", "", False, Nothing, "", ResourceStrings.LookupString(29313), False)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -414,7 +414,7 @@ Public Class frmAmvMaZuordng
             InsertMitarbeiterClick()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
             FadeEffect.BeginFadeOut(Me)
         End Try
@@ -441,14 +441,14 @@ Public Class frmAmvMaZuordng
                 Exit Sub
             End If
 
-            Dim dba As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dba As New lorreVel.DBDaten(AppGlobals.FDB)
 
             ' This table is the template for new link rows. All of them are written in the single
             ' Speichern call after the loop.
             dba.HoleDaten(ResourceStrings.LookupString(102591), False, False)
 
             For i As Integer = 0 To selMitarbeiter.Count - 1
-                Dim dbd As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim dbd As New lorreVel.DBDaten(AppGlobals.FDB)
                 dbd.HoleDaten("SELECT Zuordnung.maverm_id " _
                                & "FROM Zuordnung " _
                                & "WHERE Zuordnung.mom_maverm_id = " & CInt(varID) & ResourceStrings.LookupString(102615) & CInt(selMitarbeiter(i)), True, False)
@@ -474,7 +474,7 @@ Public Class frmAmvMaZuordng
             dba.Speichern("", Nothing)
             AmvAnzeigen()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -484,13 +484,13 @@ Public Class frmAmvMaZuordng
     ''' </summary>
     Private Sub insertZuordnung(MaId As Integer, Empfaenger As Integer)
         Try
-            Dim dbMassnahme As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbMassnahme As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim dbMass_id As Integer
             Dim dbr As DataRow
 
             dbMassnahme.HoleDaten("SELECT MASSNAHME.mamaverm_id FROM Massnahme WHERE Massnahme.maverm_id = " & Empfaenger, True, False)
 
-            Dim dbMitarbeiter As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbMitarbeiter As New lorreVel.DBDaten(AppGlobals.FDB)
 
             'für jede MA_Verm_ID aus maverm
             For Each row As DataRow In dbMassnahme.Tabelle.Rows
@@ -507,7 +507,7 @@ Public Class frmAmvMaZuordng
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -515,7 +515,7 @@ Public Class frmAmvMaZuordng
         Try
             delzuordnung()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -532,7 +532,7 @@ Public Class frmAmvMaZuordng
         If bVorsorge = True Then
             vterm = ResourceStrings.LookupString(102845)
         End If
-        Dim frmAw As New AppGlobals2.SelectionForm
+        Dim frmAw As New lorreVel.frmAuswahl
         With frmAw
             .strHelp = Me.Name.ToString
             .Text = ResourceStrings.LookupString(102821)
@@ -567,7 +567,7 @@ Public Class frmAmvMaZuordng
                 'Zuordnung von einzelnen Mitarbeiter z.B. Amv_Maß nicht aufheben
                 'für  NO nur gewählte(r) Mitarbeiter dieses AMVs zuordnung löschen
                 If NamesGrid.SelectedRows.Count > 0 Then
-                    Dim dba As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dba As New lorreVel.DBDaten(AppGlobals.FDB)
                     Dim sqlcmd As String
                     sqlcmd = ResourceStrings.LookupString(104055) & CInt(varID) & ResourceStrings.LookupString(104016)
                     For i As Integer = 0 To NamesGrid.SelectedRows.Count - 1
@@ -585,7 +585,7 @@ Public Class frmAmvMaZuordng
                 'für  Yes nur gewählte(r) Mitarbeiter eines AMVs zuordnung aufheben
                 'Zuordnung von allen Mitarbeiter z.B. Amv_Maß  aufheben
                 'für  Yes nun loop durch alle Verantwortliche des AMVs
-                Dim dba As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim dba As New lorreVel.DBDaten(AppGlobals.FDB)
                 Dim sqlcmd As String
                 Dim intMaverId As Integer
                 sqlcmd = ResourceStrings.LookupString(104015) & CInt(varID) & ResourceStrings.LookupString(104016)
@@ -597,7 +597,7 @@ Public Class frmAmvMaZuordng
                     intMaverId = CInt(NamesGrid.SelectedRows.Item(i).Cells(ResourceStrings.LookupString(14053)).Value.ToString)
                     sqlcmd = sqlcmd & intMaverId & ResourceStrings.LookupString(19217)
                     'Zuordnung aller MA des gewählten Mitarbeiters
-                    Dim dbVerantw As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dbVerantw As New lorreVel.DBDaten(AppGlobals.FDB)
                     Dim sqlmaverm As String
                     sqlmaverm = ResourceStrings.LookupString(104360) & intMaverId & ResourceStrings.LookupString(104445) & CInt(varID)
                     dbVerantw.HoleDaten(sqlmaverm, True, False)
@@ -606,7 +606,7 @@ Public Class frmAmvMaZuordng
                     ' With no other links, liMaVerm stays empty, so every measure row of this area
                     ' passes the first test below.
                     If dbVerantw.AnzahlZeilen > 0 Then
-                        Dim dbAllAMVeMitarbeiter As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim dbAllAMVeMitarbeiter As New lorreVel.DBDaten(AppGlobals.FDB)
                         Dim sqlAllAMVeMitarbeiter As String
                         sqlAllAMVeMitarbeiter = ResourceStrings.LookupString(104431)
                         For Each rowVerant As DataRow In dbVerantw.Tabelle.Rows
@@ -623,11 +623,11 @@ Public Class frmAmvMaZuordng
 
                     End If
 
-                    Dim dbMassZuordnungMitarbeiter As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dbMassZuordnungMitarbeiter As New lorreVel.DBDaten(AppGlobals.FDB)
                     dbMassZuordnungMitarbeiter.HoleDaten(ResourceStrings.LookupString(104242) & CInt(varID), True, False)
 
-                    Dim dbMitarbeiterAMMassZuordnung As New AppGlobals2.DBDaten(AppGlobals.FDB)
-                    Dim dbOrph As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim dbMitarbeiterAMMassZuordnung As New lorreVel.DBDaten(AppGlobals.FDB)
+                    Dim dbOrph As New lorreVel.DBDaten(AppGlobals.FDB)
 
                     ' The flag keeps an empty id list from being trimmed and run as a delete.
                     Dim bolzurloeschen As Boolean = False
@@ -644,7 +644,7 @@ Public Class frmAmvMaZuordng
                             Dim sqlcmdMassid As String
                             sqlcmdMassid = ResourceStrings.LookupString(104263) & intMaverId & ResourceStrings.LookupString(14067) & CInt(rowMAssignment.Item(ResourceStrings.LookupString(14062)).ToString)
 
-                            Dim dbMassid As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                            Dim dbMassid As New lorreVel.DBDaten(AppGlobals.FDB)
                             dbMassid.HoleDaten(sqlcmdMassid, True, False)
                             If dbMassid.Tabelle.Rows.Count > 0 Then
                                 intMassid = CInt(dbMassid.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14056)).ToString)
@@ -677,7 +677,7 @@ Public Class frmAmvMaZuordng
             AmvAnzeigen()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -685,7 +685,7 @@ Public Class frmAmvMaZuordng
         Me.Close()
     End Sub
     Private Sub frmAmvMaZuordng_Film(sender As Object, e As EventArgs)
-        AppGlobals2.Hilfe.showFilm(Me.Name.ToString)
+        lorreVel.Hilfe.showFilm(Me.Name.ToString)
     End Sub
 
 #Region "DataGridView Methoden"
@@ -714,7 +714,7 @@ Public Class frmAmvMaZuordng
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub NamesGrid_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles NamesGrid.MouseDown
@@ -728,7 +728,7 @@ Public Class frmAmvMaZuordng
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -752,7 +752,7 @@ Public Class frmAmvMaZuordng
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 #End Region

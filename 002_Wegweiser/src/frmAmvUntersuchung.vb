@@ -21,7 +21,7 @@ Public Class frmAmvUntersuchung
     Private fft As Integer = 2
     Private prmst As DatabaseMaintenance.LockResult = DatabaseMaintenance.LockResult.AmpelGruen
     Private bolNachuntersuchung As Boolean = False
-    Private dba As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Private dba As New lorreVel.DBDaten(AppGlobals.FDB)
     ''' <summary>
     ''' The navigation index of the record on screen, used to roll back the combo when switching
     ''' records fails.
@@ -55,8 +55,8 @@ Public Class frmAmvUntersuchung
 
     Private Sub frmAmvUntersuchung_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Me.Font = AppGlobals2.modShared.gFntStd
-            Me.DetailLabel.Font = AppGlobals2.modShared.gFntStdBld
+            Me.Font = lorreVel.modShared.gFntStd
+            Me.DetailLabel.Font = lorreVel.modShared.gFntStdBld
             If bVorsorge Then
                 niveau = AppGlobals.GetAccessRight(Me.Name)
             Else
@@ -121,7 +121,7 @@ Public Class frmAmvUntersuchung
             Me.bolStatusinit = True
             ' The saved height already includes the offset added in FormClosing. The non-Vorsorge
             ' branch below shrinks it by iOffset again.
-            If SettingsHolder.AppSettings.frmAmvUntersuchungHgt <> 0 Then Me.Height = SettingsHolder.AppSettings.frmAmvUntersuchungHgt  'Faktor wird schon im Save eingerechnet
+            If My.Settings.frmAmvUntersuchungHgt <> 0 Then Me.Height = My.Settings.frmAmvUntersuchungHgt  'Faktor wird schon im Save eingerechnet
             If bVorsorge Then
                 If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name & "VS")
                 Me.Text = "Arbeitsmedizinisches Vorsorge Verzeichnis (AMV)"
@@ -235,24 +235,24 @@ Public Class frmAmvUntersuchung
 
             Me.Spellcheck.UserDictionary.FileName = DatabaseUpdater.ResultFilePath
             Me.Spellcheck.MainDictionary.FileName = System.Windows.Forms.Application.StartupPath & AppGlobals.rsnamMainDict
-            Me.Spellcheck.UserDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
-            Me.Spellcheck.MainDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
+            Me.Spellcheck.UserDictionary.Enabled = My.Settings.Rechtschreib
+            Me.Spellcheck.MainDictionary.Enabled = My.Settings.Rechtschreib
 
             DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(Me.Controls, True)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
         End Try
 
     End Sub
     Private Sub PrüfeFelder()
         If Me.DescriptionBox.Text = "" Then
-            Me.DescriptionBox.BackColor = AppGlobals2.modShared.colMndFld
+            Me.DescriptionBox.BackColor = lorreVel.modShared.colMndFld
         Else
             Me.DescriptionBox.BackColor = Color.White
         End If
 
         If Me.ShortDescriptionBox.Text = "" Then
-            Me.ShortDescriptionBox.BackColor = AppGlobals2.modShared.colMndFld
+            Me.ShortDescriptionBox.BackColor = lorreVel.modShared.colMndFld
         Else
             Me.ShortDescriptionBox.BackColor = Color.White
         End If
@@ -360,7 +360,7 @@ Public Class frmAmvUntersuchung
             Me.ActionButtonPanel.HasChanged = False
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
         Finally
             Me.bolStatusinit = False
         End Try
@@ -368,12 +368,12 @@ Public Class frmAmvUntersuchung
 
     Private Sub btnHerzmed_MouseHover(ByVal sender As Object, ByVal e As EventArgs) Handles DocumentsButton.MouseHover, ReportButton.MouseHover
         Dim btn As Button = CType(sender, Button)
-        btn.Image = AppGlobals2.modShared.btnPics.getBtnPic(btn.Image, True)
+        btn.Image = lorreVel.modShared.btnPics.getBtnPic(btn.Image, True)
     End Sub
 
     Private Sub btnHerzmed_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles DocumentsButton.MouseLeave, ReportButton.MouseLeave
         Dim btn As Button = CType(sender, Button)
-        btn.Image = AppGlobals2.modShared.btnPics.getBtnPic(btn.Image, False)
+        btn.Image = lorreVel.modShared.btnPics.getBtnPic(btn.Image, False)
     End Sub
 
     ''' <summary>
@@ -385,7 +385,7 @@ Public Class frmAmvUntersuchung
         Try
             Dim wert As Boolean
             ' NamemitSonderzeichen returns True when the name is rejected.
-            wert = AppGlobals2.modShared.NamemitSonderzeichen(Me.DescriptionBox, False, True)
+            wert = lorreVel.modShared.NamemitSonderzeichen(Me.DescriptionBox, False, True)
 
             If wert Then
                 bolOK = False
@@ -426,7 +426,7 @@ Public Class frmAmvUntersuchung
                 strSQL = strSQL + " AND " + AppGlobals.clAmvUntersId + AppGlobals.dbuNot + ObjID
             End If
 
-            Dim NewDba As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim NewDba As New lorreVel.DBDaten(AppGlobals.FDB)
 
             If ObjID = Nothing Or AMVBez_Old <> ShortDescriptionBox.Text Then
                 NewDba.HoleDaten(strSQL, True, False)
@@ -493,7 +493,7 @@ Public Class frmAmvUntersuchung
 
                 dba.Tabelle.Rows(0)(AppGlobals.clZustand) = DatabaseUpdater.Zustand.geplant
                 dba.Tabelle.Rows(0)(AppGlobals.clAngelegt) = Now
-                dba.Tabelle.Rows(0)(AppGlobals.clUser) = AppGlobals2.modShared.getUserName()
+                dba.Tabelle.Rows(0)(AppGlobals.clUser) = lorreVel.modShared.getUserName()
             End If
 
             ' The type radio buttons are written after the bound controls. If none is checked, the
@@ -535,7 +535,7 @@ Public Class frmAmvUntersuchung
             Me.ActionButtonPanel.HasChanged = False
             bolOK = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
             bolOK = False
         End Try
     End Sub
@@ -573,17 +573,17 @@ Public Class frmAmvUntersuchung
         ' The stored height is always the full Vorsorge-mode height. A non-Vorsorge form that is
         ' 484 high with an offset of 80 is saved as 564, and Load then subtracts the offset again.
         If Not bVorsorge Then iHoehe = iHoehe + iOffset
-        SettingsHolder.AppSettings.frmAmvUntersuchungHgt = iHoehe
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmAmvUntersuchungHgt = iHoehe
+        My.Settings.Save()
         Application.DoEvents()
     End Sub
 
     Private Sub frmAmvUntersuchung_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then
             If bVorsorge Then
-                AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+                lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
             Else
-                AppGlobals2.Hilfe.pdfNamedDest(Me.Name & "_Untergrand", "")
+                lorreVel.Hilfe.pdfNamedDest(Me.Name & "_Untergrand", "")
             End If
             e.Handled = True
             Exit Sub
@@ -602,7 +602,7 @@ Public Class frmAmvUntersuchung
         End If
     End Sub
     Private Sub btnFilm_Click(sender As Object, e As EventArgs)
-        AppGlobals2.Hilfe.showFilm(Me.Name.ToString)
+        lorreVel.Hilfe.showFilm(Me.Name.ToString)
 
     End Sub
 
@@ -640,7 +640,7 @@ Public Class frmAmvUntersuchung
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
         End Try
 
     End Sub
@@ -832,7 +832,7 @@ Public Class frmAmvUntersuchung
             dts.Tables.Clear()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
         End Try
 
     End Sub
@@ -917,7 +917,7 @@ Public Class frmAmvUntersuchung
 
             UpdateForm()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
         End Try
     End Sub
 
@@ -982,7 +982,7 @@ Public Class frmAmvUntersuchung
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
             bErgebnis = False
         End Try
         Return bErgebnis
@@ -1066,11 +1066,11 @@ Public Class frmAmvUntersuchung
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As EventArgs)
-        AppGlobals2.IpvService.startIpv(AppGlobals.vtfLLK1, False)
+        lorreVel.clsIpv.startIpv(AppGlobals.vtfLLK1, False)
     End Sub
 
     Private Sub LinkLabel3_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles SecondLink.LinkClicked
-        AppGlobals2.IpvService.startIpv(AppGlobals.vtfLLK1, False)
+        lorreVel.clsIpv.startIpv(AppGlobals.vtfLLK1, False)
     End Sub
     Private Sub LinkLabel5_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles FirstLink.LinkClicked
         Try
@@ -1081,7 +1081,7 @@ Public Class frmAmvUntersuchung
     End Sub
 
     Private Sub LinkLabel4_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles WorkMedicineLink.LinkClicked
-        AppGlobals2.IpvService.startIpv(AppGlobals.AMVVorsorgeAngebot, False)
+        lorreVel.clsIpv.startIpv(AppGlobals.AMVVorsorgeAngebot, False)
     End Sub
 
     Private Sub frmMitarbeiter_Shown(sender As Object, e As EventArgs) Handles Me.Shown
@@ -1124,7 +1124,7 @@ Public Class frmAmvUntersuchung
     Private Sub Kontexmenü_click(sender As Object, e As EventArgs)
         Dim ctm As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
 
-        If AppGlobals2.modShared.KontextmenüBehandlung(Me.frmhatfokus, ctm.Text) Then
+        If lorreVel.modShared.KontextmenüBehandlung(Me.frmhatfokus, ctm.Text) Then
             Me.bKontextMenu = True
         End If
 
@@ -1140,7 +1140,7 @@ Public Class frmAmvUntersuchung
             Dim a() As System.Windows.Forms.Control = Me.Controls.Find(frmName, True)
 
             Dim txt As TextBox = CType(a(0), TextBox)
-            AppGlobals2.modShared.KontextmenüBehandlung(txt, e.ClickedItem.Text)
+            lorreVel.modShared.KontextmenüBehandlung(txt, e.ClickedItem.Text)
         End If
 
         bKontextMenu = False
@@ -1157,8 +1157,8 @@ Public Class frmAmvUntersuchung
     Private Sub FülleSO()
 
         Try
-            Dim arztDBa As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim betriebDBa As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim arztDBa As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim betriebDBa As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim bolTyp As Boolean = (ObjID = Nothing)
             Dim iID As Integer
 
@@ -1255,7 +1255,7 @@ Public Class frmAmvUntersuchung
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
         End Try
 
 
@@ -1322,7 +1322,7 @@ Public Class frmAmvUntersuchung
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
         End Try
     End Sub
 
@@ -1368,15 +1368,15 @@ Public Class frmAmvUntersuchung
         Dim iPos As Integer
 
         If bVorsorgeTyp Then
-            strDaten = SettingsHolder.AppSettings.frmStammdatenVorsorge
+            strDaten = My.Settings.frmStammdatenVorsorge
         Else
-            strDaten = SettingsHolder.AppSettings.frmStammdatenEignungsuntersuchung
+            strDaten = My.Settings.frmStammdatenEignungsuntersuchung
         End If
 
         ' A stored setting shorter than five characters counts as absent, and the data is read
         ' from the database instead.
         If strDaten.Length < 5 Then
-            Dim dbDaten As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim dbDaten As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             If bVorsorgeTyp Then
                 dbDaten.HoleDaten(AppGlobals.dbStammdatenVorsorge, True, False)
             Else
@@ -1423,7 +1423,7 @@ Public Class frmAmvUntersuchung
             frm.ShowDialog()
             FadeEffect.BeginFadeOut(Me)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, AppGlobals.ErrText)
         End Try
     End Sub
 
@@ -1461,7 +1461,7 @@ Public Class frmAmvUntersuchung
     ''' The first element is the button caption and the second is its tooltip.
     ''' </summary>
     Private Sub DokBtnTextSetzen()
-        Dim arrText() As String = AppGlobals2.modShared.getDokBtnText(AppGlobals.FDB, AppGlobals.tbMitarbeiter, CInt(ObjID))
+        Dim arrText() As String = lorreVel.modShared.getDokBtnText(AppGlobals.FDB, AppGlobals.tbMitarbeiter, CInt(ObjID))
         Me.DocumentsButton.Text = arrText(0)
         Me.HintProvider.SetToolTip(Me.DocumentsButton, arrText(1))
     End Sub

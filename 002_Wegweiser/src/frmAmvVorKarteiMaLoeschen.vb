@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmAmvVorKarteiMaLoeschen
    Dim yFrmDicke As Short = 30 * DatabaseUpdater.UiScale
@@ -99,7 +99,7 @@ Public Class frmAmvVorKarteiMaLoeschen
    End Sub
 
    Private Sub lLblArbMedVV_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles ArbMedLinkLabel.LinkClicked
-      IpvService.startIpv("https://www.arbeitsmedizinische-vorsorge.de/", False)
+      clsIpv.startIpv("https://www.arbeitsmedizinische-vorsorge.de/", False)
    End Sub
 
    Private Sub ChkDrucken_CheckStateChanged(sender As Object, e As EventArgs) Handles PrintCheckBox.CheckStateChanged

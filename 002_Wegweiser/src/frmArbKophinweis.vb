@@ -1,6 +1,6 @@
 Option Explicit On
 Option Infer Off
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmArbKophinweis
     Public txtTitle As String = ""
@@ -66,7 +66,7 @@ Public Class frmArbKophinweis
     Private Sub frmArbKophinweis_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If txtThema = "Systemzeichnung" Then
             If DontShowAgainCheckBox.Checked Then
-                SettingsHolder.AppSettings.showGStfHinweis = False
+                My.Settings.showGStfHinweis = False
             End If
         End If
     End Sub

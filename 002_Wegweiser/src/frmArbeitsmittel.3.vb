@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 Imports System.Data.OleDb
 Imports vb = Microsoft.VisualBasic
-Imports wwg = AppGlobals2.clsJvErr
+Imports wwg = lorreVel.clsJvErr
 
 Partial Public Class frmArbeitsmittel
     Inherits Form
@@ -122,7 +122,7 @@ Partial Public Class frmArbeitsmittel
             Dim rptGB As New clsBerichteKreieren
             Dim Infotext As String
 
-            Dim DbEreignisse As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DbEreignisse As New lorreVel.DBDaten(AppGlobals.FDB)
             Infotext = ResourceStrings.LookupString(151799) + ObjID.ToString
             DbEreignisse.HoleDaten(Infotext, True)
             ' The added columns are filled below with the same form values in every event row, so
@@ -245,7 +245,7 @@ Partial Public Class frmArbeitsmittel
                 MsgBox(ResourceStrings.LookupString(153720), MsgBoxStyle.Information, ResourceStrings.LookupString(15202))
                 ThirdInputBox.Focus()
                 Exit Function
-            ElseIf AppGlobals2.modShared.NamemitSonderzeichen(ThirdInputBox, False, True) Then
+            ElseIf lorreVel.modShared.NamemitSonderzeichen(ThirdInputBox, False, True) Then
                 Exit Function
             ElseIf ObjID Is Nothing Then
                 If DocumentTools.ConfirmExistingRecord(ResourceStrings.LookupString(80345), ResourceStrings.LookupString(77981), ThirdInputBox.Text, ResourceStrings.LookupString(154044), "") = False _
@@ -278,7 +278,7 @@ Partial Public Class frmArbeitsmittel
                 ' numeric.
                 Dim neuDSId As Integer = MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49221)).ToString
                 If Not String.Equals(AssignmentList, "") Then
-                    Dim DbZwVerknAM As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim DbZwVerknAM As New lorreVel.DBDaten(AppGlobals.FDB)
                     DbZwVerknAM.HoleDaten(ResourceStrings.LookupString(154026), True)
                     ' Each separated entry in AssignmentList becomes one link row to the new
                     ' record. For example, three entries add three rows sharing neuDSId.
@@ -324,7 +324,7 @@ Partial Public Class frmArbeitsmittel
 
             ' The stamp needs a second save because the row has only just been inserted.
             MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14400)) = Now
-            MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14774)) = AppGlobals2.modShared.getUserName()
+            MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14774)) = lorreVel.modShared.getUserName()
             MainData.Speichern()
 
 idGesetzt:
@@ -540,9 +540,9 @@ idGesetzt:
             End If
             ' Position and height are stored on every close attempt, including one that is
             ' cancelled below.
-            SettingsHolder.AppSettings.frmArbeitsmittel = Location
-            SettingsHolder.AppSettings.frmArbeitsmittelHgt = Height
-            SettingsHolder.AppSettings.Save()
+            My.Settings.frmArbeitsmittel = Location
+            My.Settings.frmArbeitsmittelHgt = Height
+            My.Settings.Save()
             ' CloseNachricht returning False keeps the form open.
             If Not SecondaryButtonGroup.CloseNachricht() Then e.Cancel = True Else e.Cancel = False
             If Not ObjID = Nothing Then DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(158591), ResourceStrings.LookupString(61675), ObjID)
@@ -560,7 +560,7 @@ idGesetzt:
 
     Private Sub ShowHelpOnKeyDown(sender As Object, e As KeyEventArgs)
         If e.KeyCode = Keys.F1 Then
-            AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
         End If
     End Sub
 
@@ -569,7 +569,7 @@ idGesetzt:
     End Sub
 
     Private Sub ShowFilmClick(sender As Object, e As EventArgs)
-        AppGlobals2.Hilfe.showFilm(Me.Name.ToString)
+        lorreVel.Hilfe.showFilm(Me.Name.ToString)
     End Sub
 
 #Region "Verlassen"
@@ -588,8 +588,8 @@ idGesetzt:
         End If
         ' The day's equipment reminders are reloaded so the daily display reflects this record's
         ' changes.
-        DatabaseUpdater.ReminderScheduler.TagesTermineholen(DatabaseUpdater.ReminderScheduler.DicTAMPruefH, DatabaseUpdater.ReminderScheduler.AnzahlTAMPruefH, SettingsHolder.AppSettings.TagesAbmAnfang, False, SettingsHolder.AppSettings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
-        If SettingsHolder.AppSettings.Tagesanzeige Then DatabaseUpdater.ReminderScheduler.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.ReminderScheduler.TagesTermineholen(DatabaseUpdater.ReminderScheduler.DicTAMPruefH, DatabaseUpdater.ReminderScheduler.AnzahlTAMPruefH, My.Settings.TagesAbmAnfang, False, My.Settings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
+        If My.Settings.Tagesanzeige Then DatabaseUpdater.ReminderScheduler.gTgsTrmAnzeigeSetzen()
         ' Set before Close so a caller using ShowDialog receives OK.
         Me.DialogResult = DialogResult.OK
         Me.Close()

@@ -74,7 +74,7 @@ Partial Public Class frmArbeitsmittel
 
                     If MsgBox(ResourceStrings.LookupString(154842) + arbm_name + ResourceStrings.LookupString(154674),
                          MsgBoxStyle.YesNo, ResourceStrings.LookupString(154662)) = vbYes Then
-                        Dim oDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim oDB As New lorreVel.DBDaten(AppGlobals.FDB)
                         oDB.pfcSqlCmd(ResourceStrings.LookupString(154631) + CInt(Me.lowerGrid.SelectedRows(i).Cells(ResourceStrings.LookupString(227)).Value).ToString, False)
                     Else
                         ' Answering No stops the whole run. Rows confirmed before it are already
@@ -88,7 +88,7 @@ Partial Public Class frmArbeitsmittel
                 Call LoadToolList()
                 Call pLabels()
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         Else
             MsgBox(ResourceStrings.LookupString(154227), 64, ResourceStrings.LookupString(50757))
@@ -129,7 +129,7 @@ Partial Public Class frmArbeitsmittel
             'merken um diese beim Entpacken wieder zu aktivieren
             SortDirection = lowerGrid.Columns(g.ColumnIndex).HeaderCell.SortGlyphDirection
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -157,7 +157,7 @@ Partial Public Class frmArbeitsmittel
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -244,7 +244,7 @@ Partial Public Class frmArbeitsmittel
             ' Übergabe der eigentlichen Daten zur Druckgenerierung
             Call csb.SchreibeBericht(ds, ResourceStrings.LookupString(155070), da, False, True, False, "", "", False, Nothing, "", ResourceStrings.LookupString(29313), False)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -286,11 +286,11 @@ Partial Public Class frmArbeitsmittel
     Private Sub ChangeFont(ByVal e As Object, ByVal g As EventArgs)
         Dim fd As New FontDialog
         If fd.ShowDialog = Windows.Forms.DialogResult.OK Then
-            AppGlobals2.modShared.gFntStd = fd.Font
+            lorreVel.modShared.gFntStd = fd.Font
         End If
         ' This is applied even on Cancel, so the form always takes the shared font. Other forms
         ' that read gFntStd see the same font.
-        Me.Font = AppGlobals2.modShared.gFntStd
+        Me.Font = lorreVel.modShared.gFntStd
         Call DatabaseUpdater.ControlHighlighter.ApplyFont(Me.Controls)
         ' For example, Arial at 9.75 shows "Arial", the separator, then 9.75 with the current
         ' culture's decimal sign.
@@ -361,7 +361,7 @@ Partial Public Class frmArbeitsmittel
     Private Sub RefreshDocumentButton()
         ' This uses the same category key as the drop handler. Element 0 is the button text and
         ' element 1 the tooltip.
-        Dim tstr1() As String = AppGlobals2.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(80345), CInt(Me.ObjID))
+        Dim tstr1() As String = lorreVel.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(80345), CInt(Me.ObjID))
         Me.backButton.Text = tstr1(0)
         HelpToolTip.SetToolTip(Me.backButton, tstr1(1))
     End Sub

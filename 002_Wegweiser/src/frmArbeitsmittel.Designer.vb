@@ -99,12 +99,12 @@ Partial Class frmArbeitsmittel
     Private BackgroundOffsetY As Integer
     Private OwnerName As String
     Private _flagCode As Integer
-    Private MainData As AppGlobals2.DBDaten
-    Private SecondaryData As AppGlobals2.DBDaten
-    Private _dbLoaded As AppGlobals2.DBDaten
-    Private ListData As AppGlobals2.DBDaten
-    Private DocumentData As AppGlobals2.DBDaten
-    Private DocumentData2 As AppGlobals2.DBDaten
+    Private MainData As lorreVel.DBDaten
+    Private SecondaryData As lorreVel.DBDaten
+    Private _dbLoaded As lorreVel.DBDaten
+    Private ListData As lorreVel.DBDaten
+    Private DocumentData As lorreVel.DBDaten
+    Private DocumentData2 As lorreVel.DBDaten
     Public VerantPersID As Integer
     Private ActiveTextBox As TextBox
     Private ContextMenuChanged As Boolean

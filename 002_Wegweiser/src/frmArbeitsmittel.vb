@@ -293,7 +293,7 @@ Partial Public Class frmArbeitsmittel
     Private Sub ParseToolEntries(ByRef eintraege As Dictionary(Of Integer, PrintOptions))
         Dim summeBreite As Integer
         Dim einstellung As String = ""
-        einstellung = SettingsHolder.AppSettings.frmStammdatenArbeitsmittel
+        einstellung = My.Settings.frmStammdatenArbeitsmittel
         ' Settings shorter than 5 characters count as unset and are read from the first row of the
         ' secondary database instead. That result must have a row, because Rows(0) is read
         ' unchecked and this method has no Try.

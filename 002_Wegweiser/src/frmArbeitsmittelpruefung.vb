@@ -1,8 +1,8 @@
 Imports System.ComponentModel
 Imports C1.Win.C1SpellChecker
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
 
 ''' <summary>
 ''' Dialog for one inspection type. An ObjID of Nothing or "" means a new record. intZähler is the
@@ -42,8 +42,8 @@ Public Class frmArbeitsmittelpruefung
             SpellCheck.UserDictionary.FileName = DatabaseUpdater.ResultFilePath
             SpellCheck.MainDictionary.FileName = Application.StartupPath & vbe_MainDictionary
 
-            SpellCheck.UserDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
-            SpellCheck.MainDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
+            SpellCheck.UserDictionary.Enabled = My.Settings.Rechtschreib
+            SpellCheck.MainDictionary.Enabled = My.Settings.Rechtschreib
 
             ' A level of 0 closes the form at once. Below 2 the form is opened read-only (see
             ' further down).
@@ -83,8 +83,8 @@ Public Class frmArbeitsmittelpruefung
             JvCboNavII1.Visible = DatabaseUpdater.bolDBNav
             TitleLabel.Visible = Not DatabaseUpdater.bolDBNav
 
-            Me.Location = SettingsHolder.AppSettings.frmArbeitsmittelpruefung
-            Me.Height = SettingsHolder.AppSettings.frmArbeitsmittelueberpruerfungHgt
+            Me.Location = My.Settings.frmArbeitsmittelpruefung
+            Me.Height = My.Settings.frmArbeitsmittelueberpruerfungHgt
             If Not DatabaseUpdater.CheckFormPosition(Me, "") Then Me.CenterToParent()
 
             DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
@@ -491,9 +491,9 @@ Public Class frmArbeitsmittelpruefung
     Private Sub form_Closing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Position and height are stored before CloseNachricht, so they are saved even when
         ' closing is cancelled.
-        SettingsHolder.AppSettings.frmArbeitsmittelpruefung = Me.Location
-        SettingsHolder.AppSettings.frmArbeitsmittelueberpruerfungHgt = Me.Height
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmArbeitsmittelpruefung = Me.Location
+        My.Settings.frmArbeitsmittelueberpruerfungHgt = Me.Height
+        My.Settings.Save()
         If ButtonBar.CloseNachricht() = False Then
             e.Cancel = True
         End If

@@ -27,8 +27,8 @@ Partial Class frmBalkenZeitauswahl
         OkButton = New System.Windows.Forms.Button()
         CancelButton = New System.Windows.Forms.Button()
         PeriodLabel = New System.Windows.Forms.Label()
-        EndDatePicker = New AppGlobals2.jvDatum()
-        StartDatePicker = New AppGlobals2.jvDatum()
+        EndDatePicker = New lorreVel.jvDatum()
+        StartDatePicker = New lorreVel.jvDatum()
         SuspendLayout()
         ' 
         ' StartDateLabel
@@ -143,6 +143,6 @@ Partial Class frmBalkenZeitauswahl
     Friend WithEvents OkButton As Button
     Friend Shadows WithEvents CancelButton As Button
     Friend WithEvents PeriodLabel As Label
-    Friend WithEvents EndDatePicker As AppGlobals2.jvDatum
-    Friend WithEvents StartDatePicker As AppGlobals2.jvDatum
+    Friend WithEvents EndDatePicker As lorreVel.jvDatum
+    Friend WithEvents StartDatePicker As lorreVel.jvDatum
 End Class

@@ -1,7 +1,7 @@
 Option Explicit On
 
-Imports AppGlobals2
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.modShared
 
 Public Class frmBalkenZeitauswahl
 

@@ -59,8 +59,8 @@ Partial Class frmBaustelle
         Me.ContentPanel = New System.Windows.Forms.Panel()
         Me.DetailLabel = New System.Windows.Forms.Label()
         Me.SiteComboBox = New System.Windows.Forms.ComboBox()
-        Me.EndDatePicker = New AppGlobals2.jvDatum()
-        Me.StartDatePicker = New AppGlobals2.jvDatum()
+        Me.EndDatePicker = New lorreVel.jvDatum()
+        Me.StartDatePicker = New lorreVel.jvDatum()
         Me.JvCboNavII1 = New jvCboNavII()
         Me.TitleLabel = New TitleLabelControl()
         Me.ButtonPanelControl = New jvZweiButtons()
@@ -562,7 +562,7 @@ Partial Class frmBaustelle
     Friend WithEvents SiteComboBox As System.Windows.Forms.ComboBox
     Public WithEvents JvCboNavII1 As jvCboNavII
     Friend WithEvents FrontPhotoBox As System.Windows.Forms.PictureBox
-    Friend WithEvents EndDatePicker As AppGlobals2.jvDatum
-    Friend WithEvents StartDatePicker As AppGlobals2.jvDatum
+    Friend WithEvents EndDatePicker As lorreVel.jvDatum
+    Friend WithEvents StartDatePicker As lorreVel.jvDatum
     Friend WithEvents CameraPhotoBox As System.Windows.Forms.PictureBox
 End Class

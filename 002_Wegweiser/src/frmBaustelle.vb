@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 
-Imports AppGlobals2
+Imports lorreVel
 Imports c = Basisklassen.clsKonstanten
 
 Public Class frmBaustelle
@@ -8,13 +8,13 @@ Public Class frmBaustelle
     Public ObjAction As Integer
     Public OERecht As Integer = 2
     Private _gespeichert As Boolean = True
-    Private _bckColOffset As Int16 = CShort(50.0F * AppContext2.UiScale)
+    Private _bckColOffset As Int16 = CShort(50.0F * DatabaseUpdater.UiScale)
     Private _bckColBreite As Int16 = CShort(Me.Width / 3)
     Private _daten As DBDaten
     Public _accessLevel As Integer = 2
     Private _navIndex As Integer
     Private _bearbeitungsRecht As Integer = 2
-    Private _sperrStatus As Codes.LockResult = Codes.LockResult.OK
+    Private _sperrStatus As DatabaseMaintenance.LockResult = DatabaseMaintenance.LockResult.OK
 
     Private _wirdGeladen As Boolean = False
 
@@ -35,55 +35,55 @@ Public Class frmBaustelle
 
             ' The effective access level is the lower of the checked level and OERecht, e.g.
             ' checked 3 and OERecht 2 give 2.
-            _accessLevel = ConnectionSettings.CheckAccessAndClose(Controls, Me, ObjID)
+            _accessLevel = AppGlobals.CheckAccessAndClose(Controls, Me, ObjID)
             If OERecht < _accessLevel Then _accessLevel = OERecht
 
             ' Only an existing record is locked. A new record (ObjID Nothing) has nothing to lock
             ' until Speichern has stored it.
             If ObjID <> Nothing Then
-                If Not Codes.HasExistingLock("tblBaustelle", c.vbSpl.TblBaustelle, ObjID) Then
+                If Not DatabaseMaintenance.HasExistingLock("tblBaustelle", c.vbSpl.TblBaustelle, ObjID) Then
                     MsgBox("Das Objekt steht nicht zur verfügung!", MsgBoxStyle.Information, "Objektanzeige")
                     Me.Close()
                     Exit Sub
                 End If
                 ' CANCLE closes the form. RO keeps it open but sets _bearbeitungsRecht to 1, which
                 ' UpdateForm turns into disabled controls.
-                _sperrStatus = Codes.AcquireRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, CInt(ObjID), "Baustelle", _accessLevel, True)
+                _sperrStatus = DatabaseMaintenance.AcquireRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, CInt(ObjID), "Baustelle", _accessLevel, True)
                 Select Case _sperrStatus
-                    Case Codes.LockResult.CANCLE
+                    Case DatabaseMaintenance.LockResult.CANCLE
                         Me.Close()
                         Exit Sub
-                    Case Codes.LockResult.RO
+                    Case DatabaseMaintenance.LockResult.RO
                         _bearbeitungsRecht = 1
                 End Select
             End If
             ' An access level below 2 means read-only, whatever the lock returned.
             If _accessLevel < 2 Then _bearbeitungsRecht = 1
 
-            _daten = New DBDaten(ConnectionSettings.FDB)
-            If AppContext2.DebugMode Then AppContext2.IncrementEntryCount(Me.Name)
+            _daten = New DBDaten(AppGlobals.FDB)
+            If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
 
-            JvCboNavII1.Visible = AppContext2.ShowNavigation
-            TitleLabel.Visible = Not AppContext2.ShowNavigation
+            JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+            TitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
 
-            If Not AppContext2.RestoreFormLocation(Me, "") Then Me.CenterToParent()
+            If Not DatabaseUpdater.RestoreFormLocation(Me, "") Then Me.CenterToParent()
 
-            DesignButton.Visible = AppContext2.SkipRegistryCheck
+            DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
 
             ' The panel thumbnail is 94 percent of the scaled offset. With ScaledOffsetX 120 it is
             ' 120 / 100 * 94 = 112.8, which CShort rounds to 113.
-            Dim intPicPanW As Int16 = CShort(AppContext2.ScaledOffsetX / 100 * 94)
-            Dim intPicPanH As Int16 = CShort(AppContext2.ScaledOffsetY / 100 * 94)
+            Dim intPicPanW As Int16 = CShort(DatabaseUpdater.ScaledOffsetX / 100 * 94)
+            Dim intPicPanH As Int16 = CShort(DatabaseUpdater.ScaledOffsetY / 100 * 94)
             Me.Icon = My.Resources.Icon_Baustelle
-            ContentPanel.BackgroundImage = My.Resources.Logo.GetThumbnailImage(intPicPanW, intPicPanH, ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
-            DocumentsButton.Image = My.Resources.DordnerMitUnterordner.GetThumbnailImage(AppContext2.ThumbnailSize, AppContext2.ThumbnailSize, ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
+            ContentPanel.BackgroundImage = My.Resources.Logo.GetThumbnailImage(intPicPanW, intPicPanH, AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            DocumentsButton.Image = My.Resources.DordnerMitUnterordner.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             ' The resource name is kept on the thumbnail, which the hover handlers hand to
             ' btnPics.getBtnPic.
             DocumentsButton.Image.Tag = "DordnerMitUnterordner"
-            MasterDataButton.Image = My.Resources.Personal_h2.GetThumbnailImage(AppContext2.ThumbnailSize, AppContext2.ThumbnailSize, ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
+            MasterDataButton.Image = My.Resources.Personal_h2.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             MasterDataButton.Image.Tag = "Personal_h2"
 
-            CameraPhotoBox.Visible = AppContext2.CameraEnabled
+            CameraPhotoBox.Visible = DatabaseUpdater.CameraEnabled
             ToolTipHelper.SetToolTip(CameraPhotoBox, "Bild in diesen Datensatz ablegen")
 
             AddHandler ButtonPanelControl.SchliessenClick, AddressOf Me.Schliessen
@@ -95,13 +95,13 @@ Public Class frmBaustelle
             ' The two pickers are paired through AnderesDatum, each pointing at the other. Davor
             ' is True only on the start picker.
             StartDatePicker.Davor = True
-            StartDatePicker.jvFormat = AppContext2.GetShortDatePattern()
+            StartDatePicker.jvFormat = DatabaseUpdater.GetShortDatePattern()
             StartDatePicker.AnderesDatum = EndDatePicker
 
             AddHandler EndDatePicker.Tastendruck, AddressOf clsDokZtEinAbtl_TastendruckPassiert
             AddHandler EndDatePicker.DatumSchliessen, AddressOf clsDokZtEinAbtl_DatumSchliesenEnde
             EndDatePicker.Davor = False
-            EndDatePicker.jvFormat = AppContext2.GetShortDatePattern()
+            EndDatePicker.jvFormat = DatabaseUpdater.GetShortDatePattern()
             EndDatePicker.AnderesDatum = StartDatePicker
 
             AddHandler JvCboNavII1.indexChanged, AddressOf JvCboNavII1_indexChanged
@@ -110,7 +110,7 @@ Public Class frmBaustelle
             Me.AcceptButton = ButtonPanelControl.SaveButton
             Me.CancelButton = ButtonPanelControl.CloseButton
 
-            Dim dbtTbl As New DBDaten(ConnectionSettings.SecondaryConnection)
+            Dim dbtTbl As New DBDaten(AppGlobals.SecondaryConnection)
             dbtTbl.HoleDaten(c.vpaCmb.ProjSeldarioH2.Schema, True, False)
 
             For Each zr As DataRow In dbtTbl.Tabelle.Rows
@@ -121,7 +121,7 @@ Public Class frmBaustelle
             ' _daten.Tabelle.
             UpdateForm()
 
-            AppContext2.ApplyMaxLengths(_daten.Tabelle, Me.Controls)
+            DatabaseUpdater.ApplyMaxLengths(_daten.Tabelle, Me.Controls)
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, c.vbForm)
         Finally
@@ -149,7 +149,7 @@ Public Class frmBaustelle
                 ' adds the new row to this table and then reads Rows(0).
                 _daten.HoleDaten("Select * from tblBaustelle Where ID = 0", True, False)
                 Me.Text = "frmBaustelle"
-                AppContext2.ClearControls(Me.Controls)
+                DatabaseUpdater.ClearControls(Me.Controls)
                 TypeBox.Text = "x"
             Else
                 _wirdGeladen = True 'Bei der Aktualisierung eines Datensatzes, darf der Haken nicht gesetzt werden.
@@ -159,7 +159,7 @@ Public Class frmBaustelle
                 Me.Text = "frmBaustelle"
 
                 ' A missing record fails here on Rows(0). The Catch block reports it.
-                AppContext2.LoadControlsFromRow(_daten.Tabelle.Rows(0), Me.Controls)
+                DatabaseUpdater.LoadControlsFromRow(_daten.Tabelle.Rows(0), Me.Controls)
                 SiteComboBox.Text = Trim(_daten.Tabelle.Rows(0).Item("Bezeichnung").ToString)
 
                 Dim strDatumfelder As String = _daten.Tabelle.Rows(0).Item("bstBegin").ToString
@@ -167,7 +167,7 @@ Public Class frmBaustelle
                 ' empty column leaves the picker blank.
                 If strDatumfelder <> Nothing Then
                     StartDatePicker.Datum.Format = DateTimePickerFormat.Short
-                    StartDatePicker.Datum.CustomFormat = AppContext2.GetShortDatePattern()
+                    StartDatePicker.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
                     StartDatePicker.Datum.Value = CDate(strDatumfelder)
                 Else
                     StartDatePicker.Datum.Format = DateTimePickerFormat.Custom
@@ -179,7 +179,7 @@ Public Class frmBaustelle
                 Dim strDatumfeldeEnde As String = _daten.Tabelle.Rows(0).Item("bstEnde").ToString
                 If strDatumfeldeEnde <> Nothing Then
                     EndDatePicker.Datum.Format = DateTimePickerFormat.Short
-                    EndDatePicker.Datum.CustomFormat = AppContext2.GetShortDatePattern()
+                    EndDatePicker.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
                     EndDatePicker.Datum.Value = CDate(strDatumfeldeEnde)
                 Else
                     EndDatePicker.Datum.Format = DateTimePickerFormat.Custom
@@ -201,13 +201,13 @@ Public Class frmBaustelle
             ToolTipHelper.SetToolTip(JvCboNavII1.NavComboBox, CType(JvCboNavII1.NavComboBox.SelectedItem, clsJvGlobe.clsDtNavLst).Text)
 
             If ObjID <> Nothing Then
-                If AppContext2.ReadOnlyIds.Contains(CInt(ObjID)) Then _bearbeitungsRecht = 1
+                If DatabaseUpdater.ReadOnlyIds.Contains(CInt(ObjID)) Then _bearbeitungsRecht = 1
             End If
             ' For a new record CInt(ObjID) is 0, so this checks ReadOnlyIds for 0.
-            If _bearbeitungsRecht < 2 Or AppContext2.ReadOnlyIds.Contains(CInt(ObjID)) Then
-                ConnectionSettings.SetControlsEnabled(Me.Controls, False)
+            If _bearbeitungsRecht < 2 Or DatabaseUpdater.ReadOnlyIds.Contains(CInt(ObjID)) Then
+                AppGlobals.SetControlsEnabled(Me.Controls, False)
             Else
-                ConnectionSettings.SetControlsEnabled(Me.Controls, True)
+                AppGlobals.SetControlsEnabled(Me.Controls, True)
             End If
 
             ' Clearing HasChanged here keeps freshly loaded values from counting as edits.
@@ -232,7 +232,7 @@ Public Class frmBaustelle
     ''' </summary>
     Private Sub JvCboNavII1_indexChanged()
         Try
-            Dim eTrans As Codes.LockResult
+            Dim eTrans As DatabaseMaintenance.LockResult
             Dim bolAbbr As Boolean
             Dim intVrhgID As Integer
 
@@ -262,13 +262,13 @@ Public Class frmBaustelle
             ' Choosing the record already shown does nothing.
             If intVrhgID = CInt(ObjID) Then Exit Sub
 
-            If Not Codes.HasExistingLock("tblBaustelle", c.vbSpl.TblBaustelle, ObjID) Then
+            If Not DatabaseMaintenance.HasExistingLock("tblBaustelle", c.vbSpl.TblBaustelle, ObjID) Then
                 MsgBox("Das Objekt steht nicht zur verfügung!", MsgBoxStyle.Information, "Objektanzeige")
                 bolAbbr = True
                 Exit Sub
             End If
-            eTrans = Codes.AcquireRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, CInt(ObjID), "Baustelle", _accessLevel, True)
-            If eTrans = Codes.LockResult.CANCLE Then bolAbbr = True
+            eTrans = DatabaseMaintenance.AcquireRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, CInt(ObjID), "Baustelle", _accessLevel, True)
+            If eTrans = DatabaseMaintenance.LockResult.CANCLE Then bolAbbr = True
             If bolAbbr = True Then
                 ' If the new lock was refused, ObjID and the combo go back to the previous record,
                 ' which is still locked.
@@ -277,7 +277,7 @@ Public Class frmBaustelle
                 Exit Sub
             End If
             Select Case eTrans
-                Case Codes.LockResult.RO
+                Case DatabaseMaintenance.LockResult.RO
                     _bearbeitungsRecht = 1
                 Case Else
                     ' Without a read-only lock, the edit right becomes the full access level.
@@ -285,7 +285,7 @@ Public Class frmBaustelle
             End Select
             ' The old lock is released only after the new one is held, so an aborted switch keeps
             ' the current record locked.
-            Codes.ClearRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, intVrhgID.ToString)
+            DatabaseMaintenance.ClearRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, intVrhgID.ToString)
 
             UpdateForm()
         Catch ex As Exception
@@ -364,19 +364,19 @@ Public Class frmBaustelle
         End If
 
         ' Rows(0) is either the loaded record or the row just added for a new record.
-        AppContext2.SaveControlsToRow(_daten.Tabelle.Rows(0), Me.Controls)
+        DatabaseUpdater.SaveControlsToRow(_daten.Tabelle.Rows(0), Me.Controls)
         _daten.Speichern(Me.Name, Nothing)
         If ObjID = Nothing Then
             ' The first column of Rows(0) must hold the new key after _daten.Speichern. The record
             ' is then locked like one opened from a list, so closing the form releases it.
             ObjID = _daten.Tabelle.Rows(0).Item(0).ToString
-            _sperrStatus = Codes.AcquireRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, CInt(ObjID), "Baustelle", _accessLevel, True)
+            _sperrStatus = DatabaseMaintenance.AcquireRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, CInt(ObjID), "Baustelle", _accessLevel, True)
         End If
         DocumentsButton.Enabled = True
         ButtonPanelControl.HasChanged = False
 
         ' Updates the node name in the main form.
-        AppContext.MainContext.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), SiteNameBox.Text)
+        My.Forms.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), SiteNameBox.Text)
         _gespeichert = True
     End Sub
 
@@ -393,7 +393,7 @@ Public Class frmBaustelle
             If _gespeichert = False Then Exit Sub
         End If
         Dim strDoku As String
-        strDoku = Codes.GetNodeStatus(CInt(ObjID), 2)
+        strDoku = DatabaseMaintenance.GetNodeStatus(CInt(ObjID), 2)
 
         Dim frmHandl As New frmDokuVerwaltung
         With frmHandl
@@ -401,13 +401,13 @@ Public Class frmBaustelle
             .ExtNr = ObjID
             .Aufruftext = "Speicherort Baustellen, Baustelle: " & strDoku & "."
 
-            ModalGuard.BeginFadeIn(Me, False)
+            FadeEffect.BeginFadeIn(Me, False)
 
             ' Passes the edit right, so the document form is read-only whenever this form is.
             frmHandl.PrmSt = _bearbeitungsRecht
 
             .ShowDialog()
-            ModalGuard.BeginFadeOut(Me)
+            FadeEffect.BeginFadeOut(Me)
         End With
     End Sub
 
@@ -464,35 +464,35 @@ Public Class frmBaustelle
     End Sub
 
     Private Sub txtBstName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SiteDetailBox.Validating
-        AppContext2.ValidateField(SiteDetailBox)
+        DatabaseUpdater.ValidateField(SiteDetailBox)
     End Sub
 
     Private Sub txtBstPLZ_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SitePostalCodeBox.Validating
-        AppContext2.ValidateField(SitePostalCodeBox)
+        DatabaseUpdater.ValidateField(SitePostalCodeBox)
     End Sub
 
     Private Sub txtBstStrasse_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SiteStreetBox.Validating
-        AppContext2.ValidateField(SiteStreetBox)
+        DatabaseUpdater.ValidateField(SiteStreetBox)
     End Sub
 
     Private Sub txtBauherrPLZ_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OwnerPostalCodeBox.Validating
-        AppContext2.ValidateField(OwnerPostalCodeBox)
+        DatabaseUpdater.ValidateField(OwnerPostalCodeBox)
     End Sub
 
     Private Sub txtBaustelle_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SiteNameBox.Validating
-        AppContext2.ValidateField(SiteNameBox)
+        DatabaseUpdater.ValidateField(SiteNameBox)
     End Sub
 
     Private Sub txtBstOrt_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SiteCityBox.Validating
-        AppContext2.ValidateField(SiteCityBox)
+        DatabaseUpdater.ValidateField(SiteCityBox)
     End Sub
 
     Private Sub txtBauherrStrasse_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OwnerCityBox.Validating
-        AppContext2.ValidateField(OwnerCityBox)
+        DatabaseUpdater.ValidateField(OwnerCityBox)
     End Sub
 
     Private Sub txtBauherrOrt_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OwnerStreetBox.Validating
-        AppContext2.ValidateField(OwnerStreetBox)
+        DatabaseUpdater.ValidateField(OwnerStreetBox)
     End Sub
 
     ''' <summary>
@@ -509,7 +509,7 @@ Public Class frmBaustelle
     End Sub
 
     Private Sub txtPrBauherr_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OwnerNameBox.Validating
-        AppContext2.ValidateField(OwnerNameBox)
+        DatabaseUpdater.ValidateField(OwnerNameBox)
     End Sub
 
     Private Sub FormularSchliessen()
@@ -525,8 +525,8 @@ Public Class frmBaustelle
         If Not _gespeichert Then Exit Sub
 
         'Infos für die nötigen Termine
-        AppContext2.TagesTermine.TagesTermineholen(AppContext2.TagesTermine.DicTBaustellenH, AppContext2.TagesTermine.AnzahlTBaustellenH, AppState.AppSettings.TagesSeldarioAnfang, AppState.AppSettings.TagesSeldarioEnde, AppState.AppSettings.TagesSeldarioVoraus, TerminArt.Baustelle)
-        If AppState.AppSettings.Tagesanzeige Then AppContext2.TagesTermine.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTBaustellenH, DatabaseUpdater.TagesTermine.AnzahlTBaustellenH, My.Settings.TagesSeldarioAnfang, My.Settings.TagesSeldarioEnde, My.Settings.TagesSeldarioVoraus, TerminArt.Baustelle)
+        If My.Settings.Tagesanzeige Then DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
 
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
@@ -534,8 +534,8 @@ Public Class frmBaustelle
 
     Private Sub clsPersonalDaten_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The location is stored on every close attempt, including one that is cancelled.
-        AppState.AppSettings.frmBaustelle = Me.Location
-        AppState.AppSettings.Save()
+        My.Settings.frmBaustelle = Me.Location
+        My.Settings.Save()
         If Not ButtonPanelControl.CloseNachricht Then
             e.Cancel = True
         Else
@@ -544,15 +544,15 @@ Public Class frmBaustelle
 
         'Löschen des Sperreintrages aus der Tabelle tblBelegung
         If ObjID <> Nothing Then
-            Call Codes.ClearRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, ObjID)
+            Call DatabaseMaintenance.ClearRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, ObjID)
         End If
 
         ' A False SelectionOnClose suppresses the selection dialog for this one close only and is
         ' then set back to True.
-        If AppContext2.SelectionOnClose Then
-            AppContext2.ShowSelectionDialog(Me.Name)
+        If DatabaseUpdater.SelectionOnClose Then
+            DatabaseUpdater.ShowSelectionDialog(Me.Name)
         Else
-            AppContext2.SelectionOnClose = True
+            DatabaseUpdater.SelectionOnClose = True
         End If
 
         Application.DoEvents()
@@ -611,14 +611,14 @@ Public Class frmBaustelle
             ' The Catch block reports a clash.
             Dim dolListeAnfuegen As New Hashtable()
             Dim strTest As String = ""
-            dolListeAnfuegen.Add("Benutzer", Codes.ReadSettingValue())
+            dolListeAnfuegen.Add("Benutzer", DatabaseMaintenance.ReadSettingValue())
             dolListeAnfuegen.Add("Bereich", "Baustelle")
             Dim strDatumAufn As String
             ' The date is formatted with the current culture's short date pattern.
             strDatumAufn = Now.Date.ToShortDateString
 
             dolListeAnfuegen.Add(prDatAufn, strDatumAufn)
-            dolListeAnfuegen.Add(c.vbSpl.jvNam, Codes.ReadSettingValue())
+            dolListeAnfuegen.Add(c.vbSpl.jvNam, DatabaseMaintenance.ReadSettingValue())
             dolListeAnfuegen.Add(prConNm, SiteNameBox.Text)
             dolListeAnfuegen.Add(prBstBtrb, SiteComboBox.Text)
             dolListeAnfuegen.Add(prBstPrBrhr, SiteDetailBox.Text)
@@ -653,7 +653,7 @@ Public Class frmBaustelle
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles FrontPhotoBox.Click
-        AppContext2.OpenDesigner(Me.Name)
+        DatabaseUpdater.OpenDesigner(Me.Name)
     End Sub
 
     Private Sub picCam_Click(sender As Object, e As EventArgs) Handles CameraPhotoBox.Click
@@ -713,7 +713,7 @@ Public Class frmBaustelle
     Private Sub ButtonsBaulenHeber()
         ' For a new record CInt(ObjID) is 0. Index 0 of the result is the button text and index 1
         ' its tooltip.
-        Dim lpbtntext() As String = getDokBtnText(ConnectionSettings.FDB, "tblBaustelle", CInt(ObjID))
+        Dim lpbtntext() As String = getDokBtnText(AppGlobals.FDB, "tblBaustelle", CInt(ObjID))
         DocumentsButton.Text = lpbtntext(0)
         ToolTipHelper.SetToolTip(DocumentsButton, lpbtntext(1))
     End Sub

@@ -503,34 +503,34 @@ Public Class frmBedarf
                     ht.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(50049))
                     ht.Add(ResourceStrings.LookupString(50172), ResourceStrings.LookupString(12573))
                     titel = ResourceStrings.LookupString(50146)
-                    strRPT = SettingsHolder.AppSettings.frmBedarfQuali
+                    strRPT = My.Settings.frmBedarfQuali
                 Case AppGlobals.SelectedTabNames.UnterwNachweis
                     ht.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(50134))
                     ht.Add(ResourceStrings.LookupString(50172), ResourceStrings.LookupString(12655))
                     titel = ResourceStrings.LookupString(50146)
-                    strRPT = SettingsHolder.AppSettings.frmBedarfUnterw
+                    strRPT = My.Settings.frmBedarfUnterw
                 Case AppGlobals.SelectedTabNames.AMVUntersuchung
                     ht.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(50114))
                     ht.Add(ResourceStrings.LookupString(50172), ResourceStrings.LookupString(12610))
                     titel = ResourceStrings.LookupString(50146)
-                    strRPT = SettingsHolder.AppSettings.frmBedarfVorsorge
+                    strRPT = My.Settings.frmBedarfVorsorge
                 Case AppGlobals.SelectedTabNames.Eignungsuntersuchung
                     ht.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(49971))
                     ht.Add(ResourceStrings.LookupString(50172), ResourceStrings.LookupString(12617))
                     titel = ResourceStrings.LookupString(50146)
-                    strRPT = SettingsHolder.AppSettings.frmBedarfEignung
+                    strRPT = My.Settings.frmBedarfEignung
                 Case AppGlobals.SelectedTabNames.Arbeitsmittel2
                     ht.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(49943))
                     ht.Add(ResourceStrings.LookupString(50172), ResourceStrings.LookupString(3022))
                     ht.Add(ResourceStrings.LookupString(49930), ResourceStrings.LookupString(29313))
                     titel = ResourceStrings.LookupString(50047)
-                    strRPT = SettingsHolder.AppSettings.frmBedarfArbeit
+                    strRPT = My.Settings.frmBedarfArbeit
                 Case AppGlobals.SelectedTabNames.PSA
                     ht.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(50019))
                     ht.Add(ResourceStrings.LookupString(50172), ResourceStrings.LookupString(15605))
                     ht.Add(ResourceStrings.LookupString(49930), ResourceStrings.LookupString(29313))
                     titel = ResourceStrings.LookupString(50015)
-                    strRPT = SettingsHolder.AppSettings.frmBedarfPsa
+                    strRPT = My.Settings.frmBedarfPsa
             End Select
 
             ' Shorter than five characters counts as no layout stored in the settings, so the
@@ -832,18 +832,18 @@ Public Class frmBedarf
         End Select
 
         Try
-            AppContext.MainContext.frmMain.SaveDialog.DefaultExt = ResourceStrings.LookupString(50907)
-            AppContext.MainContext.frmMain.SaveDialog.AddExtension = True
+            My.Forms.frmMain.SaveDialog.DefaultExt = ResourceStrings.LookupString(50907)
+            My.Forms.frmMain.SaveDialog.AddExtension = True
             ' Only this second DefaultExt assignment takes effect.
-            AppContext.MainContext.frmMain.SaveDialog.DefaultExt = ResourceStrings.LookupString(50887)
-            AppContext.MainContext.frmMain.SaveDialog.FileName = Date.Today.ToShortDateString & str3
-            AppContext.MainContext.frmMain.SaveDialog.Filter = ResourceStrings.LookupString(50882)
-            AppContext.MainContext.frmMain.SaveDialog.Title = ResourceStrings.LookupString(50746)
-            AppContext.MainContext.frmMain.SaveDialog.InitialDirectory = DatabaseUpdater.BackupFolderPath
+            My.Forms.frmMain.SaveDialog.DefaultExt = ResourceStrings.LookupString(50887)
+            My.Forms.frmMain.SaveDialog.FileName = Date.Today.ToShortDateString & str3
+            My.Forms.frmMain.SaveDialog.Filter = ResourceStrings.LookupString(50882)
+            My.Forms.frmMain.SaveDialog.Title = ResourceStrings.LookupString(50746)
+            My.Forms.frmMain.SaveDialog.InitialDirectory = DatabaseUpdater.BackupFolderPath
             'Ausgabe an FileDialog-Click Ereignis
-            If AppContext.MainContext.frmMain.SaveDialog.ShowDialog(Me) = DialogResult.OK Then
+            If My.Forms.frmMain.SaveDialog.ShowDialog(Me) = DialogResult.OK Then
                 'Wenn Datei  gefunden, löschen
-                strFile = AppContext.MainContext.frmMain.SaveDialog.FileName
+                strFile = My.Forms.frmMain.SaveDialog.FileName
                 ' The existing file is deleted first, so opening the writer in append mode still
                 ' yields a fresh file.
                 If AppGlobals.FileExists(strFile) Then Kill(strFile)

@@ -11,7 +11,7 @@ Public Class frmDatenAustausch
     ''' </summary>
     Public progType As String = ""
     Private actSelectedCmbProgTeil As Integer
-    Private dbVerb As AppGlobals2.DatenbankVerbindung
+    Private dbVerb As lorreVel.DatenbankVerbindung
     Private isAdmin As Boolean
 
 #Region "Form Events"
@@ -23,7 +23,7 @@ Public Class frmDatenAustausch
 
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         '  Hintergrund für Form einstellen
-        AppGlobals2.modShared.sbBckCol(Me, e, fw, fh, 0, 0)
+        lorreVel.modShared.sbBckCol(Me, e, fw, fh, 0, 0)
     End Sub
 
 #End Region  'Form Events 
@@ -35,7 +35,7 @@ Public Class frmDatenAustausch
     Private Sub frmDatenAustausch_Load(sender As Object, e As EventArgs) Handles Me.Load
         With Me
 
-            .Font = AppGlobals2.modShared.gFntStd()
+            .Font = lorreVel.modShared.gFntStd()
 
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
 
@@ -52,7 +52,7 @@ Public Class frmDatenAustausch
             Me.ImportButton.Image.Tag = ResourceStrings.LookupString(29829)
 
             .HeaderTitle.ForeColor = AppGlobals.ButtonColor
-            .HeaderTitle.Font = AppGlobals2.modShared.gFntTtl2
+            .HeaderTitle.Font = lorreVel.modShared.gFntTtl2
 
             .CameraIcon.Visible = DatabaseUpdater.ShowFilmButtons
             .ToolTips.SetToolTip(Me.CameraIcon, ResourceStrings.LookupString(53087))
@@ -63,12 +63,12 @@ Public Class frmDatenAustausch
                 Me.ProgTypeCombo.Items.Add(ResourceStrings.LookupString(43860))
                 Me.ProgTypeCombo.Items.Add(ResourceStrings.LookupString(80238))
                 'SiGe-Box nur zeigen, wenn in Grundeinstellungen eingeschaltet
-                If SettingsHolder.AppSettings.showSiGeCl Then
+                If My.Settings.showSiGeCl Then
                     Me.ProgTypeCombo.Items.Add(ResourceStrings.LookupString(218886))
                 End If
                 Me.ProgTypeCombo.Items.Add(ResourceStrings.LookupString(132793))
                 'SiGe-Alt-Box nur zeigen, wenn in Grundeinstellungen eingeschaltet
-                If SettingsHolder.AppSettings.showSiGeAl Then
+                If My.Settings.showSiGeAl Then
                     Me.ProgTypeCombo.Items.Add(ResourceStrings.LookupString(218997))
                 End If
                 Me.ProgTypeCombo.Items.Add(ResourceStrings.LookupString(218976))
@@ -102,12 +102,12 @@ Public Class frmDatenAustausch
     ''' </summary>
     Private Sub btnImport_MouseHover(sender As Object, e As EventArgs) Handles ImportButton.MouseHover, CloseButton.MouseHover
         Dim tempBtn As Button = DirectCast(sender, Button)
-        tempBtn.Image = AppGlobals2.modShared.btnPics.getBtnPic(tempBtn.Image, True)
+        tempBtn.Image = lorreVel.modShared.btnPics.getBtnPic(tempBtn.Image, True)
     End Sub
 
     Private Sub btnImport_MouseLeave(sender As Object, e As EventArgs) Handles ImportButton.MouseLeave, CloseButton.MouseLeave
         Dim tempBtn As Button = DirectCast(sender, Button)
-        tempBtn.Image = AppGlobals2.modShared.btnPics.getBtnPic(tempBtn.Image, False)
+        tempBtn.Image = lorreVel.modShared.btnPics.getBtnPic(tempBtn.Image, False)
 
     End Sub
 
@@ -142,7 +142,7 @@ Public Class frmDatenAustausch
             End If
 
             If this_DBVerbinden(Me.SourcePathBox.Text, dbVerb) Then
-                Dim DBDat As New AppGlobals2.DBDaten(dbVerb)
+                Dim DBDat As New lorreVel.DBDaten(dbVerb)
                 DBDat.HoleDaten(ResourceStrings.LookupString(218251), True, False)
                 If DBDat.AnzahlZeilen > 0 Then
                     dummy2 = DBDat.Tabelle
@@ -155,10 +155,10 @@ Public Class frmDatenAustausch
                             ' with major 7, both "7.3" and "72.0" pass. On a mismatch the message
                             ' is shown and the new connection is closed again, so the panels below
                             ' stay disabled.
-                            If tempStr.StartsWith(CStr(AppContext.AppInfo.Info.Version.Major)) Then
+                            If tempStr.StartsWith(CStr(My.Application.Info.Version.Major)) Then
                                 isOK = True
                             Else
-                                MsgBox(ResourceStrings.LookupString(218341) & tempStr & ResourceStrings.LookupString(218166) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(218127), MsgBoxStyle.Information, ResourceStrings.LookupString(218526))
+                                MsgBox(ResourceStrings.LookupString(218341) & tempStr & ResourceStrings.LookupString(218166) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(218127), MsgBoxStyle.Information, ResourceStrings.LookupString(218526))
                                 If dbVerb.IstVerbunden Then dbVerb.Trennen()
                             End If
                         End If
@@ -195,7 +195,7 @@ Public Class frmDatenAustausch
     ''' the field. The result is True only when the connection ends in the Open state. In that case
     ''' the program-part list is rebuilt from the user's rights.
     ''' </summary>
-    Private Function this_DBVerbinden(ByVal src As String, ByRef dbVerb As AppGlobals2.DatenbankVerbindung) As Boolean
+    Private Function this_DBVerbinden(ByVal src As String, ByRef dbVerb As lorreVel.DatenbankVerbindung) As Boolean
         Dim rv As Boolean = False
         Dim IsOk As Boolean = False
 
@@ -208,11 +208,11 @@ Public Class frmDatenAustausch
                 End If
                 IsOk = True
 
-                dbVerb = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(36317))
+                dbVerb = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(36317))
                 dbVerb.Verbinden(src, ResourceStrings.LookupString(177854), False, True, True)
                 System.Threading.Thread.Sleep(500)
             Else
-                dbVerb = New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+                dbVerb = New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
                 dbVerb.Verbinden(src, "", False, True, True)
             End If
 
@@ -223,7 +223,7 @@ Public Class frmDatenAustausch
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return rv
@@ -245,14 +245,14 @@ Public Class frmDatenAustausch
             If Me.isAdmin Then
                 showFaelle = True
                 showSiGe = True
-                If SettingsHolder.AppSettings.showSiGeCl Then showAMshow = True
+                If My.Settings.showSiGeCl Then showAMshow = True
                 ShowPsa = True
-                If SettingsHolder.AppSettings.showSiGeAl Then showAlt = True
+                If My.Settings.showSiGeAl Then showAlt = True
                 showSonder = True
             Else
                 Dim KundID As Integer
                 Dim AdmID As Integer
-                Dim DBDat As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+                Dim DBDat As New lorreVel.DBDaten(AppGlobals.DataConnection)
                 'Kunden-ID bestimmen
                 DBDat.HoleDaten(ResourceStrings.LookupString(218508) & Me.SourcePathBox.Text.Replace("'", "''") & ResourceStrings.LookupString(22239), True, False)
                 ' The customer and administrator IDs come from the first row found for this source
@@ -263,18 +263,18 @@ Public Class frmDatenAustausch
 
                 ' Full rights go to user 1, the database's own administrator, a server
                 ' administrator, or one of four fixed source names.
-                If AppGlobals2.DatabaseSession.gSQLAktUserID = 1 Or AdmID = AppGlobals2.DatabaseSession.gSQLAktUserID Or AppGlobals2.DatabaseSession.gAktUserIsSrvAdm Or Me.SourcePathBox.Text = ResourceStrings.LookupString(218586) Or Me.SourcePathBox.Text = ResourceStrings.LookupString(218563) Or Me.SourcePathBox.Text = ResourceStrings.LookupString(218572) Or Me.SourcePathBox.Text = ResourceStrings.LookupString(218421) Then
+                If lorreVel.JVDB.gSQLAktUserID = 1 Or AdmID = lorreVel.JVDB.gSQLAktUserID Or lorreVel.JVDB.gAktUserIsSrvAdm Or Me.SourcePathBox.Text = ResourceStrings.LookupString(218586) Or Me.SourcePathBox.Text = ResourceStrings.LookupString(218563) Or Me.SourcePathBox.Text = ResourceStrings.LookupString(218572) Or Me.SourcePathBox.Text = ResourceStrings.LookupString(218421) Then
                     showFaelle = True
                     showSiGe = True
-                    If SettingsHolder.AppSettings.showSiGeCl Then showAMshow = True
-                    If SettingsHolder.AppSettings.showSiGeAl Then showAlt = True
+                    If My.Settings.showSiGeCl Then showAMshow = True
+                    If My.Settings.showSiGeAl Then showAlt = True
                     showSonder = True
                 Else
                     showFaelle = userCheckPrivate(KundID, ResourceStrings.LookupString(31934))
                     showSiGe = userCheckPrivate(KundID, ResourceStrings.LookupString(81815))
-                    If SettingsHolder.AppSettings.showSiGeCl Then showAMshow = userCheckPrivate(KundID, ResourceStrings.LookupString(25388))
+                    If My.Settings.showSiGeCl Then showAMshow = userCheckPrivate(KundID, ResourceStrings.LookupString(25388))
                     ShowPsa = userCheckPrivate(KundID, ResourceStrings.LookupString(26747))
-                    If SettingsHolder.AppSettings.showSiGeAl Then showAlt = userCheckPrivate(KundID, ResourceStrings.LookupString(25396))
+                    If My.Settings.showSiGeAl Then showAlt = userCheckPrivate(KundID, ResourceStrings.LookupString(25396))
                     showSonder = userCheckPrivate(KundID, ResourceStrings.LookupString(81918))
                 End If
             End If
@@ -311,7 +311,7 @@ Public Class frmDatenAustausch
             End If
 
         Catch Ex As Exception
-            AppGlobals2.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     ''' <summary>
@@ -327,13 +327,13 @@ Public Class frmDatenAustausch
             rv = False
 
             '** server admin has access to all databases
-            If AppGlobals2.DatabaseSession.gSQLAktUserID = 1 Or AppGlobals2.DatabaseSession.gAktUserIsSrvAdm Then Return True
+            If lorreVel.JVDB.gSQLAktUserID = 1 Or lorreVel.JVDB.gAktUserIsSrvAdm Then Return True
 
-            Dim DBDat As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+            Dim DBDat As New lorreVel.DBDaten(AppGlobals.DataConnection)
             Dim hatRecht As Boolean = False
-            If Me.SourcePathBox.Text = ResourceStrings.LookupString(18190) & CStr(AppContext.AppInfo.Info.Version.Major) Then hatRecht = True
+            If Me.SourcePathBox.Text = ResourceStrings.LookupString(18190) & CStr(My.Application.Info.Version.Major) Then hatRecht = True
 
-            DBDat.HoleDaten(ResourceStrings.LookupString(218430) & CStr(KundenID) & ResourceStrings.LookupString(218392) & CStr(AppGlobals2.DatabaseSession.gSQLAktUserID) & ResourceStrings.LookupString(218378), True, False)
+            DBDat.HoleDaten(ResourceStrings.LookupString(218430) & CStr(KundenID) & ResourceStrings.LookupString(218392) & CStr(lorreVel.JVDB.gSQLAktUserID) & ResourceStrings.LookupString(218378), True, False)
             If DBDat.AnzahlZeilen > 0 Then
                 ' The count field is converted with CDbl. An empty or null value throws, and the
                 ' method then returns False.
@@ -341,22 +341,22 @@ Public Class frmDatenAustausch
                     hatRecht = True
                 End If
             End If
-            DBDat.HoleDaten(ResourceStrings.LookupString(218465) & CStr(KundenID) & ResourceStrings.LookupString(218443) & CStr(AppGlobals2.DatabaseSession.gSQLAktUserID) & ResourceStrings.LookupString(54886), True, False)
+            DBDat.HoleDaten(ResourceStrings.LookupString(218465) & CStr(KundenID) & ResourceStrings.LookupString(218443) & CStr(lorreVel.JVDB.gSQLAktUserID) & ResourceStrings.LookupString(54886), True, False)
             If DBDat.AnzahlZeilen > 0 Then
                 If CDbl(DBDat.Tabelle.Rows(0).Item(ResourceStrings.LookupString(218471)).ToString) > 0 Then
                     hatRecht = True
                 End If
             End If
             If hatRecht Then
-                If Me.SourcePathBox.Text = ResourceStrings.LookupString(18190) & CStr(AppContext.AppInfo.Info.Version.Major) Then rv = True
-                DBDat.HoleDaten(ResourceStrings.LookupString(218430) & CStr(KundenID) & ResourceStrings.LookupString(218392) & CStr(AppGlobals2.DatabaseSession.gSQLAktUserID) & ResourceStrings.LookupString(219897) & Programmteil & ResourceStrings.LookupString(22239), True, False)
+                If Me.SourcePathBox.Text = ResourceStrings.LookupString(18190) & CStr(My.Application.Info.Version.Major) Then rv = True
+                DBDat.HoleDaten(ResourceStrings.LookupString(218430) & CStr(KundenID) & ResourceStrings.LookupString(218392) & CStr(lorreVel.JVDB.gSQLAktUserID) & ResourceStrings.LookupString(219897) & Programmteil & ResourceStrings.LookupString(22239), True, False)
                 If DBDat.AnzahlZeilen > 0 Then
                     If CDbl(DBDat.Tabelle.Rows(0).Item(ResourceStrings.LookupString(218471)).ToString) > 0 Then
                         rv = True
                     End If
                 End If
                 If rv = False Then
-                    DBDat.HoleDaten(ResourceStrings.LookupString(218465) & CStr(KundenID) & ResourceStrings.LookupString(219897) & Programmteil & ResourceStrings.LookupString(219880) & CStr(AppGlobals2.DatabaseSession.gSQLAktUserID) & ResourceStrings.LookupString(54886), True, False)
+                    DBDat.HoleDaten(ResourceStrings.LookupString(218465) & CStr(KundenID) & ResourceStrings.LookupString(219897) & Programmteil & ResourceStrings.LookupString(219880) & CStr(lorreVel.JVDB.gSQLAktUserID) & ResourceStrings.LookupString(54886), True, False)
                     If DBDat.AnzahlZeilen > 0 Then
                         If CDbl(DBDat.Tabelle.Rows(0).Item(ResourceStrings.LookupString(218471)).ToString) > 0 Then
                             rv = True
@@ -367,13 +367,13 @@ Public Class frmDatenAustausch
             ' An exception anywhere above is logged, and the value reached so far is returned.
             If rv Then
                 If String.Equals(AppGlobals.FDB.DBType.ToUpper(), ResourceStrings.LookupString(33196)) Then
-                    If Not (AppGlobals2.DatabaseSession.gAktOwnerID = AppGlobals2.DatabaseSession.gSQLAktUserID) And Not AppGlobals2.DatabaseSession.gAktUserIsDbAdm Then
+                    If Not (lorreVel.JVDB.gAktOwnerID = lorreVel.JVDB.gSQLAktUserID) And Not lorreVel.JVDB.gAktUserIsDbAdm Then
                         If AppGlobals.GetAccessRight(Programmteil) < 2 Then rv = False
                     End If
                 End If
             End If
         Catch Ex As Exception
-            AppGlobals2.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return rv
     End Function
@@ -382,7 +382,7 @@ Public Class frmDatenAustausch
         Try
             If DatabaseUpdater.AlreadyResolved And DatabaseUpdater.DatabaseConnectionsCreated Then
                 If Not AppGlobals.BackupSourcePath.EndsWith(ResourceStrings.LookupString(29307), StringComparison.OrdinalIgnoreCase) Then
-                    Dim frmF1Auswahl As New AppGlobals2.SelectionForm
+                    Dim frmF1Auswahl As New lorreVel.frmAuswahl
                     With frmF1Auswahl
                         .lblAuswahl.Text = ResourceStrings.LookupString(176615)
                         .Text = ResourceStrings.LookupString(176498)
@@ -423,7 +423,7 @@ Public Class frmDatenAustausch
             ' happens even when the dialog picked nothing new.
             If Not DatabaseUpdater.KeepDataFolder Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(Me.SourcePathBox.Text)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub btnDatenbank_Click(sender As Object, e As EventArgs) Handles BrowseDatabaseButton.Click
@@ -437,12 +437,12 @@ Public Class frmDatenAustausch
     ''' <param name="Feld">Tabellen-Feldname zur Anzeige.</param>
     ''' <param name="ListIndex">-1 = alle Datensätze, sonst nur Datensätze mit diesem Wert in der dritten Spalte.</param>
     Private Sub sbQuelleInLV(BezugsDB As String, Feld As String, ListIndex As Integer)
-        Dim DB As AppGlobals2.DBDaten
+        Dim DB As lorreVel.DBDaten
         Dim SQL As String
         Try
             Dim addit As Boolean = False
             Dim lvi As ListViewItem
-            DB = New AppGlobals2.DBDaten(dbVerb)
+            DB = New lorreVel.DBDaten(dbVerb)
             Me.ItemsListView.Items.Clear()
 
             SQL = ResourceStrings.LookupString(186556) & BezugsDB
@@ -502,7 +502,7 @@ Public Class frmDatenAustausch
                 Me.ItemsListView.Columns(0).Width = Me.ItemsListView.ClientSize.Width
             End If
         Catch Ex As Exception
-            AppGlobals2.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
@@ -534,7 +534,7 @@ Public Class frmDatenAustausch
             ' reloading the matching appointment list so the scheduler shows the new records.
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(43860)) Then
                 sbKopFälle()
-                DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTBaustellenH, DatabaseUpdater.Scheduler.AnzahlTBaustellenH, SettingsHolder.AppSettings.TagesSeldarioAnfang, SettingsHolder.AppSettings.TagesSeldarioEnde, SettingsHolder.AppSettings.TagesSeldarioVoraus, TerminArt.Baustelle)
+                DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTBaustellenH, DatabaseUpdater.Scheduler.AnzahlTBaustellenH, My.Settings.TagesSeldarioAnfang, My.Settings.TagesSeldarioEnde, My.Settings.TagesSeldarioVoraus, TerminArt.Baustelle)
             End If
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(220037)) Then
                 Call sbExportGefaehrdungsBeurteilung()
@@ -546,12 +546,12 @@ Public Class frmDatenAustausch
                     Call sbKopSigeArbeitsabl(2)
                 Else
                     Call sbKopSigeArbeitsabl(0)
-                    DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTClassicH, DatabaseUpdater.Scheduler.AnzahlTClassicH, SettingsHolder.AppSettings.TagesSClasAnfang, SettingsHolder.AppSettings.TagesSClasEnde, SettingsHolder.AppSettings.TagesSClasVoraus, TerminArt.SigeClassic)
+                    DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTClassicH, DatabaseUpdater.Scheduler.AnzahlTClassicH, My.Settings.TagesSClasAnfang, My.Settings.TagesSClasEnde, My.Settings.TagesSClasVoraus, TerminArt.SigeClassic)
                 End If
             End If
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(220040)) Then
                 Call sbKopSigeArbeitsabl(1)
-                DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTAlterH, DatabaseUpdater.Scheduler.AnzahlTAlterH, SettingsHolder.AppSettings.TagesSAlterAnfang, SettingsHolder.AppSettings.TagesSAlterEnde, SettingsHolder.AppSettings.TagesSAlterVoraus, TerminArt.SigeAlter)
+                DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTAlterH, DatabaseUpdater.Scheduler.AnzahlTAlterH, My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde, My.Settings.TagesSAlterVoraus, TerminArt.SigeAlter)
             End If
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(220146)) Then
                 '** Sonderausschreibungen kopieren
@@ -561,7 +561,7 @@ Public Class frmDatenAustausch
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
             If verschl Then
                 clsVerschl.Verschluesseln(Me.SourcePathBox.Text, True)
@@ -575,12 +575,12 @@ Public Class frmDatenAustausch
     Private Sub sbKopFälle()
         '* kopieren von Fallorientierten Beurteilungen
         Dim dRow As DataRow
-        Dim datensols As AppGlobals2.DBDaten
+        Dim datensols As lorreVel.DBDaten
 
         Dim ret As Integer = 0
 
         Try
-            datensols = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            datensols = New lorreVel.DBDaten(AppGlobals.FDB)
             Dim rt2 As String
 
             For iz As Integer = 0 To ItemsListView.SelectedItems.Count - 1
@@ -647,7 +647,7 @@ Public Class frmDatenAustausch
                 MsgBox(ResourceStrings.LookupString(219341) & NewRow.Item(ResourceStrings.LookupString(43860)).ToString & ResourceStrings.LookupString(219180), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             Next
         Catch Ex As Exception
-            AppGlobals2.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -655,7 +655,7 @@ Public Class frmDatenAustausch
     Private Sub sbKopSigeArbeitsabl(index As Integer)
         Dim ret As Integer = 0
         Dim dRow As DataRow
-        Dim Dat2 As AppGlobals2.DBDaten
+        Dim Dat2 As lorreVel.DBDaten
         Dim DB As String = ""
         Dim dupl As String = ""
 
@@ -691,7 +691,7 @@ Public Class frmDatenAustausch
                 End Select
 
                 'Check ob gleicher Haupttext bereits vorhanden ist
-                Dat2 = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dat2 = New lorreVel.DBDaten(AppGlobals.FDB)
                 Dat2.HoleDaten(SQL, True, False)
                 Dim voarbID As Integer
                 ' A duplicate only triggers a notice. The copy still goes ahead.
@@ -723,7 +723,7 @@ Public Class frmDatenAustausch
                 End If
             Next
         Catch Ex As Exception
-            AppGlobals2.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Me.ProgTypeCombo.Focus()
     End Sub
@@ -754,7 +754,7 @@ Public Class frmDatenAustausch
         End If
 
         'SiGe-Box nur verarbeiten, wenn in Grundeinstellungen eingeschaltet
-        If SettingsHolder.AppSettings.showSiGeCl Then
+        If My.Settings.showSiGeCl Then
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(75525)) Then
                 Me.ItemsListView.Visible = True
                 Me.ItemsBox.Text = ResourceStrings.LookupString(220429)
@@ -764,7 +764,7 @@ Public Class frmDatenAustausch
         End If
 
         'SiGe-Alt-Box nur verarbeiten, wenn in Grundeinstellungen eingeschaltet
-        If SettingsHolder.AppSettings.showSiGeAl Then
+        If My.Settings.showSiGeAl Then
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(219145)) Then
                 Me.ItemsListView.Visible = True
                 Me.ItemsBox.Text = ResourceStrings.LookupString(213650)
@@ -830,7 +830,7 @@ Public Class frmDatenAustausch
     End Sub
     Private Sub frmDatenAustausch_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.F1 Then
-            AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
         End If
     End Sub
     Private Sub frmDatenAustausch_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -840,8 +840,8 @@ Public Class frmDatenAustausch
             If dbVerb.IstVerbunden Then dbVerb.Trennen()
             dbVerb = Nothing
         End If
-        SettingsHolder.AppSettings.frmDatenAustausch = Me.Location 'Position des Formulars speichern
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmDatenAustausch = Me.Location 'Position des Formulars speichern
+        My.Settings.Save()
 
         Application.DoEvents()
     End Sub
@@ -854,7 +854,7 @@ Public Class frmDatenAustausch
         Call DatabaseUpdater.ShowHelpPicture(Me.Name)
     End Sub
     Private Sub picCam_Click(sender As Object, e As EventArgs) Handles CameraIcon.Click
-        AppGlobals2.Hilfe.showFilm(Me.Name.ToString)
+        lorreVel.Hilfe.showFilm(Me.Name.ToString)
     End Sub
     Private Sub LvQuellBaustellen_KeyDown(sender As Object, e As KeyEventArgs) Handles ItemsListView.KeyDown
         ' MultiSelect is on only while Ctrl is held. Selecting several records for one import
@@ -908,7 +908,7 @@ Public Class frmDatenAustausch
                 End If
 
                 Dim SQL As String = ResourceStrings.LookupString(219403) & titel.Replace("'", "''") & ResourceStrings.LookupString(34118)
-                Dim dbda1 As New AppGlobals2.DBDaten(AppGlobals.FDB) 'Datenbank-Daten
+                Dim dbda1 As New lorreVel.DBDaten(AppGlobals.FDB) 'Datenbank-Daten
                 dbda1.HoleDaten(SQL, True, False)
 
                 If dbda1.AnzahlZeilen > 0 Then
@@ -930,7 +930,7 @@ Public Class frmDatenAustausch
                 End If
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
         Me.ProgTypeCombo.Focus()
@@ -940,11 +940,11 @@ Public Class frmDatenAustausch
         Dim neuGbuID As Integer
         Dim ii As Integer = 0   'Zähler Gefährdungsbeurteilung
         Dim dRow As DataRow
-        Dim datenasols As AppGlobals2.DBDaten
+        Dim datenasols As lorreVel.DBDaten
 
         Try
             For iz As Integer = 0 To Me.ItemsListView.SelectedItems.Count - 1
-                datenasols = New AppGlobals2.DBDaten(AppGlobals.FDB) 'Datenbank-Daten
+                datenasols = New lorreVel.DBDaten(AppGlobals.FDB) 'Datenbank-Daten
                 dRow = CType(Me.ItemsListView.SelectedItems(iz).Tag, DataRow)
                 Dim titel As String = dRow.Item(ResourceStrings.LookupString(13887)).ToString
                 datenasols.HoleDaten(ResourceStrings.LookupString(220782) & titel.Replace("'", "''") & ResourceStrings.LookupString(34118), True, False)
@@ -966,7 +966,7 @@ Public Class frmDatenAustausch
                     MsgBox(ResourceStrings.LookupString(220214), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 End If
                 If ii > 0 Then
-                    Dim dSTitelManp As New AppGlobals2.DBDaten(AppGlobals.FDB) 'Datenbank-Daten
+                    Dim dSTitelManp As New lorreVel.DBDaten(AppGlobals.FDB) 'Datenbank-Daten
                     dSTitelManp.HoleDaten(ResourceStrings.LookupString(220281) & CStr(neuGbuID), True, False)
                     dSTitelManp.Tabelle.Rows(0).Item(ResourceStrings.LookupString(13887)) = dSTitelManp.Tabelle.Rows(0).Item(ResourceStrings.LookupString(13887)).ToString & ResourceStrings.LookupString(60405) & ii.ToString & ResourceStrings.LookupString(54824)
                     dSTitelManp.Speichern("", Nothing)
@@ -976,7 +976,7 @@ Public Class frmDatenAustausch
 
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
         Me.ProgTypeCombo.Focus()

@@ -2,7 +2,7 @@ Imports lorreVel
 
 ''' <summary>
 ''' A dialog that chooses the Excel export options for the plan type in _reportMode. It saves them
-''' to SettingsHolder.AppSettings and starts clsBauzeitenExcel.
+''' to My.Settings and starts clsBauzeitenExcel.
 ''' </summary>
 Public Class frmExcelAuswahl
     Inherits System.Windows.Forms.Form
@@ -174,7 +174,7 @@ Public Class frmExcelAuswahl
         Try
 
             ' Values outside 1 to 4 leave the designer default, A3 landscape.
-            Select Case SettingsHolder.AppSettings.SgpExFormat
+            Select Case My.Settings.SgpExFormat
                 Case 1
 
                     Dina2LandscapeRadio.Checked = True
@@ -191,7 +191,7 @@ Public Class frmExcelAuswahl
             End Select
 
             ' Values outside 1 to 3 leave the designer default, AutoHeightRadio.
-            Select Case SettingsHolder.AppSettings.SgpExHoehe
+            Select Case My.Settings.SgpExHoehe
                 Case 1
 
                     SingleLineRadio.Checked = True
@@ -203,29 +203,29 @@ Public Class frmExcelAuswahl
                     AutoHeightRadio.Checked = True
 
             End Select
-            If SettingsHolder.AppSettings.SgpExBreite = True Then
+            If My.Settings.SgpExBreite = True Then
                 WidthOneRadio.Checked = True
             Else
                 WidthTwoRadio.Checked = True
             End If
 
-            If SettingsHolder.AppSettings.SgpExZeit = True Then
+            If My.Settings.SgpExZeit = True Then
                 WeeksRadio.Checked = True
             Else
                 DaysRadio.Checked = True
             End If
             ' The partial range is restored after the width choice. Checking WidthOneRadio clears
             ' and disables PartialCheck, so the order matters.
-            If SettingsHolder.AppSettings.SgpExTeil = True Then
+            If My.Settings.SgpExTeil = True Then
                 PartialCheck.Checked = True
                 StartDatePicker.Datum.Format = DateTimePickerFormat.Short
                 StartDatePicker.jvFormat = DatabaseUpdater.GetShortDatePattern()
                 ' DateTimePicker.Value rejects dates outside MinDate and MaxDate. Such a stored
                 ' date lands in the Catch and skips the remaining settings.
-                StartDatePicker.Datum.Value = SettingsHolder.AppSettings.SgpExAnfang
+                StartDatePicker.Datum.Value = My.Settings.SgpExAnfang
                 EndDatePicker.Datum.Format = DateTimePickerFormat.Short
                 EndDatePicker.jvFormat = DatabaseUpdater.GetShortDatePattern()
-                EndDatePicker.Datum.Value = SettingsHolder.AppSettings.SgpExEnde
+                EndDatePicker.Datum.Value = My.Settings.SgpExEnde
             Else
                 PartialCheck.Checked = False
                 StartDatePicker.Datum.Format = DateTimePickerFormat.Custom
@@ -237,11 +237,11 @@ Public Class frmExcelAuswahl
                 EndDatePicker.Datum.CustomFormat = " "
             End If
 
-            If SettingsHolder.AppSettings.SgpExAusschr = True Then PlusTextCheck.Checked = True Else PlusTextCheck.Checked = False
+            If My.Settings.SgpExAusschr = True Then PlusTextCheck.Checked = True Else PlusTextCheck.Checked = False
 
-            If SettingsHolder.AppSettings.SgpExKomm = True Then CommentCheck.Checked = True Else CommentCheck.Checked = False
+            If My.Settings.SgpExKomm = True Then CommentCheck.Checked = True Else CommentCheck.Checked = False
 
-            If SettingsHolder.AppSettings.SgpExinkl = True Then
+            If My.Settings.SgpExinkl = True Then
 
                 InclusiveCheck.Checked = True
                 bVorhandeneAusw = True
@@ -267,46 +267,46 @@ Public Class frmExcelAuswahl
                 End If
             End If
 
-            If Dina2LandscapeRadio.Checked Then SettingsHolder.AppSettings.SgpExFormat = 1
-            If Dina3LandscapeRadio.Checked Then SettingsHolder.AppSettings.SgpExFormat = 2
-            If Dina4PortraitRadio.Checked Then SettingsHolder.AppSettings.SgpExFormat = 3
-            If Dina4LandscapeRadio.Checked Then SettingsHolder.AppSettings.SgpExFormat = 4
+            If Dina2LandscapeRadio.Checked Then My.Settings.SgpExFormat = 1
+            If Dina3LandscapeRadio.Checked Then My.Settings.SgpExFormat = 2
+            If Dina4PortraitRadio.Checked Then My.Settings.SgpExFormat = 3
+            If Dina4LandscapeRadio.Checked Then My.Settings.SgpExFormat = 4
 
-            If SingleLineRadio.Checked Then SettingsHolder.AppSettings.SgpExHoehe = 1
-            If TwoLineRadio.Checked Then SettingsHolder.AppSettings.SgpExHoehe = 2
-            If AutoHeightRadio.Checked Then SettingsHolder.AppSettings.SgpExHoehe = 3
+            If SingleLineRadio.Checked Then My.Settings.SgpExHoehe = 1
+            If TwoLineRadio.Checked Then My.Settings.SgpExHoehe = 2
+            If AutoHeightRadio.Checked Then My.Settings.SgpExHoehe = 3
 
             If WidthOneRadio.Checked = True Then
-                SettingsHolder.AppSettings.SgpExBreite = True
-            Else : SettingsHolder.AppSettings.SgpExBreite = False
+                My.Settings.SgpExBreite = True
+            Else : My.Settings.SgpExBreite = False
             End If
 
             If WeeksRadio.Checked = True Then
-                SettingsHolder.AppSettings.SgpExZeit = True
-            Else : SettingsHolder.AppSettings.SgpExZeit = False
+                My.Settings.SgpExZeit = True
+            Else : My.Settings.SgpExZeit = False
             End If
             If PartialCheck.Checked Then
-                SettingsHolder.AppSettings.SgpExTeil = True
+                My.Settings.SgpExTeil = True
                 ' The dates are stored only with a partial range. Otherwise the previously saved
                 ' dates stay untouched.
-                SettingsHolder.AppSettings.SgpExAnfang = StartDatePicker.Datum.Value
-                SettingsHolder.AppSettings.SgpExEnde = EndDatePicker.Datum.Value
+                My.Settings.SgpExAnfang = StartDatePicker.Datum.Value
+                My.Settings.SgpExEnde = EndDatePicker.Datum.Value
             Else
-                SettingsHolder.AppSettings.SgpExTeil = False
+                My.Settings.SgpExTeil = False
 
             End If
 
-            If PlusTextCheck.Checked Then SettingsHolder.AppSettings.SgpExAusschr = True Else SettingsHolder.AppSettings.SgpExAusschr = False
+            If PlusTextCheck.Checked Then My.Settings.SgpExAusschr = True Else My.Settings.SgpExAusschr = False
 
-            If InclusiveCheck.Checked Then SettingsHolder.AppSettings.SgpExinkl = True Else SettingsHolder.AppSettings.SgpExinkl = False
+            If InclusiveCheck.Checked Then My.Settings.SgpExinkl = True Else My.Settings.SgpExinkl = False
 
             '26.06.2019 Ergänzung: Excel Auswahl mit Einzelkommentaren zusätzlich einfügen!
             If CommentCheck.Checked = True Then
-                SettingsHolder.AppSettings.SgpExKomm = True
-            Else : SettingsHolder.AppSettings.SgpExKomm = False
+                My.Settings.SgpExKomm = True
+            Else : My.Settings.SgpExKomm = False
             End If
 
-            SettingsHolder.AppSettings.Save()
+            My.Settings.Save()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try

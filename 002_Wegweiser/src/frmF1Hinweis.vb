@@ -1,4 +1,4 @@
-Imports AppGlobals2.modShared
+Imports lorreVel.modShared
 
 Public Class frmF1Hinweis
 
@@ -13,8 +13,8 @@ Public Class frmF1Hinweis
   Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
     If DontShowAgainCheckBox.Checked Then
       ' Never reset here; leaving the box unticked keeps an earlier True.
-      SettingsHolder.AppSettings.gDontShowF1Hint = True
-      SettingsHolder.AppSettings.Save()
+      My.Settings.gDontShowF1Hint = True
+      My.Settings.Save()
     End If
     Me.DialogResult = DialogResult.OK
     Me.Close()
@@ -36,8 +36,8 @@ Public Class frmF1Hinweis
 
   Private Sub frmF1Hinweis_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
     ' Runs on every close, including the Close after OK, so the position is always saved.
-    SettingsHolder.AppSettings.frmF1Hinweis = Me.Location
-    SettingsHolder.AppSettings.Save()
+    My.Settings.frmF1Hinweis = Me.Location
+    My.Settings.Save()
   End Sub
 
 End Class

@@ -21,7 +21,7 @@ Partial Class frmGefahrstoff
     Friend WithEvents ClearButton As System.Windows.Forms.Button
     Friend WithEvents ConfirmButton As System.Windows.Forms.Button
     Friend WithEvents SecondLinkLabel As System.Windows.Forms.LinkLabel
-    Friend WithEvents DetailsGroupBox As AppGlobals2.jvGroupBox
+    Friend WithEvents DetailsGroupBox As lorreVel.jvGroupBox
     Friend WithEvents ExtraTextBox As System.Windows.Forms.TextBox
     Friend WithEvents NoteLabel As System.Windows.Forms.Label
     Friend WithEvents MainTabControl As System.Windows.Forms.TabControl

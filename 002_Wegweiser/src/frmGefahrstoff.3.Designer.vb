@@ -31,7 +31,7 @@ Partial Class frmGefahrstoff
     Friend WithEvents ButtonFour As Button
     Friend WithEvents TextBoxSeven As TextBox
     Friend WithEvents TabPageTwo As TabPage
-    Friend WithEvents DatumValue As AppGlobals2.jvDatum
+    Friend WithEvents DatumValue As lorreVel.jvDatum
     Friend WithEvents ButtonFive As Button
     Friend WithEvents TextBoxEight As TextBox
     Friend WithEvents ButtonSix As Button

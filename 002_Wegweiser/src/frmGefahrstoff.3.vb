@@ -1,5 +1,5 @@
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmGefahrstoff
     Inherits frmParGrand
@@ -49,13 +49,13 @@ Partial Public Class frmGefahrstoff
         ' The message is OK-only and just informs the user. startIpv runs however the message is
         ' closed.
         Dim _quest As MsgBoxResult = MsgBox(ResourceStrings.LookupString(241093), MsgBoxStyle.OkOnly, ResourceStrings.LookupString(50757))
-        Call IpvService.startIpv(ResourceStrings.LookupString(240927), False)
+        Call clsIpv.startIpv(ResourceStrings.LookupString(240927), False)
 
     End Sub
 
 
     Private Sub OnWebLinkClicked(e As Object, g As LinkLabelLinkClickedEventArgs) Handles WebLinkLabel.LinkClicked
-        Call IpvService.startIpv(ResourceStrings.LookupString(241014), False)
+        Call clsIpv.startIpv(ResourceStrings.LookupString(241014), False)
     End Sub
 
     Private Sub FillEntryText(e As Object, g As EventArgs) Handles FillEntryButton.Click

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmGefahrstoff
 
@@ -7,7 +7,7 @@ Partial Public Class frmGefahrstoff
     Friend WithEvents LblSdb As System.Windows.Forms.Label
     Friend WithEvents Label19 As System.Windows.Forms.Label
     Friend WithEvents TxtSdbAblageort As System.Windows.Forms.TextBox
-    Friend WithEvents JedDatumGisSeldario As AppGlobals2.jvDatum
+    Friend WithEvents JedDatumGisSeldario As lorreVel.jvDatum
     Friend WithEvents BtnDelGbi As System.Windows.Forms.Button
     Friend WithEvents TxtGisbauInformation As System.Windows.Forms.TextBox
     Friend WithEvents BtnGiAnzeigen As System.Windows.Forms.Button
@@ -22,7 +22,7 @@ Partial Public Class frmGefahrstoff
     Dim _accessState As DatabaseMaintenance.LockResult
     Dim _changesConfirmed As Boolean = True
     Dim _orgName As String
-    Dim _dbData As AppGlobals2.DBDaten
+    Dim _dbData As lorreVel.DBDaten
     Dim _minRight As Integer = 2
     Dim _dropCount As Integer = 2
     Dim _effectiveRight As Integer
@@ -75,7 +75,7 @@ Partial Public Class frmGefahrstoff
             ' same as Nothing, as a new record.
             If ObjID <> Nothing Then
                 'Ein Recht einlesen
-                Dim Daten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim Daten As New lorreVel.DBDaten(AppGlobals.FDB)
                 ' CInt throws if ObjID is not numeric. The Catch at the end of this method then
                 ' reports the error and the form stays open.
                 Daten.HoleDaten(ResourceStrings.LookupString(239967) & CInt(ObjID), True, False)
@@ -117,7 +117,7 @@ Partial Public Class frmGefahrstoff
             End If
             ' This also applies to new records, where no record right or lock is checked.
             If _minRight < 2 Then _dropCount = 1
-            _dbData = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            _dbData = New lorreVel.DBDaten(AppGlobals.FDB)
             If DatabaseUpdater.DebugMode = True Then
                 Call DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
@@ -235,7 +235,7 @@ Partial Public Class frmGefahrstoff
             If ObjID <> Nothing Then
                 'nur lesen wenn schon vorhanden
                 Call DatabaseUpdater.LoadControlsFromRow(Me._dbData.Tabelle.Rows(0), Controls)
-                Dim daten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim daten As New lorreVel.DBDaten(AppGlobals.FDB)
                 daten.HoleDaten(ResourceStrings.LookupString(241570) & CInt(ObjID) & ResourceStrings.LookupString(241660), True, False)
                 If daten.AnzahlZeilen > 0 Then
                     Me.SecondCheckBox.Checked = True
@@ -273,7 +273,7 @@ Partial Public Class frmGefahrstoff
             'Einschränkung für Anzeigerolle
             If ObjID <> Nothing Then
                 'Ein Recht einlesen
-                Dim Daten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim Daten As New lorreVel.DBDaten(AppGlobals.FDB)
                 ' The rights are read again here for the current ObjID, so the read-only decision
                 ' below uses fresh values.
                 Daten.HoleDaten(ResourceStrings.LookupString(239967) & CInt(ObjID), True, False)

@@ -42,7 +42,7 @@ Partial Class frmGefahrstoff
     Friend WithEvents btnIsi As System.Windows.Forms.Button
     Friend WithEvents btnWingisOnline As System.Windows.Forms.Button
     Friend WithEvents LinkLabel2 As System.Windows.Forms.LinkLabel
-    Friend WithEvents JvGroupBox1 As AppGlobals2.jvGroupBox
+    Friend WithEvents JvGroupBox1 As lorreVel.jvGroupBox
     Friend WithEvents txtInhaltsstoffe As System.Windows.Forms.TextBox
     Friend WithEvents Label16 As System.Windows.Forms.Label
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
@@ -90,7 +90,7 @@ Partial Class frmGefahrstoff
     Friend WithEvents btnBetriebsanweisung As System.Windows.Forms.Button
     Friend WithEvents _txtBetriebsanweisung As System.Windows.Forms.TextBox
     Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
-    Friend WithEvents jedDatumDatenblatt As AppGlobals2.jvDatum
+    Friend WithEvents jedDatumDatenblatt As lorreVel.jvDatum
     Friend WithEvents btnDelSDB As System.Windows.Forms.Button
     Friend WithEvents _txtSicherheitsdatenblatt As System.Windows.Forms.TextBox
     Friend WithEvents btnSDAnzeigen As System.Windows.Forms.Button

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmGefahrstoffMenge
     Public ObjID As String
@@ -43,8 +43,8 @@ Public Class frmGefahrstoffMenge
         Try
             SpellCheck.UserDictionary.FileName = DatabaseUpdater.ResultFilePath
             SpellCheck.MainDictionary.FileName = Application.StartupPath & "\Directory.syn"
-            SpellCheck.UserDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
-            SpellCheck.MainDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
+            SpellCheck.UserDictionary.Enabled = My.Settings.Rechtschreib
+            SpellCheck.MainDictionary.Enabled = My.Settings.Rechtschreib
             Me.Font = gFntStd
             DescriptionLabel.Font = gFntStdBld
             SubstanceCaptionLabel.Font = gFntStdBld
@@ -269,8 +269,8 @@ Public Class frmGefahrstoffMenge
     Private Sub Me_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         ' The position is stored before the close prompt, so it is kept even if closing is then
         ' cancelled.
-        SettingsHolder.AppSettings.frmGefahrstoffMenge = Me.Location
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmGefahrstoffMenge = Me.Location
+        My.Settings.Save()
         If Not ButtonBar.CloseNachricht() Then
             e.Cancel = True
         End If
@@ -390,10 +390,10 @@ Public Class frmGefahrstoffMenge
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles FirstInfoLink.LinkClicked
         MsgBox("Öffnet über das Internet: Wissensdokumente", MsgBoxStyle.OkOnly, "Nicht im Intranet")
-        IpvService.startIpv(ResourceStrings.LookupString(240927), False)
+        clsIpv.startIpv(ResourceStrings.LookupString(240927), False)
     End Sub
     Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles SecondInfoLink.LinkClicked
-        IpvService.startIpv(ResourceStrings.LookupString(237161), False)
+        clsIpv.startIpv(ResourceStrings.LookupString(237161), False)
     End Sub
 
     Private Sub txtEinheitArbeitsplatz_Leave(sender As Object, e As EventArgs) Handles WorkplaceUnitBox.Leave

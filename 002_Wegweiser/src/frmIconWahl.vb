@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 ''' <summary>
 ''' Dialog for the image of one BgbArten row. After it closes, the caller reads NeuIndex, which
@@ -91,7 +91,7 @@ Public Class frmIconWahl
             ' empty and marks the row as a custom path.
             If dbArt.Tabelle.Rows(0).Item("VordefinierterPfad") Is DBNull.Value Then
                 bolOrgDateiNichtGefunden = True
-                PreviewPicture.Image = AppContext.MainContext.frmMain.Images.Images(CInt(dbArt.Tabelle.Rows(0).Item("BgbArt")))
+                PreviewPicture.Image = My.Forms.frmMain.Images.Images(CInt(dbArt.Tabelle.Rows(0).Item("BgbArt")))
             ElseIf System.IO.File.Exists(dbArt.Tabelle.Rows(0).Item("VordefinierterPfad").ToString) Then
                 PreviewPicture.Image = Image.FromFile(dbArt.Tabelle.Rows(0).Item("VordefinierterPfad").ToString)
             Else
@@ -163,11 +163,11 @@ Public Class frmIconWahl
                     ' The index is the count before the image is added, so it names the slot the
                     ' image will take. For example, with 12 images the key gets 12 and the image
                     ' lands at 12. An existing key keeps its earlier index.
-                    Dim intNewIndex As Integer = AppContext.MainContext.frmMain.Images.Images.Count
+                    Dim intNewIndex As Integer = My.Forms.frmMain.Images.Images.Count
                     frmMain.DicBaumNamenIndizes.Add(strOrgDatei, intNewIndex)
                 End If
                 Dim imgNeu As Image = Image.FromFile(strOrgDatei)
-                AppContext.MainContext.frmMain.Images.Images.Add(imgNeu)
+                My.Forms.frmMain.Images.Images.Add(imgNeu)
                 PreviewPicture.Image = imgNeu
                 bolOrgDateiNichtGefunden = False
                 strNeuDatei = strOrgDatei
@@ -182,7 +182,7 @@ Public Class frmIconWahl
     End Sub
     Private Sub btnOrg_Click(sender As Object, e As EventArgs) Handles StandardButton.Click
         Try
-            PreviewPicture.Image = AppContext.MainContext.frmMain.Images.Images(CInt(dbArt.Tabelle.Rows(0).Item("BgbArt")))
+            PreviewPicture.Image = My.Forms.frmMain.Images.Images(CInt(dbArt.Tabelle.Rows(0).Item("BgbArt")))
             ButtonPanel.HasChanged = True
             bolOrgDateiNichtGefunden = True
         Catch ex As Exception

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmInfo
 
@@ -431,7 +431,7 @@ Public Class frmInfo
 
         Dim bSqlMode As Boolean
 
-        Dim dlgAus As New SelectionForm
+        Dim dlgAus As New frmAuswahl
 
         Dim sSql As String = ""
         Dim bFehler As Boolean = True

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmListeGefArb
 
@@ -69,75 +69,75 @@ Public Class frmListeGefArb
     ''' Every entry opens the same address, so changing one target means changing only that handler.
     ''' </summary>
     Private Sub HelpLink00_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink00.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink01_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink01.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink02_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink02.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink03_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink03.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink04_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink04.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink05_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink05.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink06_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink06.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink07_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink07.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink08_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink08.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink09_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink09.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink10.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink11.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink12.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink13.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink14.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink15.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink16.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     Private Sub HelpLink17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpLink17.Click
-        IpvService.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
+        clsIpv.startIpv("https://www.vendor.example/produkt/baustellenanwendungen/media/plugins/seldario-gefaehrdungsbeurteilung/", False)
     End Sub
 
     ''' <summary>

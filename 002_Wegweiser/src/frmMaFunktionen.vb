@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 ''' <summary>
 ''' Shows the status of qualifications, instructions, checks and fitness examinations for one person

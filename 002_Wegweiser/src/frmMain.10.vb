@@ -1,6 +1,6 @@
 Imports C1.Win.C1FlexGrid
 Imports System.Windows.Forms
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form

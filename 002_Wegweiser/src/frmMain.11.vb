@@ -91,7 +91,7 @@ Partial Public Class frmMain
                     ' but not Arbeitsmittel2 or PSA.
                     If CInt(CType(ComboBoxOne.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then Exit Sub
                     If jGrid.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewCheckBoxColumn" Then
-                        Dim lngUsage As Integer = AppGlobals.CheckAccessAndClose(Me.Controls, Global.AppContext.MainContext.MainForm, "tpgMitarbeiter")
+                        Dim lngUsage As Integer = AppGlobals.CheckAccessAndClose(Me.Controls, My.Application.MainForm, "tpgMitarbeiter")
                         ' A click is refused when CheckAccessAndClose returns 1, when the tree
                         ' node has the deputy colour, or when the company cell contains "(VV)".
                         If lngUsage = 1 Or trMain.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or jGrid.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then

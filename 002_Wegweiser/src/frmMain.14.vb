@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports Microsoft.VisualBasic
 Imports System.Runtime.InteropServices
 Imports System.Data.SqlClient

@@ -372,7 +372,7 @@ Partial Public Class frmMain
                         clAktion.AlteEinheit = .Item(0).Cells(ResourceStrings.LookupString(273717)).Value.ToString
                     Else
                         If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.DokumenteFirma Then
-                            Dim pgdbSchaMa As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                            Dim pgdbSchaMa As New lorreVel.DBDaten(AppGlobals.FDB)
                             pgdbSchaMa.HoleDaten(ResourceStrings.LookupString(322051) & vExtendetTreeView.SelectedNode.Tag.ToString, True, False)
                             ' The query must return at least one row for Rows(0). Nodes of type 5
                             ' or 8 take their unit from a field of that record, and all other

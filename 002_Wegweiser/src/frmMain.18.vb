@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -11,16 +11,16 @@ Partial Public Class frmMain
     Private Sub AssignSelectedObjects()
         Try
             Dim objAktion As clAktionsStruktur = Nothing
-            Dim dbdaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbdaten As New lorreVel.DBDaten(AppGlobals.FDB)
             GetSelectedAction(objAktion)
             If IsNothing(objAktion.ObjektID) Then Return
-            Dim clsSicherheitsCheck As AppGlobals2.DBDaten
+            Dim clsSicherheitsCheck As lorreVel.DBDaten
 
             ' This site check runs before the Copied lists are cleared. If it exits early, the
             ' lists still hold the previous run's entries.
             Select Case AppGlobals.ActiveTab
                 Case AppGlobals.SelectedTabNames.SiGePlanClassic, AppGlobals.SelectedTabNames.SiGePlanAlternative, AppGlobals.SelectedTabNames.Unterlagen, AppGlobals.SelectedTabNames.SiGePlanDirekt, AppGlobals.SelectedTabNames.SiGePlanNeu, AppGlobals.SelectedTabNames.Aushang
-                    clsSicherheitsCheck = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    clsSicherheitsCheck = New lorreVel.DBDaten(AppGlobals.FDB)
                     ' For these tabs the selected node's Tag must resolve to a site row. A
                     ' DBNull in the first row stops the whole move with a message, before any
                     ' record is touched.
@@ -74,7 +74,7 @@ Partial Public Class frmMain
                         If dbdaten.AnzahlZeilen = 1 Then
                             ' Unlike the other tabs, this case adds nothing to the Copied
                             ' lists. It saves only when the target company has a Kunden row.
-                            Dim dbQuelldatenFirma As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                            Dim dbQuelldatenFirma As New lorreVel.DBDaten(AppGlobals.FDB)
                             dbQuelldatenFirma.HoleDaten("Select ID from Kunden Where Firmen_Nummer = " & CInt(NavigationTree.SelectedNode.Tag), True, False)
                             If dbQuelldatenFirma.AnzahlZeilen > 0 Then
                                 ' The customer group decides the link target. Groups 5 and 8
@@ -180,7 +180,7 @@ Partial Public Class frmMain
                 ' write its ID as text into the record's link column instead of writing the
                 ' node Tag.
                 Case AppGlobals.SelectedTabNames.Aushang
-                    Dim clsSicherheitsCheck2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim clsSicherheitsCheck2 As New lorreVel.DBDaten(AppGlobals.FDB)
                     clsSicherheitsCheck2.HoleDaten("Select TeilnehmerTabBaustelleID from BG_Teilnehmer_Tab_Baustelle Where TeilnehmerTabBaustelleID = " & NavigationTree.SelectedNode.Tag.ToString, True, False)
 
                     For i = 0 To ids.Count - 1
@@ -237,7 +237,7 @@ Partial Public Class frmMain
 
                 Case AppGlobals.SelectedTabNames.SiGePlanDirekt
 
-                    Dim clsSicherheitsCheck2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim clsSicherheitsCheck2 As New lorreVel.DBDaten(AppGlobals.FDB)
                     clsSicherheitsCheck2.HoleDaten("Select TeilnehmerTabBaustelleID from BG_Teilnehmer_Tab_Baustelle Where TeilnehmerTabBaustelleID = " & NavigationTree.SelectedNode.Tag.ToString, True, False)
 
                     For i = 0 To ids.Count - 1
@@ -253,7 +253,7 @@ Partial Public Class frmMain
                     Next
 
                 Case AppGlobals.SelectedTabNames.SiGePlanClassic, AppGlobals.SelectedTabNames.SiGePlanAlternative, AppGlobals.SelectedTabNames.SiGePlanNeu
-                    Dim clsSicherheitsCheck2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim clsSicherheitsCheck2 As New lorreVel.DBDaten(AppGlobals.FDB)
                     clsSicherheitsCheck2.HoleDaten("Select TeilnehmerTabBaustelleID from BG_Teilnehmer_Tab_Baustelle Where TeilnehmerTabBaustelleID = " & NavigationTree.SelectedNode.Tag.ToString, True, False)
                     For i = 0 To ids.Count - 1
                         dbdaten.HoleDaten("Select * from BG_Fragen Where ID = " & ids(i), True, False)
@@ -265,7 +265,7 @@ Partial Public Class frmMain
                         dbdaten.Speichern("", Nothing)
                     Next
                 Case AppGlobals.SelectedTabNames.Unterlagen
-                    Dim clsSicherheitsCheck2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim clsSicherheitsCheck2 As New lorreVel.DBDaten(AppGlobals.FDB)
                     clsSicherheitsCheck2.HoleDaten("Select TeilnehmerTabBaustelleID from BG_Teilnehmer_Tab_Baustelle Where TeilnehmerTabBaustelleID = " & NavigationTree.SelectedNode.Tag.ToString, True, False)
                     For i = 0 To ids.Count - 1
                         dbdaten.HoleDaten("Select * from BG_Fragen_Unterlagen Where ID = " & ids(i), True, False)
@@ -332,8 +332,8 @@ Partial Public Class frmMain
         Try
             Me.Cursor = Cursors.WaitCursor
             Dim NachfolgerID As Integer = Integer.Parse(NavigationTree.SelectedNode.Tag.ToString)
-            Dim clsFirma As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim clsQuelle As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim clsFirma As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim clsQuelle As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim blnOK As Boolean = clsQuelle.HoleDaten("Select ID from Kunden Where Firmen_Nummer = " & NachfolgerID.ToString, True, False)
             ' A company with no Kunden row ends the method silently. Only a row whose ID is
             ' DBNull produces the message.
@@ -372,10 +372,10 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.WaitCursor
 
             Dim NachfolgerID As Integer = Integer.Parse(NavigationTree.SelectedNode.Tag.ToString)
-            Dim clsSicheheitsAbteilung As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim clsSicheheitsAbteilung As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim clsKopiBG As New clsKopAustausch
             Dim objFirmenkopf As String = ""
-            Dim clsQuelle As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim clsQuelle As New lorreVel.DBDaten(AppGlobals.FDB)
             clsQuelle.HoleDaten("Select ID from Kunden Where Firmen_Nummer = " & NachfolgerID.ToString, True, False)
             If clsQuelle.AnzahlZeilen = 0 Then Exit Sub
             If clsQuelle.Tabelle.Rows(0)("ID") Is DBNull.Value Then
@@ -435,10 +435,10 @@ Partial Public Class frmMain
         Try
             Me.Cursor = Cursors.WaitCursor
             Dim NachfolgerID As Integer = Integer.Parse(NavigationTree.SelectedNode.Tag.ToString)
-            Dim clsSicheheitsAbteilung As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim clsSicheheitsAbteilung As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim clsKopiBG As New clsKopAustausch
             Dim objFirmenkopf As String = ""
-            Dim clsQuelle As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim clsQuelle As New lorreVel.DBDaten(AppGlobals.FDB)
             clsQuelle.HoleDaten("Select ID from Kunden Where Firmen_Nummer = " & NachfolgerID.ToString, True, False)
             If clsQuelle.AnzahlZeilen = 0 Then Exit Sub
             If clsQuelle.Tabelle.Rows(0)("ID") Is DBNull.Value Then

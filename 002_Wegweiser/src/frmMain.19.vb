@@ -5,7 +5,7 @@ Partial Public Class frmMain
         Dim oldKey As Integer = 0
         Dim newName As String = ""
         Dim newKey As Integer = 0
-        Dim data As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim data As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
         data.HoleDaten(ResourceStrings.LookupString(171073) & targetParentId.ToString, True, False)
         ' Rows(0) throws if the target parent does not exist. The copy is placed one level below
         ' its parent.
@@ -35,7 +35,7 @@ Partial Public Class frmMain
             Else
                 title = title.Substring(0, pos)
             End If
-            Dim countData As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim countData As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             ' Single quotes are doubled so a title containing an apostrophe does not end the SQL
             ' string literal. The count is limited to entries with the same image index.
             countData.HoleDaten(ResourceStrings.LookupString(312179) & title.Replace("'", "''") & ResourceStrings.LookupString(312133) & CStr(imageIndex), True, False)
@@ -95,7 +95,7 @@ Partial Public Class frmMain
                         ' being one character long.
                         If sItems <> Nothing Then If sItems.StartsWith(ResourceStrings.LookupString(58150)) Then sItems = sItems.Substring(1)
                         Dim sItemArr() As String = Split(sItems, ResourceStrings.LookupString(58150))
-                        Dim dbTmp As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim dbTmp As New lorreVel.DBDaten(AppGlobals.FDB)
                         For i As Integer = 0 To sItemArr.Count - 1
                             dbTmp.HoleDaten(ResourceStrings.LookupString(311433) & sItemArr(i), True, False)
                             ' A row is deleted only when exactly one row matches the id. Zero
@@ -128,7 +128,7 @@ Partial Public Class frmMain
         ' position is never assigned, so the new child is always inserted with sort value 1.
         Dim inserted As Boolean = PrintHelpers.InsertHistoryEntry(ResourceStrings.LookupString(59650), Me.objID, entryName, position + 1, newId, Nothing)
         If inserted Then
-            Dim entryData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim entryData As New lorreVel.DBDaten(AppGlobals.FDB)
             entryData.HoleDaten(ResourceStrings.LookupString(311327) & CStr(newId), True, False)
             Dim entryRow As DataRow = entryData.Tabelle.Rows(0)
             Dim newNode As TreeNode = Me.NavigationTree.SelectedNode.Nodes.Add(newId.ToString, entryRow.Item(ResourceStrings.LookupString(1783)).ToString)
@@ -154,7 +154,7 @@ Partial Public Class frmMain
         If Me.NavigationTree.SelectedNode.Level = 0 Then sortIndex = Me.GetNextRootIndex()
         Dim inserted As Boolean = PrintHelpers.InsertHistoryEntry(ResourceStrings.LookupString(59656), Me.objID, entryName, sortIndex + 1, newId, Nothing)
         If inserted Then
-            Dim entryData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim entryData As New lorreVel.DBDaten(AppGlobals.FDB)
             entryData.HoleDaten(ResourceStrings.LookupString(171073) & CStr(newId), True, False)
             Dim entryRow As DataRow = entryData.Tabelle.Rows(0)
             Dim newNode As TreeNode = Me.NavigationTree.SelectedNode.Nodes.Add(newId.ToString, entryRow.Item(ResourceStrings.LookupString(1783)).ToString)
@@ -178,7 +178,7 @@ Partial Public Class frmMain
         If Me.NavigationTree.SelectedNode.Level = 0 Then sortIndex = Me.GetNextRootIndex()
         Dim inserted As Boolean = PrintHelpers.InsertHistoryEntry(ResourceStrings.LookupString(21510), Me.objID, entryName, sortIndex + 1, newId, Nothing)
         If inserted Then
-            Dim entryData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim entryData As New lorreVel.DBDaten(AppGlobals.FDB)
             entryData.HoleDaten(ResourceStrings.LookupString(171073) & CStr(newId), True, False)
             Dim entryRow As DataRow = entryData.Tabelle.Rows(0)
             Dim newNode As TreeNode = Me.NavigationTree.SelectedNode.Nodes.Add(newId.ToString, entryRow.Item(ResourceStrings.LookupString(1783)).ToString)
@@ -203,7 +203,7 @@ Partial Public Class frmMain
         If Me.NavigationTree.SelectedNode.Level = 0 Then sortIndex = Me.GetNextRootIndex()
         Dim inserted As Boolean = PrintHelpers.InsertHistoryEntry(ResourceStrings.LookupString(136821), Me.objID, entryName, sortIndex + 1, newId, Nothing)
         If inserted Then
-            Dim entryData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim entryData As New lorreVel.DBDaten(AppGlobals.FDB)
             entryData.HoleDaten(ResourceStrings.LookupString(269839) & CStr(newId), True, False)
             Dim entryRow As DataRow = entryData.Tabelle.Rows(0)
             Dim newNode As TreeNode = Me.NavigationTree.SelectedNode.Nodes.Add(newId.ToString, entryRow.Item(ResourceStrings.LookupString(1783)).ToString)
@@ -221,7 +221,7 @@ Partial Public Class frmMain
         Call FadeEffect.BeginFadeIn(Me, False)
         Dim docForm As New frmDokuVerwaltung
         With docForm
-            Dim userData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim userData As New lorreVel.DBDaten(AppGlobals.FDB)
             userData.HoleDaten(ResourceStrings.LookupString(311683) & CStr(AppGlobals.CurrentUserLevel), True, False)
             ' With no linked value, the documents are filed under the user level itself. Otherwise
             ' they are filed under the linked value.
@@ -269,7 +269,7 @@ Partial Public Class frmMain
 
     Private Function GetNextSortIndex(ByVal nodeId As String) As Integer
         Try
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             data.HoleDaten(ResourceStrings.LookupString(325159) & nodeId, True, False)
             If data.AnzahlZeilen > 0 Then
                 Dim parsed As Boolean
@@ -300,7 +300,7 @@ Partial Public Class frmMain
     End Function
 
     Private Function GetNextRootIndex() As Integer
-        Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
         data.HoleDaten(ResourceStrings.LookupString(311749), True, False)
         ' Integer.Parse throws when the query returns no row or a null value.
         GetNextRootIndex = Integer.Parse(data.Tabelle.Rows(0).Item(0).ToString)
@@ -309,7 +309,7 @@ Partial Public Class frmMain
 
     Private Function SetNodeSortIndex(ByVal nodeId As String, ByVal sortIndex As Integer) As Boolean
         Try
-            Dim data As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim data As New lorreVel.DBDaten(AppGlobals.FDB)
             data.HoleDaten(ResourceStrings.LookupString(171073) & nodeId, True, False)
             If data.AnzahlZeilen > 0 Then
                 data.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1760)) = sortIndex
@@ -354,12 +354,12 @@ Partial Public Class frmMain
             End If
             Cursor = Cursors.Default
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Private Sub RunIfFullRights(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If Not AppGlobals2.DatabaseSession.gAktUserHasFullRights Then
+        If Not lorreVel.JVDB.gAktUserHasFullRights Then
             MsgBox(ResourceStrings.LookupString(311586), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
         Else
             RunFullRightsAction()
@@ -369,7 +369,7 @@ Partial Public Class frmMain
     Private Sub ReloginSql(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' A login is asked for only when there is no SQL user id. Cancelling the login leaves
         ' before the timer is touched.
-        If AppGlobals2.DatabaseSession.gSQLAktUserID < 0 Then
+        If lorreVel.JVDB.gSQLAktUserID < 0 Then
             Dim loginForm As New frmSQLLogin
             If Not (loginForm.ShowDialog = Windows.Forms.DialogResult.OK) Then
                 Exit Sub
@@ -436,7 +436,7 @@ Partial Public Class frmMain
                 End If
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return success
     End Function
@@ -446,7 +446,7 @@ Partial Public Class frmMain
         Try
             ' A file that does not exist skips the in-use check and goes on to the later checks.
             If AppGlobals.FileExists(fileName) Then
-                If AppGlobals2.modShared.IsFileInUse(fileName) Then
+                If lorreVel.modShared.IsFileInUse(fileName) Then
                     MsgBox(ResourceStrings.LookupString(271905) & AppGlobals.ReportTag & ResourceStrings.LookupString(271987), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     valid = False
                 End If
@@ -475,14 +475,14 @@ Partial Public Class frmMain
                 Dim versionInfo As DocumentTools.PageRecord = DatabaseMaintenance.ReadVersionInfo(fileName)
                 ' A blocked open rejects the file before any version is compared.
                 If DatabaseUpdater.IsOpenBlocked = True Then
-                    AppGlobals2.clsJvErr.jvErr(New Exception(ResourceStrings.LookupString(313248)), True, "", "", False, ResourceStrings.LookupString(29313))
+                    lorreVel.clsJvErr.jvErr(New Exception(ResourceStrings.LookupString(313248)), True, "", "", False, ResourceStrings.LookupString(29313))
                     Return False
                 End If
                 ' Version 0, or a version above the program's major version, is rejected. For
                 ' example, with major version 14, only versions 11 to 14 pass this check and the
                 ' next one.
-                If versionInfo.Id = 0 Or versionInfo.Id > AppContext.AppInfo.Info.Version.Major Then
-                    AppGlobals2.clsJvErr.jvErr(New Exception(ResourceStrings.LookupString(313140) & fileName & ResourceStrings.LookupString(313112) & versionInfo.Id & ResourceStrings.LookupString(313204) & AppContext.AppInfo.Info.Version.Major.ToString & ResourceStrings.LookupString(313156)), True, "", "", False, ResourceStrings.LookupString(29313))
+                If versionInfo.Id = 0 Or versionInfo.Id > My.Application.Info.Version.Major Then
+                    lorreVel.clsJvErr.jvErr(New Exception(ResourceStrings.LookupString(313140) & fileName & ResourceStrings.LookupString(313112) & versionInfo.Id & ResourceStrings.LookupString(313204) & My.Application.Info.Version.Major.ToString & ResourceStrings.LookupString(313156)), True, "", "", False, ResourceStrings.LookupString(29313))
                     Return False
                 End If
                 If versionInfo.Id < 11 Then
@@ -491,7 +491,7 @@ Partial Public Class frmMain
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return valid
     End Function

@@ -1,5 +1,5 @@
 Imports System.IO
-Imports AppGlobals2
+Imports lorreVel
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 #Region "Menü OPN"
@@ -7,7 +7,7 @@ Partial Public Class frmMain
         Try
             ' A negative user ID means nobody is signed in yet. A cancelled login ends the
             ' selection with False.
-            If AppGlobals2.DatabaseSession.gSQLAktUserID < 0 Then
+            If lorreVel.JVDB.gSQLAktUserID < 0 Then
                 Dim SQLAnmeldung As New frmSQLLogin
                 If SQLAnmeldung.ShowDialog <> DialogResult.OK Then
                     Return False
@@ -15,7 +15,7 @@ Partial Public Class frmMain
             End If
 
             ' Cache entries are reloaded on every call, even when the user was already signed in.
-            DatabaseMaintenance.LoadCacheEntries(AppGlobals2.DatabaseSession.gSQLAktUserID, AppGlobals2.DatabaseSession.gSQLAktName, AppGlobals.FormAccessLevels)
+            DatabaseMaintenance.LoadCacheEntries(lorreVel.JVDB.gSQLAktUserID, lorreVel.JVDB.gSQLAktName, AppGlobals.FormAccessLevels)
 
             Dim meldung = ResourceStrings.LookupString(312818)
             Dim Db = New DBDaten(AppGlobals.DataConnection)
@@ -34,7 +34,7 @@ Partial Public Class frmMain
                 ' like a cancel.
                 Exit Function
             End If
-            Dim frmSQLAuswahl = New AppGlobals2.frmSQLAuswahl
+            Dim frmSQLAuswahl = New lorreVel.frmSQLAuswahl
             For Each kvp In Dbs
                 ' Databases without an entry in FormAccessLevels are still listed, but with a
                 ' suffix appended.
@@ -52,7 +52,7 @@ Partial Public Class frmMain
                 ' width.
                 If unterstrich.Contains(ResourceStrings.LookupString(312681)) Then
                     MsgBox(ResourceStrings.LookupString(312646))
-                    fmb_lbl_DBname.Text = ResourceStrings.LookupString(271599) & AppGlobals2.SQLWerte.exCfgSqlInstServername & ResourceStrings.LookupString(22235) & AppGlobals.FDB.AnwenderDBName & ResourceStrings.LookupString(271572) & AppGlobals2.DatabaseSession.gSQLAktName
+                    fmb_lbl_DBname.Text = ResourceStrings.LookupString(271599) & lorreVel.SQLWerte.exCfgSqlInstServername & ResourceStrings.LookupString(22235) & AppGlobals.FDB.AnwenderDBName & ResourceStrings.LookupString(271572) & lorreVel.JVDB.gSQLAktName
                     fmb_txt_Login.Left = fmb_lbl_DBname.Left + fmb_lbl_DBname.Width + 5
                     Return False
                 Else
@@ -321,7 +321,7 @@ Partial Public Class frmMain
         If DatabaseUpdater.AlreadyResolved Then
             ' In resolved mode a copy needs full rights. Otherwise BackupAs runs only once
             ' database connections exist, and silently does nothing before that.
-            If Not AppGlobals2.DatabaseSession.gAktUserHasFullRights Then
+            If Not lorreVel.JVDB.gAktUserHasFullRights Then
                 MsgBox(ResourceStrings.LookupString(311586),
                            MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Exit Sub

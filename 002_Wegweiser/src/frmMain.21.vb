@@ -21,8 +21,8 @@ Partial Public Class frmMain
         ' While _flagSix is set, nothing is written, so the previously stored window position
         ' stays in the settings.
         If Not _flagSix Then
-            SettingsHolder.AppSettings.frmMain = Me.Location
-            SettingsHolder.AppSettings.Save()
+            My.Settings.frmMain = Me.Location
+            My.Settings.Save()
         End If
     End Sub
 

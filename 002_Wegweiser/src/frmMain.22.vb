@@ -1,11 +1,11 @@
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
-Imports AppGlobals2.cAutoRec
-Imports AppGlobals2.finp
-Imports AppGlobals2.LogInOut
-Imports AppGlobals2.Outlook
-Imports AppGlobals2.Toolbox
-Imports AppGlobals2.uiEnhancements
+Imports lorreVel
+Imports lorreVel.cAutoRec
+Imports lorreVel.finp
+Imports lorreVel.LogInOut
+Imports lorreVel.Outlook
+Imports lorreVel.Toolbox
+Imports lorreVel.uiEnhancements
 
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -46,7 +46,7 @@ Partial Public Class frmMain
                         Exit Select
                     End If
 
-                    Dim objAuswahl As New SelectionForm
+                    Dim objAuswahl As New frmAuswahl
                     objAuswahl.strHelp = LookupString(286277)
                     Select Case ActiveTab
                         Case SelectedTabNames.SiGePlanDirekt

@@ -185,7 +185,7 @@ Partial Public Class frmMain
                 HazardAssessmentActions.ActiveAssessmentForm.UserDataPath = DatabaseUpdater.DataFolderPath
                 HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                 HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
-                HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = SettingsHolder.AppSettings.Rechtschreib
+                HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = My.Settings.Rechtschreib
                 ' The AMS flag and logo are set only when the check succeeds; otherwise the form
                 ' keeps its own defaults.
                 If AmsHelper.checkAmsNr(AmsHelper.getAmsNr, True, False) Then

@@ -12,7 +12,7 @@ Partial Public Class frmMain
     ''' Nothing list throws.
     ''' </summary>
     Private Sub LoadQualificationNameValues()
-        Dim dbDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbDaten As New lorreVel.DBDaten(AppGlobals.FDB)
         With LiFunkQuali
             .Clear()
             dbDaten.HoleDaten(ResourceStrings.LookupString(295002), True, False)
@@ -26,7 +26,7 @@ Partial Public Class frmMain
     ''' table and value column. The key column is the same one used in all three loaders.
     ''' </summary>
     Private Sub LoadUnterweisungNameValues()
-        Dim dbDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbDaten As New lorreVel.DBDaten(AppGlobals.FDB)
         With LiFunkUWNachweis
             .Clear()
             dbDaten.HoleDaten(ResourceStrings.LookupString(295317), True, False)
@@ -40,7 +40,7 @@ Partial Public Class frmMain
     ''' lists, so their keys must match those column names.
     ''' </summary>
     Private Sub LoadVorEigNameValues()
-        Dim dbDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbDaten As New lorreVel.DBDaten(AppGlobals.FDB)
         With LiFunkVorEig
             .Clear()
             dbDaten.HoleDaten(ResourceStrings.LookupString(295409), True, False)
@@ -170,16 +170,16 @@ Partial Public Class frmMain
 
             Dim eineUZeile As Boolean = False
             Dim StatusText As String = ""
-            Dim dbHäufigkeiten As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbMinima As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbUWHäufigkeiten As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbUWMinima As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbQuaFunktionen As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbUWFunktionen As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbEigDef As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbVorEigMinima As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbEinsatzQuaAMVU As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbVorEigHäufigkeiten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbHäufigkeiten As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbMinima As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbUWHäufigkeiten As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbUWMinima As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbQuaFunktionen As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbUWFunktionen As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbEigDef As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbVorEigMinima As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbEinsatzQuaAMVU As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbVorEigHäufigkeiten As New lorreVel.DBDaten(AppGlobals.FDB)
 
             Dim aktQualifikation As String = ""
             Dim aktMA As String = ""
@@ -482,7 +482,7 @@ Partial Public Class frmMain
                 zda.Rows(Zeilen(i)).Selected = True
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
             ' Restores the default cursor even after an error, because RestoreSelectionAndColors
             ' sets WaitCursor around this call.
@@ -509,9 +509,9 @@ Partial Public Class frmMain
             If My.Settings.appProgramVersion.Contains(ResourceStrings.LookupString(869)) Then
                 If AppGlobals.DataConnection IsNot Nothing Then
                     If AppGlobals.DataConnection.IstVerbunden Then
-                        If AppGlobals2.DatabaseSession.gSQLAktUserID > -1 Then
-                            Dim DBWegweiser As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
-                            DBWegweiser.HoleDaten(ResourceStrings.LookupString(296468) & AppGlobals2.DatabaseSession.gSQLAktUserID, True, False)
+                        If lorreVel.JVDB.gSQLAktUserID > -1 Then
+                            Dim DBWegweiser As New lorreVel.DBDaten(AppGlobals.DataConnection)
+                            DBWegweiser.HoleDaten(ResourceStrings.LookupString(296468) & lorreVel.JVDB.gSQLAktUserID, True, False)
                             If DBWegweiser.AnzahlZeilen = 1 Then
                                 DBWegweiser.Tabelle.Rows(0)(ResourceStrings.LookupString(249042)) = False
                                 DBWegweiser.Speichern("", Nothing)
@@ -562,7 +562,7 @@ Partial Public Class frmMain
             SaveWindowLayout()
             DatabaseUpdater.ApplyDebugSettings()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -591,7 +591,7 @@ Partial Public Class frmMain
 
             My.Settings.Save()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 #End Region

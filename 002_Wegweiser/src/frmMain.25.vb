@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 Imports System.IO
 Imports System.ComponentModel
 
-Imports AppGlobals2
+Imports lorreVel
 Imports Gefaehrdungsbeurteilung
 
 
@@ -348,7 +348,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnShowSelectionDialog(sender As Object, e As EventArgs) Handles MenuItemRestoreDatabase.Click
-        Dim frm As New AppGlobals2.SelectionForm
+        Dim frm As New lorreVel.frmAuswahl
         frm.Text = ResourceStrings.LookupString(354360)
         frm.btn1.Visible = False
         frm.btn2.Visible = True

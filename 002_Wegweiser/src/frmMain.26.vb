@@ -1,5 +1,5 @@
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.modShared
+Imports lorreVel.clsJvErr
+Imports lorreVel.modShared
 
 Partial Public Class frmMain
     Inherits Form
@@ -161,11 +161,11 @@ Partial Public Class frmMain
 
     Private Sub SaveCenterParentSetting(e As Object, g As EventArgs) Handles OptionCheckBox.CheckedChanged
 
-        SettingsHolder.AppSettings.globCenterParent = OptionCheckBox.Checked
+        My.Settings.globCenterParent = OptionCheckBox.Checked
         ' Save writes the value and Reload reads it back; then the running code gets the new value
         ' as well.
-        SettingsHolder.AppSettings.Save()
-        SettingsHolder.AppSettings.Reload()
+        My.Settings.Save()
+        My.Settings.Reload()
         setGlobCenterParent(OptionCheckBox.Checked)
 
     End Sub
@@ -182,7 +182,7 @@ Partial Public Class frmMain
 
         ' This is saved even when the dialog is cancelled. CStr uses the current culture, so a
         ' size of 8.25 is stored as "8,25" under a German culture.
-        SettingsHolder.AppSettings.gUsrFont = gFntStd.Name & ResourceStrings.LookupString(19217) & CStr(gFntStd.Size)
+        My.Settings.gUsrFont = gFntStd.Name & ResourceStrings.LookupString(19217) & CStr(gFntStd.Size)
         DatabaseUpdater.SaveUserSettings()
 
         ApplyFontsAndScale()

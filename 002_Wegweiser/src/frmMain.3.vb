@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports Gefährdungsbeurteilungen
 
 Partial Public Class frmMain
@@ -168,20 +168,20 @@ Partial Public Class frmMain
 		If DatabaseUpdater.SelectedMode <> "" Then
 			Select Case DatabaseUpdater.SelectedMode
 				Case ResourceStrings.LookupString(271181)
-					If SettingsHolder.AppSettings.showOrgInfo Then
+					If My.Settings.showOrgInfo Then
 						infoTheme = ResourceStrings.LookupString(270513)
 					End If
 
 				Case ResourceStrings.LookupString(270519)
-					If SettingsHolder.AppSettings.showAsoInfo Then
+					If My.Settings.showAsoInfo Then
 						infoTheme = ResourceStrings.LookupString(270520)
 					End If
 				Case ResourceStrings.LookupString(171869)
-					If SettingsHolder.AppSettings.showGbuInfo Then
+					If My.Settings.showGbuInfo Then
 						infoTheme = ResourceStrings.LookupString(270511)
 					End If
 				Case ResourceStrings.LookupString(270516)
-					If SettingsHolder.AppSettings.showSgpInfo Then
+					If My.Settings.showSgpInfo Then
 						infoTheme = ResourceStrings.LookupString(270486)
 					End If
 			End Select
@@ -198,12 +198,12 @@ Partial Public Class frmMain
 		Dim result As Boolean = False
 		Try
 			If AppGlobals.DataConnection.IstVerbunden Then
-				If DatabaseSession.gSQLAktUserID = -1 Then
+				If JVDB.gSQLAktUserID = -1 Then
 					Dim loginForm As New frmSQLLogin
 					loginForm.ShowInTaskbar = True
 					If Not loginForm.ShowDialog() = DialogResult.OK Then Return result
 				End If
-				DatabaseMaintenance.LoadCacheEntries(DatabaseSession.gSQLAktUserID, DatabaseSession.gSQLAktName, AppGlobals.FormAccessLevels)
+				DatabaseMaintenance.LoadCacheEntries(JVDB.gSQLAktUserID, JVDB.gSQLAktName, AppGlobals.FormAccessLevels)
 				result = True
 			End If
 		Catch ex As Exception
@@ -244,7 +244,7 @@ Partial Public Class frmMain
 
 					verbindenLocalInstance(dbOpen)
 					If AppGlobals.FDB.IstVerbunden Then
-						ImportExport.ImportFlushRollbackTblByUser(AppGlobals.FDB)
+						clsImpEx.ImportFlushRollbackTblByUser(AppGlobals.FDB)
 					End If
 
 				End If
@@ -405,7 +405,7 @@ Partial Public Class frmMain
 								test = CInt(dbDataUserCheck.Tabelle.Rows(0).Item(ResourceStrings.LookupString(218583)).ToString)
 								Dim ownerId As Integer
 								If Integer.TryParse(dbDataUserCheck.Tabelle.Rows(0).Item(ResourceStrings.LookupString(218578)).ToString, ownerId) Then
-									DatabaseSession.gAktOwnerID = ownerId
+									JVDB.gAktOwnerID = ownerId
 								Else
 									dbDataUserCheck.Tabelle.Rows(0).Item(ResourceStrings.LookupString(218578)) = 1
 									dbDataUserCheck.Speichern("", Nothing)
@@ -416,16 +416,16 @@ Partial Public Class frmMain
 							End Try
 
 						End If
-						dbDataUserCheck.HoleDaten(ResourceStrings.LookupString(270402) & test.ToString & ResourceStrings.LookupString(218392) & DatabaseSession.gSQLAktUserID, True, False)
+						dbDataUserCheck.HoleDaten(ResourceStrings.LookupString(270402) & test.ToString & ResourceStrings.LookupString(218392) & JVDB.gSQLAktUserID, True, False)
 						If dbDataUserCheck.AnzahlZeilen = 0 Then
-							If DatabaseSession.gSQLAktUserID > 0 Then
-								dbDataUserCheck.pfcSqlCmd(ResourceStrings.LookupString(270765) & test.ToString & ResourceStrings.LookupString(19217) & DatabaseSession.gSQLAktUserID.ToString & ResourceStrings.LookupString(54824), False)
+							If JVDB.gSQLAktUserID > 0 Then
+								dbDataUserCheck.pfcSqlCmd(ResourceStrings.LookupString(270765) & test.ToString & ResourceStrings.LookupString(19217) & JVDB.gSQLAktUserID.ToString & ResourceStrings.LookupString(54824), False)
 							End If
 
 						End If
-						AppGlobals.EnsureRecordExists(DatabaseSession.gSQLAktUserID, AppGlobals.FDB.Verbindung.Database)
-						AppGlobals.AssignUserPermissions(0, DatabaseSession.gSQLAktUserID)
-						DatabaseSession.gAktUserHasFullRights = AppGlobals.HasDatabaseAccess()
+						AppGlobals.EnsureRecordExists(JVDB.gSQLAktUserID, AppGlobals.FDB.Verbindung.Database)
+						AppGlobals.AssignUserPermissions(0, JVDB.gSQLAktUserID)
+						JVDB.gAktUserHasFullRights = AppGlobals.HasDatabaseAccess()
 						If Not AppGlobals.FormAccessLevels.Keys.Contains(AppGlobals.FDB.Verbindung.Database) Then
 							MsgBox(ResourceStrings.LookupString(270834), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
 						End If

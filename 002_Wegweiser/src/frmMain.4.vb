@@ -1,13 +1,13 @@
 Imports System.IO
 Imports System.Data.Common
 Imports System.Data.OleDb
-Imports AppGlobals2.modText
-Imports AppGlobals2.DatabaseSession
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.ipcForms
-Imports AppGlobals2.modExtSharedData
-Imports AppGlobals2.clsUsrGrp
+Imports lorreVel.modText
+Imports lorreVel.JVDB
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
+Imports lorreVel.ipcForms
+Imports lorreVel.modExtSharedData
+Imports lorreVel.clsUsrGrp
 
 Imports Gefaehrdungsbeurteilung.frmMain.SicherheitskennzeichenEnum
 Imports Gefaehrdungsbeurteilung.clsLog
@@ -27,11 +27,11 @@ Partial Public Class frmMain
     Private Sub ApplyColorsAndImages()
         'Farben des Baumes und der Gruppierung auf dem status bar zuweisen 
         Try
-            StatusLabel.ForeColor = ConnectionSettings.HeaderColor
-            VersionLabel.ForeColor = ConnectionSettings.HeaderColor
-            PathLabel.ForeColor = ConnectionSettings.HeaderColor
-            FourthLabel2.ForeColor = ConnectionSettings.HeaderColor
-            RegistryHintLabel.Visible = AppContext2.SkipRegistryCheck
+            StatusLabel.ForeColor = AppGlobals.HeaderColor
+            VersionLabel.ForeColor = AppGlobals.HeaderColor
+            PathLabel.ForeColor = AppGlobals.HeaderColor
+            FourthLabel2.ForeColor = AppGlobals.HeaderColor
+            RegistryHintLabel.Visible = DatabaseUpdater.SkipRegistryCheck
 
             'Breiten der Labels
             HtmlViewSpacer.Width = HtmlViewButton.Width
@@ -75,57 +75,57 @@ Partial Public Class frmMain
             Call LoadTreeImages()
 
             ' ThumbnailSize 30 gives 32-pixel icons.
-            Dim iTabIko As Short = AppContext2.ThumbnailSize + 2
+            Dim iTabIko As Short = DatabaseUpdater.ThumbnailSize + 2
 
             'Das Fenster-Icon holen
             Me.Icon = My.Resources.vzk
-            LogoPanel.BackgroundImage = My.Resources.vwz.GetThumbnailImage(AppContext2.ScaledOffsetX / 2, AppContext2.ScaledOffsetY / 2, ConnectionSettings.ThumbnailCallback, Nothing)
+            LogoPanel.BackgroundImage = My.Resources.vwz.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, Nothing)
 
             'Das Icon für die Suche holen
-            SearchButton.Image = My.Resources.vuo.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            SearchButton.Image = My.Resources.vuo.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             SearchButton.Image.Tag = "frmSuche"
 
-            SidSearchButton.Image = My.Resources.vts.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            SidSearchButton.Image = My.Resources.vts.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             SidSearchButton.Image.Tag = "wwSidSuche"
 
-            HtmlViewButton.Image = My.Resources.vue.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            HtmlViewButton.Image = My.Resources.vue.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             HtmlViewButton.Image.Tag = "frmHtmlView"
-            HtmlViewButton2.Image = My.Resources.vue.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            HtmlViewButton2.Image = My.Resources.vue.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             HtmlViewButton2.Image.Tag = "frmHtmlView"
 
-            ReportButton.Image = My.Resources.vup.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            ReportButton.Image = My.Resources.vup.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             ReportButton.Image.Tag = "frmReport"
 
-            BoutButton.Image = My.Resources.vtr.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            BoutButton.Image = My.Resources.vtr.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             BoutButton.Image.Tag = "frmLVBout"
 
-            SidSearchButton2.Image = My.Resources.vts.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            SidSearchButton2.Image = My.Resources.vts.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             SidSearchButton2.Image.Tag = "wwSidSuche"
-            FirstButton.Image = My.Resources.vtr.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            FirstButton.Image = My.Resources.vtr.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             FirstButton.Image.Tag = "frmLVBout"
-            LvsOutButton.Image = My.Resources.vva.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            LvsOutButton.Image = My.Resources.vva.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             LvsOutButton.Image.Tag = "frmLVSout"
-            MailButton.Image = My.Resources.vuq.GetThumbnailImage(iTabIko, iTabIko, ConnectionSettings.ThumbnailCallback, Nothing)
+            MailButton.Image = My.Resources.vuq.GetThumbnailImage(iTabIko, iTabIko, AppGlobals.ThumbnailCallback, Nothing)
             MailButton.Image.Tag = "frmMailToKomp"
 
             ' "/" yields a Double that is rounded when passed as pixel size. ThumbnailSize 30
             ' gives 18, and 45 gives 27.
-            SafetyTermButton.Image = My.Resources.vui.GetThumbnailImage(AppContext2.ThumbnailSize / 30 * 18, AppContext2.ThumbnailSize / 30 * 18, ConnectionSettings.ThumbnailCallback, Nothing)
+            SafetyTermButton.Image = My.Resources.vui.GetThumbnailImage(DatabaseUpdater.ThumbnailSize / 30 * 18, DatabaseUpdater.ThumbnailSize / 30 * 18, AppGlobals.ThumbnailCallback, Nothing)
             SafetyTermButton.Image.Tag = "frmPrevSafetyTerm"
-            AssessmentsButton.Image = My.Resources.vul.GetThumbnailImage(AppContext2.ThumbnailSize / 30 * 18, AppContext2.ThumbnailSize / 30 * 18, ConnectionSettings.ThumbnailCallback, Nothing)
+            AssessmentsButton.Image = My.Resources.vul.GetThumbnailImage(DatabaseUpdater.ThumbnailSize / 30 * 18, DatabaseUpdater.ThumbnailSize / 30 * 18, AppGlobals.ThumbnailCallback, Nothing)
             AssessmentsButton.Image.Tag = "frmAssessments"
 
             ' CInt rounds halves to even, so the width moves in steps of 30. ThumbnailSize 45
             ' gives CInt(1.5) = 2 and width 60, and 75 gives CInt(2.5) = 2, also 60. The height
             ' for 45 is 24.
-            AgentDataButton.Image = My.Resources.vuk.GetThumbnailImage(CInt(AppContext2.ThumbnailSize / 30) * 30, AppContext2.ThumbnailSize / 30 * 16, ConnectionSettings.ThumbnailCallback, Nothing)
+            AgentDataButton.Image = My.Resources.vuk.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize / 30) * 30, DatabaseUpdater.ThumbnailSize / 30 * 16, AppGlobals.ThumbnailCallback, Nothing)
             AgentDataButton.Image.Tag = "frmAgentData"
-            BoutButton2.Image = My.Resources.vtr.GetThumbnailImage(AppContext2.ThumbnailSize, AppContext2.ThumbnailSize, ConnectionSettings.ThumbnailCallback, Nothing)
+            BoutButton2.Image = My.Resources.vtr.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, Nothing)
             BoutButton2.Image.Tag = "frmLVBout"
 
         Catch ex As Exception
             ' Any failure above skips all remaining colour and icon assignments.
-            jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -147,8 +147,8 @@ Partial Public Class frmMain
             If sngFntHnh <> sz.Height And sngBrt <> sz.Width Then
                 ' The ratio is cut after three decimals. A width of 141.88 against 128.97963 shows
                 ' "1.100".
-                SecondLabel3.Text = StringResources.LookupString(272729) & (sz.Width / sngBrt).ToString().Substring(0, (sz.Width / sngBrt).ToString().IndexOf(".") + 4)
-                ThirdLabel2.Text = StringResources.LookupString(272708) & (sz.Height / sngFntHnh).ToString().Substring(0, (sz.Height / sngFntHnh).ToString().IndexOf(".") + 4)
+                SecondLabel3.Text = ResourceStrings.LookupString(272729) & (sz.Width / sngBrt).ToString().Substring(0, (sz.Width / sngBrt).ToString().IndexOf(".") + 4)
+                ThirdLabel2.Text = ResourceStrings.LookupString(272708) & (sz.Height / sngFntHnh).ToString().Substring(0, (sz.Height / sngFntHnh).ToString().IndexOf(".") + 4)
             Else
                 SecondLabel3.Text = "1.003" 'NUR FALLS DER ZEICHENSATZABSTAND NICHT DEUTSCH IST!
                 ThirdLabel2.Text = "1.002" 'NUR FALLS DER ZEICHENSATZABSTAND NICHT DEUTSCH IST!
@@ -175,8 +175,8 @@ Partial Public Class frmMain
         LabelSixteen.Font = gFntStdBld
         LabelEleven.Font = gFntStd
 
-        AppContext2.DailyAppointments.gTgsTrmAnzeigeSetzen()
-        AppContext2.ControlHighlighter.Apply(HighlightPanel)
+        DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.ControlHighlighter.Apply(HighlightPanel)
         FirstButton2.Text = Me.Font.FontFamily.Name & " " & Me.Font.Size
 
         FirstButton2.Font = gFntStdSmall
@@ -203,14 +203,14 @@ Partial Public Class frmMain
                     ' catch. The stored index matches the image's position in TreeImageList only
                     ' if the list holds exactly TreeImageOffset images before the loop. With
                     ' offset 5, the third PNG gets 7.
-                    DicBaumNamenIndizes.Add(f.FullName, AppContext2.TreeImageOffset + ib)
+                    DicBaumNamenIndizes.Add(f.FullName, DatabaseUpdater.TreeImageOffset + ib)
                     ib += 1
                     TreeImageList.Images.Add(f.FullName, imgTmp)
                 End If
             Next
 
         Catch ex As Exception
-            jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -221,38 +221,38 @@ Partial Public Class frmMain
             ' the news dialog and the connection check.
             ShowUserInfoIfNeeded()
 
-            If AppContext2.AlreadyResolved Then
-                If ConnectionSettings.LicenseInfo.wwVersion = "Prof" Then
+            If DatabaseUpdater.AlreadyResolved Then
+                If AppGlobals.LicenseInfo.wwVersion = "Prof" Then
                     If clsLicense.checkClientLic(False) = 1 Then
                         ' The service pack needs the Prof version, a client licence result of 1,
                         ' and a user allowed by the setting, with user id 1 or holding one of the
                         ' admin roles.
-                        If AppState.AppSettings.appSqlShowSpAll Or gSQLAktUserID = 1 Or gAktUserIsDbAdm Or gAktUserIsUsrAdm Or gAktUserIsSrvAdm Then
-                            AppContext2.ShowServicePackIfDue(Me)
-                            AppContext2.SaveRegistryValue(False)
+                        If My.Settings.appSqlShowSpAll Or gSQLAktUserID = 1 Or gAktUserIsDbAdm Or gAktUserIsUsrAdm Or gAktUserIsSrvAdm Then
+                            DatabaseUpdater.ShowServicePackIfDue(Me)
+                            DatabaseUpdater.SaveRegistryValue(False)
                         End If
                     End If
                 End If
             End If
 
-            If AppState.AppSettings.showNews = "1" Then
+            If My.Settings.showNews = "1" Then
                 'Aktuelle News 
-                If AppContext2.EnsureRegistryValue() Then
-                    ModalGuard.BeginFadeIn(Me, True)
-                    AppContext2.ShowNewsDialog()
-                    ModalGuard.BeginFadeOut(Me)
+                If DatabaseUpdater.EnsureRegistryValue() Then
+                    FadeEffect.BeginFadeIn(Me, True)
+                    DatabaseUpdater.ShowNewsDialog()
+                    FadeEffect.BeginFadeOut(Me)
                 End If
             End If
 
             ' Runs on every start that gets this far, after the conditional False write above.
-            AppContext2.SaveRegistryValue(True)
+            DatabaseUpdater.SaveRegistryValue(True)
 
             'Testen ob eine Verbindung besteht
-            If ConnectionSettings.FDB Is Nothing Then
+            If AppGlobals.FDB Is Nothing Then
                 ' Without FDB, or with a disconnected one, only a fade-in is started here.
-                ModalGuard.BeginFadeIn(Me, True)
-            ElseIf Not ConnectionSettings.FDB.IstVerbunden Then
-                ModalGuard.BeginFadeIn(Me, True)
+                FadeEffect.BeginFadeIn(Me, True)
+            ElseIf Not AppGlobals.FDB.IstVerbunden Then
+                FadeEffect.BeginFadeIn(Me, True)
             End If
         Catch
             'do nothing
@@ -290,15 +290,15 @@ Partial Public Class frmMain
                 eselDa = True
             End If
 
-            ' A forced build ignores excludeTreeview and renumbers only when Codes.DatabaseChanged
+            ' A forced build ignores excludeTreeview and renumbers only when DatabaseMaintenance.DatabaseChanged
             ' is set. Without force, NeedsTreeRebuild decides and excludeTreeview can still veto
             ' the build.
             If forceBuildTree Then
                 treeBuilt = True
                 BuildTree()
-                If Codes.DatabaseChanged Then
+                If DatabaseMaintenance.DatabaseChanged Then
                     sbReihenfolgeSetzen()
-                    Codes.DatabaseChanged = False
+                    DatabaseMaintenance.DatabaseChanged = False
                 End If
             ElseIf NeedsTreeRebuild() Then
                 If Not excludeTreeview Then
@@ -307,7 +307,7 @@ Partial Public Class frmMain
                 End If
             End If
 
-            If ConnectionSettings.ActiveTab <> ConnectionSettings.SelectedTabNames.Firmenstruktur Then
+            If AppGlobals.ActiveTab <> AppGlobals.SelectedTabNames.Firmenstruktur Then
                 BuildTable()
             Else
                 updFirmenstruktur()
@@ -323,13 +323,13 @@ Partial Public Class frmMain
             End If
 
         Catch ex As Exception
-            jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Public Sub sbReihenfolgeSetzen()
 
-        Dim bp = New AppGlobals2.DBDaten(ConnectionSettings.FDB)
+        Dim bp = New lorreVel.DBDaten(AppGlobals.FDB)
 
         ' Clears every sqSort first, so rows whose nodes are not reached below end up null instead
         ' of keeping an old position.
@@ -345,17 +345,17 @@ Partial Public Class frmMain
 
         Dim starttop As TreeNode = x
         ' Must fill bp.Tabelle before NumberTreeNodes writes into it.
-        Dim tmpbo = bp.HoleDaten(StringResources.LookupString(274060), True, False)
+        Dim tmpbo = bp.HoleDaten(ResourceStrings.LookupString(274060), True, False)
         Dim i As Integer = 0
 
         NumberTreeNodes(starttop, i, bp.Tabelle)
 
         bp.Speichern("", Nothing)
 
-        bp.pfcSqlCmd(StringResources.LookupString(274169), False)
+        bp.pfcSqlCmd(ResourceStrings.LookupString(274169), False)
 
         ' Also cleared here, so a later FormUpdate does not renumber again.
-        Codes.DatabaseChanged = False
+        DatabaseMaintenance.DatabaseChanged = False
     End Sub
 
     Private Function FindRootNode(node As TreeNode) As TreeNode
@@ -376,7 +376,7 @@ Partial Public Class frmMain
             Dim bln As Boolean = True
             If fdbLoaded Then
                 'ProgramMenueoptionen noch nicht eingeschränkt einblenden
-                If String.Equals(ConnectionSettings.FDB.DBType.ToUpper(), "MSSSQL") Then
+                If String.Equals(AppGlobals.FDB.DBType.ToUpper(), "MSSSQL") Then
                     dbKind = "SIBEK"
                 Else
                     dbKind = "SiBeK"
@@ -385,8 +385,8 @@ Partial Public Class frmMain
 
             ' bln is False only for a resolved context without a live data connection. In every
             ' other case it stays True, even when fdbLoaded is False.
-            If AppContext2.AlreadyResolved Then
-                If Not ConnectionSettings.DataConnection.IstVerbunden Then
+            If DatabaseUpdater.AlreadyResolved Then
+                If Not AppGlobals.DataConnection.IstVerbunden Then
                     bln = False
                 End If
             End If
@@ -436,7 +436,7 @@ Partial Public Class frmMain
 
             'msrec 
             TwentyThirdMenuItem.Visible = fdbLoaded
-            If AppContext2.DebugMode Then
+            If DatabaseUpdater.DebugMode Then
                 If fdbLoaded Then
                     TwentySeventhMenuItem.Visible = True
                 End If
@@ -450,13 +450,13 @@ Partial Public Class frmMain
             AboutMenuItem.Enabled = True
 
             'bedienung
-            OperationMenuItem.Visible = Not AppContext2.AlreadyResolved
+            OperationMenuItem.Visible = Not DatabaseUpdater.AlreadyResolved
 
             'Optionen
             OptionsMenuItem.Visible = False
 
             'Menü Kunde
-            If AppContext2.AlreadyResolved Then
+            If DatabaseUpdater.AlreadyResolved Then
                 ' This block runs after the general settings and overrides several of them, such
                 ' as ConnectMenuItem, InstallMenuItem, SyncDataMenuItem and FilingMenuItem. It has
                 ' to stay after them.
@@ -508,7 +508,7 @@ Partial Public Class frmMain
                 'auszeichnung Komp
                 MenuEntryNineteen.Visible = False
 
-                If AppContext2.SkipAdminCheck Then
+                If DatabaseUpdater.SkipAdminCheck Then
                     FifthMenuItem3.Visible = False
                 Else
                     FifthMenuItem3.Visible = bln
@@ -536,7 +536,7 @@ Partial Public Class frmMain
 
                 Dim admin = clsLicense.checkUserIsAdmin(False)
 
-                If ConnectionSettings.LicenseInfo.wwVersion = "Prof" Then
+                If AppGlobals.LicenseInfo.wwVersion = "Prof" Then
                     If clsLicense.checkClientLic(False) = 1 Then
                         LicenseMenuItem.Enabled = True
                     End If
@@ -549,11 +549,11 @@ Partial Public Class frmMain
             End If
 
             'tsmiauskommen maengel 
-            DefectsMenuItem.Visible = AppContext2.SkipRegistryCheck
+            DefectsMenuItem.Visible = DatabaseUpdater.SkipRegistryCheck
 
 
         Catch ex As Exception
-            jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
@@ -564,7 +564,7 @@ Partial Public Class frmMain
     ''' default, which yields 1, 2, 1, 2, 1, 2.
     ''' </summary>
     Public Sub usrGuiTsmi()
-        Dim guiFlags As String = AppState.AppSettings.usrGui
+        Dim guiFlags As String = My.Settings.usrGui
         Try
 
             If guiFlags.Length < 11 Then
@@ -640,11 +640,11 @@ Partial Public Class frmMain
                 Case Else
 
             End Select
-            If Not AppState.AppSettings.showSiGeCl Then
+            If Not My.Settings.showSiGeCl Then
                 SiGeChecklistMenuItem.Visible = False
             End If
 
-            If Not AppState.AppSettings.showSiGeAl Then
+            If Not My.Settings.showSiGeAl Then
                 SettingsMenuItem.Visible = False
             End If
 
@@ -659,7 +659,7 @@ Partial Public Class frmMain
 
 
         Catch ex As Exception
-            jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -669,7 +669,7 @@ Partial Public Class frmMain
     ''' 6 are read.
     ''' </summary>
     Public Sub usrGuiTabs()
-        Dim guiFlags As String = AppState.AppSettings.usrGui
+        Dim guiFlags As String = My.Settings.usrGui
         Try
             If guiFlags.Length < 7 Then
                 guiFlags = "122112"
@@ -709,16 +709,16 @@ Partial Public Class frmMain
                 Case Else
             End Select
 
-            If Not AppState.AppSettings.showSiGeCl Then
+            If Not My.Settings.showSiGeCl Then
                 SafetyTabControl.TabPages.Remove(SiGeChecklistTabPage)
             End If
 
-            If Not AppState.AppSettings.showSiGeAl Then
+            If Not My.Settings.showSiGeAl Then
                 SafetyTabControl.TabPages.Remove(SiGeAllTabPage)
             End If
 
         Catch ex As Exception
-            jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
@@ -753,7 +753,7 @@ Partial Public Class frmMain
 
 
         Catch ex As Exception
-            jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return ausgabe

@@ -1,6 +1,6 @@
 Imports combit.ListLabel26
 Imports System.Data.SqlClient
-Imports AppGlobals2
+Imports lorreVel
 Imports System.Security.AccessControl
 Imports System.Runtime.InteropServices
 

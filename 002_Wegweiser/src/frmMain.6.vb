@@ -11,7 +11,7 @@ Partial Public Class frmMain
 
         'SQL-Query für das Schreiben des Mastertables und Erstellen des DT
         Dim SQL As String
-        Dim dbmaster As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbmaster As New lorreVel.DBDaten(AppGlobals.FDB)
         SQL = ResourceStrings.LookupString(268145)
 
         If GridViewType = enumGridViewType.singleObject Then
@@ -89,7 +89,7 @@ Partial Public Class frmMain
 
         'die Headers für das zu bauende Tabel schreiben
 
-        Dim dbColumn As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbColumn As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim SQLColumn As String = ResourceStrings.LookupString(268969)
 
         If SelectedObjectIds.Count > 0 Then
@@ -115,7 +115,7 @@ Partial Public Class frmMain
         ' merged table carries it too.
         dbmaster.Tabelle.Columns.Add(ResourceStrings.LookupString(153059))
 
-        Dim dbBereich As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbBereich As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim SQLBereich As String = ResourceStrings.LookupString(142617)
 
         dbBereich.HoleDaten(SQLBereich, True, False)
@@ -349,7 +349,7 @@ Partial Public Class frmMain
 
         'SQL-Query für das Schreiben des Mastertables und Erstellen des DT
 
-        Dim dbmaster As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbmaster As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim SQL As String = ResourceStrings.LookupString(268803) & CInt(CType(ComboBoxOne.SelectedItem, AppGlobals.ComboItem).Value)
 
 
@@ -433,7 +433,7 @@ Partial Public Class frmMain
 
         'die Headers für das zu bauende Tabel schreiben
 
-        Dim dbColumn As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dbColumn As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim SQLColumn As String = ResourceStrings.LookupString(269084)
 
         PreparePsaSelection()

@@ -10,7 +10,7 @@ Partial Public Class frmMain
     Public Sub buildTableUnterwNachweis()
         Dim col As New DataGridViewCheckBoxColumn
         Dim sel As String
-        Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
         dgvMain.MultiSelect = False
         PrepareTableNachweis()
         sel = ResourceStrings.LookupString(263493)
@@ -89,7 +89,7 @@ Partial Public Class frmMain
         Next
 
         'neue spalten hinzufügen
-        Dim ds As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim ds As New lorreVel.DBDaten(AppGlobals.FDB)
         sel = ResourceStrings.LookupString(264767)
         ' The list is the first id, then each further id preceded by the separator, then the
         ' closing text. For 4, 7, 9 that gives three values joined by two separators. An empty
@@ -262,7 +262,7 @@ Partial Public Class frmMain
         LoadVorEigNameValues()
 
         Dim sel As String
-        Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
         sel = ResourceStrings.LookupString(265125)
         sel = sel & ResourceStrings.LookupString(265180)
 
@@ -332,7 +332,7 @@ Partial Public Class frmMain
         TableDurchnummerieren()
 
         'neue spalten hinzufügen
-        Dim ds As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim ds As New lorreVel.DBDaten(AppGlobals.FDB)
         sel = ResourceStrings.LookupString(265079)
         If _employeeIds.Count > 0 Then
             sel = sel & ResourceStrings.LookupString(265064) & _employeeIds(0)
@@ -439,7 +439,7 @@ Partial Public Class frmMain
     ''' instead of fixed widths.
     ''' </summary>
     Public Sub buildTableUnterweisung()
-        Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
 
         If GridViewType = enumGridViewType.singleObject Then
             Dim Unterweisung As String = ResourceStrings.LookupString(60405)

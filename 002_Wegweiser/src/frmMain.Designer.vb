@@ -29,7 +29,7 @@ Partial Class frmMain
     Friend WithEvents FirstButton As System.Windows.Forms.Button
     Friend WithEvents TwentyFirstMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TwentySecondMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents DatumControl As AppGlobals2.jvDatum
+    Friend WithEvents DatumControl As lorreVel.jvDatum
     Friend WithEvents TwentyThirdMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SecondLabel As System.Windows.Forms.Label
     Friend WithEvents TwentyFourthMenuItem As System.Windows.Forms.ToolStripMenuItem

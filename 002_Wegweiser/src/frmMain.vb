@@ -268,7 +268,7 @@ Partial Public Class frmMain
     ''' WithEvents fields of custom control types follow the same rule as the standard controls:
     ''' handlers follow the field, not the object that was first assigned.
     ''' </summary>
-    Friend WithEvents jedEinweisung As AppGlobals2.jvDatum
+    Friend WithEvents jedEinweisung As lorreVel.jvDatum
     Friend WithEvents tsmiDbInfo As ToolStripMenuItem
     Friend WithEvents lblTestVersion As Label
     Friend WithEvents TsmiPSA As ToolStripMenuItem

@@ -1,7 +1,7 @@
 Public Class frmMblCld
 
 #Region "Deklarationen"
-    Private WwgDb As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Private WwgDb As New lorreVel.DBDaten(AppGlobals.FDB)
     Public ObjID As String = Nothing
     Private CldNr As Integer
     ''' <summary>
@@ -56,7 +56,7 @@ Public Class frmMblCld
 
             Me.subNeuGrunddaten()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True)
+            lorreVel.clsJvErr.jvErr(ex, True)
         End Try
     End Sub
 
@@ -100,7 +100,7 @@ Public Class frmMblCld
             Me.ToolTipHelper.SetToolTip(JvCboNavII1.NavComboBox, CType(JvCboNavII1.NavComboBox.SelectedItem, clsJvGlobe.clsDtNavLst).Text)
             subPflichtfeldMarkieren()
 
-            Dim MblCldState As List(Of String) = AppGlobals2.MobileSync.mblChkCloud(AppGlobals.FDB, True)
+            Dim MblCldState As List(Of String) = lorreVel.clsMbl.mblChkCloud(AppGlobals.FDB, True)
             Dim MblCldStatetext As String = MblCldState(0)
             ' The cloud state is the last character of the first returned string, for example
             ' "...2" gives 2. Only one digit is read. Values other than 0, 1 or 2 leave the
@@ -128,7 +128,7 @@ Public Class frmMblCld
             ' is reset last so that a freshly loaded record does not count as edited.
             ButtonBar.HasChanged = False
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True)
+            lorreVel.clsJvErr.jvErr(ex, True)
         End Try
     End Sub
 
@@ -193,7 +193,7 @@ Public Class frmMblCld
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True)
+            lorreVel.clsJvErr.jvErr(ex, True)
         End Try
 
     End Sub
@@ -205,7 +205,7 @@ Public Class frmMblCld
 
     Private Sub subPflichtfeldMarkieren()
         If CloudNameTextBox.Text = "" Then
-            CloudNameTextBox.BackColor = AppGlobals2.modShared.colMndFld
+            CloudNameTextBox.BackColor = lorreVel.modShared.colMndFld
         Else
             CloudNameTextBox.BackColor = Color.White
         End If
@@ -249,7 +249,7 @@ Public Class frmMblCld
 
             Call subNeuGrunddaten()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True)
+            lorreVel.clsJvErr.jvErr(ex, True)
         End Try
 
     End Sub
@@ -267,15 +267,15 @@ Public Class frmMblCld
                 Dim testResult As String = ""
                 ' Creates the folder "Mbl_FNr" under the URL. When the reply contains "Body2.", a
                 ' HEAD request on the folder is used as the test result instead.
-                testResult = AppGlobals2.clsWeb.httpWebRqMkDir(UserNameTextBox.Text, PasswordTextBox.Text, UrlTextBox.Text, "Mbl_FNr", "")
+                testResult = lorreVel.clsWeb.httpWebRqMkDir(UserNameTextBox.Text, PasswordTextBox.Text, UrlTextBox.Text, "Mbl_FNr", "")
                 If testResult.Contains("Body2.") Then
-                    testResult = AppGlobals2.clsWeb.httpWebRqHead(UserNameTextBox.Text, PasswordTextBox.Text, UrlTextBox.Text & "Mbl_FNr")
+                    testResult = lorreVel.clsWeb.httpWebRqHead(UserNameTextBox.Text, PasswordTextBox.Text, UrlTextBox.Text & "Mbl_FNr")
                 End If
 
                 ' A result starting with "*" counts as a successful connection. Only then is a
                 ' status of 2 raised to 3.
                 If testResult.StartsWith("*") Then
-                    Dim WweMk As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim WweMk As New lorreVel.DBDaten(AppGlobals.FDB)
                     WweMk.HoleDaten("Select * From CldSpeicher S Where S.iDB=" & CInt(ObjID).ToString() & " And S.iStatus=2", True, False)
                     If WweMk.Tabelle.Rows.Count > 0 Then
                         If WweMk.Tabelle.Rows(0)("iStatus").ToString <> "3" Then
@@ -301,7 +301,7 @@ Public Class frmMblCld
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True)
+            lorreVel.clsJvErr.jvErr(ex, True)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -357,7 +357,7 @@ Public Class frmMblCld
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True)
+            lorreVel.clsJvErr.jvErr(ex, True)
         End Try
         Return bolOk
 
@@ -379,7 +379,7 @@ Public Class frmMblCld
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles DebugButton.Click
-        AppGlobals2.clsWeb.testDav()
+        lorreVel.clsWeb.testDav()
     End Sub
 
     Private Sub frmMblCld_Shown(sender As Object, e As EventArgs) Handles Me.Shown
@@ -400,7 +400,7 @@ Public Class frmMblCld
                 Call DatabaseMaintenance.ClearRecordLock("dbo.CldSpeicher", "iDB", ObjID)
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True)
+            lorreVel.clsJvErr.jvErr(ex, True)
         End Try
     End Sub
 

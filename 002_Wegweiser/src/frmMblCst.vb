@@ -10,7 +10,7 @@ Public Class frmMblCst
     ''' This object is shared by loading, saving and changeShakeHands. Each of them loads its own
     ''' query into it before use.
     ''' </summary>
-    Private frmDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Private frmDB As New lorreVel.DBDaten(AppGlobals.FDB)
     Public ObjID As String = Nothing
     Private QrBild As Bitmap = My.Resources.vzh
     Private QrBildUploading As Bitmap = My.Resources.vzg
@@ -79,7 +79,7 @@ Public Class frmMblCst
                 AcceptButton = ButtonBar2.OKbutton
                 CancelButton = ButtonBar2.Cancel
 
-                Dim mblData As List(Of String) = AppGlobals2.MobileSync.mblChkCloud(AppGlobals.FDB, True)
+                Dim mblData As List(Of String) = lorreVel.clsMbl.mblChkCloud(AppGlobals.FDB, True)
                 Dim dataStatus As String = mblData(0)
                 ' Only the last character of the first entry is used as the status. For example,
                 ' an entry ending in "2" gives status 2. An empty entry makes Substring throw, and
@@ -102,7 +102,7 @@ Public Class frmMblCst
             ButtonBar2.HasChanged = False
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
 
     End Sub
@@ -171,7 +171,7 @@ Public Class frmMblCst
 
             Call setzeSatzc()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
 
     End Sub
@@ -267,7 +267,7 @@ Public Class frmMblCst
             ButtonBar2.HasChanged = False
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
 
         Me.Cursor = Cursors.Default
@@ -277,8 +277,8 @@ Public Class frmMblCst
         Dim CstPaired As Boolean = False
         Try
 
-            Dim frmMblCstDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim frmCstCompDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim frmMblCstDB As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim frmCstCompDB As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim SrvComputerName As String = ""
             Dim CstComputerName As String = ""
             frmMblCstDB.HoleDaten("SELECT CloudExtern FROM tblFirma WHERE Id = 1;", True, False)
@@ -295,7 +295,7 @@ Public Class frmMblCst
                 CstPaired = True
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
         Return CstPaired
     End Function
@@ -308,7 +308,7 @@ Public Class frmMblCst
         ' the field, and btnShakeHands_Click reads the field, so the value worked out here reaches
         ' the button only through the call to TestPairBtn.
         Dim connResult As Integer = 0
-        Dim chkCstDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim chkCstDB As New lorreVel.DBDaten(AppGlobals.FDB)
         Me.Cursor = Cursors.WaitCursor
         Try
             frmDB.HoleDaten("SELECT * FROM tblTempMainId WHERE Id = " & CInt(ObjID), True, False)
@@ -317,7 +317,7 @@ Public Class frmMblCst
             ' no longer sees it as empty.
             If frmDB.Tabelle.Rows(0).Item("IstIntern").ToString = "" Then
                 Srvway = True
-                rslt = AppGlobals2.clsWeb.mblChkCstIsPaired(AppGlobals.FDB, CInt(ObjID))
+                rslt = lorreVel.clsWeb.mblChkCstIsPaired(AppGlobals.FDB, CInt(ObjID))
                 If rslt.StartsWith("OK=") Then
                     isPaired = True
                 Else
@@ -460,14 +460,14 @@ Public Class frmMblCst
         End If
 
         If _newMblCst = True Then
-            Dim selKey As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim selKey As New lorreVel.DBDaten(AppGlobals.FDB)
             selKey.HoleDaten("SELECT * FROM tblFirma WHERE Id = 1", True, False)
             Dim ext As String = selKey.Tabelle.Rows(0).Item("CloudExtern").ToString
             Dim lok As String = clsVerschl.TextEntschluesseln(selKey.Tabelle.Rows(0).Item("CloudCrypt").ToString)
             Dim mbl As String = clsVerschl.TextEntschluesseln(selKey.Tabelle.Rows(0).Item("CloudMblUri").ToString)
             ' The task file path is CloudExtern, a backslash, the customer name and ".task". An
             ' "OK=" reply means the file already exists.
-            Dim rslt As String = AppGlobals2.clsWeb.httpWebRqHead(mbl, lok, ext & "\" & CstNameBox2.Text & ".task")
+            Dim rslt As String = lorreVel.clsWeb.httpWebRqHead(mbl, lok, ext & "\" & CstNameBox2.Text & ".task")
             If rslt.StartsWith("OK=") Then
                 MsgBox("Ein Task-File mit diesem Dateinamen ist bereits vorhanden." & vbCrLf & "Bitte geben Sie einen anderen Kundennamen ein um einen Dateikonflikt zu vermeiden.", MsgBoxStyle.Information, "Sie Kunden Namen")
                 Exit Sub
@@ -481,7 +481,7 @@ Public Class frmMblCst
             If ObjID = Nothing Then
 
                 Dim lagerID As String = ""
-                Dim firmDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim firmDB As New lorreVel.DBDaten(AppGlobals.FDB)
                 firmDB.HoleDaten("SELECT * FROM tblFirma WHERE Id = 1", True, False)
                 If firmDB.Tabelle.Rows.Count > 0 Then
                     lagerID = firmDB.Tabelle.Rows(0).Item("Id").ToString
@@ -538,7 +538,7 @@ Public Class frmMblCst
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
 
     End Sub
@@ -558,7 +558,7 @@ Public Class frmMblCst
 
     Private Sub chkMndFld()
         If CstNameBox2.Text = "" Then
-            CstNameBox2.BackColor = AppGlobals2.modShared.colMndFld
+            CstNameBox2.BackColor = lorreVel.modShared.colMndFld
         Else
             CstNameBox2.BackColor = Color.White
         End If
@@ -573,7 +573,7 @@ Public Class frmMblCst
             If checkDbCldCst() = True Then Exit Sub
             saveQRcode()
         Else
-            MsgBox(AppGlobals2.clsWeb.mblBreakHands(AppGlobals.FDB, CInt(ObjID), False, False), vbOKOnly, Nothing)
+            MsgBox(lorreVel.clsWeb.mblBreakHands(AppGlobals.FDB, CInt(ObjID), False, False), vbOKOnly, Nothing)
             setzeSatzc()
         End If
     End Sub
@@ -586,12 +586,12 @@ Public Class frmMblCst
         Me.Cursor = Cursors.WaitCursor
         Dim frmMbl As frmMblCst = Me
         FadeEffect.BeginFadeIn(frmMbl, False)
-        Dim sMenu As frmMain = AppContext.MainContext.frmMain
+        Dim sMenu As frmMain = My.Forms.frmMain
         sMenu.mblCldDialogOpen()
 
         ' The cloud status is read again after the cloud dialog, because the user may have changed
         ' the configuration there.
-        Dim mblData As List(Of String) = AppGlobals2.MobileSync.mblChkCloud(AppGlobals.FDB, True)
+        Dim mblData As List(Of String) = lorreVel.clsMbl.mblChkCloud(AppGlobals.FDB, True)
         Dim dataStatus As String = mblData(0)
         connectionStatus = CInt(mblData(0).Substring(mblData(0).Length - 1, 1))
         FadeEffect.BeginFadeOut(Me)
@@ -603,7 +603,7 @@ Public Class frmMblCst
     Private Function checkDbCldCst() As Boolean
         Dim bolExist As Boolean = False
         If ObjID Is Nothing Or ObjID = "" Then
-            Dim proofDBCst As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim proofDBCst As New lorreVel.DBDaten(AppGlobals.FDB)
             ' Single quotes in the name are doubled so that the name stays inside the SQL literal.
             ' For example, O'Neil becomes O''Neil. The match is on exact text.
             proofDBCst.HoleDaten("SELECT Id FROM tblTempMainId WHERE CloudDevice = '" & CstNameBox2.Text.ToString.Replace("'", "''") & "';", True, False)
@@ -614,7 +614,7 @@ Public Class frmMblCst
         End If
         Try
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
         Return bolExist
     End Function
@@ -643,7 +643,7 @@ Public Class frmMblCst
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
 
     End Function
@@ -663,7 +663,7 @@ Public Class frmMblCst
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
 
     End Sub
@@ -676,13 +676,13 @@ Public Class frmMblCst
             Dim olOk As Boolean = False
 
             Dim goCodeT As frmMblQrCode = New frmMblQrCode
-            Dim geSelKey As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim geSelKey As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim yess As Boolean = geSelKey.HoleDaten("SELECT * FROM tblFirma WHERE Id = 1", True, False)
             Dim ext As String = geSelKey.Tabelle.Rows(0).Item("CloudExtern").ToString
             Dim lok As String = clsVerschl.TextEntschluesseln(geSelKey.Tabelle.Rows(0).Item("CloudCrypt").ToString)
             Dim mbl As String = clsVerschl.TextEntschluesseln(geSelKey.Tabelle.Rows(0).Item("CloudMblUri").ToString)
             Dim rep As String = ""
-            rep = AppGlobals2.clsWeb.httpWebRqHead(mbl, lok, ext & "\" & CstNameBox2.Text & ".task")
+            rep = lorreVel.clsWeb.httpWebRqHead(mbl, lok, ext & "\" & CstNameBox2.Text & ".task")
             ' For a new customer an existing task file is a name conflict. For an existing
             ' customer it is accepted, and creating the folder is skipped.
             If rep.StartsWith("OK=") And _newMblCst = True Then
@@ -691,7 +691,7 @@ Public Class frmMblCst
                 Exit Sub
             Else
                 If Not rep.StartsWith("OK=") Then
-                    rep = AppGlobals2.clsWeb.httpWebRqMkDir(mbl, lok, ext & "\", CstNameBox2.Text, "")
+                    rep = lorreVel.clsWeb.httpWebRqMkDir(mbl, lok, ext & "\", CstNameBox2.Text, "")
                 End If
                 If Not rep.StartsWith("OK=") Then
                     MsgBox("Ohne Ordner und Task-File kann die Installationsroutine nicht gebootet werden. Bitte alle Dateien vorbereiten. Fehler" & vbCrLf & rep, MsgBoxStyle.OkOnly, Nothing)
@@ -707,7 +707,7 @@ Public Class frmMblCst
                 Call SatzSpeichern()
 
                 strQrCdTxt = creQRcdTxt(ext, mbl, CstNameBox2.Text, lok, CryptKeyBox2.Text)
-                goCodeT.Panel1.BackgroundImage = AppGlobals2.clsWeb.makeQrCode(strQrCdTxt)
+                goCodeT.Panel1.BackgroundImage = lorreVel.clsWeb.makeQrCode(strQrCdTxt)
                 goCodeT.UrlTextBox.Text = ext
                 goCodeT.UserTextBox.Text = CstNameBox2.Text
                 goCodeT.KeyTextBox.Text = CryptKeyBox2.Text
@@ -719,7 +719,7 @@ Public Class frmMblCst
                     Try
 
                         Cursor.Current = Cursors.WaitCursor
-                        Dim musterRslt As String = AppGlobals2.clsWeb.httpWebRqHead(mbl, lok, ext & "\" & CstNameBox2.Text & ".txt")
+                        Dim musterRslt As String = lorreVel.clsWeb.httpWebRqHead(mbl, lok, ext & "\" & CstNameBox2.Text & ".txt")
                         ' This polls for the customer's .txt file while the reply starts with
                         ' "NOK=15202". It makes at most four retries two seconds apart, which
                         ' blocks the UI thread for about 8 s. olOk is set only while the counter
@@ -728,7 +728,7 @@ Public Class frmMblCst
                             Dim wartezeit As Integer = 1
                             Do While musterRslt.StartsWith("NOK=15202")
                                 Threading.Thread.Sleep(2000)
-                                musterRslt = AppGlobals2.clsWeb.httpWebRqHead(mbl, lok, ext & "\" & CstNameBox2.Text & ".txt")
+                                musterRslt = lorreVel.clsWeb.httpWebRqHead(mbl, lok, ext & "\" & CstNameBox2.Text & ".txt")
                                 wartezeit = wartezeit + 1
                                 If wartezeit = 5 Then
                                     Exit Do
@@ -741,7 +741,7 @@ Public Class frmMblCst
                             olOk = True
                         End If
                         If rep.StartsWith("OK=") Then
-                            Dim setPairDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                            Dim setPairDB As New lorreVel.DBDaten(AppGlobals.FDB)
                             setPairDB.HoleDaten("SELECT * FROM tblTempMainId WHERE Id = " & CInt(ObjID), True, False)
                             ' CloudDevice now holds CloudExtern plus a backslash.
                             ' mblChkCstIsPaired compares against exactly this value, so the suffix
@@ -763,7 +763,7 @@ Public Class frmMblCst
                             setPairDB.Speichern("", Nothing)
                         End If
                     Catch ex As Exception
-                        AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+                        lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
                     Finally
                         Me.Cursor = Cursors.Default
                     End Try
@@ -773,7 +773,7 @@ Public Class frmMblCst
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         Finally
             ' The fade-out is in Finally so that it also runs after the early Exit Sub paths.
             ' Those paths do skip the setzeSatzc reload below.
@@ -789,7 +789,7 @@ Public Class frmMblCst
             ' The values are inserted as given, without any escaping.
             creQRcdTxt = "CloudPro:" & ext & "-1-t@" & mbl & "&n@" & name & "&e@" & lok & "&r&s@" & key & "-5c!"
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "wwSeldario264")
         End Try
     End Function
 End Class

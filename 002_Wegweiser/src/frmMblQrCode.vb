@@ -1,5 +1,5 @@
-Imports AppGlobals2.Hilfe
-Imports AppGlobals2.modShared
+Imports lorreVel.Hilfe
+Imports lorreVel.modShared
 
 Public Class frmMblQrCode
     ''' <summary>

@@ -273,8 +273,8 @@ Public Class frmMblVorgang
                         Dim mblCd As String = datMblStat.Tabelle.Rows(0)(FID_Mbl.mblLstMbl).ToString
                         Dim dbhash As String = AppGlobals.DropLastSegment(slt.slGetFullDBName(mblCd & Seperatorzeich & art,
                                                                        DocumentTools.GetFileNamePart(AppGlobals.BackupSourcePath, False), 1)) & clsResourceManager.getMsg("VAR_JSON")
-                        MobileSync.updateJson2(DatabaseUpdater.AlreadyResolved, _uid, art, dbhash, AppGlobals.FDB)
-                        Dim lstMsg As Generic.List(Of String) = MobileSync.mblChkCloud(AppGlobals.FDB, False)
+                        clsMbl.updateJson2(DatabaseUpdater.AlreadyResolved, _uid, art, dbhash, AppGlobals.FDB)
+                        Dim lstMsg As Generic.List(Of String) = clsMbl.mblChkCloud(AppGlobals.FDB, False)
                         mblStatSetback = clsResourceManager.getMsg("MASSNAHME_WURDE_AUF_VORZUSTAND_ZURueCKGESETZT_")
                     End If
                 End If

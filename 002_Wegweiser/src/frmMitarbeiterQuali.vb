@@ -1,5 +1,5 @@
 Imports System.Data.Common
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmMitarbeiterQuali
 
@@ -39,7 +39,7 @@ Public Class frmMitarbeiterQuali
                 .TitleLabel.ForeColor = AppGlobals.ButtonColor
                 ' The saved size overrides the designer size, within the form's MinimumSize and
                 ' MaximumSize.
-                .Size = SettingsHolder.AppSettings.frmMitarbeiterQualiSize
+                .Size = My.Settings.frmMitarbeiterQualiSize
                 Call DatabaseUpdater.ControlHighlighter.vbs(.TrainingGrid)
 
                 Me.QualiNavigator.Visible = DatabaseUpdater.uqy
@@ -374,8 +374,8 @@ Public Class frmMitarbeiterQuali
 
             ' The daily qualification reminders are reloaded after saving, so the change shows up
             ' there.
-            Call DatabaseUpdater.uqz.TagesTermineholen(DatabaseUpdater.uqz.DicTQualifH, DatabaseUpdater.uqz.AnzahlTQualifH, SettingsHolder.AppSettings.TagesQualiAnfang, SettingsHolder.AppSettings.TagesQualiEnde, SettingsHolder.AppSettings.TagesQualiVoraus, TerminArt.Qualifikation)
-            If SettingsHolder.AppSettings.Tagesanzeige = True Then Call DatabaseUpdater.uqz.gTgsTrmAnzeigeSetzen()
+            Call DatabaseUpdater.uqz.TagesTermineholen(DatabaseUpdater.uqz.DicTQualifH, DatabaseUpdater.uqz.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
+            If My.Settings.Tagesanzeige = True Then Call DatabaseUpdater.uqz.gTgsTrmAnzeigeSetzen()
         End If
         ' OK is returned even when nothing was changed.
         Me.DialogResult = DialogResult.OK
@@ -514,9 +514,9 @@ Public Class frmMitarbeiterQuali
     End Sub
 
     Private Sub frmQualinr_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        SettingsHolder.AppSettings.frmMitarbeiterQuali = Me.Location
-        SettingsHolder.AppSettings.frmMitarbeiterQualiSize = Me.Size
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmMitarbeiterQuali = Me.Location
+        My.Settings.frmMitarbeiterQualiSize = Me.Size
+        My.Settings.Save()
         ' Closing is cancelled unless the button bar sets CloseNachricht. Position and size are
         ' saved either way.
         If Me.ButtonBar.CloseNachricht = True Then

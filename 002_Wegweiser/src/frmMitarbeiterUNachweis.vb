@@ -1,5 +1,5 @@
-Imports AppGlobals2.modShared
-Imports AppGlobals2
+Imports lorreVel.modShared
+Imports lorreVel
 Imports clsJvGlobe
 
 ''' <summary>
@@ -40,8 +40,8 @@ Public Class frmMitarbeiterUNachweis
     ''' revert-and-message handler.
     ''' </summary>
     Private kEinweisungSperre As Boolean = False
-    Private kkkMADaten As AppGlobals2.DBDaten
-    Private kkkUwDaten As AppGlobals2.DBDaten
+    Private kkkMADaten As lorreVel.DBDaten
+    Private kkkUwDaten As lorreVel.DBDaten
     ''' <summary>
     ''' Navigation index to return to when saving fails during a switch.
     ''' </summary>
@@ -58,8 +58,8 @@ Public Class frmMitarbeiterUNachweis
         Try
             kStart = True
 
-            kkkMADaten = New AppGlobals2.DBDaten(FDB)
-            kkkUwDaten = New AppGlobals2.DBDaten(FDB)
+            kkkMADaten = New lorreVel.DBDaten(FDB)
+            kkkUwDaten = New lorreVel.DBDaten(FDB)
 
             ControlHighlighter.vbs(UnterweisungenGrid)
             Me.Icon = My.Resources.vzk
@@ -158,8 +158,8 @@ Public Class frmMitarbeiterUNachweis
     Private Sub kkkdgvUnterweisungenLaden()
         Try
             Dim s As String
-            Dim kkkuwn As AppGlobals2.DBDaten
-            kkkuwn = New AppGlobals2.DBDaten(FDB)
+            Dim kkkuwn As lorreVel.DBDaten
+            kkkuwn = New lorreVel.DBDaten(FDB)
 
             Dim kkkNeu As Boolean = (UWPersId = -1)
 
@@ -458,7 +458,7 @@ WeiterMit:
 
             Dim kkkUWA As DBDaten
 
-            kkkUWA = New AppGlobals2.DBDaten(FDB)
+            kkkUWA = New lorreVel.DBDaten(FDB)
 
             Dim kkkbleibtda As Boolean = kkkUWA.HoleDaten(
            LookupString(350994) & intPersId & LookupString(352147) & intUNr, True, False)   'neu 11.6.2019

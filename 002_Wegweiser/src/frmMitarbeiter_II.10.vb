@@ -1,8 +1,8 @@
 Imports C1.Win.C1List
 Imports System.Data.SqlClient
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.DBDaten
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
+Imports lorreVel.DBDaten
 
 Partial Public Class frmMitarbeiter_II
     Inherits System.Windows.Forms.Form
@@ -34,8 +34,8 @@ Partial Public Class frmMitarbeiter_II
             ' e.ToString puts "True" or "False" into the query text.
             Dim qsel As String = ResourceStrings.LookupString(339474) & mitarbeiterId & ResourceStrings.LookupString(339725) & e.ToString & ResourceStrings.LookupString(339817)
 
-            Dim tblVors As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim tblZei As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim tblVors As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim tblZei As New lorreVel.DBDaten(AppGlobals.FDB)
             tblVors.HoleDaten(qsel, True, False)
             ' The query is printed only when the flag is set.
             If DatabaseUpdater.SkipRegistryCheck Then Debug.Print(qsel)
@@ -252,8 +252,8 @@ Partial Public Class frmMitarbeiter_II
 
         ' Loads the daily appointments for this type using the configured start, end and
         ' look-ahead settings, then updates the display.
-        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTVorsorgeH, DatabaseUpdater.DailyAppointments.AnzahlTVorsorgeH, SettingsHolder.AppSettings.TagesAMVorsAnfang,
-                             SettingsHolder.AppSettings.TagesAMVorsEnde, SettingsHolder.AppSettings.TagesAMVorsVoraus, TerminArt.AMVorsorge)
+        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTVorsorgeH, DatabaseUpdater.DailyAppointments.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang,
+                             My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.AMVorsorge)
 
         Call DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
         Call Me.RefreshVorsorgeOverview()
@@ -346,7 +346,7 @@ Partial Public Class frmMitarbeiter_II
                 End If
 
                 If MsgBox(vors + r.Cells(ResourceStrings.LookupString(339360)).Value.ToString + ResourceStrings.LookupString(154674), MsgBoxStyle.YesNo, vors + ResourceStrings.LookupString(176804)) = MsgBoxResult.Yes Then
-                    Dim tbls As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim tbls As New lorreVel.DBDaten(AppGlobals.FDB)
                     tbls.HoleDaten(ResourceStrings.LookupString(161998) & r.Cells(ResourceStrings.LookupString(339003)).Value.ToString, True, False)
                     ' Rows(0) throws when the entry no longer exists. The handler then ends the
                     ' loop for all remaining selections.
@@ -358,10 +358,10 @@ Partial Public Class frmMitarbeiter_II
                     zusammenstr &= ResourceStrings.LookupString(339264)
                     zusammenstr = zusammenstr & ResourceStrings.LookupString(332427) & Me.ObjID.ToString & ResourceStrings.LookupString(332526) & iVonErstmalig.ToString
 
-                    Dim tblschau As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim tblschau As New lorreVel.DBDaten(AppGlobals.FDB)
                     tblschau.HoleDaten(zusammenstr, True, False)
                     Dim qdel As String
-                    Dim tblcmd As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim tblcmd As New lorreVel.DBDaten(AppGlobals.FDB)
                     ' Dependent records for this employee are listed and deleted only after a
                     ' second confirmation. The entry itself is deleted afterwards.
                     If tblschau.AnzahlZeilen > 0 Then
@@ -593,7 +593,7 @@ Partial Public Class frmMitarbeiter_II
 
         Me.ValidateAndDeleteEignung()
 
-        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTEignuH, DatabaseUpdater.DailyAppointments.AnzahlTEignuH, SettingsHolder.AppSettings.TagesEignuAnfang, SettingsHolder.AppSettings.TagesEignuEnde, SettingsHolder.AppSettings.TagesEignuVoraus, TerminArt.Eignung)
+        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTEignuH, DatabaseUpdater.DailyAppointments.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignung)
 
         Call DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
         Call Me.UpdateControlStates()
@@ -631,13 +631,13 @@ Partial Public Class frmMitarbeiter_II
     End Sub
 
     Private Sub OnFilmHelpClick(sender As Object, e As System.EventArgs)
-        Call AppGlobals2.Hilfe.showFilm(Me.Name.ToString)
+        Call lorreVel.Hilfe.showFilm(Me.Name.ToString)
     End Sub
 
     Private Sub OnHelpKeyDown(ByVal sender As Object, g As KeyEventArgs)
         ' Only F1 opens the help document. Other keys pass through.
         If g.KeyCode = Keys.F1 Then
-            Call AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            Call lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
         End If
 
     End Sub

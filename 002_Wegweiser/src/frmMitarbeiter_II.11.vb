@@ -120,7 +120,7 @@ Partial Public Class frmMitarbeiter_II
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -468,7 +468,7 @@ Partial Public Class frmMitarbeiter_II
 
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -533,7 +533,7 @@ Partial Public Class frmMitarbeiter_II
         notHandledYet = _boolValue3 = False
 
         If notHandledYet Then
-            If AppGlobals2.modShared.KontextmenüBehandlung(Me.KeyNavigationTextBox, menuItem.Text) Then
+            If lorreVel.modShared.KontextmenüBehandlung(Me.KeyNavigationTextBox, menuItem.Text) Then
                 _boolValue2 = True
             End If
         End If
@@ -551,7 +551,7 @@ Partial Public Class frmMitarbeiter_II
             Dim sourceName As String = CType(sender, ContextMenuStrip).SourceControl.Name
             Dim foundControls() As Control = Me.Controls.Find(sourceName, True)
             Dim control As TextBox = CType(foundControls(0), TextBox)
-            AppGlobals2.modShared.KontextmenüBehandlung(control, e.ClickedItem.Text)
+            lorreVel.modShared.KontextmenüBehandlung(control, e.ClickedItem.Text)
             _boolValue3 = True
 
         End If
@@ -584,7 +584,7 @@ Partial Public Class frmMitarbeiter_II
             row(ResourceStrings.LookupString(49623)) = DBNull.Value
             _dbData.Speichern("", Nothing)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -643,7 +643,7 @@ Partial Public Class frmMitarbeiter_II
                 End With
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

@@ -32,7 +32,7 @@ Partial Class frmMitarbeiter_II
     Friend WithEvents ToolThirdItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolFourthItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolSecondSeparator As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents DatumControl As AppGlobals2.jvDatum
+    Friend WithEvents DatumControl As lorreVel.jvDatum
     Friend WithEvents IconImageList As System.Windows.Forms.ImageList
     Friend WithEvents ThirdTabPage As System.Windows.Forms.TabPage
     Friend WithEvents SecondActionButton As System.Windows.Forms.Button

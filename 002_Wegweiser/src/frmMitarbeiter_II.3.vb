@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmMitarbeiter_II
     Inherits Form
@@ -320,7 +320,7 @@ Partial Public Class frmMitarbeiter_II
 
             ' This is reached only when no exception occurred. Every early exit and every error
             ' returns False.
-            SettingsHolder.AppSettings.showMaDeletedItems = ShowDeletedCheckBox.Checked
+            My.Settings.showMaDeletedItems = ShowDeletedCheckBox.Checked
             TwoButtonsControl.HasChanged = False
             SaveEntry = True
         Catch ex As Exception
@@ -409,7 +409,7 @@ Partial Public Class frmMitarbeiter_II
         If cancle Then
             ' After a removal, the daily qualification appointments are read again and their
             ' display is updated.
-            DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTQualifH, DatabaseUpdater.DailyAppointments.AnzahlTQualifH, SettingsHolder.AppSettings.TagesQualiAnfang, SettingsHolder.AppSettings.TagesQualiEnde, SettingsHolder.AppSettings.TagesQualiVoraus, TerminArt.Qualifikation)
+            DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTQualifH, DatabaseUpdater.DailyAppointments.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
             DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
 
             LoadQualiGrid()
@@ -574,7 +574,7 @@ Partial Public Class frmMitarbeiter_II
         If cancle Then
             ' After a removal, the daily proof appointments are read again and their display is
             ' updated.
-            DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTUWNWH, DatabaseUpdater.DailyAppointments.AnzahlTUWNWH, SettingsHolder.AppSettings.TagesUNWAnfang, SettingsHolder.AppSettings.TagesUNWEnde, SettingsHolder.AppSettings.TagesUNWVoraus, TerminArt.UnterwNachweis)
+            DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTUWNWH, DatabaseUpdater.DailyAppointments.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
             DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
 
             LoadUNachweisGrid()

@@ -11,13 +11,13 @@ Partial Public Class frmMitarbeiter_II
         Dim f As Integer
 
 
-        C = SettingsHolder.AppSettings.frmStammdatenMitarbeiterII
+        C = My.Settings.frmStammdatenMitarbeiterII
 
 
         ' Falls back to the first database row when the saved layout is short or has fewer than 28
         ' columns.
-        If C.Length < 5 Or AppGlobals2.modShared.countRepSettingCols(C) < 28 Then
-            Dim d As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+        If C.Length < 5 Or lorreVel.modShared.countRepSettingCols(C) < 28 Then
+            Dim d As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             d.HoleDaten(ResourceStrings.LookupString(341558), True, False)
             C = d.Tabelle.Rows(0)(ResourceStrings.LookupString(49285)).ToString
         End If

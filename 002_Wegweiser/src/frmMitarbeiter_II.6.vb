@@ -22,7 +22,7 @@ Partial Public Class frmMitarbeiter_II
                 A = ""
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         ' After an exception, A holds whatever was built before it, which can be the first
         ' part alone.
@@ -81,12 +81,12 @@ Partial Public Class frmMitarbeiter_II
     ''' </summary>
     Private Sub UpdateFieldColors()
         If Me.SecondTextBox.Text = "" Then
-            Me.SecondTextBox.BackColor = AppGlobals2.modShared.colMndFld
+            Me.SecondTextBox.BackColor = lorreVel.modShared.colMndFld
         Else
             Me.SecondTextBox.BackColor = Color.White
         End If
         If Me.FirstTextBox.Text = "" Then
-            Me.FirstTextBox.BackColor = AppGlobals2.modShared.colMndFld
+            Me.FirstTextBox.BackColor = lorreVel.modShared.colMndFld
         Else
             Me.FirstTextBox.BackColor = Color.White
         End If
@@ -134,13 +134,13 @@ Partial Public Class frmMitarbeiter_II
         ' later.
         Dim zeile As DataRow
         Dim doCl As Boolean = False
-        Dim tmpds As AppGlobals2.DBDaten
-        Dim tmpdsPruef As AppGlobals2.DBDaten
+        Dim tmpds As lorreVel.DBDaten
+        Dim tmpdsPruef As lorreVel.DBDaten
         ' Comparing a String with <> Nothing treats Nothing as an empty string. This branch
         ' therefore runs only for a record with a non-empty ObjID, and only when the box has
         ' just been unchecked.
         If Me.FirstCheckBox.Checked = False And Me.ObjID <> Nothing Then
-            tmpds = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            tmpds = New lorreVel.DBDaten(AppGlobals.FDB)
             tmpds.HoleDaten(ResourceStrings.LookupString(43247), True, False)
             zeile = tmpds.Tabelle.Rows(0)
             If Not zeile(ResourceStrings.LookupString(34668)) Is System.DBNull.Value Then
@@ -153,7 +153,7 @@ Partial Public Class frmMitarbeiter_II
             End If
             ' This check runs even when no assignment matched above, so its prompt can appear
             ' on its own.
-            tmpdsPruef = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            tmpdsPruef = New lorreVel.DBDaten(AppGlobals.FDB)
             ' Parsing and re-formatting ObjID puts only a plain integer into the query text. A
             ' non-numeric ObjID throws here.
             tmpdsPruef.HoleDaten(ResourceStrings.LookupString(342272) & Integer.Parse(ObjID).ToString & ResourceStrings.LookupString(47677) & 1, True, False)
@@ -247,7 +247,7 @@ Partial Public Class frmMitarbeiter_II
             TabelleX.Add(tableMitarbeiter)
             varList.DesignMitTable(TabelleX, reportvarDict, "", ResourceStrings.LookupString(29313))
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 
@@ -296,7 +296,7 @@ Partial Public Class frmMitarbeiter_II
             TabelleX.Add(tableMitarbeiter2)
             varList.DesignMitTable(TabelleX, reportvarDict, "", ResourceStrings.LookupString(29313))
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
@@ -318,7 +318,7 @@ Partial Public Class frmMitarbeiter_II
             AnsprechpTable.Columns.Add(ResourceStrings.LookupString(344030), Type.GetType(ResourceStrings.LookupString(16149)))
             AnsprechpTable.Columns.Add(ResourceStrings.LookupString(344006), Type.GetType(ResourceStrings.LookupString(16149)))
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -415,7 +415,7 @@ Partial Public Class frmMitarbeiter_II
             TabelleX.Add(T10)
             varList.DesignMitTable(TabelleX, reportvarDict, "", ResourceStrings.LookupString(29313))
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
@@ -446,7 +446,7 @@ Partial Public Class frmMitarbeiter_II
             AnsprechpTable.Columns.Add(ResourceStrings.LookupString(343906), Type.GetType(ResourceStrings.LookupString(16149)))
             AnsprechpTable.Columns.Add(ResourceStrings.LookupString(343918), Type.GetType(ResourceStrings.LookupString(16149)))
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -475,7 +475,7 @@ Partial Public Class frmMitarbeiter_II
             AnsprechpTable.Columns.Add(ResourceStrings.LookupString(343189), Type.GetType(ResourceStrings.LookupString(16149)))
             AnsprechpTable.Columns.Add(ResourceStrings.LookupString(343185), Type.GetType(ResourceStrings.LookupString(16149)))
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

@@ -1,8 +1,8 @@
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.clsJvErr
 Imports System.Drawing.Printing
 Imports System.DirectoryServices
-Imports AppGlobals2.modShared
+Imports lorreVel.modShared
 Imports combit.ListLabel26
 
 Partial Public Class frmMitarbeiter_II
@@ -29,8 +29,8 @@ Partial Public Class frmMitarbeiter_II
             _dbData.Tabelle.Dispose()
         End If
 
-        SettingsHolder.AppSettings.frmMitarbeiter_II = Me.Location
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmMitarbeiter_II = Me.Location
+        My.Settings.Save()
 
         ' A record lock is released only when closing goes ahead. In VB an empty ObjID compares
         ' equal to Nothing, so an unsaved record skips the unlock.
@@ -105,7 +105,7 @@ Partial Public Class frmMitarbeiter_II
 
 
             Dim arPersId As Integer
-            Dim Tab = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim Tab = New lorreVel.DBDaten(AppGlobals.FDB)
             ' Only staff whose FirmaID matches a Firmenstamm row are counted. Staff without a
             ' company can make the counts differ.
             Tab.HoleDaten("Select p.PersId, p.Name, p.Vorname, f.Name from Personalstamm P, Firmenstamm F where p.FirmaID=f.FirmaID", True, False)
@@ -345,7 +345,7 @@ Partial Public Class frmMitarbeiter_II
         Dim Ausgeschieden As MsgBoxResult = MsgBoxResult.No
 
         If Me.FirstCheckBox.Checked = True Then
-            Dim Tab As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim Tab As New lorreVel.DBDaten(AppGlobals.FDB)
             Tab.HoleDaten(ResourceStrings.LookupString(342272) & CInt(Me.ObjID).ToString & ResourceStrings.LookupString(47677) & CStr(1), True, False)
 
             ' Uses the count column of the first returned row. Only a value of 0 asks for
@@ -506,7 +506,7 @@ Partial Public Class frmMitarbeiter_II
         _dbData.Tabelle.Rows(0)(ResourceStrings.LookupString(14425)) = DatabaseUpdater.Zustand.neu
         _dbData.Tabelle.Rows(0)(ResourceStrings.LookupString(49623)) = DBNull.Value
         _dbData.Tabelle.Rows(0)(ResourceStrings.LookupString(14400)) = Now
-        _dbData.Tabelle.Rows(0)(ResourceStrings.LookupString(14774)) = AppGlobals2.modShared.getUserName()
+        _dbData.Tabelle.Rows(0)(ResourceStrings.LookupString(14774)) = lorreVel.modShared.getUserName()
 
         _dbData.Speichern("", Nothing)
 
@@ -532,7 +532,7 @@ Partial Public Class frmMitarbeiter_II
         Dim Weiter As Boolean = True
 
         If Me.FirstCheckBox.Checked = True Then
-            Dim Tab As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim Tab As New lorreVel.DBDaten(AppGlobals.FDB)
             Tab.HoleDaten(ResourceStrings.LookupString(342272) & CInt(Me.ObjID).ToString & ResourceStrings.LookupString(47677) & CStr(1), True, False)
 
             If Integer.Parse(Tab.Tabelle.Rows(0)(ResourceStrings.LookupString(343736)).ToString) = 0 Then
@@ -576,7 +576,7 @@ Partial Public Class frmMitarbeiter_II
                 ' The change time and user are written after SaveEntry and saved directly through
                 ' _dbData.
                 _dbData.Tabelle.Rows(0)(ResourceStrings.LookupString(14400)) = Now
-                _dbData.Tabelle.Rows(0)(ResourceStrings.LookupString(14774)) = AppGlobals2.modShared.getUserName()
+                _dbData.Tabelle.Rows(0)(ResourceStrings.LookupString(14774)) = lorreVel.modShared.getUserName()
                 _dbData.Speichern("", Nothing)
 
                 ApplyStateColors()
@@ -748,7 +748,7 @@ Partial Public Class frmMitarbeiter_II
             ' Only the first element of the selection is stored. If the separator-joined text
             ' holds two Ids, only the first becomes a Weiterbildung row.
             Dim Weiterbild() As String = Split(templist, ResourceStrings.LookupString(58150))
-            Dim zDatenbank As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim zDatenbank As New lorreVel.DBDaten(AppGlobals.FDB)
             zDatenbank.HoleDaten("Select Hauptdaten, Nummer FROM Weiterbildung", True, False)
             Dim row = zDatenbank.Tabelle.NewRow
             ' The new row links the course to this employee by ObjID.

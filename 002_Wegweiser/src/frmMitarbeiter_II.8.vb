@@ -29,7 +29,7 @@ Partial Public Class frmMitarbeiter_II
                 ' Only the first part of the dialog result is used, as the record id to load and
                 ' as the return value.
                 Dim h() As String = Split(tstr, ResourceStrings.LookupString(58150))
-                Dim ADODB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim ADODB As New lorreVel.DBDaten(AppGlobals.FDB)
                 ADODB.HoleDaten(ResourceStrings.LookupString(336243) & h(0), True, False)
                 ADODB.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14053)) = ObjID
                 ADODB.Speichern("", Nothing)
@@ -42,7 +42,7 @@ Partial Public Class frmMitarbeiter_II
 
         Catch ex As Exception
             Dim tmp As Integer = 0
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return tmp
         End Try
 
@@ -50,8 +50,8 @@ Partial Public Class frmMitarbeiter_II
 
     Private Sub LoadDeploymentGrid()
         Try
-            Dim ADODB_Pers As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim ADODB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim ADODB_Pers As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim ADODB As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim lastDetMDR As String = ""
             Dim last As String = ""
             Dim lastSEL As String = ""
@@ -169,7 +169,7 @@ Partial Public Class frmMitarbeiter_II
                 Next
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -179,9 +179,9 @@ Partial Public Class frmMitarbeiter_II
         Try
 
             Dim ID_Selected As Integer
-            Dim ADODB_BA_Pers As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim ADODB_BA_Pers As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim akt As String = ""
-            Dim ADODB_Einsatz As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim ADODB_Einsatz As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim anr As String
 
             If Not _isLoading Then
@@ -224,7 +224,7 @@ Partial Public Class frmMitarbeiter_II
                     Dim last As String = ""
                     Dim letzterStatusKn As String = ""
 
-                    Dim ADODB_EmpfMDRs As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim ADODB_EmpfMDRs As New lorreVel.DBDaten(AppGlobals.FDB)
                     Dim sql As String = ResourceStrings.LookupString(337809) & r(ResourceStrings.LookupString(49557)).ToString
                     ADODB_EmpfMDRs.HoleDaten(ResourceStrings.LookupString(337048), True, False)
 
@@ -369,7 +369,7 @@ Partial Public Class frmMitarbeiter_II
             DeploymentStatusGrid.Columns.Item(ResourceStrings.LookupString(342207)).FillWeight = 25
             ' With the larger standard font, the date column gets a bigger share of the width so
             ' the date text still fits.
-            If AppGlobals2.modShared.gFntStd.Size > AppGlobals2.modShared.gFntStdSmall.Size Then
+            If lorreVel.modShared.gFntStd.Size > lorreVel.modShared.gFntStdSmall.Size Then
                 DeploymentStatusGrid.Columns.Item(ResourceStrings.LookupString(15960)).FillWeight = 33
             Else
                 DeploymentStatusGrid.Columns.Item(ResourceStrings.LookupString(15960)).FillWeight = 25
@@ -403,16 +403,16 @@ Partial Public Class frmMitarbeiter_II
                 End Try
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
 
     Private Sub LoadSecondStatusGrid()
         Try
-            Dim ADODB_BA_Pers As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim ADODB_BA_Pers As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim akt As String = ""
-            Dim ADODB_Einsatz As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim ADODB_Einsatz As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim anr As String
             Dim ID_Selected As Integer = -1
 
@@ -450,7 +450,7 @@ Partial Public Class frmMitarbeiter_II
                     Dim last As String = ""
                     Dim letzterStatusKn As String = ""
 
-                    Dim ADODB_EmpfMDRs As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim ADODB_EmpfMDRs As New lorreVel.DBDaten(AppGlobals.FDB)
                     Dim sql As String = ResourceStrings.LookupString(337172) & r(ResourceStrings.LookupString(49221)).ToString
                     ADODB_EmpfMDRs.HoleDaten(ResourceStrings.LookupString(53492), True, False)
 
@@ -563,7 +563,7 @@ Partial Public Class frmMitarbeiter_II
 
             RosterGrid.Columns.Item(ResourceStrings.LookupString(77981)).FillWeight = 55
             RosterGrid.Columns.Item(ResourceStrings.LookupString(151831)).FillWeight = 25
-            If AppGlobals2.modShared.gFntStd.Size > AppGlobals2.modShared.gFntStdSmall.Size Then
+            If lorreVel.modShared.gFntStd.Size > lorreVel.modShared.gFntStdSmall.Size Then
                 RosterGrid.Columns.Item(ResourceStrings.LookupString(15960)).FillWeight = 31
             Else
                 RosterGrid.Columns.Item(ResourceStrings.LookupString(15960)).FillWeight = 25
@@ -602,7 +602,7 @@ Partial Public Class frmMitarbeiter_II
                 End Try
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub

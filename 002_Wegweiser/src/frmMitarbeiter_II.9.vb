@@ -3,12 +3,12 @@ Partial Public Class frmMitarbeiter_II
 
     Private Sub LoadQualiGrid()
         Try
-            Dim dbList As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbList As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim statusText As String = ""
             Dim statusDetail As String = ""
             Dim qualiNr As String
             Dim gridIndex As Integer
-            Dim DT As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DT As New lorreVel.DBDaten(AppGlobals.FDB)
             ' gridIndex stays 0 during loading or when nothing was selected.
             If _isLoading = False Then
                 If dgvQuali.SelectedRows.Count > 0 Then
@@ -66,7 +66,7 @@ Partial Public Class frmMitarbeiter_II
             dgvQuali.Columns(ResourceStrings.LookupString(12567)).FillWeight = 43
             ' Fill weights are relative. With the larger font the name column gets 43/103, about
             ' 42%; otherwise it gets 43/95, about 45%.
-            If AppGlobals2.modShared.gFntStd.Size > AppGlobals2.modShared.gFntStdSmall.Size Then
+            If lorreVel.modShared.gFntStd.Size > lorreVel.modShared.gFntStdSmall.Size Then
                 dgvQuali.Columns(ResourceStrings.LookupString(81126)).FillWeight = 30
                 dgvQuali.Columns(ResourceStrings.LookupString(152195)).FillWeight = 30
             Else
@@ -120,14 +120,14 @@ Partial Public Class frmMitarbeiter_II
                 Call LoadDeploymentGrid()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Private Sub LoadUNachweisGrid()
         Try
-            Dim dbEvents As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbList As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbEvents As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbList As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim Sql10 As String
             Dim unNr As String
             Dim statusText As String = ""
@@ -187,7 +187,7 @@ Partial Public Class frmMitarbeiter_II
             DetailGrid.Columns(ResourceStrings.LookupString(81206)).Visible = True
             DetailGrid.Columns(ResourceStrings.LookupString(152195)).Visible = True
             DetailGrid.Columns(ResourceStrings.LookupString(12669)).FillWeight = 43
-            If AppGlobals2.modShared.gFntStd.Size > AppGlobals2.modShared.gFntStdSmall.Size Then
+            If lorreVel.modShared.gFntStd.Size > lorreVel.modShared.gFntStdSmall.Size Then
                 DetailGrid.Columns(ResourceStrings.LookupString(81206)).FillWeight = 30
                 DetailGrid.Columns(ResourceStrings.LookupString(152195)).FillWeight = 30
             Else
@@ -228,7 +228,7 @@ Partial Public Class frmMitarbeiter_II
                 Call LoadDeploymentGrid()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -269,7 +269,7 @@ Partial Public Class frmMitarbeiter_II
             End If
             FadeEffect.BeginFadeOut(Me)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -294,13 +294,13 @@ Partial Public Class frmMitarbeiter_II
                 ' digits are concatenated.
                 psaId = Integer.Parse(psaRow.Cells(ResourceStrings.LookupString(268419)).Value.ToString)
                 Dim Sql9 As String = ResourceStrings.LookupString(339652) & psaId & ResourceStrings.LookupString(339489) & ObjID
-                Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
                 Call db.pfcSqlCmd(Sql9, False)
             End If
             LoadFirstStatusGrid()
             UpdateControlStates()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -340,7 +340,7 @@ Partial Public Class frmMitarbeiter_II
             End If
             FadeEffect.BeginFadeOut(Me)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -386,7 +386,7 @@ Partial Public Class frmMitarbeiter_II
                 FadeEffect.BeginFadeOut(Me)
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -446,7 +446,7 @@ Partial Public Class frmMitarbeiter_II
             ' Each piece of the returned selection becomes one new link row for this employee. For
             ' example, three selected check-ups give three rows and a return value of 3.
             Dim istr() As String = Split(z, ResourceStrings.LookupString(58150))
-            Dim DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
             ' This load only provides the table schema for the new rows. Existing links are not
             ' compared, so each selected id is added as given.
             Call DB.HoleDaten(ResourceStrings.LookupString(160853), True)
@@ -460,7 +460,7 @@ Partial Public Class frmMitarbeiter_II
             Call DB.Speichern()
             Return istr.Count
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Function
 

@@ -33,8 +33,8 @@ Partial Class frmMitarbeiter_II
     Friend WithEvents FourthButton As System.Windows.Forms.Button
     Friend WithEvents TitleLabel As Wegweiser.TitleLabelControl
     Friend WithEvents FileOpenDialog As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents FirstDatum As AppGlobals2.jvDatum
-    Friend WithEvents SecondDatum As AppGlobals2.jvDatum
+    Friend WithEvents FirstDatum As lorreVel.jvDatum
+    Friend WithEvents SecondDatum As lorreVel.jvDatum
     Friend WithEvents FifthButton As System.Windows.Forms.Button
     Friend WithEvents SixthButton As System.Windows.Forms.Button
     Friend WithEvents SeventhButton As System.Windows.Forms.Button

@@ -77,10 +77,10 @@ Partial Public Class frmMitarbeiter_II
                 ' Each reminder type passes its own dictionary, count and three day settings
                 ' together with its TerminArt; mixing them between handlers would refresh the
                 ' wrong reminder list.
-                AppContext2.Termine.TagesTermineholen(AppContext2.Termine.DicTQualifH, AppContext2.Termine.AnzahlTQualifH, AppState.Settings.TagesQualiAnfang, AppState.Settings.TagesQualiEnde, AppState.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
+                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTQualifH, DatabaseUpdater.Termine.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
                 ' This runs after the list has been fetched again, so the display is set from the
                 ' updated reminders; the grid and the control states are reloaded afterwards.
-                AppContext2.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
                 LoadQualiGrid()
                 UpdateControlStates()
             End If
@@ -88,7 +88,7 @@ Partial Public Class frmMitarbeiter_II
         Catch ex As Exception
             ' An exception thrown before the reload block skips the reminder and grid refresh
             ' entirely and is reported here.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -137,13 +137,13 @@ Partial Public Class frmMitarbeiter_II
             End If
             SingleGrid = Nothing
             If reload Then
-                AppContext2.Termine.TagesTermineholen(AppContext2.Termine.DicTUnterweisungH, AppContext2.Termine.AnzahlTUWNWH, AppState.Settings.TagesUNWAnfang, AppState.Settings.TagesUNWEnde, AppState.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
-                AppContext2.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTUnterweisungH, DatabaseUpdater.Termine.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
+                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
                 LoadUNachweisGrid()
                 UpdateControlStates()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -173,7 +173,7 @@ Partial Public Class frmMitarbeiter_II
             SingleGrid = Nothing
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -205,7 +205,7 @@ Partial Public Class frmMitarbeiter_II
             SingleGrid = Nothing
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -255,13 +255,13 @@ Partial Public Class frmMitarbeiter_II
             SingleGrid = Nothing
 
             If reload Then
-                AppContext2.Termine.TagesTermineholen(AppContext2.Termine.DicTAMPruefH, AppContext2.Termine.AnzahlTAMPruefH, AppState.Settings.TagesAbmAnfang, AppState.Settings.TagesAbmEnde, AppState.Settings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
-                AppContext2.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTAMPruefH, DatabaseUpdater.Termine.AnzahlTAMPruefH, My.Settings.TagesAbmAnfang, My.Settings.TagesAbmEnde, My.Settings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
+                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
                 LoadSecondStatusGrid()
                 UpdateControlStates()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -312,13 +312,13 @@ Partial Public Class frmMitarbeiter_II
             End If
             SingleGrid = Nothing
             If reload Then
-                AppContext2.Termine.TagesTermineholen(AppContext2.Termine.DicTPSAH, AppContext2.Termine.AnzahlTPSAH, AppState.Settings.TagesPSAAnfang, AppState.Settings.TagesPSAEnde, AppState.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
-                AppContext2.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTPSAH, DatabaseUpdater.Termine.AnzahlTPSAH, My.Settings.TagesPSAAnfang, My.Settings.TagesPSAEnde, My.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
+                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
                 LoadFirstStatusGrid()
                 UpdateControlStates()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -367,13 +367,13 @@ Partial Public Class frmMitarbeiter_II
             End If
             SingleGrid = Nothing
             If reload Then
-                AppContext2.Termine.TagesTermineholen(AppContext2.Termine.DicTVorsorgeH, AppContext2.Termine.AnzahlTVorsorgeH, AppState.Settings.TagesAMVorsAnfang, AppState.Settings.TagesAMVorsEnde, AppState.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)
-                AppContext2.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTVorsorgeH, DatabaseUpdater.Termine.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)
+                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
                 FillGrid(True)
                 UpdateControlStates()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -423,13 +423,13 @@ Partial Public Class frmMitarbeiter_II
             End If
             SingleGrid = Nothing
             If reload Then
-                AppContext2.Termine.TagesTermineholen(AppContext2.Termine.DicTEignuH, AppContext2.Termine.AnzahlTEignuH, AppState.Settings.TagesEignuAnfang, AppState.Settings.TagesEignuEnde, AppState.Settings.TagesEignuVoraus, TerminArt.Eignu)
-                AppContext2.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTEignuH, DatabaseUpdater.Termine.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignu)
+                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
                 FillGrid(False)
                 UpdateControlStates()
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub

@@ -40,8 +40,8 @@ Partial Public Class frmMitarbeiter_II
     Friend WithEvents btnEdtQuali As System.Windows.Forms.Button
     Friend WithEvents JvLblTtl1 As TitleLabelControl
     Friend WithEvents OFD As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents jedMaDatum As AppGlobals2.jvDatum
-    Friend WithEvents jedEintritt As AppGlobals2.jvDatum
+    Friend WithEvents jedMaDatum As lorreVel.jvDatum
+    Friend WithEvents jedEintritt As lorreVel.jvDatum
     Friend WithEvents btnEdtUnw As System.Windows.Forms.Button
     Friend WithEvents btnDelUnw As System.Windows.Forms.Button
     Friend WithEvents btnAddUnw As System.Windows.Forms.Button
@@ -83,7 +83,7 @@ Partial Public Class frmMitarbeiter_II
     Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents _jvDMAAustritt As AppGlobals2.jvDatum
+    Friend WithEvents _jvDMAAustritt As lorreVel.jvDatum
     Friend WithEvents lvBilder As System.Windows.Forms.ImageList
     Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
     Friend WithEvents btnDelPsa As System.Windows.Forms.Button
@@ -166,9 +166,9 @@ Partial Public Class frmMitarbeiter_II
     ''' </summary>
     Private _backRed As Short
     Private _backGreen As Short
-    Private _dbData As AppGlobals2.DBDaten
+    Private _dbData As lorreVel.DBDaten
     Private _currentState As DatabaseUpdater.Zustand
-    Private _auxRecord As AppGlobals2.DBDaten
+    Private _auxRecord As lorreVel.DBDaten
     Private _backBlue As Byte
 
     Private _docRight As Integer

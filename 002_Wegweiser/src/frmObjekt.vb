@@ -299,7 +299,7 @@ Partial Public Class frmObjekt
             End If
             CtlButtons.HasChanged = False
             ' The site's node in the main form is renamed to match the saved name.
-            Global.AppContext.MainContext.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), TxtBaustelle.Text)
+            Global.My.Forms.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), TxtBaustelle.Text)
             bolOK = True
         Catch ex As Exception
             Call clsJvErr.jvErr(ex, True, "", "", False)
@@ -401,12 +401,12 @@ Partial Public Class frmObjekt
         '----------------------------------------------- GEÄNDERTE TERMINE DER TAGESANZEIGE ANPASSEN
         DatabaseUpdater.Calendar.TagesTermineholen(DatabaseUpdater.Calendar.DicTObjekteH _
             , DatabaseUpdater.Calendar.AnzahlTObjekteH _
-            , SettingsHolder.AppSettings.TagesObjektAnfang _
-            , SettingsHolder.AppSettings.TagesObjektEnde _
-            , SettingsHolder.AppSettings.TagesObjektVoraus _
+            , My.Settings.TagesObjektAnfang _
+            , My.Settings.TagesObjektEnde _
+            , My.Settings.TagesObjektVoraus _
             , TerminArt.Objekt
             )
-        If SettingsHolder.AppSettings.Tagesanzeige = True Then
+        If My.Settings.Tagesanzeige = True Then
             Call DatabaseUpdater.Calendar.gTgsTrmAnzeigeSetzen()
         End If
         DialogResult = DialogResult.OK
@@ -473,9 +473,9 @@ Partial Public Class frmObjekt
     ''' </summary>
     Private Sub frmObjekt_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         'Position des Formulars speichern
-        SettingsHolder.AppSettings.frmObjekt = Me.Location
+        My.Settings.frmObjekt = Me.Location
         ' The position is saved even when the close is cancelled below.
-        SettingsHolder.AppSettings.Save()
+        My.Settings.Save()
         'Automatisch kann man keine ungeprüften Unterdaten (Kinder) hinterlassen
         Dim noch_unvollsdt As Boolean = Not CtlButtons.CloseNachricht()
 

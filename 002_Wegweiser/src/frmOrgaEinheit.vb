@@ -20,7 +20,7 @@ Public Class frmOrgaEinheit
     ''' </summary>
     Private BorderKomprimBottom As Short = CShort(Me.Width / 3)
 
-    Private DBOrgaEinheit As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Private DBOrgaEinheit As New lorreVel.DBDaten(AppGlobals.FDB)
 
     Private SPRecht As Integer
     Private AltWert As String
@@ -37,7 +37,7 @@ Public Class frmOrgaEinheit
     Protected Overrides Sub OnPaint(e As System.Windows.Forms.PaintEventArgs)
         ' MyBase.OnPaint is not called, so this replaces the base painting and Paint event
         ' handlers are not raised.
-        AppGlobals2.modShared.sbBckCol(Me, e, BorderKomprimTop, BorderKomprimBottom, 0, 0.0R)
+        lorreVel.modShared.sbBckCol(Me, e, BorderKomprimTop, BorderKomprimBottom, 0, 0.0R)
     End Sub
 
     Private Sub frmOrgaEinheit_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -95,7 +95,7 @@ Public Class frmOrgaEinheit
             AltWert = NameBox.Text
 
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "frmOrgaEinheit_Load")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "frmOrgaEinheit_Load")
         End Try
     End Sub
 
@@ -124,7 +124,7 @@ Public Class frmOrgaEinheit
         '================================================================================================
 
         If NameBox.Text = "" Then              'textbox check ob gefüllt = leer
-            NameBox.BackColor = AppGlobals2.modShared.colMndFld
+            NameBox.BackColor = lorreVel.modShared.colMndFld
         Else
             NameBox.BackColor = Color.White
         End If
@@ -225,7 +225,7 @@ Public Class frmOrgaEinheit
             RstOk = True
 
         Catch ex As System.Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "frmOrgaEinheit_Load")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "frmOrgaEinheit_Load")
         End Try
     End Sub
 
@@ -264,7 +264,7 @@ Public Class frmOrgaEinheit
 
     Private Sub frmOrgaEinheit_KeyUp(sender As Object, e As KeyEventArgs) Handles MyBase.KeyUp
         If e.KeyCode = Keys.F1 Then
-            AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
         End If
     End Sub
 
@@ -294,7 +294,7 @@ Public Class frmOrgaEinheit
     Private Sub CameraPicture_Click(sender As Object, e As EventArgs) Handles CameraPicture.Click
         'Filmkamera für Hilfe- Filmen
 
-        AppGlobals2.Hilfe.showFilm(Me.Name.ToString)
+        lorreVel.Hilfe.showFilm(Me.Name.ToString)
     End Sub
 
     Private Sub frmOrgaEinheit_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
@@ -340,7 +340,7 @@ Public Class frmOrgaEinheit
     Private Sub static_Click(sender As Object, e As EventArgs)
         Dim tsmi As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         ' The flag stops SpellContextMenu_ItemClicked from handling the same click a second time.
-        If AppGlobals2.modShared.KontextmenüBehandlung(CommentBox, tsmi.Text) Then blnContextMenu = True
+        If lorreVel.modShared.KontextmenüBehandlung(CommentBox, tsmi.Text) Then blnContextMenu = True
     End Sub
 
     Private Sub SpellContextMenu_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles SpellContextMenu.ItemClicked
@@ -350,7 +350,7 @@ Public Class frmOrgaEinheit
             ' Assumes the menu's source control is a TextBox that can be found by name.
             Dim ct() As System.Windows.Forms.Control = Controls.Find(ctrlname, True)
             Dim txtb As TextBox = CType(ct(0), TextBox)
-            AppGlobals2.modShared.KontextmenüBehandlung(txtb, e.ClickedItem.Text)
+            lorreVel.modShared.KontextmenüBehandlung(txtb, e.ClickedItem.Text)
         End If
         ' Reset after every click, so only the one click handled in static_Click is skipped.
         blnContextMenu = False      'wieder alles normalisieren
@@ -403,7 +403,7 @@ Public Class frmOrgaEinheit
 
     Private Sub UpdBtnDokument()
         Dim btnT As String()
-        btnT = AppGlobals2.modShared.getDokBtnText(AppGlobals.FDB, "tblLayout", CInt(ObjID))
+        btnT = lorreVel.modShared.getDokBtnText(AppGlobals.FDB, "tblLayout", CInt(ObjID))
 
         DocumentsButton.Text = btnT(0)
         HelpToolTipControl.SetToolTip(DocumentsButton, btnT(1))
@@ -411,12 +411,12 @@ Public Class frmOrgaEinheit
 
     Private Sub DocumentsButton_MouseLeave(sender As Object, e As EventArgs) Handles DocumentsButton.MouseLeave
         Dim btn As Button = CType(sender, Button)
-        btn.Image = AppGlobals2.modShared.btnPics.getBtnPic(btn.Image, False)
+        btn.Image = lorreVel.modShared.btnPics.getBtnPic(btn.Image, False)
     End Sub
 
     Private Sub DocumentsButton_MouseHover(sender As Object, e As EventArgs) Handles DocumentsButton.MouseHover
         Dim btn As Button = CType(sender, Button)
-        btn.Image = AppGlobals2.modShared.btnPics.getBtnPic(btn.Image, True)
+        btn.Image = lorreVel.modShared.btnPics.getBtnPic(btn.Image, True)
     End Sub
 
 End Class

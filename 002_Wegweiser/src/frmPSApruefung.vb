@@ -26,7 +26,7 @@ Public Class frmPSApruefung
     Private m_resetText As Boolean = False
     Private m_spellMenuWork As Boolean = False
     Private PSApruefungeAlt As String = "" 'Ursprungs-Kurzbezeichnung für den Vergleich
-    Private M_TabPSApruefunge As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB) 'Datenbank WerkzeugKontrolle Gerätetype
+    Private M_TabPSApruefunge As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB) 'Datenbank WerkzeugKontrolle Gerätetype
     ''' <summary>
     ''' While True, programmatic filling of controls does not set HasChanged. Load and UpdateForm
     ''' set it and reset it in Finally.
@@ -36,8 +36,8 @@ Public Class frmPSApruefung
     Private Sub frmPSApruefung_Load(sender As Object, e As System.EventArgs) Handles Me.Load
 
         Try
-            Me.Font = AppGlobals2.modShared.gFntStd
-            DetailLabelProperty.Font = AppGlobals2.modShared.gFntStdBld
+            Me.Font = lorreVel.modShared.gFntStd
+            DetailLabelProperty.Font = lorreVel.modShared.gFntStdBld
             M_druecken = True
 
             SpellCheck.UserDictionary.FileName = DatabaseUpdater.ResultFilePath
@@ -119,7 +119,7 @@ Public Class frmPSApruefung
             DatabaseUpdater.ApplyMaxLengths(M_TabPSApruefunge.Tabelle, Me.Controls)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
         Finally
             ' The Finally also runs after the early Exit Sub branches.
             M_druecken = False
@@ -131,23 +131,23 @@ Public Class frmPSApruefung
     Private Sub BtnBuDruck(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DocumentsButtonProperty.MouseHover, ReportButtonProperty.MouseHover
         Dim btnK As Button
         btnK = CType(sender, Button)
-        btnK.Image = AppGlobals2.modShared.btnPics.getBtnPic(btnK.Image, True)
+        btnK.Image = lorreVel.modShared.btnPics.getBtnPic(btnK.Image, True)
     End Sub 'Jetzt kommt er in die Drucksituation
 
     Private Sub BtnBuDruckLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DocumentsButtonProperty.MouseLeave, ReportButtonProperty.MouseLeave
         Dim btnK As Button
         btnK = CType(sender, Button)
-        btnK.Image = AppGlobals2.modShared.btnPics.getBtnPic(btnK.Image, False)
+        btnK.Image = lorreVel.modShared.btnPics.getBtnPic(btnK.Image, False)
     End Sub 'Jetzt kommt er in die Grundsituation
 
     Private Sub MndFelderTest()
         If NameTextBoxProperty.Text = "" Then
-            NameTextBoxProperty.BackColor = AppGlobals2.modShared.colMndFld
+            NameTextBoxProperty.BackColor = lorreVel.modShared.colMndFld
         Else
             NameTextBoxProperty.BackColor = Color.White
         End If
         If ShortNameTextBoxProperty.Text = "" Then
-            ShortNameTextBoxProperty.BackColor = AppGlobals2.modShared.colMndFld
+            ShortNameTextBoxProperty.BackColor = lorreVel.modShared.colMndFld
         Else
             ShortNameTextBoxProperty.BackColor = Color.White
         End If
@@ -160,7 +160,7 @@ Public Class frmPSApruefung
     ''' draws the whole background.
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        AppGlobals2.modShared.sbBckCol(Me, e, M_StAdd, M_StGes, AppGlobals.ViewState, 0)
+        lorreVel.modShared.sbBckCol(Me, e, M_StAdd, M_StGes, AppGlobals.ViewState, 0)
     End Sub
 
     Public Sub UpdateForm()
@@ -247,7 +247,7 @@ Public Class frmPSApruefung
                 ButtonsControlProperty.HasChanged = False
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
         Finally
             ' This also resets M_druecken when UpdateForm is called from Load, so the rest of Load
             ' already runs with change tracking active.
@@ -263,7 +263,7 @@ Public Class frmPSApruefung
     ''' </summary>
     Public Sub Speichern()
         Try
-            If AppGlobals2.modShared.NamemitSonderzeichen(NameTextBoxProperty, False, True) Then
+            If lorreVel.modShared.NamemitSonderzeichen(NameTextBoxProperty, False, True) Then
                 Br = False
                 Exit Sub
             End If
@@ -285,7 +285,7 @@ Public Class frmPSApruefung
             ' When editing, the record's own row is excluded, so keeping the same short name does
             ' not count as a duplicate.
             If Not ObjID = Nothing Then D &= " and Not PK_WzKontrolle = " & ObjID
-            Dim TabPSApruefung As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim TabPSApruefung As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             ' The lookup runs only for a new record or when the short name differs from
             ' PSApruefungeAlt, the value captured in UpdateForm.
             If ObjID = Nothing Or PSApruefungeAlt <> ShortNameTextBoxProperty.Text Then 'Nur beim neu Anlegen oder wenn die Kurzbezeichnung geändert wurde wird das geprüft.
@@ -331,7 +331,7 @@ Public Class frmPSApruefung
                     ' for a new record.
                     M_TabPSApruefunge.Tabelle.Rows(0).Item("Zustand") = DatabaseUpdater.Zustand.Aktiv
                     M_TabPSApruefunge.Tabelle.Rows(0).Item("aendern_am") = Now() ' wenn Wzk geändert wird
-                    M_TabPSApruefunge.Tabelle.Rows(0).Item("aendern_durch") = AppGlobals2.modShared.getUserName() ' wer hat angelegt
+                    M_TabPSApruefunge.Tabelle.Rows(0).Item("aendern_durch") = lorreVel.modShared.getUserName() ' wer hat angelegt
                 End If
             Else
                 If Not NameTextBoxProperty.Text = M_TabPSApruefunge.Tabelle.Rows(0).Item("Bez").ToString Then
@@ -357,7 +357,7 @@ Public Class frmPSApruefung
             ButtonsControlProperty.HasChanged = False
             Br = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
             Br = False
         End Try
     End Sub
@@ -495,7 +495,7 @@ Public Class frmPSApruefung
 
     Private Sub Prüfung()
         Try
-            Dim TablPrüfung As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim TablPrüfung As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             Dim AB As String = ""
             Dim AN As String = ""
             Dim D As String = ""
@@ -514,7 +514,7 @@ Public Class frmPSApruefung
                         ' Tag holds ID_Ablauf. PsaOeffnen converts it with CInt for the navigation
                         ' list and the child form's ObjID.
                         LI.Tag = e.Item("ID_Ablauf") 'ID Ablauf
-                        LI.SubItems(0).Font = AppGlobals2.modShared.gFntStd
+                        LI.SubItems(0).Font = lorreVel.modShared.gFntStd
                         ' SubItems 1 and 2 must stay Anfang and Ende to match the letzte Prüfung
                         ' and Bis columns and the report mapping.
                         If e.Item("Anfang") Is DBNull.Value Then
@@ -535,7 +535,7 @@ Public Class frmPSApruefung
             End If
             Call ListviewSpaltenGröße()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
         End Try
     End Sub
 
@@ -581,7 +581,7 @@ Public Class frmPSApruefung
             NamesListViewProperty.Items(Index).Focused = True
             NamesListViewProperty.Items(Index).Selected = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
         End Try
     End Sub
 
@@ -598,7 +598,7 @@ Public Class frmPSApruefung
     ''' </summary>
     Private Sub frmBeisitzerGR_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.F1 Then
-            AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
         End If
     End Sub
 
@@ -633,7 +633,7 @@ Public Class frmPSApruefung
             Dt.Add(T)
             B.DesignMitTable(Dt, Infotext, "", " ")
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
         End Try
 
     End Sub
@@ -720,7 +720,7 @@ Public Class frmPSApruefung
             DS.Tables.Add(T)
             B.SchreibeBericht(DS, "PSA_Pruefung", KId, True, True, False, "", "", False, Nothing, "", " ", False)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
         End Try
     End Sub
 #End Region
@@ -775,7 +775,7 @@ Public Class frmPSApruefung
             DatabaseMaintenance.ClearRecordLock("tblWzKontrolle", "PK_WzKontrolle", id1.ToString)
             Call UpdateForm()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
         End Try
     End Sub
 
@@ -834,7 +834,7 @@ Public Class frmPSApruefung
         Dim tsmi As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         'Is this the selfsame event handler spawning infinte recursion?
         If Not m_spellMenuWork Then
-            If AppGlobals2.modShared.KontextmenüBehandlung(CommentTextBox, tsmi.Text) Then
+            If lorreVel.modShared.KontextmenüBehandlung(CommentTextBox, tsmi.Text) Then
                 m_resetText = True
             End If
         End If
@@ -853,7 +853,7 @@ Public Class frmPSApruefung
             Dim c As Control() = Me.Controls.Find(sName, True)
             Dim t As TextBox = CType(c(0), TextBox)
 
-            AppGlobals2.modShared.KontextmenüBehandlung(t, e.ClickedItem.Text)
+            lorreVel.modShared.KontextmenüBehandlung(t, e.ClickedItem.Text)
 
             m_spellMenuWork = True
         End If
@@ -865,7 +865,7 @@ Public Class frmPSApruefung
 #Region "spezial Spalten Kopfzeile aufziehen"
 
     Private Sub lvNamen_DrawColumnHeader(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawListViewColumnHeaderEventArgs) Handles NamesListViewProperty.DrawColumnHeader
-        Dim gradientBrush As New SolidBrush(AppGlobals2.modShared.dgvCol1)
+        Dim gradientBrush As New SolidBrush(lorreVel.modShared.dgvCol1)
         e.Graphics.FillRectangle(gradientBrush, e.Bounds)
         ' The text is drawn after the fill so it stays on top of the header color.
         e.DrawText()
@@ -888,7 +888,7 @@ Public Class frmPSApruefung
 
             NamesListViewProperty.Columns.Item(2).Width = NamesListViewProperty.ClientSize.Width / 200 * 49
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, " ")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, " ")
         End Try
 
     End Sub
@@ -939,7 +939,7 @@ Public Class frmPSApruefung
     Private Sub Arbeitsplaetze()
         ' For a new record ObjID is Nothing and CInt gives 0. Text(0) becomes the button label and
         ' Text(1) its tooltip.
-        Dim Text() As String = AppGlobals2.modShared.getDokBtnText(AppGlobals.FDB, "tblWzKontrolle", CInt(ObjID))
+        Dim Text() As String = lorreVel.modShared.getDokBtnText(AppGlobals.FDB, "tblWzKontrolle", CInt(ObjID))
         DocumentsButtonProperty.Text = Text(0)
         ToolTipProperty.SetToolTip(DocumentsButtonProperty, Text(1))
     End Sub

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmPersonaleinsatz
     Public ObjID As String = Nothing
@@ -654,8 +654,8 @@ Public Class frmPersonaleinsatz
         If ObjID <> "" Then
             DatabaseMaintenance.ClearRecordLock("Personaleinsatz", "_ID", ObjID)
         End If
-        SettingsHolder.AppSettings.frmPersonaleinsatz = Me.Location
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmPersonaleinsatz = Me.Location
+        My.Settings.Save()
         ' A False answer keeps the form open.
         If Not ButtonBar.CloseNachricht() Then
             e.Cancel = True

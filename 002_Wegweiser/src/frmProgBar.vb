@@ -1,5 +1,5 @@
 Imports System.Windows.Forms
-Imports AppGlobals2.clsJvErr
+Imports lorreVel.clsJvErr
 
 ''' <summary>
 ''' Borderless, topmost status window: action text, a "Schritt: stp / stps" counter and a bar that

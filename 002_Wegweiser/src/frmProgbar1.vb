@@ -1,4 +1,4 @@
-Imports AppGlobals2.Formate
+Imports lorreVel.Formate
 
 
 Public Class frmProgbar1

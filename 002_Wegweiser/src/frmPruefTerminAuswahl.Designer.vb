@@ -29,8 +29,8 @@ Partial Class frmPruefTerminAuswahl
         Me.RadioOpen = New System.Windows.Forms.RadioButton()
         Me.SubtitleLabel = New System.Windows.Forms.Label()
         Me.GroupBoxDates = New System.Windows.Forms.GroupBox()
-        Me.ToDate = New AppGlobals2.jvDatum()
-        Me.FromDate = New AppGlobals2.jvDatum()
+        Me.ToDate = New lorreVel.jvDatum()
+        Me.FromDate = New lorreVel.jvDatum()
         Me.LabelTo = New System.Windows.Forms.Label()
         Me.LabelFrom = New System.Windows.Forms.Label()
         Me.AbortButton = New System.Windows.Forms.Button()
@@ -254,7 +254,7 @@ Partial Class frmPruefTerminAuswahl
     Friend WithEvents PrintButton As Button
     Friend WithEvents DesignButton As Button
     Friend WithEvents PreviewPanel As Panel
-    Friend WithEvents ToDate As AppGlobals2.jvDatum
-    Friend WithEvents FromDate As AppGlobals2.jvDatum
+    Friend WithEvents ToDate As lorreVel.jvDatum
+    Friend WithEvents FromDate As lorreVel.jvDatum
     Protected Friend WithEvents picF1 As PictureBox
 End Class

@@ -1,8 +1,8 @@
 Option Explicit On
 
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.Hilfe
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.Hilfe
 
 Public Class frmPruefTerminAuswahl
     Public ArbMittel As Integer
@@ -65,13 +65,13 @@ Public Class frmPruefTerminAuswahl
             Me.ToDate.AnderesDatum = FromDate
 
             Me.SubtitleLabel.ForeColor = AppGlobals.ButtonColor
-            Me.SubtitleLabel.Font = AppGlobals2.modShared.gFntTtl3
+            Me.SubtitleLabel.Font = lorreVel.modShared.gFntTtl3
 
             ' Default selection. The print and cancel handlers both read the radios and expect one
             ' of them to be checked.
             Me.RadioAll.Checked = True
         Catch fehler As Exception ' Fehlermeldung
-            AppGlobals2.clsJvErr.jvErr(fehler, True, "", "", False, "Formload")
+            lorreVel.clsJvErr.jvErr(fehler, True, "", "", False, "Formload")
         End Try
 
     End Sub
@@ -185,7 +185,7 @@ Public Class frmPruefTerminAuswahl
                         sqlHauptdaten &= " AND Datum <= " & strFormatVon
                     End If
 
-                    Dim firstDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim firstDB As New lorreVel.DBDaten(AppGlobals.FDB)
                     firstDB.HoleDaten(sqlHauptdaten, True, False)
                     ' The view does not supply these columns, so they are added before any row is
                     ' written to them.
@@ -248,8 +248,8 @@ Public Class frmPruefTerminAuswahl
 
                     Dim tempZeile As DataRow
 
-                    Dim f1DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
-                    Dim f2DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim f1DB As New lorreVel.DBDaten(AppGlobals.FDB)
+                    Dim f2DB As New lorreVel.DBDaten(AppGlobals.FDB)
 
                     Dim ListeArbMittelSchonVorhanden As New List(Of String)
                     Dim sqlHauptdaten As String
@@ -368,7 +368,7 @@ Public Class frmPruefTerminAuswahl
                         sqlHauptdaten &= " AND Datum >= " & strFormatVon & " AND Datum <= " & strFormatBis
                     End If
 
-                    Dim firstDB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim firstDB As New lorreVel.DBDaten(AppGlobals.FDB)
                     firstDB.HoleDaten(sqlHauptdaten, True, False)
 
                     firstDB.Tabelle.Columns.Add("Arbeitsmittel", Type.GetType("System.String"))
@@ -424,7 +424,7 @@ Public Class frmPruefTerminAuswahl
                     tblTempDat1.TableName = "Tabelle1"
 
                     Dim tempZeile As DataRow
-                    Dim f1DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim f1DB As New lorreVel.DBDaten(AppGlobals.FDB)
                     Dim sqlHauptdaten As String
 
                     ' Needs a grid with an ID in column 0 and cells named Arbeitsmittel and
@@ -490,7 +490,7 @@ Public Class frmPruefTerminAuswahl
             berichte.SchreibeBericht(ds, "(PDF) Allgemeine_Auflistung", par, False, True, False, "", "", False, Nothing, "", "Formload", False)
             Me.Close()
         Catch fehler As Exception ' Fehlermeldung
-            AppGlobals2.clsJvErr.jvErr(fehler, True, "", "", False, "Formload")
+            lorreVel.clsJvErr.jvErr(fehler, True, "", "", False, "Formload")
         End Try
         ' Placed after the Try block so the wait cursor is reset on the error path too.
         System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -517,7 +517,7 @@ Public Class frmPruefTerminAuswahl
         parList.Add("Benutzer")
         parList.Add("Typ")
 
-        Dim f1DB As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim f1DB As New lorreVel.DBDaten(AppGlobals.FDB)
         ' The table gives the designer the view's own columns plus the five that printing adds.
         f1DB.HoleDaten("SELECT * FROM Arbeitsmittel_Liste_View WHERE ID = " & Me.ArbMittel.ToString, True, False)
         f1DB.Tabelle.Columns.Add("Arbeitsmittel", Type.GetType("System.String"))
@@ -536,15 +536,15 @@ Public Class frmPruefTerminAuswahl
     ''' Stores the position for the next opening. The designer also binds Location to My.MySettings.
     ''' </summary>
     Private Sub frmPruefTerminAuswahl_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        SettingsHolder.AppSettings.frmPruefTerminAuswahl = Me.Location
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmPruefTerminAuswahl = Me.Location
+        My.Settings.Save()
         Application.DoEvents()
     End Sub
 #End Region
 
 #Region "Malereien"
     Private Sub frmPruefTerminAuswahl_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
-        AppGlobals2.modShared.sbBckCol(Me, e, ml, bx, 0, 0)
+        lorreVel.modShared.sbBckCol(Me, e, ml, bx, 0, 0)
     End Sub
 
     ''' <summary>
@@ -554,9 +554,9 @@ Public Class frmPruefTerminAuswahl
     Private Sub frmPruefTerminAuswahl_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.F1 Then
             If bIstArbmittel Then
-                AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+                lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
             Else
-                AppGlobals2.Hilfe.pdfNamedDest(Me.Name & "_PSA", "")
+                lorreVel.Hilfe.pdfNamedDest(Me.Name & "_PSA", "")
             End If
         End If
     End Sub

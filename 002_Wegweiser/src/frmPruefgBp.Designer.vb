@@ -40,7 +40,7 @@ Partial Public Class frmPruefgBp
         Me.TitleLabel = New System.Windows.Forms.Label()
         Me.ThumbnailPanel = New System.Windows.Forms.Panel()
         Me.ArbButton = New System.Windows.Forms.Button()
-        Me.DatePicker = New AppGlobals2.jvDatum()
+        Me.DatePicker = New lorreVel.jvDatum()
         Me.Spellcheck = New C1.Win.C1SpellChecker.C1SpellChecker(Me.components)
         Me.CommentTextBox = New System.Windows.Forms.TextBox()
         Me.TextContextMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
@@ -401,7 +401,7 @@ Partial Public Class frmPruefgBp
     Friend WithEvents TitleLabel As Label
     Friend WithEvents ThumbnailPanel As Panel
     Friend WithEvents ArbButton As Button
-    Friend WithEvents DatePicker As AppGlobals2.jvDatum
+    Friend WithEvents DatePicker As lorreVel.jvDatum
     Protected Friend WithEvents picF1 As PictureBox
     Friend WithEvents TextContextMenu As ContextMenuStrip
     Friend WithEvents UndoMenuItem As ToolStripMenuItem

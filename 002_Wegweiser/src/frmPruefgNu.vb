@@ -2,7 +2,7 @@ Imports C1.Win.C1FlexGrid
 Imports System.Windows.Forms
 Imports System.ComponentModel
 Imports System.Drawing
-Imports AppGlobals2
+Imports lorreVel
 
 ''' <summary>
 ''' Records a completed inspection as a row in Termin. Callers set TerminID, ArbeitsmittelID or
@@ -43,10 +43,10 @@ Public Class frmPruefgNu
             End With
 
             With Spellcheck.UserDictionary
-                .Enabled = SettingsHolder.AppSettings.Rechtschreib
+                .Enabled = My.Settings.Rechtschreib
             End With
             ' Hauptdictionary
-            Spellcheck.MainDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
+            Spellcheck.MainDictionary.Enabled = My.Settings.Rechtschreib
 
             If DatabaseUpdater.DebugMode Then Call DatabaseUpdater.IncrementEntryCount(Me.Name)
 
@@ -243,8 +243,8 @@ Public Class frmPruefgNu
     Private Sub Form_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' The position is saved on every closing attempt, even when CloseNachricht then cancels
         ' it.
-        SettingsHolder.AppSettings.frmPruefgNu = Me.Location
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmPruefgNu = Me.Location
+        My.Settings.Save()
         If Not Me.ActionButtons.CloseNachricht() Then
             e.Cancel = True
         End If

@@ -28,7 +28,7 @@ Public Class frmQualiZuweisen
 
             initTooltips()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False)
         End Try
     End Sub
     Private Sub initTooltips()
@@ -68,7 +68,7 @@ Public Class frmQualiZuweisen
         HintToolTip.SetToolTip(CancelButton, "Ihre Eingabe wird nicht zugewiesen.")
     End Sub
     Private Sub frmQualiZuweisen_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        AppGlobals2.modShared.sbBckCol(Me, e, iXPos, iYPos, 0, 0)
+        lorreVel.modShared.sbBckCol(Me, e, iXPos, iYPos, 0, 0)
     End Sub
     Private Sub btnNein_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NoButton.Click
         ' The designer gives this button DialogResult.Cancel; setting No here lets the caller tell
@@ -103,7 +103,7 @@ Public Class frmQualiZuweisen
                 Case 4
                     stmpFrmName = stmpFrmName & "(Maßn)"
             End Select
-            AppGlobals2.Hilfe.pdfNamedDest(stmpFrmName, "")
+            lorreVel.Hilfe.pdfNamedDest(stmpFrmName, "")
             e.Handled = True
         End If
     End Sub

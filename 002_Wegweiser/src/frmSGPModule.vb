@@ -1,7 +1,7 @@
-Imports AppGlobals2
-Imports AppGlobals2.Hilfe
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.Hilfe
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
 Public Class frmSGPModule
 
     Private GradStart As Short = 77
@@ -30,7 +30,7 @@ Public Class frmSGPModule
     Private Sub frmUserE_Load(ByVal sender As Object,
                               ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            Dim pDat As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim pDat As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
             Dim x = pDat.HoleDaten("v5_objPDF", True, False)
 

@@ -1,5 +1,5 @@
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2
+Imports lorreVel.clsJvErr
+Imports lorreVel
 
 Partial Public Class frmSchulungen
     Inherits System.Windows.Forms.Form
@@ -14,7 +14,7 @@ Partial Public Class frmSchulungen
 
         Try
             'check mandatory fields
-            If AppGlobals2.modShared.NamemitSonderzeichen(DescriptionTextBox, False, True) Then IsSaved = False : Return myReturn
+            If lorreVel.modShared.NamemitSonderzeichen(DescriptionTextBox, False, True) Then IsSaved = False : Return myReturn
             If Trim(DescriptionTextBox.Text) = vbNullString Then MsgBox(ResourceStrings.LookupString(371423), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, ResourceStrings.LookupString(208246)) : IsSaved = False : DescriptionTextBox.Focus() : Return myReturn
 
             ' A blank date is recognised by its CustomFormat matching resource 29325, not by its
@@ -83,7 +83,7 @@ Partial Public Class frmSchulungen
             ' The timestamp and user always go to row 0, even when the other values go to row 1
             ' for a copy.
             Database.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14400)) = Now
-            Database.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14774)) = AppGlobals2.modShared.getUserName
+            Database.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14774)) = lorreVel.modShared.getUserName
             ' For an Integer, Nothing compares as 0, so an OrgId of 0 leaves the parent untouched.
             ' Any other value overrides ParentObjectId.
             If OrgId <> Nothing Then
@@ -244,7 +244,7 @@ Partial Public Class frmSchulungen
             End If
             Dim AM As frmMitarbeiter_II
 
-            Dim frm As New AppGlobals2.SelectionForm
+            Dim frm As New lorreVel.frmAuswahl
             frm.strHelp = Me.Name
             frm.Text = ResourceStrings.LookupString(370914)
             frm.lblAuswahl.Text = ResourceStrings.LookupString(370898)
@@ -270,10 +270,10 @@ Partial Public Class frmSchulungen
 
                 Case 1  ' keine MA in der reg MA). Es wird ein  Auswahlfester für zugelassene Mitarbeiter gefüllt und dargestellt
 
-                    Dim StrMa As String, DBMa As AppGlobals2.DBDaten, liTUe As New List(Of Int32)
+                    Dim StrMa As String, DBMa As lorreVel.DBDaten, liTUe As New List(Of Int32)
 
                     StrMa = ResourceStrings.LookupString(371184)
-                    DBMa = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    DBMa = New lorreVel.DBDaten(AppGlobals.FDB)
                     DBMa.HoleDaten(StrMa, True, False)
                     For Each rwFrr As DataRow In DBMa.Tabelle.Rows
                         liTUe.Add(rwFrr.Item(ResourceStrings.LookupString(81017)).ToString)

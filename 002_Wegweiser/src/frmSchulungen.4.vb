@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports System.ComponentModel
 
 Partial Public Class frmSchulungen
@@ -22,7 +22,7 @@ Partial Public Class frmSchulungen
         End If
 
         Try
-            Dim frmWahl As New SelectionForm
+            Dim frmWahl As New frmAuswahl
             Dim ex As Integer
             Dim nötigeKlicks As Integer = 0
 
@@ -104,7 +104,7 @@ Partial Public Class frmSchulungen
                     Dim strLg As New List(Of String)
                     ' Needs ParentObjectId to exist as a node in the tree; if it is missing,
                     ' masch(0) throws and the Catch below reports it.
-                    masch = AppContext.MainContext.frmMain.zcz.Nodes.Find(ParentObjectId, True)
+                    masch = My.Forms.frmMain.zcz.Nodes.Find(ParentObjectId, True)
                     frmMain.TreeView_GetChildIDs(masch(0), strLg)
 
                     strSQL = ResourceStrings.LookupString(371783) & ParentObjectId

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSchulungen
     Inherits Form

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSchulungen
     Inherits System.Windows.Forms.Form

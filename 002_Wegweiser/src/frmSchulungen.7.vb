@@ -25,7 +25,7 @@ Partial Public Class frmSchulungen
             RefreshControlStates()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -59,7 +59,7 @@ Partial Public Class frmSchulungen
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -87,12 +87,12 @@ Partial Public Class frmSchulungen
     Private Sub ResetToNewEntry()
         Try
 
-            Dim o As AppGlobals2.DBDaten
+            Dim o As lorreVel.DBDaten
             Dim s As System.Drawing.Point
 
             s = HeaderLabel.Location
 
-            o = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            o = New lorreVel.DBDaten(AppGlobals.FDB)
             o.HoleDaten(ResourceStrings.LookupString(319136) & ObjID.ToString, True, False)
             If o.AnzahlZeilen > 0 Then
                 DescriptionTextBox.Text = DatabaseMaintenance.BuildUniqueVersionName(o, ResourceStrings.LookupString(53036), DescriptionTextBox.Text, False, 0, True)
@@ -130,7 +130,7 @@ Partial Public Class frmSchulungen
             ButtonBar.HasChanged = True
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -188,7 +188,7 @@ Partial Public Class frmSchulungen
             Dim sMissing As String = ResourceStrings.LookupString(368356)
             Dim nMissing As Integer = 0
             Dim nCount As Integer = 1
-            Dim oPersons As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim oPersons As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim rows As DataRow()
             ' With no course selected, or a value that is not an integer, this throws and the
             ' function returns an empty string.
@@ -197,7 +197,7 @@ Partial Public Class frmSchulungen
             Dim sSeparator As String = ""
             Dim sNewLine As String = ResourceStrings.LookupString(368133)
             oPersons.HoleDaten(ResourceStrings.LookupString(368136), True, False)
-            Dim oSettings, oCourse As AppGlobals2.DBDaten
+            Dim oSettings, oCourse As lorreVel.DBDaten
             Dim sContact As String
 
             For i As Integer = 0 To SessionGrid.Rows.Count - 1
@@ -231,13 +231,13 @@ Partial Public Class frmSchulungen
 
             sMail = sMail & ResourceStrings.LookupString(368225) & DescriptionTextBox.Text & ResourceStrings.LookupString(22239)
 
-            oSettings = New AppGlobals2.DBDaten(AppGlobals.FDB)
-            oCourse = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            oSettings = New lorreVel.DBDaten(AppGlobals.FDB)
+            oCourse = New lorreVel.DBDaten(AppGlobals.FDB)
             oSettings.HoleDaten(ResourceStrings.LookupString(368207), True, False)
 
             If DatabaseUpdater.AlreadyResolved Then
-                sContact = AppGlobals2.DatabaseSession.gSQLAktName
-                If AppGlobals2.DatabaseSession.gSQLKomplettName <> "" Then sContact = AppGlobals2.DatabaseSession.gSQLKomplettName
+                sContact = lorreVel.JVDB.gSQLAktName
+                If lorreVel.JVDB.gSQLKomplettName <> "" Then sContact = lorreVel.JVDB.gSQLKomplettName
             Else
                 ' This needs at least one settings row. Without one the exception is caught and an
                 ' empty mail is returned.
@@ -282,7 +282,7 @@ Partial Public Class frmSchulungen
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, AppGlobals2.modShared.pfcGetOfficeVersion(2), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, lorreVel.modShared.pfcGetOfficeVersion(2), "", False, ResourceStrings.LookupString(29313))
             sMail = ""
         End Try
         Return sMail

@@ -1,4 +1,4 @@
-Imports AppGlobals2.DBDaten
+Imports lorreVel.DBDaten
 Imports System.Data.OleDb
 Imports Basisklassen.clsDataP
 Imports Microsoft.Office.Interop.Excel
@@ -16,9 +16,9 @@ Partial Public Class frmSchulungen
             Dim err As String = ResourceStrings.LookupString(368044)
             Dim row As Integer = 1
             Dim fehlsätze As Integer = 0
-            Dim personDb As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim personDb As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim foundRows As DataRow()
-            Dim courseDb As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim courseDb As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim participantText As String = ""
             Dim participantName As String = ""
             Dim courseId As Integer = CType(CourseComboBox.SelectedItem, AppGlobals.ComboItem).Value
@@ -32,7 +32,7 @@ Partial Public Class frmSchulungen
                 ' and the outer Catch reports it. The function still returns False.
                 procExcSheet = False
             End Try
-            Dim settingsDb As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim settingsDb As New lorreVel.DBDaten(AppGlobals.FDB)
             settingsDb.HoleDaten(ResourceStrings.LookupString(368207), True, False)
             ' At least one settings row is required. With none, the exception ends the export
             ' before anything is written.
@@ -47,9 +47,9 @@ Partial Public Class frmSchulungen
             ' non-empty. Otherwise the name from the settings row is resolved through the person
             ' table below.
             If DatabaseUpdater.AlreadyResolved = True Then
-                contactName = AppGlobals2.DatabaseSession.gSQLAktName
-                If AppGlobals2.DatabaseSession.gSQLKomplettName <> "" Then
-                    contactName = AppGlobals2.DatabaseSession.gSQLKomplettName
+                contactName = lorreVel.JVDB.gSQLAktName
+                If lorreVel.JVDB.gSQLKomplettName <> "" Then
+                    contactName = lorreVel.JVDB.gSQLKomplettName
                 End If
             Else
                 contactName = settingsDb.Tabelle.Rows(0)(ResourceStrings.LookupString(34668)).ToString
@@ -171,7 +171,7 @@ Partial Public Class frmSchulungen
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, AppGlobals2.modShared.pfcGetOfficeVersion(2), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, lorreVel.modShared.pfcGetOfficeVersion(2), "", False, ResourceStrings.LookupString(29313))
         Finally
             xlWSI1 = Nothing
             xlWB1 = Nothing
@@ -211,7 +211,7 @@ Partial Public Class frmSchulungen
     End Function
     Private Function BuildReportTable(ByVal updateStatus As Boolean) As System.Data.DataTable
 
-        Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim extendMode As Boolean = False
         Dim newRow As DataRow
         Dim roomId As Integer
@@ -340,7 +340,7 @@ weiter:
 
         Catch ex As Exception
             ' After an error the partly filled table is still cached and returned.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
         If updateStatus = True Then
@@ -360,7 +360,7 @@ weiter:
         ' _expiryDate keeps its earlier value.
         ComputePeriodEnd = startDate
         Try
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
             db.HoleDaten(ResourceStrings.LookupString(349467) & itemId, True, False)
             If db.Tabelle.Rows.Count > 0 Then
                 Dim periodRow As DataRow = db.Tabelle.Rows(0)
@@ -394,7 +394,7 @@ weiter:
                 ComputePeriodEnd = _expiryDate
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function

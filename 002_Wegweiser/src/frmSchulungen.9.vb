@@ -1,7 +1,7 @@
-Imports AppGlobals2.wwFile
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.modGlobal
-Imports AppGlobals2.modShared
+Imports lorreVel.wwFile
+Imports lorreVel.clsJvErr
+Imports lorreVel.modGlobal
+Imports lorreVel.modShared
 
 Partial Public Class frmSchulungen
     Inherits System.Windows.Forms.Form

@@ -143,7 +143,7 @@ Partial Public Class frmSchulungen
     Private _selectedIds As List(Of Integer)
     Private _removedIds As List(Of Integer)
     Private SortDirection As SortOrder
-    Private Database As AppGlobals2.DBDaten
+    Private Database As lorreVel.DBDaten
     Private ContextMenuHandled As Boolean
     Private ContextActionPending As Boolean
     Private ParentObjectId As String

@@ -1,5 +1,5 @@
 Imports Microsoft.Win32
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmServicePacks
 

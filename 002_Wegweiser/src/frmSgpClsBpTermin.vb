@@ -1,10 +1,10 @@
 Imports System.Windows.Forms
 Imports System.Drawing
 Imports System.Data.SqlClient
-Imports AppGlobals2
+Imports lorreVel
 Imports Gefaehrdungsbeurteilung
 Imports System.Runtime.InteropServices.Marshal
-Imports AppGlobals2.Formate
+Imports lorreVel.Formate
 Imports Wegweiser.clsDatenbank
 
 Public Class frmSgpClsBpTermin

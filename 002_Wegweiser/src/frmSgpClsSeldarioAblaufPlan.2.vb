@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSgpClsSeldarioAblaufPlan
     Inherits System.Windows.Forms.Form
@@ -117,7 +117,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 
             ' The stored scale setting maps 1 to days and 3 to hours; any other value, including
             ' an unset one, falls back to weeks.
-            Select Case SettingsHolder.AppSettings.SgpClass20Massstab
+            Select Case My.Settings.SgpClass20Massstab
                 Case 1
                     RadioTwo.Checked = True
                     RadioThree.Checked = False

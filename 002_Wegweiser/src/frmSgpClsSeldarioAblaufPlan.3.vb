@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSgpClsSeldarioAblaufPlan
 	Inherits Form
@@ -365,8 +365,8 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 		If _allowScaleChange And RadioTwo.Checked Then
 			_timeScale = DatabaseUpdater.SelectionKind.Stufe1
 			RedrawChart(MainPanel, False)
-			SettingsHolder.AppSettings.SgpClass20Massstab = 1
-			SettingsHolder.AppSettings.Save()
+			My.Settings.SgpClass20Massstab = 1
+			My.Settings.Save()
 		End If
 	End Sub
 
@@ -375,8 +375,8 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 		If _allowScaleChange And RadioThree.Checked Then
 			_timeScale = DatabaseUpdater.SelectionKind.Stufe2
 			RedrawChart(MainPanel, False)
-			SettingsHolder.AppSettings.SgpClass20Massstab = 2
-			SettingsHolder.AppSettings.Save()
+			My.Settings.SgpClass20Massstab = 2
+			My.Settings.Save()
 		End If
 	End Sub
 
@@ -385,8 +385,8 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 		If _allowScaleChange And RadioOne.Checked Then
 			_timeScale = DatabaseUpdater.SelectionKind.Stufe3
 			RedrawChart(MainPanel, False)
-			SettingsHolder.AppSettings.SgpClass20Massstab = 3
-			SettingsHolder.AppSettings.Save()
+			My.Settings.SgpClass20Massstab = 3
+			My.Settings.Save()
 		End If
 	End Sub
 

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSgpClsSeldarioAblaufPlan
     Inherits System.Windows.Forms.Form

@@ -9,7 +9,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 _pendingBars.Add(ddt)
             Next
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -34,7 +34,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 If frm.StartDatePicker.Datum.Value <> _scheduleRows(_activeRowIndex).LiBalken(_selectedBarIndex).ZeitraumVon Or frm.EndDatePicker.Datum.Value <> _scheduleRows(_activeRowIndex).LiBalken(_selectedBarIndex).ZeitraumBis Then
                     _scheduleRows(_activeRowIndex).LiBalken(_selectedBarIndex).ZeitraumVon = frm.StartDatePicker.Datum.Value
                     _scheduleRows(_activeRowIndex).LiBalken(_selectedBarIndex).ZeitraumBis = frm.EndDatePicker.Datum.Value
-                    Dim balk As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim balk As New lorreVel.DBDaten(AppGlobals.FDB)
                     balk.HoleDaten(ResourceStrings.LookupString(76392) + _scheduleRows(_activeRowIndex).LiBalken(_selectedBarIndex).GewZeitNr.ToString, False, False)
                     ' Only the date part is stored; the time of day is dropped. Rows(0) requires
                     ' that the query returned the bar's row.
@@ -58,7 +58,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 DeselectBar(_scheduleRows(_activeRowIndex).LiBalken(_selectedBarIndex))
             End If
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -72,7 +72,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 MsgBox(ResourceStrings.LookupString(138301), MsgBoxStyle.Exclamation, ResourceStrings.LookupString(29299))
                 Exit Sub
             End If
-            Dim NeueGew As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim NeueGew As New lorreVel.DBDaten(AppGlobals.FDB)
             NeueGew.HoleDaten(ResourceStrings.LookupString(76732), True, False)
             For Each OldBalk As clsBalken In _pendingBars
                 NeuerBalken = New clsBalken
@@ -120,7 +120,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
             ' is kept, including the bars already stored.
             _pendingBars.Clear()
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -128,7 +128,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         Try
             DeselectBar(_scheduleRows(_activeRowIndex).LiBalken(_selectedBarIndex))
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -181,9 +181,9 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
             Ende = Ende.AddDays(Verschiebetage)
             DescriptionLabel.Text = clsSigePlanTools.DatumInTT_MM_JJJJ(Anfang) + ResourceStrings.LookupString(46737) + clsSigePlanTools.DatumInTT_MM_JJJJ(Ende)
             IsRangeTooLong(Anfang, Ende)
-            Dim Daten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim Daten As New lorreVel.DBDaten(AppGlobals.FDB)
             Daten.HoleDaten(ResourceStrings.LookupString(69671) + _projectId.ToString, True, False)
-            Dim Details As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim Details As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sSql As String = ResourceStrings.LookupString(70066)
             If Daten.AnzahlZeilen > 0 Then
                 For Each Zeile As DataRow In Daten.Tabelle.Rows
@@ -206,7 +206,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 Details.Speichern("", Nothing)
             End If
             sSql = ResourceStrings.LookupString(70133)
-            Dim Zeiten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim Zeiten As New lorreVel.DBDaten(AppGlobals.FDB)
             Daten.HoleDaten(ResourceStrings.LookupString(70085) + _projectId.ToString, True, False)
             If Daten.AnzahlZeilen > 0 Then
                 For Each Zeile As DataRow In Daten.Tabelle.Rows
@@ -241,7 +241,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
             ' the distance from the centre only once.
             ZoomTrackBar.Value = 0
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -264,7 +264,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
             End If
             PlanVerschieben(iTage)
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -286,7 +286,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 ScrollPanel.Update()
             End If
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -299,7 +299,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 ScrollPanel.Update()
             End If
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -307,7 +307,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         Try
             MsgBox(ResourceStrings.LookupString(70290), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -340,7 +340,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
             frm.Ende = Ende
             frm.ShowDialog()
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -362,7 +362,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 Nachoben()
                 g.Handled = True
             End If
-            If g.KeyCode = Keys.F1 Then AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            If g.KeyCode = Keys.F1 Then lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
             ' The keyboard step uses a fixed 30 days for a month, while the trackbar uses calendar
             ' months. For any other scale, iTage stays 0 and the arrow keys move nothing.
             Select Case _timeScale
@@ -420,7 +420,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 g.Handled = True
             End If
         Catch xErr As Exception
-            AppGlobals2.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

@@ -1,7 +1,7 @@
 Imports System.Math
-Imports AppGlobals2
-Imports AppGlobals2.DevTools
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.DevTools
+Imports lorreVel.modShared
 Partial Public Class frmSgpClsSeldarioAblaufPlan
     Inherits System.Windows.Forms.Form
 

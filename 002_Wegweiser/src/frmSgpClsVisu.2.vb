@@ -27,7 +27,7 @@ Partial Class frmSgpClsVisu
     End Sub
 
     Private Sub OnPaintBackground(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        AppGlobals2.modShared.sbBckCol(Me, e, RowCount, ColumnCount, 0, 1.0)
+        lorreVel.modShared.sbBckCol(Me, e, RowCount, ColumnCount, 0, 1.0)
     End Sub
 
     Private Sub OnFormLoad(sender As Object, e As System.EventArgs)
@@ -49,7 +49,7 @@ Partial Class frmSgpClsVisu
             FirstVisibleDay = ExpandButton2.Width
             ' Saved scale 1 selects week and 3 selects year. Any other value, including 0 or 2,
             ' falls back to month.
-            Select Case SettingsHolder.AppSettings.SgpClass20Massstab
+            Select Case My.Settings.SgpClass20Massstab
                 Case 1
                     ModeRadioSecond.Checked = True
                     ModeRadioFirst.Checked = False
@@ -96,7 +96,7 @@ Partial Class frmSgpClsVisu
             ScaleLabel2.Left = ScaleLabel2.Left - 3
             CollapsePanel()
             StatusLabel.ForeColor = AppGlobals.ButtonColor
-            StatusLabel.Font = AppGlobals2.modShared.gFntTtl2
+            StatusLabel.Font = lorreVel.modShared.gFntTtl2
             Opacity = 1
             ' Interaction state 1 disables every control first. The lines after it then re-enable
             ' the scale radios, help and documentation buttons, so those stay usable in that
@@ -116,25 +116,25 @@ Partial Class frmSgpClsVisu
         Catch ex As System.Exception
             ' Any failure during setup is reported here instead of stopping the form. Steps after
             ' the failing one are skipped, which can leave the form invisible or partly set up.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Private Sub OnButtonHover(sender As Object, e As System.EventArgs) Handles ConfirmButton.MouseHover, HelpButton.MouseHover, DocumentationButton2.MouseHover
         ' DirectCast is valid because only the three buttons listed are wired to this handler.
         Dim button As System.Windows.Forms.Button = DirectCast(sender, System.Windows.Forms.Button)
-        button.Image = AppGlobals2.modShared.btnPics.getBtnPic(button.Image, True)
+        button.Image = lorreVel.modShared.btnPics.getBtnPic(button.Image, True)
     End Sub
 
     Private Sub OnButtonLeave(sender As Object, e As System.EventArgs) Handles ConfirmButton.MouseLeave, HelpButton.MouseLeave, DocumentationButton2.MouseLeave
         Dim button As System.Windows.Forms.Button = DirectCast(sender, System.Windows.Forms.Button)
-        button.Image = AppGlobals2.modShared.btnPics.getBtnPic(button.Image, False)
+        button.Image = lorreVel.modShared.btnPics.getBtnPic(button.Image, False)
     End Sub
 
     Private Sub LoadDocumentationButton()
         ' The result must hold at least two entries: index 0 is the button caption and index 1 is
         ' the tooltip.
-        Dim texts As String() = AppGlobals2.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(61237), CType(MdiParent, frmSgpClsStart).ObjID)
+        Dim texts As String() = lorreVel.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(61237), CType(MdiParent, frmSgpClsStart).ObjID)
         DocumentationButton2.Text = texts(0)
         HintTips.SetToolTip(DocumentationButton2, texts(1))
     End Sub

@@ -28,15 +28,15 @@ Partial Public Class frmSgpClsVisu
         Dim strFehlerURL As String = ""
 
         Try
-            Dim DBDatenGewerke As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim DBDatenGefaehrdungen As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DBDatenGewerke As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim DBDatenGefaehrdungen As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim Gefaehrdungen As List(Of DataRow) = New List(Of DataRow)
-            Dim DBDatenGefaehrdungsKatalog As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim DBDatenKatalogGruppen As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim DBDatenGefaehrdungsKatalog As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim DBDatenKatalogGruppen As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Dim Zeilen As DataRow()
             Dim IdNummer As Integer
-            Dim DBDatenUrsachengruppen As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim DBDatenUrsachen As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DBDatenUrsachengruppen As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim DBDatenUrsachen As New lorreVel.DBDaten(AppGlobals.FDB)
             ' The returned flag is not checked, so the build continues either way.
             Dim fRecht As Boolean = DBDatenUrsachengruppen.HoleDaten(ResourceStrings.LookupString(185921), True, False)
 
@@ -115,14 +115,14 @@ Partial Public Class frmSgpClsVisu
                 Dim ksortieren As String = ResourceStrings.LookupString(186304)
                 Dim Aktionswert As String = ResourceStrings.LookupString(186173)
 
-                Dim DBDatenKatalog As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim DBDatenKatalog As New lorreVel.DBDaten(AppGlobals.FDB)
 
                 Dim Select1 As String
                 If String.Equals(DBDatenKatalog.Verbindung.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then
                     Select1 = ResourceStrings.LookupString(186157) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(185499) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(185390) & ksortieren & ResourceStrings.LookupString(185433) & Aktionswert & ResourceStrings.LookupString(185730) & IdGewerk
 
                 Else
-                    Dim ActiveDB As String = ResourceStrings.LookupString(92940) & AppGlobals.SecondaryConnection.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(92938)
+                    Dim ActiveDB As String = ResourceStrings.LookupString(92940) & AppGlobals.SecondaryConnection.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(92938)
                     Select1 = ResourceStrings.LookupString(185646) & ActiveDB & ResourceStrings.LookupString(187044) & ActiveDB & ResourceStrings.LookupString(187083) & ksortieren & ResourceStrings.LookupString(185433) & Aktionswert & ResourceStrings.LookupString(185730) & IdGewerk & ResourceStrings.LookupString(186967)
                 End If
 
@@ -231,7 +231,7 @@ Partial Public Class frmSgpClsVisu
                             ' With a debugger attached the error is shown at once. Otherwise the
                             ' number that was being read is turned into a deferred message.
                             If Debugger.IsAttached Then
-                                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                             Else
                                 Dim strNummer As String = LookupPrimaryText(Nummer, 2)
                                 strFehlerURL = ResourceStrings.LookupString(187358) & strNummer & ResourceStrings.LookupString(187147)
@@ -435,17 +435,17 @@ Partial Public Class frmSgpClsVisu
 
                 Catch ex As Exception
                     If strFehlerURL.EndsWith(ResourceStrings.LookupString(186547)) Then
-                        AppGlobals2.clsJvErr.jvErr(ex, True, strFehlerURL, "", True, ResourceStrings.LookupString(29313))
+                        lorreVel.clsJvErr.jvErr(ex, True, strFehlerURL, "", True, ResourceStrings.LookupString(29313))
 
                     Else
-                        AppGlobals2.clsJvErr.jvErr(ex, True, strFehlerURL, "", False, ResourceStrings.LookupString(29313))
+                        lorreVel.clsJvErr.jvErr(ex, True, strFehlerURL, "", False, ResourceStrings.LookupString(29313))
                     End If
                 End Try
 
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Zaehler = Zaehler
         End Try
 
@@ -511,7 +511,7 @@ Partial Public Class frmSgpClsVisu
             TradeLines.Add(Linie)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -581,7 +581,7 @@ Partial Public Class frmSgpClsVisu
         Dim dtBis As Date
 
 
-        Dim DBDatenVersionen As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim DBDatenVersionen As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim V1vorhanden As Boolean
         V1vorhanden = DBDatenVersionen.HoleDaten(ResourceStrings.LookupString(186556) & strTabelle & ResourceStrings.LookupString(77895) & strFeldId & ResourceStrings.LookupString(186541) & CStr(iId) & ResourceStrings.LookupString(186539) & strFeldVon, True, False)
         If DBDatenVersionen.AnzahlZeilen > 0 Then
@@ -614,7 +614,7 @@ Partial Public Class frmSgpClsVisu
             End If
             IsDragging = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub

@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Imports c1.win.c1List
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSgpClsVisu
     Inherits System.Windows.Forms.Form

@@ -11,9 +11,9 @@ Partial Public Class frmSgpClsVisu
             Dim Zeilenart As String
             Dim AktuelleBauleistung As Integer
             Dim ThisWindowsTimeStamp As DateTime
-            Dim dbData As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbDataBl As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim dbDataBe As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbData As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbDataBl As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim dbDataBe As New lorreVel.DBDaten(AppGlobals.FDB)
 
             ' Layout stays suspended while the labels are added and resumes only after all bars
             ' are positioned.
@@ -103,7 +103,7 @@ Partial Public Class frmSgpClsVisu
 
                 '############################################################################
                 'Bauleistungen nummern
-                Dim dbData2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim dbData2 As New lorreVel.DBDaten(AppGlobals.FDB)
                 dbData2.HoleDaten(ResourceStrings.LookupString(186728) + AktuelleZeile.ToString, True, False)
 
                 For Each SeldarioRow As DataRow In dbData2.Tabelle.Rows
@@ -209,7 +209,7 @@ Partial Public Class frmSgpClsVisu
             Debug.WriteLine(txt & ThisTime.Subtract(ThisWindowsTimeStamp).Minutes & ResourceStrings.LookupString(137520) & ThisTime.Subtract(ThisWindowsTimeStamp).Seconds & ResourceStrings.LookupString(137506) & ThisTime.Subtract(ThisWindowsTimeStamp).Milliseconds & ResourceStrings.LookupString(137491))
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -229,7 +229,7 @@ Partial Public Class frmSgpClsVisu
                 End If
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return rtnZeilenNr
 
@@ -251,7 +251,7 @@ Partial Public Class frmSgpClsVisu
                 End If
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Return rtnZeilenNr
 
@@ -308,7 +308,7 @@ Partial Public Class frmSgpClsVisu
             e.BringToFront()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -344,7 +344,7 @@ Partial Public Class frmSgpClsVisu
 
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -384,7 +384,7 @@ Partial Public Class frmSgpClsVisu
             PlanPanel2.Focus()
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -411,7 +411,7 @@ Partial Public Class frmSgpClsVisu
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -477,7 +477,7 @@ Partial Public Class frmSgpClsVisu
 
             Scrollbalkenanpassen()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -559,7 +559,7 @@ Partial Public Class frmSgpClsVisu
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -608,7 +608,7 @@ Partial Public Class frmSgpClsVisu
 
             s = clsSigePlanTools.DatumAddiereTage(PeriodEnd, AktuellerTagImArray)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -643,7 +643,7 @@ Partial Public Class frmSgpClsVisu
                 _selectedBars.Add(e)
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -667,7 +667,7 @@ Partial Public Class frmSgpClsVisu
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 End Class

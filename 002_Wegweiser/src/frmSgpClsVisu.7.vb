@@ -1,7 +1,7 @@
 Imports System.Math
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSgpClsVisu
     Inherits Form
@@ -299,8 +299,8 @@ Partial Public Class frmSgpClsVisu
                     _viewMode = DatabaseUpdater.SelectionKind.Coarse
                     ZeitDarstellungaendern(False)
                     ' The stored numbers pair with the modes as 1 = Coarse, 2 = Medium, 3 = Fine.
-                    SettingsHolder.AppSettings.SgpClass20Massstab = 1
-                    SettingsHolder.AppSettings.Save()
+                    My.Settings.SgpClass20Massstab = 1
+                    My.Settings.Save()
                 End If
             End If
         Catch ex As Exception
@@ -314,8 +314,8 @@ Partial Public Class frmSgpClsVisu
                 If _viewMode <> DatabaseUpdater.SelectionKind.Medium Then
                     _viewMode = DatabaseUpdater.SelectionKind.Medium
                     ZeitDarstellungaendern(False)
-                    SettingsHolder.AppSettings.SgpClass20Massstab = 2
-                    SettingsHolder.AppSettings.Save()
+                    My.Settings.SgpClass20Massstab = 2
+                    My.Settings.Save()
                 End If
             End If
         Catch ex As Exception
@@ -329,8 +329,8 @@ Partial Public Class frmSgpClsVisu
                 If _viewMode <> DatabaseUpdater.SelectionKind.Fine Then
                     _viewMode = DatabaseUpdater.SelectionKind.Fine
                     ZeitDarstellungaendern(False)
-                    SettingsHolder.AppSettings.SgpClass20Massstab = 3
-                    SettingsHolder.AppSettings.Save()
+                    My.Settings.SgpClass20Massstab = 3
+                    My.Settings.Save()
                 End If
             End If
         Catch ex As Exception

@@ -10,15 +10,15 @@ Partial Public Class frmSiGeAlternativTeil1
                        s As Integer) As TreeNode
       Dim nn As TreeNode = Nothing
       Try
-         Dim o As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-         Dim o2, o3 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+         Dim o As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+         Dim o2, o3 As New lorreVel.DBDaten(AppGlobals.FDB)
          Dim z1, z2 As DataRow
          Dim kn As Integer
 
          ' Leaving here returns Nothing, not n, because the result is only assigned at the end; a
          ' caught exception also returns Nothing.
          If AccessLevel < 2 Then Exit Function
-         Dim o1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+         Dim o1 As New lorreVel.DBDaten(AppGlobals.FDB)
 
             'Wenn Gefährdung dann hier, alle Schutzmaßnahmen und Rechtsgrundlagen zum Haupteintrag suchen
 
@@ -50,17 +50,17 @@ Partial Public Class frmSiGeAlternativTeil1
                    ' it is the data source of the secondary connection. Both branches must be
                    ' changed together.
                    If o2.Verbindung.DBType.ToUpper = ResourceStrings.LookupString(33196) Then
-                       o3.pfcSqlCmd(ResourceStrings.LookupString(408872) & kn & ResourceStrings.LookupString(408914) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(83655) & z2.Item(ResourceStrings.LookupString(40747)).ToString & ResourceStrings.LookupString(87577), False)
+                       o3.pfcSqlCmd(ResourceStrings.LookupString(408872) & kn & ResourceStrings.LookupString(408914) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(83655) & z2.Item(ResourceStrings.LookupString(40747)).ToString & ResourceStrings.LookupString(87577), False)
                    Else
                        o3.pfcSqlCmd(ResourceStrings.LookupString(408872) & kn & ResourceStrings.LookupString(402105) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(82240) & z2.Item(ResourceStrings.LookupString(40747)).ToString & ResourceStrings.LookupString(87577), False)
                    End If
 
-                        Dim o6 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim o6 As New lorreVel.DBDaten(AppGlobals.FDB)
                         ' This is looked up by kn, so it has to follow the save that produced kn.
                         o6.HoleDaten(ResourceStrings.LookupString(402172) & kn, True, False)
                         For Each z41 As DataRow In o6.Tabelle.Rows
                             If o2.Verbindung.DBType.ToUpper = ResourceStrings.LookupString(33196) Then
-                                o3.pfcSqlCmd(ResourceStrings.LookupString(402123) & z41.Item(ResourceStrings.LookupString(92025)).ToString() & ResourceStrings.LookupString(402039) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(402012) & z41.Item(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(411133), False)
+                                o3.pfcSqlCmd(ResourceStrings.LookupString(402123) & z41.Item(ResourceStrings.LookupString(92025)).ToString() & ResourceStrings.LookupString(402039) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(402012) & z41.Item(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(411133), False)
                             Else
                                 o3.pfcSqlCmd(ResourceStrings.LookupString(402123) & z41.Item(ResourceStrings.LookupString(92025)).ToString() & ResourceStrings.LookupString(402343) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(83571) & z41.Item(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(411133), False)
                             End If
@@ -69,9 +69,9 @@ Partial Public Class frmSiGeAlternativTeil1
                    o2.HoleDaten(ResourceStrings.LookupString(402428) & kn, True, False)
                    For Each z As DataRow In o2.Tabelle.Rows
                       If o2.Verbindung.DBType.ToUpper = ResourceStrings.LookupString(33196) Then
-                            o3.pfcSqlCmd(ResourceStrings.LookupString(91147) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(402248) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(401577) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
-                            o3.pfcSqlCmd(ResourceStrings.LookupString(91535) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401653) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(401620) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
-                            o3.pfcSqlCmd(ResourceStrings.LookupString(91265) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401471) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(173007) & z.Item(ResourceStrings.LookupString(57578)).ToString, False)
+                            o3.pfcSqlCmd(ResourceStrings.LookupString(91147) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(402248) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(401577) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
+                            o3.pfcSqlCmd(ResourceStrings.LookupString(91535) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401653) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(401620) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
+                            o3.pfcSqlCmd(ResourceStrings.LookupString(91265) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401471) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(173007) & z.Item(ResourceStrings.LookupString(57578)).ToString, False)
                         Else
                             o3.pfcSqlCmd(ResourceStrings.LookupString(91147) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401437) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(401505) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
                             o3.pfcSqlCmd(ResourceStrings.LookupString(91535) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401501) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(401505) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
@@ -101,16 +101,16 @@ Partial Public Class frmSiGeAlternativTeil1
                    kn = CInt(o1.Tabelle.Rows(0).Item(ResourceStrings.LookupString(83502)).ToString())
                     nn = AddTreeNode(ResourceStrings.LookupString(108897), z2.Item(ResourceStrings.LookupString(92085)).ToString & ResourceStrings.LookupString(46737) & z2.Item(ResourceStrings.LookupString(92091)).ToString, kn, n, BaumBezug.Kind)
                     If o2.Verbindung.DBType.ToUpper = ResourceStrings.LookupString(33196) Then
-                        o3.pfcSqlCmd(ResourceStrings.LookupString(408872) & kn & ResourceStrings.LookupString(401881) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(83655) & s & ResourceStrings.LookupString(87577), False)
+                        o3.pfcSqlCmd(ResourceStrings.LookupString(408872) & kn & ResourceStrings.LookupString(401881) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(83655) & s & ResourceStrings.LookupString(87577), False)
                     Else
                         o3.pfcSqlCmd(ResourceStrings.LookupString(408872) & kn & ResourceStrings.LookupString(402105) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(82240) & s & ResourceStrings.LookupString(87577), False)
                     End If
 
-                    Dim o4 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim o4 As New lorreVel.DBDaten(AppGlobals.FDB)
                     o4.HoleDaten(ResourceStrings.LookupString(401711) & kn, True, False)
                     For Each z4 As DataRow In o4.Tabelle.Rows
                         If o2.Verbindung.DBType.ToUpper = ResourceStrings.LookupString(33196) Then
-                            o3.pfcSqlCmd(ResourceStrings.LookupString(402123) & z4.Item(ResourceStrings.LookupString(92025)).ToString() & ResourceStrings.LookupString(401790) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(402012) & z4.Item(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(411133), False)
+                            o3.pfcSqlCmd(ResourceStrings.LookupString(402123) & z4.Item(ResourceStrings.LookupString(92025)).ToString() & ResourceStrings.LookupString(401790) & My.Application.Info.Version.Major & ResourceStrings.LookupString(402012) & z4.Item(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(411133), False)
                         Else
                             o3.pfcSqlCmd(ResourceStrings.LookupString(402123) & z4.Item(ResourceStrings.LookupString(92025)).ToString() & ResourceStrings.LookupString(402343) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(83571) & z4.Item(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(411133), False)
                         End If
@@ -122,9 +122,9 @@ Partial Public Class frmSiGeAlternativTeil1
                    o2.HoleDaten(ResourceStrings.LookupString(402428) & kn, True, False)
                    For Each z As DataRow In o2.Tabelle.Rows
                       If o2.Verbindung.DBType.ToUpper = ResourceStrings.LookupString(33196) Then
-                            o3.pfcSqlCmd(ResourceStrings.LookupString(91147) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(402248) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(401742) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
-                            o3.pfcSqlCmd(ResourceStrings.LookupString(91535) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(403113) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(401620) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
-                            o3.pfcSqlCmd(ResourceStrings.LookupString(91265) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401471) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(173007) & z.Item(ResourceStrings.LookupString(57578)).ToString, False)
+                            o3.pfcSqlCmd(ResourceStrings.LookupString(91147) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(402248) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(401742) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
+                            o3.pfcSqlCmd(ResourceStrings.LookupString(91535) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(403113) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(401620) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
+                            o3.pfcSqlCmd(ResourceStrings.LookupString(91265) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401471) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(173007) & z.Item(ResourceStrings.LookupString(57578)).ToString, False)
                         Else
                             o3.pfcSqlCmd(ResourceStrings.LookupString(91147) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401437) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(401505) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
                             o3.pfcSqlCmd(ResourceStrings.LookupString(91535) & z.Item(ResourceStrings.LookupString(91357)).ToString & ResourceStrings.LookupString(401501) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(401505) & z.Item(ResourceStrings.LookupString(37965)).ToString, False)
@@ -133,10 +133,10 @@ Partial Public Class frmSiGeAlternativTeil1
                    Next
 
                 Else
-                   Dim oSi As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                   Dim oSi As New lorreVel.DBDaten(AppGlobals.FDB)
                    oSi.HoleDaten(ResourceStrings.LookupString(95948) & s, True, False)
 
-                   Dim oT1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                   Dim oT1 As New lorreVel.DBDaten(AppGlobals.FDB)
                    oT1.HoleDaten(ResourceStrings.LookupString(91745), True, False)
                    Dim oR7 = oT1.Tabelle.NewRow
                    oR7.Item(ResourceStrings.LookupString(36908)) = a
@@ -156,7 +156,7 @@ Partial Public Class frmSiGeAlternativTeil1
                    ' database.
                    o3.pfcSqlCmd(ResourceStrings.LookupString(408872) & kn & ResourceStrings.LookupString(403080) & s & ResourceStrings.LookupString(182567), False)
 
-                   Dim oSi1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                   Dim oSi1 As New lorreVel.DBDaten(AppGlobals.FDB)
                    oSi1.HoleDaten(ResourceStrings.LookupString(401711) & kn.ToString, True, False)
                    For Each [iS] As DataRow In oSi1.Tabelle.Rows
                       o3.pfcSqlCmd(ResourceStrings.LookupString(402123) & [iS].Item(ResourceStrings.LookupString(92025)).ToString() & ResourceStrings.LookupString(403002) & [iS].Item(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(182630), False)
@@ -184,7 +184,7 @@ Partial Public Class frmSiGeAlternativTeil1
              End If
 
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Function
 
@@ -259,7 +259,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
          t = ResourceStrings.LookupString(403296)
 
-         Dim o1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+         Dim o1 As New lorreVel.DBDaten(AppGlobals.FDB)
          o1.HoleDaten(ResourceStrings.LookupString(92118), True, False)
          Dim n As DataRow = o1.Tabelle.NewRow
 
@@ -278,7 +278,7 @@ Partial Public Class frmSiGeAlternativTeil1
          '## TreeControl
          SelectTreeNode(nd)
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
       End Try
    End Sub
@@ -318,7 +318,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
          t = ResourceStrings.LookupString(60253)
 
-         Dim o1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+         Dim o1 As New lorreVel.DBDaten(AppGlobals.FDB)
          o1.HoleDaten(ResourceStrings.LookupString(91994), True, False)
          Dim n As DataRow = o1.Tabelle.NewRow
          n.Item(ResourceStrings.LookupString(402667)) = r
@@ -335,7 +335,7 @@ Partial Public Class frmSiGeAlternativTeil1
          SelectTreeNode(nd)
       Catch ex As Exception
 
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -369,7 +369,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
             Select Case st
             Case ResourceStrings.LookupString(21530)      'Titel
-                Dim o As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim o As New lorreVel.DBDaten(AppGlobals.FDB)
                 ' Quotes are doubled so t can sit inside an SQL string literal. This check covers
                 ' only CurrentRecordId, and the user may choose to keep the duplicate.
                 o.HoleDaten(ResourceStrings.LookupString(402463) & Replace(t, "'", "''") & ResourceStrings.LookupString(75933) & CurrentRecordId, True, False)
@@ -380,7 +380,7 @@ Partial Public Class frmSiGeAlternativTeil1
                      End If
                    End If
 
-                   Dim oSi2 As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                   Dim oSi2 As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                    oSi2.HoleDaten(ResourceStrings.LookupString(77709) & Replace(t, "'", "''") & ResourceStrings.LookupString(22239), True, False)
                    If oSi2.AnzahlZeilen > 0 Then
                        MsgBox(ResourceStrings.LookupString(402919), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
@@ -425,7 +425,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
             End Select
 
-            Dim o1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim o1 As New lorreVel.DBDaten(AppGlobals.FDB)
             o1.HoleDaten(ResourceStrings.LookupString(186556) & tb & ResourceStrings.LookupString(77895) & tp & ResourceStrings.LookupString(11567) & a.ToString(), True, False)
             ' With no matching row nothing is saved, yet the node text below is still replaced.
             If o1.AnzahlZeilen > 0 Then
@@ -436,7 +436,7 @@ Partial Public Class frmSiGeAlternativTeil1
             ' The tree shows the search box text, while the database received t.
             n1.Text = SearchTextBox.Text
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
       Return c
     End Function

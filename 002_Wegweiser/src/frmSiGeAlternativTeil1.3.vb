@@ -26,7 +26,7 @@ Partial Public Class frmSiGeAlternativTeil1
       IsDirty = True
       ItemListBox.Items.Add(New AppGlobals.ComboItem(c.Value, g))
 
-      Dim j As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim j As New lorreVel.DBDaten(AppGlobals.FDB)
       ' Loads the table so NewRow gets its column layout. The new row is then appended and saved.
       j.HoleDaten("Select * From SiGeGefaehrdungenZuBBDetail", True, False)
       Dim rw As DataRow = j.Tabelle.NewRow
@@ -38,7 +38,7 @@ Partial Public Class frmSiGeAlternativTeil1
       ' assignments changed.
       bRechtsAnders = True
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   Private Sub SetControlsEnabled(ByVal e As Boolean)
@@ -86,7 +86,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
       If Not Integer.TryParse(s, GetSelectedNodeNumber) Then Exit Function
     Catch x As Exception
-      AppGlobals2.clsJvErr.jvErr(x, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(x, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Function
   Private Sub RemoveFromAlternatives()
@@ -110,7 +110,7 @@ Partial Public Class frmSiGeAlternativTeil1
         Dim e As AppGlobals.ComboItem = CType(ItemListBox.Items(f), AppGlobals.ComboItem)
         Dim r As DataRow = CType(e.Value, DataRow)
         g = r("RegelwerkID").ToString
-        Dim s As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim s As New lorreVel.DBDaten(AppGlobals.FDB)
         s.HoleDaten("Select * From SiGeGefaehrdungenZuBBDetail Where SiGeGefaehrdungenZuBBID = " & v.ToString & " And SiGeBBDetailID = " & g.ToString, True, False)
         If s.AnzahlZeilen = 0 Then Exit Sub
         s.Tabelle.Rows(0).Delete()
@@ -121,15 +121,15 @@ Partial Public Class frmSiGeAlternativTeil1
       End If
 
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   Private Sub LoadAlternativeList()
     Dim ebn As Boolean
     Dim den As Boolean
     Try
-      Dim b As New AppGlobals2.DBDaten(AppGlobals.FDB)
-      Dim vv As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+      Dim b As New lorreVel.DBDaten(AppGlobals.FDB)
+      Dim vv As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
       Dim tt As String = ""
 
       Dim vgl As Integer = GetSelectedNodeNumber()
@@ -140,7 +140,7 @@ Partial Public Class frmSiGeAlternativTeil1
       For Each rw As DataRow In b.Tabelle.Rows
         vv.HoleDaten("Select * From SiGeGewerke Where SiGeGewerkeID = " & rw("SiGeBBDetailID").ToString, False, False)
         If vv.AnzahlZeilen > 0 Then
-          AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(vv.Tabelle.Rows(0)("RegelwerkID").ToString), tt, den, ebn, False, False)
+          lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(vv.Tabelle.Rows(0)("RegelwerkID").ToString), tt, den, ebn, False, False)
           ' ebn is set by reference by HoleRgwTextStatusTyp and marks rule sets that are not
           ' currently used.
           If ebn Then tt = "z. Zt. nicht benutztes Regelwerk: " & tt
@@ -152,7 +152,7 @@ Partial Public Class frmSiGeAlternativTeil1
       Next
 
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   ''' <summary>
@@ -163,8 +163,8 @@ Partial Public Class frmSiGeAlternativTeil1
     Dim zust As String = ""
     Dim l As New SortedList(Of Integer, AppGlobals.ComboItem)
     Dim f As Integer
-    Dim b As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-    Dim c As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Dim b As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+    Dim c As New lorreVel.DBDaten(AppGlobals.FDB)
     ' Set before any check, so it stays True even when no node is selected.
     IsDirty = True
     Try
@@ -209,16 +209,16 @@ Partial Public Class frmSiGeAlternativTeil1
       Next
 
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   Private Sub ShowDetails()
     Dim y As Boolean
     Dim u As Boolean
     Try
-      Dim b As New AppGlobals2.DBDaten(AppGlobals.FDB)
-      Dim c As New AppGlobals2.DBDaten(AppGlobals.FDB)
-      Dim s As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim b As New lorreVel.DBDaten(AppGlobals.FDB)
+      Dim c As New lorreVel.DBDaten(AppGlobals.FDB)
+      Dim s As New lorreVel.DBDaten(AppGlobals.FDB)
       Dim t As String = ""
 
       Dim f As Integer
@@ -232,7 +232,7 @@ Partial Public Class frmSiGeAlternativTeil1
       For Each rw As DataRow In b.Tabelle.Rows
         ' The Value is the bare RegelwerkID, which RemoveFromSelected and GMHinweisAufruf convert
         ' back to Integer through ToString.
-        AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(rw("RegelwerkID").ToString), t, y, u, False, False)
+        lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(rw("RegelwerkID").ToString), t, y, u, False, False)
         If u Then t = "z. Zt. nicht benutztes Regelwerk: " & t
         RuleListBox.Items.Add(New AppGlobals.ComboItem(rw("RegelwerkID"), t))
       Next
@@ -248,7 +248,7 @@ Partial Public Class frmSiGeAlternativTeil1
       End If
 
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
 
@@ -264,7 +264,7 @@ Partial Public Class frmSiGeAlternativTeil1
         Dim v As Integer = GetSelectedNodeNumber()
         If v = 0 Then Exit Sub
         Dim z As Integer = CInt(CType(RuleListBox.Items(u), AppGlobals.ComboItem).Value.ToString)
-        Dim w As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim w As New lorreVel.DBDaten(AppGlobals.FDB)
 
         w.HoleDaten("Select * From SiGeZustaendeZuBB Where SiGeBBID = " & v & " And RegelwerkID = " & z, True, False)
         If w.AnzahlZeilen = 0 Then Exit Sub
@@ -275,7 +275,7 @@ Partial Public Class frmSiGeAlternativTeil1
       End If
 
     Catch e As Exception
-      AppGlobals2.clsJvErr.jvErr(e, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(e, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   Private Function GetSelectedNodeKey() As Integer
@@ -296,7 +296,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
       If Not Integer.TryParse(s, GetSelectedNodeKey) Then Exit Function
     Catch x As Exception
-      AppGlobals2.clsJvErr.jvErr(x, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(x, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Function
 
@@ -321,7 +321,7 @@ Partial Public Class frmSiGeAlternativTeil1
       Dim aowp As DataRow
       SelectionComboBox.Items.RemoveAt(a0v)
       RuleListBox.Items.Add(hg)
-      Dim aov As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim aov As New lorreVel.DBDaten(AppGlobals.FDB)
       aov.HoleDaten("Select * From SiGeZustaendeZuBB", True, False)
       aowp = aov.Tabelle.NewRow
 
@@ -333,7 +333,7 @@ Partial Public Class frmSiGeAlternativTeil1
       bRechtsAnders = True
 
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   Public Sub GMHinweisAufruf()
@@ -343,10 +343,10 @@ Partial Public Class frmSiGeAlternativTeil1
       End If
 
       Dim e As AppGlobals.ComboItem = CType(RuleListBox.SelectedItem, AppGlobals.ComboItem)
-      AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(e.Value.ToString))
+      lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(e.Value.ToString))
 
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   Private Sub SaveNote()
@@ -355,7 +355,7 @@ Partial Public Class frmSiGeAlternativTeil1
       Dim f As Integer = GetSelectedNodeNumber()
 
       Dim r As String = InputTextBox.Text
-      Dim e As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim e As New lorreVel.DBDaten(AppGlobals.FDB)
 
       e.HoleDaten("Select * From SiGeBB Where SiGeBBID = " & f, True, False)
 
@@ -372,7 +372,7 @@ Partial Public Class frmSiGeAlternativTeil1
       bRechtsAnders = True
 
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   Public Sub TSiGeladen()
@@ -383,7 +383,7 @@ Partial Public Class frmSiGeAlternativTeil1
       Dim olc As Integer
       Dim slc As Integer
       Dim tlc As Integer
-      Dim ulc As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim ulc As New lorreVel.DBDaten(AppGlobals.FDB)
       ' With no matching row the tree stays empty and PrintButton is left as it is, but the
       ' controls below are still reset.
       ulc.HoleDaten("Select * From SiGeBB Where SiGeBBID = " & CurrentRecordId.ToString & " Order By Baustelle", True, False)
@@ -411,19 +411,19 @@ Partial Public Class frmSiGeAlternativTeil1
             Else
               zlc = ""
             End If
-            Dim xlc As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim xlc As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             xlc.HoleDaten("Select * From SiGeBaustelle Where SiGeBaustelleText = '" & zlc & "'", True, False)
             If xlc.AnzahlZeilen > 0 Then
               BuildTreeBranch(e, "Gefährdungen besprochen mit:", CInt(ulc.Tabelle.Rows(i)("BauteilDetailID").ToString), CInt(xlc.Tabelle.Rows(0)("SiGeBaustelleID").ToString))
             End If
           Else
             Dim vlc As DataRow
-            Dim wlc As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim wlc As New lorreVel.DBDaten(AppGlobals.FDB)
             ' The query text depends on the database type. VFP uses the server name and the
             ' application's major version, other types use the data source of the secondary
             ' connection.
             If wlc.Verbindung.DBType.ToUpper = "VFP" Then
-              wlc.HoleDaten("Select * From Gefaehrdungen where swGewerkID = " & ulc.Tabelle.Rows(i)("BauteilDetailID").ToString & ResourceStrings.LookupString(403906) & wlc.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & " and swPlanID= " & tlc & " Order By swGefID", True, False)
+              wlc.HoleDaten("Select * From Gefaehrdungen where swGewerkID = " & ulc.Tabelle.Rows(i)("BauteilDetailID").ToString & ResourceStrings.LookupString(403906) & wlc.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & " and swPlanID= " & tlc & " Order By swGefID", True, False)
             Else
               wlc.HoleDaten("Select * From Gefaehrdungen where swGewerkID = " & ulc.Tabelle.Rows(i)("BauteilDetailID").ToString & ResourceStrings.LookupString(403906) & AppGlobals.SecondaryConnection.Verbindung.DataSource & " and swPlanID=" & tlc & " Order By swGefID", True, False)
             End If
@@ -434,7 +434,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
             Next
             If wlc.Verbindung.DBType.ToUpper = "VFP" Then
-              wlc.HoleDaten("Select * From Gefaehrdungen where swGewerkID = " & ulc.Tabelle.Rows(i)("BauteilDetailID").ToString & ResourceStrings.LookupString(405180) & wlc.Verbindung.Servername & ResourceStrings.LookupString(185656) & AppContext.AppInfo.Info.Version.Major & " and swPlanID= " & tlc & ResourceStrings.LookupString(405220), True, False)
+              wlc.HoleDaten("Select * From Gefaehrdungen where swGewerkID = " & ulc.Tabelle.Rows(i)("BauteilDetailID").ToString & ResourceStrings.LookupString(405180) & wlc.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & " and swPlanID= " & tlc & ResourceStrings.LookupString(405220), True, False)
             Else
               wlc.HoleDaten("Select * From Gefaehrdungen where swGewerkID = " & ulc.Tabelle.Rows(i)("BauteilDetailID").ToString & ResourceStrings.LookupString(405180) & AppGlobals.SecondaryConnection.Verbindung.DataSource & " and swPlanID=" & tlc & ResourceStrings.LookupString(405220), True, False)
 
@@ -480,7 +480,7 @@ Partial Public Class frmSiGeAlternativTeil1
       If HazardTreeView.Nodes.Count > 0 Then LoadNodeDetails(HazardTreeView.Nodes(0))
 
     Catch z As Exception
-      AppGlobals2.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
+      lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")
     End Try
   End Sub
   Private Sub RefreshTradeList()

@@ -1,6 +1,6 @@
 #Region "Imports"
 
-Imports AppGlobals2
+Imports lorreVel
 
 #End Region ' Imports
 
@@ -373,9 +373,9 @@ Start:
                     Else
                         ' The major version number becomes part of the statement text, so a new
                         ' major version changes the name the statement refers to.
-                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91147) + CStr(nrUT) + ResourceStrings.LookupString(404809) + CStr(Global.AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(401742) + CStr(nrs), False)
-                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91535) + CStr(nrUT) + ResourceStrings.LookupString(397972) + CStr(Global.AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(401620) + CStr(nrs), False)
-                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrUT) + ResourceStrings.LookupString(398077) + CStr(Global.AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(173007) & CStr(Nr), False)
+                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91147) + CStr(nrUT) + ResourceStrings.LookupString(404809) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(401742) + CStr(nrs), False)
+                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91535) + CStr(nrUT) + ResourceStrings.LookupString(397972) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(401620) + CStr(nrs), False)
+                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrUT) + ResourceStrings.LookupString(398077) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(173007) & CStr(Nr), False)
                     End If
                 End If
                 ' Every copied row becomes a child of GewNode and is selected in turn. If the
@@ -484,11 +484,11 @@ Start:
                     rst05.HoleDaten(ResourceStrings.LookupString(399042) + CStr(Nra), True, False)
                     rst04.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrs) + ResourceStrings.LookupString(398864) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(83571) & rst05.Tabelle.Rows(0)(ResourceStrings.LookupString(57578)).ToString, False)
                 Else
-                    rst04.pfcSqlCmd(ResourceStrings.LookupString(91147) + CStr(nrs) + ResourceStrings.LookupString(404809) + CStr(Global.AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(401742) + CStr(Nra), False)
-                    rst04.pfcSqlCmd(ResourceStrings.LookupString(397596) + CStr(nrs) + ResourceStrings.LookupString(398945) + CStr(Global.AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(398922) + CStr(Nra), False)
+                    rst04.pfcSqlCmd(ResourceStrings.LookupString(91147) + CStr(nrs) + ResourceStrings.LookupString(404809) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(401742) + CStr(Nra), False)
+                    rst04.pfcSqlCmd(ResourceStrings.LookupString(397596) + CStr(nrs) + ResourceStrings.LookupString(398945) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(398922) + CStr(Nra), False)
                     Dim rst06 As New DBDaten(AppGlobals.SecondaryConnection)
                     rst06.HoleDaten(ResourceStrings.LookupString(399042) + CStr(Nra), True, False)
-                    rst04.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrs) + ResourceStrings.LookupString(399254) + CStr(Global.AppContext.AppInfo.Info.Version.Major) + ResourceStrings.LookupString(399358) + rst06.Tabelle.Rows(0)(ResourceStrings.LookupString(57578)).ToString, False)
+                    rst04.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrs) + ResourceStrings.LookupString(399254) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(399358) + rst06.Tabelle.Rows(0)(ResourceStrings.LookupString(57578)).ToString, False)
                 End If
             End If
 

@@ -48,10 +48,10 @@ Partial Public Class frmSiGeAlternativTeil1
             GewAusw.SelectionBox.Items.Clear()
 
             ' Gewerk auswählen, zu der eine neue Einzelgefaehrdung erstellt werden soll
-            Dim tbTSIGew As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim tbTSIGew As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             tbTSIGew.HoleDaten(ResourceStrings.LookupString(398498), True, False)
             ' Bereits vorhandene Gewerke aussortieren
-            Dim tbAbtGew As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim tbAbtGew As New lorreVel.DBDaten(AppGlobals.FDB)
             tbAbtGew.HoleDaten(ResourceStrings.LookupString(398589) & nAbtNr & ResourceStrings.LookupString(398543), True, False)
             Dim lstPKExistGew As New List(Of Integer)
             For Each rwAbtGew As DataRow In tbAbtGew.Tabelle.Rows
@@ -65,7 +65,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
             ' The second set of trades is added without the existing-trade filter, so an entry
             ' here can already belong to the department.
-            Dim tbTOMGew As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim tbTOMGew As New lorreVel.DBDaten(AppGlobals.FDB)
             tbTOMGew.HoleDaten(ResourceStrings.LookupString(398395) & nAbtNr & ResourceStrings.LookupString(398429), True, False)
             For Each rwTOMGew As DataRow In tbTOMGew.Tabelle.Rows
                 GewAusw.SelectionBox.Items.Add(New AppGlobals.ComboItem(rwTOMGew.Item(ResourceStrings.LookupString(47103)), rwTOMGew.Item(ResourceStrings.LookupString(57376)).ToString & ResourceStrings.LookupString(46737) & rwTOMGew.Item(ResourceStrings.LookupString(58310)).ToString))
@@ -83,7 +83,7 @@ Partial Public Class frmSiGeAlternativTeil1
             StructureTreeView.Focus()
 
         Catch exx As Exception
-            AppGlobals2.clsJvErr.jvErr(exx, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(exx, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
@@ -170,7 +170,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Dim nAnzahl, i, nArbPlNr, nTaetigNr As Integer
             Dim sNodeKennung, sMeldung As String
             Dim nAbtNr As Integer
-            Dim tbDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim tbDaten As New lorreVel.DBDaten(AppGlobals.FDB)
 
             If ndItem Is Nothing Then Return
 
@@ -184,7 +184,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Select Case sNodeKennung
                 Case ResourceStrings.LookupString(21530)         ' Abteilung
                     nAnzahl = ndItem.Nodes.Count
-                    Dim tbAbt As AppGlobals2.DBDaten
+                    Dim tbAbt As lorreVel.DBDaten
                     If nAnzahl > 0 Then
                         For i = 0 To nAnzahl - 1
                             ndChild = ndItem.Nodes(i)
@@ -218,7 +218,7 @@ Partial Public Class frmSiGeAlternativTeil1
                     NodeActionButton.Enabled = True
                     NodeActionButton.Text = ResourceStrings.LookupString(400119)
                     nAbtNr = Integer.Parse(Mid(ndItem.Name, 2))
-                    tbAbt = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    tbAbt = New lorreVel.DBDaten(AppGlobals.FDB)
                     tbAbt.HoleDaten(ResourceStrings.LookupString(400086) & nAbtNr, True, False)
                     EnableCheckBox.Tag = nAbtNr
                     ' The flag is False only while the check box is set from the record, and
@@ -260,7 +260,7 @@ Partial Public Class frmSiGeAlternativTeil1
                                 Dim nPos As Integer = ndChild.Name.IndexOf(sNodeKennung)
                                 nPos = nPos + 1
                                 nTaetigNr = Integer.Parse(Mid(ndChild.Name, 2, nPos - 2))
-                                Dim tbTaetig As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                                Dim tbTaetig As New lorreVel.DBDaten(AppGlobals.FDB)
                                 tbTaetig.HoleDaten(ResourceStrings.LookupString(399931) & nTaetigNr & ResourceStrings.LookupString(399885), True, False)
                                 For Each rwTaetig As DataRow In tbTaetig.Tabelle.Rows
                                     AddTreeNode(ResourceStrings.LookupString(108909), rwTaetig.Item(ResourceStrings.LookupString(91305)).ToString, CInt(rwTaetig.Item(ResourceStrings.LookupString(91357)).ToString), ndChild, BaumBezug.Kind)
@@ -354,7 +354,7 @@ Partial Public Class frmSiGeAlternativTeil1
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -452,7 +452,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Me.Cursor = Cursors.Default
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -538,7 +538,7 @@ Partial Public Class frmSiGeAlternativTeil1
     Private Sub LoadItemList(sender As System.Object, e As System.EventArgs)
         Try
             Dim ndItem As TreeNode
-            Dim tbTSIGew As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim tbTSIGew As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             If StructureTreeView.SelectedNode Is Nothing Then Return
 
             ndItem = StructureTreeView.SelectedNode
@@ -560,7 +560,7 @@ Partial Public Class frmSiGeAlternativTeil1
                 TradeComboBox.Items.Add(New AppGlobals.ComboItem(rwTSIGew.Item(ResourceStrings.LookupString(40747)), rwTSIGew.Item(ResourceStrings.LookupString(9759)).ToString & ResourceStrings.LookupString(46737) & rwTSIGew.Item(ResourceStrings.LookupString(57551)).ToString))
             Next
 
-            Dim tbTOMGew As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim tbTOMGew As New lorreVel.DBDaten(AppGlobals.FDB)
             tbTOMGew.HoleDaten(ResourceStrings.LookupString(399721), True, False)
             For Each rwTOMGew As DataRow In tbTOMGew.Tabelle.Rows
                 TradeComboBox.Items.Add(New AppGlobals.ComboItem(rwTOMGew.Item(ResourceStrings.LookupString(47103)), rwTOMGew.Item(ResourceStrings.LookupString(57376)).ToString & ResourceStrings.LookupString(46737) & rwTOMGew.Item(ResourceStrings.LookupString(58310)).ToString))
@@ -569,7 +569,7 @@ Partial Public Class frmSiGeAlternativTeil1
             IsDirty = False
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

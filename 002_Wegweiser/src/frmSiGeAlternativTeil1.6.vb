@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSiGeAlternativTeil1
     Inherits Form
@@ -146,7 +146,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
             ' The id column is read as text and converted. A value that is not an integer throws
             ' here.
-            IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CType(row(ResourceStrings.LookupString(95330)).ToString, Integer))
+            clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CType(row(ResourceStrings.LookupString(95330)).ToString, Integer))
             Exit Do
         Loop
 
@@ -175,7 +175,7 @@ Partial Public Class frmSiGeAlternativTeil1
                         ipvText = CType(item.Value, DataRow)(ResourceStrings.LookupString(400535)).ToString
                         ' An empty text opens nothing.
                         If ipvText.Length > 0 Then
-                            AppGlobals2.IpvService.startIpv(ipvText, False)
+                            lorreVel.clsIpv.startIpv(ipvText, False)
                         End If
                         Exit Do
                     Loop
@@ -310,7 +310,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -606,7 +606,7 @@ Partial Public Class frmSiGeAlternativTeil1
                             ruleText = ""
                         Else
                             ruleText = ruleRow(ResourceStrings.LookupString(40212)).ToString
-                            ruleText = IpvService.rgwTextNeueSystematik(ruleText)
+                            ruleText = clsIpv.rgwTextNeueSystematik(ruleText)
                         End If
                         ' When the flag column is set, the prefix string is put before the rule
                         ' text.
@@ -630,8 +630,8 @@ Partial Public Class frmSiGeAlternativTeil1
                 statusLine = ""
                 For Each statusRow As DataRow In statusData.Tabelle.Rows
                     statusLine = ""
-                    IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(statusRow(ResourceStrings.LookupString(40357)).ToString), statusLine, isStatus, isType, False, False)
-                    statusLine = IpvService.rgwTextNeueSystematik(statusLine)
+                    clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(statusRow(ResourceStrings.LookupString(40357)).ToString), statusLine, isStatus, isType, False, False)
+                    statusLine = clsIpv.rgwTextNeueSystematik(statusLine)
                     If String.Equals(statusText, "") Then
                         statusText = statusLine
                     Else
@@ -674,7 +674,7 @@ Partial Public Class frmSiGeAlternativTeil1
     Private Sub OnHelpKeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
         ' F1 opens the help document at the destination named after this form.
         If e.KeyCode = Keys.F1 Then
-            AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
         End If
     End Sub
 

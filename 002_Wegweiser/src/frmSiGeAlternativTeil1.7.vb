@@ -42,13 +42,13 @@ Partial Public Class frmSiGeAlternativTeil1
                     SaveButton.Enabled = False
             End Select
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Private Sub LoadItemsList()
         Try
-            Dim db As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim loaded = db.HoleDaten(ResourceStrings.LookupString(393399), True, False)
             ' The entry with value -1 comes first, so an empty choice is available.
             CategoryComboBox.Items.Add(New AppGlobals.ComboItem(-1, ""))
@@ -57,7 +57,7 @@ Partial Public Class frmSiGeAlternativTeil1
                 CategoryComboBox.Items.Add(New AppGlobals.ComboItem(row(ResourceStrings.LookupString(35154)), row(ResourceStrings.LookupString(58040)).ToString))
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -82,8 +82,8 @@ Partial Public Class frmSiGeAlternativTeil1
                     Exit Sub
                 End If
 
-                Dim rulesData As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
-                Dim selectedData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim rulesData As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
+                Dim selectedData As New lorreVel.DBDaten(AppGlobals.FDB)
                 selectedData.HoleDaten(ResourceStrings.LookupString(393373) & nodeNumber, True, False)
                 ' With no stored entries for the node, the fallback query fills the list instead.
                 If selectedData.AnzahlZeilen = 0 Then
@@ -108,7 +108,7 @@ Partial Public Class frmSiGeAlternativTeil1
                 Next
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -127,9 +127,9 @@ Partial Public Class frmSiGeAlternativTeil1
             ' With no selection, the cast yields Nothing and the member access throws into the
             ' handler below.
             Dim grns As Integer = CInt(CType(RulesListBox.SelectedItem, AppGlobals.ComboItem).Value.ToString)
-            AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, grns)
+            lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, grns)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -154,7 +154,7 @@ Partial Public Class frmSiGeAlternativTeil1
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -165,7 +165,7 @@ Partial Public Class frmSiGeAlternativTeil1
     Private Sub HandleItemSelected(e As Object, g As System.EventArgs)
         If RulesListBox.SelectedItem Is Nothing Then Exit Sub
         Dim grns As AppGlobals.ComboItem = CType(RulesListBox.SelectedItem, AppGlobals.ComboItem)
-        AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(grns.Value.ToString))
+        lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(grns.Value.ToString))
     End Sub
 
     Private Sub OpenHelp(e As Object, g As System.EventArgs)

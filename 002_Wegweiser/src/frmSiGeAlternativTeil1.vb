@@ -62,7 +62,7 @@ Partial Public Class frmSiGeAlternativTeil1
             ' A declined or cancelled confirmation exits before the tree is touched, so the tree
             ' and the database stay in step.
             If prefix = ResourceStrings.LookupString(21530) Then
-                Dim dbGewerk As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim dbGewerk As New lorreVel.DBDaten(AppGlobals.FDB)
                 dbGewerk.HoleDaten(ResourceStrings.LookupString(407299) & gewerkId, True, False)
                 ' If the trade query returns no row, Rows(0) throws and the handler reports it.
                 ' Nothing has been deleted at that point.
@@ -84,14 +84,14 @@ Partial Public Class frmSiGeAlternativTeil1
                     End Select
                 End If
 
-                Dim dbTg As AppGlobals2.DBDaten
+                Dim dbTg As lorreVel.DBDaten
                 Dim lLoeschen As Integer
                 Dim i As Integer
                 Dim iG As Integer
                 Dim iT As Integer
 
                 If bTg Then
-                    dbTg = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    dbTg = New lorreVel.DBDaten(AppGlobals.FDB)
                     dbTg.HoleDaten(ResourceStrings.LookupString(408221) & gewerkId, True, False)
                     If dbTg.AnzahlZeilen > 0 Then
                         ' The dependent rows are either deleted (Yes) or detached by clearing two
@@ -143,7 +143,7 @@ Partial Public Class frmSiGeAlternativTeil1
             ElseIf prefix = ResourceStrings.LookupString(108897) OrElse prefix = ResourceStrings.LookupString(108911) OrElse prefix = ResourceStrings.LookupString(108909) Then
                 answer = MsgBox(ResourceStrings.LookupString(407747), MsgBoxStyle.YesNo, ResourceStrings.LookupString(407936))
                 If answer <> MsgBoxResult.Yes Then Exit Sub
-                Dim dbTgTaTb As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim dbTgTaTb As New lorreVel.DBDaten(AppGlobals.FDB)
                 dbTgTaTb.pfcSqlCmd(ResourceStrings.LookupString(408052) & tableName & ResourceStrings.LookupString(77895) & columnName & ResourceStrings.LookupString(186541) & parentId, False)
             End If
 
@@ -175,7 +175,7 @@ Partial Public Class frmSiGeAlternativTeil1
                 Me.ContextMenuItemSix.Enabled = False
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Exit Sub
         End Try
     End Sub
@@ -189,7 +189,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Dim linkValue As Integer
             Dim linkText As String
             Dim bMe As Boolean
-            Dim dbMin As AppGlobals2.DBDaten
+            Dim dbMin As lorreVel.DBDaten
             Dim min As Long
             Dim newId As Integer
             Dim drwA As System.Data.DataRow
@@ -245,7 +245,7 @@ Partial Public Class frmSiGeAlternativTeil1
                 linkText = ResourceStrings.LookupString(132408)
                 linkValue = 0
             End If
-            dbMin = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            dbMin = New lorreVel.DBDaten(AppGlobals.FDB)
             dbMin.HoleDaten(ResourceStrings.LookupString(407821) & Me.CurrentRecordId, True, False)
 
             ' The sequence number is the first column of the first row plus one. It is 1 when
@@ -260,7 +260,7 @@ Partial Public Class frmSiGeAlternativTeil1
                 End If
             End If
 
-            Dim TrennTabelle As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim TrennTabelle As New lorreVel.DBDaten(AppGlobals.FDB)
             TrennTabelle.HoleDaten(ResourceStrings.LookupString(407882), True, False)
             drwA = TrennTabelle.Tabelle.NewRow
             drwA(ResourceStrings.LookupString(34115)) = Me.CurrentRecordId
@@ -296,7 +296,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
             Me.Cursor = System.Windows.Forms.Cursors.Default
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Exit Sub
         End Try
     End Sub
@@ -316,8 +316,8 @@ Partial Public Class frmSiGeAlternativTeil1
             Dim min As Long
             Dim drwW As System.Data.DataRow
             Dim newId As Integer
-            Dim dbMin As AppGlobals2.DBDaten
-            Dim dbW As AppGlobals2.DBDaten
+            Dim dbMin As lorreVel.DBDaten
+            Dim dbW As lorreVel.DBDaten
 
             AppGlobals.TableNames.ReportRowCount = 0
 
@@ -357,7 +357,7 @@ Partial Public Class frmSiGeAlternativTeil1
                 linkText = ResourceStrings.LookupString(132408)
                 linkValue = 0
             End If
-            dbMin = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            dbMin = New lorreVel.DBDaten(AppGlobals.FDB)
             dbMin.HoleDaten(ResourceStrings.LookupString(407821) & Me.CurrentRecordId, True, False)
 
             If dbMin.AnzahlZeilen = 0 Then
@@ -369,7 +369,7 @@ Partial Public Class frmSiGeAlternativTeil1
                     min = Integer.Parse(dbMin.Tabelle.Rows(0)(0).ToString) + 1
                 End If
             End If
-            dbW = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            dbW = New lorreVel.DBDaten(AppGlobals.FDB)
             dbW.HoleDaten(ResourceStrings.LookupString(91779), True, False)
             drwW = dbW.Tabelle.NewRow
             drwW(ResourceStrings.LookupString(34115)) = Me.CurrentRecordId
@@ -399,7 +399,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Me.QualificationListBox.Items.Clear()
             Me.Cursor = System.Windows.Forms.Cursors.Default
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Exit Sub
         End Try
     End Sub
@@ -410,7 +410,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Dim node As System.Windows.Forms.TreeNode
             Dim i As Integer
             Dim prefix As String
-            Dim dbI As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbI As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim gewerkId As Integer
             Dim catalogId As Integer
 
@@ -468,7 +468,7 @@ Partial Public Class frmSiGeAlternativTeil1
             SelectTreeNode(resultNode)
             Me.AlternativeTreeView.Focus()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Exit Sub
         End Try
     End Sub
@@ -520,7 +520,7 @@ Partial Public Class frmSiGeAlternativTeil1
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         ' If building the name or attaching fails, the handler reports it and the unattached node
         ' is still returned.

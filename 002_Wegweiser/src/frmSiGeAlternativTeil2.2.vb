@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Class frmSiGeAlternativTeil2
     Inherits System.Windows.Forms.Form

@@ -72,8 +72,8 @@ Partial Class frmSiGeAlternativTeil2
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents cboOrt As System.Windows.Forms.ComboBox
-    Friend WithEvents jedEnde As AppGlobals2.jvDatum
-    Friend WithEvents jedStart As AppGlobals2.jvDatum
+    Friend WithEvents jedEnde As lorreVel.jvDatum
+    Friend WithEvents jedStart As lorreVel.jvDatum
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents btnClose As System.Windows.Forms.Button
 
@@ -109,7 +109,7 @@ Partial Class frmSiGeAlternativTeil2
     Private _separatorLabels As List(Of System.Windows.Forms.Label)
     Private _workCount As Integer
     Private _isWorkLoaded As Boolean
-    Private CountQuery As AppGlobals2.DBDaten
+    Private CountQuery As lorreVel.DBDaten
     Private _currentRow As System.Data.DataRow
     Private BaseIndex As Integer
     Private LastComboText As String

@@ -95,7 +95,7 @@ Partial Public Class frmSiGePlanClassic2
                 If String.Equals(er.Verbindung.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then
                     SqlWgr = ResourceStrings.LookupString(432455) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(433867) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(433770) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(434165) & piWgrNum & ResourceStrings.LookupString(29325)
                 Else
-                    Dim psSqlTeil As String = ResourceStrings.LookupString(92940) & AppGlobals.SecondaryConnection.Servername & ResourceStrings.LookupString(185656) & Global.AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(92938)
+                    Dim psSqlTeil As String = ResourceStrings.LookupString(92940) & AppGlobals.SecondaryConnection.Servername & ResourceStrings.LookupString(185656) & Global.My.Application.Info.Version.Major & ResourceStrings.LookupString(92938)
                     SqlWgr = ResourceStrings.LookupString(433157) & psSqlTeil & ResourceStrings.LookupString(433560) & psSqlTeil & ResourceStrings.LookupString(433460) & psSqlTeil & ResourceStrings.LookupString(433490) & piWgrNum & ResourceStrings.LookupString(29325)
                 End If
                 er.HoleDaten(SqlWgr, True, False)
@@ -341,7 +341,7 @@ Partial Public Class frmSiGePlanClassic2
                 If String.Equals(AppGlobals.FDB.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then
                     sqlGef = ResourceStrings.LookupString(432455) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(426174) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(426206) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(426106) & iGefNum
                 Else
-                    Dim psSQLTeil As String = ResourceStrings.LookupString(92940) & AppGlobals.SecondaryConnection.Servername & ResourceStrings.LookupString(185656) & Global.AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(92938)
+                    Dim psSQLTeil As String = ResourceStrings.LookupString(92940) & AppGlobals.SecondaryConnection.Servername & ResourceStrings.LookupString(185656) & Global.My.Application.Info.Version.Major & ResourceStrings.LookupString(92938)
                     sqlGef = ResourceStrings.LookupString(433157) & psSQLTeil & ResourceStrings.LookupString(427662) & psSQLTeil & ResourceStrings.LookupString(427579) & psSQLTeil & ResourceStrings.LookupString(427610) & iGefNum
                 End If
 

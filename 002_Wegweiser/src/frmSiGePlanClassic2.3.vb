@@ -144,7 +144,7 @@ Partial Public Class frmSiGePlanClassic2
           ' Negative numbers are made from names in AddTechEntry and are not database keys, so
           ' only positive numbers are looked up.
           If sit.SiTechnEinNr > 0 Then
-            Dim DatenSiTechAdr As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim DatenSiTechAdr As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             DatenSiTechAdr.HoleDaten(ResourceStrings.LookupString(427227) & sit.SiTechnEinNr, True, False)
             If DatenSiTechAdr.AnzahlZeilen = 1 Then
               zz = DatenSiTechAdr.Tabelle.Rows(0).Item(ResourceStrings.LookupString(33678)).ToString
@@ -244,7 +244,7 @@ Partial Public Class frmSiGePlanClassic2
       ButtonPanel.Update()
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -259,7 +259,7 @@ Partial Public Class frmSiGePlanClassic2
       Dim fg As Integer = 0
       Dim sit3 As SiTechHori
 
-      Dim Datenvi As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+      Dim Datenvi As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
       Dim geladen As Boolean = Datenvi.HoleDaten(ResourceStrings.LookupString(446463) & vorgabeein, True, False)
       Dim gefunden As Boolean = Datenvi.AnzahlZeilen > 0
       If gefunden Then
@@ -317,7 +317,7 @@ Partial Public Class frmSiGePlanClassic2
 
       ' This lookup runs even when the first one already added an entry, so one row can contribute
       ' two items.
-      Dim DatenAnspr As New AppGlobals2.DBDaten(AppGlobals.FDB)
+      Dim DatenAnspr As New lorreVel.DBDaten(AppGlobals.FDB)
       DatenAnspr.HoleDaten(ResourceStrings.LookupString(444208) & vorgabeein, True, False)
       If DatenAnspr.AnzahlZeilen > 0 Then
 
@@ -365,7 +365,7 @@ Partial Public Class frmSiGePlanClassic2
       End If
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -404,7 +404,7 @@ Partial Public Class frmSiGePlanClassic2
       LineGroupCount = LineGroupCount + 1
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -416,20 +416,20 @@ Partial Public Class frmSiGePlanClassic2
     Dim TStr = ""
     Try
       If a > 100000 Then
-        Dim DatenProdPlus As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim DatenProdPlus As New lorreVel.DBDaten(AppGlobals.FDB)
         DatenProdPlus.HoleDaten(ResourceStrings.LookupString(444208) & a.ToString, True, False)
         If DatenProdPlus.AnzahlZeilen > 0 Then
           TStr = DatenProdPlus.Tabelle.Rows(0).Item(ResourceStrings.LookupString(58912)).ToString
         End If
       Else
-        Dim DatenProdPlus As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+        Dim DatenProdPlus As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
         DatenProdPlus.HoleDaten(ResourceStrings.LookupString(446463) & a.ToString, True, False)
         If DatenProdPlus.AnzahlZeilen > 0 Then
           TStr = DatenProdPlus.Tabelle.Rows(0).Item(ResourceStrings.LookupString(9488)).ToString
         End If
       End If
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
 
     Return TStr
@@ -444,20 +444,20 @@ Partial Public Class frmSiGePlanClassic2
     Try
 
       If a > 100000 Then
-        Dim DatenProdPlus As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim DatenProdPlus As New lorreVel.DBDaten(AppGlobals.FDB)
         DatenProdPlus.HoleDaten(ResourceStrings.LookupString(444564) & a.ToString, True, False)
         If DatenProdPlus.AnzahlZeilen > 0 Then
           TStr = DatenProdPlus.Tabelle.Rows(0).Item(ResourceStrings.LookupString(58316)).ToString
         End If
       Else
-        Dim DatenProdPlus As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+        Dim DatenProdPlus As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
         DatenProdPlus.HoleDaten(ResourceStrings.LookupString(427105) & a.ToString & ResourceStrings.LookupString(87673), True, False)
         If DatenProdPlus.AnzahlZeilen > 0 Then
           TStr = DatenProdPlus.Tabelle.Rows(0).Item(ResourceStrings.LookupString(9679)).ToString
         End If
       End If
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
 
     Return TStr
@@ -523,7 +523,7 @@ Partial Public Class frmSiGePlanClassic2
       ResizeBarsForDates(_rangeStart, _rangeEnd)
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(75131), "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(75131), "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -775,7 +775,7 @@ Partial Public Class frmSiGePlanClassic2
       End If
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
 
   End Sub

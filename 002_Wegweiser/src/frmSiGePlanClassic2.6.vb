@@ -1,6 +1,6 @@
 Imports System.ComponentModel
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.clsJvErr
 
 Partial Public Class frmSiGePlanClassic2
     Inherits System.Windows.Forms.Form

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSiGePlanClassic2
     Inherits System.Windows.Forms.Form
@@ -93,7 +93,7 @@ Partial Public Class frmSiGePlanClassic2
 
             ' Only setting values 1 and 3 are matched; 2, 0 and any other value fall back to the T
             ' scale, and the radio buttons are set to match whichever range was chosen.
-            Select Case SettingsHolder.AppSettings.SigeMasstabCl
+            Select Case My.Settings.SigeMasstabCl
                 Case 1 : ScaleOneRadio.Checked = True : ScaleTwoRadio.Checked = False : ScaleThreeRadio.Checked = False : _planState.Range2 = DatabaseUpdater.SelectionKind.K
                 Case 3 : ScaleOneRadio.Checked = False : ScaleTwoRadio.Checked = False : ScaleThreeRadio.Checked = True : _planState.Range2 = DatabaseUpdater.SelectionKind.M
                 Case Else : ScaleOneRadio.Checked = False : ScaleTwoRadio.Checked = True : ScaleThreeRadio.Checked = False : _planState.Range2 = DatabaseUpdater.SelectionKind.T

@@ -1,6 +1,6 @@
 Imports System.Data.Common
 
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmSigeAlternativeStart
     Inherits Form
@@ -155,10 +155,10 @@ Public Class frmSigeAlternativeStart
             ' Width and height of -1 mean the window was closed maximized (see FormClosing). A
             ' width of 0 means no size is stored yet, so the designer size stays and only the
             ' position is restored.
-            If SettingsHolder.AppSettings.SigeAlterSize.Width = -1 And SettingsHolder.AppSettings.SigeAlterSize.Height = -1 Then
+            If My.Settings.SigeAlterSize.Width = -1 And My.Settings.SigeAlterSize.Height = -1 Then
                 Me.WindowState = FormWindowState.Maximized
-            ElseIf SettingsHolder.AppSettings.SigeAlterSize.Width <> 0 Then
-                Me.Size = SettingsHolder.AppSettings.SigeAlterSize
+            ElseIf My.Settings.SigeAlterSize.Width <> 0 Then
+                Me.Size = My.Settings.SigeAlterSize
                 If Not DatabaseUpdater.PositionRestored(Me, "") Then Me.CenterToParent()
             Else
                 If Not DatabaseUpdater.PositionRestored(Me, "") Then Me.CenterToParent()
@@ -276,21 +276,21 @@ Public Class frmSigeAlternativeStart
 
             Sigeplaneintragen()
 
-            DatabaseUpdater.Appointments.TagesTermineholen(DatabaseUpdater.Appointments.DicTAlterH, DatabaseUpdater.Appointments.AnzahlTAlterH, SettingsHolder.AppSettings.TagesSAlterAnfang, SettingsHolder.AppSettings.TagesSAlterEnde _
-                              , SettingsHolder.AppSettings.TagesSAlterVoraus, TerminArt.SigeAlter)
-            If SettingsHolder.AppSettings.Tagesanzeige Then DatabaseUpdater.Appointments.gTgsTrmAnzeigeSetzen()
+            DatabaseUpdater.Appointments.TagesTermineholen(DatabaseUpdater.Appointments.DicTAlterH, DatabaseUpdater.Appointments.AnzahlTAlterH, My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde _
+                              , My.Settings.TagesSAlterVoraus, TerminArt.SigeAlter)
+            If My.Settings.Tagesanzeige Then DatabaseUpdater.Appointments.gTgsTrmAnzeigeSetzen()
 
             ' Stored as -1/-1 so that Load maximizes again instead of applying a restored size.
             If WindowState = FormWindowState.Maximized Then
                 Dim ab As New Size
                 ab.Width = -1
                 ab.Height = -1
-                SettingsHolder.AppSettings.SigeAlterSize = ab
+                My.Settings.SigeAlterSize = ab
             Else
-                SettingsHolder.AppSettings.SigeAlterSize = Size
+                My.Settings.SigeAlterSize = Size
             End If
-            SettingsHolder.AppSettings.frmSigeAlternativeStart = Location
-            SettingsHolder.AppSettings.Save()
+            My.Settings.frmSigeAlternativeStart = Location
+            My.Settings.Save()
             Application.DoEvents()
 
         Catch ex As Exception
@@ -556,8 +556,8 @@ Public Class frmSigeAlternativeStart
         ' Only save once Load has reached its size restore, so layout changes while the child
         ' forms are built do not overwrite the stored size.
         If bInLoad Then
-            SettingsHolder.AppSettings.SigeAlterSize = Me.Size
-            SettingsHolder.AppSettings.Save()
+            My.Settings.SigeAlterSize = Me.Size
+            My.Settings.Save()
         End If
 
     End Sub

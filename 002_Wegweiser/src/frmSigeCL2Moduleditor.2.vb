@@ -128,7 +128,7 @@ Partial Public Class frmSigeCL2Moduleditor
             AdjustButtonHeights()
 
         Catch outEx As Exception
-            AppGlobals2.clsJvErr.jvErr(outEx, True, ResourceStrings.LookupString(182340), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(outEx, True, ResourceStrings.LookupString(182340), "", False, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
@@ -141,7 +141,7 @@ Partial Public Class frmSigeCL2Moduleditor
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         ' For example, a width of 900 passes 300.
-        AppGlobals2.modShared.sbBckCol(Me, e,
+        lorreVel.modShared.sbBckCol(Me, e,
                                    _maxEntries, CShort(Me.Width / 3), 0, 0)
     End Sub
 

@@ -472,7 +472,7 @@ Partial Public Class frmSigeCL2Moduleditor
                     ' The flag is reset before each call so one key's result does not carry over
                     ' to the next.
                     statusFlag = True
-                    Call AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, key, statusText, statusFlag, isMarked, False, False)
+                    Call lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, key, statusText, statusFlag, isMarked, False, False)
                     Dim item = New AppGlobals.ComboItem(key, statusText)
                     Dim sortKey As Integer = clsSigePlanTools.GmKeyzahlErmitteln(statusText)
                     If isMarked Then

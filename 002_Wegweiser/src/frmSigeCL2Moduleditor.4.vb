@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigeCL2Moduleditor
     Inherits Form
@@ -30,7 +30,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 bStatus = False
                 ' A non-numeric id makes Integer.Parse throw, and the handler ends the load with
                 ' the rows read so far.
-                IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, Integer.Parse(hc.Item(ResourceStrings.LookupString(95280)).ToString), sTok, bStatus, bMapping, True, False)
+                clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, Integer.Parse(hc.Item(ResourceStrings.LookupString(95280)).ToString), sTok, bStatus, bMapping, True, False)
                 ' Mapped entries get a text prefix; the item value is the row id in both cases.
                 If Not bMapping Then
                     ModuleListBox.Items.Add(New AppGlobals.ComboItem(hc.Item(ResourceStrings.LookupString(95280)).ToString, sTok))
@@ -337,7 +337,7 @@ Partial Public Class frmSigeCL2Moduleditor
                             ' selector (bolSQL False). Choices 2 and 3 leave. Any other value
                             ' leaves strPath empty, which exits below.
                             If DatabaseUpdater.AlreadyResolved = True Then
-                                Dim f2 As New SelectionForm
+                                Dim f2 As New frmAuswahl
                                 f2.lblAuswahl.Text = ResourceStrings.LookupString(176615)
                                 f2.Text = ResourceStrings.LookupString(176498)
 

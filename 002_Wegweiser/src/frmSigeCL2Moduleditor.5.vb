@@ -1,6 +1,6 @@
-Imports AppGlobals2.ModulGlobals
+Imports lorreVel.ModulGlobals
 Imports SigeCl.crs
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigeCL2Moduleditor
     Inherits System.Windows.Forms.Form
@@ -33,8 +33,8 @@ Partial Public Class frmSigeCL2Moduleditor
                     idField = ResourceStrings.LookupString(97785)
                     objName = BuildUniqueNameVariant(objName, nB)
             End Select
-            Dim dbt As AppGlobals2.DBDaten
-            dbt = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbt As lorreVel.DBDaten
+            dbt = New lorreVel.DBDaten(AppGlobals.FDB)
             dbt.HoleDaten(ResourceStrings.LookupString(186556) & strName & ResourceStrings.LookupString(77895) & strField & ResourceStrings.LookupString(177437), False, False)
             Dim neuRow As DataRow
             neuRow = dbt.Tabelle.NewRow
@@ -62,7 +62,7 @@ Partial Public Class frmSigeCL2Moduleditor
             Dim posA As Integer = -1
             Dim posB As Integer = -1
             Dim endCount As Integer = -1
-            Dim dbt As DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbt As DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             posA = v_name.LastIndexOf(ResourceStrings.LookupString(60405))
             posB = v_name.LastIndexOf(ResourceStrings.LookupString(54824))
             If posA > -1 And posB > -1 And posB = (v_name.Length - 1) Then
@@ -105,7 +105,7 @@ Partial Public Class frmSigeCL2Moduleditor
             Dim posA As Integer = -1
             Dim posB As Integer = -1
             Dim endCount As Integer = -1
-            Dim dbt As DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbt As DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             posA = v_name.LastIndexOf(ResourceStrings.LookupString(60405))
             posB = v_name.LastIndexOf(ResourceStrings.LookupString(54824))
             If posA > -1 And posB > -1 And posB = (v_name.Length - 1) Then
@@ -165,7 +165,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 isSame = String.Equals(db.Verbindung.Database, AppGlobals.SecondaryConnection.Verbindung.Database)
             End If
             If isSame Then
-                Dim dbT As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                Dim dbT As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                 Dim sqlcmd As String = ResourceStrings.LookupString(179097)
                 sqlcmd = sqlcmd & ResourceStrings.LookupString(132508) & nrOrg_.ToString() & ResourceStrings.LookupString(132606)
                 dbT.HoleDaten(sqlcmd, True, False)
@@ -181,7 +181,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 Next
             Else
                 'Verbindung mit DBConnectionStr
-                Dim dbT As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(db)
+                Dim dbT As lorreVel.DBDaten = New lorreVel.DBDaten(db)
                 dbT.HoleDaten(ResourceStrings.LookupString(179057) & nrOrg_.ToString(), True, False)
                 Dim datRow As DataRow
                 For Each datRow In dbT.Tabelle.Rows
@@ -206,7 +206,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 isSame = String.Equals(db.Verbindung.Database, AppGlobals.SecondaryConnection.Verbindung.Database)
             End If
             If isSame Then
-                Dim dbT As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                Dim dbT As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                 dbT.HoleDaten(ResourceStrings.LookupString(179021) & nrOrg_, True, False)
                 Dim datRow As DataRow
                 For Each datRow In dbT.Tabelle.Rows
@@ -220,7 +220,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 SyncDatabaseTables(nrOrg_, nrCopy_, db)
             Else
                 'Verbindung mit DBConnectionStr
-                Dim dbT As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(db)
+                Dim dbT As lorreVel.DBDaten = New lorreVel.DBDaten(db)
                 dbT.HoleDaten(ResourceStrings.LookupString(178309) & nrOrg_, True, False)
                 Dim datRow As DataRow
                 For Each datRow In dbT.Tabelle.Rows
@@ -292,7 +292,7 @@ Partial Public Class frmSigeCL2Moduleditor
 
                 daten_conTarget.HoleDaten(ResourceStrings.LookupString(195643) & idx_toCopy & ResourceStrings.LookupString(195695), False, False)
                 For Each dsRow_conTarget As DataRow In daten_conTarget.Tabelle.Rows
-                    IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dsRow_conTarget(ResourceStrings.LookupString(40357))), regexStr, lage_AenderungAnwenden_kopieren, statusFlag, True, True)
+                    clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(dsRow_conTarget(ResourceStrings.LookupString(40357))), regexStr, lage_AenderungAnwenden_kopieren, statusFlag, True, True)
                     If lage_AenderungAnwenden_kopieren Then
                         Dim dsRowTargetMaster As DataRow
                         dsRowTargetMaster = ds_fuerMaster.Tabelle.NewRow

@@ -1,5 +1,5 @@
 Imports Gefaehrdungsbeurteilung
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigeCL2Moduleditor
     Inherits Form
@@ -585,7 +585,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 mobj.HoleDaten(mwhere)
             End If
             For Each drow As DataRow In mobj.Tabelle.Rows
-                mpart = IpvService.rgwTextNeueSystematik(drow.Item(ResourceStrings.LookupString(174271)).ToString)
+                mpart = clsIpv.rgwTextNeueSystematik(drow.Item(ResourceStrings.LookupString(174271)).ToString)
                 ModuleComboBox.Items.Add(New AppGlobals.ComboItem(drow.Item(ResourceStrings.LookupString(40357)), mpart & ResourceStrings.LookupString(29325) & drow.Item(ResourceStrings.LookupString(174247)).ToString))
             Next
 
@@ -716,7 +716,7 @@ Partial Public Class frmSigeCL2Moduleditor
         ' The item value must parse as an integer id. With several items selected, only
         ' SelectedItem is used.
         mOsmID = Integer.Parse(DirectCast(PrimaryListBox.SelectedItem, AppGlobals.ComboItem).Value.ToString)
-        IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, mOsmID)
+        clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, mOsmID)
 
     End Sub
 

@@ -29,11 +29,11 @@ Partial Public Class frmSigeCL2Moduleditor
 
                 ' Value must convert to an integer. Otherwise CInt throws, and the error is
                 ' reported by the Catch below.
-                Call AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(item.Value.ToString))
+                Call lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(item.Value.ToString))
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -150,7 +150,7 @@ Partial Public Class frmSigeCL2Moduleditor
             MoveTreeNode(ip_dv, targetNode, BTypLevel)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         ' This clears the LightBlue set by HandleTreeDragOver on the last hovered node. It runs
@@ -219,7 +219,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -234,13 +234,13 @@ Partial Public Class frmSigeCL2Moduleditor
     Private Sub HandleHelpKey(sender As Object, e As KeyEventArgs)
         Select Case e.KeyCode
             Case Keys.F1
-                AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+                lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
         End Select
     End Sub
 
     Private Sub ShowFilmHelp(sender As Object, e As EventArgs) Handles FilmPictureBox.Click
         'Open Movie
-        Call AppGlobals2.Hilfe.showFilm(Me.Name.ToString)
+        Call lorreVel.Hilfe.showFilm(Me.Name.ToString)
     End Sub
 
 
@@ -304,7 +304,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 Call .DrawFocusRectangle()
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -329,7 +329,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 Call .DrawFocusRectangle()
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -361,7 +361,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -390,7 +390,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 Call .DrawFocusRectangle()
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -508,7 +508,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -563,7 +563,7 @@ Partial Public Class frmSigeCL2Moduleditor
             ' include the selected node
             _selectedNodes.Add(ModuleTree.SelectedNode)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

@@ -23,15 +23,15 @@ Public Class frmSigeClsGefLoesch
 
             Icon = My.Resources.wege_64
             ImagePanel.BackgroundImage = My.Resources.appWegweiser.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, IntPtr.Zero)
-            TitleLabel.Font = AppGlobals2.modShared.gFntTtl3
+            TitleLabel.Font = lorreVel.modShared.gFntTtl3
             TitleLabel.ForeColor = AppGlobals.ButtonColor
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, wwLocGlob.strTextmodShared)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, wwLocGlob.strTextmodShared)
         End Try
     End Sub
 
     Private Sub frmSigeClsGefLoesch_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
-        AppGlobals2.modShared.sbBckCol(Me, e, bY1, bXMax, 0, 0.0)
+        lorreVel.modShared.sbBckCol(Me, e, bY1, bXMax, 0, 0.0)
     End Sub
 
     Private Sub NoButton_Click(sender As Object, e As EventArgs) Handles NoButton.Click
@@ -54,7 +54,7 @@ Public Class frmSigeClsGefLoesch
     ''' </summary>
     Private Sub frmSigeClsGefLoesch_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.F1 Then
-            AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
             Return
         End If
     End Sub

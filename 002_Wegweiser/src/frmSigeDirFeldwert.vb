@@ -1,6 +1,6 @@
 Option Strict On
 Imports C1.Win.C1List
-Imports AppGlobals2
+Imports lorreVel
 Public Class frmSigeDirFeldwert
     ' http://www.codeproject.com/Tips/571526/How-to-work-with-font-styles
 

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmSigeDirFldRegel
 
@@ -135,7 +135,7 @@ Public Class frmSigeDirFldRegel
                 Dim bSystem As Boolean = False
                 ' A rule id that is not an integer throws here; the catch then ends the fill and
                 ' keeps the rows added so far.
-                IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, Integer.Parse(drw(cmcRgwID).ToString), typ, stat, bSystem, True, False)
+                clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, Integer.Parse(drw(cmcRgwID).ToString), typ, stat, bSystem, True, False)
 
                 ' A Baustein lists only rules whose status is True, a hazard only those whose
                 ' status is False. System rules get the clers prefix in the shown text, while
@@ -169,7 +169,7 @@ Public Class frmSigeDirFldRegel
             ' A double-click with nothing selected does nothing.
             If RuleList.SelectedIndex > -1 Then
                 Dim obj = CType(RuleList.SelectedItem, AppGlobals.ComboItem)
-                IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(obj.Value.ToString))
+                clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(obj.Value.ToString))
             End If
 
         Catch ex As Exception
@@ -520,7 +520,7 @@ Public Class frmSigeDirFldRegel
             If RuleList.SelectedIndex > -1 Then
                 ' Linke Maustaste Selekt Item anzeigen
                 Dim ob = CType(RuleList.SelectedItem, AppGlobals.ComboItem)
-                IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(ob.Value.ToString))
+                clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(ob.Value.ToString))
             End If
         Else
             Dim c = CType(sender, ListBox)

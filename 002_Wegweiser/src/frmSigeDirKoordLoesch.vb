@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmSigeDirKoordLoesch
   Private components As System.ComponentModel.IContainer
@@ -30,7 +30,7 @@ Public Class frmSigeDirKoordLoesch
 
   Private Sub frmSigeDirKoordLoesch_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
     If e.KeyCode = Keys.F1 Then
-      AppGlobals2.Hilfe.pdfNamedDest(Name, "")
+      lorreVel.Hilfe.pdfNamedDest(Name, "")
     ElseIf e.KeyCode = Keys.Escape Then
       ' No result is set here; a modal dialog closed this way reports Cancel.
       Close()
@@ -38,7 +38,7 @@ Public Class frmSigeDirKoordLoesch
   End Sub
 
   Protected Overrides Sub OnPaint(e As PaintEventArgs)
-    Call AppGlobals2.modShared.sbBckCol(
+    Call lorreVel.modShared.sbBckCol(
       Me, e,
       CInt(2 * Gefährdungsbeurteilungen.GefGlobales.gScale),
       CShort(Me.Width / 3), 0, 0)

@@ -185,11 +185,11 @@ Public Class frmSigeDirektstart
 
                 ' A saved size of -1 x -1 is written by the Closing handler when the window was
                 ' maximized. A width of 0 means no size was saved, so the designer size stays.
-                If SettingsHolder.AppSettings.frmSigeDiStartSize.Width = -1 And SettingsHolder.AppSettings.frmSigeDiStartSize.Height = -1 Then
+                If My.Settings.frmSigeDiStartSize.Width = -1 And My.Settings.frmSigeDiStartSize.Height = -1 Then
                     Me.WindowState = FormWindowState.Maximized
                 Else
-                    If SettingsHolder.AppSettings.frmSigeDiStartSize.Width <> 0 Then
-                        Me.Size = SettingsHolder.AppSettings.frmSigeDiStartSize
+                    If My.Settings.frmSigeDiStartSize.Width <> 0 Then
+                        Me.Size = My.Settings.frmSigeDiStartSize
                         If DatabaseUpdater.Core_AppSettingReadBoolean(Me, "") = False Then Me.CenterToParent()
                     Else
                         If DatabaseUpdater.Core_AppSettingReadBoolean(Me, "") = False Then Me.CenterToParent()
@@ -337,8 +337,8 @@ Public Class frmSigeDirektstart
                 PivDi.Height = -1
             End If
 
-            SettingsHolder.AppSettings.frmSigeDirektstart = Me.Location
-            SettingsHolder.AppSettings.Save()
+            My.Settings.frmSigeDirektstart = Me.Location
+            My.Settings.Save()
 
 
             ' This is reached only for a new record with a blank name. OK deletes the record that
@@ -777,13 +777,13 @@ Public Class frmSigeDirektstart
             ' size.
             ed1.Width = -1
             ed1.Height = -1
-            SettingsHolder.AppSettings.frmSigeDiStartSize = ed1
+            My.Settings.frmSigeDiStartSize = ed1
         Else
-            SettingsHolder.AppSettings.frmSigeDiStartSize = Me.Size
+            My.Settings.frmSigeDiStartSize = Me.Size
         End If
 
-        SettingsHolder.AppSettings.frmSgpClsStart = Me.Location
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmSgpClsStart = Me.Location
+        My.Settings.Save()
 
     End Sub
 

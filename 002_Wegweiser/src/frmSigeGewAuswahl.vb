@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmSigeGewAuswahl
 
@@ -77,7 +77,7 @@ Public Class frmSigeGewAuswahl
     End Sub
 
     Private Sub frmFachtextUms_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
-        SettingsHolder.AppSettings.Save()
+        My.Settings.Save()
     End Sub
 
     Private Sub cboAuswahl_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles SelectionBox.SelectionChangeCommitted

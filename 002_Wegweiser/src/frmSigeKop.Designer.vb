@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmSigeKop

@@ -1,5 +1,5 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.modShared
 
 ''' <summary>
 ''' Dialog that lists safety plans by planart as source sites and hands the chosen option, source,
@@ -43,9 +43,9 @@ Public Class frmSigeKop
         TargetComboBox.Enabled = False
 
         Call checkInput()
-        If Not (SettingsHolder.Settings.showSiGeCl) Then TradeRadio.Visible = False : ClassicToClassicRadio.Visible = False
-        If Not (SettingsHolder.Settings.showSiGeAl) Then OldToOldRadio.Visible = False : ClassicToOldRadio.Visible = False
-        If Not (SettingsHolder.Settings.showSiGeCl) And Not (SettingsHolder.Settings.showSiGeAl) Then
+        If Not (My.Settings.showSiGeCl) Then TradeRadio.Visible = False : ClassicToClassicRadio.Visible = False
+        If Not (My.Settings.showSiGeAl) Then OldToOldRadio.Visible = False : ClassicToOldRadio.Visible = False
+        If Not (My.Settings.showSiGeCl) And Not (My.Settings.showSiGeAl) Then
             ' With both option pairs hidden, the rows at y 46 and y 72 are empty; that is two rows
             ' of 26 pixels, 52 in all, scaled by UiScale (1.25 gives 65). The lower groups are
             ' anchored to the bottom, so they move up with the form.
@@ -459,12 +459,12 @@ Public Class frmSigeKop
     End Sub
 
     Private Sub Form_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        With SettingsHolder.Settings
+        With My.Settings
             ' The position is stored on every close, including Cancel, and saved at once.
             .frmSigeKop = Me.Location
         End With
 
-        SettingsHolder.Settings.Save() : System.Windows.Forms.Application.DoEvents()
+        My.Settings.Save() : System.Windows.Forms.Application.DoEvents()
 
     End Sub
 

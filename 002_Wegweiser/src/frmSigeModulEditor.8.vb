@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigeModuleditor
     Inherits System.Windows.Forms.Form
@@ -756,7 +756,7 @@ ExitHandle:
         Dim item As AppGlobals.ComboItem = CType(ItemListBox.SelectedItem, AppGlobals.ComboItem)
         If item Is Nothing Then Exit Sub
         ' Value must hold an integer in text form, because CInt throws on anything else.
-        IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(item.Value.ToString))
+        clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(item.Value.ToString))
     End Sub
 
     Private Sub OnRulebookClick(sender As Object, e As EventArgs) Handles ItemListBox.DoubleClick

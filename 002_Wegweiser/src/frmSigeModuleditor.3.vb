@@ -67,7 +67,7 @@ Partial Public Class frmSigeModuleditor
 
     Private Sub InitializeForm(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Dim TellMeWas As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim TellMeWas As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
             LoadToolbarImages()
 
@@ -136,7 +136,7 @@ Partial Public Class frmSigeModuleditor
         Catch ex As Exception
             ' Any failure during loading is reported here, and the steps after it are skipped,
             ' leaving the form partly initialized.
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(182340), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(182340), "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 End Class

@@ -6,7 +6,7 @@ Partial Public Class frmSigeModuleditor
 	
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         ' Width / 3 is floating-point division and CShort rounds it, so a width of 800 gives 267.
-        AppGlobals2.modShared.sbBckCol(Me, e, Me.MaxEntries, CShort(Me.Width / 3), 0, 0)
+        lorreVel.modShared.sbBckCol(Me, e, Me.MaxEntries, CShort(Me.Width / 3), 0, 0)
 	End Sub
 	
 	Private Sub OnFirstViewClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbtnSicht.Click
@@ -24,7 +24,7 @@ Partial Public Class frmSigeModuleditor
     Private Sub OnReloadDatabaseClick(sender As Object, e As EventArgs) Handles AddButton.Click
         Dim stRelationNr As String = ResourceStrings.LookupString(7962)
         Dim lgUserNr As Integer = 0
-        Dim frmformFileSigePlanbaumTemp As AppGlobals2.DatenbankVerbindung = AppGlobals.FDB
+        Dim frmformFileSigePlanbaumTemp As lorreVel.DatenbankVerbindung = AppGlobals.FDB
 
         ' Passing a local copy and assigning it back afterwards lets AddTreeEntry return a
         ' different connection if its parameter is ByRef.
@@ -42,7 +42,7 @@ Partial Public Class frmSigeModuleditor
 
         Try
             Dim stSigePlanRelationNr As String = ""
-            Dim bDatenbankverbindungTemp As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim bDatenbankverbindungTemp As New lorreVel.DBDaten(AppGlobals.FDB)
 
             Select Case stRelationNr
                 Case ""
@@ -91,7 +91,7 @@ Partial Public Class frmSigeModuleditor
                 End If
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(182612), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(182612), "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -204,7 +204,7 @@ Partial Public Class frmSigeModuleditor
 
             Return nodeTemp
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(182606), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(182606), "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return Nothing
@@ -255,7 +255,7 @@ Partial Public Class frmSigeModuleditor
             ' Alles Weitere abrufen
             Call Me.LoadTreeData(stNeueNodeTyp, stNeueNodeID, False)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -382,7 +382,7 @@ Partial Public Class frmSigeModuleditor
                             Call Me.LoadMeasureValues()
                             Call Me.RemoveUnlinkedRows()
 
-                            Dim bDatenbankverbindung_Temp As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                            Dim bDatenbankverbindung_Temp As New lorreVel.DBDaten(AppGlobals.FDB)
                             If _selectedNodes.Count > 0 Then
                                 Dim stClause As String = ResourceStrings.LookupString(444338)
                                 ' IDs are joined as prefix, first ID, then separator plus ID for
@@ -451,7 +451,7 @@ Partial Public Class frmSigeModuleditor
                                     ' The check flag is set back to True before every call so that
                                     ' each call starts from the same input.
                                     blEVOCheckTemp = True
-                                    Call AppGlobals2.IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, sintGet, stCodeTextTemp, blEVOCheckTemp, blEVOErgebnisTemp, False, False)
+                                    Call lorreVel.clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, sintGet, stCodeTextTemp, blEVOCheckTemp, blEVOErgebnisTemp, False, False)
 
                                     cvsrtListeTemp = New AppGlobals.ComboItem(sintGet, stCodeTextTemp)
                                     lgKeyZahlTemp = clsSigePlanTools.GmKeyzahlErmitteln(stCodeTextTemp)
@@ -517,7 +517,7 @@ Partial Public Class frmSigeModuleditor
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -529,11 +529,11 @@ Partial Public Class frmSigeModuleditor
         Dim stSigePlanID_Temp As String
         Dim stNeueNodeType As String
         Dim lgSigePlanModuleID_Temp As Integer
-        Dim bSigePlan_Temp As New AppGlobals2.DBDaten(AppGlobals.FDB)
-        Dim bSigePlan_Bearb_Temp As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim bSigePlan_Temp As New lorreVel.DBDaten(AppGlobals.FDB)
+        Dim bSigePlan_Bearb_Temp As New lorreVel.DBDaten(AppGlobals.FDB)
         ' Zum Löschen des Anhangs
-        Dim bSigePlan_Anhang_Alle_Temp As New AppGlobals2.DBDaten(AppGlobals.FDB)
-        Dim bSigePlan_Anhang_Temp As New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim bSigePlan_Anhang_Alle_Temp As New lorreVel.DBDaten(AppGlobals.FDB)
+        Dim bSigePlan_Anhang_Temp As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim fdeCurFieldName_Temp As String = ""
         Dim fdeDisplayName_Temp As String = ""
         Dim fdeCurFieldNameUcase_Temp As String = ""
@@ -709,7 +709,7 @@ Partial Public Class frmSigeModuleditor
 
             End If  ' Blantwort = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -746,7 +746,7 @@ Partial Public Class frmSigeModuleditor
             If AppGlobals.ProductName = "" Then
                 Exit Sub
             Else
-                Dim bdabwork As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim bdabwork As New lorreVel.DBDaten(AppGlobals.FDB)
                 bdabwork.HoleDaten(ResourceStrings.LookupString(95948) & lgRelationNr.ToString, True, False)
                 ' Rows(0) throws into the catch if the chapter row no longer exists.
                 bdabwork.Tabelle.Rows(0)(ResourceStrings.LookupString(57376)) = AppGlobals.ProductName
@@ -757,7 +757,7 @@ Partial Public Class frmSigeModuleditor
             End If
 
             ' Hinweis, wenn Anhänge vorhanden
-            Dim bSigePlanModuleTemp As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim bSigePlanModuleTemp As New lorreVel.DBDaten(AppGlobals.FDB)
             bSigePlanModuleTemp.HoleDaten(ResourceStrings.LookupString(183435) & lgRelationNr.ToString, True, False)
             ' CurrentKey remembers the last chapter warned about, so renaming the same chapter
             ' again does not repeat the hint.
@@ -766,7 +766,7 @@ Partial Public Class frmSigeModuleditor
                 MsgBox(ResourceStrings.LookupString(443778), MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, ResourceStrings.LookupString(29299))
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -776,7 +776,7 @@ Partial Public Class frmSigeModuleditor
             ' The selected item's Value must convert to an integer rule key, or Integer.Parse
             ' throws.
             Dim lgKeyZahl As Integer = Integer.Parse(CType(SourceListBox.SelectedItem, AppGlobals.ComboItem).Value.ToString)
-            Call AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, lgKeyZahl)
+            Call lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, lgKeyZahl)
         End If
     End Sub
 

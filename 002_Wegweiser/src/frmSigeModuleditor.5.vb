@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigeModuleditor
     Inherits Form
@@ -21,7 +21,7 @@ Partial Public Class frmSigeModuleditor
                 Dim isSpecial As Boolean = False
                 ' Integer.Parse throws on a non-numeric id. The catch below then ends the fill,
                 ' keeping the rows added so far.
-                IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, Integer.Parse(row(ResourceStrings.LookupString(95280)).ToString), statusText, isId, isSpecial)
+                clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, Integer.Parse(row(ResourceStrings.LookupString(95280)).ToString), statusText, isId, isSpecial)
                 If isSpecial = False Then
                     ItemListBox.Items.Add(New AppGlobals.ComboItem(row(ResourceStrings.LookupString(95280)).ToString, statusText))
                 Else
@@ -238,7 +238,7 @@ Partial Public Class frmSigeModuleditor
                             isFileDatabase = True
                             sourcePath = DatabaseMaintenance.PickDatabaseFile(Nothing)
                         Else
-                            Dim selection As New SelectionForm
+                            Dim selection As New frmAuswahl
                             selection.lblAuswahl.Text = ResourceStrings.LookupString(176615)
                             selection.Text = ResourceStrings.LookupString(176498)
                             selection.btn1.Text = ResourceStrings.LookupString(176488)

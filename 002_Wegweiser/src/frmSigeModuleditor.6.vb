@@ -1,5 +1,5 @@
 Imports System.Globalization
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigeModuleditor
     Inherits Form
@@ -24,7 +24,7 @@ Partial Public Class frmSigeModuleditor
     ''' their nested entries and settings. If z is the same database as SecondaryConnection, the
     ''' rows are read there; otherwise they are read through z and use other column names.
     ''' </summary>
-    Private Sub ImportDatabaseEntries(ByVal als As Integer, ByVal bis As Integer, ByRef z As AppGlobals2.DatenbankVerbindung)
+    Private Sub ImportDatabaseEntries(ByVal als As Integer, ByVal bis As Integer, ByRef z As lorreVel.DatenbankVerbindung)
         Try
             Dim gleich As Boolean = False
             ' For this database type the file path (DataSource) identifies the database; for all
@@ -35,7 +35,7 @@ Partial Public Class frmSigeModuleditor
                 gleich = String.Equals(z.Verbindung.Database, AppGlobals.SecondaryConnection.Verbindung.Database)
             End If
             If gleich Then
-                Dim db As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                Dim db As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
                 ' als is an Integer, so appending it adds only digits and an optional minus sign
                 ' to the query.
@@ -59,7 +59,7 @@ Partial Public Class frmSigeModuleditor
                                         neuId, z)
                 Next
             Else
-                Dim db As New AppGlobals2.DBDaten(z)
+                Dim db As New lorreVel.DBDaten(z)
 
                 db.HoleDaten(ResourceStrings.LookupString(444442) & als.ToString, True, False)
                 For Each ds As DataRow In db.Tabelle.Rows
@@ -89,7 +89,7 @@ Partial Public Class frmSigeModuleditor
     ''' </summary>
     Private Sub ImportEntriesForServer(ByVal als As Integer,
                   ByVal bis As Integer,
-                  ByRef z As AppGlobals2.DatenbankVerbindung)
+                  ByRef z As lorreVel.DatenbankVerbindung)
         Try
             Dim gleich As Boolean = False
             If String.Equals(AppGlobals.SecondaryConnection.DBType, ResourceStrings.LookupString(36317)) Then
@@ -98,7 +98,7 @@ Partial Public Class frmSigeModuleditor
                 gleich = String.Equals(z.Verbindung.Database, AppGlobals.SecondaryConnection.Verbindung.Database)
             End If
             If gleich Then
-                Dim db As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                Dim db As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
                 db.HoleDaten(ResourceStrings.LookupString(444521) & als & ResourceStrings.LookupString(444862), True, False)
                 For Each ds As DataRow In db.Tabelle.Rows
@@ -113,7 +113,7 @@ Partial Public Class frmSigeModuleditor
                                            neuId, z)
                 Next
             Else
-                Dim db As New AppGlobals2.DBDaten(z)
+                Dim db As New lorreVel.DBDaten(z)
 
                 db.HoleDaten(ResourceStrings.LookupString(164259) & als, True, False)
                 For Each ds As DataRow In db.Tabelle.Rows
@@ -139,7 +139,7 @@ Partial Public Class frmSigeModuleditor
     ''' </summary>
     Private Sub SyncConnectionSettings(ByVal als As Integer,
                   ByVal bis As Integer,
-                  ByRef z As AppGlobals2.DatenbankVerbindung)
+                  ByRef z As lorreVel.DatenbankVerbindung)
         Try
             Dim qName As String
             Dim qFlag As Boolean
@@ -182,9 +182,9 @@ Partial Public Class frmSigeModuleditor
             ' adr holds the target row bis. It is updated and saved at the end of either path. If
             ' no row has that id, Rows(0) throws only after the settings are already written, and
             ' the Catch reports it.
-            Dim adr As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim adr As New lorreVel.DBDaten(AppGlobals.FDB)
             adr.HoleDaten(ResourceStrings.LookupString(444208) & bis.ToString, True, False)
-            Dim cmd As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim cmd As New lorreVel.DBDaten(AppGlobals.FDB)
 
             ' The source lives in the secondary database, so each of the three commands copies its
             ' rows within the database engine, qualified by that database's path or name. No rows
@@ -199,7 +199,7 @@ Partial Public Class frmSigeModuleditor
                     cmd.pfcSqlCmd(ResourceStrings.LookupString(97649) & bis & ResourceStrings.LookupString(445989) & AppGlobals.SecondaryConnection.Verbindung.Database & ResourceStrings.LookupString(445957) & als, False)
                     cmd.pfcSqlCmd(ResourceStrings.LookupString(444702) & bis & ResourceStrings.LookupString(446063) & AppGlobals.SecondaryConnection.Verbindung.Database & ResourceStrings.LookupString(446376) & als, False)
                 End If
-                Dim quelle As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                Dim quelle As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                 quelle.HoleDaten(ResourceStrings.LookupString(446463) & als.ToString, True, False)
                 ' This assumes that source entry als exists; if it does not, Rows(0) throws into
                 ' the Catch.
@@ -218,7 +218,7 @@ Partial Public Class frmSigeModuleditor
                 ' Source and FDB are of the same kind, so each source row is resent to FDB as a
                 ' command with its values written as literals.
                 If (qFlag And aFlag) Or (Not qFlag And Not aFlag) Then
-                    Dim frm As New AppGlobals2.DBDaten(z)
+                    Dim frm As New lorreVel.DBDaten(z)
                     frm.HoleDaten(ResourceStrings.LookupString(36162) & bis & ResourceStrings.LookupString(446401) & als, True, False)
                     For Each ds As DataRow In frm.Tabelle.Rows
                         Dim wert As String = ""
@@ -288,9 +288,9 @@ Partial Public Class frmSigeModuleditor
                     ' Each new row is given bis as its owner, and only the listed columns are
                     ' taken from the source.
                     Dim neu As DataRow
-                    Dim ziel1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim ziel1 As New lorreVel.DBDaten(AppGlobals.FDB)
                     ziel1.HoleDaten(ResourceStrings.LookupString(445866), False, False)
-                    Dim quelle1 As New AppGlobals2.DBDaten(z)
+                    Dim quelle1 As New lorreVel.DBDaten(z)
                     quelle1.HoleDaten(ResourceStrings.LookupString(445941) & als, True, False)
                     For Each ds As DataRow In quelle1.Tabelle.Rows
                         neu = ziel1.Tabelle.NewRow
@@ -302,9 +302,9 @@ Partial Public Class frmSigeModuleditor
                     ' earlier ones already written.
                     ziel1.Speichern("", Nothing)
 
-                    Dim ziel2 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim ziel2 As New lorreVel.DBDaten(AppGlobals.FDB)
                     ziel2.HoleDaten(ResourceStrings.LookupString(445916), False, False)
-                    Dim quelle2 As New AppGlobals2.DBDaten(z)
+                    Dim quelle2 As New lorreVel.DBDaten(z)
                     quelle2.HoleDaten(ResourceStrings.LookupString(445735) & als, True, False)
                     For Each ds As DataRow In quelle2.Tabelle.Rows
                         neu = ziel2.Tabelle.NewRow
@@ -314,9 +314,9 @@ Partial Public Class frmSigeModuleditor
                     Next
                     ziel2.Speichern("", Nothing)
 
-                    Dim ziel3 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim ziel3 As New lorreVel.DBDaten(AppGlobals.FDB)
                     ziel3.HoleDaten(ResourceStrings.LookupString(445710), False, False)
-                    Dim quelle3 As New AppGlobals2.DBDaten(z)
+                    Dim quelle3 As New lorreVel.DBDaten(z)
                     quelle3.HoleDaten(ResourceStrings.LookupString(445801) & als, True, False)
                     For Each ds As DataRow In quelle3.Tabelle.Rows
                         neu = ziel3.Tabelle.NewRow
@@ -326,9 +326,9 @@ Partial Public Class frmSigeModuleditor
                     Next
                     ziel3.Speichern("", Nothing)
 
-                    Dim ziel4 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim ziel4 As New lorreVel.DBDaten(AppGlobals.FDB)
                     ziel4.HoleDaten(ResourceStrings.LookupString(438960), False, False)
-                    Dim quelle4 As New AppGlobals2.DBDaten(z)
+                    Dim quelle4 As New lorreVel.DBDaten(z)
                     quelle4.HoleDaten(ResourceStrings.LookupString(438937) & als, True, False)
                     For Each ds As DataRow In quelle4.Tabelle.Rows
                         neu = ziel4.Tabelle.NewRow
@@ -342,7 +342,7 @@ Partial Public Class frmSigeModuleditor
                 End If
 
                 ' On this path, two fields of the target row are taken from the source row in z.
-                Dim herkunft As New AppGlobals2.DBDaten(z)
+                Dim herkunft As New lorreVel.DBDaten(z)
                 herkunft.HoleDaten(ResourceStrings.LookupString(439022) & als.ToString, True, False)
                 Dim hZeile As DataRow = herkunft.Tabelle.Rows(0)
                 adr.Tabelle.Rows(0).Item(ResourceStrings.LookupString(438833)) = hZeile.Item(ResourceStrings.LookupString(438819))
@@ -492,7 +492,7 @@ Partial Public Class frmSigeModuleditor
         Try
             ' One DBDaten is reused, and each HoleDaten replaces the rows loaded for the previous
             ' id.
-            Dim adr As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim adr As New lorreVel.DBDaten(AppGlobals.FDB)
             For Each arsc As Integer In asl
                 adr.HoleDaten(ResourceStrings.LookupString(445306) & arsc.ToString, True, False)
                 If adr.AnzahlZeilen = 0 Then Return

@@ -19,7 +19,7 @@ Partial Class frmSigePlanClassic
     Friend WithEvents QuaternaryGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents PrimaryLabel As System.Windows.Forms.Label
     Friend WithEvents SecondaryLabel As System.Windows.Forms.Label
-    Friend WithEvents CurrentDatum As AppGlobals2.jvDatum
+    Friend WithEvents CurrentDatum As lorreVel.jvDatum
     Friend WithEvents SecondaryTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ItemContextMenu As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents PrimaryMenuItem As System.Windows.Forms.ToolStripMenuItem

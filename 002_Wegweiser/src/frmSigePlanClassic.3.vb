@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigePlanClassic
     Inherits Form
@@ -592,7 +592,7 @@ EndeFunktion:
             ' Every candidate starts unchecked. The rows assigned to this plan are marked after
             ' this loop.
             For Each Reihe As DataRow In mAuftra.Tabelle.Rows
-                IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(Reihe(icefeld).ToString), rochade, IstRgwIndi, IstRgwIndi2, False, False)
+                clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(Reihe(icefeld).ToString), rochade, IstRgwIndi, IstRgwIndi2, False, False)
 
                 Dim neuel As New NodeRecord
                 neuel.Id = CInt(Reihe(icefeld).ToString)
@@ -631,7 +631,7 @@ EndeFunktion:
                     IstRgwIndi = False
                     IstRgwIndi2 = False
 
-                    IpvService.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(RgwReihe(eigid).ToString), rochade, IstRgwIndi, IstRgwIndi2, False, False)
+                    clsIpv.HoleRgwTextStatusTyp(AppGlobals.SecondaryConnection, CInt(RgwReihe(eigid).ToString), rochade, IstRgwIndi, IstRgwIndi2, False, False)
 
                     Dim neuel As New NodeRecord
                     neuel.Title = rochade

@@ -34,8 +34,8 @@ Partial Public Class frmSigePlanClassic
             Dim j As Integer = CInt(Mid(PlanTree.SelectedNode.Tag.ToString, 4))
             Dim i As Integer = CInt(i1.Value.ToString)
             Dim sql As String
-            Dim adb As AppGlobals2.DBDaten
-            adb = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim adb As lorreVel.DBDaten
+            adb = New lorreVel.DBDaten(AppGlobals.FDB)
 
             'wenn Haken hinzugefügt wird:
             If Haekchen = True Then
@@ -71,7 +71,7 @@ Partial Public Class frmSigePlanClassic
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub AddNodeClick(e As Object, g As System.EventArgs) Handles AddNodeButton.Click
@@ -104,7 +104,7 @@ Partial Public Class frmSigePlanClassic
             Call KnotenClick(neuKnoten)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub UpdateNodeButtons(e As Object, g As System.EventArgs) Handles NewNodeButton.Click
@@ -154,7 +154,7 @@ Partial Public Class frmSigePlanClassic
             KnotenClick(neuKnoten)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -167,7 +167,7 @@ Partial Public Class frmSigePlanClassic
         Dim QuestionToTagID As Integer
 
         Dim neuKnoten As TreeNode
-        Dim db As AppGlobals2.DBDaten
+        Dim db As lorreVel.DBDaten
         Dim frm As frmMAFunktionzuOE
         Dim e As DialogResult
         Dim TempSelectedTabNames As AppGlobals.SelectedTabNames
@@ -175,7 +175,7 @@ Partial Public Class frmSigePlanClassic
         Try
             If AccessLevel < 2 Then Exit Sub
 
-            db = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            db = New lorreVel.DBDaten(AppGlobals.FDB)
             Call db.HoleDaten(ResourceStrings.LookupString(84433) & CStr(PlanId), True, False)
             ' The plan row for PlanId must exist; otherwise Rows(0) throws into the handler.
             frm = New frmMAFunktionzuOE(PlanId, db.Tabelle.Rows(0).Item(ResourceStrings.LookupString(58040)).ToString, AccessLevel)
@@ -212,7 +212,7 @@ Partial Public Class frmSigePlanClassic
 
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -291,7 +291,7 @@ Partial Public Class frmSigePlanClassic
         End If
         'Hier wird geprüft, ob der Knotenname schon vorhanden ist:
         If g.Label <> LastEditedNodeText Then
-            Dim ObVorhandenDB As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim ObVorhandenDB As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             ' Single quotes are doubled so the label stays one SQL string literal.
             ObVorhandenDB.HoleDaten(ResourceStrings.LookupString(430365) & g.Label.Replace("'", "''") & ResourceStrings.LookupString(22239), True, False)
             If (ObVorhandenDB.AnzahlZeilen > 0) Then
@@ -338,7 +338,7 @@ Partial Public Class frmSigePlanClassic
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -348,10 +348,10 @@ Partial Public Class frmSigePlanClassic
             If PlanOptionChecks.Items.Count > 0 And PlanOptionChecks.SelectedIndex > -1 Then
                 Dim ACV As AppGlobals.ComboItem
                 ACV = CType(PlanOptionChecks.SelectedItem, AppGlobals.ComboItem)
-                AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(ACV.Value.ToString))
+                lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(ACV.Value.ToString))
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub OnRuleListEnterKey(e As Object, g As System.Windows.Forms.KeyEventArgs) Handles PlanOptionChecks.KeyDown
@@ -359,10 +359,10 @@ Partial Public Class frmSigePlanClassic
             If g.KeyCode = Keys.Return Then
                 Dim ACV As AppGlobals.ComboItem
                 ACV = CType(PlanOptionChecks.SelectedItem, AppGlobals.ComboItem)
-                AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(ACV.Value.ToString))
+                lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, CInt(ACV.Value.ToString))
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub OnListMouseDown(ByVal e As Object, ByVal g As System.Windows.Forms.MouseEventArgs) Handles PlanOptionChecks.MouseDown
@@ -397,7 +397,7 @@ Partial Public Class frmSigePlanClassic
         Dim tempcv As Integer
         If PlanFeatureChecks.SelectedItems.Count <> 0 Then
             tempcv = CInt(CType(PlanFeatureChecks.SelectedItem, AppGlobals.ComboItem).Value.ToString)
-            AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, tempcv)
+            lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, tempcv)
         End If
     End Sub
     Private Sub OnRuleMouseMove(e As Object, g As System.Windows.Forms.MouseEventArgs) Handles PlanFeatureChecks.MouseMove
@@ -422,7 +422,7 @@ Partial Public Class frmSigePlanClassic
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -468,11 +468,11 @@ Partial Public Class frmSigePlanClassic
                 Exit Sub
             End If
 
-            AppGlobals2.IpvService.RegelwerkAufruf(AppGlobals.SecondaryConnection, aktWahl)
+            lorreVel.clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, aktWahl)
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -525,7 +525,7 @@ Partial Public Class frmSigePlanClassic
         Try
             Dim knoten As TreeNode
             Dim id As Integer
-            Dim db As AppGlobals2.DBDaten
+            Dim db As lorreVel.DBDaten
             If AccessLevel < 2 Then Exit Sub
             If PlanTree.SelectedNode Is Nothing Then Exit Sub
             knoten = PlanTree.SelectedNode
@@ -536,13 +536,13 @@ Partial Public Class frmSigePlanClassic
             id = Integer.Parse(knoten.Tag.ToString.Substring(3))
             ' Ids below 1 are skipped without touching the database.
             If id < 1 Then Exit Sub
-            db = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            db = New lorreVel.DBDaten(AppGlobals.FDB)
             db.HoleDaten(ResourceStrings.LookupString(432042) & CStr(id), True, False)
             ' The record must exist, because Rows(0) is written without a count check.
             db.Tabelle.Rows(0).Item(ResourceStrings.LookupString(37999)) = PlanRegionCombo.Text
             db.Speichern("", Nothing)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub CaptureDescriptionText(e As Object, g As System.EventArgs) Handles PlanRemoveButton.Click

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigePlanClassic
     Inherits Form
@@ -30,7 +30,7 @@ Partial Public Class frmSigePlanClassic
 #Region "PlanZuordnungButtons"
     Private Sub SaveNodeName()
         Try
-            Dim dtl As AppGlobals2.DBDaten
+            Dim dtl As lorreVel.DBDaten
             If PlanTree.SelectedNode Is Nothing Then Exit Sub
             With PlanTree.SelectedNode
                 ' Only nodes whose tag is prefix 11629 followed by a number of at least 1 are
@@ -38,7 +38,7 @@ Partial Public Class frmSigePlanClassic
                 If Not String.Equals(.Tag.ToString.Substring(0, 3), ResourceStrings.LookupString(11629)) Then Exit Sub
                 Dim ndNr As Integer = Integer.Parse(.Tag.ToString.Substring(3))
                 If ndNr < 1 Then Exit Sub
-                dtl = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                dtl = New lorreVel.DBDaten(AppGlobals.FDB)
                 dtl.HoleDaten(ResourceStrings.LookupString(134363) & ndNr.ToString, True, False)
                 If dtl.AnzahlZeilen = 0 Then Exit Sub
                 dtl.Tabelle.Rows(0)(ResourceStrings.LookupString(37973)) = PlanPeriodCombo.Text
@@ -318,7 +318,7 @@ Partial Public Class frmSigePlanClassic
             IsUpdating = True  ' WeisungsVariable
 
             If blnGef Then
-                Dim d As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim d As New lorreVel.DBDaten(AppGlobals.FDB)
                 d.pfcSqlCmd(ResourceStrings.LookupString(189487) & ZuordNr.ToString, False)
                 pfj()
                 Dim i As Integer
@@ -345,7 +345,7 @@ Partial Public Class frmSigePlanClassic
                 Next
             Else
                 Dim ZuordArtNr As Integer = Integer.Parse(nd.Tag.ToString.Substring(3))
-                Dim dd As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim dd As New lorreVel.DBDaten(AppGlobals.FDB)
                 dd.pfcSqlCmd(ResourceStrings.LookupString(189556) & ZuordArtNr.ToString, False)
                 pfj()
 
@@ -516,7 +516,7 @@ Partial Public Class frmSigePlanClassic
 
     Private Sub ShowExcelExport(ByVal e As Object, ByVal g As System.EventArgs) Handles abmu.Click
         Try
-            Dim dtl As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dtl As New lorreVel.DBDaten(AppGlobals.FDB)
             ' These two resource dates are the defaults. They also act as markers for "no date
             ' found yet" in the comparisons below.
             Dim dts As DateTime = CDate(ResourceStrings.LookupString(43940))

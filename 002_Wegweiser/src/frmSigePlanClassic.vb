@@ -66,7 +66,7 @@ Partial Public Class frmSigePlanClassic
     Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents jvReal2 As AppGlobals2.jvDatum
+    Friend WithEvents jvReal2 As lorreVel.jvDatum
     Friend WithEvents txtKommentar As System.Windows.Forms.TextBox
     Friend WithEvents SpellContextMenü As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem

@@ -1,4 +1,4 @@
-Imports AppGlobals2.clsJvErr
+Imports lorreVel.clsJvErr
 
 Partial Public Class frmSigeSeldarioAlternative
     Inherits Form
@@ -8,7 +8,7 @@ Partial Public Class frmSigeSeldarioAlternative
 
     Public Sub Balkeneinlesen()
         Try
-            Dim dbzugriff As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim dbzugriff As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim startdatum, enddatum As Date
             ' These act as sentinels that any real date replaces. If no bar is found and
             ' EnableCheck is off, startdatum stays MaxValue and the range text is cleared.

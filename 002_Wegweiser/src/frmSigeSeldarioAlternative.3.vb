@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSigeSeldarioAlternative
     Inherits Form
@@ -44,32 +44,32 @@ Partial Public Class frmSigeSeldarioAlternative
             ' A button that belongs to no row leaves posi at -1 and nothing is deleted.
             If posi = -1 Then Exit Sub
 
-            Dim Datenbank As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
+            Dim Datenbank As New lorreVel.DBDaten(AppGlobals.FDB)
 
-            Datenbank.HoleDaten(StringResources.LookupString(400086) & Groups(posi).rowId.ToString, True, False)
+            Datenbank.HoleDaten(ResourceStrings.LookupString(400086) & Groups(posi).rowId.ToString, True, False)
 
             Dim Daten As DataRow = Datenbank.Tabelle.Rows(0)
 
             Dim res As MsgBoxResult
 
-            res = clsSigePlanTools.MsgBox_JaNeinAbbrechen(StringResources.LookupString(77573) & Groups(posi).headerLabel.Text & StringResources.LookupString(77678))
+            res = clsSigePlanTools.MsgBox_JaNeinAbbrechen(ResourceStrings.LookupString(77573) & Groups(posi).headerLabel.Text & ResourceStrings.LookupString(77678))
 
             If res = MsgBoxResult.Yes Then
 
                 Ims = True
-                If Not Daten(StringResources.LookupString(91868)) Is DBNull.Value AndAlso CInt(Daten(StringResources.LookupString(91868)).ToString) = 1 Then
-                    res = MsgBox(StringResources.LookupString(454255), MsgBoxStyle.YesNo, StringResources.LookupString(453687))
+                If Not Daten(ResourceStrings.LookupString(91868)) Is DBNull.Value AndAlso CInt(Daten(ResourceStrings.LookupString(91868)).ToString) = 1 Then
+                    res = MsgBox(ResourceStrings.LookupString(454255), MsgBoxStyle.YesNo, ResourceStrings.LookupString(453687))
                     If res = MsgBoxResult.Yes Then
                         Abm = True
                     End If
                 End If
 
-                Dim Datenbank2 As New DBDaten(ConnectionSettings.FDB)
-                Datenbank2.HoleDaten(StringResources.LookupString(453648) & Groups(posi).rowId.ToString, True, False)
+                Dim Datenbank2 As New DBDaten(AppGlobals.FDB)
+                Datenbank2.HoleDaten(ResourceStrings.LookupString(453648) & Groups(posi).rowId.ToString, True, False)
 
                 If Datenbank2.AnzahlZeilen > 0 Then
 
-                    res = MsgBox(StringResources.LookupString(453733), MsgBoxStyle.YesNo, StringResources.LookupString(407802))
+                    res = MsgBox(ResourceStrings.LookupString(453733), MsgBoxStyle.YesNo, ResourceStrings.LookupString(407802))
 
                     ' Confirming deletes all dependent rows. Declining keeps them but clears two
                     ' of their columns.
@@ -81,8 +81,8 @@ Partial Public Class frmSigeSeldarioAlternative
                         Datenbank2.Speichern()
                     Else
                         For j = 0 To Datenbank2.AnzahlZeilen - 1
-                            Datenbank2.Tabelle.Rows(j)(StringResources.LookupString(456602)) = DBNull.Value
-                            Datenbank2.Tabelle.Rows(j)(StringResources.LookupString(88858)) = DBNull.Value
+                            Datenbank2.Tabelle.Rows(j)(ResourceStrings.LookupString(456602)) = DBNull.Value
+                            Datenbank2.Tabelle.Rows(j)(ResourceStrings.LookupString(88858)) = DBNull.Value
                             bGanzAnders = True
                         Next
                         Datenbank2.Speichern()
@@ -92,14 +92,14 @@ Partial Public Class frmSigeSeldarioAlternative
                 ' A value of 0 deletes the row outright. Otherwise the row is deleted only if the
                 ' second question at 75 was confirmed; if not, it is kept and field 91846 is set
                 ' to 0.
-                If CInt(Daten(StringResources.LookupString(91868)).ToString) = 0 Then
+                If CInt(Daten(ResourceStrings.LookupString(91868)).ToString) = 0 Then
                     Datenbank.Tabelle.Rows(0).Delete()
                 Else
                     If Abm Then
                         Datenbank.Tabelle.Rows(0).Delete()
                         bGanzAnders = True
                     Else
-                        Datenbank.Tabelle.Rows(0)(StringResources.LookupString(91846)) = 0
+                        Datenbank.Tabelle.Rows(0)(ResourceStrings.LookupString(91846)) = 0
                         bGanzAnders = True
                     End If
                 End If
@@ -165,9 +165,9 @@ Partial Public Class frmSigeSeldarioAlternative
                             If m.groupIndex = tnr - 1 Then
                                 m.markerLabel.Top -= _rowHeight
 
-                                Datenbank2.HoleDaten(StringResources.LookupString(447102) & m.markerId.ToString, True, False)
+                                Datenbank2.HoleDaten(ResourceStrings.LookupString(447102) & m.markerId.ToString, True, False)
 
-                                Datenbank2.Tabelle.Rows(0)(StringResources.LookupString(447065)) = CInt(Datenbank2.Tabelle.Rows(0)(StringResources.LookupString(447065)).ToString) - 1
+                                Datenbank2.Tabelle.Rows(0)(ResourceStrings.LookupString(447065)) = CInt(Datenbank2.Tabelle.Rows(0)(ResourceStrings.LookupString(447065)).ToString) - 1
 
                                 Datenbank2.Speichern()
                                 bGanzAnders = True
@@ -180,8 +180,8 @@ Partial Public Class frmSigeSeldarioAlternative
                         ' shift.
                         If Groups(i).rowId > 0 Then
 
-                            Datenbank.HoleDaten(StringResources.LookupString(456317) & Groups(i).rowId, True, False)
-                            Datenbank.Tabelle.Rows(0)(StringResources.LookupString(91862)) = CInt(Datenbank.Tabelle.Rows(0)(StringResources.LookupString(91862)).ToString) - 1
+                            Datenbank.HoleDaten(ResourceStrings.LookupString(456317) & Groups(i).rowId, True, False)
+                            Datenbank.Tabelle.Rows(0)(ResourceStrings.LookupString(91862)) = CInt(Datenbank.Tabelle.Rows(0)(ResourceStrings.LookupString(91862)).ToString) - 1
                             Datenbank.Speichern()
                             bGanzAnders = True
                         End If
@@ -209,7 +209,7 @@ Partial Public Class frmSigeSeldarioAlternative
             End If
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -235,18 +235,18 @@ Partial Public Class frmSigeSeldarioAlternative
 
             Next
 
-            Dim dbb As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
+            Dim dbb As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sql As String
 
             ' Both position updates run before SwapRowEntries, so they still use the ids from
             ' before the swap. The row at zweitindex is given position erstindex, and the row at
             ' erstindex is given position zweitindex. Swapping first would write each position to
             ' the wrong row.
-            sql = StringResources.LookupString(447053) & erstindex.ToString & StringResources.LookupString(447405) & Groups(zweitindex).rowId.ToString
+            sql = ResourceStrings.LookupString(447053) & erstindex.ToString & ResourceStrings.LookupString(447405) & Groups(zweitindex).rowId.ToString
 
             dbb.pfcSqlCmd(sql)
 
-            sql = StringResources.LookupString(447387) & (zweitindex).ToString & StringResources.LookupString(447482) & Groups(erstindex).rowId.ToString
+            sql = ResourceStrings.LookupString(447387) & (zweitindex).ToString & ResourceStrings.LookupString(447482) & Groups(erstindex).rowId.ToString
 
             dbb.pfcSqlCmd(sql)
 
@@ -265,7 +265,7 @@ Partial Public Class frmSigeSeldarioAlternative
             CType(Groups(zweitindex).optionPanel2.Controls.Item(0), CheckBox).Checked = zwboolq
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub OnMoveRowDownClicked(sender As Object, e As EventArgs)
@@ -289,16 +289,16 @@ Partial Public Class frmSigeSeldarioAlternative
 
             Next
 
-            Dim dbb As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
+            Dim dbb As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sql As String
 
             ' The SQL is the same as for moving up, with erstindex as the clicked row and
             ' zweitindex as the row below it.
-            sql = StringResources.LookupString(447053) & erstindex.ToString & StringResources.LookupString(447405) & Groups(zweitindex).rowId.ToString
+            sql = ResourceStrings.LookupString(447053) & erstindex.ToString & ResourceStrings.LookupString(447405) & Groups(zweitindex).rowId.ToString
 
             dbb.pfcSqlCmd(sql)
 
-            sql = StringResources.LookupString(447387) & (zweitindex).ToString & StringResources.LookupString(447482) & Groups(erstindex).rowId.ToString
+            sql = ResourceStrings.LookupString(447387) & (zweitindex).ToString & ResourceStrings.LookupString(447482) & Groups(erstindex).rowId.ToString
 
             dbb.pfcSqlCmd(sql)
 
@@ -314,7 +314,7 @@ Partial Public Class frmSigeSeldarioAlternative
             CType(Groups(zweitindex).optionPanel2.Controls.Item(0), CheckBox).Checked = zwboolq
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -339,9 +339,9 @@ Partial Public Class frmSigeSeldarioAlternative
                 If ma.markerLabel.BackColor = Color.Yellow Then ma.markerLabel.Top = Groups(ma.groupIndex).headerLabel.Bottom - 15 - 1 '1
                 If ma.markerLabel.BackColor = Color.FromArgb(200, 200, 200) Then ma.markerLabel.Top = Groups(ma.groupIndex).headerLabel.Bottom - 15 + 2 '2
 
-                Dim Datenbank As New AppGlobals2.DBDaten(ConnectionSettings.FDB)
-                Datenbank.HoleDaten(StringResources.LookupString(457419) & ma.markerId.ToString, True, False)
-                Datenbank.Tabelle.Rows(0)(StringResources.LookupString(37874)) = ma.groupIndex + 1
+                Dim Datenbank As New lorreVel.DBDaten(AppGlobals.FDB)
+                Datenbank.HoleDaten(ResourceStrings.LookupString(457419) & ma.markerId.ToString, True, False)
+                Datenbank.Tabelle.Rows(0)(ResourceStrings.LookupString(37874)) = ma.groupIndex + 1
                 Datenbank.Speichern()
 
                 bRechtsanders = True
@@ -349,7 +349,7 @@ Partial Public Class frmSigeSeldarioAlternative
             End If
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -509,7 +509,7 @@ Partial Public Class frmSigeSeldarioAlternative
 
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -562,7 +562,7 @@ Partial Public Class frmSigeSeldarioAlternative
             End If
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub OnSelectionMouseMove(sender As Object, e As MouseEventArgs)
@@ -602,7 +602,7 @@ Partial Public Class frmSigeSeldarioAlternative
             End If
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -654,7 +654,7 @@ Partial Public Class frmSigeSeldarioAlternative
             StatusLabel2.Visible = False
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub

@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict On
 
 
-Imports AppGlobals2
+Imports lorreVel
 Imports ResourceStrings
 
 Partial Public Class frmSigeSeldarioAlternative

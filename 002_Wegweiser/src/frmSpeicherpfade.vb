@@ -1,8 +1,8 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.SQLWerte
-Imports AppGlobals2.ModulConstants
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.SQLWerte
+Imports lorreVel.ModulConstants
+Imports lorreVel.clsJvErr
 
 Imports Basisklassen
 
@@ -261,12 +261,12 @@ Public Class frmSpeicherpfade
         If TextBoxTextChanged = True Then
             If PathPrf(Me.DbPathBox.Text, 1) = True Then
                 DatabaseUpdater.DataFolderPath = Me.DbPathBox.Text
-                SettingsHolder.AppSettings.globUserDataPath = DatabaseUpdater.DataFolderPath
+                My.Settings.globUserDataPath = DatabaseUpdater.DataFolderPath
                 ' The fixed-path flag is persisted only together with a changed path text, so
                 ' switching radio buttons without changing the shown path leaves the stored flag
                 ' untouched.
-                SettingsHolder.AppSettings.gUsrPthFxDb = DatabaseUpdater.FixedDataPath
-                SettingsHolder.AppSettings.Save()
+                My.Settings.gUsrPthFxDb = DatabaseUpdater.FixedDataPath
+                My.Settings.Save()
             Else
                 Me.DbPathBox.Focus()
                 Exit Function
@@ -276,9 +276,9 @@ Public Class frmSpeicherpfade
         If DocTextChanged = True Then
             If PathPrf(Me.DocPathBox.Text, 2) = True Then
                 DatabaseUpdater.ReportFolderPath = Me.DocPathBox.Text
-                SettingsHolder.AppSettings.globUserDocPath = DatabaseUpdater.ReportFolderPath
-                SettingsHolder.AppSettings.gUsrPthFxDc = DatabaseUpdater.FixedDocPath
-                SettingsHolder.AppSettings.Save()
+                My.Settings.globUserDocPath = DatabaseUpdater.ReportFolderPath
+                My.Settings.gUsrPthFxDc = DatabaseUpdater.FixedDocPath
+                My.Settings.Save()
             Else
                 Me.DocPathBox.Focus()
                 Exit Function
@@ -288,9 +288,9 @@ Public Class frmSpeicherpfade
         If ImpExTextChanged = True Then
             If PathPrf(Me.ImpExPathBox.Text, 3) = True Then
                 DatabaseUpdater.BackupFolderPath = Me.ImpExPathBox.Text
-                SettingsHolder.AppSettings.globUserImpExPath = DatabaseUpdater.BackupFolderPath
-                SettingsHolder.AppSettings.gUsrPthFxIe = DatabaseUpdater.FixedImpExPath
-                SettingsHolder.AppSettings.Save()
+                My.Settings.globUserImpExPath = DatabaseUpdater.BackupFolderPath
+                My.Settings.gUsrPthFxIe = DatabaseUpdater.FixedImpExPath
+                My.Settings.Save()
             Else
                 Me.ImpExPathBox.Focus()
                 Exit Function
@@ -397,9 +397,9 @@ Public Class frmSpeicherpfade
                                                                    Handles Me.FormClosing
 
         ' The location is stored and saved before CloseNachricht can cancel the close.
-        SettingsHolder.AppSettings.frmSpeicherpfade = Me.Location
+        My.Settings.frmSpeicherpfade = Me.Location
 
-        Call SettingsHolder.AppSettings.Save()
+        Call My.Settings.Save()
 
         If Me.ButtonBar.CloseNachricht() = False Then
             e.Cancel = True

@@ -1,4 +1,4 @@
-Imports AppGlobals2.modShared
+Imports lorreVel.modShared
 
 Public Class frmSplash
 

@@ -1,5 +1,5 @@
-Imports AppGlobals2
-Imports AppGlobals2.SQLWerte
+Imports lorreVel
+Imports lorreVel.SQLWerte
 Imports System.Security.Cryptography
 Imports jvLicense
 Public Class frmSqlAppRegistrierung

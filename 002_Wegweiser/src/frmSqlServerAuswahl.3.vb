@@ -9,7 +9,7 @@ Partial Public Class frmSqlServerAuswahl
     Do
       StatusLabel.Text = clsLicense.getLicKey()
       'Server
-      Dim server = AppGlobals2.SQLWerte.exCfgSqlInstServername
+      Dim server = lorreVel.SQLWerte.exCfgSqlInstServername
       Do
         ' Only a name with exactly one backslash is split: "HOST\INST" fills the boxes with "HOST"
         ' and "INST". Any other name leaves both boxes unchanged.
@@ -25,14 +25,14 @@ Partial Public Class frmSqlServerAuswahl
         FillAmsNumberBoxes()
       End If
 
-      If SettingsHolder.AppSettings.appCheckServer Then
+      If My.Settings.appCheckServer Then
         ServerStatusButton.Text = ResourceStrings.LookupString(333871)
       Else
         ServerStatusButton.Text = ResourceStrings.LookupString(333914)
       End If
 
-      If Not AppGlobals2.SQLWerte.exCfgSqlInstServername = "" Then
-        ServerNameLabel.Text = AppGlobals2.SQLWerte.exCfgSqlInstServername
+      If Not lorreVel.SQLWerte.exCfgSqlInstServername = "" Then
+        ServerNameLabel.Text = lorreVel.SQLWerte.exCfgSqlInstServername
       Else
         If Not Me.OptionsTabs.TabPages(0).Text = ResourceStrings.LookupString(58661) Then ServerNameLabel.Text = ResourceStrings.LookupString(423466)
       End If
@@ -157,7 +157,7 @@ Partial Public Class frmSqlServerAuswahl
       _initialized = False
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -188,7 +188,7 @@ Partial Public Class frmSqlServerAuswahl
         End If
       End If
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     End Try
   End Sub
 
@@ -225,7 +225,7 @@ Partial Public Class frmSqlServerAuswahl
       Loop
       BringToFront()
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     Finally
       Me.Cursor = Cursors.Default
       FadeEffect.BeginFadeOut(Me)
@@ -264,7 +264,7 @@ Partial Public Class frmSqlServerAuswahl
       Loop
       BringToFront()
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     Finally
       Me.Cursor = Cursors.Default
       FadeEffect.BeginFadeOut(Me)
@@ -343,7 +343,7 @@ Partial Public Class frmSqlServerAuswahl
       End If
 
     Catch ex As Exception
-      AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+      lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
     Finally
       Me.Cursor = Cursors.Default
     End Try
@@ -404,7 +404,7 @@ Partial Public Class frmSqlServerAuswahl
           anzNgInis = 3
         End If
       Catch ex As Exception
-        AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
       Exit Do
     Loop
@@ -460,22 +460,22 @@ Partial Public Class frmSqlServerAuswahl
     Dim erg As Boolean = True
 
     Do
-      Dim DbB As New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+      Dim DbB As New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
 
-      Dim exCfgSqlInstServername As String = AppGlobals2.SQLWerte.exCfgSqlInstServername
+      Dim exCfgSqlInstServername As String = lorreVel.SQLWerte.exCfgSqlInstServername
       ' hier wäre das Passwort im Klartext
-      Dim exCfgSqlInstKennwort As String = AppGlobals2.SQLWerte.exCfgSqlInstKennwort
-      Dim exCfgSqlInstAnmeldename As String = AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename
+      Dim exCfgSqlInstKennwort As String = lorreVel.SQLWerte.exCfgSqlInstKennwort
+      Dim exCfgSqlInstAnmeldename As String = lorreVel.SQLWerte.exCfgSqlInstAnmeldename
 
       Try
 
         If DatabaseTextBox.Text.Length > 0 Then
-          AppGlobals2.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text
+          lorreVel.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text
         Else
-          AppGlobals2.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text
+          lorreVel.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text
         End If
-        AppGlobals2.SQLWerte.exCfgSqlInstKennwort = PasswordTextBox.Text
-        AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename = UserNameTextBox.Text
+        lorreVel.SQLWerte.exCfgSqlInstKennwort = PasswordTextBox.Text
+        lorreVel.SQLWerte.exCfgSqlInstAnmeldename = UserNameTextBox.Text
 
         ' Kann der Server angezogen werden ?
         DbB.Verbinden(ResourceStrings.LookupString(270585), "", False, False, True) ' Wird der server gefunden
@@ -493,9 +493,9 @@ Partial Public Class frmSqlServerAuswahl
 
         ' Anmelde Algorithmus vom Hauptserver zurückkehren
         If testTextshow Or Not erg Then
-          AppGlobals2.SQLWerte.exCfgSqlInstServername = exCfgSqlInstServername
-          AppGlobals2.SQLWerte.exCfgSqlInstKennwort = exCfgSqlInstKennwort
-          AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename = exCfgSqlInstAnmeldename
+          lorreVel.SQLWerte.exCfgSqlInstServername = exCfgSqlInstServername
+          lorreVel.SQLWerte.exCfgSqlInstKennwort = exCfgSqlInstKennwort
+          lorreVel.SQLWerte.exCfgSqlInstAnmeldename = exCfgSqlInstAnmeldename
         End If
 
         ' This is the only path where the typed values stay in the global settings.
@@ -503,10 +503,10 @@ Partial Public Class frmSqlServerAuswahl
 
       Catch ex As Exception
 
-        AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
-        AppGlobals2.SQLWerte.exCfgSqlInstServername = exCfgSqlInstServername
-        AppGlobals2.SQLWerte.exCfgSqlInstKennwort = exCfgSqlInstKennwort
-        AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename = exCfgSqlInstAnmeldename
+        lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        lorreVel.SQLWerte.exCfgSqlInstServername = exCfgSqlInstServername
+        lorreVel.SQLWerte.exCfgSqlInstKennwort = exCfgSqlInstKennwort
+        lorreVel.SQLWerte.exCfgSqlInstAnmeldename = exCfgSqlInstAnmeldename
 
       End Try
 
@@ -524,23 +524,23 @@ Partial Public Class frmSqlServerAuswahl
   Private Function IsVersionCompatible() As Boolean
     Dim erg As Boolean = True
 
-    Dim DbB As New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+    Dim DbB As New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
     If Not ValidateInput() Then erg = False
 
     If erg Then
       ' Verbindungsdaten vom DB-Server sichern
-      Dim exCfgSqlInstServername As String = AppGlobals2.SQLWerte.exCfgSqlInstServername
-      Dim exCfgSqlInstKennwort As String = AppGlobals2.SQLWerte.exCfgSqlInstKennwort
-      Dim exCfgSqlInstAnmeldename As String = AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename
+      Dim exCfgSqlInstServername As String = lorreVel.SQLWerte.exCfgSqlInstServername
+      Dim exCfgSqlInstKennwort As String = lorreVel.SQLWerte.exCfgSqlInstKennwort
+      Dim exCfgSqlInstAnmeldename As String = lorreVel.SQLWerte.exCfgSqlInstAnmeldename
 
       ' Verbindungsdaten vom DB-Server ändern
       Try
-        AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename = UserNameTextBox.Text
-        AppGlobals2.SQLWerte.exCfgSqlInstKennwort = PasswordTextBox.Text
+        lorreVel.SQLWerte.exCfgSqlInstAnmeldename = UserNameTextBox.Text
+        lorreVel.SQLWerte.exCfgSqlInstKennwort = PasswordTextBox.Text
         If DatabaseTextBox.Text.Length > 0 Then
-          AppGlobals2.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text
+          lorreVel.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text
         Else
-          AppGlobals2.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text
+          lorreVel.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text
         End If
 
         DbB.Verbinden(ResourceStrings.LookupString(270585), "", False, False, True)
@@ -548,7 +548,7 @@ Partial Public Class frmSqlServerAuswahl
           Dim verbunden As Boolean = False
           erg = False
         Else
-          Dim DbDt As New AppGlobals2.DBDaten(DbB)
+          Dim DbDt As New lorreVel.DBDaten(DbB)
           DbDt.HoleDaten(ResourceStrings.LookupString(425038), True, False)
           ' Anything other than exactly one row counts as not compatible.
           If DbDt.AnzahlZeilen = 1 Then
@@ -556,7 +556,7 @@ Partial Public Class frmSqlServerAuswahl
             ' A six-character version is judged only by the application's major version, which
             ' gives True when it is above 14.
             If versionNo.Length = 6 Then
-              If Global.AppContext.AppInfo.Info.Version.Major > 14 Then
+              If Global.My.Application.Info.Version.Major > 14 Then
                 erg = True
               Else
                 erg = False
@@ -566,7 +566,7 @@ Partial Public Class frmSqlServerAuswahl
               ' makes Substring throw, and a non-numeric ending makes CInt throw. A value ending
               ' in "12" gives True for application major version 15 and False for 12.
               versionNo = versionNo.Substring(versionNo.Length - 2, 2)
-              If CInt(versionNo) < Global.AppContext.AppInfo.Info.Version.Major Then
+              If CInt(versionNo) < Global.My.Application.Info.Version.Major Then
                 erg = True
               Else
                 erg = False
@@ -579,12 +579,12 @@ Partial Public Class frmSqlServerAuswahl
       Catch ex As Exception
         ' An exception leaves erg as it was, which is True unless a branch above has already set
         ' it.
-        AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       Finally
         ' Anmelde Algorithmus vom Hauptserver zurückkehren
-        AppGlobals2.SQLWerte.exCfgSqlInstServername = exCfgSqlInstServername
-        AppGlobals2.SQLWerte.exCfgSqlInstKennwort = exCfgSqlInstKennwort
-        AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename = exCfgSqlInstAnmeldename
+        lorreVel.SQLWerte.exCfgSqlInstServername = exCfgSqlInstServername
+        lorreVel.SQLWerte.exCfgSqlInstKennwort = exCfgSqlInstKennwort
+        lorreVel.SQLWerte.exCfgSqlInstAnmeldename = exCfgSqlInstAnmeldename
       End Try
     End If
 
@@ -601,31 +601,31 @@ Partial Public Class frmSqlServerAuswahl
   Private Function ResolveDatabaseState() As Integer
     Dim ergWert As Integer = 0
 
-    Dim DbB As New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
-    Dim DbD As New AppGlobals2.DBDaten(DbB)
+    Dim DbB As New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+    Dim DbD As New lorreVel.DBDaten(DbB)
     If Not ValidateInput() Then ergWert = 3 ' nicht Zugelassen
 
     If ergWert = 0 Then
       ' Verbindungsdaten vom DB-Server sichern
-      Dim exCfgSqlInstServername As String = AppGlobals2.SQLWerte.exCfgSqlInstServername
-      Dim exCfgSqlInstKennwort As String = AppGlobals2.SQLWerte.exCfgSqlInstKennwort
-      Dim exCfgSqlInstAnmeldename As String = AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename
+      Dim exCfgSqlInstServername As String = lorreVel.SQLWerte.exCfgSqlInstServername
+      Dim exCfgSqlInstKennwort As String = lorreVel.SQLWerte.exCfgSqlInstKennwort
+      Dim exCfgSqlInstAnmeldename As String = lorreVel.SQLWerte.exCfgSqlInstAnmeldename
 
       ' Verbindungsdaten vom DB-Server ändern
       Try
-        AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename = UserNameTextBox.Text
-        AppGlobals2.SQLWerte.exCfgSqlInstKennwort = PasswordTextBox.Text
+        lorreVel.SQLWerte.exCfgSqlInstAnmeldename = UserNameTextBox.Text
+        lorreVel.SQLWerte.exCfgSqlInstKennwort = PasswordTextBox.Text
         If DatabaseTextBox.Text.Length > 0 Then
-          AppGlobals2.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text
+          lorreVel.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text
         Else
-          AppGlobals2.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text
+          lorreVel.SQLWerte.exCfgSqlInstServername = ServerTextBox.Text
         End If
 
         If DbB IsNot Nothing Then
 
           DbB.Verbinden(ResourceStrings.LookupString(270585), "", False, True, True)   'ReadOnly
           If DbB.IstVerbunden Then
-            Dim DbDt As New AppGlobals2.DBDaten(DbB)
+            Dim DbDt As New lorreVel.DBDaten(DbB)
             DbDt.HoleDaten(ResourceStrings.LookupString(425369), True, False)
 
             If DbDt.Tabelle.Rows.Count > 0 Then
@@ -675,12 +675,12 @@ Partial Public Class frmSqlServerAuswahl
           End If
         End If
       Catch ex As Exception
-        AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       Finally
         ' Anmelde Algorithmus vom Hauptserver zurückkehren
-        AppGlobals2.SQLWerte.exCfgSqlInstServername = exCfgSqlInstServername
-        AppGlobals2.SQLWerte.exCfgSqlInstKennwort = exCfgSqlInstKennwort
-        AppGlobals2.SQLWerte.exCfgSqlInstAnmeldename = exCfgSqlInstAnmeldename
+        lorreVel.SQLWerte.exCfgSqlInstServername = exCfgSqlInstServername
+        lorreVel.SQLWerte.exCfgSqlInstKennwort = exCfgSqlInstKennwort
+        lorreVel.SQLWerte.exCfgSqlInstAnmeldename = exCfgSqlInstAnmeldename
       End Try
     End If
 

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Basisklassen
 Imports System.Threading
-Imports AppGlobals2
+Imports lorreVel
 Partial Public Class frmSqlServerAuswahl
     Inherits System.Windows.Forms.Form
 
@@ -11,13 +11,13 @@ Partial Public Class frmSqlServerAuswahl
     ''' </summary>
     Private Function ValidateInstallFiles() As Boolean
         Try
-            Dim Startpfad As String = Application.StartupPath & StringResources.LookupString(417940)
+            Dim Startpfad As String = Application.StartupPath & ResourceStrings.LookupString(417940)
             Dim Wegweiserpfad As String = ""
             ' Six numbered files with suffixes 1 to 6.
             For Wegweisersuffix As Integer = 1 To 6
-                Wegweiserpfad = Startpfad & StringResources.LookupString(417921) & Wegweisersuffix.ToString & StringResources.LookupString(418038)
+                Wegweiserpfad = Startpfad & ResourceStrings.LookupString(417921) & Wegweisersuffix.ToString & ResourceStrings.LookupString(418038)
                 If Not File.Exists(Wegweiserpfad) Then
-                    MsgBox(StringResources.LookupString(418033) & Wegweiserpfad & StringResources.LookupString(418018), vbInformation, StringResources.LookupString(417853))
+                    MsgBox(ResourceStrings.LookupString(418033) & Wegweiserpfad & ResourceStrings.LookupString(418018), vbInformation, ResourceStrings.LookupString(417853))
                     Return False
                 End If
             Next
@@ -27,72 +27,72 @@ Partial Public Class frmSqlServerAuswahl
             Dim aktMajorversion As Integer = My.Application.Info.Version.Major
             Dim i As Integer
             For i = 1 To 2
-                Wegweiserpfad = Startpfad & StringResources.LookupString(18190) & aktMajorversion & StringResources.LookupString(417798) & i.ToString & StringResources.LookupString(418038)
+                Wegweiserpfad = Startpfad & ResourceStrings.LookupString(18190) & aktMajorversion & ResourceStrings.LookupString(417798) & i.ToString & ResourceStrings.LookupString(418038)
                 If Not File.Exists(Wegweiserpfad) Then
-                    MsgBox(StringResources.LookupString(418033) & Wegweiserpfad & StringResources.LookupString(418018), vbInformation, StringResources.LookupString(417853))
+                    MsgBox(ResourceStrings.LookupString(418033) & Wegweiserpfad & ResourceStrings.LookupString(418018), vbInformation, ResourceStrings.LookupString(417853))
                     Return False
                 End If
             Next
 
             For i = 1 To 2
-                Wegweiserpfad = Startpfad & StringResources.LookupString(271639) & aktMajorversion & StringResources.LookupString(417793) & i.ToString & StringResources.LookupString(418038)
+                Wegweiserpfad = Startpfad & ResourceStrings.LookupString(271639) & aktMajorversion & ResourceStrings.LookupString(417793) & i.ToString & ResourceStrings.LookupString(418038)
                 If Not File.Exists(Wegweiserpfad) Then
-                    MsgBox(StringResources.LookupString(418033) & Wegweiserpfad & StringResources.LookupString(418018), vbInformation, StringResources.LookupString(417853))
+                    MsgBox(ResourceStrings.LookupString(418033) & Wegweiserpfad & ResourceStrings.LookupString(418018), vbInformation, ResourceStrings.LookupString(417853))
                     Return False
                 End If
             Next
 
             For i = 1 To 2
-                Wegweiserpfad = Startpfad & StringResources.LookupString(271639) & aktMajorversion & StringResources.LookupString(417908) & i.ToString & StringResources.LookupString(418038)
+                Wegweiserpfad = Startpfad & ResourceStrings.LookupString(271639) & aktMajorversion & ResourceStrings.LookupString(417908) & i.ToString & ResourceStrings.LookupString(418038)
                 If Not File.Exists(Wegweiserpfad) Then
-                    MsgBox(StringResources.LookupString(418033) & Wegweiserpfad & StringResources.LookupString(418018), vbInformation, StringResources.LookupString(417853))
+                    MsgBox(ResourceStrings.LookupString(418033) & Wegweiserpfad & ResourceStrings.LookupString(418018), vbInformation, ResourceStrings.LookupString(417853))
                     Return False
                 End If
             Next
 
             ' From here on the missing-file message uses a different pair of texts.
             For i = 1 To 2
-                Wegweiserpfad = Startpfad & StringResources.LookupString(417903) & i.ToString & StringResources.LookupString(418038)
+                Wegweiserpfad = Startpfad & ResourceStrings.LookupString(417903) & i.ToString & ResourceStrings.LookupString(418038)
                 If Not File.Exists(Wegweiserpfad) Then
-                    MsgBox(StringResources.LookupString(417874) & Wegweiserpfad & StringResources.LookupString(417862), vbInformation, StringResources.LookupString(417853))
+                    MsgBox(ResourceStrings.LookupString(417874) & Wegweiserpfad & ResourceStrings.LookupString(417862), vbInformation, ResourceStrings.LookupString(417853))
                     Return False
                 End If
             Next
 
-            Wegweiserpfad = Startpfad & StringResources.LookupString(418195)
+            Wegweiserpfad = Startpfad & ResourceStrings.LookupString(418195)
             If Not File.Exists(Wegweiserpfad) Then
-                MsgBox(StringResources.LookupString(417874) & Wegweiserpfad & StringResources.LookupString(417862), vbInformation, StringResources.LookupString(417853))
+                MsgBox(ResourceStrings.LookupString(417874) & Wegweiserpfad & ResourceStrings.LookupString(417862), vbInformation, ResourceStrings.LookupString(417853))
                 Return False
             End If
 
-            Wegweiserpfad = Startpfad & StringResources.LookupString(418182)
+            Wegweiserpfad = Startpfad & ResourceStrings.LookupString(418182)
             If Not File.Exists(Wegweiserpfad) Then
-                MsgBox(StringResources.LookupString(417874) & Wegweiserpfad & StringResources.LookupString(417862), vbInformation, StringResources.LookupString(417853))
+                MsgBox(ResourceStrings.LookupString(417874) & Wegweiserpfad & ResourceStrings.LookupString(417862), vbInformation, ResourceStrings.LookupString(417853))
                 Return False
             End If
 
-            Wegweiserpfad = Startpfad & StringResources.LookupString(418293)
+            Wegweiserpfad = Startpfad & ResourceStrings.LookupString(418293)
             If Not File.Exists(Wegweiserpfad) Then
-                MsgBox(StringResources.LookupString(417874) & Wegweiserpfad & StringResources.LookupString(417862), vbInformation, StringResources.LookupString(417853))
+                MsgBox(ResourceStrings.LookupString(417874) & Wegweiserpfad & ResourceStrings.LookupString(417862), vbInformation, ResourceStrings.LookupString(417853))
                 Return False
             End If
 
-            Wegweiserpfad = Startpfad & StringResources.LookupString(418274)
+            Wegweiserpfad = Startpfad & ResourceStrings.LookupString(418274)
             If Not File.Exists(Wegweiserpfad) Then
-                MsgBox(StringResources.LookupString(417874) & Wegweiserpfad & StringResources.LookupString(417862), vbInformation, StringResources.LookupString(417853))
+                MsgBox(ResourceStrings.LookupString(417874) & Wegweiserpfad & ResourceStrings.LookupString(417862), vbInformation, ResourceStrings.LookupString(417853))
                 Return False
             End If
 
-            Wegweiserpfad = Startpfad & StringResources.LookupString(418258)
+            Wegweiserpfad = Startpfad & ResourceStrings.LookupString(418258)
             If Not File.Exists(Wegweiserpfad) Then
-                MsgBox(StringResources.LookupString(417874) & Wegweiserpfad & StringResources.LookupString(417862), vbInformation, StringResources.LookupString(417853))
+                MsgBox(ResourceStrings.LookupString(417874) & Wegweiserpfad & ResourceStrings.LookupString(417862), vbInformation, ResourceStrings.LookupString(417853))
                 Return False
             End If
 
 
             Return True
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -103,7 +103,7 @@ Partial Public Class frmSqlServerAuswahl
     Private Sub RunInstallation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWwDBErstellen.Click
 
         ' Created before the Try so that Finally can test and close it.
-        Dim ds As New DatenbankVerbindung(StringResources.LookupString(33196))
+        Dim ds As New DatenbankVerbindung(ResourceStrings.LookupString(33196))
 
         ' The value is used further down. Version 3 triggers ResolveDatabaseState, and any value
         ' above 1 connects DataConnection when the version check fails.
@@ -118,15 +118,15 @@ Partial Public Class frmSqlServerAuswahl
         End If
 
         If Not TestConnection(False) Then
-            MsgBox(StringResources.LookupString(425010), vbInformation + vbOKOnly, StringResources.LookupString(146846))
+            MsgBox(ResourceStrings.LookupString(425010), vbInformation + vbOKOnly, ResourceStrings.LookupString(146846))
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Exit Sub
         End If
 
         ' All three connections are replaced with fresh objects before any database check.
-        ConnectionSettings.DataConnection = New DatenbankVerbindung(StringResources.LookupString(33196))
-        ConnectionSettings.ExportConnection = New DatenbankVerbindung(StringResources.LookupString(33196))
-        ConnectionSettings.ReportConnection = New DatenbankVerbindung(StringResources.LookupString(33196))
+        AppGlobals.DataConnection = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
+        AppGlobals.ExportConnection = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
+        AppGlobals.ReportConnection = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
 
         If version = 3 Then
             ' Only a vbAbort result stops the run.
@@ -136,7 +136,7 @@ Partial Public Class frmSqlServerAuswahl
         End If
 
         If IsVersionCompatible() Then
-            If MsgBox(StringResources.LookupString(418254) & My.Application.Info.Version.Major & StringResources.LookupString(418164), vbYesNo, StringResources.LookupString(419548)) = MsgBoxResult.No Then
+            If MsgBox(ResourceStrings.LookupString(418254) & My.Application.Info.Version.Major & ResourceStrings.LookupString(418164), vbYesNo, ResourceStrings.LookupString(419548)) = MsgBoxResult.No Then
                 Exit Sub
             End If
 
@@ -146,7 +146,7 @@ Partial Public Class frmSqlServerAuswahl
             ' The stored server name is the server alone, or server, separator and instance when
             ' an instance is entered.
             If DatabaseTextBox.Text.Length > 0 Then
-                SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & StringResources.LookupString(22235) & DatabaseTextBox.Text
+                SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text
             Else
                 SQLWerte.exCfgSqlInstServername = ServerTextBox.Text
             End If
@@ -154,35 +154,35 @@ Partial Public Class frmSqlServerAuswahl
 
         Else
             If version > 1 Then
-                ConnectionSettings.DataConnection.Verbinden(StringResources.LookupString(21508), "", False, True, True)
+                AppGlobals.DataConnection.Verbinden(ResourceStrings.LookupString(21508), "", False, True, True)
             End If
 
 
         End If
 
-        If Not ConnectionSettings.DataConnection Is Nothing Then
-            If ConnectionSettings.DataConnection.IstVerbunden Then
-                If SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & StringResources.LookupString(22235) & DatabaseTextBox.Text Then
+        If Not AppGlobals.DataConnection Is Nothing Then
+            If AppGlobals.DataConnection.IstVerbunden Then
+                If SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text Then
                     ' Asks for confirmation only when the target matches the currently stored
                     ' instance.
-                    If MsgBox(StringResources.LookupString(419388), vbYesNo, StringResources.LookupString(15481)) = MsgBoxResult.No Then
+                    If MsgBox(ResourceStrings.LookupString(419388), vbYesNo, ResourceStrings.LookupString(15481)) = MsgBoxResult.No Then
                         Exit Sub
                     End If
                 End If
-                Dim ig As DBDaten = New DBDaten(ConnectionSettings.DataConnection)
-                ig.HoleDaten(StringResources.LookupString(419417) & DatabaseSession.gSQLAktName & StringResources.LookupString(144001), True, False)
+                Dim ig As DBDaten = New DBDaten(AppGlobals.DataConnection)
+                ig.HoleDaten(ResourceStrings.LookupString(419417) & JVDB.gSQLAktName & ResourceStrings.LookupString(144001), True, False)
 
                 ' More than one matching row stops the run. Zero or one row continues.
                 If ig.AnzahlZeilen > 1 Then
-                    MsgBox(StringResources.LookupString(419741))
+                    MsgBox(ResourceStrings.LookupString(419741))
                     Exit Sub
                 End If
 
                 ' Both connections are closed here. Later steps reconnect when they need them.
-                ConnectionSettings.DataConnection.Trennen()
-                If Not ConnectionSettings.FDB Is Nothing Then
-                    If ConnectionSettings.FDB.IstVerbunden Then
-                        ConnectionSettings.FDB.Trennen()
+                AppGlobals.DataConnection.Trennen()
+                If Not AppGlobals.FDB Is Nothing Then
+                    If AppGlobals.FDB.IstVerbunden Then
+                        AppGlobals.FDB.Trennen()
                     End If
                 End If
             End If
@@ -195,39 +195,39 @@ Partial Public Class frmSqlServerAuswahl
             SQLWerte.exCfgSqlInstKennwort = PasswordTextBox.Text
 
             If DatabaseTextBox.Text.Length > 0 Then
-                SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & StringResources.LookupString(22235) & DatabaseTextBox.Text
+                SQLWerte.exCfgSqlInstServername = ServerTextBox.Text & ResourceStrings.LookupString(22235) & DatabaseTextBox.Text
             Else
                 SQLWerte.exCfgSqlInstServername = ServerTextBox.Text
             End If
 
             ' ds opens a different database from DataConnection and carries all four install
             ' steps.
-            ds.Verbinden(StringResources.LookupString(270585), "", False, True, True)
+            ds.Verbinden(ResourceStrings.LookupString(270585), "", False, True, True)
 
-            Dim SqlServerStartpfad As String = Application.StartupPath & StringResources.LookupString(417940)
+            Dim SqlServerStartpfad As String = Application.StartupPath & ResourceStrings.LookupString(417940)
 
             'Datenpfad herausfinden:
             Dim ig As DBDaten = New DBDaten(ds)
             Dim SqlCmd As String
-            ig.HoleDaten(StringResources.LookupString(419621), True, False)
+            ig.HoleDaten(ResourceStrings.LookupString(419621), True, False)
             ' Rows(0) throws when the query returns no rows. The outer Catch then reports it and
             ' cancels the dialog.
-            Dim Pfad As String = ig.Tabelle.Rows(0).Item(StringResources.LookupString(419610)).ToString
+            Dim Pfad As String = ig.Tabelle.Rows(0).Item(ResourceStrings.LookupString(419610)).ToString
 
             'nur Pfad, ohne Datei ausschneiden:
-            Dim lPos As Integer = Pfad.LastIndexOf(StringResources.LookupString(22235))
+            Dim lPos As Integer = Pfad.LastIndexOf(ResourceStrings.LookupString(22235))
             ' The separator is kept. With the separator at index 7, the first 8 characters remain.
             ' With no separator, LastIndexOf gives -1 and the path becomes empty.
             Pfad = Pfad.Substring(0, lPos + 1)
             SQLWerte.exCfgSqlInstDataPath = Pfad
 
             Dim pbText As New clsPbText
-            pbText.txtTitle = StringResources.LookupString(419585)
-            pbText.txtText = StringResources.LookupString(419658)
-            pbText.txtFrom = StringResources.LookupString(23764)
-            pbText.txtTo = StringResources.LookupString(59648)
+            pbText.txtTitle = ResourceStrings.LookupString(419585)
+            pbText.txtText = ResourceStrings.LookupString(419658)
+            pbText.txtFrom = ResourceStrings.LookupString(23764)
+            pbText.txtTo = ResourceStrings.LookupString(59648)
 
-            ig.HoleDaten(StringResources.LookupString(418990), True, False)
+            ig.HoleDaten(ResourceStrings.LookupString(418990), True, False)
             ' Any count other than exactly one, including zero or duplicates, runs the creation
             ' scripts.
             If ig.AnzahlZeilen <> 1 Then  'Wenn es bereits eine lizenzfreie Datenbank gibt, keine neue anlegen:
@@ -241,25 +241,25 @@ Partial Public Class frmSqlServerAuswahl
 
                     plv6.Start(pbText)
                     SqlCmd = ""
-                    SqlCmd = System.IO.File.ReadAllText(SqlServerStartpfad & StringResources.LookupString(419068), System.Text.Encoding.UTF8)
+                    SqlCmd = System.IO.File.ReadAllText(SqlServerStartpfad & ResourceStrings.LookupString(419068), System.Text.Encoding.UTF8)
                     ' The placeholder is replaced with the data path, which ends with the
                     ' separator kept above.
-                    SqlCmd = SqlCmd.Replace(StringResources.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
+                    SqlCmd = SqlCmd.Replace(ResourceStrings.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
                     ' Each script is wrapped separately. A failure is logged without stopping the
                     ' run, and the next script still executes.
                     Try
                         ig.pfcSqlCmd(SqlCmd, False)
                     Catch ex As Exception
-                        clsJvErr.jvErr(ex, False, "", "", False, StringResources.LookupString(29313))
+                        clsJvErr.jvErr(ex, False, "", "", False, ResourceStrings.LookupString(29313))
                     End Try
 
                     SqlCmd = ""
-                    SqlCmd = System.IO.File.ReadAllText(SqlServerStartpfad & StringResources.LookupString(419025), System.Text.Encoding.UTF8)
-                    SqlCmd = SqlCmd.Replace(StringResources.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
+                    SqlCmd = System.IO.File.ReadAllText(SqlServerStartpfad & ResourceStrings.LookupString(419025), System.Text.Encoding.UTF8)
+                    SqlCmd = SqlCmd.Replace(ResourceStrings.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
                     Try
                         ig.pfcSqlCmd(SqlCmd, False)
                     Catch ex As Exception
-                        clsJvErr.jvErr(ex, False, "", "", False, StringResources.LookupString(29313))
+                        clsJvErr.jvErr(ex, False, "", "", False, ResourceStrings.LookupString(29313))
                     End Try
 
                 Catch ex As Exception
@@ -283,52 +283,52 @@ Partial Public Class frmSqlServerAuswahl
 
             Else
 
-                If Not ConnectionSettings.DataConnection.IstVerbunden Then ConnectionSettings.DataConnection.Verbinden(StringResources.LookupString(21508), "", False, True, True)
+                If Not AppGlobals.DataConnection.IstVerbunden Then AppGlobals.DataConnection.Verbinden(ResourceStrings.LookupString(21508), "", False, True, True)
 
-                Dim dbDa As New DBDaten(ConnectionSettings.DataConnection)
+                Dim dbDa As New DBDaten(AppGlobals.DataConnection)
                 Dim oldDB = False
                 ' The Boolean result of this call decides between creating the table and upgrading
                 ' its columns.
-                oldDB = dbDa.pfcSqlCmd(StringResources.LookupString(19425), False)
+                oldDB = dbDa.pfcSqlCmd(ResourceStrings.LookupString(19425), False)
 
                 If Not oldDB Then
-                    oldDB = dbDa.pfcSqlCmd(StringResources.LookupString(419023), False)
+                    oldDB = dbDa.pfcSqlCmd(ResourceStrings.LookupString(419023), False)
                     Try
                         DBDaten.setWwServerInfo(clsLicense.getIniPath(True), SQLWerte.locMacIsWwServer)
                     Catch ex As Exception
                     End Try
                 Else
 
-                    dbDa.HoleDaten(StringResources.LookupString(19425), True, False)
+                    dbDa.HoleDaten(ResourceStrings.LookupString(19425), True, False)
 
-                    If Not dbDa.Tabelle.Columns.Contains(StringResources.LookupString(419239)) Then
-                        dbDa.pfcSqlCmd(StringResources.LookupString(419242), False)
+                    If Not dbDa.Tabelle.Columns.Contains(ResourceStrings.LookupString(419239)) Then
+                        dbDa.pfcSqlCmd(ResourceStrings.LookupString(419242), False)
                         SQLWerte.getSqlBcpDir()
                     End If
 
-                    If Not dbDa.Tabelle.Columns.Contains(StringResources.LookupString(19416)) Then
-                        dbDa.pfcSqlCmd(StringResources.LookupString(419281), False)
+                    If Not dbDa.Tabelle.Columns.Contains(ResourceStrings.LookupString(19416)) Then
+                        dbDa.pfcSqlCmd(ResourceStrings.LookupString(419281), False)
 
                     Else
                         ' Widens the column when it holds fewer than 255 characters.
-                        If dbDa.Tabelle.Columns(StringResources.LookupString(19416)).MaxLength < 255 Then
-                            dbDa.pfcSqlCmd(StringResources.LookupString(419115), True)
+                        If dbDa.Tabelle.Columns(ResourceStrings.LookupString(19416)).MaxLength < 255 Then
+                            dbDa.pfcSqlCmd(ResourceStrings.LookupString(419115), True)
                         End If
                     End If
 
                     ' Reloaded so the column checks below see the columns changed above.
-                    dbDa.HoleDaten(StringResources.LookupString(19425), True, False)
+                    dbDa.HoleDaten(ResourceStrings.LookupString(19425), True, False)
                     Dim liste As New List(Of String)
 
-                    liste.Add(StringResources.LookupString(419181))
-                    liste.Add(StringResources.LookupString(419155))
-                    liste.Add(StringResources.LookupString(419160))
+                    liste.Add(ResourceStrings.LookupString(419181))
+                    liste.Add(ResourceStrings.LookupString(419155))
+                    liste.Add(ResourceStrings.LookupString(419160))
 
                     ' Only columns that still exist are dropped, so a repeated run skips those
                     ' already removed.
                     For alt As Integer = 0 To liste.Count - 1
                         If dbDa.Tabelle.Columns.Contains(liste(alt)) Then
-                            dbDa.pfcSqlCmd(StringResources.LookupString(419144) & liste(alt) & StringResources.LookupString(22790), False)
+                            dbDa.pfcSqlCmd(ResourceStrings.LookupString(419144) & liste(alt) & ResourceStrings.LookupString(22790), False)
                         End If
                     Next
 
@@ -340,14 +340,14 @@ Partial Public Class frmSqlServerAuswahl
                     End If
 
 
-                    dbDa.pfcSqlCmd(StringResources.LookupString(420500), False)
-                    dbDa.pfcSqlCmd(StringResources.LookupString(19425), False)
+                    dbDa.pfcSqlCmd(ResourceStrings.LookupString(420500), False)
+                    dbDa.pfcSqlCmd(ResourceStrings.LookupString(19425), False)
 
                     If dbDa.Tabelle.Rows.Count > 0 Then
                         ' srvNme is concatenated into the SQL text.
-                        dbDa.pfcSqlCmd(StringResources.LookupString(420588) & srvNme & StringResources.LookupString(22239), False)
+                        dbDa.pfcSqlCmd(ResourceStrings.LookupString(420588) & srvNme & ResourceStrings.LookupString(22239), False)
                     Else
-                        dbDa.pfcSqlCmd(StringResources.LookupString(420552) & srvNme & StringResources.LookupString(45065), False)
+                        dbDa.pfcSqlCmd(ResourceStrings.LookupString(420552) & srvNme & ResourceStrings.LookupString(45065), False)
                     End If
 
                     dbDa.Speichern("", Nothing)
@@ -360,8 +360,8 @@ Partial Public Class frmSqlServerAuswahl
 
 
 
-                If ConnectionSettings.DataConnection.IstVerbunden Then
-                    ConnectionSettings.DataConnection.Trennen()
+                If AppGlobals.DataConnection.IstVerbunden Then
+                    AppGlobals.DataConnection.Trennen()
                 End If
 
             End If
@@ -376,32 +376,32 @@ Partial Public Class frmSqlServerAuswahl
 
             TemplateOhneInstall(ds, pbText, SqlServerStartpfad)
             Thread.Sleep(1000)
-            If Not ConnectionSettings.DataConnection.IstVerbunden Then ConnectionSettings.DataConnection.Verbinden(StringResources.LookupString(21508), "", False, True, True)
+            If Not AppGlobals.DataConnection.IstVerbunden Then AppGlobals.DataConnection.Verbinden(ResourceStrings.LookupString(21508), "", False, True, True)
 
-            Dim li As New DBDaten(ConnectionSettings.DataConnection)
-            Dim lic As New DBDaten(ConnectionSettings.DataConnection)
+            Dim li As New DBDaten(AppGlobals.DataConnection)
+            Dim lic As New DBDaten(AppGlobals.DataConnection)
 
 
-            li.pfcSqlCmd(StringResources.LookupString(420379), False)
+            li.pfcSqlCmd(ResourceStrings.LookupString(420379), False)
             'Lizenzinformation in lz übertragen:
-            Dim mac As New DBDaten(ConnectionSettings.DataConnection)
-            mac.HoleDaten(StringResources.LookupString(420438), True, False)
+            Dim mac As New DBDaten(AppGlobals.DataConnection)
+            mac.HoleDaten(ResourceStrings.LookupString(420438), True, False)
             Dim listeLizenzfrei As New List(Of String)
             ' For each client row, each license is checked against the license server. Found ones
             ' are collected and missing ones are marked.
             For Each rowCli As DataRow In mac.Tabelle.Rows
 
 
-                li.HoleDaten(StringResources.LookupString(420417) & rowCli.Item(StringResources.LookupString(241915)).ToString & StringResources.LookupString(420778), True, False)
+                li.HoleDaten(ResourceStrings.LookupString(420417) & rowCli.Item(ResourceStrings.LookupString(241915)).ToString & ResourceStrings.LookupString(420778), True, False)
 
                 For Each lz As DataRow In li.Tabelle.Rows
                     'Prüfen ob Lizenz bereits im Lizenzserver:
-                    lic.HoleDaten(StringResources.LookupString(420417) & rowCli.Item(StringResources.LookupString(241915)).ToString & StringResources.LookupString(420745) & lz.Item(StringResources.LookupString(420829)).ToString, True, False)
+                    lic.HoleDaten(ResourceStrings.LookupString(420417) & rowCli.Item(ResourceStrings.LookupString(241915)).ToString & ResourceStrings.LookupString(420745) & lz.Item(ResourceStrings.LookupString(420829)).ToString, True, False)
                     If lic.AnzahlZeilen > 0 Then
-                        listeLizenzfrei.Add(lz.Item(StringResources.LookupString(420824)).ToString)
+                        listeLizenzfrei.Add(lz.Item(ResourceStrings.LookupString(420824)).ToString)
                     Else
                         'Lizenz ist gelöscht:
-                        lz.Item(StringResources.LookupString(420800)) = StringResources.LookupString(31798)
+                        lz.Item(ResourceStrings.LookupString(420800)) = ResourceStrings.LookupString(31798)
                     End If
                 Next
                 ' Saves the deletion marks before the statements for the collected IDs run.
@@ -410,7 +410,7 @@ Partial Public Class frmSqlServerAuswahl
 
                 For alt As Integer = 0 To listeLizenzfrei.Count - 1
                     ' The ID is concatenated into the SQL text.
-                    li.pfcSqlCmd(StringResources.LookupString(420808) & listeLizenzfrei(alt), False)
+                    li.pfcSqlCmd(ResourceStrings.LookupString(420808) & listeLizenzfrei(alt), False)
                 Next
                 ' Cleared per client row, so IDs from one client are never sent again for the
                 ' next.
@@ -418,50 +418,50 @@ Partial Public Class frmSqlServerAuswahl
 
             Next
 
-            li.HoleDaten(StringResources.LookupString(420626), True, False)
+            li.HoleDaten(ResourceStrings.LookupString(420626), True, False)
             If li.Tabelle.Rows.Count > 0 Then
-                li.pfcSqlCmd(StringResources.LookupString(420688), False)
+                li.pfcSqlCmd(ResourceStrings.LookupString(420688), False)
             End If
 
 
             ' SecondaryConnection and DataConnection are closed here only when FDB is set.
-            If Not ConnectionSettings.FDB Is Nothing Then
-                If ConnectionSettings.FDB.IstVerbunden Then
-                    ConnectionSettings.FDB.Trennen()
+            If Not AppGlobals.FDB Is Nothing Then
+                If AppGlobals.FDB.IstVerbunden Then
+                    AppGlobals.FDB.Trennen()
                 End If
-                If Not ConnectionSettings.SecondaryConnection Is Nothing Then
-                    If ConnectionSettings.SecondaryConnection.IstVerbunden Then
-                        ConnectionSettings.SecondaryConnection.Trennen()
+                If Not AppGlobals.SecondaryConnection Is Nothing Then
+                    If AppGlobals.SecondaryConnection.IstVerbunden Then
+                        AppGlobals.SecondaryConnection.Trennen()
                     End If
                 End If
-                If ConnectionSettings.DataConnection.IstVerbunden Then
-                    ConnectionSettings.DataConnection.Trennen()
+                If AppGlobals.DataConnection.IstVerbunden Then
+                    AppGlobals.DataConnection.Trennen()
                 End If
 
             End If
 
 
             ' The database name has the major version appended.
-            ConnectionSettings.ReportConnection.Verbinden(StringResources.LookupString(273275) & My.Application.Info.Version.Major, "", False, True, True)
+            AppGlobals.ReportConnection.Verbinden(ResourceStrings.LookupString(273275) & My.Application.Info.Version.Major, "", False, True, True)
 
             ' These are reference assignments. SecondaryConnection and FDB become the same objects
             ' as ReportConnection and ExportConnection.
-            ConnectionSettings.SecondaryConnection = ConnectionSettings.ReportConnection
+            AppGlobals.SecondaryConnection = AppGlobals.ReportConnection
 
-            ConnectionSettings.DataConnection.Verbinden(StringResources.LookupString(21508), "", False, True, True)
-            ConnectionSettings.FDB = ConnectionSettings.ExportConnection
+            AppGlobals.DataConnection.Verbinden(ResourceStrings.LookupString(21508), "", False, True, True)
+            AppGlobals.FDB = AppGlobals.ExportConnection
 
             Dim msg As String = ""
 
             If Not Testallesda(msg) Then
 
-                Dim msgText As String = msg & StringResources.LookupString(419978)
+                Dim msgText As String = msg & ResourceStrings.LookupString(419978)
 
-                MsgBox(msgText, MsgBoxStyle.Information, StringResources.LookupString(29299))
+                MsgBox(msgText, MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
 
                 ' When msg names the main database, Datenbankenlöschen gets True. Otherwise it
                 ' gets False.
-                If msg = StringResources.LookupString(21508) Then
+                If msg = ResourceStrings.LookupString(21508) Then
                     Datenbankenlöschen(True)
                 Else
                     Datenbankenlöschen(False)
@@ -469,19 +469,19 @@ Partial Public Class frmSqlServerAuswahl
                 Me.Cursor = Cursors.Default
                 Exit Sub
             Else
-                ConnectionSettings.FDB.Trennen()
+                AppGlobals.FDB.Trennen()
 
                 SaveSqlServerSettings()
 
                 Dim structPath As String = Application.StartupPath
                 ' structPath becomes the parent folder of the startup path, ending with the
                 ' separator.
-                lPos = structPath.LastIndexOf(StringResources.LookupString(22235)) + 1
+                lPos = structPath.LastIndexOf(ResourceStrings.LookupString(22235)) + 1
                 structPath = structPath.Substring(0, lPos)
-                AppContext2.advInsert(StringResources.LookupString(419901), StringResources.LookupString(419875), Application.StartupPath, structPath & StringResources.LookupString(22152))
+                DatabaseUpdater.advInsert(ResourceStrings.LookupString(419901), ResourceStrings.LookupString(419875), Application.StartupPath, structPath & ResourceStrings.LookupString(22152))
 
-                If Not ConnectionSettings.DataConnection.IstVerbunden Then
-                    ConnectionSettings.DataConnection.Verbinden(StringResources.LookupString(21508), "", False, True, True)
+                If Not AppGlobals.DataConnection.IstVerbunden Then
+                    AppGlobals.DataConnection.Verbinden(ResourceStrings.LookupString(21508), "", False, True, True)
                 End If
 
 
@@ -489,9 +489,9 @@ Partial Public Class frmSqlServerAuswahl
                 Dim anzTabPages As Integer = Me.OptionsTabs.TabPages.Count
                 ' Only with a single tab page is the update message shown and bInUpdate reset.
                 If anzTabPages <> 1 Then
-                    MsgBox(StringResources.LookupString(420238) & SQLWerte.exCfgSqlInstServername & StringResources.LookupString(420317), vbInformation, StringResources.LookupString(422770))
+                    MsgBox(ResourceStrings.LookupString(420238) & SQLWerte.exCfgSqlInstServername & ResourceStrings.LookupString(420317), vbInformation, ResourceStrings.LookupString(422770))
                 Else
-                    MsgBox(StringResources.LookupString(419883) & My.Application.Info.Version.Major & StringResources.LookupString(419941), vbInformation, StringResources.LookupString(420261))
+                    MsgBox(ResourceStrings.LookupString(419883) & My.Application.Info.Version.Major & ResourceStrings.LookupString(419941), vbInformation, ResourceStrings.LookupString(420261))
                     SQLWerte.bInUpdate = False
                 End If
             End If
@@ -503,7 +503,7 @@ Partial Public Class frmSqlServerAuswahl
             Me.Close()
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Finally
             ' This also runs after the Exit Sub inside the Try, so ds is disconnected and the
@@ -521,38 +521,38 @@ Partial Public Class frmSqlServerAuswahl
     ''' </summary>
     Private Sub ResetDatabaseSession()
         Try
-            If ConnectionSettings.FDB.DBType.ToUpper() = StringResources.LookupString(33196) Then
-                ConnectionSettings.FDB.Trennen()
-                ConnectionSettings.BackupSourcePath = ""
+            If AppGlobals.FDB.DBType.ToUpper() = ResourceStrings.LookupString(33196) Then
+                AppGlobals.FDB.Trennen()
+                AppGlobals.BackupSourcePath = ""
             End If
 
-            Dim da As New DBDaten(ConnectionSettings.DataConnection)
-            da.HoleDaten(StringResources.LookupString(359443) & DatabaseSession.gSQLAktUserID, True, False)
+            Dim da As New DBDaten(AppGlobals.DataConnection)
+            da.HoleDaten(ResourceStrings.LookupString(359443) & JVDB.gSQLAktUserID, True, False)
             ' The flag is written only when exactly one row matches.
             If da.AnzahlZeilen = 1 Then
-                da.Tabelle.Rows(0).Item(StringResources.LookupString(249042)) = False
+                da.Tabelle.Rows(0).Item(ResourceStrings.LookupString(249042)) = False
                 da.Speichern("", Nothing)
             End If
 
-            If DatabaseSession.gSQLAktName <> "" Then
+            If JVDB.gSQLAktName <> "" Then
                 ' Edited only when the label ends with the name, but Replace then removes every
                 ' occurrence.
-                If My.Forms.frmMain.lblStatus.Text.EndsWith(DatabaseSession.gSQLAktName) Then
-                    My.Forms.frmMain.lblStatus.Text = My.Forms.frmMain.lblStatus.Text.Replace(DatabaseSession.gSQLAktName, "")
+                If My.Forms.frmMain.lblStatus.Text.EndsWith(JVDB.gSQLAktName) Then
+                    My.Forms.frmMain.lblStatus.Text = My.Forms.frmMain.lblStatus.Text.Replace(JVDB.gSQLAktName, "")
                 End If
             End If
 
             ' -1 marks that no user is logged in.
-            DatabaseSession.gSQLAktUserID = -1
-            DatabaseSession.gSQLAktName = ""
-            DatabaseSession.gSQLKomplettName = ""
-            DatabaseSession.gAktUserIsSrvAdm = False
-            DatabaseSession.gAktUserIsUsrAdm = False
+            JVDB.gSQLAktUserID = -1
+            JVDB.gSQLAktName = ""
+            JVDB.gSQLKomplettName = ""
+            JVDB.gAktUserIsSrvAdm = False
+            JVDB.gAktUserIsUsrAdm = False
 
             My.Forms.frmMain.dbVerbundenAnsicht()
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub

@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.Threading
-Imports AppGlobals2
+Imports lorreVel
 Imports jvLicense
 
 Partial Public Class frmSqlServerAuswahl
@@ -31,50 +31,50 @@ Partial Public Class frmSqlServerAuswahl
             ' FDB is reused for three databases, so it is disconnected before each new Verbinden
             ' call.
             If AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Trennen()
-            If Not AppGlobals.FDB.Verbinden(ResourceStrings.LookupString(18190) & AppContext.AppInfo.Info.Version.Major, "", False, True, True) Then
-                Datname = ResourceStrings.LookupString(18190) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421534)
+            If Not AppGlobals.FDB.Verbinden(ResourceStrings.LookupString(18190) & My.Application.Info.Version.Major, "", False, True, True) Then
+                Datname = ResourceStrings.LookupString(18190) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421534)
                 Return False
             End If
             Daten = New DBDaten(AppGlobals.FDB)
             If Not Daten.HoleDaten(ResourceStrings.LookupString(421514), True, False) Then
-                Datname = ResourceStrings.LookupString(18190) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421429)
+                Datname = ResourceStrings.LookupString(18190) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421429)
                 Return False
             End If
             If CInt(Daten.Tabelle.Rows(0).Item(0)) <> dbsr Then
-                Datname = ResourceStrings.LookupString(18190) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421423)
+                Datname = ResourceStrings.LookupString(18190) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421423)
                 Return False
             End If
 
             If AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Trennen()
-            If Not AppGlobals.FDB.Verbinden(ResourceStrings.LookupString(271639) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421377), "", False, True, True) Then
-                Datname = ResourceStrings.LookupString(271639) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421384)
+            If Not AppGlobals.FDB.Verbinden(ResourceStrings.LookupString(271639) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421377), "", False, True, True) Then
+                Datname = ResourceStrings.LookupString(271639) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421384)
                 Return False
             End If
             Daten = New DBDaten(AppGlobals.FDB)
             If Not Daten.HoleDaten(ResourceStrings.LookupString(421514), True, False) Then
-                Datname = ResourceStrings.LookupString(271639) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421484)
+                Datname = ResourceStrings.LookupString(271639) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421484)
                 AppGlobals.FDB.Trennen()
                 Return False
             End If
             If CInt(Daten.Tabelle.Rows(0).Item(0)) <> dbsr Then
-                Datname = ResourceStrings.LookupString(271639) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421454)
+                Datname = ResourceStrings.LookupString(271639) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421454)
                 AppGlobals.FDB.Trennen()
                 Return False
             End If
 
             If AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Trennen()
-            If Not AppGlobals.FDB.Verbinden(ResourceStrings.LookupString(271639) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421800), "", False, True, True) Then
-                Datname = ResourceStrings.LookupString(271639) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421767)
+            If Not AppGlobals.FDB.Verbinden(ResourceStrings.LookupString(271639) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421800), "", False, True, True) Then
+                Datname = ResourceStrings.LookupString(271639) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421767)
                 Return False
             End If
             Daten = New DBDaten(AppGlobals.FDB)
             If Not Daten.HoleDaten(ResourceStrings.LookupString(421514), True, False) Then
-                Datname = ResourceStrings.LookupString(271639) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421859)
+                Datname = ResourceStrings.LookupString(271639) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421859)
                 AppGlobals.FDB.Trennen()
                 Return False
             End If
             If CInt(Daten.Tabelle.Rows(0).Item(0)) <> dbsr Then
-                Datname = ResourceStrings.LookupString(271639) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421837)
+                Datname = ResourceStrings.LookupString(271639) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421837)
                 AppGlobals.FDB.Trennen()
                 Return False
             End If
@@ -106,19 +106,19 @@ Partial Public Class frmSqlServerAuswahl
             ' SecondaryConnection is not disconnected after a successful check, so it stays open
             ' for later use.
             If Not AppGlobals.SecondaryConnection.IstVerbunden Then
-                AppGlobals.SecondaryConnection.Verbinden(ResourceStrings.LookupString(273275) & AppContext.AppInfo.Info.Version.Major, "", False, True, True)
+                AppGlobals.SecondaryConnection.Verbinden(ResourceStrings.LookupString(273275) & My.Application.Info.Version.Major, "", False, True, True)
                 If Not AppGlobals.SecondaryConnection.IstVerbunden Then
-                    Datname = ResourceStrings.LookupString(273275) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(421087)
+                    Datname = ResourceStrings.LookupString(273275) & My.Application.Info.Version.Major & ResourceStrings.LookupString(421087)
                     Return False
                 End If
             End If
             Daten = New DBDaten(AppGlobals.SecondaryConnection)
             If Not Daten.HoleDaten(ResourceStrings.LookupString(421068), True, False) Then
-                Datname = ResourceStrings.LookupString(273275) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(420908)
+                Datname = ResourceStrings.LookupString(273275) & My.Application.Info.Version.Major & ResourceStrings.LookupString(420908)
                 Return False
             End If
             If CInt(Daten.Tabelle.Rows(0).Item(0)) <> dbsr Then
-                Datname = ResourceStrings.LookupString(273275) & AppContext.AppInfo.Info.Version.Major & ResourceStrings.LookupString(420871) &
+                Datname = ResourceStrings.LookupString(273275) & My.Application.Info.Version.Major & ResourceStrings.LookupString(420871) &
                     CStr(CInt(Daten.Tabelle.Rows(0).Item(0))) & ResourceStrings.LookupString(421090) &
                     CStr(dbsr) & ResourceStrings.LookupString(420984)
                 MsgBox(ResourceStrings.LookupString(420974) & CStr(CInt(Daten.Tabelle.Rows(0).Item(0))))
@@ -142,7 +142,7 @@ Partial Public Class frmSqlServerAuswahl
             listDB.Add(ResourceStrings.LookupString(421800))
             listDB.Add(ResourceStrings.LookupString(421377))
             If Not BMitRechte Then
-                Dim strDb As String = ResourceStrings.LookupString(18190) & AppContext.AppInfo.Info.Version.Major
+                Dim strDb As String = ResourceStrings.LookupString(18190) & My.Application.Info.Version.Major
                 listDB.Add(strDb)
             End If
             If BMitRechte Then
@@ -191,7 +191,7 @@ Partial Public Class frmSqlServerAuswahl
                         ' at least six characters long, or Substring throws.
                         Dim dbv As Integer = CInt(dbName.Substring(4, 2))
 
-                        If dbv < AppContext.AppInfo.Info.Version.Major Then
+                        If dbv < My.Application.Info.Version.Major Then
                             Continue For
                         End If
                     End If
@@ -298,7 +298,7 @@ Partial Public Class frmSqlServerAuswahl
         ' and 5 switches the user check. The value written depends on the current flag.
         If _keySequenceStep = 4 Then
             If (e.KeyCode = Keys.D2) Then
-                If (SettingsHolder.AppSettings.appCheckServer) Then
+                If (My.Settings.appCheckServer) Then
                     DatabaseUpdater.SetXmlSetting(ResourceStrings.LookupString(27486), ResourceStrings.LookupString(135467), True)
                     MsgBox(ResourceStrings.LookupString(421178))
                 Else
@@ -306,7 +306,7 @@ Partial Public Class frmSqlServerAuswahl
                     MsgBox(ResourceStrings.LookupString(421122))
                 End If
             ElseIf (e.KeyCode = Keys.D5) Then
-                If (SettingsHolder.AppSettings.appCheckUser) Then
+                If (My.Settings.appCheckUser) Then
                     DatabaseUpdater.SetXmlSetting(ResourceStrings.LookupString(21251), ResourceStrings.LookupString(135467), True)
                     MsgBox(ResourceStrings.LookupString(421228))
                 Else
@@ -316,8 +316,8 @@ Partial Public Class frmSqlServerAuswahl
             End If
             ' The sequence is reset before saving, so the next key press starts a new sequence.
             _keySequenceStep = 0
-            SettingsHolder.AppSettings.Save()
-            SettingsHolder.AppSettings.Reload()
+            My.Settings.Save()
+            My.Settings.Reload()
         End If
     End Sub
 
@@ -444,8 +444,8 @@ Partial Public Class frmSqlServerAuswahl
         If lkBF = "" Then
             ' Characters 11 and 12 must equal the major version. For example, "12" passes only
             ' under version 12.
-            If Not CInt(lk.Substring(10, 2)) = AppContext.AppInfo.Info.Version.Major Then
-                lkBF = ResourceStrings.LookupString(414322) & CStr(CInt(lk.Substring(10, 2))) & ResourceStrings.LookupString(414299) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(414614)
+            If Not CInt(lk.Substring(10, 2)) = My.Application.Info.Version.Major Then
+                lkBF = ResourceStrings.LookupString(414322) & CStr(CInt(lk.Substring(10, 2))) & ResourceStrings.LookupString(414299) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(414614)
             End If
         End If
         If lkBF = "" Then

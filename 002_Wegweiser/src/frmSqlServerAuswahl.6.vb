@@ -30,14 +30,14 @@ Partial Public Class frmSqlServerAuswahl
             ' with these settings.
             dbInstanz.Verbinden(ResourceStrings.LookupString(270585), "", False, True, True)
             Dim daten As New DBDaten(dbInstanz)
-            daten.HoleDaten(ResourceStrings.LookupString(414660) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(22239), True, False)
+            daten.HoleDaten(ResourceStrings.LookupString(414660) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(22239), True, False)
             ' Any row count other than exactly 1 starts the install, so zero rows and duplicate
             ' rows both run the scripts.
             If daten.AnzahlZeilen <> 1 Then
                 ' The progress thread receives prgBarText. Its text fields are set before Start so
                 ' the thread sees the final values.
                 Dim fortschritt As New Thread(AddressOf ProgressBarWorker.RunProgress)
-                prgBarText.txtText = ResourceStrings.LookupString(414485) & CStr(AppContext.AppInfo.Info.Version.Major)
+                prgBarText.txtText = ResourceStrings.LookupString(414485) & CStr(My.Application.Info.Version.Major)
                 prgBarText.txtFrom = ResourceStrings.LookupString(24384)
                 prgBarText.txtTo = ResourceStrings.LookupString(59648)
                 Try
@@ -147,16 +147,16 @@ Partial Public Class frmSqlServerAuswahl
             End If
             dbInstanz.Verbinden(ResourceStrings.LookupString(270585), "", False, True, True)
             Dim daten As New DBDaten(dbInstanz)
-            daten.HoleDaten(ResourceStrings.LookupString(413750) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(22239), True, False)
+            daten.HoleDaten(ResourceStrings.LookupString(413750) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(22239), True, False)
             If Not (daten.AnzahlZeilen = 1) Then
                 Dim fortschritt As New Thread(AddressOf ProgressBarWorker.RunProgress)
                 Try
                     Try
-                        prgBarText.txtText = ResourceStrings.LookupString(413721) & CStr(AppContext.AppInfo.Info.Version.Major)
+                        prgBarText.txtText = ResourceStrings.LookupString(413721) & CStr(My.Application.Info.Version.Major)
                         prgBarText.txtFrom = ResourceStrings.LookupString(23882)
                         prgBarText.txtTo = ResourceStrings.LookupString(59648)
                         fortschritt.Start(prgBarText)
-                        Dim sql As String = File.ReadAllText(meinPfad & ResourceStrings.LookupString(18190) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(413809), System.Text.Encoding.UTF8)
+                        Dim sql As String = File.ReadAllText(meinPfad & ResourceStrings.LookupString(18190) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(413809), System.Text.Encoding.UTF8)
                         sql = sql.Replace(ResourceStrings.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
                         sql = sql.Replace(ResourceStrings.LookupString(414587), ResourceStrings.LookupString(29612))
                         Try
@@ -167,7 +167,7 @@ Partial Public Class frmSqlServerAuswahl
                             clsJvErr.jvErr(exSkript, False, "", "", False, ResourceStrings.LookupString(29313))
                         End Try
 
-                        sql = File.ReadAllText(meinPfad & ResourceStrings.LookupString(18190) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(413799), System.Text.Encoding.UTF8)
+                        sql = File.ReadAllText(meinPfad & ResourceStrings.LookupString(18190) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(413799), System.Text.Encoding.UTF8)
                         sql = sql.Replace(ResourceStrings.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
                         sql = sql.Replace(ResourceStrings.LookupString(414587), ResourceStrings.LookupString(29612))
                         Try
@@ -196,12 +196,12 @@ Partial Public Class frmSqlServerAuswahl
                 End Try
                 If AppGlobals.DataConnection.IstVerbunden Then
                     Dim versionen As New DBDaten(AppGlobals.DataConnection)
-                    versionen.HoleDaten(ResourceStrings.LookupString(413805) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(22239), True, False)
+                    versionen.HoleDaten(ResourceStrings.LookupString(413805) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(22239), True, False)
                     ' A row is inserted only when none exists for this version, so repeated runs
                     ' add no duplicates. The second column is set to 1.
                     If versionen.AnzahlZeilen = 0 Then
                         Dim zeile As DataRow = versionen.Tabelle.NewRow()
-                        zeile(ResourceStrings.LookupString(414128)) = ResourceStrings.LookupString(18190) & CStr(AppContext.AppInfo.Info.Version.Major)
+                        zeile(ResourceStrings.LookupString(414128)) = ResourceStrings.LookupString(18190) & CStr(My.Application.Info.Version.Major)
                         zeile(ResourceStrings.LookupString(218578)) = 1
                         versionen.Tabelle.Rows.Add(zeile)
                         versionen.Speichern("", Nothing)
@@ -224,16 +224,16 @@ Partial Public Class frmSqlServerAuswahl
             dbInstanz.Trennen()
             dbInstanz.Verbinden(ResourceStrings.LookupString(270585), "", False, True, True)
             Dim daten As New DBDaten(dbInstanz)
-            daten.HoleDaten(ResourceStrings.LookupString(414137) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(414094), True, False)
+            daten.HoleDaten(ResourceStrings.LookupString(414137) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(414094), True, False)
             If daten.AnzahlZeilen <> 1 Then
                 Dim fortschritt As New Thread(AddressOf ProgressBarWorker.RunProgress)
                 Try
                     Try
-                        prgBarText.txtText = ResourceStrings.LookupString(414196) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(421377)
+                        prgBarText.txtText = ResourceStrings.LookupString(414196) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(421377)
                         prgBarText.txtFrom = ResourceStrings.LookupString(59678)
                         prgBarText.txtTo = ResourceStrings.LookupString(59648)
                         fortschritt.Start(prgBarText)
-                        Dim sql As String = File.ReadAllText(meinPfad & ResourceStrings.LookupString(271639) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(414190), System.Text.Encoding.UTF8)
+                        Dim sql As String = File.ReadAllText(meinPfad & ResourceStrings.LookupString(271639) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(414190), System.Text.Encoding.UTF8)
                         sql = sql.Replace(ResourceStrings.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
                         sql = sql.Replace(ResourceStrings.LookupString(414587), ResourceStrings.LookupString(29612))
                         Try
@@ -242,7 +242,7 @@ Partial Public Class frmSqlServerAuswahl
                             clsJvErr.jvErr(exSkript, False, "", "", False, ResourceStrings.LookupString(29313))
                         End Try
 
-                        sql = File.ReadAllText(meinPfad & ResourceStrings.LookupString(271639) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(414172), System.Text.Encoding.UTF8)
+                        sql = File.ReadAllText(meinPfad & ResourceStrings.LookupString(271639) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(414172), System.Text.Encoding.UTF8)
                         sql = sql.Replace(ResourceStrings.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
                         sql = sql.Replace(ResourceStrings.LookupString(414587), ResourceStrings.LookupString(29612))
                         Try
@@ -272,16 +272,16 @@ Partial Public Class frmSqlServerAuswahl
             ' use.
             dbInstanz.Verbinden(ResourceStrings.LookupString(270585), "", False, True, True)
             Dim daten As New DBDaten(dbInstanz)
-            daten.HoleDaten(ResourceStrings.LookupString(414137) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(414154), True, False)
+            daten.HoleDaten(ResourceStrings.LookupString(414137) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(414154), True, False)
             If Not (daten.AnzahlZeilen = 1) Then
                 Dim fortschritt As New Thread(AddressOf ProgressBarWorker.RunProgress)
                 Try
                     Try
-                        prgBarText.txtText = ResourceStrings.LookupString(414196) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(414008)
+                        prgBarText.txtText = ResourceStrings.LookupString(414196) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(414008)
                         prgBarText.txtFrom = ResourceStrings.LookupString(59648)
                         prgBarText.txtTo = ResourceStrings.LookupString(59648)
                         fortschritt.Start(prgBarText)
-                        Dim sql As String = File.ReadAllText(meinPfad & ResourceStrings.LookupString(271639) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(413996), System.Text.Encoding.UTF8)
+                        Dim sql As String = File.ReadAllText(meinPfad & ResourceStrings.LookupString(271639) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(413996), System.Text.Encoding.UTF8)
                         sql = sql.Replace(ResourceStrings.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
                         sql = sql.Replace(ResourceStrings.LookupString(414587), ResourceStrings.LookupString(29612))
                         Try
@@ -292,7 +292,7 @@ Partial Public Class frmSqlServerAuswahl
                             clsJvErr.jvErr(exSkript, False, "", "", True, ResourceStrings.LookupString(29313))
                         End Try
 
-                        sql = File.ReadAllText(meinPfad & ResourceStrings.LookupString(271639) & CStr(AppContext.AppInfo.Info.Version.Major) & ResourceStrings.LookupString(413954), System.Text.Encoding.UTF8)
+                        sql = File.ReadAllText(meinPfad & ResourceStrings.LookupString(271639) & CStr(My.Application.Info.Version.Major) & ResourceStrings.LookupString(413954), System.Text.Encoding.UTF8)
                         sql = sql.Replace(ResourceStrings.LookupString(419050), SQLWerte.exCfgSqlInstDataPath)
                         sql = sql.Replace(ResourceStrings.LookupString(414587), ResourceStrings.LookupString(29612))
                         Try

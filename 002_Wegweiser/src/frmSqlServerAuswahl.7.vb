@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmSqlServerAuswahl
     Inherits Form
@@ -7,27 +7,27 @@ Partial Public Class frmSqlServerAuswahl
         Try
             Dim rc As Boolean
 
-            Dim oldPath As String = AppContext2.InstallPath
+            Dim oldPath As String = DatabaseUpdater.InstallPath
 
-            Dim newPath As String = InputBox(StringResources.LookupString(416355), StringResources.LookupString(416710), AmsPathTextBox.Text)
+            Dim newPath As String = InputBox(ResourceStrings.LookupString(416355), ResourceStrings.LookupString(416710), AmsPathTextBox.Text)
             ' InputBox returns an empty string when cancelled, so the exit below also covers
             ' cancel.
-            AppContext2.InstallPath = newPath
+            DatabaseUpdater.InstallPath = newPath
 
-            If AppContext2.InstallPath = "" Then Exit Sub
+            If DatabaseUpdater.InstallPath = "" Then Exit Sub
 
             rc = True
 
             ' The checks run in sequence and each one runs only while rc is still True, so only
             ' the first failing check shows a message.
-            If Not AppContext2.InstallPath.StartsWith(StringResources.LookupString(23079)) Then
-                MsgBox(StringResources.LookupString(416549))
+            If Not DatabaseUpdater.InstallPath.StartsWith(ResourceStrings.LookupString(23079)) Then
+                MsgBox(ResourceStrings.LookupString(416549))
                 rc = False
             End If
 
             If rc Then
-                If Not IO.Directory.Exists(AppContext2.InstallPath) Then
-                    MsgBox(StringResources.LookupString(416595))
+                If Not IO.Directory.Exists(DatabaseUpdater.InstallPath) Then
+                    MsgBox(ResourceStrings.LookupString(416595))
                     rc = False
                 End If
             End If
@@ -35,59 +35,59 @@ Partial Public Class frmSqlServerAuswahl
             If rc Then
                 ' The resource text is appended straight to the path, so no separator is added
                 ' here.
-                If Not IO.Directory.Exists(AppContext2.InstallPath & StringResources.LookupString(415906)) Then
-                    MsgBox(StringResources.LookupString(415877) & AppContext2.InstallPath & StringResources.LookupString(415880))
+                If Not IO.Directory.Exists(DatabaseUpdater.InstallPath & ResourceStrings.LookupString(415906)) Then
+                    MsgBox(ResourceStrings.LookupString(415877) & DatabaseUpdater.InstallPath & ResourceStrings.LookupString(415880))
                     rc = False
                 End If
             End If
 
             If rc Then
 
-                If AppContext2.IsInstallPathValid() Then
+                If DatabaseUpdater.IsInstallPathValid() Then
 
                     ' The INI file must be writable before the path is stored in it.
                     Dim iniPath As String = clsLicense.getIniPath(True)
                     If clsLicense.chkIniCanWrite(iniPath.ToString) = False Then
-                        MsgBox(StringResources.LookupString(423947) & iniPath & StringResources.LookupString(24430))
+                        MsgBox(ResourceStrings.LookupString(423947) & iniPath & ResourceStrings.LookupString(24430))
                     Else
                         'wieder eintragen
-                        clsLicense.setIniVal(StringResources.LookupString(22150), StringResources.LookupString(424587), AppContext2.InstallPath, StringResources.LookupString(22152))
+                        clsLicense.setIniVal(ResourceStrings.LookupString(22150), ResourceStrings.LookupString(424587), DatabaseUpdater.InstallPath, ResourceStrings.LookupString(22152))
                         ' The value is read back from the INI after writing, so InstallPath and
                         ' the text box hold what was actually stored.
-                        AppContext2.InstallPath = clsLicense.getIniVal(StringResources.LookupString(22150), StringResources.LookupString(424587), StringResources.LookupString(22152))
+                        DatabaseUpdater.InstallPath = clsLicense.getIniVal(ResourceStrings.LookupString(22150), ResourceStrings.LookupString(424587), ResourceStrings.LookupString(22152))
 
-                        AmsPathTextBox.Text = AppContext2.InstallPath
+                        AmsPathTextBox.Text = DatabaseUpdater.InstallPath
 
-                        If AmsPathTextBox.Text <> "" Then MsgBox(StringResources.LookupString(415817) & AppContext2.InstallPath, MsgBoxStyle.Information, StringResources.LookupString(416197))
+                        If AmsPathTextBox.Text <> "" Then MsgBox(ResourceStrings.LookupString(415817) & DatabaseUpdater.InstallPath, MsgBoxStyle.Information, ResourceStrings.LookupString(416197))
                     End If
 
                 Else
                     ' A path rejected by IsInstallPathValid leaves InstallPath empty.
-                    AppContext2.InstallPath = ""
+                    DatabaseUpdater.InstallPath = ""
                     rc = False
                 End If
             End If
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             ' After any exception the text box shows a fixed resource text instead of a path.
-            AmsPathTextBox.Text = StringResources.LookupString(416035)
+            AmsPathTextBox.Text = ResourceStrings.LookupString(416035)
         End Try
     End Sub
 
     Private Sub ResetStoredPath(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetPathButton.Click
 
 
-        Dim saved As Boolean = clsLicense.setIniVal(StringResources.LookupString(22150), StringResources.LookupString(424587), "", StringResources.LookupString(22152))
+        Dim saved As Boolean = clsLicense.setIniVal(ResourceStrings.LookupString(22150), ResourceStrings.LookupString(424587), "", ResourceStrings.LookupString(22152))
 
         ' The value is read back instead of assumed empty, so the text box shows whatever the INI
         ' holds.
-        AppContext2.InstallPath = clsLicense.getIniVal(StringResources.LookupString(22150), StringResources.LookupString(424587), StringResources.LookupString(22152))
-        If AppContext2.InstallPath = "" Then
+        DatabaseUpdater.InstallPath = clsLicense.getIniVal(ResourceStrings.LookupString(22150), ResourceStrings.LookupString(424587), ResourceStrings.LookupString(22152))
+        If DatabaseUpdater.InstallPath = "" Then
             AmsPathTextBox.Text = ""
             Exit Sub
         End If
-        AmsPathTextBox.Text = AppContext2.InstallPath
+        AmsPathTextBox.Text = DatabaseUpdater.InstallPath
 
     End Sub
 
@@ -95,15 +95,15 @@ Partial Public Class frmSqlServerAuswahl
         Try
             Dim rc As Boolean
 
-            rc = AppState.AppSettings.appCheckServer
+            rc = My.Settings.appCheckServer
 
             If rc Then
                 ' Serial entry is offered only when appCheckServer is set and this machine passes
                 ' locMacIsWwServer.
-                rc = AppGlobals2.SQLWerte.locMacIsWwServer
+                rc = lorreVel.SQLWerte.locMacIsWwServer
 
                 If rc Then
-                    Dim serial As String = InputBox(StringResources.LookupString(416021), StringResources.LookupString(416122))
+                    Dim serial As String = InputBox(ResourceStrings.LookupString(416021), ResourceStrings.LookupString(416122))
                     Dim errorText As String = ""
                     Dim licKey As String = clsLicense.getLicKey
 
@@ -116,20 +116,20 @@ Partial Public Class frmSqlServerAuswahl
                     licKey = clsLicense.DeCode(licKey)
 
                     ' The serial must be numeric and exactly 8 characters long.
-                    If Not IsNumeric(serial) Or Not Len(serial) = 8 Then errorText = StringResources.LookupString(416092)
+                    If Not IsNumeric(serial) Or Not Len(serial) = 8 Then errorText = ResourceStrings.LookupString(416092)
 
                     If errorText = "" Then
                         ' The serial is compared with the first 8 characters of the decoded key.
                         ' If the decoded key is shorter than 8 characters, Substring throws and
                         ' the Catch below reports it.
-                        If Not licKey.Substring(0, 8) = serial Then errorText = StringResources.LookupString(417466)
+                        If Not licKey.Substring(0, 8) = serial Then errorText = ResourceStrings.LookupString(417466)
                     End If
 
                     If errorText = "" Then
-                        AppContext2.SetXmlSetting(StringResources.LookupString(27486), StringResources.LookupString(135467), True)
-                        MsgBox(StringResources.LookupString(417423))
+                        DatabaseUpdater.SetXmlSetting(ResourceStrings.LookupString(27486), ResourceStrings.LookupString(135467), True)
+                        MsgBox(ResourceStrings.LookupString(417423))
                     Else
-                        MsgBox(errorText, , StringResources.LookupString(15202))
+                        MsgBox(errorText, , ResourceStrings.LookupString(15202))
                         ' A rejected serial exits before LoadServerSettings.
                         Exit Sub
                     End If
@@ -140,10 +140,10 @@ Partial Public Class frmSqlServerAuswahl
 
                 ' When appCheckServer is off, Ok stores a different setting key than the serial
                 ' path does.
-                Select Case MsgBox(StringResources.LookupString(417507), MsgBoxStyle.OkCancel, StringResources.LookupString(417477))
+                Select Case MsgBox(ResourceStrings.LookupString(417507), MsgBoxStyle.OkCancel, ResourceStrings.LookupString(417477))
                     Case MsgBoxResult.Ok
-                        AppContext2.SetXmlSetting(StringResources.LookupString(27486), StringResources.LookupString(9852), True)
-                        MsgBox(StringResources.LookupString(417316))
+                        DatabaseUpdater.SetXmlSetting(ResourceStrings.LookupString(27486), ResourceStrings.LookupString(9852), True)
+                        MsgBox(ResourceStrings.LookupString(417316))
                 End Select
 
             End If
@@ -152,12 +152,12 @@ Partial Public Class frmSqlServerAuswahl
 
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Private Sub ShowSupportMail(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SupportMailButton.Click
-        MsgBox(StringResources.LookupString(417304) & AppState.AppSettings.globSupportMailAdresse & StringResources.LookupString(417778), MsgBoxStyle.Information, StringResources.LookupString(29299))
+        MsgBox(ResourceStrings.LookupString(417304) & My.Settings.globSupportMailAdresse & ResourceStrings.LookupString(417778), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
     End Sub
 
     Private Sub ShowHelpPanel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowHelpButton.Click
@@ -173,7 +173,7 @@ Partial Public Class frmSqlServerAuswahl
             TestConnection(True)
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -184,13 +184,13 @@ Partial Public Class frmSqlServerAuswahl
 
     Private Sub SelectSqlServer(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoSqlCodeButton.Click
         Dim erg As Boolean
-        Dim selectForm As SelectionForm = New SelectionForm
+        Dim selectForm As frmAuswahl = New frmAuswahl
 
         Dim sqlCode As String = ""
         Dim proceed As Boolean = True
 
-        Dim fdbData As DBDaten = New DBDaten(ConnectionSettings.FDB)
-        Dim secondaryData As DBDaten = New DBDaten(ConnectionSettings.SecondaryConnection)
+        Dim fdbData As DBDaten = New DBDaten(AppGlobals.FDB)
+        Dim secondaryData As DBDaten = New DBDaten(AppGlobals.SecondaryConnection)
 
 
         Try
@@ -199,7 +199,7 @@ Partial Public Class frmSqlServerAuswahl
             ' code text.
             sqlCode = ParseConnectionText(SqlCodeTextBox.Text)
 
-            If sqlCode = StringResources.LookupString(135467) Then proceed = False
+            If sqlCode = ResourceStrings.LookupString(135467) Then proceed = False
 
             If proceed Then
 
@@ -207,17 +207,17 @@ Partial Public Class frmSqlServerAuswahl
 
                 selectForm.strHelp = Name
 
-                selectForm.Text = StringResources.LookupString(230687)
-                selectForm.lblAuswahl.Text = StringResources.LookupString(230773)
+                selectForm.Text = ResourceStrings.LookupString(230687)
+                selectForm.lblAuswahl.Text = ResourceStrings.LookupString(230773)
                 selectForm.btn1.Visible = False
                 selectForm.btn2.Visible = True
                 selectForm.btn3.Visible = True
-                selectForm.btn2.Text = StringResources.LookupString(232073)
-                selectForm.btn3.Text = StringResources.LookupString(546)
-                selectForm.strTool2 = StringResources.LookupString(232185)
-                selectForm.strTool3 = StringResources.LookupString(231960)
-                selectForm.btn2.Image = My.Resources.vug.GetThumbnailImage(AppContext2.ThumbnailSize, AppContext2.ThumbnailSize, ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
-                selectForm.btn3.Image = My.Resources.vtt.GetThumbnailImage(AppContext2.ThumbnailSize, AppContext2.ThumbnailSize, ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
+                selectForm.btn2.Text = ResourceStrings.LookupString(232073)
+                selectForm.btn3.Text = ResourceStrings.LookupString(546)
+                selectForm.strTool2 = ResourceStrings.LookupString(232185)
+                selectForm.strTool3 = ResourceStrings.LookupString(231960)
+                selectForm.btn2.Image = My.Resources.vug.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
+                selectForm.btn3.Image = My.Resources.vtt.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
                 selectForm.ShowDialog()
 
                 ' Choice 1 runs the code and choice 2 cancels. Any other value, such as a dialog
@@ -235,33 +235,33 @@ Partial Public Class frmSqlServerAuswahl
                             Case 2
                                 erg = secondaryData.pfcSqlCmd(sqlCode, False)
                             Case 3
-                                If AppContext2.AlreadyResolved Then
-                                    erg = ConnectionSettings.CurrentData.pfcSqlCmd(sqlCode, False)
+                                If DatabaseUpdater.AlreadyResolved Then
+                                    erg = AppGlobals.CurrentData.pfcSqlCmd(sqlCode, False)
                                 Else
-                                    MsgBox(StringResources.LookupString(232053))
+                                    MsgBox(ResourceStrings.LookupString(232053))
                                     erg = False
                                 End If
 
                         End Select
 
                         If erg Then
-                            MsgBox(StringResources.LookupString(232375))
+                            MsgBox(ResourceStrings.LookupString(232375))
                             ' The button is disabled after success and after failure alike, so the
                             ' code must be entered again to rerun it.
                             DoSqlCodeButton.Enabled = False
                         Else
-                            MsgBox(StringResources.LookupString(232338), vbInformation, StringResources.LookupString(232417))
+                            MsgBox(ResourceStrings.LookupString(232338), vbInformation, ResourceStrings.LookupString(232417))
                             DoSqlCodeButton.Enabled = False
                         End If
                     Case 2
-                        MsgBox(StringResources.LookupString(462))
+                        MsgBox(ResourceStrings.LookupString(462))
 
                         Exit Sub
                 End Select
             End If
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
             ' Finally runs on the cancel exit too, so the form state is always reset after this
             ' dialog.
@@ -285,19 +285,19 @@ Partial Public Class frmSqlServerAuswahl
 
         ' Resource 9852 marks an accepted result and 135467 marks a rejected one. Callers compare
         ' against these values.
-        Dim result As String = StringResources.LookupString(9852)
+        Dim result As String = ResourceStrings.LookupString(9852)
 
-        Dim prefix As String = StringResources.LookupString(232414)
-        Dim marker As String = StringResources.LookupString(232244)
+        Dim prefix As String = ResourceStrings.LookupString(232414)
+        Dim marker As String = ResourceStrings.LookupString(232244)
         Dim unused As String = ""
         Dim reason As String = ""
         Dim minLength As Integer = 25
 
         ' Indexes run 0 to 3. Index 0 is unused to match the 1-to-3 loop and the level numbers.
         Dim cLizenzen(3) As String
-        cLizenzen(1) = StringResources.LookupString(232231)
-        cLizenzen(2) = StringResources.LookupString(232226)
-        cLizenzen(3) = StringResources.LookupString(232234)
+        cLizenzen(1) = ResourceStrings.LookupString(232231)
+        cLizenzen(2) = ResourceStrings.LookupString(232226)
+        cLizenzen(3) = ResourceStrings.LookupString(232234)
 
         ' This runs on every TextChanged, so the state from earlier text is reset first.
         Label15.Text = _savedCaption
@@ -316,8 +316,8 @@ Partial Public Class frmSqlServerAuswahl
             ' its reason text.
             If Not codeText.StartsWith(prefix) Then
 
-                reason = StringResources.LookupString(232208)
-                result = StringResources.LookupString(135467)
+                reason = ResourceStrings.LookupString(232208)
+                result = ResourceStrings.LookupString(135467)
 
             Else
 
@@ -345,11 +345,11 @@ Partial Public Class frmSqlServerAuswahl
             DbScopeRadioButton.Visible = True
             Select Case _defaultLevel
                 Case 1
-                    DbScopeRadioButton.Text = StringResources.LookupString(229837)
+                    DbScopeRadioButton.Text = ResourceStrings.LookupString(229837)
                 Case 2
-                    DbScopeRadioButton.Text = StringResources.LookupString(232296)
+                    DbScopeRadioButton.Text = ResourceStrings.LookupString(232296)
                 Case 3
-                    DbScopeRadioButton.Text = StringResources.LookupString(232281)
+                    DbScopeRadioButton.Text = ResourceStrings.LookupString(232281)
             End Select
 
             ' Trimming happens after the markers are removed, so the 25-character minimum counts
@@ -357,22 +357,22 @@ Partial Public Class frmSqlServerAuswahl
             codeText = codeText.Trim
 
             If codeText.Length < minLength Then
-                reason = StringResources.LookupString(232265)
-                result = StringResources.LookupString(135467)
+                reason = ResourceStrings.LookupString(232265)
+                result = ResourceStrings.LookupString(135467)
             End If
 
-            If result = StringResources.LookupString(9852) Then
+            If result = ResourceStrings.LookupString(9852) Then
                 result = codeText
                 DoSqlCodeButton.Enabled = True
             Else
                 ' Because TextChanged calls this method, each edit that gives rejected text shows
                 ' this box.
-                MsgBox(reason & StringResources.LookupString(231554))
+                MsgBox(reason & ResourceStrings.LookupString(231554))
                 DoSqlCodeButton.Enabled = False
             End If
 
         Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return result
@@ -383,7 +383,7 @@ Partial Public Class frmSqlServerAuswahl
         If SqlCodeTextBox.Text <> "" Then
             result = ParseConnectionText(SqlCodeTextBox.Text)
 
-            If result <> StringResources.LookupString(135467) Then
+            If result <> ResourceStrings.LookupString(135467) Then
                 SqlCode2TextBox.Text = result
             Else
                 SqlCode2TextBox.Text = ""
@@ -399,7 +399,7 @@ Partial Public Class frmSqlServerAuswahl
     Private Sub ToggleInstanceBox(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SilentRadioButton.VisibleChanged
         If SilentRadioButton.Visible Then
             SqlCode2TextBox.Visible = False
-            Label15.Text = StringResources.LookupString(231657)
+            Label15.Text = ResourceStrings.LookupString(231657)
         Else
             SqlCode2TextBox.Visible = True
             Label15.Text = _savedCaption
@@ -410,29 +410,29 @@ Partial Public Class frmSqlServerAuswahl
         Dim connected As Boolean = False
 
         Try
-            If Not ConnectionSettings.DataConnection.IstVerbunden Then
-                If Not ConnectionSettings.DataConnection.Verbinden(StringResources.LookupString(21508), "", False, True, True) Then Exit Sub
+            If Not AppGlobals.DataConnection.IstVerbunden Then
+                If Not AppGlobals.DataConnection.Verbinden(ResourceStrings.LookupString(21508), "", False, True, True) Then Exit Sub
             End If
 
             Dim db As DBDaten = New DBDaten(connection)
 
-            db.HoleDaten(StringResources.LookupString(419621), True, False)
+            db.HoleDaten(ResourceStrings.LookupString(419621), True, False)
 
             ' Only the first row is read. With no rows the lookup throws, and the outer Catch ends
             ' the method without a message.
-            Dim dbPath As String = db.Tabelle.Rows(0).Item(StringResources.LookupString(419610)).ToString
+            Dim dbPath As String = db.Tabelle.Rows(0).Item(ResourceStrings.LookupString(419610)).ToString
 
             Dim parts(), folder As String
-            parts = Split(dbPath, StringResources.LookupString(22235))
+            parts = Split(dbPath, ResourceStrings.LookupString(22235))
 
             folder = parts(0)
             ' This rebuilds the path without its last two segments. For example, with five parts A
             ' to E the loop covers indexes 1 to 2, giving A, B and C joined by the separator. With
             ' fewer than three parts only parts(0) remains.
             For i2 As Integer = 1 To parts.Length - 3
-                folder = folder & StringResources.LookupString(22235) & parts(i2)
+                folder = folder & ResourceStrings.LookupString(22235) & parts(i2)
             Next
-            folder = folder & StringResources.LookupString(417762)
+            folder = folder & ResourceStrings.LookupString(417762)
 
             Try
                 Dim di As New IO.DirectoryInfo(folder)
@@ -448,13 +448,13 @@ Partial Public Class frmSqlServerAuswahl
                         IO.File.Delete(fi.FullName)
 
                     Catch ex As Exception
-                        MsgBox(StringResources.LookupString(417770) & folder & StringResources.LookupString(295962), vbInformation, StringResources.LookupString(416821))
+                        MsgBox(ResourceStrings.LookupString(417770) & folder & ResourceStrings.LookupString(295962), vbInformation, ResourceStrings.LookupString(416821))
                     End Try
                 Next
 
             Catch ex As Exception
                 ' This is reached when the folder is missing or cannot be listed.
-                MsgBox(StringResources.LookupString(416815))
+                MsgBox(ResourceStrings.LookupString(416815))
             End Try
 
 
@@ -462,7 +462,7 @@ Partial Public Class frmSqlServerAuswahl
 
         Finally
 
-            If connected Then ConnectionSettings.DataConnection.Trennen()
+            If connected Then AppGlobals.DataConnection.Trennen()
 
         End Try
 

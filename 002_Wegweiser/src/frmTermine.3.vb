@@ -1,8 +1,8 @@
 Imports C1.Win.C1List
 Imports C1.Win.C1FlexGrid
 Imports C1.Win.C1Input
-Imports AppGlobals2.clsJVData
-Imports AppGlobals2.clsJvErr
+Imports lorreVel.clsJVData
+Imports lorreVel.clsJvErr
 Partial Public Class frmTermine
     Inherits Form
 

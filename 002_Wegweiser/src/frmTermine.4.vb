@@ -40,7 +40,7 @@ Partial Public Class frmTermine
                 Me.EntriesGrid.Rows.Add(zeile)
             Next
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         ' Also reached after a caught exception, so the wait cursor does not stay on.
         Me.Cursor = Cursors.Default
@@ -95,7 +95,7 @@ Partial Public Class frmTermine
                 Me.EntriesGrid.Rows.Add(zeile)
             Next
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         Me.Cursor = Cursors.Default
     End Sub
@@ -183,7 +183,7 @@ Partial Public Class frmTermine
             bericht.SchreibeBericht(ds, ResourceStrings.LookupString(484794), parameter, True, True, False, "", "", False, Nothing, "", ResourceStrings.LookupString(29313), False)
 
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -206,7 +206,7 @@ Partial Public Class frmTermine
 
         ExportButton.ForeColor = _headerColor
         ExportButton.FlatStyle = Windows.Forms.FlatStyle.Flat
-        ExportButton.FlatAppearance.BorderColor = AppGlobals2.modShared.lbrCol
+        ExportButton.FlatAppearance.BorderColor = lorreVel.modShared.lbrCol
         ' EditButton and NewButton page backward and forward by the active unit, so their tooltips
         ' change with it.
         ToolTipHelp.SetToolTip(EditButton, ResourceStrings.LookupString(484782))
@@ -230,7 +230,7 @@ Partial Public Class frmTermine
 
         HelpButton.ForeColor = _headerColor
         HelpButton.FlatStyle = Windows.Forms.FlatStyle.Flat
-        HelpButton.FlatAppearance.BorderColor = AppGlobals2.modShared.lbrCol
+        HelpButton.FlatAppearance.BorderColor = lorreVel.modShared.lbrCol
         ToolTipHelp.SetToolTip(EditButton, ResourceStrings.LookupString(484738))
         ToolTipHelp.SetToolTip(NewButton, ResourceStrings.LookupString(484863))
 
@@ -272,7 +272,7 @@ Partial Public Class frmTermine
 
         CloseButton.ForeColor = _headerColor
         CloseButton.FlatStyle = Windows.Forms.FlatStyle.Flat
-        CloseButton.FlatAppearance.BorderColor = AppGlobals2.modShared.lbrCol
+        CloseButton.FlatAppearance.BorderColor = lorreVel.modShared.lbrCol
         ToolTipHelp.SetToolTip(EditButton, ResourceStrings.LookupString(484725))
         ToolTipHelp.SetToolTip(NewButton, ResourceStrings.LookupString(484707))
 
@@ -306,7 +306,7 @@ Partial Public Class frmTermine
 
         FilterButton.ForeColor = _headerColor
         FilterButton.FlatStyle = Windows.Forms.FlatStyle.Flat
-        FilterButton.FlatAppearance.BorderColor = AppGlobals2.modShared.lbrCol
+        FilterButton.FlatAppearance.BorderColor = lorreVel.modShared.lbrCol
         ToolTipHelp.SetToolTip(EditButton, ResourceStrings.LookupString(484690))
         ToolTipHelp.SetToolTip(NewButton, ResourceStrings.LookupString(484673))
 
@@ -338,7 +338,7 @@ Partial Public Class frmTermine
 
         PrintButton.ForeColor = _headerColor
         PrintButton.FlatStyle = Windows.Forms.FlatStyle.Flat
-        PrintButton.FlatAppearance.BorderColor = AppGlobals2.modShared.lbrCol
+        PrintButton.FlatAppearance.BorderColor = lorreVel.modShared.lbrCol
         ToolTipHelp.SetToolTip(EditButton, ResourceStrings.LookupString(486079))
         ToolTipHelp.SetToolTip(NewButton, ResourceStrings.LookupString(486035))
         ' Parsed with a culture taken from resources, so the result does not follow the user's
@@ -544,7 +544,7 @@ Partial Public Class frmTermine
             Me.EntriesGrid.Columns(ResourceStrings.LookupString(50757)).Width = Me.EntriesGrid.Width - gsw - 3
 
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -619,17 +619,17 @@ Partial Public Class frmTermine
                 Exit Sub
             End If
 
-            AppContext.MainContext.frmMain.SaveDialog.DefaultExt = ResourceStrings.LookupString(50907)
-            AppContext.MainContext.frmMain.SaveDialog.AddExtension = True
-            AppContext.MainContext.frmMain.SaveDialog.DefaultExt = ResourceStrings.LookupString(50887)
-            AppContext.MainContext.frmMain.SaveDialog.FileName = Date.Today.ToShortDateString & ResourceStrings.LookupString(484660)
-            AppContext.MainContext.frmMain.SaveDialog.Filter = ResourceStrings.LookupString(50882)
-            AppContext.MainContext.frmMain.SaveDialog.Title = ResourceStrings.LookupString(484667)
-            AppContext.MainContext.frmMain.SaveDialog.InitialDirectory = DatabaseUpdater.BackupFolderPath
+            My.Forms.frmMain.SaveDialog.DefaultExt = ResourceStrings.LookupString(50907)
+            My.Forms.frmMain.SaveDialog.AddExtension = True
+            My.Forms.frmMain.SaveDialog.DefaultExt = ResourceStrings.LookupString(50887)
+            My.Forms.frmMain.SaveDialog.FileName = Date.Today.ToShortDateString & ResourceStrings.LookupString(484660)
+            My.Forms.frmMain.SaveDialog.Filter = ResourceStrings.LookupString(50882)
+            My.Forms.frmMain.SaveDialog.Title = ResourceStrings.LookupString(484667)
+            My.Forms.frmMain.SaveDialog.InitialDirectory = DatabaseUpdater.BackupFolderPath
 
-            If AppContext.MainContext.frmMain.SaveDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            If My.Forms.frmMain.SaveDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
 
-                datei = AppContext.MainContext.frmMain.SaveDialog.FileName
+                datei = My.Forms.frmMain.SaveDialog.FileName
                 ' An existing file is deleted first so its old content does not precede the
                 ' appended lines.
                 If AppGlobals.FileExists(datei) Then
@@ -712,7 +712,7 @@ Partial Public Class frmTermine
             End If
 
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub

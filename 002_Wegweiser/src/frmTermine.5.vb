@@ -19,7 +19,7 @@ Partial Public Class frmTermine
         ResetButtonStyles()
         RefreshButton.ForeColor = _headerColor
         RefreshButton.FlatStyle = FlatStyle.Flat
-        RefreshButton.FlatAppearance.BorderColor = AppGlobals2.modShared.lbrCol
+        RefreshButton.FlatAppearance.BorderColor = lorreVel.modShared.lbrCol
         ToolTipHelp.SetToolTip(EditButton, ResourceStrings.LookupString(486027))
         ToolTipHelp.SetToolTip(NewButton, ResourceStrings.LookupString(486119))
         ' The start date snaps to the first day of its quarter only when _isDirty is set;
@@ -249,7 +249,7 @@ Partial Public Class frmTermine
                         Dim ID As Integer
 
                         ID = CType(.Cells(ResourceStrings.LookupString(227)).Value.ToString, Integer) ' ID von GBU
-                        Dim dbAdapt As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim dbAdapt As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
                         dbAdapt.HoleDaten(ResourceStrings.LookupString(322097) & ID, True, False)
                         ' Rows(0) requires a record for this ID, and an empty result throws into
                         ' the handler. A stored 0 opens the classic start form; any other number
@@ -265,7 +265,7 @@ Partial Public Class frmTermine
                         Dim ID As Integer
 
                         ID = CType(.Cells(ResourceStrings.LookupString(227)).Value.ToString, Integer) ' ID von GBU
-                        Dim dbAdapt As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim dbAdapt As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
                         dbAdapt.HoleDaten(ResourceStrings.LookupString(322097) & ID, True, False)
                         objF = New frmSgpClsStart()
                         CType(objF, frmSgpClsStart).ObjID = ID
@@ -274,7 +274,7 @@ Partial Public Class frmTermine
                     Case TerminArt.Dokumente
                         Dim ID As Integer
                         ID = CType(.Cells(ResourceStrings.LookupString(227)).Value.ToString, Integer)
-                        Dim dtDok As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim dtDok As New lorreVel.DBDaten(AppGlobals.FDB)
                         dtDok.HoleDaten(ResourceStrings.LookupString(486108) & ID, True, False)
                         objF = New frmDokumente()
                         CType(objF, frmDokumente).ObjID = ID.ToString
@@ -308,7 +308,7 @@ Partial Public Class frmTermine
                 End If
             End With
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -407,7 +407,7 @@ Partial Public Class frmTermine
 
             ' Holding Ctrl skips the ResetFilterState call, so this category is added to the rows
             ' already listed.
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(483720))
                 ' Only in this mode is week view forced and day view locked. _filterActive is
                 ' cleared only inside this block, so it stays True after this handler when Ctrl is
@@ -443,7 +443,7 @@ Partial Public Class frmTermine
             _filterActive = True
 
             If DocumentationCheckBox.Checked = True Then
-                If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+                If Not My.Computer.Keyboard.CtrlKeyDown Then
                     ResetFilterState(ResourceStrings.LookupString(483874))
                 End If
                 ' Week view is forced and day view locked even when Ctrl is held. Unchecking
@@ -460,7 +460,7 @@ Partial Public Class frmTermine
             SortGrid()
             UpdateSummary()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -471,7 +471,7 @@ Partial Public Class frmTermine
 
         If RepeatCheck.Checked = True Then
 
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(483384))
             End If
             _filterActive = False
@@ -503,7 +503,7 @@ Partial Public Class frmTermine
         '-------------------------------------------------------------------------------------------
         _filterActive = True
         If UnverifiedProofCheckBox.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(484128))
             End If
             ' Unlike RepeatCheck, rows are loaded whether or not day view was already on.
@@ -527,7 +527,7 @@ Partial Public Class frmTermine
         '-------------------------------------------------------------------------------------------
         _filterActive = True
         If DoneCheck.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(483748))
             End If
             AddTrainingAppointments(StartDate.Datum.Value.Date, EndDate.Datum.Value.Date)
@@ -546,7 +546,7 @@ Partial Public Class frmTermine
         '-------------------------------------------------------------------------------------------
         _filterActive = True
         If InstructionCheckBox.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(485947))
             End If
             AddInstructionAppointments(StartDate.Datum.Value.Date, EndDate.Datum.Value.Date)
@@ -563,7 +563,7 @@ Partial Public Class frmTermine
         '-------------------------------------------------------------------------------------------
         _filterActive = True
         If PrivateCheck.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(483408))
             End If
             ' PrivateCheck loads site appointments with True, and ReminderCheck calls the same
@@ -583,7 +583,7 @@ Partial Public Class frmTermine
         ApplyColumnLayout()
         _filterActive = True
         If WorkMedicalCheckBox.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(255903))
             End If
             _filterActive = False
@@ -614,7 +614,7 @@ Partial Public Class frmTermine
         ApplyColumnLayout()
         _filterActive = True
         If AptitudeCheckBox.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(484264))
             End If
             ' Day view is forced unless UrgentCheck is on, and rows are loaded in every case.
@@ -636,7 +636,7 @@ Partial Public Class frmTermine
         '-------------------------------------------------------------------------------------------
         _filterActive = True
         If ReminderCheck.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(483490))
             End If
             AddSiteAppointments(StartDate.Datum.Value.Date, EndDate.Datum.Value.Date, False)
@@ -654,7 +654,7 @@ Partial Public Class frmTermine
         '-------------------------------------------------------------------------------------------
         _filterActive = True
         If Classic20CheckBox.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(485929))
             End If
             ' Classic20CheckBox and AllDayCheck call the same loader but remove different
@@ -674,7 +674,7 @@ Partial Public Class frmTermine
         '-------------------------------------------------------------------------------------------
         _filterActive = True
         If AllDayCheck.Checked = True Then
-            If Not AppContext.Computer.Keyboard.CtrlKeyDown Then
+            If Not My.Computer.Keyboard.CtrlKeyDown Then
                 ResetFilterState(ResourceStrings.LookupString(483468))
             End If
             AddSigeClassicAppointments(StartDate.Datum.Value.Date, EndDate.Datum.Value.Date)

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmTermineHeuteKonfig
     Inherits System.Windows.Forms.Form
@@ -63,11 +63,11 @@ Partial Public Class frmTermineHeuteKonfig
                 .CancelButton = OkCancelButtons.CloseButton
                 If Not DatabaseUpdater.NoCentering(Me, "") Then .CenterToScreen()
                 'Prüfung, ob AM oder PSA
-                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then NotifyGroup.Text = ResourceStrings.LookupString(157977) Else NotifyGroup.Text = ResourceStrings.LookupString(256210) : AbmRadioFirst.Visible = False : AbmRadioSecond.Visible = False : SettingsHolder.AppSettings.TagesAbmEnde = False : NotifyEnabledBox.Checked = SettingsHolder.AppSettings.TagesAbmAnfang
+                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then NotifyGroup.Text = ResourceStrings.LookupString(157977) Else NotifyGroup.Text = ResourceStrings.LookupString(256210) : AbmRadioFirst.Visible = False : AbmRadioSecond.Visible = False : My.Settings.TagesAbmEnde = False : NotifyEnabledBox.Checked = My.Settings.TagesAbmAnfang
                 ' The same single-line Else rule applies. Outside PSA case mode TagesPSAEnde is
                 ' forced to False in the settings and the PSA radios are hidden. ApplyTodayOptions
                 ' then passes Nothing for those radios.
-                If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then ArchiveGroup.Text = ResourceStrings.LookupString(256059) Else ArchiveGroup.Text = ResourceStrings.LookupString(256044) : PsaRadioFirst.Visible = False : PsaRadioSecond.Visible = False : SettingsHolder.AppSettings.TagesPSAEnde = False : ArchiveEnabledBox.Checked = SettingsHolder.AppSettings.TagesPSAAnfang
+                If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then ArchiveGroup.Text = ResourceStrings.LookupString(256059) Else ArchiveGroup.Text = ResourceStrings.LookupString(256044) : PsaRadioFirst.Visible = False : PsaRadioSecond.Visible = False : My.Settings.TagesPSAEnde = False : ArchiveEnabledBox.Checked = My.Settings.TagesPSAAnfang
                 'Combos füllen
                 FillDayComboBoxes()
                 'Berechtigungen prüfen
@@ -111,7 +111,7 @@ Partial Public Class frmTermineHeuteKonfig
                 End If
                 ' The form grows by 80 pixels to make room for DisplayGroup. The rights check for
                 ' that group runs only when it is shown.
-                If SettingsHolder.AppSettings.showSiGeAl Then
+                If My.Settings.showSiGeAl Then
                     .Height = .Height + 80
                     DisplayGroup.Visible = True
                     _initStep = AppGlobals.GetAccessRight(ResourceStrings.LookupString(78760))
@@ -124,7 +124,7 @@ Partial Public Class frmTermineHeuteKonfig
                 End If
                 ' ReminderGroup's visibility follows showSiGeCl, but its rights check above runs
                 ' either way, so a hidden group may still be disabled.
-                If SettingsHolder.AppSettings.showSiGeCl Then ReminderGroup.Visible = True Else ReminderGroup.Visible = False
+                If My.Settings.showSiGeCl Then ReminderGroup.Visible = True Else ReminderGroup.Visible = False
                 _initStep = AppGlobals.GetAccessRight(ResourceStrings.LookupString(32602))
                 If _initStep < 1 Then
                     NotifyGroup.Text = NotifyGroup.Text & ResourceStrings.LookupString(256013)
@@ -183,12 +183,12 @@ Partial Public Class frmTermineHeuteKonfig
         Try
             ' When Tagesanzeige is off, the preview radios keep their current state. Only the
             ' printer radios and the two option groups change.
-            If SettingsHolder.AppSettings.Tagesanzeige Then
+            If My.Settings.Tagesanzeige Then
                 PrinterOtherRadio.Checked = True
                 PrinterDefaultRadio.Checked = False
                 OptionsGroupC.Enabled = True
                 OptionsGroupB.Enabled = True
-                If SettingsHolder.AppSettings.Tagesvoraus Then PreviewOffRadio.Checked = True Else PreviewOnRadio.Checked = True
+                If My.Settings.Tagesvoraus Then PreviewOffRadio.Checked = True Else PreviewOnRadio.Checked = True
             Else
                 PrinterOtherRadio.Checked = False
                 PrinterDefaultRadio.Checked = True
@@ -196,37 +196,37 @@ Partial Public Class frmTermineHeuteKonfig
                 OptionsGroupB.Enabled = False
             End If
             'AM
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesAMVorsAnfang, SettingsHolder.AppSettings.TagesAMVorsEnde, SettingsHolder.AppSettings.TagesAMVorsVoraus, FilterEnabledBox, FilterScopeSelector, FilterOptionOne, FilterOptionTwo)
+            ApplyScheduleRow(My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, FilterEnabledBox, FilterScopeSelector, FilterOptionOne, FilterOptionTwo)
             'Seldario
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesSeldarioAnfang, SettingsHolder.AppSettings.TagesSeldarioEnde, SettingsHolder.AppSettings.TagesSeldarioVoraus, CategoryEnabledCheck, ReminderCombo, CategoryAllRadio, CategoryNoneRadio)
+            ApplyScheduleRow(My.Settings.TagesSeldarioAnfang, My.Settings.TagesSeldarioEnde, My.Settings.TagesSeldarioVoraus, CategoryEnabledCheck, ReminderCombo, CategoryAllRadio, CategoryNoneRadio)
             'Eigenübungen
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesEignuAnfang, SettingsHolder.AppSettings.TagesEignuEnde, SettingsHolder.AppSettings.TagesEignuVoraus, SortEnabledBox, SortOrderSelector, SortOptionOne, SortOptionTwo)
+            ApplyScheduleRow(My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, SortEnabledBox, SortOrderSelector, SortOptionOne, SortOptionTwo)
             'Objekt
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesObjektAnfang, SettingsHolder.AppSettings.TagesObjektEnde, SettingsHolder.AppSettings.TagesObjektVoraus, ExportEnabledBox, CategoryCombo, ExportOptionOne, ExportOptionTwo)
+            ApplyScheduleRow(My.Settings.TagesObjektAnfang, My.Settings.TagesObjektEnde, My.Settings.TagesObjektVoraus, ExportEnabledBox, CategoryCombo, ExportOptionOne, ExportOptionTwo)
             'Qualifikationen
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesQualiAnfang, SettingsHolder.AppSettings.TagesQualiEnde, SettingsHolder.AppSettings.TagesQualiVoraus, FilterEnabledCheck, PrinterCombo, FilterTodayRadio, FilterWeekRadio)
+            ApplyScheduleRow(My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, FilterEnabledCheck, PrinterCombo, FilterTodayRadio, FilterWeekRadio)
             'Schulungen
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesSchulAnfang, SettingsHolder.AppSettings.TagesSchulEnde, SettingsHolder.AppSettings.TagesSchulVoraus, SortEnabledCheck, ExportCombo, SortAscRadio, SortDescRadio)
+            ApplyScheduleRow(My.Settings.TagesSchulAnfang, My.Settings.TagesSchulEnde, My.Settings.TagesSchulVoraus, SortEnabledCheck, ExportCombo, SortAscRadio, SortDescRadio)
             'SiGe Klassik
-            If SettingsHolder.AppSettings.showSiGeCl Then ApplyScheduleRow(SettingsHolder.AppSettings.TagesSClasAnfang, SettingsHolder.AppSettings.TagesSClasEnde, SettingsHolder.AppSettings.TagesSClasVoraus, ReminderEnabledBox, ReminderUnitSelector, ReminderOptionOne, ReminderOptionTwo)
+            If My.Settings.showSiGeCl Then ApplyScheduleRow(My.Settings.TagesSClasAnfang, My.Settings.TagesSClasEnde, My.Settings.TagesSClasVoraus, ReminderEnabledBox, ReminderUnitSelector, ReminderOptionOne, ReminderOptionTwo)
             'SiGe Altersstruktur
-            If SettingsHolder.AppSettings.showSiGeAl Then ApplyScheduleRow(SettingsHolder.AppSettings.TagesSAlterAnfang, SettingsHolder.AppSettings.TagesSAlterEnde, SettingsHolder.AppSettings.TagesSAlterVoraus, DisplayEnabledBox, DisplayIntervalSelector, DisplayOptionOne, DisplayOptionTwo)
+            If My.Settings.showSiGeAl Then ApplyScheduleRow(My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde, My.Settings.TagesSAlterVoraus, DisplayEnabledBox, DisplayIntervalSelector, DisplayOptionOne, DisplayOptionTwo)
             'SiGe 20
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesSClas20Anfang, SettingsHolder.AppSettings.TagesSClas20Ende, SettingsHolder.AppSettings.TagesSClas20Voraus, Class20CheckBox, Class20ComboBox, Class20RadioFirst, Class20RadioSecond)
+            ApplyScheduleRow(My.Settings.TagesSClas20Anfang, My.Settings.TagesSClas20Ende, My.Settings.TagesSClas20Voraus, Class20CheckBox, Class20ComboBox, Class20RadioFirst, Class20RadioSecond)
             'Unterweisung
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesUnterwAnfang, SettingsHolder.AppSettings.TagesUnterwEnde, SettingsHolder.AppSettings.TagesUnterwVoraus, ReminderEnabledCheck, SortCombo, ReminderOnceRadio, ReminderDailyRadio)
+            ApplyScheduleRow(My.Settings.TagesUnterwAnfang, My.Settings.TagesUnterwEnde, My.Settings.TagesUnterwVoraus, ReminderEnabledCheck, SortCombo, ReminderOnceRadio, ReminderDailyRadio)
             'UNW
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesUNWAnfang, SettingsHolder.AppSettings.TagesUNWEnde, SettingsHolder.AppSettings.TagesUNWVoraus, ExportEnabledCheck, FilterCombo, ExportCsvRadio, ExportPdfRadio)
+            ApplyScheduleRow(My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, ExportEnabledCheck, FilterCombo, ExportCsvRadio, ExportPdfRadio)
             'AM Abmeldung
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesAbmAnfang, SettingsHolder.AppSettings.TagesAbmEnde, SettingsHolder.AppSettings.TagesAbmVoraus, NotifyEnabledBox, NotifyChannelSelector, AbmRadioFirst, AbmRadioSecond)
+            ApplyScheduleRow(My.Settings.TagesAbmAnfang, My.Settings.TagesAbmEnde, My.Settings.TagesAbmVoraus, NotifyEnabledBox, NotifyChannelSelector, AbmRadioFirst, AbmRadioSecond)
             'PSA
-            If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then ApplyScheduleRow(SettingsHolder.AppSettings.TagesPSAAnfang, SettingsHolder.AppSettings.TagesPSAEnde, SettingsHolder.AppSettings.TagesPSAVoraus, ArchiveEnabledBox, ArchiveIntervalSelector, PsaRadioFirst, PsaRadioSecond) Else ApplyScheduleRow(SettingsHolder.AppSettings.TagesPSAAnfang, False, SettingsHolder.AppSettings.TagesPSAVoraus, ArchiveEnabledBox, ArchiveIntervalSelector, Nothing, Nothing)
+            If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then ApplyScheduleRow(My.Settings.TagesPSAAnfang, My.Settings.TagesPSAEnde, My.Settings.TagesPSAVoraus, ArchiveEnabledBox, ArchiveIntervalSelector, PsaRadioFirst, PsaRadioSecond) Else ApplyScheduleRow(My.Settings.TagesPSAAnfang, False, My.Settings.TagesPSAVoraus, ArchiveEnabledBox, ArchiveIntervalSelector, Nothing, Nothing)
             'Dokumentation
-            ApplyScheduleRow(False, SettingsHolder.AppSettings.TagesDokEnde, SettingsHolder.AppSettings.TagesDokVoraus, DocumentCheckBox, DocumentComboBox, Nothing, Nothing)
+            ApplyScheduleRow(False, My.Settings.TagesDokEnde, My.Settings.TagesDokVoraus, DocumentCheckBox, DocumentComboBox, Nothing, Nothing)
             'Vorgänge
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesVorgaengeAnfang, False, SettingsHolder.AppSettings.TagesVorgaengeVoraus, HandoverCheckBox, HandoverComboBox, Nothing, Nothing)
+            ApplyScheduleRow(My.Settings.TagesVorgaengeAnfang, False, My.Settings.TagesVorgaengeVoraus, HandoverCheckBox, HandoverComboBox, Nothing, Nothing)
             'Amtsanmeldung/Pflanzung
-            ApplyScheduleRow(SettingsHolder.AppSettings.TagesAmsAnfang, SettingsHolder.AppSettings.TagesAmsEnde, SettingsHolder.AppSettings.TagesAmsVoraus, AmsCheckBox, AmsComboBox, AmsRadioFirst, AmsRadioSecond)
+            ApplyScheduleRow(My.Settings.TagesAmsAnfang, My.Settings.TagesAmsEnde, My.Settings.TagesAmsVoraus, AmsCheckBox, AmsComboBox, AmsRadioFirst, AmsRadioSecond)
             ' This is cleared only after every row has been applied. An exception in any row jumps
             ' to the handler and skips the reset.
             OkCancelButtons.HasChanged = False
@@ -282,9 +282,9 @@ Partial Public Class frmTermineHeuteKonfig
                 ' The SiGe combos are filled under the same showSiGeCl and showSiGeAl flags that
                 ' guard their rows in ApplyTodayOptions. If those conditions drift apart, setting
                 ' SelectedIndex on an empty combo throws.
-                If SettingsHolder.AppSettings.showSiGeCl Then Me.ReminderUnitSelector.Items.Add(i)
+                If My.Settings.showSiGeCl Then Me.ReminderUnitSelector.Items.Add(i)
                 Me.Class20ComboBox.Items.Add(i)
-                If SettingsHolder.AppSettings.showSiGeAl Then Me.DisplayIntervalSelector.Items.Add(i)
+                If My.Settings.showSiGeAl Then Me.DisplayIntervalSelector.Items.Add(i)
                 Me.SortOrderSelector.Items.Add(i)
                 Me.CategoryCombo.Items.Add(i)
                 Me.ArchiveIntervalSelector.Items.Add(i)

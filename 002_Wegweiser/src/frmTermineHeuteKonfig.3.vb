@@ -33,9 +33,9 @@ Partial Public Class frmTermineHeuteKonfig
             ' The body always leaves the sub, so this runs at most once and acts as a plain If.
             ' When no category is ticked, nothing is saved and the dialog stays open.
             While AnySelectionChecked() = False
-                MsgBox(StringResources.LookupString(256124),
+                MsgBox(ResourceStrings.LookupString(256124),
                    MsgBoxStyle.OkOnly + MsgBoxStyle.Information,
-                   StringResources.LookupString(29299))
+                   ResourceStrings.LookupString(29299))
                 Exit Sub
             End While
         End If
@@ -90,7 +90,7 @@ Partial Public Class frmTermineHeuteKonfig
             ' The Abm row has two layouts. When AbmSetting matches this resource string, the start
             ' and end flags come from the two radios. Otherwise only a start flag is kept: it
             ' mirrors the row checkbox and the end flag is forced to False.
-            If AppContext2.AbmSetting = StringResources.LookupString(23764) Then
+            If DatabaseUpdater.AbmSetting = ResourceStrings.LookupString(23764) Then
                 My.Settings.TagesAbmAnfang = AbmRadioFirst.Checked 'Checked/Unchecked
                 My.Settings.TagesAbmEnde = AbmRadioSecond.Checked 'Checked/Unchecked
             Else
@@ -110,7 +110,7 @@ Partial Public Class frmTermineHeuteKonfig
 
             ' Same two-layout rule as the Abm row, driven by PsaSetting. In the single-flag layout
             ' the start flag mirrors ArchiveEnabledBox.
-            If AppContext2.PsaSetting = StringResources.LookupString(23764) Then
+            If DatabaseUpdater.PsaSetting = ResourceStrings.LookupString(23764) Then
                 My.Settings.TagesPSAAnfang = PsaRadioFirst.Checked 'Checked/Unchecked
                 My.Settings.TagesPSAEnde = PsaRadioSecond.Checked 'Checked/Unchecked
             Else
@@ -358,7 +358,7 @@ Partial Public Class frmTermineHeuteKonfig
 
             Return True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             ' Assigning to the function name sets the return value. Control then leaves the
             ' function with False.
             SaveTodaySettings = False
@@ -393,12 +393,12 @@ Partial Public Class frmTermineHeuteKonfig
             If rbxGrundSatz Is Nothing = False Then rbxGrundSatz.Enabled = True
             ' Rows whose checkbox name contains one of these resource strings default to the
             ' second radio. All other rows default to the first.
-            If checkboxgruppe.Name.Contains(StringResources.LookupString(257714)) _
-                Or checkboxgruppe.Name.Contains(StringResources.LookupString(257725)) _
-                Or checkboxgruppe.Name.Contains(StringResources.LookupString(257720)) _
-                Or checkboxgruppe.Name.Contains(StringResources.LookupString(257697)) _
-                Or checkboxgruppe.Name.Contains(StringResources.LookupString(45770)) _
-                Or checkboxgruppe.Name.Contains(StringResources.LookupString(14166)) Then
+            If checkboxgruppe.Name.Contains(ResourceStrings.LookupString(257714)) _
+                Or checkboxgruppe.Name.Contains(ResourceStrings.LookupString(257725)) _
+                Or checkboxgruppe.Name.Contains(ResourceStrings.LookupString(257720)) _
+                Or checkboxgruppe.Name.Contains(ResourceStrings.LookupString(257697)) _
+                Or checkboxgruppe.Name.Contains(ResourceStrings.LookupString(45770)) _
+                Or checkboxgruppe.Name.Contains(ResourceStrings.LookupString(14166)) Then
                 If rbxGrundSatz Is Nothing = False Then rbxGrundSatz.Checked = True
             Else
                 If rbPasstZuFolgevorgaeng Is Nothing = False Then rbPasstZuFolgevorgaeng.Checked = True
@@ -659,12 +659,12 @@ Partial Public Class frmTermineHeuteKonfig
     End Sub
 
     Private Sub OpenFormDetails(sender As Object, e As EventArgs) Handles DetailsButton.Click
-        AppContext2.ShowFormHelp(Me.Name)
+        DatabaseUpdater.ShowFormHelp(Me.Name)
     End Sub
 
 
     Private Sub ShowFilmHelp(sender As Object, e As EventArgs) Handles FilmButton.Click
-        AppGlobals2.Hilfe.showFilm(Me.Name.ToString)
+        lorreVel.Hilfe.showFilm(Me.Name.ToString)
     End Sub
 
     ''' <summary>
@@ -691,7 +691,7 @@ Partial Public Class frmTermineHeuteKonfig
 
     Private Sub HandleHelpKey(sender As Object, e As KeyEventArgs)
         If e.KeyCode = Keys.F1 Then
-            AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
         End If
     End Sub
 
@@ -702,20 +702,20 @@ Partial Public Class frmTermineHeuteKonfig
     Private Sub ResetTextFields(sender As Object, e As EventArgs) Handles PreviewOffRadio.CheckedChanged
         OkCancelButtons.HasChanged = True
         If PreviewOffRadio.Checked = True Then
-            ReminderLabel2.Text = StringResources.LookupString(257709)
-            SortLabel2.Text = StringResources.LookupString(257709)
-            CategoryLabel.Text = StringResources.LookupString(257709)
-            ExportLabel2.Text = StringResources.LookupString(257709)
-            FilterLabel2.Text = StringResources.LookupString(257709)
-            ExportLabel.Text = StringResources.LookupString(257709)
-            ArchiveLabel.Text = StringResources.LookupString(257709)
-            NotifyLabel.Text = StringResources.LookupString(257709)
-            FilterLabel.Text = StringResources.LookupString(257709)
-            SortLabel.Text = StringResources.LookupString(257709)
-            ReminderLabel.Text = StringResources.LookupString(257709)
-            DisplayLabel.Text = StringResources.LookupString(257709)
-            DocumentLabel.Text = StringResources.LookupString(257709)
-            AmsLabel.Text = StringResources.LookupString(257709)
+            ReminderLabel2.Text = ResourceStrings.LookupString(257709)
+            SortLabel2.Text = ResourceStrings.LookupString(257709)
+            CategoryLabel.Text = ResourceStrings.LookupString(257709)
+            ExportLabel2.Text = ResourceStrings.LookupString(257709)
+            FilterLabel2.Text = ResourceStrings.LookupString(257709)
+            ExportLabel.Text = ResourceStrings.LookupString(257709)
+            ArchiveLabel.Text = ResourceStrings.LookupString(257709)
+            NotifyLabel.Text = ResourceStrings.LookupString(257709)
+            FilterLabel.Text = ResourceStrings.LookupString(257709)
+            SortLabel.Text = ResourceStrings.LookupString(257709)
+            ReminderLabel.Text = ResourceStrings.LookupString(257709)
+            DisplayLabel.Text = ResourceStrings.LookupString(257709)
+            DocumentLabel.Text = ResourceStrings.LookupString(257709)
+            AmsLabel.Text = ResourceStrings.LookupString(257709)
         End If
     End Sub
 
@@ -726,20 +726,20 @@ Partial Public Class frmTermineHeuteKonfig
     Private Sub SetDefaultTextFields(sender As Object, e As EventArgs) Handles PreviewOnRadio.CheckedChanged
         OkCancelButtons.HasChanged = True
         If PreviewOnRadio.Checked = True Then
-            ReminderLabel2.Text = StringResources.LookupString(257690)
-            SortLabel2.Text = StringResources.LookupString(257690)
-            CategoryLabel.Text = StringResources.LookupString(257690)
-            ExportLabel2.Text = StringResources.LookupString(257690)
-            FilterLabel2.Text = StringResources.LookupString(257690)
-            ExportLabel.Text = StringResources.LookupString(257690)
-            ArchiveLabel.Text = StringResources.LookupString(257690)
-            NotifyLabel.Text = StringResources.LookupString(257690)
-            FilterLabel.Text = StringResources.LookupString(257690)
-            SortLabel.Text = StringResources.LookupString(257690)
-            ReminderLabel.Text = StringResources.LookupString(257690)
-            DisplayLabel.Text = StringResources.LookupString(257690)
-            DocumentLabel.Text = StringResources.LookupString(257690)
-            AmsLabel.Text = StringResources.LookupString(257690)
+            ReminderLabel2.Text = ResourceStrings.LookupString(257690)
+            SortLabel2.Text = ResourceStrings.LookupString(257690)
+            CategoryLabel.Text = ResourceStrings.LookupString(257690)
+            ExportLabel2.Text = ResourceStrings.LookupString(257690)
+            FilterLabel2.Text = ResourceStrings.LookupString(257690)
+            ExportLabel.Text = ResourceStrings.LookupString(257690)
+            ArchiveLabel.Text = ResourceStrings.LookupString(257690)
+            NotifyLabel.Text = ResourceStrings.LookupString(257690)
+            FilterLabel.Text = ResourceStrings.LookupString(257690)
+            SortLabel.Text = ResourceStrings.LookupString(257690)
+            ReminderLabel.Text = ResourceStrings.LookupString(257690)
+            DisplayLabel.Text = ResourceStrings.LookupString(257690)
+            DocumentLabel.Text = ResourceStrings.LookupString(257690)
+            AmsLabel.Text = ResourceStrings.LookupString(257690)
         End If
     End Sub
 

@@ -4,7 +4,7 @@ Imports System.Drawing.Printing
 Imports System.Windows.Forms
 Imports Microsoft.VisualBasic.FileIO
 Imports Microsoft.Win32
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUeber
     Inherits System.Windows.Forms.Form

@@ -10,20 +10,20 @@ Partial Public Class frmUeber
     Private Sub ApplyUserPermissions()
         Select Case PrintHelpers.CurrentTab
             Case AppGlobals.SelectedTabNames.Benutzer
-                Dim userData As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
-                userData.HoleDaten(ResourceStrings.LookupString(296468) & CStr(AppGlobals2.DatabaseSession.gSQLAktUserID), True, False)
+                Dim userData As New lorreVel.DBDaten(AppGlobals.DataConnection)
+                userData.HoleDaten(ResourceStrings.LookupString(296468) & CStr(lorreVel.JVDB.gSQLAktUserID), True, False)
                 ' User ID 1 keeps these buttons whatever the flag says. Or does not short-circuit,
                 ' so the first row is read even for that user: the query must return a row, and
                 ' the flag must convert to Boolean.
-                If Not (CBool(userData.Tabelle.Rows(0)(ResourceStrings.LookupString(362603))) Or AppGlobals2.DatabaseSession.gSQLAktUserID = 1) Then
+                If Not (CBool(userData.Tabelle.Rows(0)(ResourceStrings.LookupString(362603))) Or lorreVel.JVDB.gSQLAktUserID = 1) Then
                     ApplyButton.Enabled = False
                     CancelButton.Enabled = False
                     SaveButton.Enabled = False
                 End If
             Case AppGlobals.SelectedTabNames.Benutzergruppe
-                Dim groupData As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
-                groupData.HoleDaten(ResourceStrings.LookupString(296468) & CStr(AppGlobals2.DatabaseSession.gSQLAktUserID), True, False)
-                If Not (CBool(groupData.Tabelle.Rows(0)(ResourceStrings.LookupString(362603))) Or AppGlobals2.DatabaseSession.gSQLAktUserID = 1) Then
+                Dim groupData As New lorreVel.DBDaten(AppGlobals.DataConnection)
+                groupData.HoleDaten(ResourceStrings.LookupString(296468) & CStr(lorreVel.JVDB.gSQLAktUserID), True, False)
+                If Not (CBool(groupData.Tabelle.Rows(0)(ResourceStrings.LookupString(362603))) Or lorreVel.JVDB.gSQLAktUserID = 1) Then
                     ApplyButton.Enabled = False
                     CancelButton.Enabled = False
                     SaveButton.Enabled = False
@@ -98,7 +98,7 @@ Partial Public Class frmUeber
                 ' selection is still restored.
                 SettingsStore.WriteConfigEntry(PrintHelpers.CurrentTab.ToString(), ResourceStrings.LookupString(484520), PagesGrid.Columns(e.ColumnIndex).Name, CInt(PagesGrid.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection))
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(540074) & PrintHelpers.CurrentTab.ToString(), "", True, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(540074) & PrintHelpers.CurrentTab.ToString(), "", True, ResourceStrings.LookupString(29313))
             End Try
 
             ' The label text depends on the clicked column's glyph, not on the column that was
@@ -131,7 +131,7 @@ Partial Public Class frmUeber
                 Next
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -176,7 +176,7 @@ Partial Public Class frmUeber
         ' matches. Otherwise it falls through to delete or processing.
         If ExitButton.Visible And ExitButton.Enabled Then
             If SaveButton.Text = ResourceStrings.LookupString(539921) Then
-                AppGlobals2.ImportExport.impExSpezAusgeben(PrintHelpers.CurrentTab, DatabaseUpdater.BackupFolderPath)
+                lorreVel.clsImpEx.impExSpezAusgeben(PrintHelpers.CurrentTab, DatabaseUpdater.BackupFolderPath)
                 Return
             End If
         End If

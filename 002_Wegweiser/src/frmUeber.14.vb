@@ -135,7 +135,7 @@ Partial Public Class frmUeber
                         ' used. Otherwise the open tab chooses between the classic and the
                         ' alternative form.
                         If OverViewProcess Then
-                            If SettingsHolder.AppSettings.showSiGeAl = False Then
+                            If My.Settings.showSiGeAl = False Then
                                 frmNew = New frmSigePlanStart
                                 CType(frmNew, frmSigePlanStart).ObjID = Nothing
                                 CType(frmNew, frmSigePlanStart).ObjAction = EditMode.eNew
@@ -156,14 +156,14 @@ Partial Public Class frmUeber
                         Else
                             ' Outside overview mode, the index of zgw picks the start form. Any
                             ' index other than 0 or 1 leaves frmNew as Nothing.
-                            If AppContext.MainContext.frmMain.zgw.SelectedIndex = 0 Then
+                            If My.Forms.frmMain.zgw.SelectedIndex = 0 Then
                                 frmNew = New frmSigePlanStart
                                 CType(frmNew, frmSigePlanStart).ObjID = Nothing
                                 CType(frmNew, frmSigePlanStart).ObjAction = EditMode.eNew
                                 PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.SiGePlanAlternative
                             End If
 
-                            If AppContext.MainContext.frmMain.zgw.SelectedIndex = 1 Then
+                            If My.Forms.frmMain.zgw.SelectedIndex = 1 Then
                                 frmNew = New frmSigeAlternativeStart
                                 CType(frmNew, frmSigeAlternativeStart).ObjID = Nothing
                                 CType(frmNew, frmSigeAlternativeStart).ObjAction = EditMode.eNew
@@ -189,7 +189,7 @@ Partial Public Class frmUeber
                         HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.uqo
                         HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                         HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
-                        HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = SettingsHolder.AppSettings.Rechtschreib
+                        HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = My.Settings.Rechtschreib
                         If AmsHelper.checkAmsNr(AmsHelper.getAmsNr(), True, False) Then
                             HazardAssessmentActions.ActiveAssessmentForm.AmsIstScharf = True
                             HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.upq
@@ -201,11 +201,11 @@ Partial Public Class frmUeber
                         HazardAssessmentActions.ActiveAssessmentForm.ObjAction = Gefährdungsbeurteilungen.EditMode.eNew
                         ' The editor dialog is created once and kept on the main form. The access
                         ' check below needs an instance.
-                        If AppContext.MainContext.frmMain.dlgGefEditor Is Nothing Then AppContext.MainContext.frmMain.dlgGefEditor = New Gefährdungsbeurteilungen.GefBUAnwenderEditor(AppGlobals.FDB, AppGlobals.SecondaryConnection)
+                        If My.Forms.frmMain.dlgGefEditor Is Nothing Then My.Forms.frmMain.dlgGefEditor = New Gefährdungsbeurteilungen.GefBUAnwenderEditor(AppGlobals.FDB, AppGlobals.SecondaryConnection)
                         HazardAssessmentActions.ActiveAssessmentForm.LiDatenbanken = AppGlobals.MenuAccessLevels
                         ' The editor right is derived from the shared editor dialog and the
                         ' resource string passed here.
-                        HazardAssessmentActions.ActiveAssessmentForm.Editorrecht = AppGlobals.CheckAccessAndClose(Me.Controls, AppContext.MainContext.frmMain.dlgGefEditor, ResourceStrings.LookupString(62521))
+                        HazardAssessmentActions.ActiveAssessmentForm.Editorrecht = AppGlobals.CheckAccessAndClose(Me.Controls, My.Forms.frmMain.dlgGefEditor, ResourceStrings.LookupString(62521))
                         HazardAssessmentActions.ActiveAssessmentForm.EditorLoeFrage = AppGlobals.TableNames.IsImportEnabled
                     Case AppGlobals.SelectedTabNames.Objekte
                         frmNew = New frmObjekt
@@ -245,10 +245,10 @@ Partial Public Class frmUeber
                     If Not showGrpBxCopy Then DatabaseUpdater.uro = False
                     ' Baumrecht is forced to 2 only while the modal dialog is open. The previous
                     ' value is restored straight after ShowDialog returns.
-                    OldbCurrentUserHasRight = AppContext.MainContext.frmMain.Baumrecht
-                    AppContext.MainContext.frmMain.Baumrecht = 2
+                    OldbCurrentUserHasRight = My.Forms.frmMain.Baumrecht
+                    My.Forms.frmMain.Baumrecht = 2
                     Result = frmNew.ShowDialog
-                    AppContext.MainContext.frmMain.Baumrecht = OldbCurrentUserHasRight
+                    My.Forms.frmMain.Baumrecht = OldbCurrentUserHasRight
 
 
                     ' The form's Name is compared, ignoring case, against resource strings to
@@ -327,7 +327,7 @@ Partial Public Class frmUeber
         Catch ex As Exception
             ' Errors are passed to jvErr with a resource string as context, instead of propagating
             ' to the click handler.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -343,15 +343,15 @@ Partial Public Class frmUeber
                 ' Baustellen and Objekte share their own page.
                 If Not OverViewProcess Or noButtons Then
                     If PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Baustellen Or PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Objekte Then
-                        AppGlobals2.Hilfe.pdfNamedDest(ResourceStrings.LookupString(540026), "")
+                        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(540026), "")
                     Else
-                        AppGlobals2.Hilfe.pdfNamedDest(ResourceStrings.LookupString(540009), "")
+                        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(540009), "")
                     End If
                 Else
                     ' The help target is a prefix followed by the enum member name of the current
                     ' tab, for example the prefix plus "Mitarbeiter". Renaming a SelectedTabNames
                     ' member changes the help target it opens.
-                    AppGlobals2.Hilfe.pdfNamedDest(ResourceStrings.LookupString(539994) & [Enum].GetName(GetType(AppGlobals.SelectedTabNames), PrintHelpers.CurrentTab), "")
+                    lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(539994) & [Enum].GetName(GetType(AppGlobals.SelectedTabNames), PrintHelpers.CurrentTab), "")
                 End If
         End Select
     End Sub
@@ -422,7 +422,7 @@ Partial Public Class frmUeber
                     ' TryParse lets through only a single numeric id. A joined multi-row selection
                     ' fails here and nothing is changed.
                     If Long.TryParse(Me.selectedObjID, SigeId) Then
-                        Dim DatenSigePlan As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim DatenSigePlan As New lorreVel.DBDaten(AppGlobals.FDB)
                         DatenSigePlan.HoleDaten(ResourceStrings.LookupString(533415) & Me.selectedObjID, True, False)
                         ' A missing row leaves the data untouched.
                         If DatenSigePlan.Tabelle.Rows.Count > 0 Then

@@ -179,10 +179,10 @@ Partial Public Class frmUeber
         objDBDaten.HoleDaten(ResourceStrings.LookupString(322275) & parentNr, True, False)
         'löscht die Knoten aus dem Baum
         For Each r As DataRow In objDBDaten.Tabelle.Rows
-            AppContext.MainContext.frmMain.LöscheKnotenmitUorgNr(CInt(r(ResourceStrings.LookupString(81310)).ToString))
+            My.Forms.frmMain.LöscheKnotenmitUorgNr(CInt(r(ResourceStrings.LookupString(81310)).ToString))
         Next
 
-        AppContext.MainContext.frmMain.BuildTree()
+        My.Forms.frmMain.BuildTree()
 
     End Sub
 

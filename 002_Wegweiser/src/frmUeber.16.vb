@@ -339,7 +339,7 @@ Partial Public Class frmUeber
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).UserDataPath = DatabaseUpdater.DataFolderPath
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
-                    CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).Rechtschreib = SettingsHolder.AppSettings.Rechtschreib
+                    CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).Rechtschreib = My.Settings.Rechtschreib
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).OrgUnit = CInt(OrgUnit)
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).showOldMass = AppGlobals.TableNames.IsPrintEnabled
 
@@ -501,14 +501,14 @@ Partial Public Class frmUeber
                     Dim ownA As Boolean = False
                     ' Or evaluates all three operands. Any one of them grants the user manager
                     ' for every row.
-                    If AppGlobals2.DatabaseSession.gSQLAktUserID = 1 Or AppGlobals2.DatabaseSession.gAktUserIsSrvAdm Or AppGlobals2.DatabaseSession.gAktUserIsUsrAdm Then
+                    If lorreVel.JVDB.gSQLAktUserID = 1 Or lorreVel.JVDB.gAktUserIsSrvAdm Or lorreVel.JVDB.gAktUserIsUsrAdm Then
                         srvA = True
                     End If
                     If Not srvA Then
                         ' A user without those rights may still open the user manager, but
                         ' only for the row whose column 0 holds the user's own ID. In that
                         ' case the navigation list stays empty.
-                        If AppGlobals2.DatabaseSession.gSQLAktUserID = CInt(Me.PagesGrid.SelectedRows(0).Cells(0).Value.ToString) Then
+                        If lorreVel.JVDB.gSQLAktUserID = CInt(Me.PagesGrid.SelectedRows(0).Cells(0).Value.ToString) Then
                             ownA = True
                             srvA = True
                         End If
@@ -530,11 +530,11 @@ Partial Public Class frmUeber
                         ' Every other user gets the rights form for the selected row instead
                         ' of the user manager.
                         Editor = New UserGroupRightsForm
-                        Dim dbv As New AppGlobals2.DatenbankVerbindung(ResourceStrings.LookupString(33196))
+                        Dim dbv As New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(33196))
                         dbv.Verbinden(ResourceStrings.LookupString(270585), "", False, True, True)
 
                         Dim sSql As String
-                        Dim dbd As New AppGlobals2.DBDaten(dbv)
+                        Dim dbd As New lorreVel.DBDaten(dbv)
                         Dim dico As New Dictionary(Of Integer, String)
                         DatabaseMaintenance.FillIdNameMap(dico, ResourceStrings.LookupString(515282))
                         DatabaseMaintenance.FillIdNameMap(dico, ResourceStrings.LookupString(515950))
@@ -619,8 +619,8 @@ Partial Public Class frmUeber
                 FadeEffect.BeginFadeIn(Me, False)
                 ' Baumrecht is held at 2 for the duration of the dialog and restored to its
                 ' previous value afterwards.
-                Dim oldbaumrecht As Integer = AppContext.MainContext.frmMain.Baumrecht
-                AppContext.MainContext.frmMain.Baumrecht = 2
+                Dim oldbaumrecht As Integer = My.Forms.frmMain.Baumrecht
+                My.Forms.frmMain.Baumrecht = 2
                 If PrintHelpers.CurrentTab = SelectedTabNames.Begehungsprotokoll Then
                     If Me.PagesGrid.SelectedRows(0).Cells(ResourceStrings.LookupString(548273)).Value.ToString = ResourceStrings.LookupString(71513) Then
                         CType(Editor, frmSgpClsStart).ObjID = CInt(Me.PagesGrid.SelectedRows(0).Cells(ResourceStrings.LookupString(34115)).Value.ToString)
@@ -653,7 +653,7 @@ Partial Public Class frmUeber
                 If PrintHelpers.CurrentTab = SelectedTabNames.GefBuWk Then
                     DatabaseMaintenance.ReleaseLock(CInt(NeueId))
                 End If
-                AppContext.MainContext.frmMain.Baumrecht = oldbaumrecht
+                My.Forms.frmMain.Baumrecht = oldbaumrecht
                 FadeEffect.BeginFadeOut(Me)
                 PrintHelpers.CurrentTab = editierter
                 ' From here on, row indices captured before the dialog may no longer point at
@@ -699,7 +699,7 @@ Partial Public Class frmUeber
         Catch ex As Exception
             ' Any exception from the Try is reported here and not rethrown, so the cursor
             ' reset below still runs.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
         ' Exit Sub paths inside the Try skip this line. Only the two group-exclusion exits
         ' reset the cursor themselves.

@@ -222,7 +222,7 @@ Partial Public Class frmUeber
             If PagesGrid.Rows.Count > 0 Then PagesGrid.Rows(0).Selected = True
         End If
 
-        If SettingsHolder.AppSettings.Tagesanzeige Then
+        If My.Settings.Tagesanzeige Then
             DatabaseUpdater.DayPlanner.AlleTagestermineholen()
             DatabaseUpdater.DayPlanner.gTgsTrmAnzeigeSetzen()
         End If
@@ -232,10 +232,10 @@ Partial Public Class frmUeber
     ''' Import eines Files auswhäle und rückgäng machen.
     ''' </summary>
     Private Sub ShowRollbackImport(ByVal e As Object, ByVal g As System.EventArgs) Handles CopyButton.Click
-        Dim ImpTable As AppGlobals2.ImportExport.SelectedTabNamesImp = PrintHelpers.CurrentTab
+        Dim ImpTable As lorreVel.clsImpEx.SelectedTabNamesImp = PrintHelpers.CurrentTab
         ' Nothing means there is nothing to roll back for this tab: no dialog is shown and the
         ' grid is not reloaded.
-        Dim RollbackToDos() As String = AppGlobals2.ImportExport.ImportRollbackChkToDos(AppGlobals.FDB, ImpTable)
+        Dim RollbackToDos() As String = lorreVel.clsImpEx.ImportRollbackChkToDos(AppGlobals.FDB, ImpTable)
         If RollbackToDos IsNot Nothing Then
             Dim Importing As New frmUebersichtenImport()
             ' Entries 0 and 1 go to the opposite properties from ImportFile, where entry 0 feeds
@@ -253,7 +253,7 @@ Partial Public Class frmUeber
             Importing.ShowDialog()
             ' bImpSncQuitt is read after the modal dialog closes; the grid is reloaded only when
             ' it is False.
-            If AppGlobals2.ImportExport.bImpSncQuitt = False Then
+            If lorreVel.clsImpEx.bImpSncQuitt = False Then
                 RefreshTabData()
             End If
         End If
@@ -274,16 +274,16 @@ Partial Public Class frmUeber
         If PagesGrid.SelectedRows.Count = 0 Then
             MsgBox(ResourceStrings.LookupString(535758), MsgBoxStyle.OkOnly, ResourceStrings.LookupString(535581))
         Else
-            Dim ExpDsMtr As AppGlobals2.ImportExport.SelectedTabNamesImp = PrintHelpers.CurrentTab
+            Dim ExpDsMtr As lorreVel.clsImpEx.SelectedTabNamesImp = PrintHelpers.CurrentTab
             ' impExSetParams runs for the current tab before impKey(5) is read as the suggested
             ' file name.
-            AppGlobals2.ImportExport.impExSetParams(ExpDsMtr)
+            lorreVel.clsImpEx.impExSetParams(ExpDsMtr)
             Dim saveFileDialog1 As SaveFileDialog = frmMain.ExportSaveDialog
             saveFileDialog1.InitialDirectory = DatabaseUpdater.BackupFolderPath
             saveFileDialog1.Filter = ResourceStrings.LookupString(50882)
             saveFileDialog1.CheckPathExists = True
             saveFileDialog1.ValidateNames = True
-            saveFileDialog1.FileName = AppGlobals2.ImportExport.impKey(5)
+            saveFileDialog1.FileName = lorreVel.clsImpEx.impKey(5)
             ' CheckFileExists is off so the user can enter a new file name.
             saveFileDialog1.CheckFileExists = False
             saveFileDialog1.Title = ResourceStrings.LookupString(535558)
@@ -297,7 +297,7 @@ Partial Public Class frmUeber
                     If DatabaseUpdater.UseFixedFolder = False Then DatabaseUpdater.BackupFolderPath = DocumentTools.GetDirectoryPart(datei)
                     ' ExportMain receives the grid itself, which at this point still carries the
                     ' user's selection.
-                    AppGlobals2.ImportExport.ExportMain(datei, PagesGrid, ExpDsMtr)
+                    lorreVel.clsImpEx.ExportMain(datei, PagesGrid, ExpDsMtr)
                 End If
             End If
             ' This only clears the local variable; the dialog object is neither closed nor
@@ -341,13 +341,13 @@ Partial Public Class frmUeber
             If datei <> Nothing Then
                 Dim BetreffImpDS As String = ""
                 Dim FoundCount As Integer = 0
-                Dim ImpMtr As AppGlobals2.ImportExport.SelectedTabNamesImp = PrintHelpers.CurrentTab
+                Dim ImpMtr As lorreVel.clsImpEx.SelectedTabNamesImp = PrintHelpers.CurrentTab
                 ' importChk must return True before the preview is built. ImportChkToDos then
                 ' supplies the preview counts, the preview dialog is shown, and importMain runs
                 ' only if bImpSncQuitt is False afterwards. A False or Nothing at any step stops
                 ' before importMain.
-                If AppGlobals2.ImportExport.importChk(datei, FoundCount, AppGlobals.FDB, ImpMtr) Then
-                    Dim ImpMitAlleLoeschen() As String = AppGlobals2.ImportExport.ImportChkToDos(datei)
+                If lorreVel.clsImpEx.importChk(datei, FoundCount, AppGlobals.FDB, ImpMtr) Then
+                    Dim ImpMitAlleLoeschen() As String = lorreVel.clsImpEx.ImportChkToDos(datei)
                     If ImpMitAlleLoeschen IsNot Nothing Then
                         Dim Importing As New frmUebersichtenImport()
                         ' Entry order here: 0 UpdateRecordCount, 1 iAllorNewDs, 2 iDelDs, 3
@@ -358,9 +358,9 @@ Partial Public Class frmUeber
                         Importing.TypeName = ImpMitAlleLoeschen(3)
                         If ImpMitAlleLoeschen(4) = "" Then Importing.bFullDel = True
                         Importing.ShowDialog()
-                        If AppGlobals2.ImportExport.bImpSncQuitt = False Then
+                        If lorreVel.clsImpEx.bImpSncQuitt = False Then
                             ' RefreshTabData runs only when importMain reports success.
-                            If AppGlobals2.ImportExport.importMain(datei, AppGlobals.FDB, ImpMtr) Then
+                            If lorreVel.clsImpEx.importMain(datei, AppGlobals.FDB, ImpMtr) Then
                                 RefreshTabData()
                             End If
                         End If
@@ -427,7 +427,7 @@ Partial Public Class frmUeber
         Catch ex As Exception
             ' Errors are logged through jvErr rather than raised, so the buttons keep whatever
             ' state was reached before the failure.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -465,12 +465,12 @@ Partial Public Class frmUeber
                             ExitButton.Visible = True
                             HintToolTip.SetToolTip(ExitButton, ResourceStrings.LookupString(535670))
                         Case Else
-                            Dim ImpTable As AppGlobals2.ImportExport.SelectedTabNamesImp = PrintHelpers.CurrentTab
+                            Dim ImpTable As lorreVel.clsImpEx.SelectedTabNamesImp = PrintHelpers.CurrentTab
                             ExitButton.Enabled = True
                             BackButton.Enabled = True
                             ' Rollback is enabled only when importRollbackBtnState returns True
                             ' for this tab's import table.
-                            CopyButton.Enabled = AppGlobals2.ImportExport.importRollbackBtnState(AppGlobals.FDB, ImpTable)
+                            CopyButton.Enabled = lorreVel.clsImpEx.importRollbackBtnState(AppGlobals.FDB, ImpTable)
                             ' SaveButton is set only here and is not among the buttons reset at
                             ' the top of this method.
                             SaveButton.Visible = True
@@ -484,7 +484,7 @@ Partial Public Class frmUeber
                 End If
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

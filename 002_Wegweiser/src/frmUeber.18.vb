@@ -224,7 +224,7 @@ Partial Public Class frmUeber
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -330,7 +330,7 @@ Partial Public Class frmUeber
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
             FadeEffect.BeginFadeOut(Me)
         End Try
@@ -451,110 +451,110 @@ Partial Public Class frmUeber
             Dim layout As String = ""
             Select Case PrintHelpers.CurrentTab
                 Case AppGlobals.SelectedTabNames.Mitarbeiter
-                    layout = SettingsHolder.AppSettings.frmUebersichtenMitarbeiter
+                    layout = My.Settings.frmUebersichtenMitarbeiter
                     ' A stored layout shorter than five characters counts as unset. The default is
                     ' then read from the first row of a query on the secondary connection, and a
                     ' result without rows throws into the Catch.
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(528929), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
                 Case AppGlobals.SelectedTabNames.Nachunternehmer
-                    layout = SettingsHolder.AppSettings.frmUebersichtenNachunternehmer
+                    layout = My.Settings.frmUebersichtenNachunternehmer
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(528984), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
                 Case AppGlobals.SelectedTabNames.Arbeitsmittel
-                    layout = SettingsHolder.AppSettings.frmUebersichtenArbeitsmittel
+                    layout = My.Settings.frmUebersichtenArbeitsmittel
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(529403), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
 
                 Case AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung
-                    layout = SettingsHolder.AppSettings.frmUebersichtenGefaehrdungsbeurteilung
+                    layout = My.Settings.frmUebersichtenGefaehrdungsbeurteilung
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(529168), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
 
                 Case AppGlobals.SelectedTabNames.Baustellen
-                    layout = SettingsHolder.AppSettings.frmUebersichtenBaustelle
+                    layout = My.Settings.frmUebersichtenBaustelle
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(528571), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
                 Case AppGlobals.SelectedTabNames.Objekte
-                    layout = SettingsHolder.AppSettings.frmUebersichtenObjekte
+                    layout = My.Settings.frmUebersichtenObjekte
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(528596), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
 
                 Case AppGlobals.SelectedTabNames.PSA
-                    layout = SettingsHolder.AppSettings.frmUebersichtenPSA
+                    layout = My.Settings.frmUebersichtenPSA
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(528399), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
 
                 Case AppGlobals.SelectedTabNames.Schulungsorte
-                    layout = SettingsHolder.AppSettings.frmUebersichtenSchulungsort
+                    layout = My.Settings.frmUebersichtenSchulungsort
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(528830), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
                 Case AppGlobals.SelectedTabNames.Unterweisungen
-                    layout = SettingsHolder.AppSettings.frmUebersichtenUnterweisung
+                    layout = My.Settings.frmUebersichtenUnterweisung
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(528852), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
                 Case AppGlobals.SelectedTabNames.Schulungen
-                    layout = SettingsHolder.AppSettings.frmUebersichtenSchulungen
+                    layout = My.Settings.frmUebersichtenSchulungen
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(528650), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
 
                 Case AppGlobals.SelectedTabNames.UnterwNachweis
-                    layout = SettingsHolder.AppSettings.frmUebersichtenUnterwnachweis
+                    layout = My.Settings.frmUebersichtenUnterwnachweis
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(530084), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
                 Case AppGlobals.SelectedTabNames.Qualifikationen
-                    layout = SettingsHolder.AppSettings.frmUebersichtenQualifikation
+                    layout = My.Settings.frmUebersichtenQualifikation
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(530113), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
 
                 Case AppGlobals.SelectedTabNames.SiGePlanDirekt
-                    layout = SettingsHolder.AppSettings.frmUebersichtenSgpDkt
+                    layout = My.Settings.frmUebersichtenSgpDkt
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(530020), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
 
                 Case AppGlobals.SelectedTabNames.SiGePlanNeu
-                    layout = SettingsHolder.AppSettings.frmUebersichtenClassic20
+                    layout = My.Settings.frmUebersichtenClassic20
                     If layout.Length < 5 Then
-                        Dim vorlage As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                        Dim vorlage As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                         vorlage.HoleDaten(ResourceStrings.LookupString(530320), True, False)
                         layout = vorlage.Tabelle.Rows(0).Item(ResourceStrings.LookupString(49285)).ToString
                     End If
@@ -607,7 +607,7 @@ Partial Public Class frmUeber
                 index += 6
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 Imports C1.Win.C1FlexGrid
 Imports System.Drawing.Printing
-Imports AppGlobals2
+Imports lorreVel
 Imports Gef = Gefaehrdungsbeurteilung
 
 Partial Public Class frmUeber
@@ -197,7 +197,7 @@ Partial Public Class frmUeber
             Select Case PrintHelpers.CurrentTab
                 Case AppGlobals.SelectedTabNames.Mitarbeiter
 
-                    s = SettingsHolder.AppSettings.frmUebersichtenMitarbeiter
+                    s = My.Settings.frmUebersichtenMitarbeiter
 
                     ' A saved setting shorter than five characters counts as missing, so the
                     ' layout comes from the first row of the database table instead.

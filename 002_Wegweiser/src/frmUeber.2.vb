@@ -4,8 +4,8 @@ Imports C1.Win.C1SpellChecker
 Imports C1.Win.C1List
 Imports C1.Win.C1FlexGrid
 Imports System.Data.SqlClient
-Imports AppGlobals2.modShared
-Imports AppGlobals2.modGlobals
+Imports lorreVel.modShared
+Imports lorreVel.modGlobals
 
 Partial Public Class frmUeber
     Inherits System.Windows.Forms.Form

@@ -6,7 +6,7 @@ Imports zenmeTix.License
 Imports vb = Microsoft.VisualBasic
 Imports C1.Win.C1SpellChecker
 Imports Microsoft.VisualBasic.ApplicationServices
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUeber
     Inherits Form

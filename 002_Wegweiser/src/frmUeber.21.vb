@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports AppGlobals2
+Imports lorreVel
 Imports System.Data.SqlClient
 Partial Public Class frmUeber
     Inherits System.Windows.Forms.Form

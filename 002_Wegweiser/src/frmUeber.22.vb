@@ -300,8 +300,8 @@ Partial Public Class frmUeber
     ''' current tab's enum name, so CurrentTab must be reset only after that.
     ''' </summary>
     Private Sub SaveFormState(sender As Object, e As FormClosingEventArgs)
-        SettingsHolder.AppSettings.frmUeber = Location
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmUeber = Location
+        My.Settings.Save()
         ' Processes pending window messages after saving, before the close continues.
         Application.DoEvents()
         If CopyGroupCheckBox.Checked Then
@@ -397,11 +397,11 @@ Partial Public Class frmUeber
                 auswahl.Dispose()
                 Select Case gewaehlt
                     Case 0
-                        AppContext.MainContext.frmUnfallstatistik.UnfallStatistik()
+                        My.Forms.frmUnfallstatistik.UnfallStatistik()
                     Case 1
-                        AppContext.MainContext.frmUnfallstatistik.UnfallGrafik()
+                        My.Forms.frmUnfallstatistik.UnfallGrafik()
                     Case 2
-                        AppContext.MainContext.frmUnfallstatistik.UnfallUebersicht()
+                        My.Forms.frmUnfallstatistik.UnfallUebersicht()
                 End Select
             Case AppGlobals.SelectedTabNames.Gefahrstoff
                 ImportGisFile()

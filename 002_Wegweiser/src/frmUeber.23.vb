@@ -2,7 +2,7 @@ Imports combit.ListLabel26
 Imports C1.Win.C1List
 Imports C1.Win.C1FlexGrid
 Imports Gefaehrdungsbeurteilung
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUeber
     Inherits System.Windows.Forms.Form
@@ -456,16 +456,16 @@ Partial Public Class frmUeber
         Dim dgl As clsTagTermine
 
         dgl = DatabaseUpdater.DailyAppointments
-        dgl.TagesTermineholen(dgl.DicTUnterweisungH, dgl.AnzahlTUnterweisungH, SettingsHolder.AppSettings.TagesUnterwAnfang, SettingsHolder.AppSettings.TagesUnterwEnde, SettingsHolder.AppSettings.TagesUnterwVoraus, TerminArt.Unterweisung)
+        dgl.TagesTermineholen(dgl.DicTUnterweisungH, dgl.AnzahlTUnterweisungH, My.Settings.TagesUnterwAnfang, My.Settings.TagesUnterwEnde, My.Settings.TagesUnterwVoraus, TerminArt.Unterweisung)
 
         dgl = DatabaseUpdater.DailyAppointments
-        dgl.TagesTermineholen(dgl.DicTQualifH, dgl.AnzahlTQualifH, SettingsHolder.AppSettings.TagesQualiAnfang, SettingsHolder.AppSettings.TagesQualiEnde, SettingsHolder.AppSettings.TagesQualiVoraus, TerminArt.Quali)
+        dgl.TagesTermineholen(dgl.DicTQualifH, dgl.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Quali)
 
         dgl = DatabaseUpdater.DailyAppointments
-        dgl.TagesTermineholen(dgl.DicTUWNWH, dgl.AnzahlTUWNWH, SettingsHolder.AppSettings.TagesUNWAnfang, SettingsHolder.AppSettings.TagesUNWEnde, SettingsHolder.AppSettings.TagesUNWVoraus, TerminArt.UWNW)
+        dgl.TagesTermineholen(dgl.DicTUWNWH, dgl.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UWNW)
 
-        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTVorsorgeH, DatabaseUpdater.DailyAppointments.AnzahlTVorsorgeH, SettingsHolder.AppSettings.TagesAMVorsAnfang, SettingsHolder.AppSettings.TagesAMVorsEnde, SettingsHolder.AppSettings.TagesAMVorsVoraus, TerminArt.Vorsorge)
-        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTEignuH, DatabaseUpdater.DailyAppointments.AnzahlTEignuH, SettingsHolder.AppSettings.TagesEignuAnfang, SettingsHolder.AppSettings.TagesEignuEnde, SettingsHolder.AppSettings.TagesEignuVoraus, TerminArt.Eignu)
+        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTVorsorgeH, DatabaseUpdater.DailyAppointments.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)
+        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTEignuH, DatabaseUpdater.DailyAppointments.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignu)
         DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
     End Sub
 

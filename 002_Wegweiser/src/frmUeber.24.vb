@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 Imports Microsoft
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUeber
     Inherits Form

@@ -1,5 +1,5 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.modShared
 
 Partial Public Class frmUeber
     Inherits System.Windows.Forms.Form

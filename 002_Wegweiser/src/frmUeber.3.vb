@@ -1,5 +1,5 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.modShared
 
 Partial Public Class frmUeber
     Inherits Form
@@ -92,7 +92,7 @@ Partial Public Class frmUeber
                     DescriptionLabel.Text = ResourceStrings.LookupString(3309)
                     FooterPanel.BackgroundImage = My.Resources.vwh.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX, DatabaseUpdater.ScaledOffsetY, AppGlobals.ThumbnailCallback, IntPtr.Zero)
 
-                    Dim StFunktion As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                    Dim StFunktion As New lorreVel.DBDaten(AppGlobals.FDB)
                     ' The values count only the rows that get added, because empty names are
                     ' skipped before z increases. For example, rows "A", "" and "B" become items 1
                     ' and 2. The values are list positions, not record ids. Value 0 is the leading
@@ -405,7 +405,7 @@ Partial Public Class frmUeber
                     ' so only digits enter the query text. If no row comes back, Rows(0) throws
                     ' IndexOutOfRangeException and the outer Catch ends the setup.
                     If CInt(selectedObjID) > 0 Then
-                        Dim StObjekt As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim StObjekt As New lorreVel.DBDaten(AppGlobals.FDB)
                         StObjekt.HoleDaten(ResourceStrings.LookupString(84433) & CInt(selectedObjID), True, False)
                         GrpBxFunktionZusatz.Visible = True
                         GrpBxFunktionZusatz.Text = ResourceStrings.LookupString(549129) & StObjekt.Tabelle.Rows(0).Item(ResourceStrings.LookupString(58040)).ToString
@@ -443,7 +443,7 @@ Partial Public Class frmUeber
                 ' queries the database.
                 If Not OrgUnit = Nothing Then
                     Try
-                        Dim StFNAME As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                        Dim StFNAME As New lorreVel.DBDaten(AppGlobals.FDB)
                         ' Single quotes are doubled because OrgUnit is pasted into the query text.
                         ' A lookup that fails or returns no row is swallowed, and adrtext stays
                         ' Nothing.
@@ -532,7 +532,7 @@ Partial Public Class frmUeber
         Catch ex As Exception
             ' Any failure in the setup ends here, and the form stays open with whatever was set up
             ' before the error.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     ''' <summary>

@@ -5,17 +5,17 @@ Imports C1.Win.C1List
 Imports C1.Win.C1FlexGrid
 Imports System.Threading.Thread
 Imports System.Math
-Imports AppGlobals2.ModDBGlob
-Imports AppGlobals2.ModGroupDocControl
-Imports AppGlobals2.clsDirectory
-Imports AppGlobals2.clsReporting
-Imports AppGlobals2.clsRTFText
-Imports AppGlobals2.clsString
-Imports AppGlobals2.clsTime
-Imports AppGlobals2.clsMailUtils
-Imports AppGlobals2.clsZipUtils
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.clsModulKomponenten
+Imports lorreVel.ModDBGlob
+Imports lorreVel.ModGroupDocControl
+Imports lorreVel.clsDirectory
+Imports lorreVel.clsReporting
+Imports lorreVel.clsRTFText
+Imports lorreVel.clsString
+Imports lorreVel.clsTime
+Imports lorreVel.clsMailUtils
+Imports lorreVel.clsZipUtils
+Imports lorreVel.clsJvErr
+Imports lorreVel.clsModulKomponenten
 Imports Basisklassen.BasisklassenGlobal
 
 Partial Public Class frmUeber
@@ -33,7 +33,7 @@ Partial Public Class frmUeber
             ' The user and user-group tabs take the current user's level instead of a right looked
             ' up by name.
             Case AppGlobals.SelectedTabNames.Benutzer
-                Dim userData As New AppGlobals2.DBDaten(AppGlobals.DataConnection)
+                Dim userData As New lorreVel.DBDaten(AppGlobals.DataConnection)
                 _accessLevel = AppGlobals.GetCurrentUserLevel()
             Case AppGlobals.SelectedTabNames.Benutzergruppe
                 _accessLevel = AppGlobals.GetCurrentUserLevel()
@@ -130,11 +130,11 @@ Partial Public Class frmUeber
     End Sub
 
     Private Sub ApplyFonts()
-        Me.Font = AppGlobals2.modShared.gFntStd
-        InfoLabel.Font = AppGlobals2.modShared.gFntStdBld
-        StatusLabel.Font = AppGlobals2.modShared.gFntStdBld
-        TitleLabel.Font = AppGlobals2.modShared.gFntStdBld
-        CopyrightLabel.Font = AppGlobals2.modShared.gFntTtl2
+        Me.Font = lorreVel.modShared.gFntStd
+        InfoLabel.Font = lorreVel.modShared.gFntStdBld
+        StatusLabel.Font = lorreVel.modShared.gFntStdBld
+        TitleLabel.Font = lorreVel.modShared.gFntStdBld
+        CopyrightLabel.Font = lorreVel.modShared.gFntTtl2
     End Sub
 
     Private Function IsSelectionAllowed() As Boolean
@@ -332,11 +332,11 @@ Partial Public Class frmUeber
     Private Sub LoadOverviewGrid()
         Dim lastIndex As Integer
         Try
-            Dim rowData As New AppGlobals2.DBDaten(AppGlobals.FDB)
-            Dim infoData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim rowData As New lorreVel.DBDaten(AppGlobals.FDB)
+            Dim infoData As New lorreVel.DBDaten(AppGlobals.FDB)
             Dim sql As String = ""
             infoData.HoleDaten(ResourceStrings.LookupString(550436), False, False)
-            sql = ResourceStrings.LookupString(550896) & AppGlobals2.ImportExport.getImpExFldNms() & ResourceStrings.LookupString(550855)
+            sql = ResourceStrings.LookupString(550896) & lorreVel.clsImpEx.getImpExFldNms() & ResourceStrings.LookupString(550855)
             Dim table As DataTable
             DatabaseUpdater.BuildFilterClause(SelectionComboBox, sql)
             Dim removeRows As List(Of DataRow)

@@ -1,5 +1,5 @@
 Imports Basisklassen
-Imports AppGlobals2
+Imports lorreVel
 Imports combit.ListLabel26
 Imports C1.Win.C1FlexGrid
 Imports Gefaehrdungsbeurteilung

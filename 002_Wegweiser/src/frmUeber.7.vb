@@ -1,6 +1,6 @@
 Imports System.IO
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.clsJvErr
 
 Partial Public Class frmUeber
     Inherits Form

@@ -7,14 +7,14 @@ Partial Public Class frmUeber
     ''' </summary>
     Private Sub LoadDateOverview()
         Try
-            Dim obj As AppGlobals2.DBDaten
-            obj = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim obj As lorreVel.DBDaten
+            obj = New lorreVel.DBDaten(AppGlobals.FDB)
             obj.HoleDaten(ResourceStrings.LookupString(548334), True, False)
             ' The related-object column is filled in both modes but is shown only for
             ' OverViewProcess further down.
             If OverViewProcess Or listForForms Then
                 obj.Tabelle.Columns.Add(ResourceStrings.LookupString(53167))
-                Dim __objekte As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim __objekte As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
                 ' Rows to exclude are collected and deleted after the loop, so the Rows collection
                 ' is not changed while it is being enumerated.
                 Dim __DatenZuLoeschen As New List(Of DataRow)
@@ -139,7 +139,7 @@ Partial Public Class frmUeber
         Catch ex As Exception
             ' Any failure is reported here; the grid keeps whatever DataSource it had before this
             ' call.
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -151,7 +151,7 @@ Partial Public Class frmUeber
         Try
             Dim sua As String
             sua = ResourceStrings.LookupString(541403)
-            Dim obj As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim obj As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
 
             Dim tb As String
             Dim h As Boolean
@@ -247,7 +247,7 @@ Partial Public Class frmUeber
                 End If
             End With
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -263,12 +263,12 @@ Partial Public Class frmUeber
             End If
             If h = True Then
                 Dim expr As String
-                Dim obj As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim obj As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
                 expr = ResourceStrings.LookupString(540713) & intPersID & ResourceStrings.LookupString(541103) & 1
                 obj.HoleDaten(expr, True, False)
                 PagesGrid.DataSource = obj.Tabelle
             Else
-                Dim obj_1 As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim obj_1 As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
                 If CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     obj_1.HoleDaten(ResourceStrings.LookupString(541083), True, False)
                 Else : obj_1.HoleDaten(ResourceStrings.LookupString(540953) & CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
@@ -335,7 +335,7 @@ Partial Public Class frmUeber
                 End If
             End With
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -345,7 +345,7 @@ Partial Public Class frmUeber
     ''' </summary>
     Private Sub LoadCombinedGrid()
         Try
-            Dim obj As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim obj As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             Dim s As String
             Dim h As Boolean
             If intPersID <> 0 Then
@@ -364,7 +364,7 @@ Partial Public Class frmUeber
                     obj.HoleDaten(ResourceStrings.LookupString(542626) & CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
                 End If
 
-                Dim __objekteZU As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim __objekteZU As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
                 __objekteZU.HoleDaten(ResourceStrings.LookupString(542692), False, False)
                 Dim tsv As String
                 Dim wx As Boolean = False
@@ -470,7 +470,7 @@ Partial Public Class frmUeber
                 End If
             End With
         Catch ex As Exception
-            Call AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            Call lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

@@ -1,6 +1,6 @@
 Option Explicit On
 Option Strict On
-Imports AppGlobals2
+Imports lorreVel
 
 ''' <summary>
 ''' The caller sets the public fields before showing the dialog. In import mode the choice goes back
@@ -56,11 +56,11 @@ Public Class frmUebersichtenImport
             ' These flags are shared state, and ApplySelection only ever sets them to True.
             ' Clearing them here keeps choices from an earlier run out of this one. Closing
             ' through the window's close box leaves all four False.
-            ImportExport.bImpSncAdd = False
-            ImportExport.bImpSncDel = False
-            ImportExport.bImpSncOvrwrght = False
+            clsImpEx.bImpSncAdd = False
+            clsImpEx.bImpSncDel = False
+            clsImpEx.bImpSncOvrwrght = False
 
-            ImportExport.bImpSncQuitt = False
+            clsImpEx.bImpSncQuitt = False
 
         End With
 
@@ -352,22 +352,22 @@ Public Class frmUebersichtenImport
 
                 MsgBox("Bitte wählen Sie aus ob und" &
                        " wie Änderungen übernommen werden können", vbOKOnly)
-                ImportExport.bImpSncQuitt = True
+                clsImpEx.bImpSncQuitt = True
             Else
 
 
                 ' Only flags for ticked boxes are set. Unticked ones keep the False set in Load.
-                If DeleteCheckBox.Checked Then ImportExport.bImpSncDel = True
-                If UpdateCheckBox.Checked Then ImportExport.bImpSncOvrwrght = True
-                If AddCheckBox.Checked Then ImportExport.bImpSncAdd = True
+                If DeleteCheckBox.Checked Then clsImpEx.bImpSncDel = True
+                If UpdateCheckBox.Checked Then clsImpEx.bImpSncOvrwrght = True
+                If AddCheckBox.Checked Then clsImpEx.bImpSncAdd = True
 
             End If
         Else
             ' Rollback mode acts at once on the current tab and leaves the ImportExport flags
             ' untouched.
-            Dim wtab As ImportExport.SelectedTabNamesImp =
+            Dim wtab As clsImpEx.SelectedTabNamesImp =
                 PrintHelpers.CurrentTab
-            ImportExport.ImportRollback(AppGlobals.FDB,
+            clsImpEx.ImportRollback(AppGlobals.FDB,
                                     wtab,
                                     AddCheckBox.Checked,
                                     UpdateCheckBox.Checked,
@@ -383,7 +383,7 @@ Public Class frmUebersichtenImport
     Private Sub CancelImport()
         ' Escape reaches this through CancelButton as well, so every cancel path sets the quit
         ' flag.
-        ImportExport.bImpSncQuitt = True
+        clsImpEx.bImpSncQuitt = True
         Me.Close()
     End Sub
 

@@ -1,4 +1,4 @@
-Imports AppGlobals2.ModGlobals
+Imports lorreVel.ModGlobals
 Imports Gefaehrdungsbeurteilung.sf
 
 
@@ -7,7 +7,7 @@ Partial Public Class frmUnfallstatistik
 
 
     Private Sub LoadEmployeeData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadEmployeeButton.Click
-        Dim t As AppGlobals2.DBDaten
+        Dim t As lorreVel.DBDaten
         Dim ID As String
         ' Asks before overwriting when year or month already hold text. The other fields are
         ' replaced without a prompt.
@@ -15,7 +15,7 @@ Partial Public Class frmUnfallstatistik
             If MsgBox(ResourceStrings.LookupString(475207), MsgBoxStyle.YesNo + MsgBoxStyle.Question, ResourceStrings.LookupString(475548)) = MsgBoxResult.No Then Exit Sub
         End If
 
-        t = New AppGlobals2.DBDaten(AppGlobals.FDB)
+        t = New lorreVel.DBDaten(AppGlobals.FDB)
 
         ID = PrintHelpers.ShowSelectionDialog(AppGlobals.SelectedTabNames.Mitarbeiter, False, 0, False, False, False, Nothing, "", "", Nothing, "")
         ' In Visual Basic, comparing a string to Nothing is also true for "", so an empty
@@ -335,9 +335,9 @@ Partial Public Class frmUnfallstatistik
             CreateStatistikTable(t)
             t.Rows.Clear()
 
-            Dim DBPersonal As AppGlobals2.DBDaten
+            Dim DBPersonal As lorreVel.DBDaten
 
-            DBPersonal = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            DBPersonal = New lorreVel.DBDaten(AppGlobals.FDB)
             DBPersonal.HoleDaten(ResourceStrings.LookupString(118265), True, False)
 
             ' With no rows from the query, a single placeholder row is added so the report still
@@ -410,7 +410,7 @@ Partial Public Class frmUnfallstatistik
             Grafik.SchreibeBericht(DatenSaetze, ResourceStrings.LookupString(475585), Custom, False, True, False, "", "", False, Nothing, "", ResourceStrings.LookupString(29313), False)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -454,7 +454,7 @@ Partial Public Class frmUnfallstatistik
             Dim AnzahlJahre As Integer = 0
 
 
-            Dim OneData As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim OneData As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
 
             OneData.HoleDaten(ResourceStrings.LookupString(475438), True, False)
 
@@ -514,7 +514,7 @@ Partial Public Class frmUnfallstatistik
             Next
             OneData = Nothing
 
-            Dim db As AppGlobals2.DBDaten = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim db As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
             db.HoleDaten(ResourceStrings.LookupString(476908), True, False)
 
             ' Rows with DBNull in the first or second column are skipped instead of counted.
@@ -561,7 +561,7 @@ Partial Public Class frmUnfallstatistik
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -639,7 +639,7 @@ Partial Public Class frmUnfallstatistik
             Next
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
             ' Only the brush is released here. The brush must outlive all drawing calls above.
             backBrush.Dispose()
@@ -676,7 +676,7 @@ Partial Public Class frmUnfallstatistik
 
             e.DrawText()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -789,7 +789,7 @@ Partial Public Class frmUnfallstatistik
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
         End Try
 

@@ -9,7 +9,7 @@ Partial Public Class frmUnfallstatistik
             If _isLoading = True Then Exit Sub
             If ReportDatePicker.CustomFormat.Length > 2 And _isLoading = False Then ButtonPanel.HasChanged = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
     Private Sub OpenDocumentDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -163,7 +163,7 @@ Partial Public Class frmUnfallstatistik
         End If
     End Sub
     Private Sub RefreshDocButton()
-        Dim btnText() As String = AppGlobals2.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(80167), CInt(ObjID))
+        Dim btnText() As String = lorreVel.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(80167), CInt(ObjID))
         ImageButton.Text = btnText(0)
         HelpToolTip.SetToolTip(ImageButton, btnText(1))
     End Sub

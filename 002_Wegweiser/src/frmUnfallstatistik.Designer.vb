@@ -47,8 +47,8 @@ Partial Class frmUnfallstatistik
     Friend WithEvents Panel2 As Panel
     Friend WithEvents btnBeKrankheit As Button
     Friend WithEvents lblAuswahl As Label
-    Friend WithEvents jedGebDatum As AppGlobals2.jvDatum
-    Friend WithEvents jedKrank As AppGlobals2.jvDatum
+    Friend WithEvents jedGebDatum As lorreVel.jvDatum
+    Friend WithEvents jedKrank As lorreVel.jvDatum
     Friend WithEvents chkRelevant As CheckBox
     Friend WithEvents SpellKontextMenü As ContextMenuStrip
     Friend WithEvents Rückgängig As ToolStripMenuItem
@@ -65,7 +65,7 @@ Partial Class frmUnfallstatistik
     Friend WithEvents lblUnfallNr As Label
     Friend WithEvents picCam As PictureBox
     Friend WithEvents dtZeit As DateTimePicker
-    Friend WithEvents JedUnfall As AppGlobals2.jvDatum
+    Friend WithEvents JedUnfall As lorreVel.jvDatum
     Friend WithEvents Label21 As Label
     Friend WithEvents grpPrint As GroupBox
     Friend WithEvents grpMeldepflicht As GroupBox
@@ -88,7 +88,7 @@ Partial Class frmUnfallstatistik
     Private _isEnabled As Boolean = True
     Private _isSaved As Boolean = True
     Private _filterText As String = ""
-    Private _database As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Private _database As New lorreVel.DBDaten(AppGlobals.FDB)
     Private _accessLevel As DatabaseMaintenance.LockResult = DatabaseMaintenance.LockResult.ReadWrite
     Private _baseRight As Integer
     Private _activeTextBox As TextBox = Nothing

@@ -1,5 +1,5 @@
 Imports Basisklassen.Modelle
-Imports AppGlobals2
+Imports lorreVel
 Imports combit.ListLabel26
 Imports combit.ListLabel26.ListLabel
 Imports ADOX
@@ -15,8 +15,8 @@ Partial Public Class frmUnfallstatistik
     Friend WithEvents BackgroundPanel As Panel
     Friend WithEvents CommandButton As Button
     Friend WithEvents InfoLabel As Label
-    Friend WithEvents SingleDate As AppGlobals2.jvDatum
-    Friend WithEvents FollowingDate As AppGlobals2.jvDatum
+    Friend WithEvents SingleDate As lorreVel.jvDatum
+    Friend WithEvents FollowingDate As lorreVel.jvDatum
     Protected Friend WithEvents picF1 As PictureBox
     Friend WithEvents OptionCheckBox As CheckBox
     Friend WithEvents ItemMenu As ContextMenuStrip
@@ -35,7 +35,7 @@ Partial Public Class frmUnfallstatistik
     Friend WithEvents HintLabel2 As Label
     Friend WithEvents ThumbnailPicture As PictureBox
     Friend WithEvents ReportDatePicker As DateTimePicker
-    Friend WithEvents LeadingDate As AppGlobals2.jvDatum
+    Friend WithEvents LeadingDate As lorreVel.jvDatum
     Friend WithEvents StatusLabel As Label
     Friend WithEvents FilterGroupBox As GroupBox
     Friend WithEvents OptionsGroupBox As GroupBox
@@ -172,8 +172,8 @@ Partial Public Class frmUnfallstatistik
                 .MainDictionary.FileName = Application.StartupPath + ResourceStrings.LookupString(15042)
                 ' Both dictionaries follow one setting, so spell checking is either fully on or
                 ' fully off.
-                Me.SpellChecker.UserDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
-                Me.SpellChecker.MainDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
+                Me.SpellChecker.UserDictionary.Enabled = My.Settings.Rechtschreib
+                Me.SpellChecker.MainDictionary.Enabled = My.Settings.Rechtschreib
             End With
 
         Catch ex As Exception

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports AppGlobals2
+Imports lorreVel
 Imports Basisklassen
 
 Partial Public Class frmUnterlage
@@ -34,11 +34,11 @@ Partial Public Class frmUnterlage
 
 			' A saved size of -1 by -1 means maximized. A width of 0 means no size was saved, so
 			' the designer size is kept.
-			If SettingsHolder.AppSettings.frmUnterlageSize.Width = -1 And SettingsHolder.AppSettings.frmUnterlageSize.Height = -1 Then
+			If My.Settings.frmUnterlageSize.Width = -1 And My.Settings.frmUnterlageSize.Height = -1 Then
 				Me.WindowState = FormWindowState.Maximized
 			Else
-				If SettingsHolder.AppSettings.frmUnterlageSize.Width <> 0 Then
-					Me.Size = SettingsHolder.AppSettings.frmUnterlageSize
+				If My.Settings.frmUnterlageSize.Width <> 0 Then
+					Me.Size = My.Settings.frmUnterlageSize
 					If Not DatabaseUpdater.CheckFormSize(Me, "") Then Me.CenterToParent()
 				Else
 					If Not DatabaseUpdater.CheckFormSize(Me, "") Then Me.CenterToParent()

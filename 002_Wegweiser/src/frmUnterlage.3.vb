@@ -1,6 +1,6 @@
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
-Imports AppGlobals2.ModulSprache
+Imports lorreVel
+Imports lorreVel.ModulSprache
 Partial Public Class frmUnterlage
     Inherits Form
 

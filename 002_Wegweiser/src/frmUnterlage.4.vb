@@ -1,6 +1,6 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
 Imports Microsoft.Office.Interop
 
 Partial Public Class frmUnterlage
@@ -80,12 +80,12 @@ Partial Public Class frmUnterlage
             ExcelSheet = _workbook.ActiveSheet
             ExcelSheet.Name = ResourceStrings.LookupString(196403)
 
-            Dim DbG As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DbG As New lorreVel.DBDaten(AppGlobals.FDB)
             DbG.HoleDaten(ResourceStrings.LookupString(471133) & ObjID, True, False)
             ' Rows(0) assumes the query found the record. An empty result throws and lands in the
             ' outer Catch.
             If DbG.Tabelle.Rows(0)(ResourceStrings.LookupString(322403)) IsNot DBNull.Value Then
-                Dim DbPCS As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim DbPCS As New lorreVel.DBDaten(AppGlobals.FDB)
                 DbPCS.HoleDaten(ResourceStrings.LookupString(471463) & DbG.Tabelle.Rows(0)(ResourceStrings.LookupString(322403)).ToString, True, False)
                 If DbPCS.AnzahlZeilen > 0 Then
                     If DbPCS.Tabelle.Rows(0)(ResourceStrings.LookupString(43173)) IsNot DBNull.Value Then street = DbPCS.Tabelle.Rows(0)(ResourceStrings.LookupString(43173)).ToString 'Strasse1
@@ -101,7 +101,7 @@ Partial Public Class frmUnterlage
                 End If
             End If
 
-            Dim DbG1 As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim DbG1 As New lorreVel.DBDaten(AppGlobals.FDB)
             ' The own-company query must return at least one row, because only Rows(0) is read.
             DbG1.HoleDaten(ResourceStrings.LookupString(374468), True, False)
             If DbG1.Tabelle.Rows(0)(ResourceStrings.LookupString(16309)) IsNot DBNull.Value Then companyName = DbG1.Tabelle.Rows(0)(ResourceStrings.LookupString(16309)).ToString

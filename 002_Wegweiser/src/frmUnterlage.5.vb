@@ -24,7 +24,7 @@ Partial Public Class frmUnterlage
             Return isBlank
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -47,7 +47,7 @@ Partial Public Class frmUnterlage
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -55,7 +55,7 @@ Partial Public Class frmUnterlage
         Try
             Dim personNames() As String
             Dim advisorNames() As String
-            Dim rs1 As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim rs1 As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Select Case columnIndex
                 Case 0
                     rs1.HoleDaten(ResourceStrings.LookupString(471393) & DocumentStatus & ResourceStrings.LookupString(472754), True, False)
@@ -99,7 +99,7 @@ Partial Public Class frmUnterlage
                     personNames = arrPers
                     advisorNames = arrBerater
                 Case 4, 5
-                    Dim rs2 As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+                    Dim rs2 As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
                     rs1.HoleDaten(ResourceStrings.LookupString(473017) & SelectedItemId.ToString() & ResourceStrings.LookupString(472970), True, False)
                     rs2.HoleDaten(ResourceStrings.LookupString(473071) & SelectedItemId.ToString() & ResourceStrings.LookupString(472883), True, False)
                     ' Both lists are padded to the longer result so each grid row pairs one entry
@@ -152,13 +152,13 @@ Partial Public Class frmUnterlage
             Next i
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Private Sub ConfigureGridColumns(ByVal columnIndex As Int32)
         Try
-            Dim rs1 As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim rs1 As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Dim absehen As Boolean = False
 
             CurrentColumnGrid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
@@ -250,7 +250,7 @@ Partial Public Class frmUnterlage
 
         Catch ex As Exception
 
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -294,7 +294,7 @@ Partial Public Class frmUnterlage
             abzl.CurrentCell = abzl.Rows(foundRow).Cells(colSpalte)
             Return foundRow
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return foundRow
         End Try
     End Function
@@ -318,7 +318,7 @@ Partial Public Class frmUnterlage
             abzl.Sort(abzl.SortedColumn, System.ComponentModel.ListSortDirection.Ascending)
             abzl.Update()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -342,7 +342,7 @@ Partial Public Class frmUnterlage
             Next
             Return Nummer
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return Nummer
         End Try
     End Function
@@ -366,7 +366,7 @@ Partial Public Class frmUnterlage
             abzl.CurrentCell = abzl.Rows(targetRow).Cells(1)
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -378,7 +378,7 @@ Partial Public Class frmUnterlage
                 End With
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -386,7 +386,7 @@ Partial Public Class frmUnterlage
         Try
             If (abzl.Rows.Count > 0) Then
                 Dim key As Int32
-                Dim s1 As New AppGlobals2.SelectionForm
+                Dim s1 As New lorreVel.frmAuswahl
                 With s1
                     .Text = ResourceStrings.LookupString(472847)
                     .lblAuswahl.Text = ResourceStrings.LookupString(472953)
@@ -428,7 +428,7 @@ Partial Public Class frmUnterlage
             MoveToNextEditableCell(ResourceStrings.LookupString(472069))
             abzl.Update()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -443,7 +443,7 @@ Partial Public Class frmUnterlage
             ' the first header.
             Return 0
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -476,7 +476,7 @@ Partial Public Class frmUnterlage
             Return rowIndex
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -552,7 +552,7 @@ Partial Public Class frmUnterlage
             End With
             abzl.Update()
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUnterlage
     Inherits System.Windows.Forms.Form
@@ -388,16 +388,16 @@ Partial Public Class frmUnterlage
             p_Size.Height = -1
 
 
-            SettingsHolder.AppSettings.frmUnterlageSize = p_Size
+            My.Settings.frmUnterlageSize = p_Size
 
         Else
-            SettingsHolder.AppSettings.frmUnterlageSize = Me.Size
+            My.Settings.frmUnterlageSize = Me.Size
         End If
 
-        SettingsHolder.AppSettings.frmSgpClsStart = Me.Location
+        My.Settings.frmSgpClsStart = Me.Location
 
 
-        SettingsHolder.AppSettings.Save()
+        My.Settings.Save()
         Application.DoEvents()
     End Sub
     Private Sub CloseForm()

@@ -59,7 +59,7 @@ Partial Public Class frmUnterlage
          End If
 
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -81,7 +81,7 @@ Partial Public Class frmUnterlage
 
          ' Headers are reloaded after the dialog closes so they show whatever it stored. If no row
          ' comes back, the current headers stay.
-         Dim DBDaten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+         Dim DBDaten As New lorreVel.DBDaten(AppGlobals.FDB)
          DBDaten.HoleDaten(ResourceStrings.LookupString(318731) & RecordId.ToString, True, False)
          If DBDaten.AnzahlZeilen > 0 Then
             Dim DR As System.Data.DataRow : DR = DBDaten.Tabelle.Rows(0)
@@ -89,7 +89,7 @@ Partial Public Class frmUnterlage
          End If
 
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -114,7 +114,7 @@ Partial Public Class frmUnterlage
             If abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value <> _filterText Then
                'Gab es eine Veränderung, dann prüfe ob andere untergeordnete Unterlagen vorhanden sind
                'wenn ja und überschrieben wird, dann setze Meldung
-               Dim DBDatenN As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+               Dim DBDatenN As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
                ' Single quotes are doubled so the value can sit inside a quoted SQL literal.
                DBDatenN.HoleDaten(ResourceStrings.LookupString(473638) & Convert.ToString(abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value).Replace("'", "''") & ResourceStrings.LookupString(22239), True, False)
@@ -171,7 +171,7 @@ Partial Public Class frmUnterlage
          End If
 
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -231,7 +231,7 @@ Partial Public Class frmUnterlage
          abzl.Update()
 
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -348,7 +348,7 @@ Partial Public Class frmUnterlage
          End If
 
          If Not String.IsNullOrEmpty(abzl.CurrentCell.Value) Then
-            Dim DBDatenZ As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim DBDatenZ As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Dim kopfZeile As Integer = ZeilID
             ' Searches upward for the nearest row with a column 0 value and stops at row 0. The ID
             ' is looked up by that value.
@@ -368,7 +368,7 @@ Partial Public Class frmUnterlage
          RebuildSortColumns()
 
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -382,7 +382,7 @@ Partial Public Class frmUnterlage
             End If
          End If
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -440,7 +440,7 @@ Partial Public Class frmUnterlage
             RemarksTextBox.Focus()
          End If
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -464,7 +464,7 @@ Partial Public Class frmUnterlage
 
          ButtonPanel.HasChanged = True
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -517,7 +517,7 @@ Partial Public Class frmUnterlage
             e.Handled = True
          End If
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -545,7 +545,7 @@ Partial Public Class frmUnterlage
             e.Cancel = True
          End If
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -554,7 +554,7 @@ Partial Public Class frmUnterlage
          If e.RowIndex < 0 Then Exit Sub
          RefreshCellRange(e.RowIndex, e.ColumnIndex, False, ResourceStrings.LookupString(472069))
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -563,7 +563,7 @@ Partial Public Class frmUnterlage
          If e.RowIndex < 0 Then Exit Sub
          RefreshCellRange(e.RowIndex, e.ColumnIndex, True, ResourceStrings.LookupString(472069))
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -583,7 +583,7 @@ Partial Public Class frmUnterlage
                e.Handled = True
          End Select
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 
@@ -600,7 +600,7 @@ Partial Public Class frmUnterlage
             RefreshCellRange(abzl.CurrentCell.RowIndex, abzl.CurrentCell.ColumnIndex, False, navigation)
          End If
       Catch ex As Exception
-         AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       End Try
    End Sub
 

@@ -38,7 +38,7 @@ Partial Public Class frmUnterlage
             Else
                 FadeEffect.BeginFadeOut(Me)
             End If
-        Catch ex As Exception : AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
+        Catch ex As Exception : lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
     End Sub
 
 
@@ -72,7 +72,7 @@ Partial Public Class frmUnterlage
             ' against.
             BuildColumnKeys()
 
-        Catch ex As Exception : AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
+        Catch ex As Exception : lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
     End Sub
 
     Private Sub SortColumnValues(e As DataGridView, columnIndex As Integer)
@@ -103,7 +103,7 @@ Partial Public Class frmUnterlage
             Next
 
 
-        Catch ex As Exception : AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
+        Catch ex As Exception : lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
     End Sub
 
     Private Sub RebuildSortColumns()
@@ -133,7 +133,7 @@ Partial Public Class frmUnterlage
             ' contents that are out of date.
             Call BuildColumnKeys()
 
-        Catch ex As Exception : AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
+        Catch ex As Exception : lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
     End Sub
 
     Private Sub ApplyColumnSort(sort As String, spalte As Integer)
@@ -155,7 +155,7 @@ Partial Public Class frmUnterlage
                     End If
                 End If
             End If
-        Catch ex As Exception : AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
+        Catch ex As Exception : lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
     End Sub
 
     ''' <summary>
@@ -169,7 +169,7 @@ Partial Public Class frmUnterlage
                 sort = sort.Remove(0, 1)
             Loop
             Return total
-        Catch ex As Exception : AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
+        Catch ex As Exception : lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
     End Function
 
     Private Sub BuildColumnKeys()
@@ -186,7 +186,7 @@ Partial Public Class frmUnterlage
                 _columnKeys(3) += row.Cells(1).Value.ToString()
             Next
             _columnKeys = _columnKeys
-        Catch ex As Exception : AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
+        Catch ex As Exception : lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
     End Sub
 
     Private Sub ResetSortGlyph(spalte As Integer)
@@ -197,7 +197,7 @@ Partial Public Class frmUnterlage
                 Case 2 : NextColumnGrid.Columns(0).HeaderCell.SortGlyphDirection = SortOrder.None
                 Case 3 : NextColumnGrid.Columns(1).HeaderCell.SortGlyphDirection = SortOrder.None
             End Select
-        Catch ex As Exception : AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
+        Catch ex As Exception : lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313)) : End Try
     End Sub
 
 #End Region
@@ -253,7 +253,7 @@ Partial Public Class frmUnterlage
     Private Sub UpdateDocumentButton()
         ' CInt requires ObjID to be numeric. Element 0 is the caption and element 1 is the
         ' tooltip.
-        Dim colInfo() As String = AppGlobals2.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(80207), CInt(ObjID))
+        Dim colInfo() As String = lorreVel.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(80207), CInt(ObjID))
         Me.DocumentsButton.Text = colInfo(0)
         Me.HelpToolTip.SetToolTip(Me.DocumentsButton, colInfo(1))
     End Sub

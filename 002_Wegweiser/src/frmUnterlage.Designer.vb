@@ -71,7 +71,7 @@ Partial Class frmUnterlage
     Private IsNew As Boolean = False
     Private HasPendingInsert As Boolean = False
     Private _commentColumn As Integer = 1
-    Private MainData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Private MainData As New lorreVel.DBDaten(AppGlobals.FDB)
     Private DataBindingSource As New BindingSource()
     Private _columnCount As Integer = 7
     Private ProjectName As String = ResourceStrings.LookupString(477633)

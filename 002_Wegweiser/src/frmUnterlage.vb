@@ -44,7 +44,7 @@ Partial Public Class frmUnterlage
     ''' to the shared routine.
     ''' </summary>
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
-        Call AppGlobals2.modShared.sbBckCol(Me, e, _leftWidth, _paintY, 0, 0)
+        Call lorreVel.modShared.sbBckCol(Me, e, _leftWidth, _paintY, 0, 0)
     End Sub
 
 End Class

@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUnterweisung
     Inherits System.Windows.Forms.Form
@@ -57,8 +57,8 @@ Partial Public Class frmUnterweisung
             SpellChecker.UserDictionary.FileName = DatabaseUpdater.ResultFilePath
             SpellChecker.MainDictionary.FileName = Application.StartupPath & ResourceStrings.LookupString(15042)
             ' Both dictionaries follow the same spell check setting.
-            SpellChecker.UserDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
-            SpellChecker.MainDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
+            SpellChecker.UserDictionary.Enabled = My.Settings.Rechtschreib
+            SpellChecker.MainDictionary.Enabled = My.Settings.Rechtschreib
 
             ' Only Mode 2 goes through the access check, which may return a lower Mode for this
             ' record.

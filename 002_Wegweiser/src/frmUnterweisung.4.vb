@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUnterweisung
     Inherits Form
@@ -225,7 +225,7 @@ Partial Public Class frmUnterweisung
         End If
         Try
             ''''''Hauptmenü: Auswahl spezieller Massnahmen-------------------------------------------------------------------------------------------------------------------------------------------------------------------------------------
-            Dim fs As New SelectionForm
+            Dim fs As New frmAuswahl
             Dim intTeil As Integer = 0
             fs.strHelp = Me.Name
             fs.Text = ResourceStrings.LookupString(370967)
@@ -294,7 +294,7 @@ Partial Public Class frmUnterweisung
                     Dim l As New List(Of String)
                     ' Collects the unit and all units below it in the main tree. The resulting IDs
                     ' (column 81017) become the preselection for the employee dialog.
-                    Dim arrNode() As TreeNode = AppContext.MainContext.frmMain.OrgTreeView.Nodes.Find(MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1777)).ToString, True)
+                    Dim arrNode() As TreeNode = My.Forms.frmMain.OrgTreeView.Nodes.Find(MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1777)).ToString, True)
                     frmMain.TreeView_GetChildIDs(arrNode(0), l)
                     sSQL = ResourceStrings.LookupString(371783) & MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1777)).ToString
                     For Each itm As String In l
@@ -430,7 +430,7 @@ Partial Public Class frmUnterweisung
             Else : Exit Sub
             End If
         End If
-        Dim fs As New SelectionForm
+        Dim fs As New frmAuswahl
         With fs
             .strHelp = MyBase.Name
             .Text = ResourceStrings.LookupString(469637)
@@ -531,8 +531,8 @@ Partial Public Class frmUnterweisung
         If Not SaveSucceeded = True Then Exit Sub
         ' Daily reminders are reloaded after the save so they include this briefing's changes. The
         ' display is redrawn only when the daily view is enabled.
-        DatabaseUpdater.Appointments.TagesTermineholen(DatabaseUpdater.Appointments.DicTUnterweisungH, DatabaseUpdater.Appointments.AnzahlTUnterweisungH, SettingsHolder.AppSettings.TagesUnterwAnfang, SettingsHolder.AppSettings.TagesUnterwEnde, SettingsHolder.AppSettings.TagesUnterwVoraus, TerminArt.Unterweisung)
-        If SettingsHolder.AppSettings.Tagesanzeige Then DatabaseUpdater.Appointments.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.Appointments.TagesTermineholen(DatabaseUpdater.Appointments.DicTUnterweisungH, DatabaseUpdater.Appointments.AnzahlTUnterweisungH, My.Settings.TagesUnterwAnfang, My.Settings.TagesUnterwEnde, My.Settings.TagesUnterwVoraus, TerminArt.Unterweisung)
+        If My.Settings.Tagesanzeige Then DatabaseUpdater.Appointments.gTgsTrmAnzeigeSetzen()
         MyBase.DialogResult = DialogResult.OK
         Call MyBase.Close()
     End Sub

@@ -3,9 +3,9 @@ Imports C1.Win.C1List
 Imports System.Drawing.Color
 Imports Wegweiser.clsDTnetW
 Imports System.Globalization.CultureInfo
-Imports AppGlobals2
-Imports AppGlobals2.jvSprache
-Imports AppGlobals2.userMitDfltArbStg
+Imports lorreVel
+Imports lorreVel.jvSprache
+Imports lorreVel.userMitDfltArbStg
 Imports System.ComponentModel
 Imports System.Data.SqlClient
 Imports Wegweiser.frmQMMngm

@@ -1,6 +1,6 @@
 Imports combit.ListLabel26
 Imports System.Data.SqlClient
-Imports AppGlobals2
+Imports lorreVel
 Imports Gefaehrdungsbeurteilung
 
 Partial Public Class frmUnterweisung
@@ -475,7 +475,7 @@ Partial Public Class frmUnterweisung
         ' DontCheckKontext is set when TextContextMenu already handled this click. It is cleared
         ' below either way, so it skips only one click.
         If DontCheckKontext = False Then
-            If AppGlobals2.modShared.KontextmenüBehandlung(CommentTextBox, clicker.Text) Then
+            If lorreVel.modShared.KontextmenüBehandlung(CommentTextBox, clicker.Text) Then
                 ' This tells OnContextItemClicked not to apply the same command a second time.
                 _contextMenuUsed = True
             End If
@@ -492,7 +492,7 @@ Partial Public Class frmUnterweisung
             ' otherwise the cast throws.
             Dim Source() As Control = Me.Controls.Find(sreg, True)
             Dim source2 As TextBox = CType(Source(0), TextBox)
-            AppGlobals2.modShared.KontextmenüBehandlung(source2, e.ClickedItem.Text)
+            lorreVel.modShared.KontextmenüBehandlung(source2, e.ClickedItem.Text)
             DontCheckKontext = True
         End If
         _contextMenuUsed = False

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports System.Drawing.Printing
 Imports Microsoft.Office.Interop
 Imports System.Drawing
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUnterweisung
     Inherits System.Windows.Forms.Form
@@ -232,9 +232,9 @@ Partial Public Class frmUnterweisung
             ' and last name.
             If DatabaseUpdater.AlreadyResolved = True Then
 
-                awGesp = DatabaseSession.gSQLAktName
-                If DatabaseSession.gSQLKomplettName <> "" Then
-                    awGesp = DatabaseSession.gSQLKomplettName
+                awGesp = JVDB.gSQLAktName
+                If JVDB.gSQLKomplettName <> "" Then
+                    awGesp = JVDB.gSQLKomplettName
                 End If
 
             Else
@@ -372,9 +372,9 @@ Partial Public Class frmUnterweisung
 
             If DatabaseUpdater.AlreadyResolved Then
 
-                awGesp = DatabaseSession.gSQLAktName
-                If DatabaseSession.gSQLKomplettName <> "" Then
-                    awGesp = DatabaseSession.gSQLKomplettName
+                awGesp = JVDB.gSQLAktName
+                If JVDB.gSQLKomplettName <> "" Then
+                    awGesp = JVDB.gSQLKomplettName
                 End If
 
             Else

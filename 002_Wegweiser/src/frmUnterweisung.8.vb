@@ -1,7 +1,7 @@
-Imports AppGlobals2
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.JvString
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.clsJvErr
+Imports lorreVel.JvString
+Imports lorreVel.modShared
 Imports Basisklassen
 Imports combit.ListLabel26
 

@@ -112,7 +112,7 @@ Partial Class frmUnterweisung
     Dim _infoText As String = ResourceStrings.LookupString(473415)
     Dim _sortDirection As SortOrder
     Dim _lockState As DatabaseMaintenance.LockResult = DatabaseMaintenance.LockResult.Unlocked
-    Dim MainData As New AppGlobals2.DBDaten(AppGlobals.FDB)
+    Dim MainData As New lorreVel.DBDaten(AppGlobals.FDB)
     Dim _cachedInstructionTable As DataTable
     Dim _calculatedEndDate As Date
     Dim Schedules As New List(Of DocumentTools.DocumentEntry)

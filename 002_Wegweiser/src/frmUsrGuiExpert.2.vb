@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmUsrGuiExpert
     Inherits frmParGrand
@@ -75,7 +75,7 @@ Partial Public Class frmUsrGuiExpert
             Me.AcceptButton = Me.ButtonPanel.wlx
             Me.CancelButton = Me.ButtonPanel.wly
             Me.Icon = My.Resources.vzk
-            _currentKey = SettingsHolder.AppSettings.usrGui
+            _currentKey = My.Settings.usrGui
             LoadUsageRows()
             _enableNext = False '***010615
             ' The baseline is taken after LoadUsageRows so it holds the stored selection.
@@ -251,7 +251,7 @@ Partial Public Class frmUsrGuiExpert
             Dim tStr As String
             Dim stringlist As String()
 
-            tStr = SettingsHolder.AppSettings.usrGui
+            tStr = My.Settings.usrGui
             ' An empty setting yields an empty list rather than a single empty entry.
             If tStr.Length > 0 Then
 

@@ -76,7 +76,7 @@ Partial Public Class frmUsrGuiExpert
                     End If
                 Next
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         End With
     End Sub
@@ -101,7 +101,7 @@ Partial Public Class frmUsrGuiExpert
                     End If
                 Next
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         End With
     End Sub
@@ -139,7 +139,7 @@ Partial Public Class frmUsrGuiExpert
                 Next
                 If r = ct Then le = True
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         End With
         Return le
@@ -178,7 +178,7 @@ Partial Public Class frmUsrGuiExpert
                 Next
                 If r = ct Then le = True
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         End With
         Return le
@@ -216,7 +216,7 @@ Partial Public Class frmUsrGuiExpert
                 Next
                 If r = ct Then le = True
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         End With
         Return le
@@ -251,7 +251,7 @@ Partial Public Class frmUsrGuiExpert
                 Next
                 If r = ct Then le = True
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         End With
         Return le
@@ -392,26 +392,26 @@ Partial Public Class frmUsrGuiExpert
         ' page. Tag must be set before any click, because a Nothing Tag makes ToString throw.
         Dim le As Boolean = SgpAlVisButton.Tag.ToString() <> ResourceStrings.LookupString(487627)
         If le Then Exit Sub
-        Dim id As Boolean = SettingsHolder.AppSettings.showSiGeAl
+        Dim id As Boolean = My.Settings.showSiGeAl
         ' A True setting means the module is shown, so this branch offers to hide it.
         If id Then
             Dim r As MsgBoxResult = MsgBox(ResourceStrings.LookupString(523375), MsgBoxStyle.YesNo, ResourceStrings.LookupString(485912))
             If r = MsgBoxResult.Yes Then
-                SettingsHolder.AppSettings.showSiGeAl = False
+                My.Settings.showSiGeAl = False
                 MsgBox(ResourceStrings.LookupString(523340), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 ' The setting is saved before the tab is removed. If RemoveTab throws, the stored
                 ' setting already reads as hidden.
-                SettingsHolder.AppSettings.Save()
+                My.Settings.Save()
                 ' The page is looked up by this resource key in the main form's tab collection.
-                DatabaseUpdater.RemoveTab(Global.AppContext.MainContext.frmMain.zgw.TabPages(ResourceStrings.LookupString(276923)))
-                Global.AppContext.MainContext.frmMain.zse.Visible = False
+                DatabaseUpdater.RemoveTab(Global.My.Forms.frmMain.zgw.TabPages(ResourceStrings.LookupString(276923)))
+                Global.My.Forms.frmMain.zse.Visible = False
             End If
         Else
             Dim r As MsgBoxResult = MsgBox(ResourceStrings.LookupString(523686), MsgBoxStyle.YesNo, ResourceStrings.LookupString(485912))
             If r = MsgBoxResult.Yes Then
-                SettingsHolder.AppSettings.showSiGeAl = True
+                My.Settings.showSiGeAl = True
                 MsgBox(ResourceStrings.LookupString(523741), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
-                SettingsHolder.AppSettings.Save()
+                My.Settings.Save()
             End If
         End If
     End Sub
@@ -422,22 +422,22 @@ Partial Public Class frmUsrGuiExpert
     Private Sub ConfirmSiGeClChange(ByVal e As System.Object, ByVal g As System.EventArgs) Handles SgpClVisButton.Click
         Dim le As Boolean = SgpClVisButton.Tag.ToString() <> ResourceStrings.LookupString(487627)
         If le Then Exit Sub
-        Dim id As Boolean = SettingsHolder.AppSettings.showSiGeCl
+        Dim id As Boolean = My.Settings.showSiGeCl
         If id Then
             Dim r As MsgBoxResult = MsgBox(ResourceStrings.LookupString(523545), MsgBoxStyle.YesNo, ResourceStrings.LookupString(523642))
             If r = MsgBoxResult.Yes Then
-                SettingsHolder.AppSettings.showSiGeCl = False
+                My.Settings.showSiGeCl = False
                 MsgBox(ResourceStrings.LookupString(523340), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
-                SettingsHolder.AppSettings.Save()
-                DatabaseUpdater.RemoveTab(Global.AppContext.MainContext.frmMain.zgw.TabPages(ResourceStrings.LookupString(276093)))
-                Global.AppContext.MainContext.frmMain.zkt.Visible = False
+                My.Settings.Save()
+                DatabaseUpdater.RemoveTab(Global.My.Forms.frmMain.zgw.TabPages(ResourceStrings.LookupString(276093)))
+                Global.My.Forms.frmMain.zkt.Visible = False
             End If
         Else
             Dim r As MsgBoxResult = MsgBox(ResourceStrings.LookupString(523630), MsgBoxStyle.YesNo, ResourceStrings.LookupString(523642))
             If r = MsgBoxResult.Yes Then
-                SettingsHolder.AppSettings.showSiGeCl = True
+                My.Settings.showSiGeCl = True
                 MsgBox(ResourceStrings.LookupString(523741), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
-                SettingsHolder.AppSettings.Save()
+                My.Settings.Save()
             End If
         End If
     End Sub

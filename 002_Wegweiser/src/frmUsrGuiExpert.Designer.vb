@@ -2,7 +2,7 @@ Partial Class frmUsrGuiExpert
     Inherits frmParGrand
 
     Public ViewMode As Integer = 2
-    Private ScaledRowHeight As Short = CShort(48.0F * AppContext2.UiScale)
+    Private ScaledRowHeight As Short = CShort(48.0F * DatabaseUpdater.UiScale)
     Private _isInitialized As Boolean = True
     Private _pageValues As New SortedList(Of String, String)
     Private _currentKey As String = ""

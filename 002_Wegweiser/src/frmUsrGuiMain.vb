@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Public Class frmUsrGuiMain
     Private flgMehrfachStop As Boolean = False
     Private flgEreignisseAktiv As Boolean = True
@@ -77,7 +77,7 @@ Public Class frmUsrGuiMain
         Dim anzahlImWegweiser As New System.Collections.Generic.SortedList(Of Integer, Integer)
         Dim anzahlInUsrGui As New System.Collections.Generic.SortedList(Of Integer, Integer)
         Dim usrWert As String()
-        Dim objWeg As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+        Dim objWeg As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
         Dim dRows As DataRow()
 
         Try
@@ -98,7 +98,7 @@ Public Class frmUsrGuiMain
             Next
 
             ' Each entry is expected as "Zeile:…"; only the part before the first colon is used.
-            usrWert = Split(SettingsHolder.AppSettings.usrGui, ",")
+            usrWert = Split(My.Settings.usrGui, ",")
 
             ' Split on an empty string returns one empty element, so this check catches an empty
             ' setting.
@@ -225,10 +225,10 @@ Public Class frmUsrGuiMain
     Private Sub altesFormlauswerten()
         Dim r As System.Data.DataRow()
         Dim r1 As System.Data.DataRow
-        Dim objWw As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+        Dim objWw As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
         Dim soSortierteListe As New SortedList(Of Integer, Integer)
         Dim usrWertGesplittet() As String
-        usrWertGesplittet = Split(SettingsHolder.AppSettings.usrGui, ",")
+        usrWertGesplittet = Split(My.Settings.usrGui, ",")
 
         Dim soSortierterDatenReader As New List(Of String)
         Dim objDataTable As New DataTable()
@@ -307,7 +307,7 @@ Public Class frmUsrGuiMain
                     DatabaseUpdater.RestartConfirmed = True
                     ' This dialog is closed before the main form.
                     Me.Close()
-                    AppContext.MainContext.frmMain.Close()
+                    My.Forms.frmMain.Close()
                 End If
             Else
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK

@@ -36,8 +36,8 @@ Public Class frmUsrMngr : Inherits frmParGrand
             With Spellcheck
                 .UserDictionary.FileName = DatabaseUpdater.ResultFilePath
                 .MainDictionary.FileName = Application.StartupPath & ResourceStrings.LookupString(15042)
-                .UserDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
-                .MainDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
+                .UserDictionary.Enabled = My.Settings.Rechtschreib
+                .MainDictionary.Enabled = My.Settings.Rechtschreib
             End With
 
             mdscFrmProps = New Dictionary(Of Integer, String)
@@ -155,7 +155,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
 
             End If
 
-            If DatabaseSession.gSQLAktUserID = CInt(ObjID) Then
+            If JVDB.gSQLAktUserID = CInt(ObjID) Then
                 If mstrPW = "" Then
                     Me.PasswordButton.Text = "Passwort festlegen"
                     HelpToolTip.SetToolTip(PasswordButton, ResourceStrings.LookupString(511004))
@@ -184,7 +184,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
                 mintSidismLeer.Add(CInt(dvr.Cells("ID").Value))
             Next
 
-            If mintSrvPrmsn < 2 And Not (DatabaseSession.gSQLAktUserID = CInt(ObjID)) Then
+            If mintSrvPrmsn < 2 And Not (JVDB.gSQLAktUserID = CInt(ObjID)) Then
                 Me.btnAdd.Enabled = False
                 Me.btnDelete.Enabled = False
 
@@ -214,8 +214,8 @@ Public Class frmUsrMngr : Inherits frmParGrand
                         Me.DescriptionBox.Enabled = False
                         Me.FullNameBox.Enabled = False
                     Else
-                        If DatabaseSession.gAktUserIsSrvAdm Then Me.ServerAdminCheck.Enabled = True
-                        If DatabaseSession.gAktUserIsUsrAdm Then Me.UserAdminCheck.Enabled = True
+                        If JVDB.gAktUserIsSrvAdm Then Me.ServerAdminCheck.Enabled = True
+                        If JVDB.gAktUserIsUsrAdm Then Me.UserAdminCheck.Enabled = True
                     End If
                 End If
             End If
@@ -811,7 +811,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
 
     Private Sub PasswordButton_Click(sender As Object, e As EventArgs) Handles PasswordButton.Click
 
-        If Not (DatabaseSession.gSQLAktUserID = CInt(ObjID)) Then
+        If Not (JVDB.gSQLAktUserID = CInt(ObjID)) Then
 
             Me.mblnPasswortGeaendert = True
             ButtonPanel.HasChanged = True
@@ -822,7 +822,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
 
         Dim frm As New frmSqlPwNeu
 
-        If DatabaseSession.gSQLAktUserID = 1 Or (Me.UserAdminCheck.Checked) Or DatabaseSession.gAktUserIsSrvAdm Then
+        If JVDB.gSQLAktUserID = 1 Or (Me.UserAdminCheck.Checked) Or JVDB.gAktUserIsSrvAdm Then
             frm.AltPW = ""
         Else
             frm.AltPW = Me.mstrPW

@@ -1,7 +1,7 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
-Imports AppGlobals2.Hilfe
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
+Imports lorreVel.Hilfe
 
 Public Class frmVorank
 #Region "Deklarationen..."

@@ -8,7 +8,7 @@ Partial Public Class frmWwDebug
     Private _counterA As Short,
             lIniMaxGrabWidth As Short,
             _flagSet As Boolean,
-            _dbData As AppGlobals2.DBDaten,
+            _dbData As lorreVel.DBDaten,
             _comboBox As ComboBox
 
     Public Sub New()
@@ -20,7 +20,7 @@ Partial Public Class frmWwDebug
         lIniMaxGrabWidth = CShort(Me.Width / 3)
         _flagSet = False
 
-        _dbData = New AppGlobals2.DBDaten(AppGlobals.FDB)
+        _dbData = New lorreVel.DBDaten(AppGlobals.FDB)
 
         _comboBox = New ComboBox
         _printDocument = New PrintDocument

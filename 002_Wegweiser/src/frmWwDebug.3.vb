@@ -1,5 +1,5 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
+Imports lorreVel
+Imports lorreVel.modShared
 
 Partial Public Class frmWwDebug
     Inherits Form
@@ -39,48 +39,48 @@ Partial Public Class frmWwDebug
         ' The first click fades the form in; the next click fades it out again.
         If Not _flagSet Then
             _flagSet = True
-            ModalGuard.BeginFadeIn(Me, True)
+            FadeEffect.BeginFadeIn(Me, True)
         Else
             _flagSet = False
-            ModalGuard.BeginFadeOut(Me)
+            FadeEffect.BeginFadeOut(Me)
         End If
     End Sub
 
     Private Sub FormLoad(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Try
-            Dim SaveUnsichtbar As Boolean = AppContext2.DebugMode
+            Dim SaveUnsichtbar As Boolean = DatabaseUpdater.DebugMode
             ' Openings of this form are counted only in debug mode.
             If SaveUnsichtbar Then
                 Dim strName As String = Name
-                AppContext2.IncrementEntryCount(strName)
+                DatabaseUpdater.IncrementEntryCount(strName)
             End If
             ' Centre on the parent only when no saved position was restored.
-            If Not AppContext2.RestoreFormPosition(Me, "") Then CenterToParent()
+            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then CenterToParent()
             Me.Icon = My.Resources.vzk
             ' Each thumbnail side is half the scaled offset, and CShort rounds half to even, so an
             ' offset of 301 gives 150. A value that does not fit in a Short throws, and the load
             ' stops in the catch below.
-            ClickArea.BackgroundImage = My.Resources.vwz.GetThumbnailImage(CShort(AppContext2.ScaledOffsetX / 2), CShort(AppContext2.ScaledOffsetY / 2), ConnectionSettings.ThumbnailCallback, IntPtr.Zero)
+            ClickArea.BackgroundImage = My.Resources.vwz.GetThumbnailImage(CShort(DatabaseUpdater.ScaledOffsetX / 2), CShort(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, IntPtr.Zero)
             AddHandler ChoicePanel.SchliessenClick, AddressOf CloseForm
             AddHandler ChoicePanel.AlteWerteSetzen, AddressOf ResetValuesAndClose
             FillSystemInfo()
 
-            If AppContext2.AlreadyResolved Then OptionsGroup.Visible = True
-            HeaderLabel.Text = StringResources.LookupString(501151) & AppContext2.AppDirectory
+            If DatabaseUpdater.AlreadyResolved Then OptionsGroup.Visible = True
+            HeaderLabel.Text = ResourceStrings.LookupString(501151) & DatabaseUpdater.AppDirectory
 
-            _dbData.HoleDaten(StringResources.LookupString(68439), False, False)
+            _dbData.HoleDaten(ResourceStrings.LookupString(68439), False, False)
             DataGrid.DataSource = _dbData.Tabelle
             ' These column names must exist in the loaded table, or the lookup fails and the load
             ' ends in the catch.
-            DataGrid.Columns(StringResources.LookupString(78675)).Visible = False
-            DataGrid.Columns(StringResources.LookupString(78680)).Visible = False
+            DataGrid.Columns(ResourceStrings.LookupString(78675)).Visible = False
+            DataGrid.Columns(ResourceStrings.LookupString(78680)).Visible = False
 
-            AppContext2.ControlHighlighter.HighlightGrid(DataGrid)
+            DatabaseUpdater.ControlHighlighter.HighlightGrid(DataGrid)
 
             _jvDate = New jvDatum
             _comboBox = New ComboBox
-            Dim dtDiagTab As DBDaten = New DBDaten(ConnectionSettings.FDB)
-            dtDiagTab.HoleDaten(StringResources.LookupString(67753), True, False)
+            Dim dtDiagTab As DBDaten = New DBDaten(AppGlobals.FDB)
+            dtDiagTab.HoleDaten(ResourceStrings.LookupString(67753), True, False)
 
             ' An empty table leaves the combo box without items.
             If dtDiagTab.Tabelle.Rows.Count > 0 Then
@@ -88,7 +88,7 @@ Partial Public Class frmWwDebug
 
                     ' Each item is the first field, then the separator text, then the second
                     ' field.
-                    _comboBox.Items.Add(row(StringResources.LookupString(12600)).ToString & StringResources.LookupString(29325) & row(StringResources.LookupString(12576)).ToString)
+                    _comboBox.Items.Add(row(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & row(ResourceStrings.LookupString(12576)).ToString)
 
                 Next
             End If
@@ -98,7 +98,7 @@ Partial Public Class frmWwDebug
         Catch excer As Exception
             ' Any failure above is reported here and skips the remaining steps, so the form can
             ' still open with only some controls filled.
-            clsJvErr.jvErr(excer, True, "", "", False, StringResources.LookupString(29313))
+            clsJvErr.jvErr(excer, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -108,7 +108,7 @@ Partial Public Class frmWwDebug
         NameTextBox.Text = clsVerschl.TextVerschluesseln(ValueTextBox.Text)
         PathTextBox.Text = modShared.clsIds.getMacAddress()
         NoteTextBox.Text = clsVerschl.TextVerschluesseln(PathTextBox.Text)
-        TagTextBox.Text = AppContext.CurrentUser.Name
+        TagTextBox.Text = My.User.Name
         CommentTextBox.Text = clsVerschl.TextVerschluesseln(TagTextBox.Text)
         ' Reset after filling so the generated values do not leave the panel marked as changed.
         ChoicePanel.HasChanged = False
@@ -147,7 +147,7 @@ Partial Public Class frmWwDebug
 
     Private Sub ShowInfoMessage(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles InfoButton.Click
 
-        MsgBox(AppContext2.ReadRegistryValue())
+        MsgBox(DatabaseUpdater.ReadRegistryValue())
 
     End Sub
 
@@ -170,10 +170,10 @@ Partial Public Class frmWwDebug
 
         ' User permissions are assigned before the menu rights and access levels are applied to
         ' the main form.
-        ConnectionSettings.AssignUserPermissions(anz1, anz2)
-        Dim menu As MenuStrip = AppContext.MainContext.frmMain.MenuBar
-        ConnectionSettings.ApplyMenuRights(menu)
-        ConnectionSettings.GetAccessLevel(AppContext.MainContext.frmMain.Controls, AppContext.MainContext.frmMain)
+        AppGlobals.AssignUserPermissions(anz1, anz2)
+        Dim menu As MenuStrip = My.Forms.frmMain.MenuBar
+        AppGlobals.ApplyMenuRights(menu)
+        AppGlobals.GetAccessLevel(My.Forms.frmMain.Controls, My.Forms.frmMain)
         ' The dialog closes after reapplying the rights, so a second click needs the dialog opened
         ' again.
         Close()
@@ -181,15 +181,15 @@ Partial Public Class frmWwDebug
     End Sub
 
     Private Sub ExportData(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ExportButton.Click
-        AppContext2.UpdateDateStatuses()
+        DatabaseUpdater.UpdateDateStatuses()
     End Sub
 
     Private Sub ConfirmSave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SaveButton.Click
         ' The message appears only outside debug mode, but the counters are synced in both cases.
-        If Not AppContext2.DebugMode Then
-            MsgBox(StringResources.LookupString(501130), MsgBoxStyle.OkOnly, StringResources.LookupString(501205))
+        If Not DatabaseUpdater.DebugMode Then
+            MsgBox(ResourceStrings.LookupString(501130), MsgBoxStyle.OkOnly, ResourceStrings.LookupString(501205))
         End If
-        AppContext2.SyncCountsToFile()
+        DatabaseUpdater.SyncCountsToFile()
     End Sub
 
 End Class

@@ -18,7 +18,7 @@ Partial Public Class frmWwDebug
             'Methode 1 - Eigene Fehlermeldung; Log
             Error 1
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, Environment.StackTrace)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, Environment.StackTrace)
 
         End Try
 
@@ -30,7 +30,7 @@ Partial Public Class frmWwDebug
 
             Error 1
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(501213), "", True, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(501213), "", True, ResourceStrings.LookupString(29313))
 
         End Try
     End Sub
@@ -46,7 +46,7 @@ Partial Public Class frmWwDebug
                 Me.Cursor = Cursors.WaitCursor
                 Error 1
             Catch ex As Exception
-                AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(501020) & i, "", True, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(501020) & i, "", True, ResourceStrings.LookupString(29313))
 
             Finally
                 Me.Cursor = Cursors.Default
@@ -156,7 +156,7 @@ Partial Public Class frmWwDebug
         Dim DriveList As New List(Of String)
         ' The CDRom enum value is passed as an integer drive-type filter.
         Dim b As Integer = DriveType.CDRom
-        AppGlobals2.modShared.getDrivesByType(b, DriveList)
+        lorreVel.modShared.getDrivesByType(b, DriveList)
         For Each item In DriveList
 
             MsgBox(item)
@@ -175,19 +175,19 @@ Partial Public Class frmWwDebug
     Private Sub ShowSystemInfo(sender As Object, e As EventArgs)
         Dim s As String = ResourceStrings.LookupString(502722) & SystemInformation.ComputerName
 
-        s &= ResourceStrings.LookupString(502579) & AppContext.Computer.Name
+        s &= ResourceStrings.LookupString(502579) & My.Computer.Name
         s &= ResourceStrings.LookupString(502574) & SystemInformation.UserDomainName
         s &= ResourceStrings.LookupString(502558) & SystemInformation.UserName
-        s &= ResourceStrings.LookupString(502529) & AppContext.Computer.Info.OSFullName
-        s &= ResourceStrings.LookupString(502642) & AppContext.Computer.Info.OSPlatform
-        s &= ResourceStrings.LookupString(502627) & AppContext.Computer.Info.OSVersion
+        s &= ResourceStrings.LookupString(502529) & My.Computer.Info.OSFullName
+        s &= ResourceStrings.LookupString(502642) & My.Computer.Info.OSPlatform
+        s &= ResourceStrings.LookupString(502627) & My.Computer.Info.OSVersion
         MsgBox(s)
 
     End Sub
 
     Private Sub ShowBaseBoardId(sender As Object, e As EventArgs) Handles adhe.Click
         'Mainboard
-        MsgBox(AppGlobals2.modShared.clsIds.getFrom_BaseBoard())
+        MsgBox(lorreVel.modShared.clsIds.getFrom_BaseBoard())
     End Sub
 
     Public Sub ZeigeAccessTab(ByVal dbFile As String)
@@ -200,18 +200,18 @@ Partial Public Class frmWwDebug
     End Sub
 
     Private Sub UpgradeSettings(sender As Object, e As EventArgs) Handles adhk.Click
-        With SettingsHolder.AppSettings
+        With My.Settings
             ' Upgrade copies the values saved by the previous application version, and Save then
             ' stores them for the current one.
             .Upgrade()
         End With
-        SettingsHolder.AppSettings.Save()
+        My.Settings.Save()
 
     End Sub
 
     Private Sub ShowSettingsInfo(sender As Object, e As EventArgs) Handles adhj.Click
-        MsgBox(ResourceStrings.LookupString(502613) & SettingsHolder.AppSettings.LetzteDB0 & ResourceStrings.LookupString(502593))
-        MsgBox(SettingsHolder.AppSettings.GetPreviousVersion(ResourceStrings.LookupString(32541)))
+        MsgBox(ResourceStrings.LookupString(502613) & My.Settings.LetzteDB0 & ResourceStrings.LookupString(502593))
+        MsgBox(My.Settings.GetPreviousVersion(ResourceStrings.LookupString(32541)))
 
     End Sub
 
@@ -237,7 +237,7 @@ Partial Public Class frmWwDebug
     Private Sub ExportDatabaseToFiles(sender As Object, e As EventArgs) Handles adhr.Click
         Try
 
-            Dim gefBer As New AppGlobals2.DBDaten(AppGlobals.SecondaryConnection)
+            Dim gefBer As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Dim strApp As New DirectoryInfo(Application.StartupPath & ResourceStrings.LookupString(501926))
             Dim strZ4 As String = ResourceStrings.LookupString(501912)
             ' va is the same array as saX, not a copy. The split must give at least five parts, or

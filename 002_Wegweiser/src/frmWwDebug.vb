@@ -135,8 +135,8 @@ Partial Public Class frmWwDebug
   ''' </summary>
   Private _flagSet As Boolean
 
-  Private _dbData As AppGlobals2.DBDaten
-  Private _jvDate As AppGlobals2.jvDatum
+  Private _dbData As lorreVel.DBDaten
+  Private _jvDate As lorreVel.jvDatum
 
   ''' <summary>
   ''' Not WithEvents, so no Handles clause can target it; its events need AddHandler, and

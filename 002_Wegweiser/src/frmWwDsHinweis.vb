@@ -18,7 +18,7 @@ Public Class frmWwDsHinweis
 #Region "Grafische Oberfläche"
 
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
-        AppGlobals2.modShared.sbBckCol(Me, e, FarbenBreite, FarbenAnfang, Farbrichtung, 0)
+        lorreVel.modShared.sbBckCol(Me, e, FarbenBreite, FarbenAnfang, Farbrichtung, 0)
     End Sub
 #End Region
 #Region "Click-Events"
@@ -36,7 +36,7 @@ Public Class frmWwDsHinweis
             Dim strSite As String = "https://" & Me.SecondLinkLabel.Text.ToString & "/"
             System.Diagnostics.Process.Start(strSite)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "Problem bei der Schlusse-Gestaltung.")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "Problem bei der Schlusse-Gestaltung.")
         End Try
     End Sub
     Private Sub FirstLinkLabel_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles FirstLinkLabel.LinkClicked
@@ -44,7 +44,7 @@ Public Class frmWwDsHinweis
             Dim strSite As String = "https://" & Me.FirstLinkLabel.Text.ToString & "/"
             System.Diagnostics.Process.Start(strSite)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, "Problem bei der Schlusse-Gestaltung.")
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "Problem bei der Schlusse-Gestaltung.")
         End Try
     End Sub
 #End Region
@@ -57,7 +57,7 @@ Public Class frmWwDsHinweis
     Private Sub frmWwDsHinweis_KeyUp(sender As Object, e As KeyEventArgs) Handles MyBase.KeyUp
         ' KeyPreview is set in the designer, so F1 arrives here even when a child control has
         ' focus. Me.Name is the help lookup key, so renaming the form changes it.
-        If e.KeyCode = Keys.F1 Then AppGlobals2.Hilfe.pdfNamedDest(Me.Name, "")
+        If e.KeyCode = Keys.F1 Then lorreVel.Hilfe.pdfNamedDest(Me.Name, "")
     End Sub
 #End Region
 End Class

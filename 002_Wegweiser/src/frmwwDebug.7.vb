@@ -21,25 +21,25 @@ Partial Public Class frmWwDebug
                     Dim remoteFolder As New System.Text.StringBuilder(255)
                     Dim pcname As String = ""
                     ' WNetGetConnection is given the drive name with this separator removed.
-                    Dim sDrv As String = d.Name.Replace(StringResources.LookupString(22235), "")
+                    Dim sDrv As String = d.Name.Replace(ResourceStrings.LookupString(22235), "")
 
-                    Dim rValue = AppGlobals2.clsLic.clsGetUncPath.WNetGetConnection(sDrv, remoteFolder, remoteFolder.Capacity)
-                    MessageBox.Show(d.Name & StringResources.LookupString(497038) & remoteFolder.ToString())
+                    Dim rValue = lorreVel.clsLic.clsGetUncPath.WNetGetConnection(sDrv, remoteFolder, remoteFolder.Capacity)
+                    MessageBox.Show(d.Name & ResourceStrings.LookupString(497038) & remoteFolder.ToString())
 
 
                     ' Substring(2, 6) needs at least 8 characters; a shorter result throws and the
                     ' outer handler ends the whole drive scan.
                     If IsNumeric(remoteFolder.ToString().Substring(2, 6)) Then
-                        pcname = remoteFolder.ToString().Substring(2, remoteFolder.ToString().IndexOf(StringResources.LookupString(22235), 3) - 2)
+                        pcname = remoteFolder.ToString().Substring(2, remoteFolder.ToString().IndexOf(ResourceStrings.LookupString(22235), 3) - 2)
                         Dim ipEntery As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(pcname)
-                        pcname = ipEntery.HostName.Substring(0, (ipEntery.HostName.IndexOf(StringResources.LookupString(22237))))
+                        pcname = ipEntery.HostName.Substring(0, (ipEntery.HostName.IndexOf(ResourceStrings.LookupString(22237))))
                     Else
-                        pcname = remoteFolder.ToString().Substring(2, remoteFolder.ToString().IndexOf(StringResources.LookupString(22235), 3) - 2)
+                        pcname = remoteFolder.ToString().Substring(2, remoteFolder.ToString().IndexOf(ResourceStrings.LookupString(22235), 3) - 2)
                     End If
 
-                    Dim module2 As String = Windows.Forms.Application.StartupPath.Substring(0, Windows.Forms.Application.StartupPath.IndexOf(StringResources.LookupString(22235), 3))
+                    Dim module2 As String = Windows.Forms.Application.StartupPath.Substring(0, Windows.Forms.Application.StartupPath.IndexOf(ResourceStrings.LookupString(22235), 3))
 
-                    If module2.StartsWith(StringResources.LookupString(23079)) Then
+                    If module2.StartsWith(ResourceStrings.LookupString(23079)) Then
                         module2 = module2.Substring(2)
                     End If
 
@@ -78,7 +78,7 @@ Partial Public Class frmWwDebug
             Dim b(2047) As Byte
             Dim s As Stream = Nothing
             Try
-                s = New FileStream(AppContext.AppInfo.Info.DirectoryPath & "\" & AppContext.AppInfo.Info.ProductName & ".exe", FileMode.Open, FileAccess.Read)
+                s = New FileStream(My.Application.Info.DirectoryPath & "\" & My.Application.Info.ProductName & ".exe", FileMode.Open, FileAccess.Read)
                 s.Read(b, 0, 2048)
             Finally
                 If Not (s Is Nothing) Then
@@ -95,7 +95,7 @@ Partial Public Class frmWwDebug
             dt = dt.AddHours(TimeZone.CurrentTimeZone.GetUtcOffset(dt).Hours)
             Return dt
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -137,7 +137,7 @@ Partial Public Class frmWwDebug
             End Select
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
@@ -147,7 +147,7 @@ Partial Public Class frmWwDebug
 
         Dim showmsg As Integer = GetAppAgeCategory()
 
-        Dim def As String = StringResources.LookupString(497151)
+        Dim def As String = ResourceStrings.LookupString(497151)
         Dim msgShown As Boolean = False
 
         Try
@@ -156,20 +156,20 @@ Partial Public Class frmWwDebug
 
                     ' A reminder (1) honours the user flag and lets the user switch it off by
                     ' answering No. A warning (2) is always shown.
-                    If AppGlobals2.modShared.gUsrBoolShowAppAge Then
-                        If MsgBox(def & StringResources.LookupString(497117), MsgBoxStyle.YesNo, StringResources.LookupString(29299)) = MsgBoxResult.No Then
-                            AppGlobals2.modShared.gUsrBoolShowAppAge = False
+                    If lorreVel.modShared.gUsrBoolShowAppAge Then
+                        If MsgBox(def & ResourceStrings.LookupString(497117), MsgBoxStyle.YesNo, ResourceStrings.LookupString(29299)) = MsgBoxResult.No Then
+                            lorreVel.modShared.gUsrBoolShowAppAge = False
                         End If
                     End If
 
                 Case 2
 
-                    MsgBox(def, MsgBoxStyle.OkOnly, StringResources.LookupString(29299))
+                    MsgBox(def, MsgBoxStyle.OkOnly, ResourceStrings.LookupString(29299))
 
             End Select
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -188,7 +188,7 @@ Partial Public Class frmWwDebug
             Dim name As System.Reflection.AssemblyName = ass.GetName()
             Dim ver As Version = name.Version
 
-            Dim dt1a As New AppGlobals2.DBDaten(ConnectionSettings.SecondaryConnection)
+            Dim dt1a As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
 
             Dim OldVersion As String = ""
@@ -197,7 +197,7 @@ Partial Public Class frmWwDebug
             Dim ErrInt As Integer = 0
 
             With dt1a
-                .HoleDaten(StringResources.LookupString(22178), True, False)
+                .HoleDaten(ResourceStrings.LookupString(22178), True, False)
 
                 ' ErrInt: 0 = same version but older date, so the row gets updated. 1 = version
                 ' differs, nothing is written. 2 = version and date already current. 3 = the table
@@ -206,8 +206,8 @@ Partial Public Class frmWwDebug
 
                     ' The stored version is compared with the assembly version after cutting at
                     ' the last separator, which drops its final component.
-                    If .Tabelle.Rows(0).Item(StringResources.LookupString(21859)).ToString = ver.ToString.Substring(0, ver.ToString.LastIndexOf(StringResources.LookupString(22237))) Then
-                        If .Tabelle.Rows(0).Item(StringResources.LookupString(496959)).ToString = AppGlobals2.clsRegistry.pfcDateToGerString(Today) Then
+                    If .Tabelle.Rows(0).Item(ResourceStrings.LookupString(21859)).ToString = ver.ToString.Substring(0, ver.ToString.LastIndexOf(ResourceStrings.LookupString(22237))) Then
+                        If .Tabelle.Rows(0).Item(ResourceStrings.LookupString(496959)).ToString = lorreVel.clsRegistry.pfcDateToGerString(Today) Then
                             'Gibt nix zu tun
                             ErrInt = 2
                         End If
@@ -221,11 +221,11 @@ Partial Public Class frmWwDebug
 
                         ' Old values are captured before overwriting so the confirmation dialog
                         ' can show old against new.
-                        OldVersion = .Tabelle.Rows(0).Item(StringResources.LookupString(21859)).ToString
-                        OldDate = .Tabelle.Rows(0).Item(StringResources.LookupString(496959)).ToString
+                        OldVersion = .Tabelle.Rows(0).Item(ResourceStrings.LookupString(21859)).ToString
+                        OldDate = .Tabelle.Rows(0).Item(ResourceStrings.LookupString(496959)).ToString
 
-                        .Tabelle.Rows(0).Item(StringResources.LookupString(21859)) = ver.ToString.Substring(0, ver.ToString.LastIndexOf(StringResources.LookupString(22237)))
-                        .Tabelle.Rows(0).Item(StringResources.LookupString(496959)) = AppGlobals2.clsRegistry.pfcDateToGerString(Today)
+                        .Tabelle.Rows(0).Item(ResourceStrings.LookupString(21859)) = ver.ToString.Substring(0, ver.ToString.LastIndexOf(ResourceStrings.LookupString(22237)))
+                        .Tabelle.Rows(0).Item(ResourceStrings.LookupString(496959)) = lorreVel.clsRegistry.pfcDateToGerString(Today)
 
                     End If
 
@@ -237,19 +237,19 @@ Partial Public Class frmWwDebug
             End With
 
             If ErrInt > 0 And ErrInt < 3 Then
-                MsgBox(StringResources.LookupString(496929), , Nothing)
+                MsgBox(ResourceStrings.LookupString(496929), , Nothing)
             ElseIf ErrInt > 2 Then
-                MsgBox(StringResources.LookupString(496926), , Nothing)
+                MsgBox(ResourceStrings.LookupString(496926), , Nothing)
             Else
-                If MsgBox(StringResources.LookupString(496907) + OldVersion + StringResources.LookupString(24372) + ver.ToString.Substring(0, ver.ToString.LastIndexOf(StringResources.LookupString(22237))) +
-                       StringResources.LookupString(497022) + OldDate + StringResources.LookupString(24372) + AppGlobals2.clsRegistry.pfcDateToGerString(Today) + StringResources.LookupString(496981), MsgBoxStyle.OkCancel, StringResources.LookupString(496987)) = MsgBoxResult.Ok Then
+                If MsgBox(ResourceStrings.LookupString(496907) + OldVersion + ResourceStrings.LookupString(24372) + ver.ToString.Substring(0, ver.ToString.LastIndexOf(ResourceStrings.LookupString(22237))) +
+                       ResourceStrings.LookupString(497022) + OldDate + ResourceStrings.LookupString(24372) + lorreVel.clsRegistry.pfcDateToGerString(Today) + ResourceStrings.LookupString(496981), MsgBoxStyle.OkCancel, ResourceStrings.LookupString(496987)) = MsgBoxResult.Ok Then
 
                     ' The changed row is only written after the user confirms with OK. Cancel
                     ' leaves the database untouched even though the in-memory row was already
                     ' changed.
                     dt1a.Speichern("", Nothing)
                     updDatSeldarioToAssNr = True
-                    MsgBox(StringResources.LookupString(498360), , Nothing)
+                    MsgBox(ResourceStrings.LookupString(498360), , Nothing)
                 End If
             End If
 
@@ -261,11 +261,11 @@ Partial Public Class frmWwDebug
     Public Shared Sub MakeAssembly(ByVal myAssemblyName As AssemblyName, ByVal fileName As String)
         ' RunAndSave is required for a.Save; a Run-only builder cannot be written to disk.
         Dim a As AssemblyBuilder = Thread.GetDomain().DefineDynamicAssembly(myAssemblyName, AssemblyBuilderAccess.RunAndSave)
-        Dim m As ModuleBuilder = a.DefineDynamicModule(StringResources.LookupString(498330), fileName)
-        Dim t As TypeBuilder = m.DefineType(StringResources.LookupString(498305))
-        Dim meth As MethodBuilder = t.DefineMethod(StringResources.LookupString(498314), MethodAttributes.Static Or MethodAttributes.FamANDAssem Or MethodAttributes.Family Or MethodAttributes.HideBySig, GetType(Object), Nothing)
+        Dim m As ModuleBuilder = a.DefineDynamicModule(ResourceStrings.LookupString(498330), fileName)
+        Dim t As TypeBuilder = m.DefineType(ResourceStrings.LookupString(498305))
+        Dim meth As MethodBuilder = t.DefineMethod(ResourceStrings.LookupString(498314), MethodAttributes.Static Or MethodAttributes.FamANDAssem Or MethodAttributes.Family Or MethodAttributes.HideBySig, GetType(Object), Nothing)
         Dim il As ILGenerator = meth.GetILGenerator()
-        il.EmitWriteLine(StringResources.LookupString(498421))
+        il.EmitWriteLine(ResourceStrings.LookupString(498421))
         il.Emit(OpCodes.Ret)
         ' CreateType must run before Save, and fileName must match the module file name given
         ' above.
@@ -280,10 +280,10 @@ Partial Public Class frmWwDebug
 
     Public Function pfcChecklistenDurchgehen() As String
 
-        Dim rString As String = StringResources.LookupString(603)
-        Dim Pfad As String = StringResources.LookupString(498424)
+        Dim rString As String = ResourceStrings.LookupString(603)
+        Dim Pfad As String = ResourceStrings.LookupString(498424)
 
-        Dim str As String = Pfad & StringResources.LookupString(498368)
+        Dim str As String = Pfad & ResourceStrings.LookupString(498368)
 
         Dim objReader As StreamReader = Nothing
         Dim objFileStream As FileStream = Nothing
@@ -315,21 +315,21 @@ Partial Public Class frmWwDebug
 
                     ' An entry without this separator makes IndexOf return -1. Substring then
                     ' throws, and the inner handler silently ends the whole check.
-                    Dim fstr As String = Pfad & StringResources.LookupString(498224) & strArr(j).Substring(0, strArr(j).IndexOf(StringResources.LookupString(10201)))
+                    Dim fstr As String = Pfad & ResourceStrings.LookupString(498224) & strArr(j).Substring(0, strArr(j).IndexOf(ResourceStrings.LookupString(10201)))
                     Dim filInfo As New FileInfo(fstr)
 
                     If filInfo.Exists = False Then
-                        msg += Pfad & strArr(j).Substring(0, strArr(j).IndexOf(StringResources.LookupString(10201))) & StringResources.LookupString(22790)
+                        msg += Pfad & strArr(j).Substring(0, strArr(j).IndexOf(ResourceStrings.LookupString(10201))) & ResourceStrings.LookupString(22790)
                     End If
 
                 Next
 
                 If Not msg = "" Then
                     msg = msg.Substring(0, msg.Length - 1)
-                    Dim ze() As String = Split(msg, StringResources.LookupString(22790))
+                    Dim ze() As String = Split(msg, ResourceStrings.LookupString(22790))
                 End If
 
-                Dim dir As New DirectoryInfo(Pfad & StringResources.LookupString(498224))
+                Dim dir As New DirectoryInfo(Pfad & ResourceStrings.LookupString(498224))
                 For Each fi In dir.GetFiles
 
                     For j = 0 To strArr.Count - 2
@@ -340,7 +340,7 @@ Partial Public Class frmWwDebug
                     ' that value means no entry names this file.
                     If j >= strArr.Count - 1 Then
 
-                        str1 += fi.ToString & StringResources.LookupString(22790)
+                        str1 += fi.ToString & ResourceStrings.LookupString(22790)
 
                     End If
 
@@ -348,9 +348,9 @@ Partial Public Class frmWwDebug
 
                 If Not str1 = "" Then
                     str1 = str1.Substring(0, str1.Length - 1)
-                    Dim ze() As String = Split(str1, StringResources.LookupString(22790))
+                    Dim ze() As String = Split(str1, ResourceStrings.LookupString(22790))
 
-                    Debug.Print(StringResources.LookupString(498233))
+                    Debug.Print(ResourceStrings.LookupString(498233))
                     For i = 0 To ze.Count - 1
                         Debug.Print(ze(i))
                     Next
@@ -358,10 +358,10 @@ Partial Public Class frmWwDebug
                 End If
 
                 For j = 0 To strArr.Count - 2
-                    Dim sFile As String = strArr(j).Substring(0, strArr(j).IndexOf(StringResources.LookupString(19217)))
+                    Dim sFile As String = strArr(j).Substring(0, strArr(j).IndexOf(ResourceStrings.LookupString(19217)))
                     ' Starts two characters after the separator position and takes the rest of the
                     ' entry.
-                    Dim sComment As String = strArr(j).Substring(strArr(j).IndexOf(StringResources.LookupString(19217)) + 2, strArr(j).Length - (strArr(j).IndexOf(StringResources.LookupString(19217)) + 2))
+                    Dim sComment As String = strArr(j).Substring(strArr(j).IndexOf(ResourceStrings.LookupString(19217)) + 2, strArr(j).Length - (strArr(j).IndexOf(ResourceStrings.LookupString(19217)) + 2))
                     Ausgabe += BuildChecklistEntry(sFile, sComment)
                 Next
 
@@ -395,37 +395,37 @@ Partial Public Class frmWwDebug
             Dim Add As String = ""
             ' DateiName without the separator makes LastIndexOf -1. Substring throws, and the
             ' entry comes back as "" after a message box.
-            Dim sName = DateiName.Substring(0, DateiName.LastIndexOf(StringResources.LookupString(22237)))
+            Dim sName = DateiName.Substring(0, DateiName.LastIndexOf(ResourceStrings.LookupString(22237)))
             Dim vm As String = DateiName
 
             Dim modus As Boolean = False
 
             ' Replacements run in this order and each sees the output of the previous one, so
             ' reordering can change vm.
-            vm = vm.Replace(StringResources.LookupString(502187), StringResources.LookupString(502184))
-            vm = vm.Replace(StringResources.LookupString(502165), StringResources.LookupString(502162))
-            vm = vm.Replace(StringResources.LookupString(502175), StringResources.LookupString(502172))
-            vm = vm.Replace(StringResources.LookupString(502169), StringResources.LookupString(502150))
-            vm = vm.Replace(StringResources.LookupString(502147), StringResources.LookupString(502144))
-            vm = vm.Replace(StringResources.LookupString(502157), StringResources.LookupString(502154))
-            vm = vm.Replace(StringResources.LookupString(502263), StringResources.LookupString(502260))
-            vm = vm.Replace(StringResources.LookupString(29325), StringResources.LookupString(34798))
-            vm = vm.Replace(StringResources.LookupString(60405), "")
-            vm = vm.Replace(StringResources.LookupString(54824), "")
-            vm = vm.Replace(StringResources.LookupString(19217), "")
-            vm = vm.Replace(StringResources.LookupString(29327), StringResources.LookupString(34798))
-            vm = vm.Replace(StringResources.LookupString(22237), StringResources.LookupString(34798))
+            vm = vm.Replace(ResourceStrings.LookupString(502187), ResourceStrings.LookupString(502184))
+            vm = vm.Replace(ResourceStrings.LookupString(502165), ResourceStrings.LookupString(502162))
+            vm = vm.Replace(ResourceStrings.LookupString(502175), ResourceStrings.LookupString(502172))
+            vm = vm.Replace(ResourceStrings.LookupString(502169), ResourceStrings.LookupString(502150))
+            vm = vm.Replace(ResourceStrings.LookupString(502147), ResourceStrings.LookupString(502144))
+            vm = vm.Replace(ResourceStrings.LookupString(502157), ResourceStrings.LookupString(502154))
+            vm = vm.Replace(ResourceStrings.LookupString(502263), ResourceStrings.LookupString(502260))
+            vm = vm.Replace(ResourceStrings.LookupString(29325), ResourceStrings.LookupString(34798))
+            vm = vm.Replace(ResourceStrings.LookupString(60405), "")
+            vm = vm.Replace(ResourceStrings.LookupString(54824), "")
+            vm = vm.Replace(ResourceStrings.LookupString(19217), "")
+            vm = vm.Replace(ResourceStrings.LookupString(29327), ResourceStrings.LookupString(34798))
+            vm = vm.Replace(ResourceStrings.LookupString(22237), ResourceStrings.LookupString(34798))
 
 
-            Add += StringResources.LookupString(498261) & vm
-            Add += StringResources.LookupString(502243) & Kommentar
+            Add += ResourceStrings.LookupString(498261) & vm
+            Add += ResourceStrings.LookupString(502243) & Kommentar
 
 
-            Add += StringResources.LookupString(502228)
-            Add += StringResources.LookupString(502211)
-            Add += StringResources.LookupString(502075)
-            Add += StringResources.LookupString(502034) & DateiName
-            Add += StringResources.LookupString(502020)
+            Add += ResourceStrings.LookupString(502228)
+            Add += ResourceStrings.LookupString(502211)
+            Add += ResourceStrings.LookupString(502075)
+            Add += ResourceStrings.LookupString(502034) & DateiName
+            Add += ResourceStrings.LookupString(502020)
 
 
             rString = Add
@@ -446,7 +446,7 @@ Partial Public Class frmWwDebug
 
         Try
 
-            vAndere = Split(_gsContent, StringResources.LookupString(498245))
+            vAndere = Split(_gsContent, ResourceStrings.LookupString(498245))
 
             For i1 = 0 To vAndere.Length - 1
 
@@ -455,33 +455,33 @@ Partial Public Class frmWwDebug
 
                 ' IndexOf > 0 means a marker at position 0 does not count; blocks lacking either
                 ' marker are dropped from the output.
-                If vAndere(i1).IndexOf(StringResources.LookupString(498250)) > 0 And vAndere(i1).Contains(StringResources.LookupString(498612)) Then
+                If vAndere(i1).IndexOf(ResourceStrings.LookupString(498250)) > 0 And vAndere(i1).Contains(ResourceStrings.LookupString(498612)) Then
 
                     ' The fixed offsets 7 and 18 skip past the start markers; changing those
                     ' markers requires changing these numbers.
-                    Dim i As Integer = vAndere(i1).IndexOf(StringResources.LookupString(498595)) + 7
-                    Dim j As Integer = vAndere(i1).IndexOf(StringResources.LookupString(498612)) - i
+                    Dim i As Integer = vAndere(i1).IndexOf(ResourceStrings.LookupString(498595)) + 7
+                    Dim j As Integer = vAndere(i1).IndexOf(ResourceStrings.LookupString(498612)) - i
                     file = vAndere(i1).Substring(i, j)
 
-                    i = vAndere(i1).IndexOf(StringResources.LookupString(498603)) + 18
-                    j = vAndere(i1).IndexOf(StringResources.LookupString(498584)) - i
+                    i = vAndere(i1).IndexOf(ResourceStrings.LookupString(498603)) + 18
+                    j = vAndere(i1).IndexOf(ResourceStrings.LookupString(498584)) - i
                     Kommentar = vAndere(i1).Substring(i, j)
 
                     ' Every kept block ends with the separator, which is why callers stop at Count
                     ' - 2.
-                    Ausgabe += Kommentar & StringResources.LookupString(10201) & file + StringResources.LookupString(22790)
+                    Ausgabe += Kommentar & ResourceStrings.LookupString(10201) & file + ResourceStrings.LookupString(22790)
 
                 Else
-                    vAndere(i1) = StringResources.LookupString(498571) & vAndere(i1)
+                    vAndere(i1) = ResourceStrings.LookupString(498571) & vAndere(i1)
                 End If
 
 
             Next
 
-            Return Split(Ausgabe, StringResources.LookupString(22790))
+            Return Split(Ausgabe, ResourceStrings.LookupString(22790))
 
         Catch exc As Exception
-            AppGlobals2.clsJvErr.jvErr(exc, True, "", "", False, StringResources.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(exc, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -493,14 +493,14 @@ Partial Public Class frmWwDebug
 
 
     Private Sub HandleLocationLookupClick(sender As Object, e As EventArgs) Handles adiy.Click
-        MsgBox(DescribeLocation(InputBox(StringResources.LookupString(498678), StringResources.LookupString(498661), StringResources.LookupString(498668))))
+        MsgBox(DescribeLocation(InputBox(ResourceStrings.LookupString(498678), ResourceStrings.LookupString(498661), ResourceStrings.LookupString(498668))))
     End Sub
 
     Private Function DescribeLocation(ByVal settings As String) As String
 
         ' This resource acts as "no finding yet". Each check below only runs while Ausgabe still
         ' holds it, so the first failing check decides the message.
-        Dim Ausgabe As String = StringResources.LookupString(29313)
+        Dim Ausgabe As String = ResourceStrings.LookupString(29313)
 
         ' The loop body runs once: it exits either on a resolved name or after showing the
         ' message.
@@ -510,64 +510,64 @@ Partial Public Class frmWwDebug
 
             Try
 
-                Dim isWin As Boolean = AppGlobals2.SQLWerte.locMacIsWwServer
+                Dim isWin As Boolean = lorreVel.SQLWerte.locMacIsWwServer
 
                 ' On the server machine every later check is skipped and only the server message
                 ' is shown.
-                If isWin Then Ausgabe = StringResources.LookupString(228545)
+                If isWin Then Ausgabe = ResourceStrings.LookupString(228545)
 
                 Dim rdrives As New List(Of String)
                 For Each r In IO.DriveInfo.GetDrives()
                     If Not r.DriveType = DriveType.Network Then
-                        rdrives.Add(r.Name.Replace(StringResources.LookupString(22235), ""))
+                        rdrives.Add(r.Name.Replace(ResourceStrings.LookupString(22235), ""))
                     End If
                 Next
 
                 If settings = "" Then
-                    Ausgabe = StringResources.LookupString(23764)
+                    Ausgabe = ResourceStrings.LookupString(23764)
                 End If
 
-                If Ausgabe = StringResources.LookupString(29313) Then
+                If Ausgabe = ResourceStrings.LookupString(29313) Then
                     If Not Directory.Exists(settings) Then
-                        Ausgabe = StringResources.LookupString(24384)
+                        Ausgabe = ResourceStrings.LookupString(24384)
                     End If
                 End If
 
-                If Ausgabe = StringResources.LookupString(29313) Then
-                    If Not settings.StartsWith(StringResources.LookupString(23079)) Then
+                If Ausgabe = ResourceStrings.LookupString(29313) Then
+                    If Not settings.StartsWith(ResourceStrings.LookupString(23079)) Then
                         ' Takes the drive part up to and including this separator and rejects
                         ' paths on local (non-network) drives. A path without it gives IndexOf -1
                         ' and an empty drive string, which never matches.
-                        If rdrives.Contains(settings.Substring(0, settings.IndexOf(StringResources.LookupString(44738)) + 1)) Then
-                            Ausgabe = StringResources.LookupString(23882)
+                        If rdrives.Contains(settings.Substring(0, settings.IndexOf(ResourceStrings.LookupString(44738)) + 1)) Then
+                            Ausgabe = ResourceStrings.LookupString(23882)
                         End If
                     End If
                 End If
 
-                If Ausgabe = StringResources.LookupString(29313) Then
+                If Ausgabe = ResourceStrings.LookupString(29313) Then
 
                     Dim imp As String = settings
 
-                    If imp.StartsWith(StringResources.LookupString(23079)) Then
+                    If imp.StartsWith(ResourceStrings.LookupString(23079)) Then
 
                         imp = imp.Substring(2)
 
                     End If
 
-                    If imp.StartsWith(StringResources.LookupString(22235)) Then
+                    If imp.StartsWith(ResourceStrings.LookupString(22235)) Then
                         imp = imp.Substring(1)
                     End If
 
 
-                    imp = imp.ToString.Substring(0, imp.ToString.IndexOf(StringResources.LookupString(22235)))
+                    imp = imp.ToString.Substring(0, imp.ToString.IndexOf(ResourceStrings.LookupString(22235)))
 
                     If imp.Length = 2 Then
-                        Ausgabe = StringResources.LookupString(498625)
+                        Ausgabe = ResourceStrings.LookupString(498625)
                     Else
                         ' Substring(0, 8) throws for names shorter than 8 characters; the outer
                         ' handler then reports the sentinel case.
                         If IsNumeric(imp.ToString.Substring(0, 8)) Then
-                            Ausgabe = StringResources.LookupString(498638)
+                            Ausgabe = ResourceStrings.LookupString(498638)
                         Else
 
                             Ausgabe = imp
@@ -586,14 +586,14 @@ Partial Public Class frmWwDebug
                             Dim remoteFolder As New System.Text.StringBuilder(255)
                             Dim pcname As String = ""
                             Try
-                                AppGlobals2.clsLic.clsGetUncPath.WNetGetConnection(imp, remoteFolder, remoteFolder.Capacity)
+                                lorreVel.clsLic.clsGetUncPath.WNetGetConnection(imp, remoteFolder, remoteFolder.Capacity)
 
-                                Ausgabe = remoteFolder.ToString().Substring(2, remoteFolder.ToString().IndexOf(StringResources.LookupString(22235), 3) - 2)
+                                Ausgabe = remoteFolder.ToString().Substring(2, remoteFolder.ToString().IndexOf(ResourceStrings.LookupString(22235), 3) - 2)
 
                                 path_gefunden = True
 
                             Catch ex As Exception
-                                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+                                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                             End Try
                         End If
 
@@ -606,12 +606,12 @@ Partial Public Class frmWwDebug
                             Try
                                 Dim ipEntery As New System.Net.IPHostEntry
                                 ipEntery = System.Net.Dns.GetHostEntry(imp)
-                                Ausgabe = ipEntery.HostName.Substring(0, (ipEntery.HostName.IndexOf(StringResources.LookupString(22237))))
+                                Ausgabe = ipEntery.HostName.Substring(0, (ipEntery.HostName.IndexOf(ResourceStrings.LookupString(22237))))
 
                                 path_gefunden = True
 
                             Catch ex As Exception
-                                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, StringResources.LookupString(29313))
+                                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 
                             End Try
                         End If
@@ -621,7 +621,7 @@ Partial Public Class frmWwDebug
                 End If
 
             Catch exc As Exception
-                AppGlobals2.clsJvErr.jvErr(exc, True, "", "", False, StringResources.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(exc, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
 
 
@@ -630,33 +630,33 @@ Partial Public Class frmWwDebug
                 Exit Do
             End If
 
-            Dim msg As String = StringResources.LookupString(498635)
+            Dim msg As String = ResourceStrings.LookupString(498635)
 
             Select Case Ausgabe
-                Case StringResources.LookupString(228545)
-                    msg += StringResources.LookupString(498457)
+                Case ResourceStrings.LookupString(228545)
+                    msg += ResourceStrings.LookupString(498457)
 
-                Case StringResources.LookupString(29313)
-                    msg += StringResources.LookupString(498528)
+                Case ResourceStrings.LookupString(29313)
+                    msg += ResourceStrings.LookupString(498528)
 
-                Case StringResources.LookupString(23764)
-                    msg += StringResources.LookupString(498514)
+                Case ResourceStrings.LookupString(23764)
+                    msg += ResourceStrings.LookupString(498514)
 
-                Case StringResources.LookupString(24384)
-                    msg += StringResources.LookupString(498499)
+                Case ResourceStrings.LookupString(24384)
+                    msg += ResourceStrings.LookupString(498499)
 
-                Case StringResources.LookupString(23882)
-                    msg += StringResources.LookupString(497855)
+                Case ResourceStrings.LookupString(23882)
+                    msg += ResourceStrings.LookupString(497855)
 
-                Case StringResources.LookupString(498625)
-                    msg += StringResources.LookupString(497837)
+                Case ResourceStrings.LookupString(498625)
+                    msg += ResourceStrings.LookupString(497837)
 
-                Case StringResources.LookupString(498638)
-                    msg += StringResources.LookupString(497804)
+                Case ResourceStrings.LookupString(498638)
+                    msg += ResourceStrings.LookupString(497804)
 
             End Select
 
-            MsgBox(msg, vbInformation, StringResources.LookupString(15202))
+            MsgBox(msg, vbInformation, ResourceStrings.LookupString(15202))
 
             Exit Do
 
@@ -667,12 +667,12 @@ Partial Public Class frmWwDebug
     End Function
 
     Private Sub HandleSplitInputClick(sender As Object, e As EventArgs) Handles adiz.Click
-        Dim liste As String = InputBox(StringResources.LookupString(497878), StringResources.LookupString(497867), "")
+        Dim liste As String = InputBox(ResourceStrings.LookupString(497878), ResourceStrings.LookupString(497867), "")
 
         If Not liste = "" Then
             Dim flstr() As String = liste.Split(";"c)
             ' The count / 6 uses floating-point division, so 14 fields show 2.333…
-            MsgBox(StringResources.LookupString(497700) & flstr.Count & StringResources.LookupString(497687) & flstr.Count / 6 & StringResources.LookupString(497787))
+            MsgBox(ResourceStrings.LookupString(497700) & flstr.Count & ResourceStrings.LookupString(497687) & flstr.Count / 6 & ResourceStrings.LookupString(497787))
 
             Dim s As String = ""
             Dim Nummer As Integer = 1
@@ -680,7 +680,7 @@ Partial Public Class frmWwDebug
             ' Step 6 takes the first field of each six-field record; a trailing partial record is
             ' not listed. With 14 fields only records 1 and 2 appear.
             For i = 0 To flstr.Count - 6 Step 6
-                s += Nummer & StringResources.LookupString(10217) & flstr(i).ToString & StringResources.LookupString(29612)
+                s += Nummer & ResourceStrings.LookupString(10217) & flstr(i).ToString & ResourceStrings.LookupString(29612)
                 Nummer += 1
             Next
 
@@ -692,27 +692,27 @@ Partial Public Class frmWwDebug
     Private Sub HandleRunSqlScriptsClick(sender As Object, e As EventArgs) Handles adja.Click
         Dim erst As New List(Of String)
 
-        Dim Dat As New AppGlobals2.DBDaten(ConnectionSettings.SecondaryConnection)
+        Dim Dat As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
         ' Scripts run in list order on the secondary connection; later scripts may rely on earlier
         ' ones.
-        erst.Add(StringResources.LookupString(497772))
-        erst.Add(StringResources.LookupString(498169))
-        erst.Add(StringResources.LookupString(498038))
+        erst.Add(ResourceStrings.LookupString(497772))
+        erst.Add(ResourceStrings.LookupString(498169))
+        erst.Add(ResourceStrings.LookupString(498038))
 
-        erst.Add(StringResources.LookupString(499331))
-        erst.Add(StringResources.LookupString(499216))
-        erst.Add(StringResources.LookupString(499629))
-        erst.Add(StringResources.LookupString(499514))
-        erst.Add(StringResources.LookupString(498871))
-        erst.Add(StringResources.LookupString(498884))
-        erst.Add(StringResources.LookupString(498769))
-        erst.Add(StringResources.LookupString(499182))
-        erst.Add(StringResources.LookupString(499067))
-        erst.Add(StringResources.LookupString(492168))
-        erst.Add(StringResources.LookupString(492037))
+        erst.Add(ResourceStrings.LookupString(499331))
+        erst.Add(ResourceStrings.LookupString(499216))
+        erst.Add(ResourceStrings.LookupString(499629))
+        erst.Add(ResourceStrings.LookupString(499514))
+        erst.Add(ResourceStrings.LookupString(498871))
+        erst.Add(ResourceStrings.LookupString(498884))
+        erst.Add(ResourceStrings.LookupString(498769))
+        erst.Add(ResourceStrings.LookupString(499182))
+        erst.Add(ResourceStrings.LookupString(499067))
+        erst.Add(ResourceStrings.LookupString(492168))
+        erst.Add(ResourceStrings.LookupString(492037))
 
-        erst.Add(StringResources.LookupString(492434))
+        erst.Add(ResourceStrings.LookupString(492434))
 
 
         For Each r In erst

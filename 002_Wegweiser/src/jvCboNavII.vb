@@ -36,7 +36,7 @@ Public Class jvCboNavII
             Select Case sender
                 Case "btnPrv"
                     If NavComboBox.SelectedIndex <= 0 Then
-                        AppContext.vox.Audio.PlaySystemSound(System.Media.SystemSounds.Asterisk)
+                        My.Computer.Audio.PlaySystemSound(System.Media.SystemSounds.Asterisk)
                         Exit Sub
                     End If
                     intCurrIndex = NavComboBox.SelectedIndex - 1
@@ -67,7 +67,7 @@ Public Class jvCboNavII
     End Sub
 
     Private Sub jvCboNav_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Me.Font = AppGlobals2.modShared.gFntStd
+        Me.Font = lorreVel.modShared.gFntStd
         ' An empty list gets one placeholder record with Id 0, so the combo always has an item to
         ' bind.
         If jvCboNavLst.Count = 0 Then jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(0, ""))

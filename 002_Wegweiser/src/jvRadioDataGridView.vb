@@ -38,7 +38,7 @@ Public Class jvRadioDataGridView
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False)
         End Try
     End Sub
 
@@ -63,7 +63,7 @@ Public Class jvRadioDataGridView
             End If
             MyBase.OnCellPainting(e)
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False)
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False)
         End Try
 
     End Sub

@@ -1,4 +1,4 @@
-Imports AppGlobals2.modShared
+Imports lorreVel.modShared
 
 ''' <date>23.11.2018</date> 
 ''' <para>Funktion: jv-Statusbuttons</para> 

@@ -1,0 +1,18 @@
+''' <summary>
+''' One row of the alternative plan's schedule: its heading (trade choice), number, buttons,
+''' option panels, bars and record id.
+''' </summary>
+Partial Public Class ActivityRow
+    Public headerLabel As ComboBox
+    Public numberLabel As Label
+    Public deleteButton As Button
+    Public upButton As Button
+    Public downButton As Button
+    Public moveUpButton As Button
+    Public moveDownButton As Button
+    Public goalsButton As Button
+    Public optionPanel1 As Panel
+    Public optionPanel2 As Panel
+    Public entries As New List(Of GanttBar)
+    Public rowId As String = ""
+End Class

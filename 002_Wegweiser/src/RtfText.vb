@@ -1,0 +1,33 @@
+''' <summary>
+''' Holds one text and gives it as plain text (Text) or as RTF (Rtf); the conversion is
+''' Basisklassen.Rtf's.
+''' </summary>
+Partial Public Class RtfText
+
+    Private _text As String = ""
+
+    Public Property Text As String
+        Get
+            Return _text
+        End Get
+        Set(value As String)
+            _text = If(value, "")
+        End Set
+    End Property
+
+    Public Property Rtf As String
+        Get
+            Return Basisklassen.Rtf.TextToRtf(_text)
+        End Get
+        Set(value As String)
+            If String.IsNullOrEmpty(value) Then
+                _text = ""
+            ElseIf value.TrimStart().StartsWith("{\rtf") Then
+                _text = Basisklassen.Rtf.RtfToText(value)
+            Else
+                _text = value
+            End If
+        End Set
+    End Property
+
+End Class

@@ -1,0 +1,15 @@
+''' <summary>
+''' Base form of the program's record windows: title label, logo panel, help picture (F1) and
+''' info picture; the windows lay them out in their own designer code.
+''' </summary>
+Public Class frmParGrand
+
+    ''' <summary>
+    ''' The help picture opens the help at the window's own name; windows with another help
+    ''' target override it.
+    ''' </summary>
+    Public Overridable Sub picF1_Click(sender As System.Object, e As System.EventArgs) Handles picF1.Click
+        Hilfe.pdfNamedDest(Me.Name)
+    End Sub
+
+End Class
