@@ -547,9 +547,9 @@ Partial Public Class AmsConstructionForm
     Private Sub OnFormClosing(sender As Object, e As CancelEventArgs)
         ' The appointments of type Ams are reloaded before the size is saved; the day display is
         ' refreshed only when Tagesanzeige is set.
-        DatabaseUpdater.DayAppointments.TagesTermineholen(DatabaseUpdater.DayAppointments.DicTAms, DatabaseUpdater.DayAppointments.AnzahlTAms, My.Settings.TagesAmsAnfang, My.Settings.TagesAmsEnde, My.Settings.TagesAmsVoraus, TerminArt.Ams)
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTAms, DatabaseUpdater.TagesTermine.AnzahlTAms, My.Settings.TagesAmsAnfang, My.Settings.TagesAmsEnde, My.Settings.TagesAmsVoraus, TerminArt.Ams)
         If My.Settings.Tagesanzeige Then
-            DatabaseUpdater.DayAppointments.gTgsTrmAnzeigeSetzen()
+            DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         End If
         My.Settings.frmAmsSize = Size
     End Sub

@@ -1,7 +1,7 @@
 Imports lorreVel
 
 Partial Public Class BeginProcessForm
-    Inherits Basisklassen.frmParGrand
+    Inherits Wegweiser.frmParGrand
 
     '''<summary>
     ''' Befüllt ein FlexGrid / C1FLexGrid mit Tags.

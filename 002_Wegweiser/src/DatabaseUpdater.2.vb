@@ -45,7 +45,7 @@ Partial Module DatabaseUpdater
 
                 ' dann alles, was nicht in der DB steht
                 For Each entry As KeyValuePair(Of String, TabEntry) In HiddenTabs
-                    RestoreTab(HiddenTabs(entry.Key).vbp, frmMain.zew)
+                    RestoreTab(HiddenTabs(entry.Key).Page, frmMain.zew)
                 Next
 
                 frmMain.dontHandle = False

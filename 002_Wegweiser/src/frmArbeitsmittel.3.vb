@@ -588,8 +588,8 @@ idGesetzt:
         End If
         ' The day's equipment reminders are reloaded so the daily display reflects this record's
         ' changes.
-        DatabaseUpdater.ReminderScheduler.TagesTermineholen(DatabaseUpdater.ReminderScheduler.DicTAMPruefH, DatabaseUpdater.ReminderScheduler.AnzahlTAMPruefH, My.Settings.TagesAbmAnfang, False, My.Settings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
-        If My.Settings.Tagesanzeige Then DatabaseUpdater.ReminderScheduler.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTAMPruefH, DatabaseUpdater.TagesTermine.AnzahlTAMPruefH, My.Settings.TagesAbmAnfang, False, My.Settings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
+        If My.Settings.Tagesanzeige Then DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         ' Set before Close so a caller using ShowDialog receives OK.
         Me.DialogResult = DialogResult.OK
         Me.Close()

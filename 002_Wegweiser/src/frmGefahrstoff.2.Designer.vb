@@ -1,7 +1,7 @@
 Partial Class frmGefahrstoff
     Inherits frmParGrand
 
-    Public WithEvents JvCboNavII1 As FoxLibCtrls.jvCboNavII
+    Public WithEvents JvCboNavII1 As Wegweiser.jvCboNavII
     Friend WithEvents HeadingLabel As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents NameTextBox As System.Windows.Forms.TextBox
@@ -9,7 +9,7 @@ Partial Class frmGefahrstoff
     Friend WithEvents DescriptionLabel As System.Windows.Forms.Label
     Friend WithEvents HelpButton As System.Windows.Forms.Button
     Friend WithEvents DropTargetButton As System.Windows.Forms.Button
-    Friend WithEvents ActionButtons As System.Windows.Forms.Foxlib.jvZweiButtons
+    Friend WithEvents ActionButtons As Wegweiser.jvZweiButtons
     Friend WithEvents FirstCheckBox As System.Windows.Forms.CheckBox
     Friend WithEvents HintToolTip As System.Windows.Forms.ToolTip
     Friend WithEvents SecondCheckBox As System.Windows.Forms.CheckBox

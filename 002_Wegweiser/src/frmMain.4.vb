@@ -175,7 +175,7 @@ Partial Public Class frmMain
         LabelSixteen.Font = gFntStdBld
         LabelEleven.Font = gFntStd
 
-        DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         DatabaseUpdater.ControlHighlighter.Apply(HighlightPanel)
         FirstButton2.Text = Me.Font.FontFamily.Name & " " & Me.Font.Size
 

@@ -374,8 +374,8 @@ Public Class frmMitarbeiterQuali
 
             ' The daily qualification reminders are reloaded after saving, so the change shows up
             ' there.
-            Call DatabaseUpdater.uqz.TagesTermineholen(DatabaseUpdater.uqz.DicTQualifH, DatabaseUpdater.uqz.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
-            If My.Settings.Tagesanzeige = True Then Call DatabaseUpdater.uqz.gTgsTrmAnzeigeSetzen()
+            Call DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTQualifH, DatabaseUpdater.TagesTermine.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
+            If My.Settings.Tagesanzeige = True Then Call DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         End If
         ' OK is returned even when nothing was changed.
         Me.DialogResult = DialogResult.OK

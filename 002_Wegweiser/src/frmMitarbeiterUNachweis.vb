@@ -144,8 +144,8 @@ Public Class frmMitarbeiterUNachweis
             kkkWERTESPEICHERN()
             ' Refreshes the daily reminders of kind UnterwNachweis after saving so that they
             ' include this record.
-            uqz.TagesTermineholen(uqz.DicTUWNWH, uqz.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
-            If My.Settings.Tagesanzeige Then uqz.gTgsTrmAnzeigeSetzen()
+            DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTUWNWH, DatabaseUpdater.TagesTermine.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
+            If My.Settings.Tagesanzeige Then DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         End If
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()

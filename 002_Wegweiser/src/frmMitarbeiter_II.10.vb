@@ -252,10 +252,10 @@ Partial Public Class frmMitarbeiter_II
 
         ' Loads the daily appointments for this type using the configured start, end and
         ' look-ahead settings, then updates the display.
-        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTVorsorgeH, DatabaseUpdater.DailyAppointments.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang,
-                             My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.AMVorsorge)
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTVorsorgeH, DatabaseUpdater.TagesTermine.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang,
+                             My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)
 
-        Call DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
+        Call DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         Call Me.RefreshVorsorgeOverview()
         Call Me.UpdateControlStates()
     End Sub
@@ -593,9 +593,9 @@ Partial Public Class frmMitarbeiter_II
 
         Me.ValidateAndDeleteEignung()
 
-        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTEignuH, DatabaseUpdater.DailyAppointments.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignung)
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTEignuH, DatabaseUpdater.TagesTermine.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignu)
 
-        Call DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
+        Call DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         Call Me.UpdateControlStates()
     End Sub
 

@@ -236,10 +236,10 @@ Partial Public Class frmMitarbeiter_II
                                      My.Settings.TagesUnterwVoraus, TerminArt.Unterweisung)
 
             DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTQualifH, DatabaseUpdater.TagesTermine.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde,
-                                     My.Settings.TagesQualiVoraus, TerminArt.Quali)
+                                     My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
 
             DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTUWNWH, DatabaseUpdater.TagesTermine.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde,
-                                     My.Settings.TagesUNWVoraus, TerminArt.Erstunterwnw)
+                                     My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
 
             DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTVorsorgeH, DatabaseUpdater.TagesTermine.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde,
                                      My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)

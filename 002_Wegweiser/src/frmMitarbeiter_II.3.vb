@@ -409,8 +409,8 @@ Partial Public Class frmMitarbeiter_II
         If cancle Then
             ' After a removal, the daily qualification appointments are read again and their
             ' display is updated.
-            DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTQualifH, DatabaseUpdater.DailyAppointments.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
-            DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
+            DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTQualifH, DatabaseUpdater.TagesTermine.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
+            DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
 
             LoadQualiGrid()
             UpdateControlStates()
@@ -574,8 +574,8 @@ Partial Public Class frmMitarbeiter_II
         If cancle Then
             ' After a removal, the daily proof appointments are read again and their display is
             ' updated.
-            DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTUWNWH, DatabaseUpdater.DailyAppointments.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
-            DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
+            DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTUWNWH, DatabaseUpdater.TagesTermine.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
+            DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
 
             LoadUNachweisGrid()
             UpdateControlStates()

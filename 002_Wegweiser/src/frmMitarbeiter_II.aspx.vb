@@ -77,10 +77,10 @@ Partial Public Class frmMitarbeiter_II
                 ' Each reminder type passes its own dictionary, count and three day settings
                 ' together with its TerminArt; mixing them between handlers would refresh the
                 ' wrong reminder list.
-                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTQualifH, DatabaseUpdater.Termine.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTQualifH, DatabaseUpdater.TagesTermine.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
                 ' This runs after the list has been fetched again, so the display is set from the
                 ' updated reminders; the grid and the control states are reloaded afterwards.
-                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                 LoadQualiGrid()
                 UpdateControlStates()
             End If
@@ -137,8 +137,8 @@ Partial Public Class frmMitarbeiter_II
             End If
             SingleGrid = Nothing
             If reload Then
-                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTUnterweisungH, DatabaseUpdater.Termine.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
-                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTUnterweisungH, DatabaseUpdater.TagesTermine.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
+                DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                 LoadUNachweisGrid()
                 UpdateControlStates()
             End If
@@ -255,8 +255,8 @@ Partial Public Class frmMitarbeiter_II
             SingleGrid = Nothing
 
             If reload Then
-                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTAMPruefH, DatabaseUpdater.Termine.AnzahlTAMPruefH, My.Settings.TagesAbmAnfang, My.Settings.TagesAbmEnde, My.Settings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
-                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTAMPruefH, DatabaseUpdater.TagesTermine.AnzahlTAMPruefH, My.Settings.TagesAbmAnfang, My.Settings.TagesAbmEnde, My.Settings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
+                DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                 LoadSecondStatusGrid()
                 UpdateControlStates()
             End If
@@ -312,8 +312,8 @@ Partial Public Class frmMitarbeiter_II
             End If
             SingleGrid = Nothing
             If reload Then
-                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTPSAH, DatabaseUpdater.Termine.AnzahlTPSAH, My.Settings.TagesPSAAnfang, My.Settings.TagesPSAEnde, My.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
-                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTPSAH, DatabaseUpdater.TagesTermine.AnzahlTPSAH, My.Settings.TagesPSAAnfang, My.Settings.TagesPSAEnde, My.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
+                DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                 LoadFirstStatusGrid()
                 UpdateControlStates()
             End If
@@ -367,8 +367,8 @@ Partial Public Class frmMitarbeiter_II
             End If
             SingleGrid = Nothing
             If reload Then
-                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTVorsorgeH, DatabaseUpdater.Termine.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)
-                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTVorsorgeH, DatabaseUpdater.TagesTermine.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)
+                DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                 FillGrid(True)
                 UpdateControlStates()
             End If
@@ -423,8 +423,8 @@ Partial Public Class frmMitarbeiter_II
             End If
             SingleGrid = Nothing
             If reload Then
-                DatabaseUpdater.Termine.TagesTermineholen(DatabaseUpdater.Termine.DicTEignuH, DatabaseUpdater.Termine.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignu)
-                DatabaseUpdater.Termine.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTEignuH, DatabaseUpdater.TagesTermine.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignu)
+                DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                 FillGrid(False)
                 UpdateControlStates()
             End If

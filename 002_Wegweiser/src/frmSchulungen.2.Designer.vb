@@ -29,9 +29,9 @@ Partial Class frmSchulungen
     Friend WithEvents InfoButton As System.Windows.Forms.Button
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
     Friend WithEvents HeaderLabel As TitleLabelControl
-    Friend WithEvents StartDateTime As Basisklassen.jvDatumZeit
-    Friend WithEvents EndDateTime As Basisklassen.jvDatumZeit
-    Public WithEvents JvCboNavII1 As Basisklassen.jvCboNavII
+    Friend WithEvents StartDateTime As Wegweiser.jvDatumZeit
+    Friend WithEvents EndDateTime As Wegweiser.jvDatumZeit
+    Public WithEvents JvCboNavII1 As Wegweiser.jvCboNavII
     Protected Friend WithEvents picF1 As System.Windows.Forms.PictureBox
     Friend WithEvents NotesTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ItemContextMenu As System.Windows.Forms.ContextMenuStrip

@@ -403,8 +403,8 @@ Partial Public Class frmUeber
                 ' reminders appear.
                 If nachfragen Then
 
-                    DatabaseUpdater.DailyAppointments.AlleTagestermineholen()
-                    DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
+                    DatabaseUpdater.TagesTermine.AlleTagestermineholen()
+                    DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                     RefreshTabData()
                 End If
 
@@ -459,14 +459,14 @@ Partial Public Class frmUeber
         dgl.TagesTermineholen(dgl.DicTUnterweisungH, dgl.AnzahlTUnterweisungH, My.Settings.TagesUnterwAnfang, My.Settings.TagesUnterwEnde, My.Settings.TagesUnterwVoraus, TerminArt.Unterweisung)
 
         dgl = DatabaseUpdater.DailyAppointments
-        dgl.TagesTermineholen(dgl.DicTQualifH, dgl.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Quali)
+        dgl.TagesTermineholen(dgl.DicTQualifH, dgl.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
 
         dgl = DatabaseUpdater.DailyAppointments
-        dgl.TagesTermineholen(dgl.DicTUWNWH, dgl.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UWNW)
+        dgl.TagesTermineholen(dgl.DicTUWNWH, dgl.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
 
-        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTVorsorgeH, DatabaseUpdater.DailyAppointments.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)
-        DatabaseUpdater.DailyAppointments.TagesTermineholen(DatabaseUpdater.DailyAppointments.DicTEignuH, DatabaseUpdater.DailyAppointments.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignu)
-        DatabaseUpdater.DailyAppointments.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTVorsorgeH, DatabaseUpdater.TagesTermine.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTEignuH, DatabaseUpdater.TagesTermine.AnzahlTEignuH, My.Settings.TagesEignuAnfang, My.Settings.TagesEignuEnde, My.Settings.TagesEignuVoraus, TerminArt.Eignu)
+        DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
     End Sub
 
     Private Sub OnStateComboChanged(ByVal sender As Object, ByVal e As EventArgs) Handles StateComboBox.SelectedIndexChanged

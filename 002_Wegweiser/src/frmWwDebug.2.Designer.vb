@@ -3,7 +3,7 @@ Partial Class frmWwDebug
 
     Friend WithEvents HelpToolTip As System.Windows.Forms.ToolTip
     Friend WithEvents FileOpenDialog As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents ChoicePanel As jvLicense.jvZweiButtons
+    Friend WithEvents ChoicePanel As Wegweiser.jvZweiButtons
     Friend WithEvents ClickArea As System.Windows.Forms.Panel
     Friend WithEvents FirstActionButton As System.Windows.Forms.Button
     Friend WithEvents OptionsGroup As System.Windows.Forms.GroupBox

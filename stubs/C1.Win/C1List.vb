@@ -1,0 +1,147 @@
+' Stand-in for ComponentOne's list combo (namespace C1.Win.C1List), which can't be had here.
+' A plain stand-in: a ComboBox that takes items by AddItem and offers the settings the windows' designer code sets.
+Namespace C1.Win.C1List
+
+    Public Enum DataModeEnum
+        Normal = 0
+        AddItem = 1
+    End Enum
+
+    Public Enum MatchEntryEnum
+        None = 0
+        Standard = 1
+        Extended = 2
+    End Enum
+
+    Public Enum LineStyleEnum
+        None = 0
+        [Single] = 1
+        Raised = 2
+        Inset = 3
+    End Enum
+
+    Public Enum ComboStyleEnum
+        DropdownCombo = 0
+        SimpleCombo = 1
+        DropdownList = 2
+    End Enum
+
+    ''' <summary>The row divider of the drop-down list.</summary>
+    Public Class GridLines
+        Public Property Style As LineStyleEnum = LineStyleEnum.None
+        Public Property Color As Color = Color.DarkGray
+    End Class
+
+    ''' <summary>The look of one list row, as FetchRowStyle sets it.</summary>
+    Public Class Style
+        Public Property ForeColor As Color = SystemColors.WindowText
+        Public Property BackColor As Color = SystemColors.Window
+        Public Property Font As Font
+    End Class
+
+    Public Class FetchRowStyleEventArgs
+        Inherits EventArgs
+        Public Sub New(row As Integer, cellStyle As Style)
+            Me.Row = row
+            Me.CellStyle = cellStyle
+        End Sub
+        Public ReadOnly Property Row As Integer
+        Public ReadOnly Property CellStyle As Style
+    End Class
+
+    Public Delegate Sub FetchRowStyleEventHandler(sender As Object, e As FetchRowStyleEventArgs)
+
+    ''' <summary>
+    ''' A drop-down combo: AddItem adds an entry (columns split at AddItemSeparator, the first one is
+    ''' shown), ClearItems empties it; SelectedText is the text of the chosen entry.
+    ''' </summary>
+    Public Class C1Combo
+        Inherits System.Windows.Forms.ComboBox
+
+        Public Event FetchRowStyle As FetchRowStyleEventHandler
+        Public Event BeforeOpen As System.ComponentModel.CancelEventHandler
+        Public Event RowChange As EventHandler
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Property DataMode As DataModeEnum = DataModeEnum.AddItem
+        Public Property MatchEntry As MatchEntryEnum = MatchEntryEnum.Standard
+        Public Property MatchEntryTimeout As Long = 2000
+        Public Shadows Property MaxDropDownItems As Short = 8
+        Public ReadOnly Property RowDivider As New GridLines
+        Public Property RowSubDividerColor As Color = Color.DarkGray
+        Public Property SuperBack As Boolean
+        Public Property PropBag As String = ""
+        Public Property MouseCursor As Cursor = Cursors.Default
+        Public Property EditorForeColor As Color = SystemColors.WindowText
+        Public Property EditorBackColor As Color = SystemColors.Window
+        Public Property EditorFont As Font
+        Public Property DeadAreaBackColor As Color = Color.Empty
+        Public Property ComboStyle As ComboStyleEnum = ComboStyleEnum.DropdownCombo
+        Public Property ColumnWidth As Integer
+        Public Property ColumnHeaders As Boolean
+        Public Property CharacterCasing As CharacterCasing = CharacterCasing.Normal
+        Public Property Caption As String = ""
+        Public Property AutoDropDown As Boolean
+        Public Property AutoCompletion As Boolean
+        Public Property AutoSelect As Boolean
+        Public Property AllowSort As Boolean
+        Public Property AllowColSelect As Boolean
+        Public Property AllowColMove As Boolean
+        Public Property AddItemSeparator As Char = ";"c
+        Public Property LimitToList As Boolean
+        Public Property FetchRowStyles As Boolean
+        Public ReadOnly Property Images As New List(Of Image)
+
+        ''' <summary>Adds one entry; its columns are split at AddItemSeparator and the first is shown.</summary>
+        Public Sub AddItem(ByVal item As String)
+            Dim shown As String = If(item, "")
+            Dim i As Integer = shown.IndexOf(AddItemSeparator)
+            If i >= 0 Then shown = shown.Substring(0, i)
+            Me.Items.Add(shown)
+        End Sub
+
+        Public Sub ClearItems()
+            Me.Items.Clear()
+        End Sub
+
+        ''' <summary>The text of the chosen entry (the edit text while none is chosen).</summary>
+        Public Shadows Property SelectedText As String
+            Get
+                If Me.SelectedIndex >= 0 Then Return Me.Items(Me.SelectedIndex).ToString
+                Return Me.Text
+            End Get
+            Set(value As String)
+                Me.Text = value
+            End Set
+        End Property
+
+        Public Sub Open()
+            Dim e As New System.ComponentModel.CancelEventArgs
+            RaiseEvent BeforeOpen(Me, e)
+            If Not e.Cancel Then Me.DroppedDown = True
+        End Sub
+
+        Public Sub Close()
+            Me.DroppedDown = False
+        End Sub
+
+        Protected Overrides Sub OnDropDown(e As EventArgs)
+            MyBase.OnDropDown(e)
+            If FetchRowStyles Then
+                For i As Integer = 0 To Me.Items.Count - 1
+                    RaiseEvent FetchRowStyle(Me, New FetchRowStyleEventArgs(i, New Style))
+                Next
+            End If
+        End Sub
+
+        Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            RaiseEvent RowChange(Me, EventArgs.Empty)
+        End Sub
+
+    End Class
+
+End Namespace
