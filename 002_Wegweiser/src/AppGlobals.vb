@@ -140,6 +140,21 @@ Module AppGlobals
         Warning = 2
         [Error] = 3
         Critical = 4
+        Abzeichnungsliste = 5
+        Abzeichnungsplan = 6
+        Balkenplan = 7
+        Bauablaufplan = 8
+        Befugni = 9
+        Detailed = 10
+        GefaehrdungsbeurteilungVollstaendig = 11
+        Kreuzplan = 12
+        None = 13
+        Ohne = 14
+        Punkte = 15
+        SeldarioSiGePlan = 16
+        Sonderplan = 17
+        Standard = 18
+        Verknuepfungen = 19
     End Enum
 
     ''' <summary>
@@ -151,6 +166,9 @@ Module AppGlobals
         [ReadOnly] = 1
         Restricted = 2
         Hidden = 3
+        Gefaehrdungsbeurteilung = 4
+        Nachweise = 5
+        SiGePlan = 6
     End Enum
 
     ''' <summary>
@@ -662,7 +680,7 @@ Module AppGlobals
             ' Uses the open connection when there is one; otherwise it opens by the data source
             ' name.
             If FDB.IstVerbunden Then
-                dtbnew = DatabaseGateway.RohZugriff(FDB.Verbindung, "Select * from Benutzer WHERE Passwort = '" + Replace(strPasswort, "'", "''") + "';", False)
+                dtbnew = lorreVel.JVDB.RohZugriff(FDB.Verbindung, "Select * from Benutzer WHERE Passwort = '" + Replace(strPasswort, "'", "''") + "';", False)
             Else
                 dtbnew = DatabaseGateway.RohZugriffmitDBName(FDB.Verbindung.DataSource, "Select * from Benutzer WHERE Passwort = '" + Replace(strPasswort, "'", "''") + "';", False)
             End If

@@ -8,6 +8,45 @@ Partial Module DatabaseMaintenance
         Standard = 0
         Extended = 1
         Compact = 2
+        Abbruch = 3
+        AmpelGruen = 4
+        AmpelRot = 5
+        Ansehen = 6
+        Ansicht = 7
+        Bearbeiten = 8
+        cancel = 9
+        Cancelled = 10
+        CANCLE = 11
+        [Edit] = 12
+        Editable = 13
+        Failed = 14
+        Fehler = 15
+        Geladen = 16
+        Ja = 17
+        Kein = 18
+        Keiner = 19
+        LeseSchutzZus = 20
+        LockedByOther = 21
+        Nein = 22
+        neue_id = 23
+        None = 24
+        NotLocked = 25
+        NurAnzeige = 26
+        Nurlesen = 27
+        OK = 28
+        [ReadOnly] = 29
+        ReadWrite = 30
+        RO = 31
+        Schreiben = 32
+        sperrung = 33
+        SperrungAbgebrochen = 34
+        Unlocked = 35
+        vbabort = 36
+        vbclose = 37
+        vbe_none = 38
+        vbe_ReadOnly = 39
+        vbe_ReadWrite = 40
+        ViewOnly = 41
     End Enum
 
     Public Enum ReportSection
@@ -20,6 +59,37 @@ Partial Module DatabaseMaintenance
         Period = 6
         Status = 7
         Owner = 8
+        Abgelehnt = 9
+        Abwesend = 10
+        angf = 11
+        appr = 12
+        Attest = 13
+        Due = 14
+        Form = 15
+        Freigegeben = 16
+        GelF = 17
+        Geloescht = 18
+        Green = 19
+        InArbeit = 20
+        iO = 21
+        KindTwo = 22
+        KNI = 23
+        kP = 24
+        Krank = 25
+        Letter = 26
+        Mitarbeiter = 27
+        NochNiegepr_i_t = 28
+        None = 29
+        Orange = 30
+        Primary = 31
+        Red = 32
+        rewk = 33
+        rqst = 34
+        Secondary = 35
+        Tertiary = 36
+        Urlaub = 37
+        White = 38
+        Yellow = 39
     End Enum
 
     ''' <summary>

@@ -206,7 +206,7 @@ Partial Module DatabaseMaintenance
         ' The help content is read through the given connection, but the update runs on the global
         ' database connection. That connection must be an OleDbConnection, or the cast throws and
         ' False is returned.
-        DTHelpDatei = DatabaseGateway.RohZugriff(Verbindung, ResourceStrings.LookupString(37723), True)
+        DTHelpDatei = lorreVel.JVDB.RohZugriff(Verbindung, ResourceStrings.LookupString(37723), True)
         If DTHelpDatei.Rows.Count > 0 Then
             Try
                 Dim OleDbCommand As New Data.OleDb.OleDbCommand
@@ -353,10 +353,10 @@ Partial Module DatabaseMaintenance
 
             ' Abteilungen auf eindeutig aktualisieren(Ergebnis zeigt die Zuordnung)
 
-            DTSQL = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570258), True)
+            DTSQL = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570258), True)
             For Each DRSQL As Data.DataRow In DTSQL.Rows
                 Dim lfd As Integer = Integer.Parse(DRSQL.Item(ResourceStrings.LookupString(1747)).ToString)
-                DTSQL1 = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(353152) & lfd.ToString & ResourceStrings.LookupString(574346), True)
+                DTSQL1 = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(353152) & lfd.ToString & ResourceStrings.LookupString(574346), True)
                 If DTSQL1.Rows.Count > 1 Then
                     Häufigkeit = True
                     ' Reset for each group so that only the first row of a duplicate group keeps
@@ -462,7 +462,7 @@ Partial Module DatabaseMaintenance
                         End If
 
                         If mmj Then
-                            DTTest = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
+                            DTTest = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
                             ' More than one result row means the family is still in use. Exactly
                             ' one is allowed only when its name equals the marker string.
                             If DTTest.Rows.Count > 1 Then mmj = False
@@ -508,7 +508,7 @@ Partial Module DatabaseMaintenance
                     ' This check runs even when the row has already been rejected. More than one
                     ' result row keeps the family. A single row keeps it unless its name equals
                     ' the marker string compared above.
-                    DTTest = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
+                    DTTest = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
                     If DTTest.Rows.Count > 1 Then mmj = False
                     If DTTest.Rows.Count = 1 Then
                         If Not Object.Equals(DTTest.Rows(0).Item(ResourceStrings.LookupString(1783)), ResourceStrings.LookupString(569594)) Then mmj = False

@@ -468,13 +468,13 @@ Partial Module DatabaseMaintenance
 
                     If nds.Length = 1 Then
 
-                        If nds(0).ForeColor = DatabaseUpdater.urj Then
+                        If nds(0).ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then
                             ArbeitsmittelSichtbar = 1
                         End If
 
                         ' This check runs after the first colour check, so if both colours are
                         ' equal the result is 0.
-                        If nds(0).ForeColor = DatabaseUpdater.urk Then
+                        If nds(0).ForeColor = DatabaseUpdater.LockedNodeColor Then
                             ArbeitsmittelSichtbar = 0
                         End If
 

@@ -203,8 +203,8 @@ Partial Friend Module DatabaseMaintenance
                 ' no match.
                 nodes = My.Forms.frmMain.zcz.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(273717)).ToString, True)
                 If nodes.Length = 1 Then
-                    If nodes(0).ForeColor = DatabaseUpdater.urj Then state = 1
-                    If nodes(0).ForeColor = DatabaseUpdater.urk Then state = 0
+                    If nodes(0).ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then state = 1
+                    If nodes(0).ForeColor = DatabaseUpdater.LockedNodeColor Then state = 0
                 End If
                 If dbs.AnzahlZeilen > 0 Then
                     result = dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(324715)).ToString
@@ -252,8 +252,8 @@ Partial Friend Module DatabaseMaintenance
             If dbs.AnzahlZeilen > 0 Then
                 Dim nodes As TreeNode() = My.Forms.frmMain.zcz.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
                 If nodes.Length = 1 Then
-                    If nodes(0).ForeColor = DatabaseUpdater.urj Then state = 1
-                    If nodes(0).ForeColor = DatabaseUpdater.urk Then state = 0
+                    If nodes(0).ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then state = 1
+                    If nodes(0).ForeColor = DatabaseUpdater.LockedNodeColor Then state = 0
                 End If
                 ' Integer.Parse throws on an empty or non-numeric value. The Catch then leaves the
                 ' result empty.

@@ -145,7 +145,7 @@ Module Funktionen
 
         ' Reads only the first row of the Logo table, whose UntLogoMemo field holds the logo as
         ' Base64 text.
-        Dim DB As New lorreVel.DBDaten(NeuDatenBank)
+        Dim DB As New lorreVel.DBDaten(AppGlobals.FDB)
         Dim imgBytes As Byte() = Nothing
         Dim r As DataRow
         Dim ex As Exception

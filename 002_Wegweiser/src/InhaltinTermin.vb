@@ -13,5 +13,7 @@ Partial Public Class InhaltinTermin
     Public Kategorie As String = ""
     Public Zugeordnet As String = ""
     Public IstAktiv As Boolean
+    Public IstAktiv2 As Boolean
+    Public bMitBild As Boolean
     Public bFertig As Boolean
 End Class

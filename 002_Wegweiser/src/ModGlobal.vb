@@ -546,12 +546,12 @@ Partial Module ModGlobal
                     ' The OLE DB pool is released, objects are collected and pending messages are
                     ' handled before disconnecting, so no handle to the file is left when
                     ' pfcClsTstVrs deletes it.
-                    If Not NeuDatenBank Is Nothing Then
-                        If NeuDatenBank.IstVerbunden Then
+                    If Not AppGlobals.FDB Is Nothing Then
+                        If AppGlobals.FDB.IstVerbunden Then
                             OleDbConnection.ReleaseObjectPool()
                             GC.Collect()
                             Application.DoEvents()
-                            NeuDatenBank.Trennen()
+                            AppGlobals.FDB.Trennen()
                         End If
                     End If
                 Catch ex As Exception

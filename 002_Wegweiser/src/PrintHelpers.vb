@@ -45,7 +45,7 @@ Friend Module PrintHelpers
     ''' <summary>
     ''' Non-Nothing only while an Excel print is running.
     ''' </summary>
-    Private _excelApp As Microsoft.Office.Interop.Excel._Application = Nothing
+    Private _excelApp As Microsoft.Office.Interop.Excel.Application = Nothing
 
     Public Sub OpenObject(ByVal orgUnitId As Integer, ByVal owner As System.Windows.Forms.Form)
         CurrentTab = AppGlobals.ActiveTab
@@ -355,7 +355,7 @@ Friend Module PrintHelpers
                                         ' orgUnitId.
                                         toolData.Speichern()
                                         'Wenn Termin vorhanden, muss OrgZuordnung angepasst werden
-                                        DatabaseUpdater.AppointmentManager.Zuordnungsetzen(DatabaseMaintenance.GetOwnerName(orgUnitId), CInt(ids(idx)), TerminArt.Arbeitsmittel)
+                                        DatabaseUpdater.TagesTermine.Zuordnungsetzen(DatabaseMaintenance.GetOwnerName(orgUnitId), CInt(ids(idx)), TerminArt.Arbeitsmittel)
                                     End If
                                 End If
                             Next
@@ -1190,14 +1190,14 @@ Friend Module PrintHelpers
                     End Try
                     ' The appointment assignment is removed even when the delete above failed or
                     ' returned False.
-                    DatabaseUpdater.AppointmentManager.LoescheZuordnung(recordId, TerminArt.Arbeitsmittel)
+                    DatabaseUpdater.TagesTermine.LoescheZuordnung(recordId, TerminArt.Arbeitsmittel)
                 Case AppGlobals.SelectedTabNames.PSA
                     Try
                         success = data.pfcSqlCmd(Res.LookupString(579441) & recordId & Res.LookupString(300571) & orgUnit)
                     Catch ex As Exception
                         MsgBox(ex.Message)
                     End Try
-                    DatabaseUpdater.AppointmentManager.LoescheZuordnung(recordId, TerminArt.PersSicherArb)
+                    DatabaseUpdater.TagesTermine.LoescheZuordnung(recordId, TerminArt.PersSicherArb)
                 Case AppGlobals.SelectedTabNames.DokumenteFirma, AppGlobals.SelectedTabNames.Vorank
                     Try
                         ' Documents use suffix 578739 instead of 300571 before the org unit.

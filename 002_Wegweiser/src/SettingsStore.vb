@@ -27,6 +27,19 @@ Module SettingsStore
         Step3 = 3
         Step4 = 4
         Step5 = 5
+        alles = 6
+        Custom = 7
+        Day = 8
+        eineWoche = 9
+        einJahr = 10
+        einMonat = 11
+        einQuartal = 12
+        einTag = 13
+        Month = 14
+        Quarter = 15
+        Unlimited = 16
+        Week = 17
+        Year = 18
     End Enum
 
     Public DocPath As String

@@ -51,7 +51,7 @@ Public Class clsDatumsVergInGrid
             End If
         Catch ex As Exception
             ' After reporting, the function returns 0, so the rows count as equal.
-            lorreVel.clsJvErr.jvErr(ex, vbYes, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 End Class

@@ -203,7 +203,7 @@ Public Class clsTermine
     ''' repeat flag decides the extra filter and the second query.
     ''' </summary>
     Private Sub HoleArbeitsmittel(LiTermine As Dictionary(Of Integer, InhaltinTermin), bAnfang As Boolean, bWieder As Boolean)
-        Select Case DatabaseUpdater.ArbeitsmittelQuelle
+        Select Case DatabaseUpdater.CaseModeAm
             Case LookupString(23764)
                 HoleArbeitsmittelNeu(LiTermine, bAnfang)
             Case Else
@@ -401,7 +401,7 @@ Public Class clsTermine
         End Try
     End Sub
     Private Sub HolePersSicherArb(LiTermine As Dictionary(Of Integer, InhaltinTermin), bAnfang As Boolean, bWieder As Boolean)
-        Select Case DatabaseUpdater.PsaQuelle
+        Select Case DatabaseUpdater.CaseModePsa
             Case LookupString(23764)
                 HolePersSicherArbNeu(LiTermine, bAnfang)
             Case Else

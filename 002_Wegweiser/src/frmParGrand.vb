@@ -9,7 +9,7 @@ Public Class frmParGrand
     ''' target override it.
     ''' </summary>
     Public Overridable Sub picF1_Click(sender As System.Object, e As System.EventArgs) Handles picF1.Click
-        Hilfe.pdfNamedDest(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
 End Class

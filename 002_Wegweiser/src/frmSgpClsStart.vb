@@ -372,9 +372,9 @@ Public Class frmSgpClsStart
             ' refresh runs.
             If sgret < 2 Then
                 Me.Speichern()
-                DatabaseUpdater.AppointmentManager.TagesTermineholen(DatabaseUpdater.AppointmentManager.DicTClassic20H, DatabaseUpdater.AppointmentManager.AnzahlTClassic20H, My.Settings.TagesSClas20Anfang, My.Settings.TagesSClas20Ende, My.Settings.TagesSClas20Voraus, TerminArt.SigeClassic20)
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTClassic20H, DatabaseUpdater.TagesTermine.AnzahlTClassic20H, My.Settings.TagesSClas20Anfang, My.Settings.TagesSClas20Ende, My.Settings.TagesSClas20Voraus, TerminArt.SigeClassic20)
                 If My.Settings.Tagesanzeige = True Then
-                    DatabaseUpdater.AppointmentManager.gTgsTrmAnzeigeSetzen()
+                    DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                 End If
             End If
             ' Writes the -1 by -1 marker that Load reads back as "open maximized".

@@ -9,7 +9,7 @@ Partial Module ModGlobal
 ''' </summary>
 Public gJvDebug As Boolean
 
-Public Const gCnstRegKey = "Software\TorreVo\TBG-Wegweiser\20170101"
+' gCnstRegKey is declared in ModGlobal.vb (one module, one key): Public Const gCnstRegKey = "Software\TorreVo\TBG-Wegweiser\20170101"
 
 ''' <summary>
 ''' This gates psbAppTracker. When it is False, nothing is counted.
@@ -229,9 +229,9 @@ Public gTrack As Boolean
                 progInfo.txtText = "Templateohne neu anlegen"
                 frmSqlServerAuswahl.TemplateOhneInstall(DbVerbindung, progInfo, Skript3)
                 status = ""
-                ' The three connections are closed only when NeuDatenBank exists.
-                If Not NeuDatenBank Is Nothing Then
-                    If NeuDatenBank.IstVerbunden Then NeuDatenBank.Trennen()
+                ' The three connections are closed only when AppGlobals.FDB exists.
+                If Not AppGlobals.FDB Is Nothing Then
+                    If AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Trennen()
                     If DATBAUNEU.IstVerbunden Then DATBAUNEU.Trennen()
                     If dbVbRights.IstVerbunden Then dbVbRights.Trennen()
                 End If
@@ -239,7 +239,7 @@ Public gTrack As Boolean
                 DATBAUSQLNEU.Verbinden("Datbau" & My.Application.Info.Version.Major, "", False, True, True)
                 DATBAUNEU = DATBAUSQLNEU
                 dbVbRights.Verbinden("wwRechte", "", False, True, True)
-                NeuDatenBank = SQLDatenbank
+                AppGlobals.FDB = SQLDatenbank
                 ' status receives the name of the database that failed. Exit Function then returns
                 ' False, the Boolean default.
                 If Not frmSqlServerAuswahl.Testallesda(status) Then
@@ -253,7 +253,7 @@ Public gTrack As Boolean
                     MsgBox(Verbund, MsgBoxStyle.Information, "Hinweis")
                     Exit Function
                 End If
-                NeuDatenBank.Trennen()
+                AppGlobals.FDB.Trennen()
                 If Not dbVbRights.IstVerbunden Then dbVbRights.Verbinden("wwRechte", "", False, True, True)
                 MsgBox("Sie haben den Wegweiser-Server erfolgreich auf Version 17 geändert """ & SQLWerte.SQLServername & """ verbunden." & vbCrLf & vbCrLf & "Die Einrichtung der Datenbankanbindung ist damit abgeschlossen.", MsgBoxStyle.Information, "Server verbinden")
             End If
@@ -551,14 +551,14 @@ Public gTrack As Boolean
                         ' The results of these three updates are not checked.
                         Skript = "Update SysInfo set Version = '16.3.6', Versionsdatum = '29.07.2016' where PS = 1"
                         Versionsinfo.pfcSqlCmd(Skript, False)
-                        ' NeuDatenBank is pointed at each template in turn and closed afterwards.
-                        NeuDatenBank.Verbinden("db16Template", "", False, True, True)
-                        Dim Test As New DBDaten(NeuDatenBank)
+                        ' AppGlobals.FDB is pointed at each template in turn and closed afterwards.
+                        AppGlobals.FDB.Verbinden("db16Template", "", False, True, True)
+                        Dim Test As New DBDaten(AppGlobals.FDB)
                         Test.pfcSqlCmd(Skript, False)
-                        NeuDatenBank.Verbinden("db16TemplateOhneAuto", "", False, True, True)
-                        Dim TestOhne As New DBDaten(NeuDatenBank)
+                        AppGlobals.FDB.Verbinden("db16TemplateOhneAuto", "", False, True, True)
+                        Dim TestOhne As New DBDaten(AppGlobals.FDB)
                         TestOhne.pfcSqlCmd(Skript, False)
-                        NeuDatenBank.Trennen()
+                        AppGlobals.FDB.Trennen()
                         MsgBox("Die Aktualisierung der Datenbank für das Servicepack 16.3 wurde erfolgreich abgeschlossen.", MsgBoxStyle.Information, "Hinweis")
                     Else
 
@@ -588,10 +588,10 @@ Public gTrack As Boolean
         If Not gTrack Then
             Exit Sub
         End If
-        If NeuDatenBank Is Nothing Then
+        If AppGlobals.FDB Is Nothing Then
             Exit Sub
         End If
-        If NeuDatenBank.Verbindung Is Nothing Then
+        If AppGlobals.FDB.Verbindung Is Nothing Then
             Exit Sub
         End If
 
@@ -602,11 +602,11 @@ Public gTrack As Boolean
         Dim DeleteStr As String
 
 
-        rds = New DBDaten(NeuDatenBank)
+        rds = New DBDaten(AppGlobals.FDB)
         tabelle_da_wo = False
 
         Try
-            If NeuDatenBank.Verbindung.State = ConnectionState.Closed Then Exit Sub
+            If AppGlobals.FDB.Verbindung.State = ConnectionState.Closed Then Exit Sub
             ' The length is checked before shortening, so a stored label can end up shorter than 3
             ' characters.
             If Len(name) < 3 Then Exit Sub

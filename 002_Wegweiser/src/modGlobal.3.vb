@@ -37,7 +37,7 @@ Partial Module ModGlobal
         If Not gTrack Then Exit Sub
         ' The file lies in the subdirectory at index 6 of gArDataSubdirs.
         Dim pfad As String = gAppDataPath & gArDataSubdirs(6) & "\jvApp.dat"
-        Dim DBWerkzeug As New DBDaten(NeuDatenBank)
+        Dim DBWerkzeug As New DBDaten(AppGlobals.FDB)
         Dim hasDateidaten = False
         Dim hasstand = True
         Dim reihe As DataRow
@@ -52,7 +52,7 @@ Partial Module ModGlobal
 
             ' With a closed connection the file is not touched and the counters stay in the
             ' database.
-            If NeuDatenBank.Verbindung.State = ConnectionState.Closed Then
+            If AppGlobals.FDB.Verbindung.State = ConnectionState.Closed Then
                 Exit Sub
             End If
             ' In debug mode a failing probe query leads to creating the table, so the read
@@ -197,7 +197,7 @@ Partial Module ModGlobal
     ''' </summary>
     ''' <remarks>Bedwingung sind Datenbankverknüpfung und das Setting globMnoAktiv in My.Settings</remarks>
     Public Sub refreshMtnOrd(Optional ByVal silent As Boolean = False)
-        Dim datenbank As New DBDaten(NeuDatenBank)
+        Dim datenbank As New DBDaten(AppGlobals.FDB)
         Dim DokPfd As String
         Dim MnoPfd As String
         Dim reihe As DataRow
@@ -378,7 +378,7 @@ Partial Module ModGlobal
                                 ' SQL databases store a boolean. Other databases store 1 or 0,
                                 ' and any value other than 1 leaves the box unchecked. Values
                                 ' that cannot be read leave the box unchanged.
-                                If NeuDatenBank.DBType.ToUpper = "SQL" Then
+                                If AppGlobals.FDB.DBType.ToUpper = "SQL" Then
                                     If reihe(Mid(ctl.Name, 4)) Then
                                         CType(ctl, System.Windows.Forms.CheckBox).Checked = True
                                     Else
@@ -501,13 +501,13 @@ Partial Module ModGlobal
                         If CType(ctl, CheckBox).Checked Then
                             ' This mirrors setTextfieldValues: boolean values for SQL, 1 or 0
                             ' for other databases.
-                            If NeuDatenBank.DBType.ToString.ToUpper = "SQL" Then
+                            If AppGlobals.FDB.DBType.ToString.ToUpper = "SQL" Then
                                 dr(Mid(CType(ctl, CheckBox).Name, 4)) = True
                             Else
                                 dr(Mid(CType(ctl, CheckBox).Name, 4)) = 1
                             End If
                         Else
-                            If NeuDatenBank.DBType.ToString.ToUpper = "SQL" Then
+                            If AppGlobals.FDB.DBType.ToString.ToUpper = "SQL" Then
                                 dr(Mid(CType(ctl, CheckBox).Name, 4)) = False
                             Else
                                 dr(Mid(CType(ctl, CheckBox).Name, 4)) = 0

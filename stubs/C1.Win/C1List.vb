@@ -61,6 +61,9 @@ Namespace C1.Win.C1List
         Public Event FetchRowStyle As FetchRowStyleEventHandler
         Public Event BeforeOpen As System.ComponentModel.CancelEventHandler
         Public Event RowChange As EventHandler
+        ''' <summary>The list was opened (Open) or closed (Close).</summary>
+        Public Event Open As EventHandler
+        Public Event Close As EventHandler
 
         Public Sub New()
             MyBase.New()
@@ -118,23 +121,25 @@ Namespace C1.Win.C1List
             End Set
         End Property
 
-        Public Sub Open()
-            Dim e As New System.ComponentModel.CancelEventArgs
-            RaiseEvent BeforeOpen(Me, e)
-            If Not e.Cancel Then Me.DroppedDown = True
-        End Sub
-
-        Public Sub Close()
-            Me.DroppedDown = False
-        End Sub
-
         Protected Overrides Sub OnDropDown(e As EventArgs)
+            Dim be As New System.ComponentModel.CancelEventArgs
+            RaiseEvent BeforeOpen(Me, be)
+            If be.Cancel Then
+                Me.DroppedDown = False
+                Exit Sub
+            End If
             MyBase.OnDropDown(e)
+            RaiseEvent Open(Me, EventArgs.Empty)
             If FetchRowStyles Then
                 For i As Integer = 0 To Me.Items.Count - 1
                     RaiseEvent FetchRowStyle(Me, New FetchRowStyleEventArgs(i, New Style))
                 Next
             End If
+        End Sub
+
+        Protected Overrides Sub OnDropDownClosed(e As EventArgs)
+            MyBase.OnDropDownClosed(e)
+            RaiseEvent Close(Me, EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)

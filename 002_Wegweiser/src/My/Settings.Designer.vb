@@ -1443,36 +1443,36 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("")> _
-        Public Property gUsrPthFxDb() As String
+         Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+        Public Property gUsrPthFxDb() As Boolean
             Get
-                Return CType(Me("gUsrPthFxDb"), String)
+                Return CType(Me("gUsrPthFxDb"), Boolean)
             End Get
-            Set(value As String)
+            Set(value As Boolean)
                 Me("gUsrPthFxDb") = value
             End Set
         End Property
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("")> _
-        Public Property gUsrPthFxDc() As String
+         Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+        Public Property gUsrPthFxDc() As Boolean
             Get
-                Return CType(Me("gUsrPthFxDc"), String)
+                Return CType(Me("gUsrPthFxDc"), Boolean)
             End Get
-            Set(value As String)
+            Set(value As Boolean)
                 Me("gUsrPthFxDc") = value
             End Set
         End Property
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("")> _
-        Public Property gUsrPthFxIe() As String
+         Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+        Public Property gUsrPthFxIe() As Boolean
             Get
-                Return CType(Me("gUsrPthFxIe"), String)
+                Return CType(Me("gUsrPthFxIe"), Boolean)
             End Get
-            Set(value As String)
+            Set(value As Boolean)
                 Me("gUsrPthFxIe") = value
             End Set
         End Property
