@@ -8,7 +8,7 @@ Partial Public Class AmsConstructionForm
     Private Sub UpdateAmsButton()
         ' The button caption and tooltip depend on whether checkAmsNr reports the current number,
         ' and the button is shown in both cases.
-        Dim blVorh As Boolean = AmsHelper.checkAmsNr(AmsHelper.getAmsNr, True, False)
+        Dim blVorh As Boolean = clsAms.checkAmsNr(clsAms.getAmsNr, True, False)
         If blVorh Then
             HoverButton.Text = ResourceStrings.LookupString(107269)
             HintProvider.SetToolTip(HoverButton, ResourceStrings.LookupString(107389))

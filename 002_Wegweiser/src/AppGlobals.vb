@@ -680,7 +680,7 @@ Module AppGlobals
             ' Uses the open connection when there is one; otherwise it opens by the data source
             ' name.
             If FDB.IstVerbunden Then
-                dtbnew = lorreVel.JVDB.RohZugriff(FDB.Verbindung, "Select * from Benutzer WHERE Passwort = '" + Replace(strPasswort, "'", "''") + "';", False)
+                dtbnew = DatabaseGateway.RohZugriff(FDB.Verbindung, "Select * from Benutzer WHERE Passwort = '" + Replace(strPasswort, "'", "''") + "';", False)
             Else
                 dtbnew = DatabaseGateway.RohZugriffmitDBName(FDB.Verbindung.DataSource, "Select * from Benutzer WHERE Passwort = '" + Replace(strPasswort, "'", "''") + "';", False)
             End If

@@ -7,6 +7,12 @@ Imports System.Data.OleDb
 ''' </summary>
 Module DatabaseGateway
 
+    ''' <summary>Reads the rows of strSelect over an open Access connection (JVDB.RohZugriff).</summary>
+    Public Function RohZugriff(ByVal con As DbConnection, ByVal strSelect As String, Optional ByVal exMsg As Boolean = True) As DataTable
+        Dim oleCon As OleDbConnection = DirectCast(con, OleDbConnection)
+        Return lorreVel.JVDB.RohZugriff(oleCon, strSelect, exMsg)
+    End Function
+
     ''' <summary>
     ''' Reads the rows of strSelect from the Access database file dbName (through JVDB.RohZugriff);
     ''' Nothing when the file can't be opened.
@@ -14,7 +20,7 @@ Module DatabaseGateway
     Public Function RohZugriffmitDBName(ByVal dbName As String, ByVal strSelect As String, Optional ByVal exMsg As Boolean = True) As DataTable
         Try
             Using con As New OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & dbName)
-                Return lorreVel.JVDB.RohZugriff(con, strSelect, exMsg)
+                Return DatabaseGateway.RohZugriff(con, strSelect, exMsg)
             End Using
         Catch ex As Exception
             If exMsg Then lorreVel.clsJvErr.jvErr(ex)

@@ -10,7 +10,7 @@ Partial Module DatabaseMaintenance
 
             Dim objJTSchriftweg As New Basisklassen.DatenbankDaten(ResourceStrings.LookupString(61237), Basisklassen.Globales.Datenbank, False)
             Dim dt As DataTable
-            dt = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565376), True)
+            dt = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565376), True)
             Dim objRow As DataRow
             For Each objRow In dt.Rows
                 Dim dr As DataRow = objJTSchriftweg.NeuerDatensatz
@@ -41,7 +41,7 @@ Partial Module DatabaseMaintenance
                     intAdrID = Integer.Parse(drow(ResourceStrings.LookupString(93992)).ToString)
                     ' intAdrID came from Integer.Parse, so only digits and a sign are appended to
                     ' the query text.
-                    dt = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID, True)
+                    dt = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID, True)
                     If dt.Rows.Count > 0 Then
                         ' Only the first returned row is used, so the query's ordering decides
                         ' which reference counts as the latest.
@@ -67,7 +67,7 @@ Partial Module DatabaseMaintenance
             For Each drow In objJT_AA_PRODUKT_TMP.DatenZeilen
                 If Not drow(ResourceStrings.LookupString(93992)) Is System.DBNull.Value Then
                     intAdrID = Integer.Parse(drow(ResourceStrings.LookupString(93992)).ToString)
-                    dt = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID, True)
+                    dt = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID, True)
                     If dt.Rows.Count > 0 Then
                         Dim intAdrLetzter As Integer = Integer.Parse(dt.Rows(0)(ResourceStrings.LookupString(34115)).ToString)
                         drow(ResourceStrings.LookupString(565309)) = intAdrLetzter
@@ -76,7 +76,7 @@ Partial Module DatabaseMaintenance
                 End If
             Next
 
-            dt = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565282), True)
+            dt = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565282), True)
             For Each objRow In dt.Rows
                 Dim dr As DataRow = objJTSchriftweg.NeuerDatensatz
                 Dim intID As Integer = Integer.Parse(objRow(ResourceStrings.LookupString(93992)).ToString)
@@ -98,7 +98,7 @@ Partial Module DatabaseMaintenance
                     intAdrID = Integer.Parse(drow(ResourceStrings.LookupString(93992)).ToString)
                     ' This query adds a suffix that the lookups at 36 and 56 do not use. Results
                     ' from the two forms are not interchangeable.
-                    dt = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID & ResourceStrings.LookupString(565375), True)
+                    dt = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID & ResourceStrings.LookupString(565375), True)
                     If dt.Rows.Count > 0 Then
                         ' The value is assigned as returned, without parsing, so a DBNull there is
                         ' stored unchanged. The lookups at 38 and 58 instead throw on it.
@@ -112,7 +112,7 @@ Partial Module DatabaseMaintenance
             For Each drow In objFolgeTabelle.DatenZeilen
                 If Not drow(ResourceStrings.LookupString(93992)) Is System.DBNull.Value Then
                     intAdrID = Integer.Parse(drow(ResourceStrings.LookupString(93992)).ToString)
-                    dt = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID & ResourceStrings.LookupString(565375), True)
+                    dt = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID & ResourceStrings.LookupString(565375), True)
                     If dt.Rows.Count > 0 Then
                         drow(ResourceStrings.LookupString(565309)) = dt.Rows(0)(ResourceStrings.LookupString(34115))
                         objFolgeTabelle.DatensatzAktualisieren(drow, Nothing)
@@ -124,7 +124,7 @@ Partial Module DatabaseMaintenance
             For Each drow In objErgaenzung.DatenZeilen
                 If Not drow(ResourceStrings.LookupString(93992)) Is System.DBNull.Value Then
                     intAdrID = Integer.Parse(drow(ResourceStrings.LookupString(93992)).ToString)
-                    dt = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID & ResourceStrings.LookupString(565375), True)
+                    dt = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565463) & intAdrID & ResourceStrings.LookupString(565375), True)
                     If dt.Rows.Count > 0 Then
                         drow(ResourceStrings.LookupString(565309)) = dt.Rows(0)(ResourceStrings.LookupString(34115))
                         objErgaenzung.DatensatzAktualisieren(drow, Nothing)
@@ -154,7 +154,7 @@ Partial Module DatabaseMaintenance
             For Each drow In objJTSchriftweg.DatenZeilen()
                 If Not drow(ResourceStrings.LookupString(78626)) Is System.DBNull.Value Then
                     intAdrID = Integer.Parse(drow(ResourceStrings.LookupString(78626)).ToString)
-                    dt = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565347) & intAdrID.ToString & ResourceStrings.LookupString(565314), True)
+                    dt = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(565347) & intAdrID.ToString & ResourceStrings.LookupString(565314), True)
                     ' Only an ID with exactly one match keeps its link. Zero matches or several
                     ' matches clear the ID column.
                     If dt.Rows.Count > 1 Or dt.Rows.Count = 0 Then

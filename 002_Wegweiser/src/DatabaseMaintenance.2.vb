@@ -133,13 +133,13 @@ Partial Module DatabaseMaintenance
     Private Function RebuildHierarchy() As Boolean
         Try
             Dim cn As Common.DbConnection = Datenbank.Connection
-            Dim ndgl = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(581115), True)
+            Dim ndgl = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(581115), True)
             cn = Datenbank.Connection
-            Dim nk = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(580904), True)
+            Dim nk = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(580904), True)
             cn = Datenbank.Connection
-            Dim ka = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(580929), True)
+            Dim ka = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(580929), True)
             cn = Datenbank.Connection
-            Dim verweise = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(574206), True)
+            Dim verweise = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(574206), True)
             Dim daringe = New DatenbankDaten(ResourceStrings.LookupString(81541), Datenbank, False)
             Dim konsum1 = New DatenbankDaten(ResourceStrings.LookupString(78720), Datenbank, False)
             Dim k1suche = New DatenbankDaten(ResourceStrings.LookupString(573993), Datenbank, False)
@@ -148,7 +148,7 @@ Partial Module DatabaseMaintenance
             Dim adresse3 = New DatenbankDaten(ResourceStrings.LookupString(81541), Datenbank, False)
 
             cn = Datenbank.Connection
-            Dim tgv = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(573955), True)
+            Dim tgv = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(573955), True)
             For Each tour As DataRow In tgv.Rows
                 Dim vbi = tour(ResourceStrings.LookupString(78626)).ToString
                 k1suche.SetWhereBedingung(ResourceStrings.LookupString(574059) & vbi, ResourceStrings.LookupString(574036))
@@ -183,7 +183,7 @@ Partial Module DatabaseMaintenance
                                     ' that row's 1777) and sits one 1695 step below it.
                                     nd(ResourceStrings.LookupString(1695)) = lid + 1
                                     cn = Datenbank.Connection
-                                    Dim famadr = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(574375) & bid, True)
+                                    Dim famadr = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(574375) & bid, True)
                                     ' An empty result makes Rows(0) throw. The outer Catch then
                                     ' returns False, and rows already inserted are not removed
                                     ' there.
@@ -260,7 +260,7 @@ Partial Module DatabaseMaintenance
             For Each knd As DataRow In ndgl.Rows
                 Dim nt = der.NeuerDatensatz
                 cn = Datenbank.Connection
-                Dim detDt = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(574423) & knd(ResourceStrings.LookupString(274399)).ToString() & ResourceStrings.LookupString(574257) & knd(ResourceStrings.LookupString(1756)).ToString(), True)
+                Dim detDt = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(574423) & knd(ResourceStrings.LookupString(274399)).ToString() & ResourceStrings.LookupString(574257) & knd(ResourceStrings.LookupString(1756)).ToString(), True)
                 ' detDt must return a row. Rows(0) on an empty result throws and ends the whole
                 ' method with False, here and in the three loops below.
                 nt(ResourceStrings.LookupString(1777)) = detDt.Rows(0)(ResourceStrings.LookupString(1777))
@@ -274,7 +274,7 @@ Partial Module DatabaseMaintenance
             For Each knd As DataRow In nk.Rows
                 Dim nt = konsum2.NeuerDatensatz
                 cn = Datenbank.Connection
-                Dim detDt = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(574423) & knd(ResourceStrings.LookupString(274399)).ToString() & ResourceStrings.LookupString(574257) & knd(ResourceStrings.LookupString(1756)).ToString(), True)
+                Dim detDt = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(574423) & knd(ResourceStrings.LookupString(274399)).ToString() & ResourceStrings.LookupString(574257) & knd(ResourceStrings.LookupString(1756)).ToString(), True)
                 nt(ResourceStrings.LookupString(1777)) = detDt.Rows(0)(ResourceStrings.LookupString(1777))
                 nt(ResourceStrings.LookupString(81017)) = knd(ResourceStrings.LookupString(81017))
                 nt(ResourceStrings.LookupString(574251)) = knd(ResourceStrings.LookupString(574251))
@@ -294,7 +294,7 @@ Partial Module DatabaseMaintenance
             For Each knd As DataRow In ka.Rows
                 Dim nt = dgl2.NeuerDatensatz
                 cn = Datenbank.Connection
-                Dim detDt = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(574423) & knd(ResourceStrings.LookupString(274399)).ToString() & ResourceStrings.LookupString(574257) & knd(ResourceStrings.LookupString(1756)).ToString(), True)
+                Dim detDt = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(574423) & knd(ResourceStrings.LookupString(274399)).ToString() & ResourceStrings.LookupString(574257) & knd(ResourceStrings.LookupString(1756)).ToString(), True)
                 nt(ResourceStrings.LookupString(1777)) = detDt.Rows(0)(ResourceStrings.LookupString(1777))
                 nt(ResourceStrings.LookupString(241406)) = knd(ResourceStrings.LookupString(241406))
                 nt(ResourceStrings.LookupString(574323)) = knd(ResourceStrings.LookupString(574323))
@@ -319,7 +319,7 @@ Partial Module DatabaseMaintenance
 
             For Each rna As DataRow In verweise.Rows
                 cn = Datenbank.Connection
-                Dim detDt = lorreVel.JVDB.RohZugriff(cn, ResourceStrings.LookupString(574423) & rna(ResourceStrings.LookupString(274399)).ToString() & ResourceStrings.LookupString(574257) & rna(ResourceStrings.LookupString(1756)).ToString(), True)
+                Dim detDt = DatabaseGateway.RohZugriff(cn, ResourceStrings.LookupString(574423) & rna(ResourceStrings.LookupString(274399)).ToString() & ResourceStrings.LookupString(574257) & rna(ResourceStrings.LookupString(1756)).ToString(), True)
                 Dim rp = Integer.Parse(detDt.Rows(0)(ResourceStrings.LookupString(1777)).ToString)
                 Dim rna2 = New DatenbankDaten(ResourceStrings.LookupString(213376), Datenbank, False)
                 rna2.SetWhereBedingung(ResourceStrings.LookupString(573605) & rna(ResourceStrings.LookupString(573614)).ToString(), "")
@@ -328,7 +328,7 @@ Partial Module DatabaseMaintenance
                 Dim rn2 = rna2.DatenZeilen()(0)
                 ' This is the same 114733 column that UpdateRecordStates sets on this table.
                 rn2(ResourceStrings.LookupString(114733)) = rp
-                rna2.DatensatzAktualisieren(CObj(rn2), Nothing)
+                rna2.DatensatzAktualisieren(CObj(rn2))
 
             Next
 
@@ -411,7 +411,7 @@ Partial Module DatabaseMaintenance
 
                         k1er(ResourceStrings.LookupString(34775)) = ResourceStrings.LookupString(228729)
                         Dim ddm As Object = k1er
-                        k1suche.DatensatzAktualisieren(ddm, Nothing)
+                        k1suche.DatensatzAktualisieren(ddm)
                     End If
 
                 Catch ex As Exception
@@ -449,7 +449,7 @@ Partial Module DatabaseMaintenance
                         End Select
                         k1zl(ResourceStrings.LookupString(34775)) = vpda
                         Dim ddm As Object = k1zl
-                        k1suche.DatensatzAktualisieren(ddm, Nothing)
+                        k1suche.DatensatzAktualisieren(ddm)
                     End If
                 Catch ex As Exception
                     lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))

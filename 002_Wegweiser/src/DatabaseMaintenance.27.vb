@@ -90,6 +90,8 @@ Partial Module DatabaseMaintenance
         Urlaub = 37
         White = 38
         Yellow = 39
+        [True] = 40
+        [False] = 41
     End Enum
 
     ''' <summary>

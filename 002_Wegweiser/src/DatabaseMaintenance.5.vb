@@ -106,7 +106,7 @@ Partial Module DatabaseMaintenance
             EDVP = Wegweiser.clsVerschl.TextVerschluesseln(EDVP)
             DRFirma.Item(ResourceStrings.LookupString(292414)) = EDVP
             Dim drFirmaO As Object = DRFirma
-            DBFirma.DatensatzAktualisieren(drFirmaO, Nothing)
+            DBFirma.DatensatzAktualisieren(drFirmaO)
 
             If Not ExportDatabaseScript(ProgPfad) Then Return False
             If Not UpdateLinkedRows() Then Return False
@@ -119,12 +119,12 @@ Partial Module DatabaseMaintenance
                 If DRAO0rt.Item(ResourceStrings.LookupString(200393)) Is DBNull.Value Then
                     DRAO0rt.Item(ResourceStrings.LookupString(200393)) = DRAO0rt.Item(ResourceStrings.LookupString(43860))
                     Dim drDRAO0rt As Object = DRAO0rt
-                    DBAOrt.DatensatzAktualisieren(drDRAO0rt, Nothing)
+                    DBAOrt.DatensatzAktualisieren(drDRAO0rt)
                 Else
                     If Trim(DRAO0rt.Item(ResourceStrings.LookupString(200393)).ToString).Length = 0 Then
                         DRAO0rt.Item(ResourceStrings.LookupString(200393)) = DRAO0rt.Item(ResourceStrings.LookupString(43860))
                         Dim drDRAO0rt As Object = DRAO0rt
-                        DBAOrt.DatensatzAktualisieren(drDRAO0rt, Nothing)
+                        DBAOrt.DatensatzAktualisieren(drDRAO0rt)
                     End If
                 End If
             Next
@@ -163,7 +163,7 @@ Partial Module DatabaseMaintenance
                         If Integer.Parse(DRMitarbeiter.Item(ResourceStrings.LookupString(79913)).ToString) = 1 Then
                             DRMitarbeiter.Item(ResourceStrings.LookupString(80090)) = DRMitarbeiter.Item(ResourceStrings.LookupString(80109))
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                         End If
 
                 End Select
@@ -206,7 +206,7 @@ Partial Module DatabaseMaintenance
         ' The help content is read through the given connection, but the update runs on the global
         ' database connection. That connection must be an OleDbConnection, or the cast throws and
         ' False is returned.
-        DTHelpDatei = lorreVel.JVDB.RohZugriff(Verbindung, ResourceStrings.LookupString(37723), True)
+        DTHelpDatei = DatabaseGateway.RohZugriff(Verbindung, ResourceStrings.LookupString(37723), True)
         If DTHelpDatei.Rows.Count > 0 Then
             Try
                 Dim OleDbCommand As New Data.OleDb.OleDbCommand
@@ -353,10 +353,10 @@ Partial Module DatabaseMaintenance
 
             ' Abteilungen auf eindeutig aktualisieren(Ergebnis zeigt die Zuordnung)
 
-            DTSQL = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570258), True)
+            DTSQL = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570258), True)
             For Each DRSQL As Data.DataRow In DTSQL.Rows
                 Dim lfd As Integer = Integer.Parse(DRSQL.Item(ResourceStrings.LookupString(1747)).ToString)
-                DTSQL1 = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(353152) & lfd.ToString & ResourceStrings.LookupString(574346), True)
+                DTSQL1 = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(353152) & lfd.ToString & ResourceStrings.LookupString(574346), True)
                 If DTSQL1.Rows.Count > 1 Then
                     Häufigkeit = True
                     ' Reset for each group so that only the first row of a duplicate group keeps
@@ -375,12 +375,12 @@ Partial Module DatabaseMaintenance
                             Dim lfn As String = DRAOrt.Item(ResourceStrings.LookupString(43860)).ToString & ResourceStrings.LookupString(570321)
                             DRAOrt.Item(ResourceStrings.LookupString(43860)) = lfn
                             Dim drDRAOrt As Object = DRAOrt
-                            DBAOrt.DatensatzAktualisieren(drDRAOrt, Nothing)
+                            DBAOrt.DatensatzAktualisieren(drDRAOrt)
                             Dim DBMitarbeiter As New Basisklassen.DatenbankDaten(ResourceStrings.LookupString(81541), Basisklassen.Globales.Datenbank, New Basisklassen.KeyWerte(New Basisklassen.DatenbankSpalte(ResourceStrings.LookupString(1777), DTSQL1.Rows(i).Item(ResourceStrings.LookupString(1777)), DbType.VarNumeric)), "")
                             Dim DRMitarbeiter As DataRow = DBMitarbeiter.DatenZeilen(0)
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1783)) = lfn
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                             listuid.Add(lfn)
                         Else
                             Dim SabtName As String = ""
@@ -393,7 +393,7 @@ Partial Module DatabaseMaintenance
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1783)) = SabtName
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1747)) = SETZEINHEITEN_ID
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                             listuid.Add(SabtName)
                         End If
                     Next
@@ -462,7 +462,7 @@ Partial Module DatabaseMaintenance
                         End If
 
                         If mmj Then
-                            DTTest = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
+                            DTTest = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
                             ' More than one result row means the family is still in use. Exactly
                             ' one is allowed only when its name equals the marker string.
                             If DTTest.Rows.Count > 1 Then mmj = False
@@ -508,7 +508,7 @@ Partial Module DatabaseMaintenance
                     ' This check runs even when the row has already been rejected. More than one
                     ' result row keeps the family. A single row keeps it unless its name equals
                     ' the marker string compared above.
-                    DTTest = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
+                    DTTest = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
                     If DTTest.Rows.Count > 1 Then mmj = False
                     If DTTest.Rows.Count = 1 Then
                         If Not Object.Equals(DTTest.Rows(0).Item(ResourceStrings.LookupString(1783)), ResourceStrings.LookupString(569594)) Then mmj = False

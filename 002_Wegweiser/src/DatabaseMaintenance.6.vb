@@ -179,7 +179,7 @@ Partial Module DatabaseMaintenance
 
                 ' Every row is written back, including those whose ID was just cleared.
                 Dim d As Object = dr
-                DbStoffManagement_Stoff.DatensatzAktualisieren(d, Nothing)
+                DbStoffManagement_Stoff.DatensatzAktualisieren(d)
 
             Next
 

@@ -648,7 +648,7 @@ Partial Module DatabaseMaintenance
                             record = row
                             ' The changed level is written back right away, so later rows that
                             ' look up this row as a parent see the new value.
-                            rows.DatensatzAktualisieren(record, Nothing)
+                            rows.DatensatzAktualisieren(record)
                             finished = True
                         End If
                     End If

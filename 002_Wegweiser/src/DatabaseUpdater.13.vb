@@ -196,6 +196,7 @@ Partial Module DatabaseUpdater
         zstInArbeit = 46
         zstOK = 47
         Zugriff = 48
+        gelöscht = 49
     End Enum
 
     Public Enum HighlightKind

@@ -46,4 +46,15 @@ Partial Module DatabaseUpdater
     Public CaseModeAm As String = ""
     Public CaseModePsa As String = ""
 
+    ''' <summary>Server name and database path the debug start writes into the settings (DatabaseUpdater.6).</summary>
+    Public strHlpSqlServerName As String = ""
+    Public strHlpSQLDBPfad As String = ""
+
+    ''' <summary>Prefix and suffix around the client name that make a yearly company database's name.</summary>
+    Public Class clsProjektDb
+        Public prAnwenderDBPrefix As String = ""
+        Public prAnwenderDBPostfix As String = ""
+    End Class
+    Public projektdb As New clsProjektDb
+
 End Module

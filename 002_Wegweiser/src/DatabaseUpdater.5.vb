@@ -356,7 +356,7 @@ Partial Module DatabaseUpdater
                     Dim drives As New List(Of String)
                     Dim bCheckCurDriveOk As Boolean = False
                     lorreVel.modShared.getDrivesByType(4, drives)
-                    For Each val In drives
+                    For Each val As String In drives
                         ' The comparison is case-sensitive. It throws if the ini path is shorter
                         ' than the drive string, and that also ends start-up with False.
                         If val.ToString = lorreVel.SQLWerte.iniPath.Substring(0, val.ToString.Length) Then

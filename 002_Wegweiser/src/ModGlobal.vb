@@ -215,9 +215,9 @@ Partial Module ModGlobal
             arrsKeywNames(1) = My.Computer.Name
             arrsKeywNames(2) = clsIds.getCPU_ID()
             arrsKeywNames(3) = clsIds.getMacAddress
-            gLicInfos.myName = arrsKeywNames(1)
-            gLicInfos.cpuId = arrsKeywNames(2)
-            gLicInfos.mac = arrsKeywNames(3)
+            AppGlobals.LicenseInfo.myName = arrsKeywNames(1)
+            AppGlobals.LicenseInfo.cpuId = arrsKeywNames(2)
+            AppGlobals.LicenseInfo.mac = arrsKeywNames(3)
 
             ' Lookups use the ID itself as the value name, while writes use the names ID1 to ID3.
             ' Index 0 of the array is never used.
@@ -441,32 +441,32 @@ Partial Module ModGlobal
             If Debugger.IsAttached Then
 
                 If My.Computer.Name.ToString = "devhost1.example" Then
-                    SQLWerte.SQLServername = "devhost1.example\SQLEXPRESS"
-                    SQLWerte.Pfadname = "c:\Program Files\Microsoft SQL Server\MSSQL10_50.SQLEXPRESS\MSSQL\DATA\"
-                    SQLWerte.SQLAnmeldename = "sa"
-                    SQLWerte.SQLKennwort = "YOUR_SQL_PASSWORD"
+                    SQLWerte.exCfgSqlInstServername = "devhost1.example\SQLEXPRESS"
+                    SQLWerte.exCfgSqlInstDataPath = "c:\Program Files\Microsoft SQL Server\MSSQL10_50.SQLEXPRESS\MSSQL\DATA\"
+                    SQLWerte.exCfgSqlInstAnmeldename = "sa"
+                    SQLWerte.exCfgSqlInstKennwort = "YOUR_SQL_PASSWORD"
                 ElseIf My.Computer.Name.ToString = "devhost2.example" Then
-                    SQLWerte.SQLServername = "devhost2.example\SQLEX2014"
-                    SQLWerte.Pfadname = "D:\Program Files\Microsoft SQL Server\MSSQL12.SQLEX2014\MSSQL\DATA\"
-                    SQLWerte.SQLAnmeldename = "sa"
-                    SQLWerte.SQLKennwort = "YOUR_SQL_PASSWORD"
+                    SQLWerte.exCfgSqlInstServername = "devhost2.example\SQLEX2014"
+                    SQLWerte.exCfgSqlInstDataPath = "D:\Program Files\Microsoft SQL Server\MSSQL12.SQLEX2014\MSSQL\DATA\"
+                    SQLWerte.exCfgSqlInstAnmeldename = "sa"
+                    SQLWerte.exCfgSqlInstKennwort = "YOUR_SQL_PASSWORD"
                 ElseIf My.Computer.Name.ToString = "devhost3.example" Then
-                    SQLWerte.SQLServername = "devserver1.example\WWSQLSRV"
-                    SQLWerte.Pfadname = "c:\Program Files\Microsoft SQL Server\MSSQL10_50.WWSQLSRV\MSSQL\DATA\"
-                    SQLWerte.SQLAnmeldename = "sa"
-                    SQLWerte.SQLKennwort = "YOUR_SQL_SERVER_PASSWORD"
+                    SQLWerte.exCfgSqlInstServername = "devserver1.example\WWSQLSRV"
+                    SQLWerte.exCfgSqlInstDataPath = "c:\Program Files\Microsoft SQL Server\MSSQL10_50.WWSQLSRV\MSSQL\DATA\"
+                    SQLWerte.exCfgSqlInstAnmeldename = "sa"
+                    SQLWerte.exCfgSqlInstKennwort = "YOUR_SQL_SERVER_PASSWORD"
                 End If
             Else
-                SQLWerte.SQLServername = My.Settings.appSqlServerName
-                SQLWerte.Pfadname = My.Settings.appSqlDataPath.ToString.Trim()
+                SQLWerte.exCfgSqlInstServername = My.Settings.appSqlServerName
+                SQLWerte.exCfgSqlInstDataPath = My.Settings.appSqlDataPath.ToString.Trim()
 
                 ' User name and password are stored encrypted in the settings.
-                SQLWerte.SQLAnmeldename = clsVerschl.TextEntschluesseln(My.Settings.appSqlUsr.ToString.Trim())
-                SQLWerte.SQLKennwort = clsVerschl.TextEntschluesseln(My.Settings.appSqlPw.ToString.Trim())
+                SQLWerte.exCfgSqlInstAnmeldename = clsVerschl.TextEntschluesseln(My.Settings.appSqlUsr.ToString.Trim())
+                SQLWerte.exCfgSqlInstKennwort = clsVerschl.TextEntschluesseln(My.Settings.appSqlPw.ToString.Trim())
             End If
             Dim allOk As Boolean = True
             ' All four values must be non-empty, otherwise no connection is attempted.
-            If SQLWerte.SQLServername = "" Or SQLWerte.Pfadname = "" Or SQLWerte.SQLAnmeldename = "" Or SQLWerte.SQLKennwort = "" Then allOk = False
+            If SQLWerte.exCfgSqlInstServername = "" Or SQLWerte.exCfgSqlInstDataPath = "" Or SQLWerte.exCfgSqlInstAnmeldename = "" Or SQLWerte.exCfgSqlInstKennwort = "" Then allOk = False
             If allOk = True Then
                 ' The connection is tested against the wwRechte database only.
                 dbVbRights.Verbinden("wwRechte", "", False, False, True)

@@ -5,12 +5,12 @@
 Friend Class TabEntry
 
     Public ReadOnly Index As Integer
-    Public ReadOnly Tabs As TabControl
+    Public ReadOnly Parent As TabControl
     Public ReadOnly Page As TabPage
 
     Public Sub New(ByVal index As Integer, ByVal tabs As TabControl, ByVal page As TabPage)
         Me.Index = index
-        Me.Tabs = tabs
+        Me.Parent = tabs
         Me.Page = page
     End Sub
 

@@ -608,7 +608,7 @@ Partial Public Class clsFormularausgabe
 
         ' Without a valid number, no footer logo is added and False is returned. This check runs
         ' outside the Try, so its exceptions reach the caller.
-        If Not AmsHelper.checkAmsNr(AmsHelper.getAmsNr(), True, False) Then
+        If Not clsAms.checkAmsNr(clsAms.getAmsNr(), True, False) Then
             Exit Function
         End If
 

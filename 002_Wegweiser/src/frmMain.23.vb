@@ -188,7 +188,7 @@ Partial Public Class frmMain
                 HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = My.Settings.Rechtschreib
                 ' The AMS flag and logo are set only when the check succeeds; otherwise the form
                 ' keeps its own defaults.
-                If AmsHelper.checkAmsNr(AmsHelper.getAmsNr, True, False) Then
+                If clsAms.checkAmsNr(clsAms.getAmsNr, True, False) Then
                     HazardAssessmentActions.ActiveAssessmentForm.AmsIstScharf = True
                     HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.AmsLogoFilePath
                 End If

@@ -105,7 +105,7 @@ Public Class frmSgpClsStart
                 clsSigePlanTools.Sigeplanbelegen(ObjID, prmst)
             End If
 
-            AmsHelper.checkAmsNr(AmsHelper.getAmsNr, True)
+            clsAms.checkAmsNr(clsAms.getAmsNr, True)
             ModShared.chkAppAge("")
             ' Set again because prmst may have been lowered by sgret or OrgRecht after the first
             ' assignment.

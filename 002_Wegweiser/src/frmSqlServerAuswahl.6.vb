@@ -393,7 +393,7 @@ Partial Public Class frmSqlServerAuswahl
         Else
             ' BuildAmsNumber rereads the text boxes on every call, so all three calls here see the
             ' same value only while the boxes are unchanged.
-            If Not AmsHelper.checkAmsNr(BuildAmsNumber(), True, False) Then
+            If Not clsAms.checkAmsNr(BuildAmsNumber(), True, False) Then
                 MsgBox(ResourceStrings.LookupString(415330))
                 ValidateAndStoreAmsNumber = False
             End If
@@ -406,7 +406,7 @@ Partial Public Class frmSqlServerAuswahl
     Private Sub FillAmsNumberBoxes()
         ' VB's And does not short-circuit, so checkAmsNr runs even for an empty number. The boxes
         ' are filled only when the stored number passes the check.
-        If _amsNumber <> "" And AmsHelper.checkAmsNr(_amsNumber, True, False) Then
+        If _amsNumber <> "" And clsAms.checkAmsNr(_amsNumber, True, False) Then
             ' The substrings assume a 20-character layout: 5 + 1 + 2 + 1 + 2 + 1 + 5 + 1 + 2.
             ' Field starts are at 0, 6, 9, 12 and 18, with separators at 5, 8, 11 and 17. A
             ' shorter string would make Substring throw.
@@ -442,7 +442,7 @@ Partial Public Class frmSqlServerAuswahl
         If BuildAmsNumber() <> "" Then
             ' The second argument is False here but True in the save path. The result of the check
             ' is not used.
-            AmsHelper.checkAmsNr(BuildAmsNumber(), False, False)
+            clsAms.checkAmsNr(BuildAmsNumber(), False, False)
         End If
         meldung = ResourceStrings.LookupString(415617)
         MsgBox(meldung, MsgBoxStyle.Information, ResourceStrings.LookupString(29299))

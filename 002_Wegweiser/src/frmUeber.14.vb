@@ -190,7 +190,7 @@ Partial Public Class frmUeber
                         HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                         HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
                         HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = My.Settings.Rechtschreib
-                        If AmsHelper.checkAmsNr(AmsHelper.getAmsNr(), True, False) Then
+                        If clsAms.checkAmsNr(clsAms.getAmsNr(), True, False) Then
                             HazardAssessmentActions.ActiveAssessmentForm.AmsIstScharf = True
                             HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.upq
                         End If

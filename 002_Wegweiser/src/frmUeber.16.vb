@@ -345,7 +345,7 @@ Partial Public Class frmUeber
 
                     ' The AMS flag and logo are passed only when the number check succeeds.
                     ' Otherwise the form keeps its own defaults for both.
-                    If AmsHelper.checkAmsNr(AmsHelper.getAmsNr(), True, False) Then
+                    If clsAms.checkAmsNr(clsAms.getAmsNr(), True, False) Then
                         CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).AmsIstScharf = True
                         CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).AmsLogoDatei = DatabaseUpdater.AmsLogoDatei
                     End If

@@ -196,7 +196,7 @@ Partial Public Class frmWwDebug
 
     Private Sub ShowAmsNumberCheck(sender As Object, e As EventArgs) Handles adhh.Click
 
-        MsgBox(AmsHelper.checkAmsNr(AmsHelper.getAmsNr(), True, False))
+        MsgBox(clsAms.checkAmsNr(clsAms.getAmsNr(), True, False))
     End Sub
 
     Private Sub UpgradeSettings(sender As Object, e As EventArgs) Handles adhk.Click

@@ -210,7 +210,7 @@ Public gTrack As Boolean
                 ServerMDF = ServerMDF.Substring(0, c + 1)
                 ' Servicepack3Update substitutes this folder for the Pfadname token in its
                 ' scripts.
-                SQLWerte.Pfadname = ServerMDF
+                SQLWerte.exCfgSqlInstDataPath = ServerMDF
                 ' The trailing backslash leaves an empty last element, so the loop up to Length -
                 ' 3 also drops the last folder. "C:\SQL\MSSQL\DATA\" has 5 parts, and the loop
                 ' over 1 to 2 gives "C:\SQL\MSSQL\Backup".
@@ -255,7 +255,7 @@ Public gTrack As Boolean
                 End If
                 AppGlobals.FDB.Trennen()
                 If Not dbVbRights.IstVerbunden Then dbVbRights.Verbinden("wwRechte", "", False, True, True)
-                MsgBox("Sie haben den Wegweiser-Server erfolgreich auf Version 17 geändert """ & SQLWerte.SQLServername & """ verbunden." & vbCrLf & vbCrLf & "Die Einrichtung der Datenbankanbindung ist damit abgeschlossen.", MsgBoxStyle.Information, "Server verbinden")
+                MsgBox("Sie haben den Wegweiser-Server erfolgreich auf Version 17 geändert """ & SQLWerte.exCfgSqlInstServername & """ verbunden." & vbCrLf & vbCrLf & "Die Einrichtung der Datenbankanbindung ist damit abgeschlossen.", MsgBoxStyle.Information, "Server verbinden")
             End If
             ' This is also True when the version was already 17 or higher.
             Return True
@@ -359,8 +359,8 @@ Public gTrack As Boolean
                         ' case-sensitive and needs CRLF directly after GO.
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
                         ' Every occurrence of the word Pfadname in the script is replaced by
-                        ' SQLWerte.Pfadname.
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        ' SQLWerte.exCfgSqlInstDataPath.
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             ' The name of the failing step is put in front of the message, so the
                             ' user sees which script failed.
@@ -372,7 +372,7 @@ Public gTrack As Boolean
                         Versionsinfo.pfcSqlCmd("Drop table RegelwerkLinkHeft", False)
                         Skript = IO.File.ReadAllText(Skript3 & "RegelwerkLinkHeft.sql", System.Text.Encoding.Default)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "RegelwerkLinkHeft" & Meldung
                             STrukturBeschaedigt = False
@@ -382,7 +382,7 @@ Public gTrack As Boolean
                         Versionsinfo.pfcSqlCmd("Drop table RgwLinkMaßnahme", False)
                         Skript = IO.File.ReadAllText(Skript3 & "RgwLinkMaßnahme.sql", System.Text.Encoding.Default)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "RgwLinkMaßnahme" & Meldung
                             STrukturBeschaedigt = False
@@ -483,7 +483,7 @@ Public gTrack As Boolean
                     If STrukturBeschaedigt = True Then
                         Skript = IO.File.ReadAllText(Skript3 & "Stammzeile.sql", System.Text.Encoding.Default)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "Stammzeile" & Meldung
                             STrukturBeschaedigt = False
@@ -492,7 +492,7 @@ Public gTrack As Boolean
                     If STrukturBeschaedigt = True Then
                         Skript = IO.File.ReadAllText(Skript3 & "Maßnahme.sql", System.Text.Encoding.Default)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "Maßnahme" & Meldung
                             STrukturBeschaedigt = False
@@ -501,7 +501,7 @@ Public gTrack As Boolean
                     If STrukturBeschaedigt = True Then
                         Skript = IO.File.ReadAllText(Skript3 & "tblAnker1.sql", System.Text.Encoding.Default)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "tblAnker1" & Meldung
                             STrukturBeschaedigt = False
@@ -510,7 +510,7 @@ Public gTrack As Boolean
                     If STrukturBeschaedigt = True Then
                         Skript = IO.File.ReadAllText(Skript3 & "tblAnker2.sql", System.Text.Encoding.Default)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "tblAnker2" & Meldung
                             STrukturBeschaedigt = False
@@ -519,7 +519,7 @@ Public gTrack As Boolean
                     If STrukturBeschaedigt = True Then
                         Skript = IO.File.ReadAllText(Skript3 & "tblAnker3.sql", System.Text.Encoding.Default)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "tblAnker3" & Meldung
                             STrukturBeschaedigt = False
@@ -530,7 +530,7 @@ Public gTrack As Boolean
                         ' scripts.
                         Skript = IO.File.ReadAllText(Skript3 & "SGPMassGM.sql", System.Text.Encoding.Unicode)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "SGPMassGM" & Meldung
                             STrukturBeschaedigt = False
@@ -539,7 +539,7 @@ Public gTrack As Boolean
                     If STrukturBeschaedigt = True Then
                         Skript = IO.File.ReadAllText(Skript3 & "SGPGefRgw.sql", System.Text.Encoding.Default)
                         Skript = Skript.Replace("GO" & vbCrLf, vbCrLf)
-                        Skript = Skript.Replace("Pfadname", SQLWerte.Pfadname)
+                        Skript = Skript.Replace("Pfadname", SQLWerte.exCfgSqlInstDataPath)
                         If Not Versionsinfo.pfcSqlCmd(Skript, False) Then
                             Meldung = "SGPGefRgw" & Meldung
                             STrukturBeschaedigt = False

@@ -497,11 +497,11 @@ Partial Module ModGlobal
                             ' demo. A non-numeric counter throws and returns 0.
                             If CInt(CmpSplit(3)) > 0 Then
                                 setIniVal(iniSektionTest, CStr(ic) & ".", compareString & ";" & CStr(CInt(CmpSplit(3)) - 1))
-                                gLicInfos.wwVersion = "Testversion"
+                                AppGlobals.LicenseInfo.wwVersion = "Testversion"
                                 checkTestVersion = CInt(CmpSplit(3)) - 1
                                 Exit Function
                             Else
-                                gLicInfos.wwVersion = "Demoversion"
+                                AppGlobals.LicenseInfo.wwVersion = "Demoversion"
                                 checkTestVersion = 0
                                 Exit Function
                             End If
@@ -518,7 +518,7 @@ Partial Module ModGlobal
                     ' down. With no match and no free slot, the function ends with its default 0.
                     setIniVal(iniSektionTest, CStr(i) & ".", compareString & ";10")
                     globLastWad = "Test" & My.Application.Info.Version.Major
-                    gLicInfos.wwVersion = "Testversion"
+                    AppGlobals.LicenseInfo.wwVersion = "Testversion"
                     Return 10
                 End If
 
@@ -607,11 +607,11 @@ Partial Module ModGlobal
                         If clientInfos(0) = CmpSplit(0) Then
                             'client identified
                             setIniVal(iniSektionLic, CStr(ic) & ".", compareString)
-                            gLicInfos.wwVersion = "lizenziert"
+                            AppGlobals.LicenseInfo.wwVersion = "lizenziert"
                             Return True
                         Else
                             If CompVal = 2 Then
-                                gLicInfos.wwVersion = "lizenziert"
+                                AppGlobals.LicenseInfo.wwVersion = "lizenziert"
                                 Return True
                             End If
                         End If
@@ -653,7 +653,7 @@ Partial Module ModGlobal
 
                         ' The seat chosen in the first pass is only written after the dialogs.
                         setIniVal(iniSektionLic, CStr(icNew) & ".", compareString)
-                        gLicInfos.wwVersion = "lizenziert"
+                        AppGlobals.LicenseInfo.wwVersion = "lizenziert"
                         Return True
 
                     Else
@@ -730,7 +730,7 @@ Partial Module ModGlobal
                             'nachschreiben der Lizenz, falls der Lizenzierer einen zentral verwalteten Starter verwendet
                             'oder der Eintrag doppelt bzw. fehlerhaft ist
                             setIniVal(iniSektionLic, CStr(ic) & ".", compareString)
-                            gLicInfos.wwVersion = "lizenziert"
+                            AppGlobals.LicenseInfo.wwVersion = "lizenziert"
                             retval = 1
                         End If
                     End If

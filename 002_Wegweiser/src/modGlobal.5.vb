@@ -113,7 +113,7 @@ Partial Module ModGlobal
                         ' The slot is written only after the OK dialog. Cancelling leaves the INI
                         ' unchanged.
                         setIniVal(iniSektionLic, pos & ".", compn, "braverio.ini")
-                        gLicInfos.wwVersion = "lizenziert"
+                        AppGlobals.LicenseInfo.wwVersion = "lizenziert"
                         Return True
 
                     Else
@@ -363,7 +363,7 @@ Partial Module ModGlobal
             Return erg
         End Function
 
-        Public Shared Function checkAmsNr(ByVal amsNr As String, Optional ByVal silent As Boolean = True) As Boolean
+        Public Shared Function checkAmsNr(ByVal amsNr As String, Optional ByVal silent As Boolean = True, Optional ByVal bDatum As Boolean = False) As Boolean
             Dim erg As Boolean = True
             Dim monDiff As Integer
 
