@@ -76,6 +76,31 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
         Public Sub PrintOut(Optional Background As Object = Nothing)
         End Sub
+        ''' <summary>Saving with Word's save options; there is nothing to write without Word.</summary>
+        Public Sub SaveAs(FileName As Object, ReadOnlyRecommended As Object, Optional EmbedTrueTypeFonts As Object = Nothing, Optional SaveNativePictureFormat As Object = Nothing, Optional SaveFormsData As Object = Nothing, Optional SaveAsAOCELetter As Object = Nothing, Optional Encoding As Object = Nothing, Optional InsertLineBreaks As Object = Nothing, Optional AllowSubstitutions As Object = Nothing, Optional LineEnding As Object = Nothing, Optional AddBiDiMarks As Object = Nothing)
+            SaveAs(FileName)
+        End Sub
+    End Class
+
+    Partial Public Class Section
+        Private ReadOnly _Kopfzeilen As New Dictionary(Of WdHeaderFooterIndex, HeaderFooter)
+        Public ReadOnly Property Headers(ByVal Index As WdHeaderFooterIndex) As HeaderFooter
+            Get
+                If Not _Kopfzeilen.ContainsKey(Index) Then _Kopfzeilen(Index) = New HeaderFooter(Nothing)
+                Return _Kopfzeilen(Index)
+            End Get
+        End Property
+    End Class
+
+    Partial Public Class Cell
+        Public Property Height As Single
+        Public Sub [Select]()
+        End Sub
+    End Class
+
+    Partial Public Class Table
+        Public Sub [Select]()
+        End Sub
     End Class
 
     Public Class MailMerge

@@ -1,0 +1,33 @@
+Imports System.Globalization
+Imports System.Threading
+
+''' <summary>
+''' The appointment list's date ordering (clsDatumsVergInGrid, as frmTermine sorts its grid by the
+''' start or end column): dates in German notation, cells without a date first.
+''' </summary>
+Public Class TermineTests
+
+    <Theory>
+    <InlineData(SortOrder.Ascending, "|01.02.2024|15.03.2024|03.11.2024")>
+    <InlineData(SortOrder.Descending, "03.11.2024|15.03.2024|01.02.2024|")>
+    Public Sub DatumsVergleich_orders_the_grid_by_date(order As SortOrder, expected As String)
+        Dim saved As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+        Try
+            Using grid As New DataGridView
+                grid.Columns.Add("Nr", "Nr")
+                grid.Columns.Add("Beginn", "Beginn")
+                grid.AllowUserToAddRows = False
+                For Each d As String In {"15.03.2024", "03.11.2024", "", "01.02.2024"}
+                    grid.Rows.Add(grid.Rows.Count.ToString, d)
+                Next
+                grid.Sort(New Wegweiser.clsDatumsVergInGrid(order, 1))
+                Dim result = String.Join("|", grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value.ToString))
+                Assert.Equal(expected, result)
+            End Using
+        Finally
+            Thread.CurrentThread.CurrentCulture = saved
+        End Try
+    End Sub
+
+End Class
