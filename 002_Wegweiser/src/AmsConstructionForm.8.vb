@@ -541,7 +541,7 @@ Partial Public Class AmsConstructionForm
     End Function
 
     Private Sub OnHelpLinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles HelpLinkLabel.LinkClicked
-        DatabaseUpdater.ShowHelp(ResourceStrings.LookupString(114517))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(114517))
     End Sub
 
     Private Sub OnFormClosing(sender As Object, e As CancelEventArgs)

@@ -60,6 +60,8 @@ Module AppGlobals
     Public GroupColor As Color = Color.FromArgb(0, 88, 176)
     Public ViewState As Integer = 0
     Public WarningColor As Color = Color.OrangeRed
+    ''' <summary>Type name of the text columns the check-up lists build (Type.GetType).</summary>
+    Public DesundPunkt As String = "System.String"
 
     Public ThumbnailCallback As Image.GetThumbnailImageAbort = Nothing
 

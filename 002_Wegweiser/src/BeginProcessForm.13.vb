@@ -46,9 +46,9 @@ Partial Public Class BeginProcessForm
     ''' </summary>
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
         If _mode = DatabaseUpdater.HighlightKind.Neu Then
-            DatabaseUpdater.vap(Me.Name + ResourceStrings.LookupString(222070))
+            lorreVel.Hilfe.pdfNamedDest(Me.Name + ResourceStrings.LookupString(222070))
         Else
-            DatabaseUpdater.vap(Me.Name + FilmBegProUebersicht)
+            lorreVel.Hilfe.pdfNamedDest(Me.Name + FilmBegProUebersicht)
         End If
     End Sub
 

@@ -46,6 +46,13 @@ Partial Module DatabaseUpdater
     Public CaseModeAm As String = ""
     Public CaseModePsa As String = ""
 
+    ''' <summary>The record windows show their record navigator (jvCboNavII) instead of the title.</summary>
+    Public ShowNavigation As Boolean
+
+    ''' <summary>Ids of the records a copy took (source) and made (target).</summary>
+    Public CopiedSourceIds As New List(Of Integer)
+    Public CopiedTargetIds As New List(Of Integer)
+
     ''' <summary>Server name and database path the debug start writes into the settings (DatabaseUpdater.6).</summary>
     Public strHlpSqlServerName As String = ""
     Public strHlpSQLDBPfad As String = ""

@@ -413,10 +413,10 @@ Partial Public Class PsaForm
 
         ' Reloads the daily protective-equipment appointments so that changes made here show in
         ' the reminders.
-        DatabaseUpdater.DailySchedule.TagesTermineholen(DatabaseUpdater.DailySchedule.DicTPSAH, DatabaseUpdater.DailySchedule.AnzahlTPSAH, My.Settings.TagesPSAAnfang, False, My.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTPSAH, DatabaseUpdater.TagesTermine.AnzahlTPSAH, My.Settings.TagesPSAAnfang, False, My.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
 
         If My.Settings.Tagesanzeige = True Then
-            DatabaseUpdater.DailySchedule.gTgsTrmAnzeigeSetzen()
+            DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         End If
 
         DialogResult = Windows.Forms.DialogResult.OK

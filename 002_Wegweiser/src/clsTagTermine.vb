@@ -23,16 +23,16 @@ Public Class clsTagTermine
     Public AnzahlTBaustellenH As Integer
     Public DicTObjekteH As New Dictionary(Of Integer, InhaltinTermin)
     Public AnzahlTObjekteH As Integer
-    Public DicTSchulungH As New Dictionary(Of Integer, InhaltinTermin)
-    Public AnzahlTSchulungH As Integer
+    Public DicTSchulH As New Dictionary(Of Integer, InhaltinTermin)
+    Public AnzahlTSchulH As Integer
     Public DicTAms As New Dictionary(Of Integer, InhaltinTermin)
     Public AnzahlTAms As Integer
-    Public DicTClassic As New Dictionary(Of Integer, InhaltinTermin)
-    Public AnzahlTClassic As Integer
+    Public DicTClassicH As New Dictionary(Of Integer, InhaltinTermin)
+    Public AnzahlTClassicH As Integer
     Public DicTClassic20 As New Dictionary(Of Integer, InhaltinTermin)
     Public AnzahlTClassic20 As Integer
-    Public DicTSAlter As New Dictionary(Of Integer, InhaltinTermin)
-    Public AnzahlTSAlter As Integer
+    Public DicTAlterH As New Dictionary(Of Integer, InhaltinTermin)
+    Public AnzahlTAlterH As Integer
     Public DicTDokumente As New Dictionary(Of Integer, InhaltinTermin)
     Public AnzahlTDokumente As Integer
     Public DicTVorgaenge As New Dictionary(Of Integer, InhaltinTermin)
@@ -71,11 +71,11 @@ Public Class clsTagTermine
             TagesTermineholen(DicTEignuH, AnzahlTEignuH, .TagesEignuAnfang, .TagesEignuEnde, .TagesEignuVoraus, TerminArt.Eignu)
             TagesTermineholen(DicTBaustellenH, AnzahlTBaustellenH, .TagesSeldarioAnfang, .TagesSeldarioEnde, .TagesSeldarioVoraus, TerminArt.Baustelle)
             TagesTermineholen(DicTObjekteH, AnzahlTObjekteH, .TagesObjektAnfang, .TagesObjektEnde, .TagesObjektVoraus, TerminArt.Objekt)
-            TagesTermineholen(DicTSchulungH, AnzahlTSchulungH, .TagesSchulAnfang, .TagesSchulEnde, .TagesSchulVoraus, TerminArt.Schulung)
+            TagesTermineholen(DicTSchulH, AnzahlTSchulH, .TagesSchulAnfang, .TagesSchulEnde, .TagesSchulVoraus, TerminArt.Schulung)
             TagesTermineholen(DicTAms, AnzahlTAms, .TagesAmsAnfang, .TagesAmsEnde, .TagesAmsVoraus, TerminArt.Ams)
-            If .showSiGeCl Then TagesTermineholen(DicTClassic, AnzahlTClassic, .TagesSClasAnfang, .TagesSClasEnde, .TagesSClasVoraus, TerminArt.SigeClassic)
+            If .showSiGeCl Then TagesTermineholen(DicTClassicH, AnzahlTClassicH, .TagesSClasAnfang, .TagesSClasEnde, .TagesSClasVoraus, TerminArt.SigeClassic)
             TagesTermineholen(DicTClassic20, AnzahlTClassic20, .TagesSClas20Anfang, .TagesSClas20Ende, .TagesSClas20Voraus, TerminArt.SigeClassic20)
-            If .showSiGeAl Then TagesTermineholen(DicTSAlter, AnzahlTSAlter, .TagesSAlterAnfang, .TagesSAlterEnde, .TagesSAlterVoraus, TerminArt.SigeAlter)
+            If .showSiGeAl Then TagesTermineholen(DicTAlterH, AnzahlTAlterH, .TagesSAlterAnfang, .TagesSAlterEnde, .TagesSAlterVoraus, TerminArt.SigeAlter)
             TagesTermineholen(DicTDokumente, AnzahlTDokumente, False, .TagesDokEnde, .TagesDokVoraus, TerminArt.Dokumente)
             TagesTermineholen(DicTVorgaenge, AnzahlTVorgaenge, .TagesVorgaengeAnfang, False, .TagesVorgaengeVoraus, TerminArt.MobVorgang)
         End With
@@ -85,8 +85,8 @@ Public Class clsTagTermine
     Public ReadOnly Property Gesamtzahl As Integer
         Get
             Return AnzahlTAMPruefH + AnzahlTPSAH + AnzahlTUnterweisungH + AnzahlTUWNWH + AnzahlTQualifH + AnzahlTVorsorgeH +
-                   AnzahlTEignuH + AnzahlTBaustellenH + AnzahlTObjekteH + AnzahlTSchulungH + AnzahlTAms + AnzahlTClassic +
-                   AnzahlTClassic20 + AnzahlTSAlter + AnzahlTDokumente + AnzahlTVorgaenge
+                   AnzahlTEignuH + AnzahlTBaustellenH + AnzahlTObjekteH + AnzahlTSchulH + AnzahlTAms + AnzahlTClassicH +
+                   AnzahlTClassic20 + AnzahlTAlterH + AnzahlTDokumente + AnzahlTVorgaenge
         End Get
     End Property
 
@@ -132,11 +132,11 @@ Public Class clsTagTermine
             Case TerminArt.Eignu : Return DicTEignuH
             Case TerminArt.Baustelle : Return DicTBaustellenH
             Case TerminArt.Objekt : Return DicTObjekteH
-            Case TerminArt.Schulung : Return DicTSchulungH
+            Case TerminArt.Schulung : Return DicTSchulH
             Case TerminArt.Ams : Return DicTAms
-            Case TerminArt.SigeClassic : Return DicTClassic
+            Case TerminArt.SigeClassic : Return DicTClassicH
             Case TerminArt.SigeClassic20 : Return DicTClassic20
-            Case TerminArt.SigeAlter : Return DicTSAlter
+            Case TerminArt.SigeAlter : Return DicTAlterH
             Case TerminArt.Dokumente : Return DicTDokumente
             Case TerminArt.MobVorgang : Return DicTVorgaenge
         End Select

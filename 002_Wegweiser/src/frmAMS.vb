@@ -23,7 +23,7 @@ Public Class frmAMS
 
         ' The position is also bound to My.Settings in the designer. Centering happens only when
         ' the restore reports failure.
-        If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then CenterToParent()
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToParent()
 
         Me.Icon = My.Resources.favicon
 

@@ -596,9 +596,9 @@ Public Class frmAmvUntersuchung
     ''' <remarks></remarks>
     Private Sub Hilfe_Click(sender As Object, e As EventArgs) Handles picF1.Click
         If bVorsorge Then
-            DatabaseUpdater.ShowHelp(Me.Name)
+            lorreVel.Hilfe.pdfNamedDest(Me.Name)
         Else
-            DatabaseUpdater.ShowHelp(Me.Name & "_Untergrand")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name & "_Untergrand")
         End If
     End Sub
     Private Sub btnFilm_Click(sender As Object, e As EventArgs)

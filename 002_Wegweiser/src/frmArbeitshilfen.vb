@@ -184,7 +184,7 @@ Public Class frmArbeitshilfen
     End Sub
 
     Private Sub HelpPictureBox_Click(sender As Object, e As EventArgs) Handles HelpPictureBox.Click
-        DatabaseUpdater.vap(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub FilmPictureBox_Click(sender As Object, e As EventArgs) Handles FilmPictureBox.Click

@@ -80,12 +80,12 @@ Public Class frmArbeitsmittelpruefung
             If intMin < 2 Then intZähler = 1
 
             If DatabaseUpdater.DebugMode = True Then DatabaseUpdater.IncrementEntryCount(Me.Name)
-            JvCboNavII1.Visible = DatabaseUpdater.bolDBNav
-            TitleLabel.Visible = Not DatabaseUpdater.bolDBNav
+            JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+            TitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
 
             Me.Location = My.Settings.frmArbeitsmittelpruefung
             Me.Height = My.Settings.frmArbeitsmittelueberpruerfungHgt
-            If Not DatabaseUpdater.CheckFormPosition(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 
             DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
             ' AlteWerteSetzen only closes the form, so that path also goes through form_Closing.
@@ -757,7 +757,7 @@ Public Class frmArbeitsmittelpruefung
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub frmArbeitsmittelpruefung_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown

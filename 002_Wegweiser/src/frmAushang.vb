@@ -90,7 +90,7 @@ Public Class frmAushang
             If DatabaseUpdater.DebugMode Then
                 DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
-            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Me.CenterToParent()
             End If
 

@@ -66,7 +66,7 @@ Public Class frmBaustelle
             JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
             TitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
 
-            If Not DatabaseUpdater.RestoreFormLocation(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 
             DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
 

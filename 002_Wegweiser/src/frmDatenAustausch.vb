@@ -534,7 +534,7 @@ Public Class frmDatenAustausch
             ' reloading the matching appointment list so the scheduler shows the new records.
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(43860)) Then
                 sbKopFälle()
-                DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTBaustellenH, DatabaseUpdater.Scheduler.AnzahlTBaustellenH, My.Settings.TagesSeldarioAnfang, My.Settings.TagesSeldarioEnde, My.Settings.TagesSeldarioVoraus, TerminArt.Baustelle)
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTBaustellenH, DatabaseUpdater.TagesTermine.AnzahlTBaustellenH, My.Settings.TagesSeldarioAnfang, My.Settings.TagesSeldarioEnde, My.Settings.TagesSeldarioVoraus, TerminArt.Baustelle)
             End If
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(220037)) Then
                 Call sbExportGefaehrdungsBeurteilung()
@@ -546,12 +546,12 @@ Public Class frmDatenAustausch
                     Call sbKopSigeArbeitsabl(2)
                 Else
                     Call sbKopSigeArbeitsabl(0)
-                    DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTClassicH, DatabaseUpdater.Scheduler.AnzahlTClassicH, My.Settings.TagesSClasAnfang, My.Settings.TagesSClasEnde, My.Settings.TagesSClasVoraus, TerminArt.SigeClassic)
+                    DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTClassicH, DatabaseUpdater.TagesTermine.AnzahlTClassicH, My.Settings.TagesSClasAnfang, My.Settings.TagesSClasEnde, My.Settings.TagesSClasVoraus, TerminArt.SigeClassic)
                 End If
             End If
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(220040)) Then
                 Call sbKopSigeArbeitsabl(1)
-                DatabaseUpdater.Scheduler.TagesTermineholen(DatabaseUpdater.Scheduler.DicTAlterH, DatabaseUpdater.Scheduler.AnzahlTAlterH, My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde, My.Settings.TagesSAlterVoraus, TerminArt.SigeAlter)
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTAlterH, DatabaseUpdater.TagesTermine.AnzahlTAlterH, My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde, My.Settings.TagesSAlterVoraus, TerminArt.SigeAlter)
             End If
             If Me.ProgTypeCombo.SelectedItem.ToString.Contains(ResourceStrings.LookupString(220146)) Then
                 '** Sonderausschreibungen kopieren

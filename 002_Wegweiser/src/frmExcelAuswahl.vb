@@ -380,15 +380,15 @@ Public Class frmExcelAuswahl
         Select Case _reportMode
             Case AppGlobals.LogLevel.Balkenplan
                 Dim rück As String = Me.Name & "_F1Bp"
-                DatabaseUpdater.showPDF(rück)
+                lorreVel.Hilfe.pdfNamedDest(rück)
             Case AppGlobals.LogLevel.Abzeichnungsplan
-                DatabaseUpdater.showPDF(Me.Name & "_F1Abp")
+                lorreVel.Hilfe.pdfNamedDest(Me.Name & "_F1Abp")
             Case AppGlobals.LogLevel.Sonderplan
-                DatabaseUpdater.showPDF(Me.Name & ResourceStrings.LookupString(246996))
+                lorreVel.Hilfe.pdfNamedDest(Me.Name & ResourceStrings.LookupString(246996))
             Case AppGlobals.LogLevel.Kreuzplan
-                DatabaseUpdater.showPDF(Me.Name & ResourceStrings.LookupString(247006))
+                lorreVel.Hilfe.pdfNamedDest(Me.Name & ResourceStrings.LookupString(247006))
             Case AppGlobals.LogLevel.Abzeichnungsliste
-                DatabaseUpdater.showPDF(Me.Name & ResourceStrings.LookupString(246983))
+                lorreVel.Hilfe.pdfNamedDest(Me.Name & ResourceStrings.LookupString(246983))
         End Select
     End Sub
 

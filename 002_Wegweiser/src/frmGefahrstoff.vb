@@ -124,7 +124,7 @@ Partial Public Class frmGefahrstoff
             Me.JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
             Me.JvLblTtl1.Visible = (DatabaseUpdater.ShowNavigation = False)
 
-            If DatabaseUpdater.LoadFormPosition(Me, "") = False Then
+            If ModGlobal.pfcCenterFrm(Me, "") = False Then
                 Call Me.CenterToParent()
             End If
 

@@ -53,7 +53,7 @@ Public Class frmGefahrstoffMenge
             DtDbUHFmU = New DBDaten(AppGlobals.FDB)
             If DatabaseUpdater.DebugMode Then Call DatabaseUpdater.IncrementEntryCount(Me.Name)
             'Position, Icon und Kopfgrafk setzen
-            If Not DatabaseUpdater.FormPosPerVar(Me, String.Empty) Then CenterToScreen()
+            If Not ModGlobal.pfcCenterFrm(Me, String.Empty) Then CenterToScreen()
             Me.Icon = My.Resources.ico
 
             Me.ThumbnailPanel.BackgroundImage = My.Resources.HeaderRight.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)

@@ -202,6 +202,6 @@ Public Class frmIconWahl
         End Try
     End Sub
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        Call DatabaseUpdater.pdfNamedDest(Name)
+        Call lorreVel.Hilfe.pdfNamedDest(Name)
     End Sub
 End Class

@@ -419,7 +419,7 @@ Public Class frmInfo
 
     Private Sub LogoPicture_Click(sender As Object, e As EventArgs) Handles LogoPicture.Click
 
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     ''' <summary>

@@ -52,8 +52,8 @@ Public Class frmMaFunktionen
 
         ' setObjId may override this and show the title label when the list has one entry or
         ' fewer, or when ObjId is 0.
-        Me.JvCboNavII1_.Visible = DatabaseUpdater.ShowNavCombo
-        Me._lblTtl2.Visible = Not DatabaseUpdater.ShowNavCombo
+        Me.JvCboNavII1_.Visible = DatabaseUpdater.ShowNavigation
+        Me._lblTtl2.Visible = Not DatabaseUpdater.ShowNavigation
 
         AddHandler Me.JvCboNavII1_.indexChanged, AddressOf Me.JvCboNavII1_indexChanged
 
@@ -528,7 +528,7 @@ Public Class frmMaFunktionen
 #Region "Hilfe"
     Private Sub picF1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picF1.Click
 
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
 
     End Sub
 

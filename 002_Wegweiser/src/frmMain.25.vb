@@ -212,11 +212,11 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnOpenHelpAClick(sender As Object, e As EventArgs) Handles MenuItemHelpA.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(353551))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(353551))
     End Sub
 
     Private Sub OnOpenHelpBClick(sender As Object, e As EventArgs) Handles MenuItemHelpB.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(353620))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(353620))
     End Sub
 
     Private Sub OnOpenProgramBClick(sender As Object, e As EventArgs) Handles MenuItemProgramB.Click
@@ -332,19 +332,19 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnShowInfoAClick(sender As Object, e As EventArgs) Handles MenuItemInfoA.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(359225))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(359225))
     End Sub
 
     Private Sub OnShowInfoBClick(sender As Object, e As EventArgs) Handles MenuItemInfoB.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(355144))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(355144))
     End Sub
 
     Private Sub OnShowInfoCClick(sender As Object, e As EventArgs) Handles MenuItemInfoC.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(354461))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(354461))
     End Sub
 
     Private Sub OnShowInfoDClick(sender As Object, e As EventArgs) Handles MenuItemInfoD.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(354518))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(354518))
     End Sub
 
     Private Sub OnShowSelectionDialog(sender As Object, e As EventArgs) Handles MenuItemRestoreDatabase.Click

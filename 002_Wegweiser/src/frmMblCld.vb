@@ -25,9 +25,9 @@ Public Class frmMblCld
                 Exit Sub
             End If
             Me.offTop = CShort(52.0F * DatabaseUpdater.UiScale)
-            JvCboNavII1.Visible = DatabaseUpdater.NavigationVisible
-            JvLblTtl1.Visible = Not DatabaseUpdater.NavigationVisible
-            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then
+            JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+            JvLblTtl1.Visible = Not DatabaseUpdater.ShowNavigation
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Me.CenterToParent()
             End If
 

@@ -57,8 +57,8 @@ Public Class frmMblCst
 
                 offTop = CShort(52 * DatabaseUpdater.UiScale)
 
-                JvCboNavII1.Visible = DatabaseUpdater.bolNavi
-                JvLblTtl1.Visible = Not DatabaseUpdater.bolNavi
+                JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+                JvLblTtl1.Visible = Not DatabaseUpdater.ShowNavigation
                 ' A form shown as a subform keeps the position given by its host. Only a
                 ' standalone dialog is centered.
                 If DatabaseUpdater.bolIsSubForm(Me, "") = True Then

@@ -32,7 +32,7 @@ Public Class frmMblQrCode
     End Sub
 
     Private Sub QrPicture_Click(sender As Object, e As EventArgs) Handles QrPicture.Click
-        DatabaseUpdater.vap(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub InfoLink_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles InfoLink.LinkClicked

@@ -42,8 +42,8 @@ Public Class frmMitarbeiterQuali
                 .Size = My.Settings.frmMitarbeiterQualiSize
                 Call DatabaseUpdater.ControlHighlighter.vbs(.TrainingGrid)
 
-                Me.QualiNavigator.Visible = DatabaseUpdater.uqy
-                Me.QualiLabel.Visible = Not (DatabaseUpdater.uqy)
+                Me.QualiNavigator.Visible = DatabaseUpdater.ShowNavigation
+                Me.QualiLabel.Visible = Not (DatabaseUpdater.ShowNavigation)
 
                 AddHandler Me.QualiNavigator.indexChanged, AddressOf JvCboNavII1_indexChanged
 
@@ -544,7 +544,7 @@ Public Class frmMitarbeiterQuali
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        Call DatabaseUpdater.vap(Me.Name)
+        Call lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub frmQualinr_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown

@@ -627,7 +627,7 @@ Partial Public Class frmMitarbeiter_II
     End Sub
 
     Private Sub OnHelpClick(sender As Object, e As System.EventArgs) Handles btnHelp.Click
-        Call DatabaseUpdater.ShowHelp(Me.Name)
+        Call lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub OnFilmHelpClick(sender As Object, e As System.EventArgs)

@@ -117,7 +117,7 @@ Public Class frmNachunternehmer
             TitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
 
             ' Falls back to centring when no stored position applies.
-            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             Me.Icon = My.Resources.Wegweiser
             Me.TopPanel.BackgroundImage = My.Resources.Wegweiser3.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX, DatabaseUpdater.ScaledOffsetY, AppGlobals.ThumbnailCallback, IntPtr.Zero)
 

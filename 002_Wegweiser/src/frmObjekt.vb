@@ -82,7 +82,7 @@ Partial Public Class frmObjekt
             JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
             LblTitle.Visible = Not DatabaseUpdater.ShowNavigation
             '------------------------ Pos einstellen?
-            If DatabaseUpdater.RestoreFormPosition(Me, "") = False Then CenterToParent()
+            If ModGlobal.pfcCenterFrm(Me, "") = False Then CenterToParent()
             BtnDesign.Visible = DatabaseUpdater.SkipRegistryCheck
             PicCam.Visible = DatabaseUpdater.ShowHelpVideos
             Tooltips.SetToolTip(Me.PicCam, "neues Objekt anlegen")
@@ -399,15 +399,15 @@ Partial Public Class frmObjekt
         End If
         If Not bolOK Then Exit Sub
         '----------------------------------------------- GEÄNDERTE TERMINE DER TAGESANZEIGE ANPASSEN
-        DatabaseUpdater.Calendar.TagesTermineholen(DatabaseUpdater.Calendar.DicTObjekteH _
-            , DatabaseUpdater.Calendar.AnzahlTObjekteH _
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTObjekteH _
+            , DatabaseUpdater.TagesTermine.AnzahlTObjekteH _
             , My.Settings.TagesObjektAnfang _
             , My.Settings.TagesObjektEnde _
             , My.Settings.TagesObjektVoraus _
             , TerminArt.Objekt
             )
         If My.Settings.Tagesanzeige = True Then
-            Call DatabaseUpdater.Calendar.gTgsTrmAnzeigeSetzen()
+            Call DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         End If
         DialogResult = DialogResult.OK
         Close()
@@ -503,7 +503,7 @@ Partial Public Class frmObjekt
 
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     ''' <summary>

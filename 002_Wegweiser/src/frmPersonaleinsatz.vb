@@ -41,8 +41,8 @@ Public Class frmPersonaleinsatz
             If DatabaseUpdater.DebugMode Then
                 Call DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
-            JvCboNavII1.Visible = DatabaseUpdater.uqy
-            SubtitleLabel.Visible = Not DatabaseUpdater.uqy
+            JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+            SubtitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
             If Not DatabaseUpdater.vaj(Me, "") Then CenterToParent()
             Me.Icon = My.Resources.vzk
             TopPanel.BackgroundImage = My.Resources.vwo.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)
@@ -680,7 +680,7 @@ Public Class frmPersonaleinsatz
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        DatabaseUpdater.vap(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub frmPersonaleinsatz_Shown(sender As Object, e As EventArgs) Handles Me.Shown

@@ -34,7 +34,7 @@ Public Class frmPruefTerminAuswahl
         Try
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
             ' Centres on the parent only when no saved position could be restored.
-            If Not DatabaseUpdater.RestoreWindowPosition(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             Me.Icon = My.Resources.Arbeit ' Icon
 
             If bIstArbmittel Then
@@ -563,7 +563,7 @@ Public Class frmPruefTerminAuswahl
 #End Region
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        DatabaseUpdater.ShowHelpTopic(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub frmPruefTerminAuswahl_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown

@@ -89,7 +89,7 @@ Public Class frmQualiZuweisen
             Case 4
                 stmpFrmName = stmpFrmName & "(Maßn)"
         End Select
-        DatabaseUpdater.pdfNamedDest(stmpFrmName)
+        lorreVel.Hilfe.pdfNamedDest(stmpFrmName)
     End Sub
     Private Sub onKeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         ' KeyPreview lets F1 reach the form even while a button has focus.

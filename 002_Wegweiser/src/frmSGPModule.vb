@@ -83,7 +83,7 @@ Public Class frmSGPModule
     End Sub
 
     Private Sub picF1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles picF1.Click
-        DatabaseUpdater.OpenHelpTopic(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
 
     End Sub
 End Class

@@ -341,11 +341,11 @@ Partial Public Class frmSchulungen
             Dim saved As Boolean = SaveRecord()
         End If
         If IsSaved Then
-            DatabaseUpdater.Schedule.TagesTermineholen(DatabaseUpdater.Schedule.DicTSchulH, DatabaseUpdater.Schedule.AnzahlTSchulH, My.Settings.TagesSchulAnfang, My.Settings.TagesSchulEnde _
+            DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTSchulH, DatabaseUpdater.TagesTermine.AnzahlTSchulH, My.Settings.TagesSchulAnfang, My.Settings.TagesSchulEnde _
             , My.Settings.TagesSchulVoraus, TerminArt.Schulung)
 
             If My.Settings.Tagesanzeige Then
-                DatabaseUpdater.Schedule.gTgsTrmAnzeigeSetzen()
+                DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
             End If
             DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()

@@ -154,9 +154,9 @@ Public Class frmSgpClsStart
                 Me.WindowState = FormWindowState.Maximized
             ElseIf My.Settings.SgpClassic20Size.Width <> 0 Then
                 Me.Size = My.Settings.SgpClassic20Size
-                If Not DatabaseUpdater.Positionieren(Me, "") Then Me.CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             Else
-                If Not DatabaseUpdater.Positionieren(Me, "") Then Me.CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             End If
             ' Below level 2 the name cannot be edited.
             If prmst < 2 Then

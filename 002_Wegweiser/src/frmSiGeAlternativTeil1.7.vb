@@ -169,7 +169,7 @@ Partial Public Class frmSiGeAlternativTeil1
     End Sub
 
     Private Sub OpenHelp(e As Object, g As System.EventArgs)
-        DatabaseUpdater.vap(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub DoNothing(e As Object, g As System.EventArgs)

@@ -276,9 +276,9 @@ Public Class frmSigeAlternativeStart
 
             Sigeplaneintragen()
 
-            DatabaseUpdater.Appointments.TagesTermineholen(DatabaseUpdater.Appointments.DicTAlterH, DatabaseUpdater.Appointments.AnzahlTAlterH, My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde _
+            DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTAlterH, DatabaseUpdater.TagesTermine.AnzahlTAlterH, My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde _
                               , My.Settings.TagesSAlterVoraus, TerminArt.SigeAlter)
-            If My.Settings.Tagesanzeige Then DatabaseUpdater.Appointments.gTgsTrmAnzeigeSetzen()
+            If My.Settings.Tagesanzeige Then DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
 
             ' Stored as -1/-1 so that Load maximizes again instead of applying a restored size.
             If WindowState = FormWindowState.Maximized Then

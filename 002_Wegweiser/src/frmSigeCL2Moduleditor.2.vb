@@ -83,7 +83,7 @@ Partial Public Class frmSigeCL2Moduleditor
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
 
             ' Centres the window only when no saved position could be restored.
-            If Not DatabaseUpdater.RestoreWindowPosition(Me, ResourceStrings.LookupString(32217)) Then Me.CenterToScreen()
+            If Not ModGlobal.pfcCenterFrm(Me, ResourceStrings.LookupString(32217)) Then Me.CenterToScreen()
             Me.Icon = My.Resources.vzk
 
             Me.FourteenthButton.Visible = DatabaseUpdater.SkipRegistryCheck

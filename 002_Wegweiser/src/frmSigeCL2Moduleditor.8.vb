@@ -413,7 +413,7 @@ Partial Public Class frmSigeCL2Moduleditor
     End Sub
 
     Private Sub ShowFormHelp(sender As Object, e As EventArgs) Handles HelpMenuItem.Click
-        Call DatabaseUpdater.OpenHelp(Me.Name)
+        Call lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     ''' <summary>

@@ -328,7 +328,7 @@ Public Class frmSigeDirFeldwert
         Dim sufX As String = ""
         If Not Dokuspalte = -1 Then sufX &= Dokuspalte.ToString
         ' The legend icon appends only the column, not the parent form or Begehung.
-        DatabaseUpdater.pdfNamedDest(Name & sufX)
+        lorreVel.Hilfe.pdfNamedDest(Name & sufX)
     End Sub
 
     ''' <summary>

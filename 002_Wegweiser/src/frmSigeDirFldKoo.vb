@@ -169,7 +169,7 @@ Public Class frmSigeDirFldKoo
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles PreviewPicture.Click
         Dim s As String = Me.Name
-        DatabaseUpdater.ShowHelp(s)
+        lorreVel.Hilfe.pdfNamedDest(s)
         s = ""
     End Sub
 

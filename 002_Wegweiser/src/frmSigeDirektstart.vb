@@ -602,15 +602,15 @@ Public Class frmSigeDirektstart
     Private Sub picF1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picF1.Click
         ' Help follows the active child view and falls back to this form's name.
         If Me.ActiveMdiChild Is fDirKopf Then
-            DatabaseUpdater.ShowHelp("frmSiGeDirektKopf")
+            lorreVel.Hilfe.pdfNamedDest("frmSiGeDirektKopf")
         ElseIf Me.ActiveMdiChild Is fDirKoord Then
-            DatabaseUpdater.ShowHelp("frmSigeDirKoord")
+            lorreVel.Hilfe.pdfNamedDest("frmSigeDirKoord")
         ElseIf Me.ActiveMdiChild Is fDirDoku Then
-            DatabaseUpdater.ShowHelp("frmSigeDirDoku")
+            lorreVel.Hilfe.pdfNamedDest("frmSigeDirDoku")
         ElseIf Me.ActiveMdiChild Is fSgpBegProWahl Then
-            DatabaseUpdater.ShowHelp("frmBegProAuswahl")
+            lorreVel.Hilfe.pdfNamedDest("frmBegProAuswahl")
         Else
-            DatabaseUpdater.ShowHelp(Me.Name)
+            lorreVel.Hilfe.pdfNamedDest(Me.Name)
         End If
     End Sub
 

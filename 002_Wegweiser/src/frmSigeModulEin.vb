@@ -25,7 +25,7 @@ Public Class frmSigeModulEin
             If DatabaseUpdater.DebugMode Then
                 DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
-            If Not DatabaseUpdater.RestoreFormLocation(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Me.CenterToParent()
             End If
             Me.Icon = My.Resources.ico16
@@ -120,7 +120,7 @@ Public Class frmSigeModulEin
     End Sub
 
     Private Sub HelpPictureBox_Click(sender As Object, e As EventArgs) Handles HelpPictureBox.Click
-        Call DatabaseUpdater.ShowFormHelp(Me.Name)
+        Call lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
 End Class

@@ -483,7 +483,7 @@ Partial Public Class frmSigeModuleditor
 #End Region
 
 #Region "Code"
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
 
 #End Region
 

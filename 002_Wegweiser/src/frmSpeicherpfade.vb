@@ -61,7 +61,7 @@ Public Class frmSpeicherpfade
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
 
             ' Falls back to centering when no saved location is restored.
-            If Not DatabaseUpdater.RestoreFormLocation(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Me.CenterToParent()
             End If
 
@@ -424,7 +424,7 @@ Public Class frmSpeicherpfade
     End Sub
 
     Private Sub HelpIcon_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpIcon.Click
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
 

@@ -659,7 +659,7 @@ Partial Public Class frmTermineHeuteKonfig
     End Sub
 
     Private Sub OpenFormDetails(sender As Object, e As EventArgs) Handles DetailsButton.Click
-        DatabaseUpdater.ShowFormHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
 

@@ -357,11 +357,11 @@ Partial Public Class frmUeber
     End Sub
     Private Sub ShowTabHelp(e As Object, g As System.EventArgs) Handles HelpButton.Click
         If noButtons Then
-            DatabaseUpdater.vap(ResourceStrings.LookupString(540009))
+            lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(540009))
         Else
             ' The help target is built from the same prefix and enum member name as the F1 key, so
             ' renaming a tab enum member affects both.
-            DatabaseUpdater.vap(ResourceStrings.LookupString(539994) & [Enum].GetName(GetType(AppGlobals.SelectedTabNames), PrintHelpers.CurrentTab))
+            lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(539994) & [Enum].GetName(GetType(AppGlobals.SelectedTabNames), PrintHelpers.CurrentTab))
         End If
     End Sub
 

@@ -223,8 +223,8 @@ Partial Public Class frmUeber
         End If
 
         If My.Settings.Tagesanzeige Then
-            DatabaseUpdater.DayPlanner.AlleTagestermineholen()
-            DatabaseUpdater.DayPlanner.gTgsTrmAnzeigeSetzen()
+            DatabaseUpdater.TagesTermine.AlleTagestermineholen()
+            DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         End If
     End Sub
 

@@ -455,13 +455,13 @@ Partial Public Class frmUeber
     Private Sub RefreshDailyAppointments()
         Dim dgl As clsTagTermine
 
-        dgl = DatabaseUpdater.DailyAppointments
+        dgl = DatabaseUpdater.TagesTermine
         dgl.TagesTermineholen(dgl.DicTUnterweisungH, dgl.AnzahlTUnterweisungH, My.Settings.TagesUnterwAnfang, My.Settings.TagesUnterwEnde, My.Settings.TagesUnterwVoraus, TerminArt.Unterweisung)
 
-        dgl = DatabaseUpdater.DailyAppointments
+        dgl = DatabaseUpdater.TagesTermine
         dgl.TagesTermineholen(dgl.DicTQualifH, dgl.AnzahlTQualifH, My.Settings.TagesQualiAnfang, My.Settings.TagesQualiEnde, My.Settings.TagesQualiVoraus, TerminArt.Qualifikation)
 
-        dgl = DatabaseUpdater.DailyAppointments
+        dgl = DatabaseUpdater.TagesTermine
         dgl.TagesTermineholen(dgl.DicTUWNWH, dgl.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
 
         DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTVorsorgeH, DatabaseUpdater.TagesTermine.AnzahlTVorsorgeH, My.Settings.TagesAMVorsAnfang, My.Settings.TagesAMVorsEnde, My.Settings.TagesAMVorsVoraus, TerminArt.Vorsorge)

@@ -47,7 +47,7 @@ Partial Public Class frmUeber
                 DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
             ' When no saved position is restored, the window is centered on its parent.
-            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Call Me.CenterToParent()
             End If
             ' The Next button is shown only while a debugger is attached.

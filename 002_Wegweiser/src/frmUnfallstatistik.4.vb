@@ -79,7 +79,7 @@ Partial Public Class frmUnfallstatistik
     End Sub
 
     Private Sub OnOpenHelpClick(sender As Object, e As System.EventArgs) Handles picF1.Click
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
 
     End Sub
 

@@ -66,7 +66,7 @@ Partial Public Class frmUnfallstatistik
             Text = ResourceStrings.LookupString(302580)
 
             ' The form is centered only when no saved position could be restored.
-            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then CenterToScreen()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToScreen()
 
             ConfirmButton.Visible = DatabaseUpdater.SkipRegistryCheck
             ThumbnailPicture.Visible = DatabaseUpdater.ShowVideoButtons

@@ -189,7 +189,7 @@ Partial Public Class frmUnterlage
    End Sub
 
    Private Sub RecordFormOpened(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles acak.Click
-      DatabaseUpdater.vap(Me.Name)
+      lorreVel.Hilfe.pdfNamedDest(Me.Name)
    End Sub
 
    Private Sub ResizeHeight(ByVal sender As Object, ByVal e As System.EventArgs)

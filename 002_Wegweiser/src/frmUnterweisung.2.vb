@@ -107,7 +107,7 @@ Partial Public Class frmUnterweisung
             HeaderTitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
 
             'Vorgabe ist zentriert zum Übergeber
-            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 
             Me.Icon = My.Resources.vzk
             ContentPanel.BackgroundImage = My.Resources.vwx.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX, DatabaseUpdater.ScaledOffsetY, AppGlobals.ThumbnailCallback, IntPtr.Zero)

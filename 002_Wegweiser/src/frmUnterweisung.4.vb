@@ -531,8 +531,8 @@ Partial Public Class frmUnterweisung
         If Not SaveSucceeded = True Then Exit Sub
         ' Daily reminders are reloaded after the save so they include this briefing's changes. The
         ' display is redrawn only when the daily view is enabled.
-        DatabaseUpdater.Appointments.TagesTermineholen(DatabaseUpdater.Appointments.DicTUnterweisungH, DatabaseUpdater.Appointments.AnzahlTUnterweisungH, My.Settings.TagesUnterwAnfang, My.Settings.TagesUnterwEnde, My.Settings.TagesUnterwVoraus, TerminArt.Unterweisung)
-        If My.Settings.Tagesanzeige Then DatabaseUpdater.Appointments.gTgsTrmAnzeigeSetzen()
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTUnterweisungH, DatabaseUpdater.TagesTermine.AnzahlTUnterweisungH, My.Settings.TagesUnterwAnfang, My.Settings.TagesUnterwEnde, My.Settings.TagesUnterwVoraus, TerminArt.Unterweisung)
+        If My.Settings.Tagesanzeige Then DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         MyBase.DialogResult = DialogResult.OK
         Call MyBase.Close()
     End Sub

@@ -132,7 +132,7 @@ Partial Public Class frmUnterweisung
     End Sub
 
     Private Sub LogFormName(sender As Object, e As EventArgs) Handles InfoPictureBox.Click
-        DatabaseUpdater.vap(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub HandleCheckedChanged(sender As Object, e As EventArgs) Handles CancelButton.Click, SaveButton.Click

@@ -43,8 +43,8 @@ Public Class frmUsrMngr : Inherits frmParGrand
             mdscFrmProps = New Dictionary(Of Integer, String)
             ds = New DBDaten(AppGlobals.DataConnection)
 
-            JvCboNavII1.Visible = DatabaseUpdater.uqy
-            JvLblTtl1.Visible = Not (DatabaseUpdater.uqy)
+            JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+            JvLblTtl1.Visible = Not (DatabaseUpdater.ShowNavigation)
 
             DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
 

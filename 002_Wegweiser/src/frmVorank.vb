@@ -551,7 +551,7 @@ Public Class frmVorank
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
         Dim strLink As String = ""
         If usecase = 1 Then strLink = cLINKElement
-        DatabaseUpdater.ShowHelp(Me.Name & strLink)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name & strLink)
     End Sub
     Private Sub LinkClickedEventHandler(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles LinkLabel.LinkClicked
         ' strKat is filled only in site-list mode, from foSPAG.

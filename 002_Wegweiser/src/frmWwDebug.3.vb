@@ -55,7 +55,7 @@ Partial Public Class frmWwDebug
                 DatabaseUpdater.IncrementEntryCount(strName)
             End If
             ' Centre on the parent only when no saved position was restored.
-            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToParent()
             Me.Icon = My.Resources.vzk
             ' Each thumbnail side is half the scaled offset, and CShort rounds half to even, so an
             ' offset of 301 gives 150. A value that does not fit in a Short throws, and the load

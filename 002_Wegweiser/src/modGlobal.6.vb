@@ -26,6 +26,29 @@ Partial Module ModGlobal
     ''' <summary>The overview the older command layer (modCommands) opened last.</summary>
     Public OverviewType As AppGlobals.SelectedTabNames
 
+    ''' <summary>
+    ''' Puts a window at the position stored for it in the settings (setting named like the window,
+    ''' or frmName), kept on the screens. False when windows are to be centred on their parent, no
+    ''' position is stored, or it can't be applied; the caller then centres the window.
+    ''' </summary>
+    Public Function pfcCenterFrm(ByVal frm As Form, Optional ByVal frmName As String = "") As Boolean
+        Try
+            If frmName = "" Then frmName = frm.Name
+            If lorreVel.modShared.getGlobCenterParent() Then Return False
+            If My.Settings.Properties(frmName) Is Nothing Then Return False
+            Dim obj As Object = My.Settings(frmName)
+            If Not TypeOf obj Is Point Then Return False
+            Dim settpos As Point = CType(obj, Point)
+            If settpos.X = 0 Then Return False
+            Gefährdungsbeurteilungen.GefGlobales.psbGetDialogSettings(frm, settpos)
+            frm.Location = settpos
+            Return True
+        Catch ex As Exception
+            clsJvErr.jvErr(ex, True)
+            Return False
+        End Try
+    End Function
+
     Partial Public Class clsLicense
 
         ''' <summary>The customer number is set and agrees with the licence ini.</summary>
