@@ -53,6 +53,21 @@ Partial Module DatabaseUpdater
     Public CopiedSourceIds As New List(Of Integer)
     Public CopiedTargetIds As New List(Of Integer)
 
+    ''' <summary>
+    ''' Takes tabs, apostrophes and semicolons out of a text field as it is typed: the data
+    ''' exchange files refuse rows with them (ModGlobal.TesteReihenaufSemikolonoderTab). The caret
+    ''' stays where it was.
+    ''' </summary>
+    Public Sub ValidateField(ByVal feld As TextBoxBase)
+        If feld Is Nothing Then Exit Sub
+        Dim alt As String = feld.Text
+        Dim neu As String = alt.Replace(vbTab, "").Replace("'", "").Replace(";", "")
+        If neu = alt Then Exit Sub
+        Dim pos As Integer = Math.Max(0, feld.SelectionStart - (alt.Length - neu.Length))
+        feld.Text = neu
+        feld.SelectionStart = Math.Min(pos, neu.Length)
+    End Sub
+
     ''' <summary>Server name and database path the debug start writes into the settings (DatabaseUpdater.6).</summary>
     Public strHlpSqlServerName As String = ""
     Public strHlpSQLDBPfad As String = ""

@@ -51,29 +51,29 @@ Partial Public Class PsaForm
     Private Sub ValidateFirstField(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles SecondInputBox.Validating
 
-        DatabaseUpdater.ValidateInput(SecondInputBox)
+        DatabaseUpdater.ValidateField(SecondInputBox)
     End Sub
 
     Private Sub ValidateSecondField(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles FirstInputBox.Validating
 
-        DatabaseUpdater.ValidateInput(FirstInputBox)
+        DatabaseUpdater.ValidateField(FirstInputBox)
     End Sub
 
     Private Sub ValidateThirdField()
-        DatabaseUpdater.ValidateInput(FifthInputBox)
+        DatabaseUpdater.ValidateField(FifthInputBox)
     End Sub
 
     Private Sub ValidateFourthField(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles ThirdInputBox.Validating
 
-        DatabaseUpdater.ValidateInput(ThirdInputBox)
+        DatabaseUpdater.ValidateField(ThirdInputBox)
     End Sub
 
     Private Sub ValidateFifthField(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles FourthInputBox.Validating
 
-        DatabaseUpdater.ValidateInput(FourthInputBox)
+        DatabaseUpdater.ValidateField(FourthInputBox)
     End Sub
 
     Private Sub EditBpRecord(sender As Object, e As EventArgs) Handles EditBpButton.Click

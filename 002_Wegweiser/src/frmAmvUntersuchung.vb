@@ -939,16 +939,16 @@ Public Class frmAmvUntersuchung
         End If
     End Sub
     Private Sub DescriptionBox_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles DescriptionBox.Validating
-        DatabaseUpdater.ValidateInput(Me.DescriptionBox)
+        DatabaseUpdater.ValidateField(Me.DescriptionBox)
     End Sub
     Private Sub MonthsBox_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MonthsBox.Validating
-        DatabaseUpdater.ValidateInput(Me.MonthsBox)
+        DatabaseUpdater.ValidateField(Me.MonthsBox)
     End Sub
     Private Sub FeaturesBox_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles FeaturesBox.Validating
-        DatabaseUpdater.ValidateInput(Me.FeaturesBox)
+        DatabaseUpdater.ValidateField(Me.FeaturesBox)
     End Sub
     Private Sub OtherBox_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles OtherBox.Validating
-        DatabaseUpdater.ValidateInput(Me.OtherBox)
+        DatabaseUpdater.ValidateField(Me.OtherBox)
     End Sub
 
     ''' <summary>

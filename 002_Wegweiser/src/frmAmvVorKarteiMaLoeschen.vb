@@ -86,7 +86,7 @@ Public Class frmAmvVorKarteiMaLoeschen
    End Sub
 
    Private Sub picF1_Click(sender As Object, e As EventArgs) Handles HelpPictureBox.Click
-      DatabaseUpdater.showHlp(Me.Name)
+      lorreVel.Hilfe.pdfNamedDest(Me.Name)
    End Sub
 
    Private Sub picCam_Click(sender As Object, e As EventArgs) Handles CameraPictureBox.Click

@@ -500,31 +500,31 @@ idGesetzt:
 
     Private Sub ValidateNameClosing(sender As Object, e As CancelEventArgs) Handles ThirdInputBox.Validating
         ' e.Cancel is left unchanged, so focus can leave the field whatever the check finds.
-        DatabaseUpdater.CheckTextField(ThirdInputBox)
+        DatabaseUpdater.ValidateField(ThirdInputBox)
     End Sub
 
     Private Sub ValidateOwnerClosing(sender As Object, e As CancelEventArgs) Handles SecondInputBox.Validating
-        DatabaseUpdater.CheckTextField(SecondInputBox)
+        DatabaseUpdater.ValidateField(SecondInputBox)
     End Sub
 
     Private Sub ValidateNoteClosing(sender As Object, e As CancelEventArgs) Handles FifthInputBox.Validating
-        DatabaseUpdater.CheckTextField(FifthInputBox)
+        DatabaseUpdater.ValidateField(FifthInputBox)
     End Sub
 
     Private Sub ValidateLocationClosing(sender As Object, e As CancelEventArgs) Handles SeventhInputBox.Validating
-        DatabaseUpdater.CheckTextField(SeventhInputBox)
+        DatabaseUpdater.ValidateField(SeventhInputBox)
     End Sub
 
     Private Sub ValidateQuantityClosing(sender As Object, e As CancelEventArgs) Handles FirstInputBox.Validating
-        DatabaseUpdater.CheckTextField(FirstInputBox)
+        DatabaseUpdater.ValidateField(FirstInputBox)
     End Sub
 
     Private Sub ValidateDescriptionClosing(sender As Object, e As CancelEventArgs) Handles FourthInputBox.Validating
-        DatabaseUpdater.CheckTextField(FourthInputBox)
+        DatabaseUpdater.ValidateField(FourthInputBox)
     End Sub
 
     Private Sub ValidateStatusClosing(sender As Object, e As CancelEventArgs) Handles SixthInputBox.Validating
-        DatabaseUpdater.CheckTextField(SixthInputBox)
+        DatabaseUpdater.ValidateField(SixthInputBox)
     End Sub
 
 

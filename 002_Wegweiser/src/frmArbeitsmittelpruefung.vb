@@ -815,11 +815,11 @@ Public Class frmArbeitsmittelpruefung
     End Sub
 
     Private Sub txtPruefBez_Validating(sender As Object, e As CancelEventArgs) Handles TestNameBox.Validating
-        DatabaseUpdater.EingabeBereinigen(TestNameBox)
+        DatabaseUpdater.ValidateField(TestNameBox)
     End Sub
 
     Private Sub txtKommentar_Validating(sender As Object, e As CancelEventArgs) Handles CommentBox.Validating
-        DatabaseUpdater.EingabeBereinigen(CommentBox)
+        DatabaseUpdater.ValidateField(CommentBox)
     End Sub
 
     Private Sub SpellCheck_ContextMenuCreated(sender As Object, e As ContextMenuEventArgs) Handles SpellCheck.ContextMenuCreated

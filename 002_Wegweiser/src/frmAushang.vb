@@ -1220,7 +1220,7 @@ Public Class frmAushang
             strAdd = "Betrieb"
         End If
 
-        DatabaseUpdater.ShowHelpNamedDest(Me.Name & strAdd)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name & strAdd)
     End Sub
 
     Private Sub CameraPictureBox_Click(sender As Object, e As EventArgs) Handles CameraPictureBox.Click

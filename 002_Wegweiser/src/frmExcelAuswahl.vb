@@ -49,7 +49,7 @@ Public Class frmExcelAuswahl
         Try
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Name)
 
-            If Not DatabaseUpdater.CenterMe(Me, "") Then CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToParent()
 
             Icon = My.Resources.iconJV
             ' The background thumbnail is half the scaled offsets in each direction.

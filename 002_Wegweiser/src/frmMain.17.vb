@@ -29,7 +29,7 @@ Partial Public Class frmMain
                 Dim DBUnten As DBDaten = New DBDaten(AppGlobals.FDB)
                 ' Nodes drawn in the locked or foreign colour are refused, so the check depends on
                 ' DatabaseUpdater colouring nodes with exactly these values.
-                If SelNode.ForeColor = DatabaseUpdater.NodeColorLocked OrElse SelNode.ForeColor = DatabaseUpdater.NodeColorForeign Then
+                If SelNode.ForeColor = DatabaseUpdater.LockedNodeColor OrElse SelNode.ForeColor = DatabaseUpdater.NodeColorForeign Then
                     MsgBox(ResourceStrings.LookupString(316885), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If

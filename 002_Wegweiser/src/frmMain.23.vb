@@ -190,7 +190,7 @@ Partial Public Class frmMain
                 ' keeps its own defaults.
                 If clsAms.checkAmsNr(clsAms.getAmsNr, True, False) Then
                     HazardAssessmentActions.ActiveAssessmentForm.AmsIstScharf = True
-                    HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.AmsLogoFilePath
+                    HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.AmsLogoPath
                 End If
 
                 ' -1 marks a new assessment. After OK, whatever ObjId the form then holds is

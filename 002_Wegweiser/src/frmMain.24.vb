@@ -62,13 +62,13 @@ Partial Public Class frmMain
         Dim Modus As Integer = 2
         If DatabaseUpdater.AlreadyResolved Then
             If zcz.Nodes.Count > 0 Then
-                ' A node drawn in DatabaseUpdater.urk cannot be edited. The user gets a message
+                ' A node drawn in DatabaseUpdater.LockedNodeColor cannot be edited. The user gets a message
                 ' and no dialog opens.
-                If zcz.SelectedNode.ForeColor = DatabaseUpdater.urk Then
+                If zcz.SelectedNode.ForeColor = DatabaseUpdater.LockedNodeColor Then
                     MsgBox(ResourceStrings.LookupString(295388), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                If zcz.SelectedNode.ForeColor = DatabaseUpdater.urj Then Modus = 1
+                If zcz.SelectedNode.ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then Modus = 1
             End If
         End If
         Dim NeueQualifikation As New frmMAFunktionzuOE(CInt(zcz.SelectedNode.Tag), zcz.SelectedNode.Text, Modus)
@@ -92,11 +92,11 @@ Partial Public Class frmMain
         Dim Modus As Integer = 2
         If DatabaseUpdater.AlreadyResolved Then
             If zcz.Nodes.Count > 0 Then
-                If zcz.SelectedNode.ForeColor = DatabaseUpdater.urk Then
+                If zcz.SelectedNode.ForeColor = DatabaseUpdater.LockedNodeColor Then
                     MsgBox(ResourceStrings.LookupString(295388), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                If zcz.SelectedNode.ForeColor = DatabaseUpdater.urj Then Modus = 1
+                If zcz.SelectedNode.ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then Modus = 1
             End If
         End If
         Dim NeueQualifikation As New frmMAFunktionzuOE(CInt(zcz.SelectedNode.Tag), zcz.SelectedNode.Text, Modus)

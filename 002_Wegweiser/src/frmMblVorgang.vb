@@ -51,7 +51,7 @@ Public Class frmMblVorgang
             JvCboNavII1.Visible = DatabaseUpdater.SimpleMode
             JvLblTtl1.Visible = Not DatabaseUpdater.SimpleMode
 
-            If Not DatabaseUpdater.RestoreWindowSettings(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 
             Me.Icon = My.Resources.Icon1
             Me.Panel1.BackgroundImage = My.Resources.img_ww.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX,

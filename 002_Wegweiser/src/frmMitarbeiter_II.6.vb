@@ -564,47 +564,47 @@ Partial Public Class frmMitarbeiter_II
     ''' </summary>
     Private Sub ValidateGField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles FirstTextBox.Validating
-        DatabaseUpdater.vai(Me.FirstTextBox)
+        DatabaseUpdater.ValidateField(Me.FirstTextBox)
     End Sub
 
     Private Sub ValidateHField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles SecondTextBox.Validating
-        DatabaseUpdater.vai(Me.SecondTextBox)
+        DatabaseUpdater.ValidateField(Me.SecondTextBox)
     End Sub
 
     Private Sub ValidateNField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles SeventhTextBox.Validating
-        DatabaseUpdater.vai(Me.SeventhTextBox)
+        DatabaseUpdater.ValidateField(Me.SeventhTextBox)
     End Sub
 
     Private Sub ValidateJField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles FourthTextBox.Validating
-        DatabaseUpdater.vai(Me.FourthTextBox)
+        DatabaseUpdater.ValidateField(Me.FourthTextBox)
     End Sub
 
     Private Sub ValidateKField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles FifthTextBox.Validating
-        DatabaseUpdater.vai(Me.FifthTextBox)
+        DatabaseUpdater.ValidateField(Me.FifthTextBox)
     End Sub
 
     Private Sub ValidateLField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles SixthTextBox.Validating
-        DatabaseUpdater.vai(Me.SixthTextBox)
+        DatabaseUpdater.ValidateField(Me.SixthTextBox)
     End Sub
 
     Private Sub ValidateIField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles ThirdTextBox.Validating
-        DatabaseUpdater.vai(Me.ThirdTextBox)
+        DatabaseUpdater.ValidateField(Me.ThirdTextBox)
     End Sub
 
     Private Sub ValidateMField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles KeyNavigationTextBox.Validating
-        DatabaseUpdater.vai(Me.KeyNavigationTextBox)
+        DatabaseUpdater.ValidateField(Me.KeyNavigationTextBox)
     End Sub
 
     Private Sub ValidatePField(e As Object, a As System.ComponentModel.CancelEventArgs) _
                                Handles EighthTextBox.Validating
-        DatabaseUpdater.vai(Me.EighthTextBox)
+        DatabaseUpdater.ValidateField(Me.EighthTextBox)
     End Sub
 
 End Class

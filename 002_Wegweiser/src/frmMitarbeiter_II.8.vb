@@ -444,7 +444,7 @@ Partial Public Class frmMitarbeiter_II
 
                 r(ResourceStrings.LookupString(152219)) = DatabaseMaintenance.ReportSection.White
 
-                If DatabaseUpdater.UseStatusTablesForEquipment = ResourceStrings.LookupString(23764) Then
+                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then
 
                     Dim letzterDurchgangKn As Date = Nothing
                     Dim last As String = ""
@@ -568,7 +568,7 @@ Partial Public Class frmMitarbeiter_II
             Else
                 RosterGrid.Columns.Item(ResourceStrings.LookupString(15960)).FillWeight = 25
             End If
-            If DatabaseUpdater.UseStatusTablesForEquipment = ResourceStrings.LookupString(23764) Then
+            If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then
                 RosterGrid.Columns.Item(ResourceStrings.LookupString(15960)).HeaderText = ResourceStrings.LookupString(337395)
             Else
                 RosterGrid.Columns.Item(ResourceStrings.LookupString(15960)).HeaderText = ResourceStrings.LookupString(337383)

@@ -529,40 +529,40 @@ Public Class frmNachunternehmer
     End Sub
 
     Private Sub txtBezeichnung_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles DesignationBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.DesignationBox)
+        DatabaseUpdater.ValidateField(Me.DesignationBox)
     End Sub
 
 
     Private Sub txtHomepage_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles HomepageBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.HomepageBox)
+        DatabaseUpdater.ValidateField(Me.HomepageBox)
     End Sub
 
     Private Sub txtStrasse_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles StreetBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.StreetBox)
+        DatabaseUpdater.ValidateField(Me.StreetBox)
     End Sub
 
     Private Sub txtEMail_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles EMailBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.EMailBox)
+        DatabaseUpdater.ValidateField(Me.EMailBox)
     End Sub
 
     Private Sub txtPLZ_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ZipBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.ZipBox)
+        DatabaseUpdater.ValidateField(Me.ZipBox)
     End Sub
 
     Private Sub txtOrt_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CityBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.CityBox)
+        DatabaseUpdater.ValidateField(Me.CityBox)
     End Sub
 
     Private Sub txtTelefon_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles PhoneBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.PhoneBox)
+        DatabaseUpdater.ValidateField(Me.PhoneBox)
     End Sub
 
     Private Sub txtFax_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles FaxBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.FaxBox)
+        DatabaseUpdater.ValidateField(Me.FaxBox)
     End Sub
 
     Private Sub txtGewerke_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TradesBox.Validating
-        DatabaseUpdater.ValidateTextBox(Me.TradesBox)
+        DatabaseUpdater.ValidateField(Me.TradesBox)
     End Sub
 
     Private Sub dgrvNachunternehmer_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)

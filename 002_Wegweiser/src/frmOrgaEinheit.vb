@@ -57,7 +57,7 @@ Public Class frmOrgaEinheit
             ' example, global 3 and OERecht 1 give 1, which disables the controls.
             If OERecht < SPRecht Then SPRecht = OERecht
 
-            If DatabaseUpdater.setPosForm(Me, "") = False Then Me.CenterToParent()
+            If ModGlobal.pfcCenterFrm(Me, "") = False Then Me.CenterToParent()
 
             Me.Icon = My.Resources.ER_LOGO
             'Hintergrundbild anpassen

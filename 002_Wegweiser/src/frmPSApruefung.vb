@@ -82,7 +82,7 @@ Public Class frmPSApruefung
             Me.Location = My.Settings.frmPSApruefung
             Me.Size = My.Settings.frmPsaPruefSize
             ' CenterToParent is used only when CentreForm returns False.
-            If Not DatabaseUpdater.CentreForm(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             DesignButtonProperty.Visible = DatabaseUpdater.SkipRegistryCheck
 
             ' Load runs once per form instance, so these handlers are attached only once.
@@ -793,11 +793,11 @@ Public Class frmPSApruefung
 #Region "SpellMenue"
 
     Private Sub txtKurzBezm_SpellChecked(sender As Object, e As CancelEventArgs) Handles NameTextBoxProperty.Validating
-        DatabaseUpdater.CheckSpecialChars(NameTextBoxProperty)
+        DatabaseUpdater.ValidateField(NameTextBoxProperty)
     End Sub
 
     Private Sub txtKommentar_SpellChecked(sender As Object, e As CancelEventArgs) Handles CommentTextBox.Validating
-        DatabaseUpdater.CheckSpecialChars(CommentTextBox)
+        DatabaseUpdater.ValidateField(CommentTextBox)
     End Sub
 
     Private Sub SpellCheck_ContextMenuCreated(sender As Object, e As C1.Win.C1SpellChecker.ContextMenuEventArgs) Handles SpellCheck.ContextMenuCreated

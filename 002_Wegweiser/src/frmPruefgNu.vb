@@ -50,7 +50,7 @@ Public Class frmPruefgNu
 
             If DatabaseUpdater.DebugMode Then Call DatabaseUpdater.IncrementEntryCount(Me.Name)
 
-            If Not DatabaseUpdater.CenterFormToParent(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Me.CenterToParent()
             End If
             Me.Icon = My.Resources.MainIcon

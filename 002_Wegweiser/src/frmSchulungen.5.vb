@@ -530,15 +530,15 @@ Partial Public Class frmSchulungen
     End Sub
 
     Private Sub ValidateTitle(sender As Object, e As CancelEventArgs) Handles DescriptionTextBox.Validating
-        DatabaseUpdater.vai(Me.DescriptionTextBox)
+        DatabaseUpdater.ValidateField(Me.DescriptionTextBox)
     End Sub
 
     Private Sub ValidateOrganizer(sender As Object, e As CancelEventArgs) Handles TitleTextBox.Validating
-        DatabaseUpdater.vai(Me.TitleTextBox)
+        DatabaseUpdater.ValidateField(Me.TitleTextBox)
     End Sub
 
     Private Sub ValidateLocation(sender As Object, e As CancelEventArgs)
-        DatabaseUpdater.vai(Me.aasj)
+        DatabaseUpdater.ValidateField(Me.aasj)
     End Sub
 
     Private Sub BuildPersonTable(ByRef tabQZSelektion As DataTable)

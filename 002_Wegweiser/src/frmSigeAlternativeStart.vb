@@ -577,15 +577,15 @@ Public Class frmSigeAlternativeStart
         ' Each part has its own film. Nothing plays when no part is active.
         If Me.ActiveMdiChild Is fSeldario Then
             Dim sFilm As String = "frmSigeAlterBauplan"
-            DatabaseUpdater.PlayFilm(sFilm)
+            lorreVel.Hilfe.showFilm(sFilm)
             Exit Sub
         End If
         If Me.ActiveMdiChild Is fSige Then
-            DatabaseUpdater.PlayFilm("Sigeplan_SiGe")
+            lorreVel.Hilfe.showFilm("Sigeplan_SiGe")
             Exit Sub
         Else
             If Me.ActiveMdiChild Is fTeil2 Then
-                DatabaseUpdater.PlayFilm("frmSige_Sigeplan_Nach_der_Ausführung")
+                lorreVel.Hilfe.showFilm("frmSige_Sigeplan_Nach_der_Ausführung")
             Else
                 Exit Sub
             End If

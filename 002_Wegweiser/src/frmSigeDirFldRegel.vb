@@ -368,7 +368,7 @@ Public Class frmSigeDirFldRegel
     ' ------------------------------------------------------------------------
     Private Sub btnF1_Click(sender As System.Object, e As System.EventArgs) Handles HelpPicture.Click
         ' The help picture always opens by the form name, whatever bBaustein is.
-        DatabaseUpdater.loadPDFManual(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
 
     End Sub
 

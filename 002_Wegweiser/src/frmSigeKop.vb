@@ -469,7 +469,7 @@ Public Class frmSigeKop
     End Sub
 
     Private Sub LogoPicture_Click(sender As Object, e As EventArgs) Handles LogoPicture.Click
-        DatabaseUpdater.showHelpForm(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub TradeComboBox_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TradeComboBox.SelectedIndexChanged

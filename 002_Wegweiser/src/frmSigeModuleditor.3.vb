@@ -79,7 +79,7 @@ Partial Public Class frmSigeModuleditor
 
             'Zentrierung nur übernehmen, wenn nicht über Registry eine Fensterposition gespeichert wurde
             '-------------------------------------------------------------------------------------------------
-            If DatabaseUpdater.CenterCurrentFormToScreen(Me, ResourceStrings.LookupString(32217)) = False Then
+            If ModGlobal.pfcCenterFrm(Me, ResourceStrings.LookupString(32217)) = False Then
                 Me.CenterToScreen()
             End If
 

@@ -224,7 +224,7 @@ Partial Public Class frmTermine
             Dim ter As New clsTermine(dtVon, dtBis)
             Dim Terminliste As Dictionary(Of Integer, InhaltinTermin) = Nothing
             ''_____Einweisung
-            If DatabaseUpdater.EquipmentFilterMode = ResourceStrings.LookupString(23764) Then
+            If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then
                 If WeekRadio.Checked Then        '' Arbeitsmittel mit Foto
                     ter.TermineHolen(TerminArt.Arbeitsmittel, Terminliste, False, True, False)
                 Else                        '' Arbeitsmittel ohne Foto

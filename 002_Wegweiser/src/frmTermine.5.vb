@@ -141,7 +141,7 @@ Partial Public Class frmTermine
                     Case TerminArt.Arbeitsmittel
                         ' The configured mode picks the editor: frmArbPruefZwng takes the ID as
                         ' Integer, while frmPruefgBp takes it as text in TerminID.
-                        If DatabaseUpdater.EquipmentCheckMode = ResourceStrings.LookupString(23764) Then
+                        If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then
                             objF = New frmArbPruefZwng()
                             CType(objF, frmArbPruefZwng).ID = CType(.Cells(ResourceStrings.LookupString(227)).Value.ToString, Integer)
                             CType(objF, frmArbPruefZwng).PrmSt = AppGlobals.GetAccessRight(ResourceStrings.LookupString(32602))
@@ -177,7 +177,7 @@ Partial Public Class frmTermine
 
 
                     Case TerminArt.PersSicherArb
-                        If DatabaseUpdater.PsaCheckMode = ResourceStrings.LookupString(23764) Then
+                        If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
                             objF = New frmArbPruefZwng()
                             CType(objF, frmArbPruefZwng).ID = CType(.Cells(ResourceStrings.LookupString(227)).Value.ToString, Integer)
                             CType(objF, frmArbPruefZwng).PrmSt = AppGlobals.GetAccessRight(ResourceStrings.LookupString(25064))
@@ -412,7 +412,7 @@ Partial Public Class frmTermine
                 ' Only in this mode is week view forced and day view locked. _filterActive is
                 ' cleared only inside this block, so it stays True after this handler when Ctrl is
                 ' held or the other mode applies.
-                If DatabaseUpdater.EquipmentCheckMode <> ResourceStrings.LookupString(23764) Then
+                If DatabaseUpdater.CaseModeAm <> ResourceStrings.LookupString(23764) Then
                     WeekRadio.Checked = True
                     DayRadio.Checked = False
                     DayRadio.Enabled = False
@@ -423,7 +423,7 @@ Partial Public Class frmTermine
             ' Rows are added for the current start and end dates; Date drops the time of day.
             AddEquipmentAppointments(StartDate.Datum.Value.Date, EndDate.Datum.Value.Date)
         Else
-            If DatabaseUpdater.EquipmentCheckMode <> ResourceStrings.LookupString(23764) Then
+            If DatabaseUpdater.CaseModeAm <> ResourceStrings.LookupString(23764) Then
                 DayRadio.Enabled = True
             End If
             ' Unchecking removes only this handler's category, so rows of other active filters

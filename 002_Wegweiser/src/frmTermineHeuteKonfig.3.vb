@@ -90,7 +90,7 @@ Partial Public Class frmTermineHeuteKonfig
             ' The Abm row has two layouts. When AbmSetting matches this resource string, the start
             ' and end flags come from the two radios. Otherwise only a start flag is kept: it
             ' mirrors the row checkbox and the end flag is forced to False.
-            If DatabaseUpdater.AbmSetting = ResourceStrings.LookupString(23764) Then
+            If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then
                 My.Settings.TagesAbmAnfang = AbmRadioFirst.Checked 'Checked/Unchecked
                 My.Settings.TagesAbmEnde = AbmRadioSecond.Checked 'Checked/Unchecked
             Else
@@ -110,7 +110,7 @@ Partial Public Class frmTermineHeuteKonfig
 
             ' Same two-layout rule as the Abm row, driven by PsaSetting. In the single-flag layout
             ' the start flag mirrors ArchiveEnabledBox.
-            If DatabaseUpdater.PsaSetting = ResourceStrings.LookupString(23764) Then
+            If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
                 My.Settings.TagesPSAAnfang = PsaRadioFirst.Checked 'Checked/Unchecked
                 My.Settings.TagesPSAEnde = PsaRadioSecond.Checked 'Checked/Unchecked
             Else

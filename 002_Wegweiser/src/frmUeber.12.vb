@@ -518,7 +518,7 @@ ff:
                         Me.DetailsButton.Visible = True
                     Case AppGlobals.SelectedTabNames.PSA
                         Me.DetailsButton.Visible = True
-                        If DatabaseUpdater.PsaMode = ResourceStrings.LookupString(29313) Then
+                        If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(29313) Then
                             Me.DetailsButton.Text = ResourceStrings.LookupString(539022)
                             Me.HintToolTip.SetToolTip(Me.DetailsButton, ResourceStrings.LookupString(539022))
                         Else
@@ -526,7 +526,7 @@ ff:
                             Me.HintToolTip.SetToolTip(Me.DetailsButton, ResourceStrings.LookupString(539091))
                         End If
                     Case AppGlobals.SelectedTabNames.Arbeitsmittel
-                        If DatabaseUpdater.EquipmentMode = ResourceStrings.LookupString(29313) Then
+                        If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(29313) Then
                             Me.ExtraButton.Visible = True
                             Me.DetailsButton.Visible = True
                             Me.DetailsButton.Text = ResourceStrings.LookupString(539022)

@@ -347,7 +347,7 @@ Partial Public Class frmUeber
                     ' Otherwise the form keeps its own defaults for both.
                     If clsAms.checkAmsNr(clsAms.getAmsNr(), True, False) Then
                         CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).AmsIstScharf = True
-                        CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).AmsLogoDatei = DatabaseUpdater.AmsLogoDatei
+                        CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).AmsLogoDatei = DatabaseUpdater.AmsLogoFile
                     End If
 
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).Editorrecht = AppGlobals.GetAccessRight(ResourceStrings.LookupString(310))

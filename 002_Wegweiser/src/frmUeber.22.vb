@@ -339,7 +339,7 @@ Partial Public Class frmUeber
 
         Select Case PrintHelpers.CurrentTab
             Case AppGlobals.SelectedTabNames.Arbeitsmittel
-                If DatabaseUpdater.WorkEquipmentMode = ResourceStrings.LookupString(29313) Then
+                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(29313) Then
                     Dim terminAuswahl As New frmPruefTerminAuswahl
                     ' Both ids start at -1 and the identifier is empty, so the dialog works from
                     ' the grid passed in dgv.
@@ -358,7 +358,7 @@ Partial Public Class frmUeber
                     ShowReportColumnDialog()
                 End If
             Case AppGlobals.SelectedTabNames.PSA
-                If DatabaseUpdater.ProtectiveGearMode = ResourceStrings.LookupString(29313) Then
+                If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(29313) Then
                     Dim terminAuswahl As New frmPruefTerminAuswahl
                     terminAuswahl.ArbMittel2 = False
                     terminAuswahl.strIdent = ""
@@ -492,7 +492,7 @@ Partial Public Class frmUeber
             Case AppGlobals.SelectedTabNames.Arbeitsmittel
                 ' Equipment in this mode exports a startup report; otherwise it opens the detail
                 ' view.
-                If DatabaseUpdater.WorkEquipmentMode = ResourceStrings.LookupString(29313) Then
+                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(29313) Then
                     ExportStartupReport()
                 Else
                     OpenTabDetail()

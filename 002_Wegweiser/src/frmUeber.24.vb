@@ -15,7 +15,7 @@ Partial Public Class frmUeber
 
         ' And binds tighter than Or, so this is true for every Arbeitsmittel row, but for PSA only
         ' in one PsaMode. VB's Or and And evaluate both sides.
-        Dim showStatus As Boolean = (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Arbeitsmittel) Or (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.PSA And DatabaseUpdater.PsaMode = ResourceStrings.LookupString(23764))
+        Dim showStatus As Boolean = (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Arbeitsmittel) Or (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.PSA And DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764))
         ' Every path through this loop and the nested ones ends in Exit Do, so each acts as a
         ' single-pass If rather than a loop.
         Do Until Not showStatus
@@ -36,7 +36,7 @@ Partial Public Class frmUeber
                         ' Arbeitsmittel rows reach the Else mapping when WorkEquipmentMode differs
                         ' from the compared value. In that mapping two statuses get different
                         ' icons and tooltips than in the first.
-                        If (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Arbeitsmittel And DatabaseUpdater.WorkEquipmentMode = ResourceStrings.LookupString(23764)) Or (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.PSA And DatabaseUpdater.PsaMode = ResourceStrings.LookupString(23764)) Then
+                        If (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Arbeitsmittel And DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764)) Or (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.PSA And DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764)) Then
                             ' The status column must hold a value in every row: a Nothing value
                             ' makes ToString throw inside the paint handler.
                             status = row.Cells(ResourceStrings.LookupString(135918)).Value.ToString

@@ -552,46 +552,46 @@ End Sub
 #Region "Validierung der Eingabefelder"
 
     Private Sub OnFirstFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles YearTextBox.Validating
-        DatabaseUpdater.Validate(YearTextBox)
+        DatabaseUpdater.ValidateField(YearTextBox)
 
 
     End Sub
 
     Private Sub OnSecondFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MonthTextBox.Validating
-        DatabaseUpdater.Validate(MonthTextBox)
+        DatabaseUpdater.ValidateField(MonthTextBox)
 
     End Sub
 
     Private Sub OnThirdFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles StreetTextBox.Validating
-        DatabaseUpdater.Validate(StreetTextBox)
+        DatabaseUpdater.ValidateField(StreetTextBox)
 
 
     End Sub
 
     Private Sub OnFourthFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles PostalCodeTextBox.Validating
-        DatabaseUpdater.Validate(PostalCodeTextBox)
+        DatabaseUpdater.ValidateField(PostalCodeTextBox)
     End Sub
 
     Private Sub OnFifthFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ShareTextBox.Validating
-        DatabaseUpdater.Validate(ShareTextBox)
+        DatabaseUpdater.ValidateField(ShareTextBox)
 
     End Sub
     Private Sub OnSixthFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles TotalTextBox.Validating
-        DatabaseUpdater.Validate(TotalTextBox)
+        DatabaseUpdater.ValidateField(TotalTextBox)
     End Sub
 
     Private Sub OnSeventhFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles NotesTextBox.Validating
-        DatabaseUpdater.Validate(NotesTextBox)
+        DatabaseUpdater.ValidateField(NotesTextBox)
     End Sub
 
     Private Sub OnEighthFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles RegionTextBox.Validating
-        DatabaseUpdater.Validate(RegionTextBox)
+        DatabaseUpdater.ValidateField(RegionTextBox)
     End Sub
     Private Sub OnNinthFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles CityTextBox.Validating
-        DatabaseUpdater.Validate(CityTextBox)
+        DatabaseUpdater.ValidateField(CityTextBox)
     End Sub
     Private Sub OnTenthFieldValidating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles DistrictTextBox.Validating
-        DatabaseUpdater.Validate(DistrictTextBox)
+        DatabaseUpdater.ValidateField(DistrictTextBox)
     End Sub
 
 #End Region

@@ -252,13 +252,13 @@ Partial Public Class frmUnterweisung
         End If
     End Sub
     Private Sub ValidatePlaceField(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles CommentTextBox.Validating
-        DatabaseUpdater.vai(CommentTextBox)
+        DatabaseUpdater.ValidateField(CommentTextBox)
     End Sub
     Private Sub ValidateTitleField(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles SecondaryInputTextBox.Validating
-        DatabaseUpdater.vai(SecondaryInputTextBox)
+        DatabaseUpdater.ValidateField(SecondaryInputTextBox)
     End Sub
     Private Sub ValidateSubtitleField(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles InputTextBox.Validating
-        DatabaseUpdater.vai(InputTextBox)
+        DatabaseUpdater.ValidateField(InputTextBox)
     End Sub
     Private Sub SaveFormOnClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
 

@@ -45,7 +45,7 @@ Public Class frmVorank
                 Exit Sub
             Else
                 If DatabaseUpdater.DebugMode Then Call DatabaseUpdater.IncrementEntryCount(Me.Name)
-                If DatabaseUpdater.PositionForm(Me, "") = False Then Me.CenterToParent()
+                If ModGlobal.pfcCenterFrm(Me, "") = False Then Me.CenterToParent()
                 Me.Icon = My.Resources.dach
                 ' The thumbnail is half the scaled offsets. The sizes are converted to Integer, so
                 ' fractional halves are rounded.
