@@ -29,8 +29,8 @@ Public Class clsTagTermine
     Public AnzahlTAms As Integer
     Public DicTClassicH As New Dictionary(Of Integer, InhaltinTermin)
     Public AnzahlTClassicH As Integer
-    Public DicTClassic20 As New Dictionary(Of Integer, InhaltinTermin)
-    Public AnzahlTClassic20 As Integer
+    Public DicTClassic20H As New Dictionary(Of Integer, InhaltinTermin)
+    Public AnzahlTClassic20H As Integer
     Public DicTAlterH As New Dictionary(Of Integer, InhaltinTermin)
     Public AnzahlTAlterH As Integer
     Public DicTDokumente As New Dictionary(Of Integer, InhaltinTermin)
@@ -74,7 +74,7 @@ Public Class clsTagTermine
             TagesTermineholen(DicTSchulH, AnzahlTSchulH, .TagesSchulAnfang, .TagesSchulEnde, .TagesSchulVoraus, TerminArt.Schulung)
             TagesTermineholen(DicTAms, AnzahlTAms, .TagesAmsAnfang, .TagesAmsEnde, .TagesAmsVoraus, TerminArt.Ams)
             If .showSiGeCl Then TagesTermineholen(DicTClassicH, AnzahlTClassicH, .TagesSClasAnfang, .TagesSClasEnde, .TagesSClasVoraus, TerminArt.SigeClassic)
-            TagesTermineholen(DicTClassic20, AnzahlTClassic20, .TagesSClas20Anfang, .TagesSClas20Ende, .TagesSClas20Voraus, TerminArt.SigeClassic20)
+            TagesTermineholen(DicTClassic20H, AnzahlTClassic20H, .TagesSClas20Anfang, .TagesSClas20Ende, .TagesSClas20Voraus, TerminArt.SigeClassic20)
             If .showSiGeAl Then TagesTermineholen(DicTAlterH, AnzahlTAlterH, .TagesSAlterAnfang, .TagesSAlterEnde, .TagesSAlterVoraus, TerminArt.SigeAlter)
             TagesTermineholen(DicTDokumente, AnzahlTDokumente, False, .TagesDokEnde, .TagesDokVoraus, TerminArt.Dokumente)
             TagesTermineholen(DicTVorgaenge, AnzahlTVorgaenge, .TagesVorgaengeAnfang, False, .TagesVorgaengeVoraus, TerminArt.MobVorgang)
@@ -86,7 +86,7 @@ Public Class clsTagTermine
         Get
             Return AnzahlTAMPruefH + AnzahlTPSAH + AnzahlTUnterweisungH + AnzahlTUWNWH + AnzahlTQualifH + AnzahlTVorsorgeH +
                    AnzahlTEignuH + AnzahlTBaustellenH + AnzahlTObjekteH + AnzahlTSchulH + AnzahlTAms + AnzahlTClassicH +
-                   AnzahlTClassic20 + AnzahlTAlterH + AnzahlTDokumente + AnzahlTVorgaenge
+                   AnzahlTClassic20H + AnzahlTAlterH + AnzahlTDokumente + AnzahlTVorgaenge
         End Get
     End Property
 
@@ -135,7 +135,7 @@ Public Class clsTagTermine
             Case TerminArt.Schulung : Return DicTSchulH
             Case TerminArt.Ams : Return DicTAms
             Case TerminArt.SigeClassic : Return DicTClassicH
-            Case TerminArt.SigeClassic20 : Return DicTClassic20
+            Case TerminArt.SigeClassic20 : Return DicTClassic20H
             Case TerminArt.SigeAlter : Return DicTAlterH
             Case TerminArt.Dokumente : Return DicTDokumente
             Case TerminArt.MobVorgang : Return DicTVorgaenge

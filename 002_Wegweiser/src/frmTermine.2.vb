@@ -158,13 +158,13 @@ Partial Public Class frmTermine
             ' These lines only set Checked, so a box disabled above for missing rights can still
             ' be checked from the saved settings. A False setting leaves the box in its designer
             ' state.
-            If SettingsStore.ExamReminder Then UrgentCheck.Checked = True
+            If SettingsStore.gTerminArbeitsmittel Then UrgentCheck.Checked = True
             If SettingsStore.PsaReminder Then PsaCheckBox.Checked = True
             If SettingsStore.UNachweisReminder Then UnverifiedProofCheckBox.Checked = True
             If SettingsStore.TrainingReminder Then DoneCheck.Checked = True
             If SettingsStore.InstructionReminder Then InstructionCheckBox.Checked = True
             If SettingsStore.SiteReminder Then PrivateCheck.Checked = True
-            If SettingsStore.ClassicReminder Then Classic20CheckBox.Checked = True
+            If SettingsStore.SigeClassicReminder Then Classic20CheckBox.Checked = True
             If SettingsStore.ObjectReminder Then ReminderCheck.Checked = True
             If SettingsStore.QualificationReminder Then RepeatCheck.Checked = True
             If SettingsStore.ArbmedReminder Then WorkMedicalCheckBox.Checked = True
@@ -172,7 +172,7 @@ Partial Public Class frmTermine
             If SettingsStore.SuitabilityReminder Then AptitudeCheckBox.Checked = True
             ' ArchivedCheck is enabled only when at least one of these four reminders is saved;
             ' otherwise it keeps its designer state.
-            If SettingsStore.ExamReminder Or SettingsStore.QualificationReminder Or SettingsStore.PsaReminder Or SettingsStore.UNachweisReminder Then
+            If SettingsStore.gTerminArbeitsmittel Or SettingsStore.QualificationReminder Or SettingsStore.PsaReminder Or SettingsStore.UNachweisReminder Then
                 ArchivedCheck.Enabled = True
             End If
             _isLoading = True
