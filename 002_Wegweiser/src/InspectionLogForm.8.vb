@@ -1,5 +1,5 @@
 Imports C1.Win.C1FlexGrid
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 Imports lorreVel
 
 Partial Public Class InspectionLogForm

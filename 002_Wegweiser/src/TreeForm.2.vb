@@ -4,9 +4,9 @@ Imports Basisklassen.clsCombit
 Imports Basisklassen.clsCopyVorl
 Imports C1.Win.C1List
 Imports C1.Win.C1SpellChecker
-Imports Gefaehrdungsbeurteilung.clsErstelleGbu
+Imports Gefährdungsbeurteilungen.clsErstelleGbu
 Imports lorreVel
-Imports Gefaehrdungsbeurteilung.clsErstelleGbu.Gbu
+Imports Gefährdungsbeurteilungen.clsErstelleGbu.Gbu
 
 Partial Public Class TreeForm
     Inherits Form

@@ -1,8 +1,8 @@
 Imports System.Data.OleDb
 Imports lorreVel
 Imports Basisklassen.clsDatenGlobalSgpSeldario
-Imports Gefaehrdungsbeurteilung.frmGefaehrdungsBeurtPrint
-Imports Gefaehrdungsbeurteilung.modStartveraenderung
+Imports Gefährdungsbeurteilungen.frmGefaehrdungsBeurtPrint
+Imports Gefährdungsbeurteilungen.modStartveraenderung
 Imports C1.Win.C1FlexGrid
 Imports System.Runtime
 

@@ -1,5 +1,5 @@
 Imports Basisklassen
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 Imports lorreVel
 Imports lorreVel.modShared
 Imports lorreVel.clsJvErr

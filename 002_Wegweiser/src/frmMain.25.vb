@@ -5,7 +5,7 @@ Imports System.IO
 Imports System.ComponentModel
 
 Imports lorreVel
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 
 
 Partial Public Class frmMain

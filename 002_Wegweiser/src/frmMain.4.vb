@@ -9,8 +9,8 @@ Imports lorreVel.ipcForms
 Imports lorreVel.modExtSharedData
 Imports lorreVel.clsUsrGrp
 
-Imports Gefaehrdungsbeurteilung.frmMain.SicherheitskennzeichenEnum
-Imports Gefaehrdungsbeurteilung.clsLog
+Imports Gefährdungsbeurteilungen.frmMain.SicherheitskennzeichenEnum
+Imports Gefährdungsbeurteilungen.clsLog
 Imports Basisklassen
 Imports Basisklassen.cls
 Imports System.Runtime.InteropServices

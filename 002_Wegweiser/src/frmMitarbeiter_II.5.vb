@@ -1,6 +1,6 @@
 Imports C1.Win.C1FlexGrid
-Imports Gefaehrdungsbeurteilung.clsDifString
-Imports Gefaehrdungsbeurteilung.clsWordSerienBrief
+Imports Gefährdungsbeurteilungen.clsDifString
+Imports Gefährdungsbeurteilungen.clsWordSerienBrief
 
 Partial Public Class frmMitarbeiter_II
     Inherits System.Windows.Forms.Form

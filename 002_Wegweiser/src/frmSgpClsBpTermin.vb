@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports System.Drawing
 Imports System.Data.SqlClient
 Imports lorreVel
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 Imports System.Runtime.InteropServices.Marshal
 Imports lorreVel.Formate
 Imports Wegweiser.clsDatenbank

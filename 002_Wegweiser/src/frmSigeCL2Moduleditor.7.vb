@@ -1,4 +1,4 @@
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 Imports lorreVel
 
 Partial Public Class frmSigeCL2Moduleditor

@@ -1,7 +1,7 @@
 Imports lorreVel.html
 Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class frmTermine

@@ -1,7 +1,7 @@
 Imports combit.ListLabel26
 Imports C1.Win.C1List
 Imports C1.Win.C1FlexGrid
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 Imports lorreVel
 
 Partial Public Class frmUeber

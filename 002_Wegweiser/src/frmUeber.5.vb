@@ -2,7 +2,7 @@ Imports Basisklassen
 Imports lorreVel
 Imports combit.ListLabel26
 Imports C1.Win.C1FlexGrid
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 Imports jvLicense
 Partial Public Class frmUeber
     Inherits System.Windows.Forms.Form

@@ -1,7 +1,7 @@
 Imports System.Data.OleDb
 Imports lorreVel
 Imports lorreVel.clsJvGlobe
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 Imports System.Data.SqlClient
 Imports jvLic11.CJvLicense
 Imports Wegweiser.Basisklassen

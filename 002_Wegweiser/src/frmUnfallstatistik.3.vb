@@ -1,5 +1,5 @@
 Imports lorreVel.ModGlobals
-Imports Gefaehrdungsbeurteilung.sf
+Imports Gefährdungsbeurteilungen.sf
 
 
 Partial Public Class frmUnfallstatistik

@@ -1,7 +1,7 @@
 Imports combit.ListLabel26
 Imports System.Data.SqlClient
 Imports lorreVel
-Imports Gefaehrdungsbeurteilung
+Imports Gefährdungsbeurteilungen
 
 Partial Public Class frmUnterweisung
     Inherits System.Windows.Forms.Form
