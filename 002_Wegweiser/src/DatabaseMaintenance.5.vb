@@ -80,7 +80,7 @@ Partial Module DatabaseMaintenance
             Next
             SyncRecordNames = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
     End Function
@@ -106,7 +106,7 @@ Partial Module DatabaseMaintenance
             EDVP = Wegweiser.clsVerschl.TextVerschluesseln(EDVP)
             DRFirma.Item(ResourceStrings.LookupString(292414)) = EDVP
             Dim drFirmaO As Object = DRFirma
-            DBFirma.DatensatzAktualisieren(drFirmaO, Nothing)
+            DBFirma.DatensatzAktualisieren(drFirmaO)
 
             If Not ExportDatabaseScript(ProgPfad) Then Return False
             If Not UpdateLinkedRows() Then Return False
@@ -119,12 +119,12 @@ Partial Module DatabaseMaintenance
                 If DRAO0rt.Item(ResourceStrings.LookupString(200393)) Is DBNull.Value Then
                     DRAO0rt.Item(ResourceStrings.LookupString(200393)) = DRAO0rt.Item(ResourceStrings.LookupString(43860))
                     Dim drDRAO0rt As Object = DRAO0rt
-                    DBAOrt.DatensatzAktualisieren(drDRAO0rt, Nothing)
+                    DBAOrt.DatensatzAktualisieren(drDRAO0rt)
                 Else
                     If Trim(DRAO0rt.Item(ResourceStrings.LookupString(200393)).ToString).Length = 0 Then
                         DRAO0rt.Item(ResourceStrings.LookupString(200393)) = DRAO0rt.Item(ResourceStrings.LookupString(43860))
                         Dim drDRAO0rt As Object = DRAO0rt
-                        DBAOrt.DatensatzAktualisieren(drDRAO0rt, Nothing)
+                        DBAOrt.DatensatzAktualisieren(drDRAO0rt)
                     End If
                 End If
             Next
@@ -140,7 +140,7 @@ Partial Module DatabaseMaintenance
             UpgradeDatabase = True
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -163,13 +163,13 @@ Partial Module DatabaseMaintenance
                         If Integer.Parse(DRMitarbeiter.Item(ResourceStrings.LookupString(79913)).ToString) = 1 Then
                             DRMitarbeiter.Item(ResourceStrings.LookupString(80090)) = DRMitarbeiter.Item(ResourceStrings.LookupString(80109))
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                         End If
 
                 End Select
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -177,14 +177,14 @@ Partial Module DatabaseMaintenance
         Try
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Public Function ReadSettingValue() As String
         ReadSettingValue = ""
         Try
-            Dim We As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim We As New lorreVel.DBDaten(AppGlobals.FDB)
             We.HoleDaten(ResourceStrings.LookupString(43247), True, False)
             ' Only the first row is read. The result is an empty string when there is no row or an
             ' error occurs.
@@ -195,7 +195,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577496), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577496), "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -266,7 +266,7 @@ Partial Module DatabaseMaintenance
                 Return True
             Catch ex As Exception
                 DatabaseUpdater.HelpFileMissing = True
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                 Return False
             Finally
                 ' Runs on every path, so the table is released even when the write fails.
@@ -302,7 +302,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -375,12 +375,12 @@ Partial Module DatabaseMaintenance
                             Dim lfn As String = DRAOrt.Item(ResourceStrings.LookupString(43860)).ToString & ResourceStrings.LookupString(570321)
                             DRAOrt.Item(ResourceStrings.LookupString(43860)) = lfn
                             Dim drDRAOrt As Object = DRAOrt
-                            DBAOrt.DatensatzAktualisieren(drDRAOrt, Nothing)
+                            DBAOrt.DatensatzAktualisieren(drDRAOrt)
                             Dim DBMitarbeiter As New Basisklassen.DatenbankDaten(ResourceStrings.LookupString(81541), Basisklassen.Globales.Datenbank, New Basisklassen.KeyWerte(New Basisklassen.DatenbankSpalte(ResourceStrings.LookupString(1777), DTSQL1.Rows(i).Item(ResourceStrings.LookupString(1777)), DbType.VarNumeric)), "")
                             Dim DRMitarbeiter As DataRow = DBMitarbeiter.DatenZeilen(0)
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1783)) = lfn
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                             listuid.Add(lfn)
                         Else
                             Dim SabtName As String = ""
@@ -393,7 +393,7 @@ Partial Module DatabaseMaintenance
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1783)) = SabtName
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1747)) = SETZEINHEITEN_ID
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                             listuid.Add(SabtName)
                         End If
                     Next
@@ -411,7 +411,7 @@ Partial Module DatabaseMaintenance
             If Not DatabaseGateway.pfcSqlCmd(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570136)) Then Throw New Exception(ResourceStrings.LookupString(570198))
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         Finally
             If SW IsNot Nothing Then SW.Close()
@@ -529,7 +529,7 @@ Partial Module DatabaseMaintenance
                 DatabaseGateway.pfcSqlCmd(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569394) & Fall)
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
     End Function
@@ -560,7 +560,7 @@ Partial Module DatabaseMaintenance
                 Next
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 End Module

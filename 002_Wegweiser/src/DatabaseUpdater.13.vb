@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports C1.Win.C1FlexGrid
 Imports C1.Win.C1List
 Imports System.Math
-Imports AppGlobals2
+Imports lorreVel
 
 
 Partial Module DatabaseUpdater
@@ -151,6 +151,52 @@ Partial Module DatabaseUpdater
         Loaded = 1
         Edited = 2
         Closed = 3
+        Abgelaufene = 4
+        Abgeschlossen = 5
+        Aktiv = 6
+        aktuell = 7
+        Alle = 8
+        Arbeitgeber = 9
+        Arbeitnehmervertretung = 10
+        archiv = 11
+        archiviert = 12
+        Ausgabe = 13
+        Ausgeschrieben = 14
+        Ausgetreten = 15
+        Aussortiert = 16
+        Bearbeiten = 17
+        Betriebsarzt = 18
+        [Edit] = 19
+        Editier = 20
+        Eingeteilt = 21
+        erinnert = 22
+        FormInBearbeitung = 23
+        freigegeben = 24
+        ge = 25
+        Geaendert = 26
+        gel = 27
+        geplant = 28
+        geschlossen = 29
+        Gesperrt = 30
+        hole = 31
+        Inaktiv = 32
+        Inaktiv_Historisiert = 33
+        Inaktiv_In_Arbeit = 34
+        InBearbeitung = 35
+        Keine = 36
+        kreiert = 37
+        Modu_Standard = 38
+        Neu = 39
+        nutzbar = 40
+        OEZugeordnet = 41
+        Offen = 42
+        Ohne = 43
+        Vorhandene = 44
+        zstDeaktiviert = 45
+        zstInArbeit = 46
+        zstOK = 47
+        Zugriff = 48
+        gelöscht = 49
     End Enum
 
     Public Enum HighlightKind
@@ -158,12 +204,77 @@ Partial Module DatabaseUpdater
         Option2 = 1
         Option3 = 2
         Option4 = 3
+        Auffangbegehung = 4
+        Bearbeitung = 5
+        Crossed = 6
+        [Edit] = 7
+        Gef = 8
+        Gefaehrdungsbeschreibung = 9
+        H = 10
+        iActiv = 11
+        iBegehung = 12
+        iMangel = 13
+        iPruefliste = 14
+        jvADB = 15
+        Kanal = 16
+        M1 = 17
+        M2 = 18
+        M3 = 19
+        M4 = 20
+        Messe = 21
+        Metho = 22
+        millnbau = 23
+        mlx = 24
+        mstandard = 25
+        mvz = 26
+        Neu = 27
+        Spalt = 28
+        Standard = 29
+        T = 30
+        Veranstalterauswahl = 31
+        Vorlage = 32
+        Vs = 33
+        VsETPL = 34
+        VsEx = 35
+        VsExI = 36
+        Wartung = 37
     End Enum
     Public Enum SelectionKind
         Mode1 = 0
         Mode2 = 1
         Mode3 = 2
         Mode4 = 3
+        Coarse = 4
+        Fine = 5
+        Halbjahr = 6
+        K = 7
+        kw = 8
+        M = 9
+        Medium = 10
+        Mikro = 11
+        Monat = 12
+        Monate = 13
+        Month = 14
+        Quartal = 15
+        Rabatte_oder_Steuern = 16
+        Standart = 17
+        Stufe1 = 18
+        Stufe2 = 19
+        Stufe3 = 20
+        Stunden = 21
+        T = 22
+        Tag = 23
+        Tage = 24
+        Terminal = 25
+        W = 26
+        Week = 27
+        Woche = 28
+        Wochen = 29
+        x1Monat = 30
+        x1Woche = 31
+        x2Wochen = 32
+        Year = 33
+        Zwei_Monate = 34
     End Enum
 
     Public Enum GridColumnKind
@@ -176,5 +287,29 @@ Partial Module DatabaseUpdater
         Column6 = 6
         Column7 = 7
         Column8 = 8
+        AMVUntersuchung = 9
+        Arbeitsmittel2 = 10
+        DossKeyLeer = 11
+        Eignung = 12
+        Eignungsuntersuchung = 13
+        idle = 14
+        MatKlau = 15
+        Mitarbeiter = 16
+        PSA = 17
+        Qualifikation = 18
+        Schulungen = 19
+        tabdok = 20
+        TabHeader = 21
+        tabnav = 22
+        tabnotiz = 23
+        TabQf = 24
+        tabtag = 25
+        TabTheke = 26
+        Tabvorsorge = 27
+        Unternehmen = 28
+        Unterweisung = 29
+        UnterwNachweis = 30
+        Vorsorge = 31
+        WeisOrange = 32
     End Enum
 End Module

@@ -7,7 +7,7 @@ Imports System.Data.SqlClient
 Imports System.Security
 Imports c1SpellChecker.C1SpellCheckerForm
 Imports combit.ListLabel26
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Module DatabaseUpdater
 
@@ -45,7 +45,7 @@ Partial Module DatabaseUpdater
 
                 ' dann alles, was nicht in der DB steht
                 For Each entry As KeyValuePair(Of String, TabEntry) In HiddenTabs
-                    RestoreTab(HiddenTabs(entry.Key).vbp, frmMain.zew)
+                    RestoreTab(HiddenTabs(entry.Key).Page, frmMain.zew)
                 Next
 
                 frmMain.dontHandle = False

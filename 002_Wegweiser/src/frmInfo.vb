@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmInfo
 
@@ -419,7 +419,7 @@ Public Class frmInfo
 
     Private Sub LogoPicture_Click(sender As Object, e As EventArgs) Handles LogoPicture.Click
 
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     ''' <summary>
@@ -431,7 +431,7 @@ Public Class frmInfo
 
         Dim bSqlMode As Boolean
 
-        Dim dlgAus As New SelectionForm
+        Dim dlgAus As New frmAuswahl
 
         Dim sSql As String = ""
         Dim bFehler As Boolean = True

@@ -82,7 +82,7 @@ Partial Public Class frmObjekt
             JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
             LblTitle.Visible = Not DatabaseUpdater.ShowNavigation
             '------------------------ Pos einstellen?
-            If DatabaseUpdater.RestoreFormPosition(Me, "") = False Then CenterToParent()
+            If ModGlobal.pfcCenterFrm(Me, "") = False Then CenterToParent()
             BtnDesign.Visible = DatabaseUpdater.SkipRegistryCheck
             PicCam.Visible = DatabaseUpdater.ShowHelpVideos
             Tooltips.SetToolTip(Me.PicCam, "neues Objekt anlegen")
@@ -299,7 +299,7 @@ Partial Public Class frmObjekt
             End If
             CtlButtons.HasChanged = False
             ' The site's node in the main form is renamed to match the saved name.
-            Global.AppContext.MainContext.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), TxtBaustelle.Text)
+            Global.My.Forms.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), TxtBaustelle.Text)
             bolOK = True
         Catch ex As Exception
             Call clsJvErr.jvErr(ex, True, "", "", False)
@@ -399,15 +399,15 @@ Partial Public Class frmObjekt
         End If
         If Not bolOK Then Exit Sub
         '----------------------------------------------- GEÄNDERTE TERMINE DER TAGESANZEIGE ANPASSEN
-        DatabaseUpdater.Calendar.TagesTermineholen(DatabaseUpdater.Calendar.DicTObjekteH _
-            , DatabaseUpdater.Calendar.AnzahlTObjekteH _
-            , SettingsHolder.AppSettings.TagesObjektAnfang _
-            , SettingsHolder.AppSettings.TagesObjektEnde _
-            , SettingsHolder.AppSettings.TagesObjektVoraus _
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTObjekteH _
+            , DatabaseUpdater.TagesTermine.AnzahlTObjekteH _
+            , My.Settings.TagesObjektAnfang _
+            , My.Settings.TagesObjektEnde _
+            , My.Settings.TagesObjektVoraus _
             , TerminArt.Objekt
             )
-        If SettingsHolder.AppSettings.Tagesanzeige = True Then
-            Call DatabaseUpdater.Calendar.gTgsTrmAnzeigeSetzen()
+        If My.Settings.Tagesanzeige = True Then
+            Call DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         End If
         DialogResult = DialogResult.OK
         Close()
@@ -473,9 +473,9 @@ Partial Public Class frmObjekt
     ''' </summary>
     Private Sub frmObjekt_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         'Position des Formulars speichern
-        SettingsHolder.AppSettings.frmObjekt = Me.Location
+        My.Settings.frmObjekt = Me.Location
         ' The position is saved even when the close is cancelled below.
-        SettingsHolder.AppSettings.Save()
+        My.Settings.Save()
         'Automatisch kann man keine ungeprüften Unterdaten (Kinder) hinterlassen
         Dim noch_unvollsdt As Boolean = Not CtlButtons.CloseNachricht()
 
@@ -503,7 +503,7 @@ Partial Public Class frmObjekt
 
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     ''' <summary>

@@ -300,8 +300,8 @@ Partial Public Class frmUeber
     ''' current tab's enum name, so CurrentTab must be reset only after that.
     ''' </summary>
     Private Sub SaveFormState(sender As Object, e As FormClosingEventArgs)
-        SettingsHolder.AppSettings.frmUeber = Location
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmUeber = Location
+        My.Settings.Save()
         ' Processes pending window messages after saving, before the close continues.
         Application.DoEvents()
         If CopyGroupCheckBox.Checked Then
@@ -339,7 +339,7 @@ Partial Public Class frmUeber
 
         Select Case PrintHelpers.CurrentTab
             Case AppGlobals.SelectedTabNames.Arbeitsmittel
-                If DatabaseUpdater.WorkEquipmentMode = ResourceStrings.LookupString(29313) Then
+                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(29313) Then
                     Dim terminAuswahl As New frmPruefTerminAuswahl
                     ' Both ids start at -1 and the identifier is empty, so the dialog works from
                     ' the grid passed in dgv.
@@ -358,7 +358,7 @@ Partial Public Class frmUeber
                     ShowReportColumnDialog()
                 End If
             Case AppGlobals.SelectedTabNames.PSA
-                If DatabaseUpdater.ProtectiveGearMode = ResourceStrings.LookupString(29313) Then
+                If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(29313) Then
                     Dim terminAuswahl As New frmPruefTerminAuswahl
                     terminAuswahl.ArbMittel2 = False
                     terminAuswahl.strIdent = ""
@@ -397,11 +397,11 @@ Partial Public Class frmUeber
                 auswahl.Dispose()
                 Select Case gewaehlt
                     Case 0
-                        AppContext.MainContext.frmUnfallstatistik.UnfallStatistik()
+                        My.Forms.frmUnfallstatistik.UnfallStatistik()
                     Case 1
-                        AppContext.MainContext.frmUnfallstatistik.UnfallGrafik()
+                        My.Forms.frmUnfallstatistik.UnfallGrafik()
                     Case 2
-                        AppContext.MainContext.frmUnfallstatistik.UnfallUebersicht()
+                        My.Forms.frmUnfallstatistik.UnfallUebersicht()
                 End Select
             Case AppGlobals.SelectedTabNames.Gefahrstoff
                 ImportGisFile()
@@ -492,7 +492,7 @@ Partial Public Class frmUeber
             Case AppGlobals.SelectedTabNames.Arbeitsmittel
                 ' Equipment in this mode exports a startup report; otherwise it opens the detail
                 ' view.
-                If DatabaseUpdater.WorkEquipmentMode = ResourceStrings.LookupString(29313) Then
+                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(29313) Then
                     ExportStartupReport()
                 Else
                     OpenTabDetail()
