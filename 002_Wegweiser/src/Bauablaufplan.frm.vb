@@ -499,7 +499,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub CloseButtonClicked(sender As Object, e As System.EventArgs) Handles sgPicClose.Click
+    Private Sub CloseButtonClicked(sender As Object, e As System.EventArgs) Handles InfoButton.Click
         ' The form must be an MDI child of frmSgpClsStart, otherwise CType throws.
         CType(MdiParent, frmSgpClsStart).sgClose()
     End Sub

@@ -267,7 +267,7 @@ Partial Public Class InspectionLogForm
 
 #Region "sortieren"
 
-    Private Sub MoveEntryDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveDownButton.Click
+    Private Sub MoveEntryDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeventhButton.Click
         Try
             Dim anz As String
             Dim ziff As Integer = DataGrid.Rows.Count - 1
@@ -306,7 +306,7 @@ Partial Public Class InspectionLogForm
         End Try
     End Sub
 
-    Private Sub MoveEntryUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveUpButton.Click
+    Private Sub MoveEntryUp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EighthButton.Click
         Try
 
             Dim anz As String

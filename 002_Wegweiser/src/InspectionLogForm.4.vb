@@ -7,7 +7,7 @@ Partial Public Class InspectionLogForm
     ''' <summary>
     ''' Fügt einen neuen Baustellenpunkt mit seinen Unterzeilen in das Raster ein
     ''' </summary>
-    Private Sub AddNodeRow(ByVal sender As Object, ByVal e As EventArgs) Handles AddButton.Click
+    Private Sub AddNodeRow(ByVal sender As Object, ByVal e As EventArgs) Handles FirstButton.Click
         Try
             Dim dbf As New DBDaten(AppGlobals.FDB)
             Dim rowadd As Row

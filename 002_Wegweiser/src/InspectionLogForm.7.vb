@@ -63,7 +63,7 @@ Partial Public Class InspectionLogForm
         End Try
     End Sub
 
-    Private Sub CloseWhenComplete(sender As Object, e As EventArgs) Handles CloseButton.Click
+    Private Sub CloseWhenComplete(sender As Object, e As EventArgs) Handles ThirdButton.Click
 
         ' Row 0 is checked as well; the first row reporting an open edit stops the close and
         ' returns focus to the grid.

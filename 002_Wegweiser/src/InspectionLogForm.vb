@@ -35,9 +35,9 @@ Partial Public Class InspectionLogForm
     ''' Handles-clause handler from the old control and attaches it to the new one. Replacing a
     ''' control at run time therefore keeps its event wiring.
     ''' </summary>
-    Friend WithEvents _bottomPanel As System.Windows.Forms.Panel
-    Friend WithEvents _topPanel As System.Windows.Forms.Panel
-    Friend WithEvents _reportButton As System.Windows.Forms.Button
+    '' parallel control set (clashes with the designer's name): Friend WithEvents _bottomPanel As System.Windows.Forms.Panel
+    '' parallel control set (clashes with the designer's name): Friend WithEvents _topPanel As System.Windows.Forms.Panel
+    '' parallel control set (clashes with the designer's name): Friend WithEvents _reportButton As System.Windows.Forms.Button
     Friend WithEvents _locationTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _nameTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _clientTextBox As System.Windows.Forms.TextBox
@@ -67,7 +67,7 @@ Partial Public Class InspectionLogForm
     Friend WithEvents _toolTip As System.Windows.Forms.ToolTip
     Friend WithEvents _moveDownButton As System.Windows.Forms.Button
     Friend WithEvents _moveUpButton As System.Windows.Forms.Button
-    Friend WithEvents _iconList As System.Windows.Forms.ImageList
+    '' parallel control set (clashes with the designer's name): Friend WithEvents _iconList As System.Windows.Forms.ImageList
     Friend WithEvents _freeTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _designButton As System.Windows.Forms.Button
     Friend WithEvents _picturesGroupBox As System.Windows.Forms.GroupBox
@@ -75,9 +75,9 @@ Partial Public Class InspectionLogForm
     Friend WithEvents _largeRadioButton As System.Windows.Forms.RadioButton
     Friend WithEvents _smallRadioButton As System.Windows.Forms.RadioButton
     Friend WithEvents _level1Button As System.Windows.Forms.Button
-    Friend WithEvents _level2Button As System.Windows.Forms.Button
-    Friend WithEvents _level3Button As System.Windows.Forms.Button
-    Friend WithEvents _levelGroup As System.Windows.Forms.GroupBox
+    '' parallel control set (clashes with the designer's name): Friend WithEvents _level2Button As System.Windows.Forms.Button
+    '' parallel control set (clashes with the designer's name): Friend WithEvents _level3Button As System.Windows.Forms.Button
+    '' parallel control set (clashes with the designer's name): Friend WithEvents _levelGroup As System.Windows.Forms.GroupBox
     Friend WithEvents _docButton As System.Windows.Forms.Button
 
 #Region "Var"

@@ -453,7 +453,7 @@ Partial Public Class TreeForm
 
     End Function
 
-    Private Sub ShowGewImportDialog(e As Object, g As System.EventArgs) Handles xml.Click
+    Private Sub ShowGewImportDialog(e As Object, g As System.EventArgs) Handles btnGewImp.Click
 
         Dim cSigeKop As New frmSigeKop
 
@@ -572,7 +572,7 @@ Partial Public Class TreeForm
         Public Ende As DateTime
     End Class
 
-    Private Class DateRow
+    Public Class DateRow
         Public StartPicker As DateTimePicker
         Public StartValue As DateTime
 

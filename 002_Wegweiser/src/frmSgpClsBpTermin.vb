@@ -36,8 +36,8 @@ Public Class frmSgpClsBpTermin
         _Loading = True
         Me.KeyPreview = True
         Me.Icon = My.Resources.vzk
-        AcceptButton = ButtonPanel.ctlOK
-        CancelButton = ButtonPanel.ctlCancel
+        AcceptButton = ButtonPanel.AcceptControl
+        CancelButton = ButtonPanel.CancelControl
 
         AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
         AddHandler ButtonPanel.AlteWerteSetzen, AddressOf CloseCancelled
@@ -91,7 +91,7 @@ Public Class frmSgpClsBpTermin
             Me.Close()
         End If
         If e.KeyCode = Keys.F1 Then
-            pdfNamedDest(Me.Name, "")
+            Hilfe.pdfNamedDest(Me.Name, "")
             e.Handled = True
         End If
     End Sub

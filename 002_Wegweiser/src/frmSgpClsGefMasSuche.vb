@@ -34,7 +34,7 @@ Public Class frmSgpClsGefMasSuche
         ' das ICON der form - Applikationsicon
         Me.Icon = My.Resources.vzk
 
-        If Not DatabaseUpdater.HilfeInit(Me, "") Then
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then
             Me.CenterToParent()
         End If
 

@@ -1,7 +1,7 @@
 Partial Public Class frmSgpClsSeldarioAblaufPlan
     Inherits System.Windows.Forms.Form
 
-    Private Sub CopySelectedBars(ByVal e As System.Object, ByVal g As System.EventArgs) Handles xjq.Click
+    Private Sub CopySelectedBars(ByVal e As System.Object, ByVal g As System.EventArgs) Handles SaveMenuItem.Click
         Try
             For Each ddt As clsBalken In _selectedBars
                 ' Bars are appended without clearing, so copying twice queues the same bars twice
@@ -13,7 +13,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         End Try
     End Sub
 
-    Private Sub EditBarPeriod(ByVal e As Object, ByVal g As EventArgs) Handles xjo.Click
+    Private Sub EditBarPeriod(ByVal e As Object, ByVal g As EventArgs) Handles PasteMenuItem.Click
         Try
             Dim Anfang As Date
             Dim Ende As Date
@@ -62,7 +62,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         End Try
     End Sub
 
-    Private Sub PasteBars(ByVal e As Object, ByVal g As EventArgs) Handles xjr.Click
+    Private Sub PasteBars(ByVal e As Object, ByVal g As EventArgs) Handles PrintMenuItem.Click
         Dim NeuerBalken As clsBalken
         Try
             If _pendingBars.Count = 0 Then Exit Sub
@@ -124,7 +124,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         End Try
     End Sub
 
-    Private Sub RemoveBar(ByVal e As Object, ByVal g As EventArgs) Handles xjt.Click
+    Private Sub RemoveBar(ByVal e As Object, ByVal g As EventArgs) Handles MenuSelectionPath.Click
         Try
             DeselectBar(_scheduleRows(_activeRowIndex).LiBalken(_selectedBarIndex))
         Catch xErr As Exception
@@ -318,7 +318,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         ScrollPanel.Update()
     End Sub
 
-    Private Sub OpenExcelSelection(ByVal e As Object, ByVal g As EventArgs) Handles xiz.Click
+    Private Sub OpenExcelSelection(ByVal e As Object, ByVal g As EventArgs) Handles HelpButton.Click
         Dim Anfang As Date
         Dim Ende As Date
         Try

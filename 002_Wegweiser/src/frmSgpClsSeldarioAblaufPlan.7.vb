@@ -259,5 +259,11 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         Low = 0
         Mid = 1
         High = 2
+        BalkenVerschieben
+        AnfangsdatumVeraendern
+        BalkenSkalieren
+        Zeitverschiebung = BalkenVerschieben
+        Anfangsverschiebung = AnfangsdatumVeraendern
+        Zeitverbreiterung = BalkenSkalieren
     End Enum
 End Class

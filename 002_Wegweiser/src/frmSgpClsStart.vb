@@ -607,13 +607,13 @@ Public Class frmSgpClsStart
     ''' </summary>
     Private Sub btntsmiVisualisierung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picF1.Click
         If Me.ActiveMdiChild Is fSgpClsPlanSeldarioZeiten Then
-            DatabaseUpdater.transmitprintverteiler(JvHelp)
+            lorreVel.Hilfe.pdfNamedDest(JvHelp)
         ElseIf Me.ActiveMdiChild Is fSgpClsBaum Then
-            DatabaseUpdater.transmitprintverteiler("Hauptreiter Baum")
+            lorreVel.Hilfe.pdfNamedDest("Hauptreiter Baum")
         ElseIf Me.ActiveMdiChild Is fSgpClsVisu Then
-            DatabaseUpdater.transmitprintverteiler("Hauptreiter Visu")
+            lorreVel.Hilfe.pdfNamedDest("Hauptreiter Visu")
         ElseIf Me.ActiveMdiChild Is fSgpBegpro2 Then
-            DatabaseUpdater.transmitprintverteiler("Begehungsprotokoll")
+            lorreVel.Hilfe.pdfNamedDest("Begehungsprotokoll")
         End If
     End Sub
 #Region "MDI-Resize abfangen"

@@ -30,7 +30,7 @@ Partial Class frmSgpClsVisu
         lorreVel.modShared.sbBckCol(Me, e, RowCount, ColumnCount, 0, 1.0)
     End Sub
 
-    Private Sub OnFormLoad(sender As Object, e As System.EventArgs)
+    Private Sub OnFormLoad(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Try
             ' Double buffering reduces flicker when the background is repainted.
             Me.DoubleBuffered = True

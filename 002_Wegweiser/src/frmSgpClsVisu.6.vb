@@ -35,7 +35,7 @@ Partial Public Class frmSgpClsVisu
         End Try
     End Sub
 
-    Private Sub OnAddClick(sender As Object, e As EventArgs) Handles AddProgressMenuItem.Click
+    Private Sub OnAddClick(sender As Object, e As EventArgs) Handles SaveMenuItem.Click
         CreateBar(True)
     End Sub
 
@@ -66,7 +66,7 @@ Partial Public Class frmSgpClsVisu
             Dim newRow As DataRow
             Dim newId As Integer
             If isProgress Then
-                Dim progressData As New DBDaten(AppGlobals.ConnectionInfo)
+                Dim progressData As New DBDaten(AppGlobals.FDB)
                 progressData.HoleDaten(ResourceStrings.LookupString(94449), True, False)
                 newRow = progressData.Tabelle.NewRow()
                 newRow.Item(ResourceStrings.LookupString(44659)) = PeriodEntries(DragStartY2).Nummer
@@ -79,7 +79,7 @@ Partial Public Class frmSgpClsVisu
                 ' first row of the loaded table.
                 newId = CInt(progressData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(44974)))
             Else
-                Dim periodData As New DBDaten(AppGlobals.ConnectionInfo)
+                Dim periodData As New DBDaten(AppGlobals.FDB)
                 periodData.HoleDaten(ResourceStrings.LookupString(134968), True, False)
                 newRow = periodData.Tabelle.NewRow()
                 newRow.Item(ResourceStrings.LookupString(37955)) = PeriodEntries(DragStartY2).Nummer
@@ -240,7 +240,7 @@ Partial Public Class frmSgpClsVisu
         Return changed
     End Function
 
-    Private Sub OnSelectedBarChanged(sender As Object, e As EventArgs) Handles ApplyBarColorMenuItem.Click
+    Private Sub OnSelectedBarChanged(sender As Object, e As EventArgs) Handles AboutMenuItem.Click
         ' _selectedIndex must be a valid index into _bars. The bar under the menu is selected
         ' first so it is always recoloured.
         Dim currentBar As Bar = _bars(_selectedIndex)
@@ -258,8 +258,8 @@ Partial Public Class frmSgpClsVisu
                 Exit Sub
             End If
             If ColorPicker.ShowDialog() = DialogResult.OK Then
-                Dim periodData As DBDaten = New DBDaten(AppGlobals.ConnectionInfo)
-                Dim progressData As DBDaten = New DBDaten(AppGlobals.ConnectionInfo)
+                Dim periodData As DBDaten = New DBDaten(AppGlobals.FDB)
+                Dim progressData As DBDaten = New DBDaten(AppGlobals.FDB)
                 Dim newColor As Color = ColorPicker.Color
 
                 For Each selectedBar As Bar In _selectedBars
@@ -289,7 +289,7 @@ Partial Public Class frmSgpClsVisu
     End Sub
 
 
-    Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles RefreshRowMenuItem.Click
+    Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles PrintMenuItem.Click
         Try
             ' DragStartY2 is the row index stored for the context menu and must be valid in
             ' PeriodEntries.
@@ -302,7 +302,7 @@ Partial Public Class frmSgpClsVisu
         End Try
     End Sub
 
-    Private Sub OnDeleteClick(sender As Object, e As EventArgs) Handles DeleteMenuItem.Click
+    Private Sub OnDeleteClick(sender As Object, e As EventArgs) Handles ExportMenuItem.Click
         ' Alle ausgewählten Balken löschen '
         Dim answer As MsgBoxResult
         Try
@@ -389,7 +389,7 @@ Partial Public Class frmSgpClsVisu
             ' EndRecordId above -1 points to a period record and StartRecordId above -1 to a
             ' progress record. A bar may have either one.
             If barToDelete.EndRecordId > -1 Then
-                Dim periodData As New DBDaten(AppGlobals.ConnectionInfo)
+                Dim periodData As New DBDaten(AppGlobals.FDB)
                 periodData.HoleDaten(ResourceStrings.LookupString(135144) + barToDelete.EndRecordId.ToString, True, False)
                 ' Die Daten aus der DB holen '
                 barStart = CDate(periodData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(40437)))
@@ -403,7 +403,7 @@ Partial Public Class frmSgpClsVisu
 
             ' Den Fortschrittsbalken löschen '
             If barToDelete.StartRecordId > -1 Then
-                Dim progressData As New DBDaten(AppGlobals.ConnectionInfo)
+                Dim progressData As New DBDaten(AppGlobals.FDB)
 
                 progressData.HoleDaten(ResourceStrings.LookupString(69964) + barToDelete.StartRecordId.ToString, True, False)
                 ' Die Daten aus der DB holen '

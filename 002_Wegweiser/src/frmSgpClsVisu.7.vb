@@ -92,12 +92,12 @@ Partial Public Class frmSgpClsVisu
             ' right edge stays put. Mitte changes only Width.
             Select Case DragEdge
                 Case ResizeEdge.Ende
-                    target._bar.Left = clsZeitleiste.MitFang(target._index, nX, ActiveRowIndex, startDays, 0)
+                    target._bar.Left = frmSgpClsSeldarioAblaufPlan.MitFang(target._index, nX, ActiveRowIndex, startDays, 0)
                 Case ResizeEdge.Anfang
-                    target._bar.Width = clsZeitleiste.MitFang(target._depth, 0 - nX, ActiveRowIndex, spanDays, 0)
-                    target._bar.Left = clsZeitleiste.MitFang(target._index, nX, ActiveRowIndex, startDays, 0)
+                    target._bar.Width = frmSgpClsSeldarioAblaufPlan.MitFang(target._depth, 0 - nX, ActiveRowIndex, spanDays, 0)
+                    target._bar.Left = frmSgpClsSeldarioAblaufPlan.MitFang(target._index, nX, ActiveRowIndex, startDays, 0)
                 Case ResizeEdge.Mitte
-                    target._bar.Width = clsZeitleiste.MitFang(target._depth, nX, ActiveRowIndex, spanDays, 0)
+                    target._bar.Width = frmSgpClsSeldarioAblaufPlan.MitFang(target._depth, nX, ActiveRowIndex, spanDays, 0)
             End Select
 
             ' The start moves by startDays and the end by startDays + spanDays. For example,
@@ -292,7 +292,7 @@ Partial Public Class frmSgpClsVisu
     ''' the scale is already active, because CheckedChanged also fires on the button being
     ''' unchecked.
     ''' </summary>
-    Private Sub OnScaleDayClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ScaleDayRadioButton.CheckedChanged
+    Private Sub OnScaleDayClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ModeRadioSecond.CheckedChanged
         Try
             If bGeladen Then
                 If _viewMode <> DatabaseUpdater.SelectionKind.Coarse Then
@@ -308,7 +308,7 @@ Partial Public Class frmSgpClsVisu
         End Try
     End Sub
 
-    Private Sub OnScaleWeekClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ScaleWeekRadioButton.CheckedChanged
+    Private Sub OnScaleWeekClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ModeRadioFirst.CheckedChanged
         Try
             If bGeladen Then
                 If _viewMode <> DatabaseUpdater.SelectionKind.Medium Then
@@ -323,7 +323,7 @@ Partial Public Class frmSgpClsVisu
         End Try
     End Sub
 
-    Private Sub OnScaleMonthClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ScaleMonthRadioButton.CheckedChanged
+    Private Sub OnScaleMonthClicked(ByVal sender As Object, ByVal e As EventArgs) Handles ModeRadioThird.CheckedChanged
         Try
             If bGeladen Then
                 If _viewMode <> DatabaseUpdater.SelectionKind.Fine Then

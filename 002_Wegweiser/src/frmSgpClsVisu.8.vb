@@ -197,7 +197,7 @@ Partial Public Class frmSgpClsVisu
         Me.Refresh()
     End Sub
 
-    Private Sub EditBarDates(sender As Object, e As EventArgs) Handles EditDatesMenuItem.Click
+    Private Sub EditBarDates(sender As Object, e As EventArgs) Handles CloseMenuItem.Click
         Dim lDatBeg As Date
         Dim lDatEnd As Date
         Try
@@ -245,7 +245,7 @@ Partial Public Class frmSgpClsVisu
         End Try
     End Sub
 
-    Private Sub CollectSelectedBars(sender As Object, e As EventArgs) Handles CopyBarsMenuItem.Click
+    Private Sub CollectSelectedBars(sender As Object, e As EventArgs) Handles ResetMenuItem.Click
         Try
             ' den zuletzt markierten mit aufnehmen
             Dim larb As Bar = _bars(_selectedIndex)
@@ -263,7 +263,7 @@ Partial Public Class frmSgpClsVisu
         End Try
     End Sub
 
-    Private Sub DuplicateSelectedBars(sender As Object, e As EventArgs) Handles PasteBarsMenuItem.Click
+    Private Sub DuplicateSelectedBars(sender As Object, e As EventArgs) Handles RefreshMenuItem.Click
         Dim lISuch As Integer
         Dim larb As Bar
         Dim lder As Bar
@@ -365,7 +365,7 @@ Partial Public Class frmSgpClsVisu
 
     End Sub
 
-    Private Sub OnRefreshClick2(sender As Object, e As EventArgs) Handles DeselectMenuItem.Click
+    Private Sub OnRefreshClick2(sender As Object, e As EventArgs) Handles HelpMenuItem.Click
         Try
             ClearSelection()
         Catch ex As Exception

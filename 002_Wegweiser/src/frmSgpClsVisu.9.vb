@@ -8,6 +8,12 @@ Partial Public Class frmSgpClsVisu
         Compact = 0
         Expanded
         Detailed
+        LeftEdge
+        RightEdge
+        Body
+        Anfang = LeftEdge
+        Ende = RightEdge
+        Mitte = Body
     End Enum
 
     Private Enum BarKind As Integer
@@ -15,6 +21,10 @@ Partial Public Class frmSgpClsVisu
         Dependent
         Milestone
         Summary
+        Bauleistung
+        Mangel
+        Maßnahme
+        Weiß
     End Enum
 
     ''' <summary>
@@ -334,7 +344,7 @@ Partial Public Class frmSgpClsVisu
         End If
     End Sub
 
-    Private Sub OnExcelSelectionClick(e As Object, g As EventArgs) Handles ExcelSelectionButton.Click
+    Private Sub OnExcelSelectionClick(e As Object, g As EventArgs) Handles HelpButton.Click
         Dim Start As Date
         Dim Ende As Date
         ' Titles of ten or more characters go to GesamtddauerinDatums for start and end.
@@ -453,7 +463,7 @@ Partial Public Class frmSgpClsVisu
         Scrollbalkenneu.Horizontalscrollen(g, KoordinationPanel, Nothing)
     End Sub
 
-    Private Sub OnNewDocumentClick(e As Object, g As EventArgs) Handles NewDocumentButton.Click
+    Private Sub OnNewDocumentClick(e As Object, g As EventArgs) Handles DocumentationButton2.Click
         Try
             'wenn der StammSGP nicht gefunden wurde
             If (CType(MdiParent, frmSgpClsStart).ObjID < 1) Then
@@ -484,7 +494,7 @@ Partial Public Class frmSgpClsVisu
         End Try
     End Sub
 
-    Private Sub OnFileDragEnter(e As Object, g As System.Windows.Forms.DragEventArgs) Handles NewDocumentButton.DragEnter
+    Private Sub OnFileDragEnter(e As Object, g As System.Windows.Forms.DragEventArgs) Handles DocumentationButton2.DragEnter
         ' Only ObjID = 0 counts as unsaved here, while the button click tests for less than 1.
         ' If the user declines, Effect is left unset and the drop is refused. DragEnter fires
         ' each time a drag enters the button, so the question can come again.
@@ -503,7 +513,7 @@ Partial Public Class frmSgpClsVisu
         End If
     End Sub
 
-    Private Sub OnFileDragDrop(e As Object, g As System.Windows.Forms.DragEventArgs) Handles NewDocumentButton.DragDrop
+    Private Sub OnFileDragDrop(e As Object, g As System.Windows.Forms.DragEventArgs) Handles DocumentationButton2.DragDrop
         ' Each non-empty path is opened with the same table key and ObjID as the dialog, and
         ' the button is refreshed after every file.
         Dim files() As String = g.Data.GetData(DataFormats.FileDrop)

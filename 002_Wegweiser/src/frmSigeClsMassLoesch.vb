@@ -17,7 +17,7 @@ Public Class frmSigeClsMassLoesch
             With Me
                 If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(.Name)
                 ' Otherwise the location bound to My.MySettings stays in effect.
-                If DatabaseUpdater.vaj(Me, "") = False Then .CenterToParent()
+                If ModGlobal.pfcCenterFrm(Me, "") = False Then .CenterToParent()
 
                 .Icon = My.Resources.Wegweiser
                 Panel1.BackgroundImage = My.Resources.Icon.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)

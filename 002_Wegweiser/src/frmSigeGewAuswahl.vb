@@ -19,7 +19,7 @@ Public Class frmSigeGewAuswahl
             TitleLabel.Font = gFntTtl3
             TitleLabel.ForeColor = AppGlobals.ButtonColor
 
-            If Not DatabaseUpdater.changeResolution(Me, "") Then CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToParent()
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True)

@@ -26,7 +26,7 @@ Public Class frmSigeKop
             DatabaseUpdater.IncrementEntryCount(strFrmName)
         End If
 
-        If Not DatabaseUpdater.ChkVerf(Me, "") Then Me.CenterToParent()
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
         Me.Icon = My.Resources.Wgw
         Me.LogoPanel.BackgroundImage = My.Resources.Wgw_Geo.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, IntPtr.Zero)
         CloseButton.Image = My.Resources.beenden24x24.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)

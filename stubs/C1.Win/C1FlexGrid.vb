@@ -174,7 +174,7 @@ Namespace C1.Win.C1FlexGrid
         Public Property TextAlign As TextAlignEnum = TextAlignEnum.GeneralCenter
         Public Property ImageAlign As ImageAlignEnum = ImageAlignEnum.LeftCenter
         Public Property Format As String = ""
-        Public Property Margins As New Padding(1)
+        Public Property Margins As New System.Drawing.Printing.Margins(1, 1, 1, 1)
         Public Property Editor As Control
         ''' <summary>Copies the look of another style.</summary>
         Public Sub MergeWith(other As CellStyle)
@@ -312,7 +312,6 @@ Namespace C1.Win.C1FlexGrid
                 Item(Grid.Cols.IndexOf(colName)) = value
             End Set
         End Property
-        Public Property UserData As Object
         Public Property Height As Integer = -1
         Public ReadOnly Property HeightDisplay As Integer
             Get
@@ -781,7 +780,7 @@ Namespace C1.Win.C1FlexGrid
             MergedRanges = New CellRangeCollection(Me)
             Tree = New GridTree
             TextEditor = New TextBox With {.Visible = False, .BorderStyle = BorderStyle.None}
-            ComboBoxEditor = New ComboBox With {.Visible = False}
+            ComboBoxEditor = New C1.Win.C1FlexGrid.ComboBoxEditor With {.Visible = False}
             Controls.Add(TextEditor)
             Controls.Add(ComboBoxEditor)
             AddHandler TextEditor.KeyDown, AddressOf Editor_KeyDown

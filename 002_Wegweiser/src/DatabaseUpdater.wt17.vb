@@ -1,0 +1,24 @@
+' Names of DatabaseUpdater that only the SiGePlan classic windows use.
+Partial Module DatabaseUpdater
+
+    ''' <summary>
+    ''' Whether the Excel choice (frmExcelAuswahl) shows its camera icon for the program's film.
+    ''' The films are not installed with the program, so it stays off unless set.
+    ''' </summary>
+    Public show4WegweiserFilm As Boolean = False
+
+    Partial Public Class ControlHighlighter
+
+        ''' <summary>
+        ''' Wires the focus colours of one grid, as InitializeControlHandlers does for the grids
+        ''' it finds: no row looks selected before the grid is entered.
+        ''' </summary>
+        Shared Sub InitGrid(ByVal grid As DataGridView)
+            grid.ClearSelection()
+            AddHandler grid.Enter, AddressOf HandleGridEnter
+            AddHandler grid.Leave, AddressOf HandleGridLeave
+        End Sub
+
+    End Class
+
+End Module
