@@ -142,19 +142,21 @@ Module AppGlobals
         Warning = 2
         [Error] = 3
         Critical = 4
-        Abzeichnungsliste = 5
-        Abzeichnungsplan = 6
-        Balkenplan = 7
-        Bauablaufplan = 8
-        Befugni = 9
+        ' The Excel choice's plan kinds are these five numbers (frmExcelAuswahl hands them to
+        ' clsBauzeitenExcel.SeldarioZeitenStart as 0 to 4); the windows name them as follows.
+        Abzeichnungsliste = Critical
+        Abzeichnungsplan = Info
+        Balkenplan = Debug
+        Bauablaufplan = Balkenplan
+        Befugni = Abzeichnungsliste
         Detailed = 10
-        GefaehrdungsbeurteilungVollstaendig = 11
-        Kreuzplan = 12
-        None = 13
-        Ohne = 14
-        Punkte = 15
-        SeldarioSiGePlan = 16
-        Sonderplan = 17
+        GefaehrdungsbeurteilungVollstaendig = Abzeichnungsplan
+        Kreuzplan = [Error]
+        None = Abzeichnungsliste
+        Ohne = Abzeichnungsplan
+        Punkte = Sonderplan
+        SeldarioSiGePlan = Abzeichnungsliste
+        Sonderplan = Warning
         Standard = 18
         Verknuepfungen = 19
     End Enum

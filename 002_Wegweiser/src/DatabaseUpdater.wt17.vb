@@ -1,12 +1,6 @@
 ' Names of DatabaseUpdater that only the SiGePlan classic windows use.
 Partial Module DatabaseUpdater
 
-    ''' <summary>
-    ''' Whether the Excel choice (frmExcelAuswahl) shows its camera icon for the program's film.
-    ''' The films are not installed with the program, so it stays off unless set.
-    ''' </summary>
-    Public show4WegweiserFilm As Boolean = False
-
     Partial Public Class ControlHighlighter
 
         ''' <summary>

@@ -1,10 +1,11 @@
 ''' <summary>
-''' A link of the construction schedule export: its id, period, row and caption.
+''' A link of the construction schedule export: its id, its bar's start and end as day offsets
+''' on the sheet, row and caption.
 ''' </summary>
 Partial Public Class ScheduleEntry
     Public LinkId As Integer
-    Public Beginn As Date
-    Public Ende As Date
+    Public Beginn As Integer
+    Public Ende As Integer
     Public RowIndex As Integer
     Public Caption As String = ""
 End Class

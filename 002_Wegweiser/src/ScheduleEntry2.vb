@@ -6,6 +6,6 @@ Partial Public Class ScheduleEntry2
     Public Ende As Date
     Public Indent As Integer
     Public Row2 As Integer
-    Public ItemType As Integer
+    Public ItemType As String = ""
     Public ParentId As Integer
 End Class

@@ -42,7 +42,7 @@ Partial Public Class clsBauzeitenExcel
             End If
             ' Debug mode widens the left margin to 4 columns. Every column index built from
             ' _marginRows shifts with it.
-            If _selectionForm.hzn = AppGlobals.LogLevel.Debug Then _marginRows = 4
+            If _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then _marginRows = 4
             _startRow = 10
             ' Despite its name, this value is used as a row number: it is the last row of the
             ' block list in the ranges below. Example: with 5 blocks it is 10 + 5 - 1 = 14.
@@ -133,9 +133,9 @@ Partial Public Class clsBauzeitenExcel
             ' checkbox adds one column. Info and None have only two text columns, so one column is
             ' taken off.
             _columnIndex2 = _marginRows + _columnOffset + 3 + _exportMode
-            If _selectionForm.yqa.Checked Then _columnIndex2 = _columnIndex2 + 1
+            If _selectionForm.PlusTextCheck.Checked Then _columnIndex2 = _columnIndex2 + 1
             ' This matches the two text columns written for Info and None below.
-            If _selectionForm.hzn = AppGlobals.LogLevel.Info Or _selectionForm.hzn = AppGlobals.LogLevel.None Then _columnIndex2 = _columnIndex2 - 1
+            If _selectionForm._reportMode = AppGlobals.LogLevel.Info Or _selectionForm._reportMode = AppGlobals.LogLevel.None Then _columnIndex2 = _columnIndex2 - 1
 
             With _worksheet
                 .Range(ResourceStrings.LookupString(43552) & ReadColumnHeader(_columnIndex2) & _columnIndex).Font.Name = ResourceStrings.LookupString(19988)
@@ -168,28 +168,28 @@ Partial Public Class clsBauzeitenExcel
                 ' _exportMode, get the width chosen above.
                 .Range(ResourceStrings.LookupString(43539) & ReadColumnHeader(_marginRows + _columnOffset + _exportMode) & ResourceStrings.LookupString(23764)).ColumnWidth = _pageScale
 
-                If _selectionForm.hzn = AppGlobals.LogLevel.Error Then
+                If _selectionForm._reportMode = AppGlobals.LogLevel.Error Then
                     .Range(ResourceStrings.LookupString(43551)).Columns.ColumnWidth = 12
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 20
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 2 + _exportMode) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 20
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 3 + _exportMode) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 25
                     ' With the checkbox set, every text column up to the last used column is reset
                     ' to 13.75. This overrides the individual widths just set.
-                    If _selectionForm.yqa.Checked Then .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(43548) & ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 13.75
-                ElseIf _selectionForm.hzn = AppGlobals.LogLevel.Debug Then
+                    If _selectionForm.PlusTextCheck.Checked Then .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(43548) & ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 13.75
+                ElseIf _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then
                     .Range(ResourceStrings.LookupString(43551)).Columns.ColumnWidth = 12
                     .Range(ResourceStrings.LookupString(43545)).Columns.ColumnWidth = 18
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 18
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 2 + _exportMode) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 18
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 3 + _exportMode) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 22
-                    If _selectionForm.yqa.Checked Then .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(43548) & ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 13.75
-                ElseIf _selectionForm.hzn = AppGlobals.LogLevel.None Then
+                    If _selectionForm.PlusTextCheck.Checked Then .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(43548) & ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 13.75
+                ElseIf _selectionForm._reportMode = AppGlobals.LogLevel.None Then
                     .Range(ReadColumnHeader(3 + _columnOffset + 1) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 20
                     .Range(ReadColumnHeader(3 + _columnOffset + 2) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 15
-                ElseIf _selectionForm.hzn = AppGlobals.LogLevel.Info Then
+                ElseIf _selectionForm._reportMode = AppGlobals.LogLevel.Info Then
                     .Range(ReadColumnHeader(3 + _columnOffset + 1) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 20
                     .Range(ReadColumnHeader(3 + _columnOffset + 2) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 15
-                ElseIf _selectionForm.hzn = AppGlobals.LogLevel.Warning Then
+                ElseIf _selectionForm._reportMode = AppGlobals.LogLevel.Warning Then
                     If bPunkteAnzeigen Then
                         .Range(ReadColumnHeader(3 + _columnOffset + 1) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 7.5
                         .Range(ReadColumnHeader(3 + _columnOffset + 2) & ResourceStrings.LookupString(23764)).Columns.ColumnWidth = 18
@@ -212,7 +212,7 @@ Partial Public Class clsBauzeitenExcel
                 With .Range(ResourceStrings.LookupString(43564))
                     .Font.Size = 18
                     .Font.Bold = True
-                    If _selectionForm.hzn = AppGlobals.LogLevel.Error Or _selectionForm.hzn = AppGlobals.LogLevel.Debug Then
+                    If _selectionForm._reportMode = AppGlobals.LogLevel.Error Or _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then
                         ' Rows(0) assumes the project lookup returned a row. If it returns none,
                         ' this throws, the Catch reports it and the function returns False,
                         ' leaving a partly formatted sheet.
@@ -263,13 +263,13 @@ Partial Public Class clsBauzeitenExcel
                     If _startDate = CDate(ResourceStrings.LookupString(43940)) Then
                         strZeitraum = ResourceStrings.LookupString(43945)
                     Else
-                        strZeitraum = FormatDateTime(_startDate, DateFormat.ShortDate) & ResourceStrings.LookupString(46737) & FormatDateTime(_endDate, DateFormat.ShortDate) & ResourceStrings.LookupString(43932)
+                        strZeitraum = Microsoft.VisualBasic.FormatDateTime(_startDate, DateFormat.ShortDate) & ResourceStrings.LookupString(46737) & Microsoft.VisualBasic.FormatDateTime(_endDate, DateFormat.ShortDate) & ResourceStrings.LookupString(43932)
                     End If
                 Else
                     If _startDate = CDate(ResourceStrings.LookupString(43940)) Then
                         strZeitraum = ResourceStrings.LookupString(43916)
                     Else
-                        strZeitraum = FormatDateTime(_startDate, DateFormat.ShortDate) & ResourceStrings.LookupString(46737) & FormatDateTime(_endDate, DateFormat.ShortDate) & ResourceStrings.LookupString(44030)
+                        strZeitraum = Microsoft.VisualBasic.FormatDateTime(_startDate, DateFormat.ShortDate) & ResourceStrings.LookupString(46737) & Microsoft.VisualBasic.FormatDateTime(_endDate, DateFormat.ShortDate) & ResourceStrings.LookupString(44030)
                     End If
                 End If
                 .Range(ResourceStrings.LookupString(44013)).Value = strZeitraum
@@ -279,7 +279,7 @@ Partial Public Class clsBauzeitenExcel
                 If _endDate = CDate(ResourceStrings.LookupString(43940)) Then
                     .Range(ResourceStrings.LookupString(43984)).Value = ResourceStrings.LookupString(43997)
                 Else
-                    .Range(ResourceStrings.LookupString(43984)).Value = FormatDateTime(Now, DateFormat.ShortDate) & ResourceStrings.LookupString(43997)
+                    .Range(ResourceStrings.LookupString(43984)).Value = Microsoft.VisualBasic.FormatDateTime(Now, DateFormat.ShortDate) & ResourceStrings.LookupString(43997)
                 End If
                 .Range(ResourceStrings.LookupString(43977)).Value = ResourceStrings.LookupString(43830)
                 .Range(ResourceStrings.LookupString(43837)).Value = ResourceStrings.LookupString(43834)
@@ -294,7 +294,7 @@ Partial Public Class clsBauzeitenExcel
                 intSpalteKopf = 4
                 ' In Debug mode the header blocks start two columns further right, keeping pace
                 ' with the wider margin.
-                If _selectionForm.hzn = AppGlobals.LogLevel.Debug Then intSpalteKopf = intSpalteKopf + 2
+                If _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then intSpalteKopf = intSpalteKopf + 2
 
                 'Bauherr
                 If dbProjekt.Tabelle.Rows(0)(ResourceStrings.LookupString(43803)) IsNot DBNull.Value Then
@@ -379,7 +379,7 @@ Partial Public Class clsBauzeitenExcel
                 .Range(ResourceStrings.LookupString(43055)).Font.Size = 10
                 .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(43049) & ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(21510)).Font.Size = 10
 
-                If _selectionForm.hzn = AppGlobals.LogLevel.Error Or _selectionForm.hzn = AppGlobals.LogLevel.Debug Then
+                If _selectionForm._reportMode = AppGlobals.LogLevel.Error Or _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then
                     .Range(ResourceStrings.LookupString(43030)).Value = ResourceStrings.LookupString(43027)
                     .Range(ResourceStrings.LookupString(43010)).Value = ResourceStrings.LookupString(43023)
                     .Range(ResourceStrings.LookupString(43010)).Font.Color = RGB(80, 80, 80)
@@ -406,7 +406,7 @@ Partial Public Class clsBauzeitenExcel
                 End With
 
                 'Spaltenüberschriften
-                If _selectionForm.hzn = AppGlobals.LogLevel.Error Or _selectionForm.hzn = AppGlobals.LogLevel.Debug Then
+                If _selectionForm._reportMode = AppGlobals.LogLevel.Error Or _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(59656)).Value = ResourceStrings.LookupString(43409)
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 1 + _exportMode) & ResourceStrings.LookupString(59699)).Value = ResourceStrings.LookupString(43396)
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 2 + _exportMode) & ResourceStrings.LookupString(59656)).Value = ResourceStrings.LookupString(43400)
@@ -422,11 +422,11 @@ Partial Public Class clsBauzeitenExcel
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 3 + _exportMode) & ResourceStrings.LookupString(21510)).Font.Size = 6
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 3 + _exportMode) & ResourceStrings.LookupString(21510)).Font.Bold = False
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 3 + _exportMode) & ResourceStrings.LookupString(21510)).Value = ResourceStrings.LookupString(43309)
-                    If _selectionForm.yqa.Checked Then
+                    If _selectionForm.PlusTextCheck.Checked Then
                         Dim intSpalteZusatz As Integer = 4
                         .Range(ReadColumnHeader(_marginRows + _columnOffset + intSpalteZusatz + _exportMode) & ResourceStrings.LookupString(59656)).Value = ResourceStrings.LookupString(2688)
                     End If
-                ElseIf _selectionForm.hzn = AppGlobals.LogLevel.None Or _selectionForm.hzn = AppGlobals.LogLevel.Info Then
+                ElseIf _selectionForm._reportMode = AppGlobals.LogLevel.None Or _selectionForm._reportMode = AppGlobals.LogLevel.Info Then
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 1) & ResourceStrings.LookupString(59656)).Value = ResourceStrings.LookupString(43380)
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 1) & ResourceStrings.LookupString(59699)).Value = ResourceStrings.LookupString(43387)
                     .Range(ReadColumnHeader(_marginRows + _columnOffset + 1) & ResourceStrings.LookupString(21510)).Value = ""
@@ -454,7 +454,7 @@ Partial Public Class clsBauzeitenExcel
                     End If
                 End If
 
-                If _selectionForm.hzn = AppGlobals.LogLevel.Debug Then
+                If _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then
                     _worksheet.Range(ResourceStrings.LookupString(44790)).Value = ResourceStrings.LookupString(58101)
                     _worksheet.Range(ResourceStrings.LookupString(44787)).Value = ResourceStrings.LookupString(44784)
                     _worksheet.Range(ResourceStrings.LookupString(44771)).Value = ResourceStrings.LookupString(9679)
@@ -465,7 +465,7 @@ Partial Public Class clsBauzeitenExcel
                 ' The extra header labels are needed both in Debug and in Error with _exportMode
                 ' 1. In the second case one label is forced horizontal and right-aligned at the
                 ' neighbouring label's font size.
-                If _selectionForm.hzn = AppGlobals.LogLevel.Error And _exportMode = 1 Then
+                If _selectionForm._reportMode = AppGlobals.LogLevel.Error And _exportMode = 1 Then
                     _worksheet.Range(ResourceStrings.LookupString(44790)).Value = ResourceStrings.LookupString(58101)
                     _worksheet.Range(ResourceStrings.LookupString(44787)).Value = ResourceStrings.LookupString(44784)
                     _worksheet.Range(ResourceStrings.LookupString(44771)).Value = ResourceStrings.LookupString(9679)
@@ -483,7 +483,7 @@ Partial Public Class clsBauzeitenExcel
                 .Range(ResourceStrings.LookupString(43552) & ReadColumnHeader(_columnIndex2) & intZeile.ToString()).BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic, RGB(0, 0, 0))
 
                 'Rahmen
-                If _selectionForm.hzn = AppGlobals.LogLevel.Error Or _selectionForm.hzn = AppGlobals.LogLevel.Debug Then
+                If _selectionForm._reportMode = AppGlobals.LogLevel.Error Or _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then
                     ' Light grey bottom borders mark each block row from the row after _startRow
                     ' down to the last block row.
                     With .Range(ResourceStrings.LookupString(44740) & (_startRow + 1) & ResourceStrings.LookupString(44738) & ReadColumnHeader(_columnIndex2) & _columnIndex).Borders(Excel.Constants.xlBottom)
@@ -491,16 +491,16 @@ Partial Public Class clsBauzeitenExcel
                         .Color = RGB(220, 220, 220)
                     End With
                     intZeile = _marginRows
-                    If _selectionForm.hzn = AppGlobals.LogLevel.Debug Then
+                    If _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then
                         With .Range(ResourceStrings.LookupString(44736) & (_startRow - 1) & ResourceStrings.LookupString(44738) & ReadColumnHeader(intZeile + _columnOffset - 1) & _columnIndex).Borders(Excel.Constants.xlRight)
                             .Weight = Excel.XlBorderWeight.xlThin
                             .Color = RGB(220, 220, 220)
                         End With
                     End If
                     .Range(ResourceStrings.LookupString(44740) & (_startRow - 3) & ResourceStrings.LookupString(44750) & _columnIndex).Borders(Excel.Constants.xlRight).Weight = Excel.XlBorderWeight.xlThin
-                    If _selectionForm.hzn = AppGlobals.LogLevel.Error And _exportMode = 1 Then .Range(ResourceStrings.LookupString(54188) & (_startRow - 3) & ResourceStrings.LookupString(44747) & _columnIndex).Borders(Excel.Constants.xlRight).Weight = Excel.XlBorderWeight.xlThin
+                    If _selectionForm._reportMode = AppGlobals.LogLevel.Error And _exportMode = 1 Then .Range(ResourceStrings.LookupString(54188) & (_startRow - 3) & ResourceStrings.LookupString(44747) & _columnIndex).Borders(Excel.Constants.xlRight).Weight = Excel.XlBorderWeight.xlThin
                     Dim intZusatz As Integer = 0
-                    If _selectionForm.yqa.Checked Then intZusatz = 1
+                    If _selectionForm.PlusTextCheck.Checked Then intZusatz = 1
                     With .Range(ResourceStrings.LookupString(47873) & (_startRow - 3) & ResourceStrings.LookupString(44738) & ReadColumnHeader(_columnIndex2) & _columnIndex)
                         .BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic, RGB(0, 0, 0))
                     End With
@@ -526,7 +526,7 @@ Partial Public Class clsBauzeitenExcel
                         .Weight = Excel.XlBorderWeight.xlThin
                         .Color = RGB(220, 220, 220)
                     End With
-                    If _selectionForm.hzn = AppGlobals.LogLevel.Debug Then
+                    If _selectionForm._reportMode = AppGlobals.LogLevel.Debug Then
                         With .Range(ResourceStrings.LookupString(44736) & (_startRow - 1) & ResourceStrings.LookupString(44738) & ReadColumnHeader(_marginRows + _columnOffset + _exportMode - 1) & _columnIndex).Borders(Excel.Constants.xlRight)
                             .Weight = Excel.XlBorderWeight.xlThin
                             .Color = RGB(220, 220, 220)
@@ -562,7 +562,7 @@ Partial Public Class clsBauzeitenExcel
                 End With
 
                 'Logo einfügen
-                If Not LogoInExcel(_worksheet, ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(43185) & ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(59648), False) Then WriteScheduleToExcel = False
+                If Not LogoInExcel2(_worksheet, ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(43185) & ReadColumnHeader(_columnIndex2) & ResourceStrings.LookupString(59648)) Then WriteScheduleToExcel = False
             End With
 
         Catch ex As Exception

@@ -615,7 +615,7 @@ Partial Public Class clsBauzeitenExcel
                                 barTop = CInt(ws.Cells(_startRow + _blockCount + detailIndex + 2, 1).Top + 6)
                                 With ws.Shapes.AddLine(CSng(leftPos + startOffset * dayWidth), barTop, CSng(leftPos + endOffset * dayWidth), barTop).Line
                                     .Weight = 8
-                                    .ForeColor.RGB = PaletteColor(colorCounter)
+                                    .ForeColor.RGB = GetTimelineColor(colorCounter)
                                 End With
                             End If
                             ' colorCounter cycles 0 to 11. It advances for every detail row,

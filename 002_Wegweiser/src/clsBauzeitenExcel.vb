@@ -129,9 +129,9 @@ Partial Public Class clsBauzeitenExcel
 
             If dlg.ShowDialog = DialogResult.OK Then
                 _outputPath = dlg.FileName
-                ' The chosen folder becomes the next default only while DatabaseUpdater.uqo is
+                ' The chosen folder becomes the next default only while DatabaseUpdater.FixedDocPath is
                 ' False.
-                If DatabaseUpdater.uqo = False Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(dlg.FileName)
+                If DatabaseUpdater.FixedDocPath = False Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(dlg.FileName)
                 dlg.OverwritePrompt = True
             Else
                 Exit Sub
