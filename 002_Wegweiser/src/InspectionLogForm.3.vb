@@ -176,7 +176,7 @@ Partial Public Class InspectionLogForm
 
     End Sub
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             NinthButton.Visible = DatabaseUpdater.SkipRegistryCheck
             ReportButton.Image = My.Resources.vtr.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)

@@ -412,14 +412,14 @@ Partial Public Class TreeForm
     End Sub
 
 
-    Private Sub OnHelpKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub OnHelpKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.F1 Then
             lorreVel.Hilfe.pdfNamedDest(Name, "")
         End If
     End Sub
 
 
-    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         TitleLabel.ForeColor = AppGlobals.ButtonColor
         TitleLabel.Font = lorreVel.modShared.gFntTtl2

@@ -645,6 +645,7 @@ Partial Class TreeForm
         Me.Controls.Add(Me.FooterLabel)
         Me.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Name = "TreeForm"
+        Me.KeyPreview = True
         Me.MinimumSize = New System.Drawing.Size(1116, 684)
         Me.Text = "SiGe"
         Me.DoubleBuffered = True

@@ -344,7 +344,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         End Try
     End Sub
 
-    Private Sub HandleKeyDown(ByVal e As Object, ByVal g As KeyEventArgs)
+    Private Sub HandleKeyDown(ByVal e As Object, ByVal g As KeyEventArgs) Handles MyBase.KeyDown
         Dim iTage As Integer
         Try
             If g.KeyCode = Keys.Delete Then

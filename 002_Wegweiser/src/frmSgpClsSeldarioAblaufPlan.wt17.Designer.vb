@@ -450,6 +450,7 @@ Partial Class frmSgpClsSeldarioAblaufPlan
         Me.Controls.Add(Me.ContentPanel)
         Me.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Name = "frmSgpClsSeldarioAblaufPlan"
+        Me.KeyPreview = True
         Me.MinimumSize = New System.Drawing.Size(1116, 689)
         Me.Text = "Bauablaufplan"
         Me.ResumeLayout(False)

@@ -554,7 +554,7 @@ Partial Public Class frmSgpClsVisu
         End Try
     End Sub
 
-    Private Overloads Sub OnKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Overloads Sub OnKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
         Try
             If e.KeyCode() = Keys.PageDown Then
                 Nachunten()
