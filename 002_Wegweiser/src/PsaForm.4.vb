@@ -51,29 +51,29 @@ Partial Public Class PsaForm
     Private Sub ValidateFirstField(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles SecondInputBox.Validating
 
-        DatabaseUpdater.ValidateInput(SecondInputBox)
+        DatabaseUpdater.ValidateField(SecondInputBox)
     End Sub
 
     Private Sub ValidateSecondField(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles FirstInputBox.Validating
 
-        DatabaseUpdater.ValidateInput(FirstInputBox)
+        DatabaseUpdater.ValidateField(FirstInputBox)
     End Sub
 
     Private Sub ValidateThirdField()
-        DatabaseUpdater.ValidateInput(FifthInputBox)
+        DatabaseUpdater.ValidateField(FifthInputBox)
     End Sub
 
     Private Sub ValidateFourthField(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles ThirdInputBox.Validating
 
-        DatabaseUpdater.ValidateInput(ThirdInputBox)
+        DatabaseUpdater.ValidateField(ThirdInputBox)
     End Sub
 
     Private Sub ValidateFifthField(sender As Object, e As System.ComponentModel.CancelEventArgs) _
         Handles FourthInputBox.Validating
 
-        DatabaseUpdater.ValidateInput(FourthInputBox)
+        DatabaseUpdater.ValidateField(FourthInputBox)
     End Sub
 
     Private Sub EditBpRecord(sender As Object, e As EventArgs) Handles EditBpButton.Click
@@ -365,9 +365,9 @@ Partial Public Class PsaForm
     Private Sub OnFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
 
         ' Position and height are stored even if the close is cancelled below.
-        SettingsHolder.AppSettings.frmPsa = Me.Location
-        SettingsHolder.AppSettings.frmPsaHgt = Me.Height
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmPsa = Me.Location
+        My.Settings.frmPsaHgt = Me.Height
+        My.Settings.Save()
 
         ' CloseNachricht returning False keeps the form open.
         If Not ZweiButtonPanel.CloseNachricht Then e.Cancel = True
@@ -413,10 +413,10 @@ Partial Public Class PsaForm
 
         ' Reloads the daily protective-equipment appointments so that changes made here show in
         ' the reminders.
-        DatabaseUpdater.DailySchedule.TagesTermineholen(DatabaseUpdater.DailySchedule.DicTPSAH, DatabaseUpdater.DailySchedule.AnzahlTPSAH, SettingsHolder.AppSettings.TagesPSAAnfang, False, SettingsHolder.AppSettings.TagesPSAVoraus, TerminArt.PersSicherArb)
+        DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTPSAH, DatabaseUpdater.TagesTermine.AnzahlTPSAH, My.Settings.TagesPSAAnfang, False, My.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
 
-        If SettingsHolder.AppSettings.Tagesanzeige = True Then
-            DatabaseUpdater.DailySchedule.gTgsTrmAnzeigeSetzen()
+        If My.Settings.Tagesanzeige = True Then
+            DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
         End If
 
         DialogResult = Windows.Forms.DialogResult.OK

@@ -4,8 +4,8 @@ Imports System.Runtime.InteropServices
 Imports System.IO
 Imports System.ComponentModel
 
-Imports AppGlobals2
-Imports Gefaehrdungsbeurteilung
+Imports lorreVel
+Imports Gefährdungsbeurteilungen
 
 
 Partial Public Class frmMain
@@ -212,11 +212,11 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnOpenHelpAClick(sender As Object, e As EventArgs) Handles MenuItemHelpA.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(353551))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(353551))
     End Sub
 
     Private Sub OnOpenHelpBClick(sender As Object, e As EventArgs) Handles MenuItemHelpB.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(353620))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(353620))
     End Sub
 
     Private Sub OnOpenProgramBClick(sender As Object, e As EventArgs) Handles MenuItemProgramB.Click
@@ -332,23 +332,23 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnShowInfoAClick(sender As Object, e As EventArgs) Handles MenuItemInfoA.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(359225))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(359225))
     End Sub
 
     Private Sub OnShowInfoBClick(sender As Object, e As EventArgs) Handles MenuItemInfoB.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(355144))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(355144))
     End Sub
 
     Private Sub OnShowInfoCClick(sender As Object, e As EventArgs) Handles MenuItemInfoC.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(354461))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(354461))
     End Sub
 
     Private Sub OnShowInfoDClick(sender As Object, e As EventArgs) Handles MenuItemInfoD.Click
-        DatabaseUpdater.ShowHelpTopic(ResourceStrings.LookupString(354518))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(354518))
     End Sub
 
     Private Sub OnShowSelectionDialog(sender As Object, e As EventArgs) Handles MenuItemRestoreDatabase.Click
-        Dim frm As New AppGlobals2.SelectionForm
+        Dim frm As New lorreVel.frmAuswahl
         frm.Text = ResourceStrings.LookupString(354360)
         frm.btn1.Visible = False
         frm.btn2.Visible = True

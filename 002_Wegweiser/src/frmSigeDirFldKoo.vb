@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Imports C1.Win.C1List
 
 Public Class frmSigeDirFldKoo
@@ -169,7 +169,7 @@ Public Class frmSigeDirFldKoo
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles PreviewPicture.Click
         Dim s As String = Me.Name
-        DatabaseUpdater.ShowHelp(s)
+        lorreVel.Hilfe.pdfNamedDest(s)
         s = ""
     End Sub
 

@@ -3,9 +3,9 @@ Imports C1.Win.C1List
 Imports System.Drawing.Color
 Imports Wegweiser.clsDTnetW
 Imports System.Globalization.CultureInfo
-Imports AppGlobals2
-Imports AppGlobals2.jvSprache
-Imports AppGlobals2.userMitDfltArbStg
+Imports lorreVel
+Imports lorreVel.jvSprache
+Imports lorreVel.userMitDfltArbStg
 Imports System.ComponentModel
 Imports System.Data.SqlClient
 Imports Wegweiser.frmQMMngm
@@ -252,13 +252,13 @@ Partial Public Class frmUnterweisung
         End If
     End Sub
     Private Sub ValidatePlaceField(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles CommentTextBox.Validating
-        DatabaseUpdater.vai(CommentTextBox)
+        DatabaseUpdater.ValidateField(CommentTextBox)
     End Sub
     Private Sub ValidateTitleField(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles SecondaryInputTextBox.Validating
-        DatabaseUpdater.vai(SecondaryInputTextBox)
+        DatabaseUpdater.ValidateField(SecondaryInputTextBox)
     End Sub
     Private Sub ValidateSubtitleField(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles InputTextBox.Validating
-        DatabaseUpdater.vai(InputTextBox)
+        DatabaseUpdater.ValidateField(InputTextBox)
     End Sub
     Private Sub SaveFormOnClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
 
