@@ -9,6 +9,7 @@ Friend NotInheritable Class Meldungen
     Private WithEvents _Uhr As New Timer With {.Interval = 30}
     Public ReadOnly Texte As New List(Of String)
     Public Bedienen As Action(Of Form)
+    Private ReadOnly _Gesehen As New Dictionary(Of Form, Integer)
 
     Public Sub New()
         _Uhr.Start()
@@ -16,7 +17,13 @@ Friend NotInheritable Class Meldungen
 
     Private Sub Uhr_Tick(sender As Object, e As EventArgs) Handles _Uhr.Tick
         For Each Fenster As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Fenster.Modal Then
+            ' Each window is handled once, on the third tick that finds it, so its dialog loop is
+            ' running (Mono disposes a dialog closed before that); a closed one may stay listed a while.
+            If Not Fenster.Modal Then Continue For
+            Dim n As Integer = 0
+            _Gesehen.TryGetValue(Fenster, n)
+            _Gesehen(Fenster) = n + 1
+            If n + 1 = 3 Then
                 ' Mono's MessageBox keeps its text in a field of its own.
                 Dim Feld = Fenster.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                 Texte.Add(Fenster.Text & ": " & If(Feld Is Nothing, "", CStr(Feld.GetValue(Fenster))))

@@ -1,0 +1,92 @@
+Imports lorreVel
+
+''' <summary>
+''' The jobs other parts rely on: encryption of stored passwords, error reporting, ini reading, the QR
+''' code of the mobile app, and reading the SQL values from the exe.config.
+''' </summary>
+Public Class JobTests
+
+    <Theory>
+    <InlineData("geheim")>
+    <InlineData("Grüße & Maß: 1 234,50 €")>
+    Public Sub EncryptedTextDecryptsToTheSame(klartext As String)
+        Dim verschluesselt As String = clsVerschl.TextVerschluesseln(klartext)
+        Assert.NotEqual(klartext, verschluesselt)
+        Assert.Equal(klartext, clsVerschl.TextEntschluesseln(verschluesselt))
+    End Sub
+
+    <Fact>
+    Public Sub EmptyTextStaysEmpty()
+        ' Callers decrypt database fields that may be empty.
+        Assert.Equal("", clsVerschl.TextVerschluesseln(""))
+        Assert.Equal("", clsVerschl.TextEntschluesseln(""))
+    End Sub
+
+    <Fact>
+    Public Sub UndecryptableTextIsLoggedSilently()
+        Using log As New Fehlerprotokoll, m As New Meldungen
+            ' Not Base64: the failure goes to the log only, and the fallback text comes back.
+            Assert.Equal(u.me(3), clsVerschl.TextEntschluesseln("kein Base64!"))
+            Assert.Contains("FormatException", log.Inhalt)
+            Assert.Empty(m.Texte)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' bProtokoll decides the log entry, bSilent the message box; PROTOKOLL_ONLY never shows a box.
+    ''' </summary>
+    <Theory>
+    <InlineData(True, False, True, True)>
+    <InlineData(True, True, True, False)>
+    <InlineData(False, False, False, True)>
+    Public Sub JvErrLogsAndShowsAsAsked(bProtokoll As Boolean, bSilent As Boolean, erwarteEintrag As Boolean, erwarteBox As Boolean)
+        Using log As New Fehlerprotokoll, m As New Meldungen
+            clsJvErr.jvErr(New InvalidOperationException("Testfehler"), bProtokoll, "SELECT 1", "", bSilent, "Aufrufer")
+            Assert.Equal(erwarteEintrag, log.Inhalt.Contains("Testfehler") AndAlso log.Inhalt.Contains("SELECT 1") AndAlso log.Inhalt.Contains("Aufrufer"))
+            Assert.Equal(erwarteBox, m.Texte.Any(Function(t) t.Contains("Testfehler")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProtokollOnlyShowsNoBox()
+        Using log As New Fehlerprotokoll, m As New Meldungen
+            clsJvErr.jvErr(New InvalidOperationException("Nur Protokoll"), True, "", "", False, clsJvErr.enmLogAction.PROTOKOLL_ONLY)
+            Assert.Contains("Nur Protokoll", log.Inhalt)
+            Assert.Empty(m.Texte)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MissingIniFileGivesEmptyValue()
+        ' A missing file is answered without the Windows ini API.
+        Assert.Equal("", modShared.clsIni.getIniVal("Einst", "Kundnumm", IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".ini")))
+    End Sub
+
+    <Fact>
+    Public Sub QrCodeReadsBackAsTheText()
+        Const text As String = "https://example.invalid/job?id=1238"
+        Using bmp As Bitmap = clsWeb.makeQrCode(text)
+            Dim leser As New ZXing.BarcodeReader()
+            Dim ergebnis = leser.Decode(bmp)
+            Assert.NotNull(ergebnis)
+            Assert.Equal(text, ergebnis.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExeConfigValuesComeInTheAskedOrder()
+        Dim datei As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".config")
+        IO.File.WriteAllText(datei,
+            "<configuration><applicationSettings><setting><App.Settings>" &
+            "<setting name=""SqlInstDataPath""><value>C:\Data\</value></setting>" &
+            "<setting name=""SqlInstServername""><value>SRV\SQL</value></setting>" &
+            "</App.Settings></setting></applicationSettings></configuration>")
+        Try
+            Dim werte = clsExeConfig.getExCfgVal(New List(Of String) From {"SqlInstServername", "SqlInstDataPath"}, datei)
+            Assert.Equal({"SRV\SQL", "C:\Data\"}, werte.ToArray)
+        Finally
+            IO.File.Delete(datei)
+        End Try
+    End Sub
+
+End Class
