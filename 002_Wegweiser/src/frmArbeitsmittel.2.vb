@@ -243,7 +243,7 @@ Partial Class frmArbeitsmittel
                     Dim row1 As DataRow = myTableAPsachkundige.NewRow
                     ' Cells are filled by position in the detail list, matching the bar suffixes
                     ' written above.
-                    For io = 0 To UWspalteReferenztabellenIdx.Count - 1
+                    For io As Integer = 0 To UWspalteReferenztabellenIdx.Count - 1
                         Select Case hshIdxHauptTitel(UWspalteReferenztabellenIdx(io)).Header
                             Case ResourceStrings.LookupString(152654)
                                 row1(ResourceStrings.LookupString(152948) & io) = If(lowerGrid.Rows(ijx).Cells(ResourceStrings.LookupString(15960)).Value.ToString Is "", "", CType(lowerGrid.Rows(ijx).Cells(ResourceStrings.LookupString(15960)).Value, Date).ToShortDateString)

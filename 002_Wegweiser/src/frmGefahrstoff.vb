@@ -38,6 +38,7 @@ Partial Public Class frmGefahrstoff
     Public Sub New(ByVal strOrgName As String)
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
+        InitializeJoinedControls()
         ' Fügen Sie den Initialisierungscode nach dem Aufruf von InitializeComponent() hinzu.
         _orgName = strOrgName
     End Sub
@@ -45,6 +46,7 @@ Partial Public Class frmGefahrstoff
     Public Sub New()
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
+        InitializeJoinedControls()
         ' Fügen Sie den Initialisierungscode nach dem Aufruf von InitializeComponent() hinzu.
         _orgName = ""
     End Sub

@@ -97,7 +97,6 @@ Partial Class frmGefahrstoff
     Friend WithEvents btnSDVerknuepfen As System.Windows.Forms.Button
     Friend WithEvents Label17 As System.Windows.Forms.Label
     Friend WithEvents chkSdbLiegtVor As System.Windows.Forms.CheckBox
-    Friend WithEvents _txtGISBAUInformation As System.Windows.Forms.TextBox
 
 
 End Class

@@ -55,12 +55,12 @@ Public Class frmPruefTerminAuswahl
             Me.DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
 
             Me.FromDate.Davor = True
-            Me.FromDate.jvFormat = jvdatum
+            Me.FromDate.jvFormat = DatabaseUpdater.GetShortDatePattern()
             Me.FromDate.Text = ""
             ' The two pickers are linked both ways, and only FromDate has Davor set.
             Me.FromDate.AnderesDatum = ToDate
             Me.ToDate.Davor = False
-            Me.ToDate.jvFormat = jvdatum
+            Me.ToDate.jvFormat = DatabaseUpdater.GetShortDatePattern()
             Me.ToDate.Text = ""
             Me.ToDate.AnderesDatum = FromDate
 

@@ -94,7 +94,7 @@ Public Class frmPruefgBp
             AddHandler Me.DatePicker.Tastendruck, AddressOf DatePicker_Tastendruck
             AddHandler Me.DatePicker.DatumSchliessen, AddressOf DatePicker_Schliessen
             Me.DatePicker.Davor = True
-            Me.DatePicker.jvFormat = FormatDatum
+            Me.DatePicker.jvFormat = GetShortDatePattern()
             Me.DatePicker.AnderesDatum = Nothing
 
 
@@ -203,7 +203,7 @@ Public Class frmPruefgBp
                     ' or 29 Feb. IsNumeric also lets decimals through, and CInt rounds them half
                     ' to even, so 2.5 gives 2.
                     Me.DatePicker.Datum.Value = datPruefDat.AddMonths(CInt(strIntervall))
-                    Me.DatePicker.Datum.CustomFormat = FormatDatum
+                    Me.DatePicker.Datum.CustomFormat = GetShortDatePattern()
                     Me.DatePicker.Datum.Format = DateTimePickerFormat.Short
                 End If
             End If
