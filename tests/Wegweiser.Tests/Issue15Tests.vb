@@ -1,0 +1,134 @@
+Imports Wegweiser
+
+''' <summary>
+''' The work equipment, PPE and hazardous substance windows, opened the way the program opens them:
+''' the editors as the main window and the overview create them, the inspection dialogs through
+''' the buttons of the equipment window. No company database is here, so loading ends at that host
+''' and the window shows its own message; the tests close every modal window that comes up and note
+''' its caption.
+''' </summary>
+Public Class Issue15Tests
+
+    ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
+    Private NotInheritable Class ModalCloser
+        Implements IDisposable
+        Private WithEvents _timer As New Timer With {.Interval = 30}
+        Public ReadOnly Seen As New List(Of String)
+        Public Sub New()
+            _timer.Start()
+        End Sub
+        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If frm.Modal Then
+                    Seen.Add(frm.GetType().Name & ": " & frm.Text)
+                    frm.Close()
+                End If
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop()
+            _timer.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Function FindControl(parent As Control, name As String) As Control
+        Return parent.Controls.Find(name, True).FirstOrDefault()
+    End Function
+
+    Private Shared Sub ShowAndSettle(frm As Form)
+        frm.Show()
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Arbeitsmittel_opens_from_the_main_window_with_the_org_units()
+        Using closer As New ModalCloser, frm As New frmArbeitsmittel("12;40")
+            frm.ObjID = Nothing
+            frm.ObjAction = 1
+            ShowAndSettle(frm)
+            Assert.True(frm.Visible)
+            Assert.NotNull(FindControl(frm, "btnPruefungNeu"))
+            Assert.NotNull(FindControl(frm, "lowerGrid"))
+            Assert.True(frm.MainGrid.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PsaForm_opens_from_the_main_window_with_the_org_units()
+        Using closer As New ModalCloser, frm As New PsaForm("12")
+            frm.ObjID = Nothing
+            frm.ObjAction = 1
+            ShowAndSettle(frm)
+            Assert.True(frm.Visible)
+            Assert.NotNull(FindControl(frm, "PsaGrid"))
+            Assert.NotNull(FindControl(frm, "PsaEditButton"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Gefahrstoff_opens_from_the_main_window_with_the_org_unit()
+        Using closer As New ModalCloser, frm As New frmGefahrstoff("12")
+            frm.ObjID = Nothing
+            ShowAndSettle(frm)
+            Assert.True(frm.Visible)
+            Assert.NotNull(FindControl(frm, "DocumentsButton"))
+            Assert.True(frm.NameTextBox.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Inspection_types_and_substance_quantity_open_from_the_overview()
+        Using closer As New ModalCloser
+            Using frm As New frmArbeitsmittelpruefung
+                frm.ObjID = Nothing
+                ShowAndSettle(frm)
+                Assert.True(frm.Visible)
+            End Using
+            Using frm As New frmPSApruefung
+                frm.ObjID = Nothing
+                ShowAndSettle(frm)
+                Assert.True(frm.Visible)
+            End Using
+            Using frm As New frmGefahrstoffMenge
+                frm.ObjID = Nothing
+                ShowAndSettle(frm)
+                Assert.True(frm.Visible)
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>An existing equipment record opens its inspection dialogs from its buttons.</summary>
+    <Theory>
+    <InlineData("btnPruefungNeu", "frmPruefgNu")>
+    <InlineData("bottomNewButton", "frmPruefgBp")>
+    <InlineData("btnPruefTermin", "frmPruefTerminAuswahl")>
+    Public Sub Arbeitsmittel_opens_its_inspection_dialogs(button As String, dialog As String)
+        Using closer As New ModalCloser, frm As New frmArbeitsmittel("")
+            frm.ObjID = "5"
+            frm.ObjAction = 2
+            ShowAndSettle(frm)
+            closer.Seen.Clear()
+            CType(FindControl(frm, button), Button).PerformClick()
+            Assert.Contains(closer.Seen, Function(s) s.StartsWith(dialog & ":"))
+        End Using
+    End Sub
+
+    ''' <summary>frmArbPruefZwng is frmPruefgBp under its older names: the appointment key and the
+    ''' equipment/PPE switch are the same values.</summary>
+    <Fact>
+    Public Sub ArbPruefZwng_maps_its_names_onto_the_inspection_dialog()
+        Using frm As New frmArbPruefZwng
+            Assert.False(frm.bPsa)
+            Assert.True(frm.bAmType)
+            frm.ID = 317
+            frm.bAmType = False
+            Assert.Equal("317", frm.TerminID)
+            Assert.True(frm.bPsa)
+            Assert.Equal(317, frm.ID)
+        End Using
+    End Sub
+
+End Class
