@@ -526,9 +526,9 @@ Partial Public Class PsaForm
         Try
             EmployeeComboBox.Text = ""
 
-            AcceptButton = ZweiButtonPanel.SaveButton
+            AcceptButton = ZweiButtonPanel.btnOK
 
-            CancelButton = ZweiButtonPanel.CloseButton
+            CancelButton = ZweiButtonPanel.btnClose
             Exit Sub
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))

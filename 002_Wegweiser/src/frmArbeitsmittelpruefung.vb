@@ -99,7 +99,7 @@ Public Class frmArbeitsmittelpruefung
                 IntervalBox.Location = New Point(IntervalBox.Location.X + CInt(10 * DatabaseUpdater.UiScale), IntervalBox.Location.Y)
             End If
 
-            Me.CancelButton = ButtonBar.CancelButton
+            Me.CancelButton = ButtonBar.btnCancel
 
             Me.NamesListView.View = View.Details
             ' With OwnerDraw the list draws nothing by itself, so lvNamen_DrawColumnHeader and
@@ -586,7 +586,7 @@ Public Class frmArbeitsmittelpruefung
         Dim strText As String = ""
         ' Skipping the message while the cancel button has focus lets the user cancel with an
         ' invalid interval still in the box.
-        If ButtonBar.CancelButton.Focused Then Exit Sub
+        If ButtonBar.btnCancel.Focused Then Exit Sub
         If Not DatabaseUpdater.checkInteger(IntervalBox.Text, strText) Then
             MsgBox(strText, MsgBoxStyle.Information, vbeMSGT)
             IntervalBox.Focus()
@@ -711,7 +711,7 @@ Public Class frmArbeitsmittelpruefung
         Try
             Dim bolAbbruch As Boolean = False
             If ButtonBar.HasChanged Then
-                If ButtonBar.SaveButton.Enabled Then
+                If ButtonBar.btnOK.Enabled Then
                     ' The question is only asked when saving is possible at all.
                     Dim Answer As MsgBoxResult = MsgBox(vbeMSGCo, MsgBoxStyle.YesNo, vbeMsgLoa)
                     If Answer = MsgBoxResult.Yes Then

@@ -473,7 +473,7 @@ Partial Public Class frmGefahrstoff
             BehalteAlteAuswahl = False
             ' Bevor es gewechslt wird muss es abprüfen ob der Inhalt gespeichert werden soll.
             If Me.ActionButtons.HasChanged Then
-                If Me.ActionButtons.SaveButton.Enabled Then
+                If Me.ActionButtons.btnOK.Enabled Then
                     If MsgBox("Möchten Sie die neuen Daten übernehmen ?", MsgBoxStyle.YesNo, "Daten übernehmen?") = MsgBoxResult.Yes Then
                         Call SaveRecord()
                         If _changesConfirmed = False Then

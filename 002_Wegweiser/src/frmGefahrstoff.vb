@@ -71,8 +71,8 @@ Partial Public Class frmGefahrstoff
             Me.LabelSeven.Font = modShared.gFntStdBld
             Me.LblSdb.Font = modShared.gFntStdBld
             Me.LblGbi.Font = modShared.gFntStdBld
-            Me.AcceptButton = ActionButtons.OkButton
-            Me.CancelButton = ActionButtons.CloseButton
+            Me.AcceptButton = ActionButtons.btnOK
+            Me.CancelButton = ActionButtons.btnClose
             ' VB treats a Nothing string as "" when comparing, so an empty ObjID is handled the
             ' same as Nothing, as a new record.
             If ObjID <> Nothing Then
@@ -142,8 +142,8 @@ Partial Public Class frmGefahrstoff
             HelpButton.Image.Tag = ResourceStrings.LookupString(30587)
 
             Me.offTop = 50
-            Me.AcceptButton = ActionButtons.OkButton
-            Me.CancelButton = ActionButtons.CloseButton
+            Me.AcceptButton = ActionButtons.btnOK
+            Me.CancelButton = ActionButtons.btnClose
             AddHandler ActionButtons.SchliessenClick, AddressOf Schliessen
             AddHandler ActionButtons.AlteWerteSetzen, AddressOf CloseForm
             AddHandler Me.JedDatumGisSeldario.Tastendruck, AddressOf MarkChangedOnEdit

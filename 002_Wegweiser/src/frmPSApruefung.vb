@@ -96,7 +96,7 @@ Public Class frmPSApruefung
                 IntervalTextBoxProperty.Location = New Point(IntervalTextBoxProperty.Location.X + CInt(10 * DatabaseUpdater.UiScale), IntervalTextBoxProperty.Location.Y)
             End If
             'Wenn man Esc drückt soll das Fenster geschlossen werden.
-            Me.CancelButton = ButtonsControlProperty.btnAbbruch
+            Me.CancelButton = ButtonsControlProperty.btnCancel
             'Spaltenanordnung
             NamesListViewProperty.View = View.Details
             ' With OwnerDraw on, rows and headers appear only through the DrawItem and
@@ -543,7 +543,7 @@ Public Class frmPSApruefung
         Dim Meldung As String = ""
         ' Validation is skipped when focus moved to the cancel button, so an invalid interval does
         ' not block cancelling.
-        If ButtonsControlProperty.btnAbbruch.Focused Then Exit Sub
+        If ButtonsControlProperty.btnCancel.Focused Then Exit Sub
         If Not DatabaseUpdater.CheckInput(IntervalTextBoxProperty.Text, Meldung) Then
             MsgBox(Meldung, vbInformation, "Information")
             IntervalTextBoxProperty.Focus()
@@ -735,7 +735,7 @@ Public Class frmPSApruefung
             Dim Fr As Boolean = False
             'Prüfen ob Änderung vorliegen
             If ButtonsControlProperty.HasChanged Then
-                If ButtonsControlProperty.btnSpeichern.Enabled = True Then
+                If ButtonsControlProperty.btnOK.Enabled = True Then
                     Dim CHR As MsgBoxResult = MsgBox("Wollen Sie die Änderungen vorher speichern?", MsgBoxStyle.YesNo, "Vor dem Wechsel")
                     If CHR = MsgBoxResult.Yes Then
                         Speichern()

@@ -88,8 +88,8 @@ Public Class frmPruefgBp
             ' The cancel event resets through Abbrechen, which closes with DialogResult.Cancel.
             AddHandler ButtonPanel.AlteWerteSetzen, New jvZweiButtons.AlteWerteSetzenEventHandler(AddressOf Abbrechen)
             'Buttons an Form
-            Me.AcceptButton = ButtonPanel.ButtonOk
-            Me.CancelButton = ButtonPanel.ButtonCancel
+            Me.AcceptButton = ButtonPanel.btnOK
+            Me.CancelButton = ButtonPanel.btnCancel
             'ctlDatum
             AddHandler Me.DatePicker.Tastendruck, AddressOf DatePicker_Tastendruck
             AddHandler Me.DatePicker.DatumSchliessen, AddressOf DatePicker_Schliessen
