@@ -88,7 +88,7 @@ Partial Public Class PsaForm
         Dim showTests As Boolean = False
         ' The same edition string selects GenerateReport in OnReportButtonClick. In that edition
         ' the test grid and its controls replace the case grids and buttons.
-        If DatabaseUpdater.EditionName = ResourceStrings.LookupString(23764) Then
+        If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
             showTests = True
         End If
         PruefGrid.Visible = showTests
@@ -252,9 +252,9 @@ Partial Public Class PsaForm
 
     Private Sub OnReportButtonClick(sender As Object, e As EventArgs)
         ' Only the two editions named here print; for any other edition this click does nothing.
-        If DatabaseUpdater.EditionName = ResourceStrings.LookupString(29313) Then
+        If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(29313) Then
             GenerateFullReport()
-        ElseIf DatabaseUpdater.EditionName = ResourceStrings.LookupString(23764) Then
+        ElseIf DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
             GenerateReport()
         End If
     End Sub

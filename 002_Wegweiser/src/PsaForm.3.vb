@@ -43,7 +43,7 @@ Partial Public Class PsaForm
 
                 Dim lDueInDays As DatabaseMaintenance.ReportSection
 
-                lDueInDays = DatabaseMaintenance.GetRecordStatus(ObjID, Anlagentyp, LastInspection, Zuordnung, AppGlobals.SelectedTabNames.PA, PsaData.Tabelle, TmpDbD.Tabelle, Date.MinValue, "")
+                lDueInDays = DatabaseMaintenance.GetRecordStatus(ObjID, Anlagentyp, LastInspection, Zuordnung, AppGlobals.SelectedTabNames.PSA, PsaData.Tabelle, TmpDbD.Tabelle, Date.MinValue, "")
 
                 ' The enum value goes into the Short column; FormatGridRows casts it back with
                 ' CInt.
@@ -209,7 +209,7 @@ Partial Public Class PsaForm
         ' Which set of buttons is used depends on the current database name. Buttons are enabled
         ' only when their grid has rows.
         Dim vsbl As Boolean = False
-        Dim bPsaDb As Boolean = (DatabaseUpdater.CurrentDatabaseName = ResourceStrings.LookupString(23764))
+        Dim bPsaDb As Boolean = (DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764))
         If bPsaDb Then
             If PsaGrid.RowCount > 0 Then vsbl = True
             PsaEditButton.Enabled = vsbl

@@ -223,7 +223,7 @@ Partial Public Class PsaForm
                 ' carry newId in this column, so ObjID is the same either way.
                 ObjID = newRow(ResourceStrings.LookupString(49557)).ToString
 
-                If DatabaseUpdater.ActiveModule = ResourceStrings.LookupString(23764) Then
+                If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
                     LoadPsaGrid()
                 Else
                     FormatCaseGrid()

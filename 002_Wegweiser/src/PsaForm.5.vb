@@ -127,7 +127,7 @@ Partial Public Class PsaForm
     End Sub
 
     Private Sub ApplyFormattingOnClosing(ByVal e As Object, ByVal g As System.ComponentModel.CancelEventArgs) Handles FifthInputBox.Validating
-        DatabaseUpdater.SetHeight(FifthInputBox)
+        DatabaseUpdater.ValidateField(FifthInputBox)
     End Sub
 
     Private Sub AddSpellCheckMenuItems(ByVal e As Object, ByVal g As C1.Win.C1SpellChecker.ContextMenuEventArgs)
@@ -278,7 +278,7 @@ Partial Public Class PsaForm
             varBericht.Add(ResourceStrings.LookupString(16319), datum)
             varBericht.Add(ResourceStrings.LookupString(15608), DatabaseMaintenance.ReadSettingValue())
 
-            Hauptnode = Global.My.Forms.frmMain.NavigationTree.Nodes(0)
+            Hauptnode = My.Forms.frmMain.NavigationTree.Nodes(0)
             Dim BerichtKopf As String = Hauptnode.Text
             Dim tbl As DataTable = Nothing
             ' CreateReportTable fills tbl through ByRef. The column names must match the ones

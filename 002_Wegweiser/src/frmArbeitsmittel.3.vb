@@ -548,8 +548,8 @@ idGesetzt:
             If Not ObjID = Nothing Then DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(158591), ResourceStrings.LookupString(61675), ObjID)
             ' The first close with the flag unset only sets it; later closes show the selection
             ' dialog.
-            If Not DatabaseUpdater.SelectionDialogFlag Then
-                DatabaseUpdater.SelectionDialogFlag = True
+            If Not DatabaseUpdater.ReturnToSelection Then
+                DatabaseUpdater.ReturnToSelection = True
             Else
                 DatabaseUpdater.ShowSelectionDialog(Me.Name)
             End If
@@ -565,7 +565,7 @@ idGesetzt:
     End Sub
 
     Private Sub ShowHelpTopic(sender As Object, e As EventArgs)
-        DatabaseUpdater.ShowFormInfo(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub ShowFilmClick(sender As Object, e As EventArgs)

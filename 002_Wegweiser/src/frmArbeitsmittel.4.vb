@@ -117,7 +117,7 @@ Partial Public Class frmArbeitsmittel
 
     Private Sub CleanupOnClosing(sender As Object, e As System.ComponentModel.CancelEventArgs)
         ' The notes box is detached while the form is closing.
-        DatabaseUpdater.DetachTextBox(notesTextBox)
+        DatabaseUpdater.ValidateField(notesTextBox)
     End Sub
 
     Private Sub SetActiveTextBoxOnEnter(sender As Object, e As EventArgs)
@@ -380,7 +380,7 @@ Partial Public Class frmArbeitsmittel
                 End If
                 ' The folder of the chosen file becomes the next start folder unless
                 ' KeepReportFolder is set.
-                If Not DatabaseUpdater.KeepReportFolder Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(filename)
+                If Not DatabaseUpdater.FixedDocPath Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(filename)
             End With
 
             If filename.Length > 0 Then

@@ -304,7 +304,7 @@ Public Class frmArbeitsmittelpruefung
                 End If
             End If
             Dim mmZustand As String = ""
-            If DatabaseUpdater.checkInteger(Me.IntervalBox.Text, mmZustand) = False Then
+            If DatabaseUpdater.CheckInput(Me.IntervalBox.Text, mmZustand) = False Then
                 MsgBox(mmZustand, MsgBoxStyle.Information, vbeMSGT)
                 IntervalBox.Focus()
                 bolTrue = False
@@ -587,7 +587,7 @@ Public Class frmArbeitsmittelpruefung
         ' Skipping the message while the cancel button has focus lets the user cancel with an
         ' invalid interval still in the box.
         If ButtonBar.btnCancel.Focused Then Exit Sub
-        If Not DatabaseUpdater.checkInteger(IntervalBox.Text, strText) Then
+        If Not DatabaseUpdater.CheckInput(IntervalBox.Text, strText) Then
             MsgBox(strText, MsgBoxStyle.Information, vbeMSGT)
             IntervalBox.Focus()
         End If

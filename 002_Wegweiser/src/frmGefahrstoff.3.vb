@@ -26,14 +26,14 @@ Partial Public Class frmGefahrstoff
     ''' </summary>
     Private Sub OnFirstLinkClick(e As Object, g As EventArgs) Handles FirstLinkButton.Click
         Try
-            Call DatabaseUpdater.OpenDocument(ResourceStrings.LookupString(241051))
+            Call lorreVel.Hilfe.OpenDocument(ResourceStrings.LookupString(241051))
         Catch
         End Try
     End Sub
 
     Private Sub OnSecondLinkClick(e As Object, g As EventArgs) Handles SecondLinkButton.Click
         Try
-            Call DatabaseUpdater.OpenDocument(ResourceStrings.LookupString(241144))
+            Call lorreVel.Hilfe.OpenDocument(ResourceStrings.LookupString(241144))
         Catch
         End Try
 

@@ -244,7 +244,7 @@ Partial Public Class frmGefahrstoff
                     End If
                 End If
                 ' The last browsed folder is remembered unless SharefilepathfromOK is set.
-                If DatabaseUpdater.SharefilepathfromOK = False Then
+                If DatabaseUpdater.FixedDocPath = False Then
                     DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(odDoc.FileName)
                 End If
             Else
@@ -284,7 +284,7 @@ Partial Public Class frmGefahrstoff
                         TxtGisbauInformation.Text = _codeValue
                     End If
                 End If
-                If DatabaseUpdater.SharefilepathfromOK = False Then
+                If DatabaseUpdater.FixedDocPath = False Then
                     DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(odDoc.FileName)
                 End If
                 ActionButtons.HasChanged = True
@@ -326,7 +326,7 @@ Partial Public Class frmGefahrstoff
                             TextBoxEight.Text = _numberValue
                         End If
                     End If
-                    If DatabaseUpdater.SharefilepathfromOK = False Then
+                    If DatabaseUpdater.FixedDocPath = False Then
                         DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(odDoc.FileName)
                     End If
                     ActionButtons.HasChanged = True

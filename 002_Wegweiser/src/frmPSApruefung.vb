@@ -780,7 +780,7 @@ Public Class frmPSApruefung
     End Sub
 
     Private Sub PrmQrtSt(sender As Object, e As EventArgs) Handles HelpPictureBox.Click
-        DatabaseUpdater.getPrmQrtSt(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub PSAdruecken(sender As Object, e As EventArgs) Handles Me.Shown

@@ -4,6 +4,9 @@
 ''' </summary>
 Public Class frmParGrand
 
+    ''' <summary>Height of the title band at the top, which the heirs set in Load (scaled with the UI factor).</summary>
+    Public offTop As Short
+
     ''' <summary>
     ''' The help picture opens the help at the window's own name; windows with another help
     ''' target override it.

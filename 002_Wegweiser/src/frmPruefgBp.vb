@@ -56,21 +56,21 @@ Public Class frmPruefgBp
             Spellcheck.UserDictionary.FileName = ResultFilePath
             ' These runtime names replace the dictionary file names set in the designer.
             Spellcheck.MainDictionary.FileName = Application.StartupPath & "\Spellmain.xml"
-            Spellcheck.UserDictionary.Enabled = AppSettings.Rechtschreib 'nach Einstellung
-            Spellcheck.MainDictionary.Enabled = AppSettings.Rechtschreib 'nach Einstellung
+            Spellcheck.UserDictionary.Enabled = My.Settings.Rechtschreib 'nach Einstellung
+            Spellcheck.MainDictionary.Enabled = My.Settings.Rechtschreib 'nach Einstellung
 
             If DebugMode Then
                 IncrementEntryCount(Me.Name) 'wg. Bildschirm-Sperre
             End If
             'zentrieren
-            If Not IsPositionRestored(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 CenterToParent()
             End If
 
             Icon = My.Resources.Icon_72iT1
 
             'Hilfe-Video
-            CamPictureBox.Visible = ShowHelpVideo
+            CamPictureBox.Visible = show4WegweiserFilm
             ToolTipHelp.SetToolTip(Me.CamPictureBox, "Achtung: Ton schaltet Ihren Lautsprecher ein!")
 
             If Not bPsa Then 'false=Arbeitsmittel, true=Psa
@@ -243,11 +243,11 @@ Public Class frmPruefgBp
         If bolSpeichern Then
             DialogResult = Windows.Forms.DialogResult.OK
             ' Both daily lists are reloaded whatever bPsa is, since either kind may have changed.
-            DailySchedule.TagesTermineholen(DailySchedule.DicTAMPruefH, DailySchedule.AnzahlTAMPruefH, AppSettings.TagesAbmAnfang, False, AppSettings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
-            DailySchedule.TagesTermineholen(DailySchedule.DicTPSAH, DailySchedule.AnzahlTPSAH, AppSettings.TagesPSAAnfang, False, AppSettings.TagesPSAVoraus, TerminArt.PersSicherArb)
+            TagesTermine.TagesTermineholen(TagesTermine.DicTAMPruefH, TagesTermine.AnzahlTAMPruefH, My.Settings.TagesAbmAnfang, False, My.Settings.TagesAbmVoraus, TerminArt.Arbeitsmittel)
+            TagesTermine.TagesTermineholen(TagesTermine.DicTPSAH, TagesTermine.AnzahlTPSAH, My.Settings.TagesPSAAnfang, False, My.Settings.TagesPSAVoraus, TerminArt.PersSicherArb)
             'Wenn Tagesanzeige dann noch Zusatzspeicher
-            If AppSettings.Tagesanzeige Then
-                DailySchedule.gTgsTrmAnzeigeSetzen()
+            If My.Settings.Tagesanzeige Then
+                TagesTermine.gTgsTrmAnzeigeSetzen()
             End If
             ' Close raises FormClosing, where ButtonPanel.CloseNachricht can still cancel it.
             Me.Close()
@@ -314,10 +314,10 @@ Public Class frmPruefgBp
 
     Private Sub ExaminerButton_Click(sender As Object, e As EventArgs) Handles ExaminerButton.Click
 
-        BeginFadeIn(Me, False)
+        FadeEffect.BeginFadeIn(Me, False)
         Button_Add()
         'reaktivieren
-        BeginFadeOut(Me)
+        FadeEffect.BeginFadeOut(Me)
 
     End Sub
     Public Sub Button_Add()
@@ -393,8 +393,8 @@ Public Class frmPruefgBp
 
         ' The position is stored before CloseNachricht, so it is saved even when closing is
         ' cancelled.
-        AppSettings.frmPruefgBp = Me.Location
-        AppSettings.Save()
+        My.Settings.frmPruefgBp = Me.Location
+        My.Settings.Save()
 
         If Not Me.ButtonPanel.CloseNachricht() Then
             e.Cancel = True 'nicht schliessen
@@ -405,9 +405,9 @@ Public Class frmPruefgBp
             If bPsa Then 'true=Psa
                 ' The "1" suffix selects the PSA variant. Help, film and form info use the same
                 ' rule.
-                ShowSelectionDialog(Me.Name & "1")
+                DatabaseUpdater.ShowSelectionDialog(Me.Name & "1")
             Else
-                ShowSelectionDialog(Me.Name)
+                DatabaseUpdater.ShowSelectionDialog(Me.Name)
             End If
         End If
         Windows.Forms.Application.DoEvents() 'Bildschirmsperre aufheben
@@ -458,9 +458,9 @@ Public Class frmPruefgBp
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
         If bPsa Then
-            ShowFormInfo(Me.Name & "1")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name & "1")
         Else
-            ShowFormInfo(Me.Name)
+            lorreVel.Hilfe.pdfNamedDest(Me.Name)
         End If
     End Sub
 

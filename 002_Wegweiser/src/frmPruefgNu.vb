@@ -269,7 +269,7 @@ Public Class frmPruefgNu
     End Sub
 
     Private Sub frmKenn_Paint(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HeaderPicture.Click
-        Call DatabaseUpdater.ShowPanel(Me.Name)
+        Call lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub Formular_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
