@@ -155,6 +155,11 @@ Partial Class frmArbeitsmittel
         ' The row takes room below the designed layout instead of covering it.
         Me.MaximumSize = New System.Drawing.Size(Me.MaximumSize.Width, Math.Max(Me.MaximumSize.Height, Me.Height + Me.JoinedPanel.Height))
         Me.ClientSize = New System.Drawing.Size(Me.ClientSize.Width, Me.ClientSize.Height + Me.JoinedPanel.Height)
+        ' The list of the equipment's inspection obligations opens the inspection dialog
+        ' (frmArbPruefZwng) on double-click or Enter; nothing wired these handlers.
+        AddHandler Me.lowerGrid.CellDoubleClick, AddressOf HandleCellDoubleClick
+        AddHandler Me.lowerGrid.KeyDown, AddressOf HandleKeyDown
+        AddHandler Me.lowerGrid.ColumnHeaderMouseClick, AddressOf HandleHeaderMouseDown
     End Sub
 
     Private Sub frmArbeitsmittel_Load(sender As Object, e As EventArgs) Handles MyBase.Load
