@@ -35,7 +35,7 @@ Partial Public Class frmWwDebug
         sbBckCol(Me, e, CInt(_counterA), CInt(_counterB), 0, 0)
     End Sub
 
-    Private Sub ToggleEditMode(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles EditModeButton.Click
+    Private Sub ToggleEditMode(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FifteenthActionButton.Click
         ' The first click fades the form in; the next click fades it out again.
         If Not _flagSet Then
             _flagSet = True
@@ -145,7 +145,7 @@ Partial Public Class frmWwDebug
         ChoicePanel.HasChanged = True
     End Sub
 
-    Private Sub ShowInfoMessage(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles InfoButton.Click
+    Private Sub ShowInfoMessage(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FirstActionButton.Click
 
         MsgBox(DatabaseUpdater.ReadRegistryValue())
 
@@ -163,7 +163,7 @@ Partial Public Class frmWwDebug
         ChoicePanel.HasChanged = True
     End Sub
 
-    Private Sub RefreshMainMenu(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuRefreshButton.Click
+    Private Sub RefreshMainMenu(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SecondActionButton.Click
         Dim anz1 As Integer = 0
 
         Dim anz2 As Integer = 0
@@ -180,11 +180,11 @@ Partial Public Class frmWwDebug
 
     End Sub
 
-    Private Sub ExportData(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ExportButton.Click
+    Private Sub ExportData(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ThirdActionButton.Click
         DatabaseUpdater.UpdateDateStatuses()
     End Sub
 
-    Private Sub ConfirmSave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SaveButton.Click
+    Private Sub ConfirmSave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FourthActionButton.Click
         ' The message appears only outside debug mode, but the counters are synced in both cases.
         If Not DatabaseUpdater.DebugMode Then
             MsgBox(ResourceStrings.LookupString(501130), MsgBoxStyle.OkOnly, ResourceStrings.LookupString(501205))

@@ -12,7 +12,7 @@ Partial Public Class frmWwDebug
 #End Region  '"Lokale Variablen"
 
 
-    Private Sub LogExceptionQuietly(sender As Object, e As EventArgs) Handles adgd.Click
+    Private Sub LogExceptionQuietly(sender As Object, e As EventArgs) Handles SixthActionButton.Click
 
         Try
             'Methode 1 - Eigene Fehlermeldung; Log
@@ -25,7 +25,7 @@ Partial Public Class frmWwDebug
 
     End Sub
 
-    Private Sub LogExceptionWithMessage(sender As Object, e As EventArgs) Handles adgc.Click
+    Private Sub LogExceptionWithMessage(sender As Object, e As EventArgs) Handles FifthActionButton.Click
         Try
 
             Error 1
@@ -35,7 +35,7 @@ Partial Public Class frmWwDebug
         End Try
     End Sub
 
-    Private Sub RepeatActionCount(sender As Object, e As EventArgs) Handles adgj.Click
+    Private Sub RepeatActionCount(sender As Object, e As EventArgs) Handles NinthActionButton.Click
         Dim jahr% = CInt(InputBox(ResourceStrings.LookupString(501055), "", ResourceStrings.LookupString(501008)))
         Dim i As Integer
         ' The loop runs jahr + 1 times, and afterwards i is jahr + 1. An input of 3 logs four
@@ -58,7 +58,7 @@ Partial Public Class frmWwDebug
         MsgBox((i - 1) & ResourceStrings.LookupString(500993))
     End Sub
 
-    Private Sub EncryptTextInput(sender As Object, e As EventArgs) Handles adgh.Click
+    Private Sub EncryptTextInput(sender As Object, e As EventArgs) Handles SeventhActionButton.Click
         Dim Vor As String = ""
         Vor = InputBox(ResourceStrings.LookupString(501113), ResourceStrings.LookupString(501059), ResourceStrings.LookupString(502452)).ToString
         ' Cancel also returns an empty string, so nothing is encrypted in that case.
@@ -68,13 +68,13 @@ Partial Public Class frmWwDebug
         End If
     End Sub
 
-    Private Sub DecryptTextInput(sender As Object, e As EventArgs) Handles adgi.Click
+    Private Sub DecryptTextInput(sender As Object, e As EventArgs) Handles EighthActionButton.Click
         Dim Vor As String = ""
         Vor = InputBox(ResourceStrings.LookupString(502428), ResourceStrings.LookupString(502502), ResourceStrings.LookupString(502487)).ToString
         InputBox(ResourceStrings.LookupString(502330), "", clsVerschl.TextEntschluesseln(Vor))
     End Sub
 
-    Private Sub ShowProgressDemo(sender As Object, e As EventArgs) Handles adgl.Click
+    Private Sub ShowProgressDemo(sender As Object, e As EventArgs) Handles TenthActionButton.Click
         Try
             Dim ls As New frmProgBar(ResourceStrings.LookupString(502296), ResourceStrings.LookupString(23764), ResourceStrings.LookupString(502378))
 
@@ -106,7 +106,7 @@ Partial Public Class frmWwDebug
     End Sub
 
 
-    Private Sub RunProgressTextThread(sender As Object, e As EventArgs) Handles adgz.Click
+    Private Sub RunProgressTextThread(sender As Object, e As EventArgs) Handles ThirteenthActionButton.Click
         Dim paramthread As New System.Threading.Thread(AddressOf ProgressBarWorker.RunProgress)
         Dim paramlist As New clsPbText
         With paramlist
@@ -126,7 +126,7 @@ Partial Public Class frmWwDebug
 
     End Sub
 
-    Private Sub EncryptTextV2Input(sender As Object, e As EventArgs) Handles adgx.Click
+    Private Sub EncryptTextV2Input(sender As Object, e As EventArgs) Handles EleventhActionButton.Click
 
         Dim Vor As String = ""
         Vor = InputBox(ResourceStrings.LookupString(501113), ResourceStrings.LookupString(501059), ResourceStrings.LookupString(502696)).ToString
@@ -139,7 +139,7 @@ Partial Public Class frmWwDebug
         End If
     End Sub
 
-    Private Sub DecryptAndCopyText(sender As Object, e As EventArgs) Handles adgy.Click
+    Private Sub DecryptAndCopyText(sender As Object, e As EventArgs) Handles TwelfthActionButton.Click
 
         Dim Ziel As String = ""
         Ziel = InputBox(ResourceStrings.LookupString(502428), ResourceStrings.LookupString(502502), ResourceStrings.LookupString(502487)).ToString
@@ -152,7 +152,7 @@ Partial Public Class frmWwDebug
         Clipboard.SetText(ausgabe)
     End Sub
 
-    Private Sub ShowDrives(sender As Object, e As EventArgs) Handles adhb.Click
+    Private Sub ShowDrives(sender As Object, e As EventArgs) Handles FourteenthActionButton.Click
         Dim DriveList As New List(Of String)
         ' The CDRom enum value is passed as an integer drive-type filter.
         Dim b As Integer = DriveType.CDRom
@@ -164,7 +164,7 @@ Partial Public Class frmWwDebug
         Next
     End Sub
 
-    Private Sub RunTimedThread(sender As Object, e As EventArgs) Handles adhd.Click
+    Private Sub RunTimedThread(sender As Object, e As EventArgs) Handles SixteenthActionButton.Click
         Dim paramthread As New System.Threading.Thread(AddressOf ProgressBarWorker.RunProgress)
         Dim paramlist As New clsPbText(ResourceStrings.LookupString(502376), ResourceStrings.LookupString(502761), ResourceStrings.LookupString(23764), ResourceStrings.LookupString(24384))
         paramthread.Start(paramlist)
@@ -185,7 +185,7 @@ Partial Public Class frmWwDebug
 
     End Sub
 
-    Private Sub ShowBaseBoardId(sender As Object, e As EventArgs) Handles adhe.Click
+    Private Sub ShowBaseBoardId(sender As Object, e As EventArgs) Handles SeventeenthActionButton.Click
         'Mainboard
         MsgBox(lorreVel.modShared.clsIds.getFrom_BaseBoard())
     End Sub
@@ -194,12 +194,12 @@ Partial Public Class frmWwDebug
         Dim Tabellen = AppGlobals.ImportConnection.Verbindung.Database.ToList
     End Sub
 
-    Private Sub ShowAmsNumberCheck(sender As Object, e As EventArgs) Handles adhh.Click
+    Private Sub ShowAmsNumberCheck(sender As Object, e As EventArgs) Handles EighteenthActionButton.Click
 
         MsgBox(clsAms.checkAmsNr(clsAms.getAmsNr(), True, False))
     End Sub
 
-    Private Sub UpgradeSettings(sender As Object, e As EventArgs) Handles adhk.Click
+    Private Sub UpgradeSettings(sender As Object, e As EventArgs) Handles DebugButton02.Click
         With My.Settings
             ' Upgrade copies the values saved by the previous application version, and Save then
             ' stores them for the current one.
@@ -209,13 +209,13 @@ Partial Public Class frmWwDebug
 
     End Sub
 
-    Private Sub ShowSettingsInfo(sender As Object, e As EventArgs) Handles adhj.Click
+    Private Sub ShowSettingsInfo(sender As Object, e As EventArgs) Handles DebugButton01.Click
         MsgBox(ResourceStrings.LookupString(502613) & My.Settings.LetzteDB0 & ResourceStrings.LookupString(502593))
         MsgBox(My.Settings.GetPreviousVersion(ResourceStrings.LookupString(32541)))
 
     End Sub
 
-    Private Sub ShowStatusMessage(sender As Object, e As EventArgs) Handles adhm.Click
+    Private Sub ShowStatusMessage(sender As Object, e As EventArgs) Handles DebugButton03.Click
         Dim tu As String = ResourceStrings.LookupString(501947)
 
         If DatabaseUpdater.CheckInternet() Then
@@ -228,13 +228,13 @@ Partial Public Class frmWwDebug
         MsgBox(tu)
     End Sub
 
-    Private Sub TriggerCmCheck(sender As Object, e As EventArgs) Handles adhn.Click
+    Private Sub TriggerCmCheck(sender As Object, e As EventArgs) Handles DebugButton04.Click
 
         DatabaseUpdater.CheckLicense()
 
     End Sub
 
-    Private Sub ExportDatabaseToFiles(sender As Object, e As EventArgs) Handles adhr.Click
+    Private Sub ExportDatabaseToFiles(sender As Object, e As EventArgs) Handles DebugButton06.Click
         Try
 
             Dim gefBer As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)

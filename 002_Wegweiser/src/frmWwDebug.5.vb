@@ -56,7 +56,7 @@ Partial Public Class frmWwDebug
 
     End Function
 
-    Private Sub ShowDictionaryLookup(sender As Object, e As EventArgs) Handles adiu.Click
+    Private Sub ShowDictionaryLookup(sender As Object, e As EventArgs) Handles ToolbarButton1.Click
 
         Dim step1 As Integer = 12
 
@@ -87,7 +87,7 @@ Partial Public Class frmWwDebug
 
     End Sub
 
-    Private Sub ShowQrCodeDialog(sender As Object, e As EventArgs) Handles adht.Click
+    Private Sub ShowQrCodeDialog(sender As Object, e As EventArgs) Handles DebugButton07.Click
 
         Dim hp As New frmQrCode
         hp.Panel1.BackgroundImage = clsWeb.makeQrCode("www.seldario-wegweiser.de")
@@ -95,7 +95,7 @@ Partial Public Class frmWwDebug
 
     End Sub
 
-    Private Sub ExportNestedListAsJson(sender As Object, e As EventArgs) Handles adhu.Click
+    Private Sub ExportNestedListAsJson(sender As Object, e As EventArgs) Handles DebugButton08.Click
 
         Dim objListCols As New List(Of List(Of String))
         Dim i As Integer = 0
@@ -120,7 +120,7 @@ Partial Public Class frmWwDebug
 
 
     End Sub
-    Private Sub ImportRegexMatches(sender As Object, e As EventArgs) Handles adhv.Click
+    Private Sub ImportRegexMatches(sender As Object, e As EventArgs) Handles DebugButton09.Click
 
         Dim MultivarString As String = ""
         Dim objSReader As New System.IO.StreamReader("d:\Wichtige Backup-Dateien\Lst\MV.txt")
@@ -182,7 +182,7 @@ Partial Public Class frmWwDebug
             MultivarString = sLine
         End If
     End Sub
-    Public Sub Button19_Click(sender As Object, e As EventArgs) Handles adhx.Click
+    Public Sub Button19_Click(sender As Object, e As EventArgs) Handles DebugButton10.Click
 
         fcOffAppErr()
 
@@ -212,7 +212,7 @@ Partial Public Class frmWwDebug
 
 
     End Sub
-    Private Sub CheckWritablePath(sender As Object, e As EventArgs) Handles adhp.Click
+    Private Sub CheckWritablePath(sender As Object, e As EventArgs) Handles DebugButton05.Click
 
         ' b is True when the path cannot be written. Cancel in the InputBox passes an empty
         ' string.
@@ -225,7 +225,7 @@ Partial Public Class frmWwDebug
         MsgBox(ResourceStrings.LookupString(514291))
 
     End Sub
-    Private Sub CheckAdminPath(sender As Object, e As EventArgs) Handles adhy.Click
+    Private Sub CheckAdminPath(sender As Object, e As EventArgs) Handles DebugButton11.Click
 
         ' b is True when chkPathAdmits, converted to Boolean, reports False.
         Dim b As Boolean = Not CBool(clsLicense.chkPathAdmits(InputBox(ResourceStrings.LookupString(503269), "Check Path", "C:\ProgramData\brasarex\comp\jv.dll"), 5))
@@ -237,21 +237,21 @@ Partial Public Class frmWwDebug
         MsgBox("this path admits jv.dll to be used")
 
     End Sub
-    Private Sub ApplyStandardFont(sender As Object, e As EventArgs) Handles adia.Click
+    Private Sub ApplyStandardFont(sender As Object, e As EventArgs) Handles DebugButton12.Click
         Me.Font = gFntStd
 
     End Sub
-    Private Sub ShowDefaultFontName(sender As Object, e As EventArgs) Handles adib.Click
+    Private Sub ShowDefaultFontName(sender As Object, e As EventArgs) Handles DebugButton13.Click
         MsgBox(Control.DefaultFont.Name)
 
     End Sub
-    Private Sub RunMaintenanceTask(sender As Object, e As EventArgs) Handles adic.Click
+    Private Sub RunMaintenanceTask(sender As Object, e As EventArgs) Handles DebugButton14.Click
         DatabaseUpdater.ResetNewsSettings()
     End Sub
-    Private Sub ShowMaintenanceVersion(sender As Object, e As EventArgs) Handles adid.Click
+    Private Sub ShowMaintenanceVersion(sender As Object, e As EventArgs) Handles DebugButton15.Click
         MsgBox(DatabaseUpdater.EnsureRegistryValue().ToString)
     End Sub
-    Private Sub OnSwitchDatabaseClick(sender As Object, e As EventArgs) Handles adih.Click
+    Private Sub OnSwitchDatabaseClick(sender As Object, e As EventArgs) Handles DebugButton16.Click
 
         SwitchDatabaseFile()
 

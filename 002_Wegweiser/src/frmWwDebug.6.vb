@@ -252,11 +252,11 @@ Partial Public Class frmWwDebug
         data.Dispose()
     End Sub
 
-    Private Sub OpenWebsite(sender As Object, e As EventArgs) Handles adij.Click
+    Private Sub OpenWebsite(sender As Object, e As EventArgs) Handles DebugButton17.Click
         System.Diagnostics.Process.Start("TASKMGR.exe")
     End Sub
 
-    Private Sub StartMinimizedProcess(sender As Object, e As EventArgs) Handles adil.Click
+    Private Sub StartMinimizedProcess(sender As Object, e As EventArgs) Handles DebugButton18.Click
         Dim shell = New Process()
         Dim startInfo As New ProcessStartInfo("CSCRIPT.EXE")
         With startInfo
@@ -293,7 +293,7 @@ Partial Public Class frmWwDebug
         End Try
     End Sub
 
-    Private Sub SendTestOutlookMail() Handles adim.Click
+    Private Sub SendTestOutlookMail() Handles DebugButton19.Click
         SendOutlookMail("getesteter Betreff", "getesteter Body", "empfaenger@mail.example", "C:\Temp\testanhang.txt")
     End Sub
 
@@ -329,7 +329,7 @@ Partial Public Class frmWwDebug
         End Try
     End Sub
 
-    Private Sub SaveChangedSetting(sender As Object, e As EventArgs) Handles adio.Click
+    Private Sub SaveChangedSetting(sender As Object, e As EventArgs) Handles DebugButton20.Click
         Dim lastcheck As String
         Dim newcheck As String
 
@@ -348,14 +348,14 @@ Partial Public Class frmWwDebug
         End If
     End Sub
 
-    Private Sub ExtractSection(sender As Object, e As EventArgs) Handles adip.Click
+    Private Sub ExtractSection(sender As Object, e As EventArgs) Handles DebugButton21.Click
         Dim source As String = "windows.Add(""wwMain"", ""BG_SELDARIO_Wegweiser.vvMain"", ""wwMain"");"
         ' This takes everything from the first comma up to and including the last closing
         ' parenthesis. Here that is: , "BG_SELDARIO_Wegweiser.vvMain", "wwMain")
         Dim excerpt As String = source.Substring(source.IndexOf(","), source.LastIndexOf(")") - source.IndexOf(",") + 1)
     End Sub
 
-    Private Sub UploadImage(sender As Object, e As EventArgs) Handles adiq.Click
+    Private Sub UploadImage(sender As Object, e As EventArgs) Handles DebugButton22.Click
         Dim filter As String = "Bilddateien (*.jpg; *.bmp; *.png)|*.jpg;*.bmp;*.png"
         Dim db As New DBDaten(AppGlobals.SecondaryConnection)
         ' Every path leaves the loop, so one click stores at most one photo, and Cancel stores
@@ -397,7 +397,7 @@ Partial Public Class frmWwDebug
         End While
     End Sub
 
-    Private Sub ExportImageAndOpen(sender As Object, e As EventArgs) Handles adir.Click
+    Private Sub ExportImageAndOpen(sender As Object, e As EventArgs) Handles DebugButton23.Click
         Dim img As Image
         Dim image_byte() As Byte
         Dim strtext As String = ""
@@ -427,11 +427,11 @@ Partial Public Class frmWwDebug
         End Try
     End Sub
 
-    Private Sub HandleEmptyEventOne(sender As Object, e As EventArgs) Handles adis.Click
+    Private Sub HandleEmptyEventOne(sender As Object, e As EventArgs) Handles DebugButton24.Click
 
     End Sub
 
-    Private Sub HandleEmptyEventTwo(sender As Object, e As EventArgs) Handles adit.Click
+    Private Sub HandleEmptyEventTwo(sender As Object, e As EventArgs) Handles DebugButton25.Click
 
     End Sub
 End Class

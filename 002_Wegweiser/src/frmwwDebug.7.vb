@@ -59,7 +59,7 @@ Partial Public Class frmWwDebug
     End Function
 
 
-    Private Sub HandleUpdateDatSeldarioClick(sender As Object, e As EventArgs) Handles adiv.Click
+    Private Sub HandleUpdateDatSeldarioClick(sender As Object, e As EventArgs) Handles ToolbarButton2.Click
         updDatSeldarioToAssNr()
     End Sub
 
@@ -173,7 +173,7 @@ Partial Public Class frmWwDebug
         End Try
     End Sub
 
-    Private Sub HandleAppAgeClick(sender As Object, e As EventArgs) Handles adjl.Click
+    Private Sub HandleAppAgeClick(sender As Object, e As EventArgs) Handles ActionButton2.Click
         ShowAppAgeMessage()
     End Sub
 
@@ -274,7 +274,7 @@ Partial Public Class frmWwDebug
         a.Save(fileName)
     End Sub
 
-    Private Sub HandleChecklistClick(sender As Object, e As EventArgs) Handles adiw.Click
+    Private Sub HandleChecklistClick(sender As Object, e As EventArgs) Handles ToolbarButton3.Click
         pfcChecklistenDurchgehen()
     End Sub
 
@@ -486,13 +486,13 @@ Partial Public Class frmWwDebug
 
     End Function
 
-    Private Sub HandleGbGewAuswahlClick(sender As Object, e As EventArgs) Handles adix.Click
+    Private Sub HandleGbGewAuswahlClick(sender As Object, e As EventArgs) Handles ToolbarButton4.Click
         Dim frm As New frmGbGewAuswahl
         frm.ShowDialog()
     End Sub
 
 
-    Private Sub HandleLocationLookupClick(sender As Object, e As EventArgs) Handles adiy.Click
+    Private Sub HandleLocationLookupClick(sender As Object, e As EventArgs) Handles ToolbarButton5.Click
         MsgBox(DescribeLocation(InputBox(ResourceStrings.LookupString(498678), ResourceStrings.LookupString(498661), ResourceStrings.LookupString(498668))))
     End Sub
 
@@ -666,7 +666,7 @@ Partial Public Class frmWwDebug
 
     End Function
 
-    Private Sub HandleSplitInputClick(sender As Object, e As EventArgs) Handles adiz.Click
+    Private Sub HandleSplitInputClick(sender As Object, e As EventArgs) Handles ToolbarButton6.Click
         Dim liste As String = InputBox(ResourceStrings.LookupString(497878), ResourceStrings.LookupString(497867), "")
 
         If Not liste = "" Then
@@ -689,7 +689,7 @@ Partial Public Class frmWwDebug
 
     End Sub
 
-    Private Sub HandleRunSqlScriptsClick(sender As Object, e As EventArgs) Handles adja.Click
+    Private Sub HandleRunSqlScriptsClick(sender As Object, e As EventArgs) Handles ToolbarButton7.Click
         Dim erst As New List(Of String)
 
         Dim Dat As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
