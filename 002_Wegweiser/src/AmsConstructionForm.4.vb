@@ -11,7 +11,7 @@ Partial Public Class AmsConstructionForm
     ''' </summary>
     Private Sub LoadForm()
         Try
-            If DatabaseUpdater.Mandant = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 _databaseOne.HoleDaten(ResourceStrings.LookupString(121210), True, False)
             Else
                 _databaseOne.HoleDaten(ResourceStrings.LookupString(121173), True, False)

@@ -466,7 +466,7 @@ Partial Public Class AmsConstructionForm
     End Sub
 
     Private Sub VqmbLinkLabel_LinkClicked(e As Object, g As LinkLabelLinkClickedEventArgs) Handles VqmbLinkLabel.LinkClicked
-        DatabaseUpdater.ShowVqmb(ResourceStrings.LookupString(73284))
+        lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(73284))
     End Sub
 
     Private Sub AmsLinkLabel_LinkClicked(e As Object, g As LinkLabelLinkClickedEventArgs) Handles AmsLinkLabel.LinkClicked
@@ -519,7 +519,7 @@ Partial Public Class AmsConstructionForm
         If btnBtn.Name.Contains(ResourceStrings.LookupString(115821)) Then ' Dokumente uebertragen
             ' Version 2015 copies sample documents and needs an install path. Other versions use
             ' the upload templates and the project folder.
-            If DatabaseUpdater.ProgramVersion = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 If DatabaseUpdater.InstallPath = "" Then
                     ' Different messages are shown depending on whether the install path was
                     ' already resolved, and in both cases nothing is copied.
@@ -572,7 +572,7 @@ Partial Public Class AmsConstructionForm
         If paanel IsNot Nothing Then
             ' Version 2015 routes the step to HandleControlClick; other versions use the tag-based
             ' HandleStandardStep.
-            If DatabaseUpdater.ProgramVersion = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 HandleControlClick(paanel)
             Else
                 HandleStandardStep(paanel)

@@ -354,7 +354,7 @@ Partial Public Class AmsConstructionForm
 
             Dim idx As Integer
             Dim idx2 As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 5
                 idx2 = 41
             Else
@@ -403,7 +403,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadRedDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 59
             Else
                 idx = 72
@@ -434,7 +434,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadRedDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 59
             Else
                 idx = 70
@@ -466,7 +466,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadRedDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 46
             Else
                 idx = 56
@@ -498,7 +498,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadRedDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 48
             Else
                 idx = 59
@@ -534,7 +534,7 @@ Partial Public Class AmsConstructionForm
             Dim bAuftragAmpe As Boolean = False
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 33
             Else
                 idx = 41
@@ -580,7 +580,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadRedDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 56
             Else
                 idx = 67
@@ -611,7 +611,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadRedDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 57
             Else
                 idx = 68
@@ -642,7 +642,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadRedDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 58
             Else
                 idx = 69
@@ -673,7 +673,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadRedDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 60
             Else
                 idx = 71
@@ -711,7 +711,7 @@ Partial Public Class AmsConstructionForm
             Dim ReadDB As New DBDaten(AppGlobals.FDB)
 
             Dim idx As Integer
-            If DatabaseUpdater.Category = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 idx = 34
             Else
                 idx = 42

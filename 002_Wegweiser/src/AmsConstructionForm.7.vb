@@ -6,14 +6,14 @@ Partial Public Class AmsConstructionForm
 
     Private Sub RefreshEntryStatus(ByVal bNurExistenzPruefen As Boolean)
         ' For DataYear 2022 the status is left unchanged.
-        If DatabaseUpdater.DataYear = 2022 Then Exit Sub
+        If DatabaseUpdater.AmsVersion = 2022 Then Exit Sub
         Try
             Dim dbdChk As New DBDaten(AppGlobals.FDB)
             Dim ictl As Integer
             Dim iFrmnr As Integer 'Formularnummer in DocBtn
             ' 2015 uses control 14 and form 39101, every other year control 16 and form 39102.
             ' AmsControls must hold at least 17 entries.
-            If DatabaseUpdater.DataYear = 2015 Then
+            If DatabaseUpdater.AmsVersion = 2015 Then
                 ictl = 14
                 iFrmnr = 39101
             Else
@@ -50,7 +50,7 @@ Partial Public Class AmsConstructionForm
 
     Private Sub RefreshDocumentStatuses()
         Dim caz As Boolean
-        If DatabaseUpdater.DataYear = 2015 Then
+        If DatabaseUpdater.AmsVersion = 2015 Then
             caz = True
         Else
             caz = False
@@ -325,7 +325,7 @@ Partial Public Class AmsConstructionForm
             Next
 
             Call DB.Speichern("", Nothing)
-            If (DatabaseUpdater.DataYear = 2022) Then
+            If (DatabaseUpdater.AmsVersion = 2022) Then
                 DB.HoleDaten(ResourceStrings.LookupString(118304), True, False)
                 If DB.AnzahlZeilen > 0 Then
                     If Not System.IO.Directory.Exists(NeuerPfad & FirstSubfolderName) Then System.IO.Directory.CreateDirectory(NeuerPfad & FirstSubfolderName)

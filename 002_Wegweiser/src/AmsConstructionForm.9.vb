@@ -41,7 +41,7 @@ Partial Public Class AmsConstructionForm
                 End If
                 ' When uqo is False, ReportFolderPath changes at this point, before the user
                 ' confirms the folder at the next prompt.
-                If DatabaseUpdater.uqo = False Then DatabaseUpdater.ReportFolderPath = strAuswahl
+                If DatabaseUpdater.FixedDocPath = False Then DatabaseUpdater.ReportFolderPath = strAuswahl
             End With
             If strAuswahl.Length > 0 Then
                 Dim intUser As MsgBoxResult

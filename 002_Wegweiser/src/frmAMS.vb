@@ -145,7 +145,7 @@ Public Class frmAMS
     ''' A click on the F1 picture calls sbNewFct, which is not the PDF help that the F1 key opens.
     ''' </summary>
     Private Sub btnCam_Click(sender As Object, e As EventArgs) Handles PicF1.Click
-        DatabaseUpdater.sbNewFct(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub picCam_Click(sender As Object, e As EventArgs) Handles CameraPicture.Click

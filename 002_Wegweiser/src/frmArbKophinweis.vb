@@ -28,7 +28,7 @@ Public Class frmArbKophinweis
             DatabaseUpdater.IncrementEntryCount(Me.Name)
         End If
         ' Center on the parent only when setzeFormular returns False.
-        If Not DatabaseUpdater.setzeFormular(Me, "") Then
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then
             Me.CenterToParent()
         End If
 

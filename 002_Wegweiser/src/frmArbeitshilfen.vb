@@ -84,16 +84,16 @@ Public Class frmArbeitshilfen
     End Sub
 
     Private Sub FirstOptionButton_Click(sender As Object, e As EventArgs) Handles FirstOptionButton.Click
-        DatabaseUpdater.vab("072002008")
+        lorreVel.Hilfe.pdfNamedDest("072002008")
     End Sub
 
     Private Sub SecondOptionButton_Click(sender As Object, e As EventArgs) Handles SecondOptionButton.Click
         'Hier Unterweisung Gefahrenstoffe
-        DatabaseUpdater.vab("072002041")
+        lorreVel.Hilfe.pdfNamedDest("072002041")
     End Sub
 
     Private Sub FifthOptionButton_Click(sender As Object, e As EventArgs) Handles FifthOptionButton.Click
-        DatabaseUpdater.vab("072002012")
+        lorreVel.Hilfe.pdfNamedDest("072002012")
     End Sub
 
 
@@ -109,7 +109,7 @@ Public Class frmArbeitshilfen
         Try
 
             ' An already resolved install reads the program path from the ini file; otherwise it
-            ' comes from the registry under DatabaseUpdater.upr.
+            ' comes from the registry under ModGlobal.gCnstRegKey.
             If DatabaseUpdater.AlreadyResolved = True Then
                 ProgDatei = clsIni.getIniVal(sKomp, sArbeitshilfen, clsIni.getBraveRioIniPath & iniName)
                 If ProgDatei = "" Then
@@ -120,7 +120,7 @@ Public Class frmArbeitshilfen
                         'Hole alles bis einschließlich sPGDIR
                         'dh vom file-share werden die Daten so nicht gefunden
 
-                        pos = ProgDatei.IndexOf(clsIni.sPGDIR)
+                        pos = ProgDatei.IndexOf(clsGlob.sPGDIR)
                         MsgBox(clsIni.getBraveRioIniPath)
                         ' The path is cleared so File.Exists("") below returns False, and a second
                         ' not-found message follows this one.
@@ -148,7 +148,7 @@ Public Class frmArbeitshilfen
             Else
                 ' The key is opened read-only. Nothing is returned when the key is missing, and
                 ' that case is reported below.
-                Dim pKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(DatabaseUpdater.upr,
+                Dim pKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(ModGlobal.gCnstRegKey,
                                                         False)
                 If pKey Is Nothing Then
                     MsgBox(versErstVon & My.Application.Info.Version.Major.ToString & noKeppii)
@@ -180,7 +180,7 @@ Public Class frmArbeitshilfen
 
     Private Sub ThirdOptionButton_Click(sender As Object, e As EventArgs) Handles ThirdOptionButton.Click
         'Unterweisung Betriebsanweisungen
-        DatabaseUpdater.vab("072002076")
+        lorreVel.Hilfe.pdfNamedDest("072002076")
     End Sub
 
     Private Sub HelpPictureBox_Click(sender As Object, e As EventArgs) Handles HelpPictureBox.Click
@@ -192,7 +192,7 @@ Public Class frmArbeitshilfen
     End Sub
 
     Private Sub FourthOptionButton_Click(sender As Object, e As EventArgs) Handles FourthOptionButton.Click
-        DatabaseUpdater.vab("072002005")
+        lorreVel.Hilfe.pdfNamedDest("072002005")
     End Sub
 
 End Class

@@ -35,11 +35,11 @@ Public Class frmDatenAustausch
     Private Sub frmDatenAustausch_Load(sender As Object, e As EventArgs) Handles Me.Load
         With Me
 
-            .Font = lorreVel.modShared.gFntStd()
+            .Font = lorreVel.modShared.gFntStd
 
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
 
-            If Not DatabaseUpdater.LoadUserSettings(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 CenterToParent()
             End If
 
@@ -54,7 +54,7 @@ Public Class frmDatenAustausch
             .HeaderTitle.ForeColor = AppGlobals.ButtonColor
             .HeaderTitle.Font = lorreVel.modShared.gFntTtl2
 
-            .CameraIcon.Visible = DatabaseUpdater.ShowFilmButtons
+            .CameraIcon.Visible = DatabaseUpdater.FilmVisible
             .ToolTips.SetToolTip(Me.CameraIcon, ResourceStrings.LookupString(53087))
 
             ' This preliminary list is replaced by sbCmbProgTeil_Add once a source has connected.
@@ -421,7 +421,7 @@ Public Class frmDatenAustausch
 
             ' Unless the data folder is pinned, it follows the directory of the current path. This
             ' happens even when the dialog picked nothing new.
-            If Not DatabaseUpdater.KeepDataFolder Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(Me.SourcePathBox.Text)
+            If Not DatabaseUpdater.FixedDataPath Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(Me.SourcePathBox.Text)
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -851,7 +851,7 @@ Public Class frmDatenAustausch
     End Sub
     '*********** HelpPic ************+
     Private Sub picHip_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        Call DatabaseUpdater.ShowHelpPicture(Me.Name)
+        Call lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
     Private Sub picCam_Click(sender As Object, e As EventArgs) Handles CameraIcon.Click
         lorreVel.Hilfe.showFilm(Me.Name.ToString)

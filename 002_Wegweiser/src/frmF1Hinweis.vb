@@ -23,7 +23,7 @@ Public Class frmF1Hinweis
   Private Sub frmF1Hinweis_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
     Me.Text = gsAppName
 
-    If Not DatabaseUpdater.IsDebug(Me, "") Then Me.CenterToScreen()
+    If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToScreen()
     Me.Font = gFntStd
 
     HelpLabel.Font = gFntStdBld

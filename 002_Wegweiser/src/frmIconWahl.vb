@@ -24,14 +24,14 @@ Public Class frmIconWahl
         Dim clIcon As New DataGridViewImageColumn
         Dim clImage As New DataGridViewImageColumn
         If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Name)
-        If Not DatabaseUpdater.vbQuerform(Me, "") Then Call CenterToParent()
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then Call CenterToParent()
         Me.Icon = My.Resources.vzk
 
         LogoPanel.BackgroundImage = My.Resources.vwz.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, System.IntPtr.Zero)
         AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
         AddHandler ButtonPanel.AlteWerteSetzen, AddressOf AlteWerteSetzen
-        Me.AcceptButton = ButtonPanel.OkButton
-        Me.CancelButton = ButtonPanel.AbortButton
+        Me.AcceptButton = ButtonPanel.btnOK
+        Me.CancelButton = ButtonPanel.btnCancel
         IconGrid.Columns.Add(ResourceStrings.LookupString(52198), ResourceStrings.LookupString(52198))
         IconGrid.Columns.Add(clIcon)
         IconGrid.Columns.Add(clImage)
@@ -173,7 +173,7 @@ Public Class frmIconWahl
                 strNeuDatei = strOrgDatei
                 ' The chosen folder becomes the start folder for the next dialog unless
                 ' bolKundenAdresse is set.
-                If DatabaseUpdater.bolKundenAdresse = False Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(Me.FileDialog.FileName)
+                If DatabaseUpdater.FixedDataPath = False Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(Me.FileDialog.FileName)
                 ButtonPanel.HasChanged = True
             End If
         Catch ex As Exception

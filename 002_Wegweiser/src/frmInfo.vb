@@ -68,9 +68,9 @@ Public Class frmInfo
             ComponentsTab.BackColor = tcol
             ' Centring is skipped for forms that DatabaseUpdater.IsFixedSize reports. Otherwise
             ' the location bound to My.Settings.frmInfo is replaced.
-            If Not DatabaseUpdater.IsFixedSize(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 
-            DatabaseUpdater.ControlHighlighter.FormatDataGridView(ItemsGrid)
+            DatabaseUpdater.ControlHighlighter.InitializeGrid(ItemsGrid)
 
             Dim sOs As String = ""
 
@@ -161,7 +161,7 @@ Public Class frmInfo
     End Sub
 
     Public Function user_LogInState() As String
-        If DatabaseUpdater.IsUserAdmin() Then
+        If lorreVel.modShared.IsUserAdmin() Then
             Return ResourceStrings.LookupString(230337)
         Else
             Return ResourceStrings.LookupString(231405)

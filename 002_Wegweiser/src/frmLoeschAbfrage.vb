@@ -19,7 +19,7 @@ Public Class frmLoeschAbfrage
                 DatabaseUpdater.IncrementEntryCount(aufrufer)
             End If
             ' The form is centered on its parent only when FormFindHandler returns False.
-            If Not DatabaseUpdater.FormFindHandler(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 
             '----- hier das Icon angeben (nicht jpg): ------------
             Me.Icon = My.Resources.Icon2

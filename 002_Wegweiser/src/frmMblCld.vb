@@ -38,8 +38,8 @@ Public Class frmMblCld
             AddHandler ButtonBar.SchliessenClick, AddressOf Me.subDreiButtonsSchliessenClick
             AddHandler ButtonBar.AlteWerteSetzen, AddressOf Me.subAlte_Werte_setzen
             AddHandler JvCboNavII1.indexChanged, AddressOf Me.subIndexCbo
-            Me.AcceptButton = ButtonBar.smBtnSpOk
-            Me.CancelButton = ButtonBar.smBtnSpAb
+            Me.AcceptButton = ButtonBar.btnOK
+            Me.CancelButton = ButtonBar.btnCancel
             ' These diagnostic controls appear only while a debugger is attached.
             StatusIdLabel.Visible = Debugger.IsAttached
             StatusIdTextBox.Visible = Debugger.IsAttached

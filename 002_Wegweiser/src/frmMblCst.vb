@@ -61,7 +61,7 @@ Public Class frmMblCst
                 JvLblTtl1.Visible = Not DatabaseUpdater.ShowNavigation
                 ' A form shown as a subform keeps the position given by its host. Only a
                 ' standalone dialog is centered.
-                If DatabaseUpdater.bolIsSubForm(Me, "") = True Then
+                If ModGlobal.pfcCenterFrm(Me, "") = True Then
                 Else
                     CenterToParent()
                 End If
@@ -76,8 +76,8 @@ Public Class frmMblCst
 
                 AddHandler JvCboNavII1.indexChanged, AddressOf CboNavigation2_IndexChanged
 
-                AcceptButton = ButtonBar2.OKbutton
-                CancelButton = ButtonBar2.Cancel
+                AcceptButton = ButtonBar2.btnOK
+                CancelButton = ButtonBar2.btnCancel
 
                 Dim mblData As List(Of String) = lorreVel.clsMbl.mblChkCloud(AppGlobals.FDB, True)
                 Dim dataStatus As String = mblData(0)
@@ -88,7 +88,7 @@ Public Class frmMblCst
 
                 If ObjID <> Nothing Then
                     ' Only an existing record is locked. A refused lock closes the form.
-                    ButtonModus = DatabaseMaintenance.AcquireRecordLock("tblTempMainId", "Id", CInt(ObjID), frmMblCst.Text, rechteUser, True)
+                    ButtonModus = DatabaseMaintenance.AcquireRecordLock("tblTempMainId", "Id", CInt(ObjID), Me.Text, rechteUser, True)
                     If ButtonModus = 0 Then
                         Me.Close()
                         Exit Sub
@@ -532,7 +532,7 @@ Public Class frmMblCst
                 ' A new record gets its Id only after saving. It is then locked like a record
                 ' opened for editing.
                 ObjID = frmDB.Tabelle.Rows(0).Item("Id").ToString
-                ButtonModus = DatabaseMaintenance.AcquireRecordLock("tblTempMainId", "Id", CInt(ObjID), frmMblCst.Text, rechteUser, True)
+                ButtonModus = DatabaseMaintenance.AcquireRecordLock("tblTempMainId", "Id", CInt(ObjID), Me.Text, rechteUser, True)
 
             End If
 

@@ -48,8 +48,8 @@ Public Class frmMblVorgang
                 Exit Sub
             End If
 
-            JvCboNavII1.Visible = DatabaseUpdater.SimpleMode
-            JvLblTtl1.Visible = Not DatabaseUpdater.SimpleMode
+            JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+            JvLblTtl1.Visible = Not DatabaseUpdater.ShowNavigation
 
             If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 

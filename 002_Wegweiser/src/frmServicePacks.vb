@@ -29,7 +29,7 @@ Public Class frmServicePacks
         Try
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
             ' The form is centred on its parent only when checkNaviToaster returns False.
-            If Not DatabaseUpdater.checkNaviToaster(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             Me.Icon = My.Resources.imgWfIcon
             Me.LogoPanel.BackgroundImage = My.Resources.imgTD2016.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, Nothing)
             Me.Font = gFntStd

@@ -71,15 +71,15 @@ Public Class frmSpeicherpfade
             ' The thumbnail is half the scaled offsets; the divisions produce fractions that are
             ' converted to whole pixels.
             ImagePanel.BackgroundImage = My.Resources.Logo.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)
-            CameraIcon.Visible = DatabaseUpdater.VideoHelpVisible
+            CameraIcon.Visible = DatabaseUpdater.FilmVisible
             Me.HelpTips.SetToolTip(CameraIcon, "Beispielvideo zur Formularfunktion abspielen")
 
             AddHandler Me.ButtonBar.SchliessenClick, AddressOf ButtonBar_SchliessenClick
             AddHandler Me.ButtonBar.AlteWerteSetzen, AddressOf ButtonBar_Set
 
             ' Enter triggers save and Escape triggers close through the button bar.
-            Me.AcceptButton = ButtonBar.SpeichernBtn
-            Me.CancelButton = ButtonBar.SchliessenBtn
+            Me.AcceptButton = ButtonBar.btnOK
+            Me.CancelButton = ButtonBar.btnClose
 
             ZuweisSetupWerte()
 

@@ -46,7 +46,7 @@ Public Class frmSqlAppRegistrierung
             Icon = My.Resources.vzk
 
             If DebugMode Then IncrementEntryCount(Name)
-            If LoadFormPosition(Me, "") = False Then
+            If ModGlobal.pfcCenterFrm(Me, "") = False Then
                 CenterToScreen()
             End If
             F1Picture.Visible = True

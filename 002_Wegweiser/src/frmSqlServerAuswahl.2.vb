@@ -31,7 +31,7 @@ Partial Public Class frmSqlServerAuswahl
             ResultsGrid.Columns.Add(ResourceStrings.LookupString(423385), ResourceStrings.LookupString(423385))
             ResultsGrid.Columns.Add(ResourceStrings.LookupString(423363), ResourceStrings.LookupString(423363))
             ResultsGrid.Columns.Add(ResourceStrings.LookupString(423375), ResourceStrings.LookupString(423375))
-            DatabaseUpdater.ControlHighlighter.vbs(DatabaseGrid)
+            DatabaseUpdater.ControlHighlighter.InitializeGrid(DatabaseGrid)
             Dim page As TabPage
             For Each page In OptionsTabs.TabPages
                 page.BackColor = modShared.tcol
@@ -126,9 +126,9 @@ Partial Public Class frmSqlServerAuswahl
                     dataDB.HoleDaten(ResourceStrings.LookupString(67806), True, False)
                     rowCount = dataDB.Tabelle.Rows.Count
                     ' upo ends as 2015 when the query returns rows and as 2022 otherwise.
-                    DatabaseUpdater.upo = 2022
+                    DatabaseUpdater.AmsVersion = 2022
                     If rowCount > 0 Then
-                        DatabaseUpdater.upo = 2015
+                        DatabaseUpdater.AmsVersion = 2015
                         SecurityGroup.Visible = False
 
                         ' The path box keeps its current text when the ini value is empty.
@@ -137,7 +137,7 @@ Partial Public Class frmSqlServerAuswahl
                             ToolTipHelp.SetToolTip(AmsPathTextBox, AmsPathTextBox.Text)
                         End If
                     Else
-                        DatabaseUpdater.upo = 2022
+                        DatabaseUpdater.AmsVersion = 2022
                         DetailsGroup.Visible = False
                         ' With no rows, the security group moves into the place of the hidden
                         ' details group.

@@ -478,7 +478,7 @@ Partial Public Class frmSqlServerAuswahl
                 ' separator.
                 lPos = structPath.LastIndexOf(ResourceStrings.LookupString(22235)) + 1
                 structPath = structPath.Substring(0, lPos)
-                DatabaseUpdater.advInsert(ResourceStrings.LookupString(419901), ResourceStrings.LookupString(419875), Application.StartupPath, structPath & ResourceStrings.LookupString(22152))
+                modMain.WritePrivateProfileString(ResourceStrings.LookupString(419901), ResourceStrings.LookupString(419875), Application.StartupPath, structPath & ResourceStrings.LookupString(22152))
 
                 If Not AppGlobals.DataConnection.IstVerbunden Then
                     AppGlobals.DataConnection.Verbinden(ResourceStrings.LookupString(21508), "", False, True, True)

@@ -366,7 +366,7 @@ Public Class frmUebersichtenImport
             ' Rollback mode acts at once on the current tab and leaves the ImportExport flags
             ' untouched.
             Dim wtab As clsImpEx.SelectedTabNamesImp =
-                PrintHelpers.CurrentTab
+                CType(PrintHelpers.CurrentTab, clsImpEx.SelectedTabNamesImp)
             clsImpEx.ImportRollback(AppGlobals.FDB,
                                     wtab,
                                     AddCheckBox.Checked,

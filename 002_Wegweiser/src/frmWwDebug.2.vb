@@ -23,7 +23,7 @@ Partial Public Class frmWwDebug
         _dbData = New lorreVel.DBDaten(AppGlobals.FDB)
 
         _comboBox = New ComboBox
-        _printDocument = New PrintDocument
+        document = New PrintDocument
 
         ' This call is required by the designer.
         InitializeComponent()

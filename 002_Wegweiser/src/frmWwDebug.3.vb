@@ -32,7 +32,7 @@ Partial Public Class frmWwDebug
     Friend WithEvents ActionButton7 As System.Windows.Forms.Button
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-        sbBckCol(Me, e, CInt(_counterA), CInt(_counterB), 0, 0)
+        sbBckCol(Me, e, CInt(_counterA), CInt(lIniMaxGrabWidth), 0, 0)
     End Sub
 
     Private Sub ToggleEditMode(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles FifteenthActionButton.Click
@@ -75,7 +75,7 @@ Partial Public Class frmWwDebug
             DataGrid.Columns(ResourceStrings.LookupString(78675)).Visible = False
             DataGrid.Columns(ResourceStrings.LookupString(78680)).Visible = False
 
-            DatabaseUpdater.ControlHighlighter.HighlightGrid(DataGrid)
+            DatabaseUpdater.ControlHighlighter.InitializeGrid(DataGrid)
 
             _jvDate = New jvDatum
             _comboBox = New ComboBox

@@ -89,7 +89,7 @@ Partial Public Class frmWwDebug
 
     Private Sub ShowQrCodeDialog(sender As Object, e As EventArgs) Handles DebugButton07.Click
 
-        Dim hp As New frmQrCode
+        Dim hp As New frmMblQrCode
         hp.Panel1.BackgroundImage = clsWeb.makeQrCode("www.seldario-wegweiser.de")
         hp.ShowDialog()
 

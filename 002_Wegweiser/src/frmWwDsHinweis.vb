@@ -50,7 +50,7 @@ Public Class frmWwDsHinweis
 #End Region
 #Region "Mouse-Events"
     Private Sub LogoPicture_Click(sender As Object, e As EventArgs) Handles LogoPicture.Click
-        DatabaseUpdater.ShowFormInfo(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 #End Region
 #Region "KeyUp-Events "
