@@ -115,9 +115,11 @@ Partial Class InspectionLogForm
         '
         Me.IconList.ImageStream = CType(resources.GetObject(ResourceStrings.LookupString(63423)), System.Windows.Forms.ImageListStreamer)
         Me.IconList.TransparentColor = System.Drawing.Color.Transparent
-        Me.IconList.Images.SetKeyName(0, ResourceStrings.LookupString(63401))
-        Me.IconList.Images.SetKeyName(1, ResourceStrings.LookupString(63388))
-        Me.IconList.Images.SetKeyName(2, ResourceStrings.LookupString(63365))
+        ' The icon list's stream is read under a hidden resource name (empty in this build), so the
+        ' list is empty here and has no images 0 to 2 to name (Load gives it placeholders):
+        ' Me.IconList.Images.SetKeyName(0, ResourceStrings.LookupString(63401))
+        ' Me.IconList.Images.SetKeyName(1, ResourceStrings.LookupString(63388))
+        ' Me.IconList.Images.SetKeyName(2, ResourceStrings.LookupString(63365))
         '
         'EighthButton
         '

@@ -14,6 +14,18 @@ Partial Public Class InspectionLogForm
     End Enum
 
     ''' <summary>
+    ''' The icon list's three images (the arrows of the move buttons) come from the form's
+    ''' resources under a hidden name, which is empty in this build, so the list comes up empty and
+    ''' the buttons showing images 1 and 2 could not paint: the list gets three blank placeholders,
+    ''' as the other images of the program have.
+    ''' </summary>
+    Private Sub IconListPlatzhalter(sender As Object, e As EventArgs) Handles MyBase.Load
+        While IconList.Images.Count < 3
+            IconList.Images.Add(New Bitmap(IconList.ImageSize.Width, IconList.ImageSize.Height))
+        End While
+    End Sub
+
+    ''' <summary>
     ''' Shows on the documentation button how many documents the plan has, as the other children
     ''' of the plan window do at the end of loading: index 0 is the caption, index 1 the tooltip.
     ''' </summary>
