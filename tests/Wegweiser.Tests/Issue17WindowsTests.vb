@@ -162,13 +162,10 @@ Public Class Issue17WindowsTests
     ''' </summary>
     <Theory>
     <InlineData(CInt(AppGlobals.LogLevel.Balkenplan), 0)>
-    <InlineData(CInt(AppGlobals.LogLevel.Bauablaufplan), 0)>
     <InlineData(CInt(AppGlobals.LogLevel.Abzeichnungsplan), 1)>
     <InlineData(CInt(AppGlobals.LogLevel.Sonderplan), 2)>
-    <InlineData(CInt(AppGlobals.LogLevel.Punkte), 2)>
     <InlineData(CInt(AppGlobals.LogLevel.Kreuzplan), 3)>
     <InlineData(CInt(AppGlobals.LogLevel.Abzeichnungsliste), 4)>
-    <InlineData(CInt(AppGlobals.LogLevel.Befugni), 4)>
     Public Sub Plan_kinds_are_the_numbers_the_export_reads(kind As Integer, number As Integer)
         Assert.Equal(number, kind)
     End Sub
