@@ -195,8 +195,8 @@ Partial Public Class GefBUAnwenderEditor
     Private Sub OnOkClicked(sender As Object, e As System.EventArgs) Handles CloseButton.Click
         ' CloseButton is also the CancelButton, so Esc goes through this handler too and saves the
         ' window position.
-        AppConfig.UserSettings.GefBUAnwenderEditor = New Drawing.Point(Me.Location.X, Me.Location.Y)
-        AppConfig.UserSettings.Save()
+        My.Settings.GefBUAnwenderEditor = New Drawing.Point(Me.Location.X, Me.Location.Y)
+        My.Settings.Save()
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
 

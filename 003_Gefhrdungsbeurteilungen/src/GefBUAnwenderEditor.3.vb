@@ -76,35 +76,35 @@ Partial Public Class GefBUAnwenderEditor
         End Try
     End Sub
 
-    Private Sub ForwardToRu(sender As Object, e As EventArgs) Handles bim.Click
+    Private Sub ForwardToRu(sender As Object, e As EventArgs) Handles NewModuleMenuItem.Click
         AddModuleNode()
     End Sub
 
-    Private Sub ForwardToSr(sender As Object, e As EventArgs) Handles bin.Click
+    Private Sub ForwardToSr(sender As Object, e As EventArgs) Handles StandardModuleCopyMenuItem.Click
         sr()
     End Sub
 
-    Private Sub ForwardToSx(sender As Object, e As EventArgs) Handles bio.Click
+    Private Sub ForwardToSx(sender As Object, e As EventArgs) Handles UserModuleImportMenuItem.Click
         sx()
     End Sub
 
-    Private Sub ForwardToRv(sender As Object, e As EventArgs) Handles biq.Click
-        rv()
+    Private Sub ForwardToRv(sender As Object, e As EventArgs) Handles NewSectionMenuItem.Click
+        RVKennenneuAufnehmen()
     End Sub
 
-    Private Sub ForwardToRw(sender As Object, e As EventArgs) Handles bir.Click
-        rw()
+    Private Sub ForwardToRw(sender As Object, e As EventArgs) Handles NewHazardMenuItem.Click
+        SKenneNeuaufnehmen()
     End Sub
 
-    Private Sub ForwardToRx(sender As Object, e As EventArgs) Handles bis.Click
-        rx()
+    Private Sub ForwardToRx(sender As Object, e As EventArgs) Handles NewQuestionMenuItem.Click
+        SKMaßnahmeNeuAufnehmen()
     End Sub
 
-    Private Sub ForwardToRy(sender As Object, e As EventArgs) Handles bit.Click
-        ry()
+    Private Sub ForwardToRy(sender As Object, e As EventArgs) Handles NewMeasureMenuItem.Click
+        SKMaßnahmeNeu2Aufnehmen()
     End Sub
 
-    Private Sub CollectCheckedNodes(sender As Object, e As EventArgs) Handles biu.Click
+    Private Sub CollectCheckedNodes(sender As Object, e As EventArgs) Handles CopyMenuItem.Click
         ' The previous copy is cleared even when nothing is selected. Paste is enabled only if at
         ' least one node was copied.
         SelectedNodePath.Clear()
@@ -123,11 +123,11 @@ Partial Public Class GefBUAnwenderEditor
 
     End Sub
 
-    Private Sub ForwardToSo(sender As Object, e As EventArgs) Handles biv.Click
+    Private Sub ForwardToSo(sender As Object, e As EventArgs) Handles PasteMenuItem.Click, PasteButton.Click
         so()
     End Sub
 
-    Private Sub HandleDigitKeyPress(sender As Object, e As KeyPressEventArgs) Handles bij.KeyPress
+    Private Sub HandleDigitKeyPress(sender As Object, e As KeyPressEventArgs) Handles EntryTextBox.KeyPress
         Dim aussare As Integer
         Dim strin As Integer
         Dim i As Integer
@@ -497,7 +497,7 @@ Partial Public Class GefBUAnwenderEditor
         End Try
     End Sub
 
-    Private Sub OnPrintClick(sender As Object, e As EventArgs) Handles biz.Click
+    Private Sub OnPrintClick(sender As Object, e As EventArgs) Handles PrintButton.Click
         ' The flag is reset on every print before it is handed to SchreibeBericht.
         _isLoaded = False
         BuildAndShowReport()
@@ -556,7 +556,7 @@ Partial Public Class GefBUAnwenderEditor
                 End If
             Next
 
-            berichte = New clsBerichteKreieren(ReportDefinition, gUserDocPath)
+            berichte = New clsBerichteKreieren(gRepDef, gUserDocPath)
             dsBericht = New DataSet
             meinDBDatenKopf.Tabelle.TableName = gfPhrase(31948)
             meinDBDatenDetail.Tabelle.TableName = gfPhrase(31998)
@@ -624,7 +624,7 @@ Partial Public Class GefBUAnwenderEditor
     End Sub
 
 
-    Private Sub ForwardToTw(sender As Object, e As EventArgs) Handles bje.Click
+    Private Sub ForwardToTw(sender As Object, e As EventArgs) Handles RgwDeleteButton.Click
         UnassignSelected()
     End Sub
 

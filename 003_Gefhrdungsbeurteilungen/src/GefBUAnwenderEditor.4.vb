@@ -137,7 +137,7 @@ Partial Public Class GefBUAnwenderEditor
         End If
     End Sub
 
-    Private Sub ApplySecondarySelection(sender As Object, e As EventArgs) Handles butEinfuegen.Click
+    Private Sub ApplySecondarySelection(sender As Object, e As EventArgs) Handles MassDeleteButton.Click
         UnassignFromSecondList()
     End Sub
 
@@ -669,7 +669,7 @@ Partial Public Class GefBUAnwenderEditor
         End Try
     End Sub
 
-    Private Sub OnEditClick(e As Object, f As EventArgs) Handles butAdd.Click
+    Private Sub OnEditClick(e As Object, f As EventArgs) Handles DeleteButton.Click, DeleteMenuItem.Click
         EditSelectedNode()
     End Sub
 

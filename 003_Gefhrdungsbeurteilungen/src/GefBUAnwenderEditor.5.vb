@@ -14,7 +14,7 @@ Partial Public Class GefBUAnwenderEditor
 
 #End Region
 
-    Private Sub ExportReportClick(ByVal sender As Object, ByVal e As EventArgs) Handles bjg.Click
+    Private Sub ExportReportClick(ByVal sender As Object, ByVal e As EventArgs) Handles ModifyPrintButton.Click
         Dim excludedColumns As List(Of String) = New List(Of String)
         Try
             Dim tables As List(Of DataTable) = New List(Of DataTable)
@@ -429,10 +429,10 @@ Partial Public Class GefBUAnwenderEditor
     End Sub
 
     Private Sub OnSearchClick(ByVal sender As Object, ByVal e As EventArgs) Handles MassEntryCombo.Leave
-        sk(MassEntryCombo.Text, True, GefBaum.SelectedNode)
+        NodeAéndern(MassEntryCombo.Text, True, GefBaum.SelectedNode)
     End Sub
 
-    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles bjm.Click
+    Private Sub OnRefreshClick(ByVal sender As Object, ByVal e As EventArgs) Handles DebugButton.Click
         _isLoaded = True
         BuildAndShowReport()
     End Sub
@@ -441,7 +441,7 @@ Partial Public Class GefBUAnwenderEditor
     ''' Runs the search only while EntryCombo still has focus.
     ''' </summary>
     Private Sub OnFilterLeave(ByVal sender As Object, ByVal e As EventArgs)
-        If EntryCombo.Focused Then sk(EntryCombo.Text, True, GefBaum.SelectedNode)
+        If EntryCombo.Focused Then NodeAéndern(EntryCombo.Text, True, GefBaum.SelectedNode)
     End Sub
 
     Private Sub RefreshTreeView(ByVal sender As Object, ByVal e As EventArgs) Handles GefBaum.Leave

@@ -80,7 +80,7 @@ Partial Class GefBUAnwenderEditor
     Private ActiveLabel As Label
     Public gUserDataPath As String
     Public gUserDocPath As String
-    Public ReportDefinition As String
+    Public gRepDef As String
     Public gEditorMasloeAbfrage As Boolean
     Public Prmst As Integer
     Public strMisc As String
