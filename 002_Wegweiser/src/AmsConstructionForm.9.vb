@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class AmsConstructionForm
     Inherits Wegweiser.frmParGrand
@@ -8,7 +8,7 @@ Partial Public Class AmsConstructionForm
     Private Sub UpdateAmsButton()
         ' The button caption and tooltip depend on whether checkAmsNr reports the current number,
         ' and the button is shown in both cases.
-        Dim blVorh As Boolean = AmsHelper.checkAmsNr(AmsHelper.getAmsNr, True, False)
+        Dim blVorh As Boolean = clsAms.checkAmsNr(clsAms.getAmsNr, True, False)
         If blVorh Then
             HoverButton.Text = ResourceStrings.LookupString(107269)
             HintProvider.SetToolTip(HoverButton, ResourceStrings.LookupString(107389))
@@ -41,7 +41,7 @@ Partial Public Class AmsConstructionForm
                 End If
                 ' When uqo is False, ReportFolderPath changes at this point, before the user
                 ' confirms the folder at the next prompt.
-                If DatabaseUpdater.uqo = False Then DatabaseUpdater.ReportFolderPath = strAuswahl
+                If DatabaseUpdater.FixedDocPath = False Then DatabaseUpdater.ReportFolderPath = strAuswahl
             End With
             If strAuswahl.Length > 0 Then
                 Dim intUser As MsgBoxResult
@@ -71,7 +71,7 @@ Partial Public Class AmsConstructionForm
 
     Private Sub ExportSelectionToCsv(sender As System.Object, e As System.EventArgs) Handles wrw.Click
         Try
-            Dim vfrm As New SelectionForm
+            Dim vfrm As New frmAuswahl
             With vfrm
                 .strHelp = ResourceStrings.LookupString(106881)
                 .Text = ResourceStrings.LookupString(106996)

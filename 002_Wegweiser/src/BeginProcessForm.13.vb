@@ -1,5 +1,5 @@
 Imports C1.Win.C1FlexGrid
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class BeginProcessForm
     Inherits frmParGrand
@@ -46,9 +46,9 @@ Partial Public Class BeginProcessForm
     ''' </summary>
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
         If _mode = DatabaseUpdater.HighlightKind.Neu Then
-            DatabaseUpdater.vap(Me.Name + ResourceStrings.LookupString(222070))
+            lorreVel.Hilfe.pdfNamedDest(Me.Name + ResourceStrings.LookupString(222070))
         Else
-            DatabaseUpdater.vap(Me.Name + FilmBegProUebersicht)
+            lorreVel.Hilfe.pdfNamedDest(Me.Name + FilmBegProUebersicht)
         End If
     End Sub
 
@@ -596,7 +596,7 @@ Partial Public Class BeginProcessForm
             db.Speichern("", Nothing)
 
             Dim gefName As String = _recordData.Tabelle.Rows(0)(ResourceStrings.LookupString(13887)).ToString
-            MobileSync.updateJson2(DatabaseUpdater.AlreadyResolved, JVNrZustMA, gefName, _basePath, AppGlobals.FDB)
+            clsMbl.updateJson2(DatabaseUpdater.AlreadyResolved, JVNrZustMA, gefName, _basePath, AppGlobals.FDB)
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, Hinweis31)

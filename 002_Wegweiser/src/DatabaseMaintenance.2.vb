@@ -56,7 +56,7 @@ Partial Module DatabaseMaintenance
     ''' and two into 274060.
     ''' </summary>
     Public Function SeedTablesAndRecords() As Boolean
-        Dim dben = New AppGlobals2.DBDaten(AppGlobals.FDB)
+        Dim dben = New lorreVel.DBDaten(AppGlobals.FDB)
         Dim hatText = False
         Try
             dben.HoleDaten(ResourceStrings.LookupString(274060), True, False)
@@ -119,7 +119,7 @@ Partial Module DatabaseMaintenance
 
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
         Return hatText
@@ -328,7 +328,7 @@ Partial Module DatabaseMaintenance
                 Dim rn2 = rna2.DatenZeilen()(0)
                 ' This is the same 114733 column that UpdateRecordStates sets on this table.
                 rn2(ResourceStrings.LookupString(114733)) = rp
-                rna2.DatensatzAktualisieren(CObj(rn2), Nothing)
+                rna2.DatensatzAktualisieren(CObj(rn2))
 
             Next
 
@@ -411,16 +411,16 @@ Partial Module DatabaseMaintenance
 
                         k1er(ResourceStrings.LookupString(34775)) = ResourceStrings.LookupString(228729)
                         Dim ddm As Object = k1er
-                        k1suche.DatensatzAktualisieren(ddm, Nothing)
+                        k1suche.DatensatzAktualisieren(ddm)
                     End If
 
                 Catch ex As Exception
-                    AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                    lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                 End Try
             Next
         Catch ex As Exception
             ' A failure outside a single row returns False and skips the second pass.
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
 
@@ -449,16 +449,16 @@ Partial Module DatabaseMaintenance
                         End Select
                         k1zl(ResourceStrings.LookupString(34775)) = vpda
                         Dim ddm As Object = k1zl
-                        k1suche.DatensatzAktualisieren(ddm, Nothing)
+                        k1suche.DatensatzAktualisieren(ddm)
                     End If
                 Catch ex As Exception
-                    AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                    lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                 End Try
             Next
             ' True even if some rows failed and were skipped above.
             Return True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
         Return False

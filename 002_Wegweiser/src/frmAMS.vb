@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 Public Class frmAMS
     ''' <summary>
     ''' Computed once when the object is built, before the designer sets the size, so later resizes
@@ -16,14 +16,14 @@ Public Class frmAMS
     Private Sub frmAMS_Load(ByVal sender As System.Object, _
                             ByVal e As System.EventArgs) Handles MyBase.Load
         Dim rtff As System.Drawing.Font
-        rtff = AppGlobals2.modShared.gFntStd
+        rtff = lorreVel.modShared.gFntStd
         ' This replaces the designer font at load. Controls with their own font, such as the
         ' internet buttons and the third group, keep theirs.
         Me.Font = rtff
 
         ' The position is also bound to My.Settings in the designer. Centering happens only when
         ' the restore reports failure.
-        If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then CenterToParent()
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToParent()
 
         Me.Icon = My.Resources.favicon
 
@@ -145,7 +145,7 @@ Public Class frmAMS
     ''' A click on the F1 picture calls sbNewFct, which is not the PDF help that the F1 key opens.
     ''' </summary>
     Private Sub btnCam_Click(sender As Object, e As EventArgs) Handles PicF1.Click
-        DatabaseUpdater.sbNewFct(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub picCam_Click(sender As Object, e As EventArgs) Handles CameraPicture.Click

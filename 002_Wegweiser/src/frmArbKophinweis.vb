@@ -1,6 +1,6 @@
 Option Explicit On
 Option Infer Off
-Imports AppGlobals2
+Imports lorreVel
 
 Public Class frmArbKophinweis
     Public txtTitle As String = ""
@@ -28,7 +28,7 @@ Public Class frmArbKophinweis
             DatabaseUpdater.IncrementEntryCount(Me.Name)
         End If
         ' Center on the parent only when setzeFormular returns False.
-        If Not DatabaseUpdater.setzeFormular(Me, "") Then
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then
             Me.CenterToParent()
         End If
 
@@ -66,7 +66,7 @@ Public Class frmArbKophinweis
     Private Sub frmArbKophinweis_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If txtThema = "Systemzeichnung" Then
             If DontShowAgainCheckBox.Checked Then
-                SettingsHolder.AppSettings.showGStfHinweis = False
+                My.Settings.showGStfHinweis = False
             End If
         End If
     End Sub

@@ -1,8 +1,8 @@
 Imports System.ComponentModel
 Imports C1.Win.C1SpellChecker
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.clsJvErr
 
 ''' <summary>
 ''' Dialog for one inspection type. An ObjID of Nothing or "" means a new record. intZähler is the
@@ -42,8 +42,8 @@ Public Class frmArbeitsmittelpruefung
             SpellCheck.UserDictionary.FileName = DatabaseUpdater.ResultFilePath
             SpellCheck.MainDictionary.FileName = Application.StartupPath & vbe_MainDictionary
 
-            SpellCheck.UserDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
-            SpellCheck.MainDictionary.Enabled = SettingsHolder.AppSettings.Rechtschreib
+            SpellCheck.UserDictionary.Enabled = My.Settings.Rechtschreib
+            SpellCheck.MainDictionary.Enabled = My.Settings.Rechtschreib
 
             ' A level of 0 closes the form at once. Below 2 the form is opened read-only (see
             ' further down).
@@ -80,12 +80,12 @@ Public Class frmArbeitsmittelpruefung
             If intMin < 2 Then intZähler = 1
 
             If DatabaseUpdater.DebugMode = True Then DatabaseUpdater.IncrementEntryCount(Me.Name)
-            JvCboNavII1.Visible = DatabaseUpdater.bolDBNav
-            TitleLabel.Visible = Not DatabaseUpdater.bolDBNav
+            JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+            TitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
 
-            Me.Location = SettingsHolder.AppSettings.frmArbeitsmittelpruefung
-            Me.Height = SettingsHolder.AppSettings.frmArbeitsmittelueberpruerfungHgt
-            If Not DatabaseUpdater.CheckFormPosition(Me, "") Then Me.CenterToParent()
+            Me.Location = My.Settings.frmArbeitsmittelpruefung
+            Me.Height = My.Settings.frmArbeitsmittelueberpruerfungHgt
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 
             DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
             ' AlteWerteSetzen only closes the form, so that path also goes through form_Closing.
@@ -99,7 +99,7 @@ Public Class frmArbeitsmittelpruefung
                 IntervalBox.Location = New Point(IntervalBox.Location.X + CInt(10 * DatabaseUpdater.UiScale), IntervalBox.Location.Y)
             End If
 
-            Me.CancelButton = ButtonBar.CancelButton
+            Me.CancelButton = ButtonBar.btnCancel
 
             Me.NamesListView.View = View.Details
             ' With OwnerDraw the list draws nothing by itself, so lvNamen_DrawColumnHeader and
@@ -304,7 +304,7 @@ Public Class frmArbeitsmittelpruefung
                 End If
             End If
             Dim mmZustand As String = ""
-            If DatabaseUpdater.checkInteger(Me.IntervalBox.Text, mmZustand) = False Then
+            If DatabaseUpdater.CheckInput(Me.IntervalBox.Text, mmZustand) = False Then
                 MsgBox(mmZustand, MsgBoxStyle.Information, vbeMSGT)
                 IntervalBox.Focus()
                 bolTrue = False
@@ -491,9 +491,9 @@ Public Class frmArbeitsmittelpruefung
     Private Sub form_Closing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' Position and height are stored before CloseNachricht, so they are saved even when
         ' closing is cancelled.
-        SettingsHolder.AppSettings.frmArbeitsmittelpruefung = Me.Location
-        SettingsHolder.AppSettings.frmArbeitsmittelueberpruerfungHgt = Me.Height
-        SettingsHolder.AppSettings.Save()
+        My.Settings.frmArbeitsmittelpruefung = Me.Location
+        My.Settings.frmArbeitsmittelueberpruerfungHgt = Me.Height
+        My.Settings.Save()
         If ButtonBar.CloseNachricht() = False Then
             e.Cancel = True
         End If
@@ -586,8 +586,8 @@ Public Class frmArbeitsmittelpruefung
         Dim strText As String = ""
         ' Skipping the message while the cancel button has focus lets the user cancel with an
         ' invalid interval still in the box.
-        If ButtonBar.CancelButton.Focused Then Exit Sub
-        If Not DatabaseUpdater.checkInteger(IntervalBox.Text, strText) Then
+        If ButtonBar.btnCancel.Focused Then Exit Sub
+        If Not DatabaseUpdater.CheckInput(IntervalBox.Text, strText) Then
             MsgBox(strText, MsgBoxStyle.Information, vbeMSGT)
             IntervalBox.Focus()
         End If
@@ -711,7 +711,7 @@ Public Class frmArbeitsmittelpruefung
         Try
             Dim bolAbbruch As Boolean = False
             If ButtonBar.HasChanged Then
-                If ButtonBar.SaveButton.Enabled Then
+                If ButtonBar.btnOK.Enabled Then
                     ' The question is only asked when saving is possible at all.
                     Dim Answer As MsgBoxResult = MsgBox(vbeMSGCo, MsgBoxStyle.YesNo, vbeMsgLoa)
                     If Answer = MsgBoxResult.Yes Then
@@ -757,7 +757,7 @@ Public Class frmArbeitsmittelpruefung
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub frmArbeitsmittelpruefung_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
@@ -815,11 +815,11 @@ Public Class frmArbeitsmittelpruefung
     End Sub
 
     Private Sub txtPruefBez_Validating(sender As Object, e As CancelEventArgs) Handles TestNameBox.Validating
-        DatabaseUpdater.EingabeBereinigen(TestNameBox)
+        DatabaseUpdater.ValidateField(TestNameBox)
     End Sub
 
     Private Sub txtKommentar_Validating(sender As Object, e As CancelEventArgs) Handles CommentBox.Validating
-        DatabaseUpdater.EingabeBereinigen(CommentBox)
+        DatabaseUpdater.ValidateField(CommentBox)
     End Sub
 
     Private Sub SpellCheck_ContextMenuCreated(sender As Object, e As ContextMenuEventArgs) Handles SpellCheck.ContextMenuCreated

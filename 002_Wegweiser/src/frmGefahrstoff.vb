@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 Partial Public Class frmGefahrstoff
 
@@ -7,7 +7,7 @@ Partial Public Class frmGefahrstoff
     Friend WithEvents LblSdb As System.Windows.Forms.Label
     Friend WithEvents Label19 As System.Windows.Forms.Label
     Friend WithEvents TxtSdbAblageort As System.Windows.Forms.TextBox
-    Friend WithEvents JedDatumGisSeldario As AppGlobals2.jvDatum
+    Friend WithEvents JedDatumGisSeldario As lorreVel.jvDatum
     Friend WithEvents BtnDelGbi As System.Windows.Forms.Button
     Friend WithEvents TxtGisbauInformation As System.Windows.Forms.TextBox
     Friend WithEvents BtnGiAnzeigen As System.Windows.Forms.Button
@@ -22,7 +22,7 @@ Partial Public Class frmGefahrstoff
     Dim _accessState As DatabaseMaintenance.LockResult
     Dim _changesConfirmed As Boolean = True
     Dim _orgName As String
-    Dim _dbData As AppGlobals2.DBDaten
+    Dim _dbData As lorreVel.DBDaten
     Dim _minRight As Integer = 2
     Dim _dropCount As Integer = 2
     Dim _effectiveRight As Integer
@@ -38,6 +38,7 @@ Partial Public Class frmGefahrstoff
     Public Sub New(ByVal strOrgName As String)
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
+        InitializeJoinedControls()
         ' Fügen Sie den Initialisierungscode nach dem Aufruf von InitializeComponent() hinzu.
         _orgName = strOrgName
     End Sub
@@ -45,6 +46,7 @@ Partial Public Class frmGefahrstoff
     Public Sub New()
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
+        InitializeJoinedControls()
         ' Fügen Sie den Initialisierungscode nach dem Aufruf von InitializeComponent() hinzu.
         _orgName = ""
     End Sub
@@ -69,13 +71,13 @@ Partial Public Class frmGefahrstoff
             Me.LabelSeven.Font = modShared.gFntStdBld
             Me.LblSdb.Font = modShared.gFntStdBld
             Me.LblGbi.Font = modShared.gFntStdBld
-            Me.AcceptButton = ActionButtons.OkButton
-            Me.CancelButton = ActionButtons.CloseButton
+            Me.AcceptButton = ActionButtons.btnOK
+            Me.CancelButton = ActionButtons.btnClose
             ' VB treats a Nothing string as "" when comparing, so an empty ObjID is handled the
             ' same as Nothing, as a new record.
             If ObjID <> Nothing Then
                 'Ein Recht einlesen
-                Dim Daten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim Daten As New lorreVel.DBDaten(AppGlobals.FDB)
                 ' CInt throws if ObjID is not numeric. The Catch at the end of this method then
                 ' reports the error and the form stays open.
                 Daten.HoleDaten(ResourceStrings.LookupString(239967) & CInt(ObjID), True, False)
@@ -117,14 +119,14 @@ Partial Public Class frmGefahrstoff
             End If
             ' This also applies to new records, where no record right or lock is checked.
             If _minRight < 2 Then _dropCount = 1
-            _dbData = New AppGlobals2.DBDaten(AppGlobals.FDB)
+            _dbData = New lorreVel.DBDaten(AppGlobals.FDB)
             If DatabaseUpdater.DebugMode = True Then
                 Call DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
             Me.JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
             Me.JvLblTtl1.Visible = (DatabaseUpdater.ShowNavigation = False)
 
-            If DatabaseUpdater.LoadFormPosition(Me, "") = False Then
+            If ModGlobal.pfcCenterFrm(Me, "") = False Then
                 Call Me.CenterToParent()
             End If
 
@@ -140,8 +142,8 @@ Partial Public Class frmGefahrstoff
             HelpButton.Image.Tag = ResourceStrings.LookupString(30587)
 
             Me.offTop = 50
-            Me.AcceptButton = ActionButtons.OkButton
-            Me.CancelButton = ActionButtons.CloseButton
+            Me.AcceptButton = ActionButtons.btnOK
+            Me.CancelButton = ActionButtons.btnClose
             AddHandler ActionButtons.SchliessenClick, AddressOf Schliessen
             AddHandler ActionButtons.AlteWerteSetzen, AddressOf CloseForm
             AddHandler Me.JedDatumGisSeldario.Tastendruck, AddressOf MarkChangedOnEdit
@@ -235,7 +237,7 @@ Partial Public Class frmGefahrstoff
             If ObjID <> Nothing Then
                 'nur lesen wenn schon vorhanden
                 Call DatabaseUpdater.LoadControlsFromRow(Me._dbData.Tabelle.Rows(0), Controls)
-                Dim daten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim daten As New lorreVel.DBDaten(AppGlobals.FDB)
                 daten.HoleDaten(ResourceStrings.LookupString(241570) & CInt(ObjID) & ResourceStrings.LookupString(241660), True, False)
                 If daten.AnzahlZeilen > 0 Then
                     Me.SecondCheckBox.Checked = True
@@ -273,7 +275,7 @@ Partial Public Class frmGefahrstoff
             'Einschränkung für Anzeigerolle
             If ObjID <> Nothing Then
                 'Ein Recht einlesen
-                Dim Daten As New AppGlobals2.DBDaten(AppGlobals.FDB)
+                Dim Daten As New lorreVel.DBDaten(AppGlobals.FDB)
                 ' The rights are read again here for the current ObjID, so the read-only decision
                 ' below uses fresh values.
                 Daten.HoleDaten(ResourceStrings.LookupString(239967) & CInt(ObjID), True, False)

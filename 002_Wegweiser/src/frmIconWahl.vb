@@ -1,4 +1,4 @@
-Imports AppGlobals2
+Imports lorreVel
 
 ''' <summary>
 ''' Dialog for the image of one BgbArten row. After it closes, the caller reads NeuIndex, which
@@ -24,14 +24,14 @@ Public Class frmIconWahl
         Dim clIcon As New DataGridViewImageColumn
         Dim clImage As New DataGridViewImageColumn
         If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Name)
-        If Not DatabaseUpdater.vbQuerform(Me, "") Then Call CenterToParent()
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then Call CenterToParent()
         Me.Icon = My.Resources.vzk
 
         LogoPanel.BackgroundImage = My.Resources.vwz.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, System.IntPtr.Zero)
         AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
         AddHandler ButtonPanel.AlteWerteSetzen, AddressOf AlteWerteSetzen
-        Me.AcceptButton = ButtonPanel.OkButton
-        Me.CancelButton = ButtonPanel.AbortButton
+        Me.AcceptButton = ButtonPanel.btnOK
+        Me.CancelButton = ButtonPanel.btnCancel
         IconGrid.Columns.Add(ResourceStrings.LookupString(52198), ResourceStrings.LookupString(52198))
         IconGrid.Columns.Add(clIcon)
         IconGrid.Columns.Add(clImage)
@@ -91,7 +91,7 @@ Public Class frmIconWahl
             ' empty and marks the row as a custom path.
             If dbArt.Tabelle.Rows(0).Item("VordefinierterPfad") Is DBNull.Value Then
                 bolOrgDateiNichtGefunden = True
-                PreviewPicture.Image = AppContext.MainContext.frmMain.Images.Images(CInt(dbArt.Tabelle.Rows(0).Item("BgbArt")))
+                PreviewPicture.Image = My.Forms.frmMain.Images.Images(CInt(dbArt.Tabelle.Rows(0).Item("BgbArt")))
             ElseIf System.IO.File.Exists(dbArt.Tabelle.Rows(0).Item("VordefinierterPfad").ToString) Then
                 PreviewPicture.Image = Image.FromFile(dbArt.Tabelle.Rows(0).Item("VordefinierterPfad").ToString)
             Else
@@ -163,17 +163,17 @@ Public Class frmIconWahl
                     ' The index is the count before the image is added, so it names the slot the
                     ' image will take. For example, with 12 images the key gets 12 and the image
                     ' lands at 12. An existing key keeps its earlier index.
-                    Dim intNewIndex As Integer = AppContext.MainContext.frmMain.Images.Images.Count
+                    Dim intNewIndex As Integer = My.Forms.frmMain.Images.Images.Count
                     frmMain.DicBaumNamenIndizes.Add(strOrgDatei, intNewIndex)
                 End If
                 Dim imgNeu As Image = Image.FromFile(strOrgDatei)
-                AppContext.MainContext.frmMain.Images.Images.Add(imgNeu)
+                My.Forms.frmMain.Images.Images.Add(imgNeu)
                 PreviewPicture.Image = imgNeu
                 bolOrgDateiNichtGefunden = False
                 strNeuDatei = strOrgDatei
                 ' The chosen folder becomes the start folder for the next dialog unless
                 ' bolKundenAdresse is set.
-                If DatabaseUpdater.bolKundenAdresse = False Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(Me.FileDialog.FileName)
+                If DatabaseUpdater.FixedDataPath = False Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(Me.FileDialog.FileName)
                 ButtonPanel.HasChanged = True
             End If
         Catch ex As Exception
@@ -182,7 +182,7 @@ Public Class frmIconWahl
     End Sub
     Private Sub btnOrg_Click(sender As Object, e As EventArgs) Handles StandardButton.Click
         Try
-            PreviewPicture.Image = AppContext.MainContext.frmMain.Images.Images(CInt(dbArt.Tabelle.Rows(0).Item("BgbArt")))
+            PreviewPicture.Image = My.Forms.frmMain.Images.Images(CInt(dbArt.Tabelle.Rows(0).Item("BgbArt")))
             ButtonPanel.HasChanged = True
             bolOrgDateiNichtGefunden = True
         Catch ex As Exception
@@ -202,6 +202,6 @@ Public Class frmIconWahl
         End Try
     End Sub
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        Call DatabaseUpdater.pdfNamedDest(Name)
+        Call lorreVel.Hilfe.pdfNamedDest(Name)
     End Sub
 End Class

@@ -1,8 +1,8 @@
-Imports AppGlobals2
-Imports AppGlobals2.modShared
-Imports AppGlobals2.SQLWerte
-Imports AppGlobals2.ModulConstants
-Imports AppGlobals2.clsJvErr
+Imports lorreVel
+Imports lorreVel.modShared
+Imports lorreVel.SQLWerte
+Imports lorreVel.ModulConstants
+Imports lorreVel.clsJvErr
 
 Imports Basisklassen
 
@@ -61,7 +61,7 @@ Public Class frmSpeicherpfade
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
 
             ' Falls back to centering when no saved location is restored.
-            If Not DatabaseUpdater.RestoreFormLocation(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Me.CenterToParent()
             End If
 
@@ -71,15 +71,15 @@ Public Class frmSpeicherpfade
             ' The thumbnail is half the scaled offsets; the divisions produce fractions that are
             ' converted to whole pixels.
             ImagePanel.BackgroundImage = My.Resources.Logo.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)
-            CameraIcon.Visible = DatabaseUpdater.VideoHelpVisible
+            CameraIcon.Visible = DatabaseUpdater.FilmVisible
             Me.HelpTips.SetToolTip(CameraIcon, "Beispielvideo zur Formularfunktion abspielen")
 
             AddHandler Me.ButtonBar.SchliessenClick, AddressOf ButtonBar_SchliessenClick
             AddHandler Me.ButtonBar.AlteWerteSetzen, AddressOf ButtonBar_Set
 
             ' Enter triggers save and Escape triggers close through the button bar.
-            Me.AcceptButton = ButtonBar.SpeichernBtn
-            Me.CancelButton = ButtonBar.SchliessenBtn
+            Me.AcceptButton = ButtonBar.btnOK
+            Me.CancelButton = ButtonBar.btnClose
 
             ZuweisSetupWerte()
 
@@ -261,12 +261,12 @@ Public Class frmSpeicherpfade
         If TextBoxTextChanged = True Then
             If PathPrf(Me.DbPathBox.Text, 1) = True Then
                 DatabaseUpdater.DataFolderPath = Me.DbPathBox.Text
-                SettingsHolder.AppSettings.globUserDataPath = DatabaseUpdater.DataFolderPath
+                My.Settings.globUserDataPath = DatabaseUpdater.DataFolderPath
                 ' The fixed-path flag is persisted only together with a changed path text, so
                 ' switching radio buttons without changing the shown path leaves the stored flag
                 ' untouched.
-                SettingsHolder.AppSettings.gUsrPthFxDb = DatabaseUpdater.FixedDataPath
-                SettingsHolder.AppSettings.Save()
+                My.Settings.gUsrPthFxDb = DatabaseUpdater.FixedDataPath
+                My.Settings.Save()
             Else
                 Me.DbPathBox.Focus()
                 Exit Function
@@ -276,9 +276,9 @@ Public Class frmSpeicherpfade
         If DocTextChanged = True Then
             If PathPrf(Me.DocPathBox.Text, 2) = True Then
                 DatabaseUpdater.ReportFolderPath = Me.DocPathBox.Text
-                SettingsHolder.AppSettings.globUserDocPath = DatabaseUpdater.ReportFolderPath
-                SettingsHolder.AppSettings.gUsrPthFxDc = DatabaseUpdater.FixedDocPath
-                SettingsHolder.AppSettings.Save()
+                My.Settings.globUserDocPath = DatabaseUpdater.ReportFolderPath
+                My.Settings.gUsrPthFxDc = DatabaseUpdater.FixedDocPath
+                My.Settings.Save()
             Else
                 Me.DocPathBox.Focus()
                 Exit Function
@@ -288,9 +288,9 @@ Public Class frmSpeicherpfade
         If ImpExTextChanged = True Then
             If PathPrf(Me.ImpExPathBox.Text, 3) = True Then
                 DatabaseUpdater.BackupFolderPath = Me.ImpExPathBox.Text
-                SettingsHolder.AppSettings.globUserImpExPath = DatabaseUpdater.BackupFolderPath
-                SettingsHolder.AppSettings.gUsrPthFxIe = DatabaseUpdater.FixedImpExPath
-                SettingsHolder.AppSettings.Save()
+                My.Settings.globUserImpExPath = DatabaseUpdater.BackupFolderPath
+                My.Settings.gUsrPthFxIe = DatabaseUpdater.FixedImpExPath
+                My.Settings.Save()
             Else
                 Me.ImpExPathBox.Focus()
                 Exit Function
@@ -397,9 +397,9 @@ Public Class frmSpeicherpfade
                                                                    Handles Me.FormClosing
 
         ' The location is stored and saved before CloseNachricht can cancel the close.
-        SettingsHolder.AppSettings.frmSpeicherpfade = Me.Location
+        My.Settings.frmSpeicherpfade = Me.Location
 
-        Call SettingsHolder.AppSettings.Save()
+        Call My.Settings.Save()
 
         If Me.ButtonBar.CloseNachricht() = False Then
             e.Cancel = True
@@ -424,7 +424,7 @@ Public Class frmSpeicherpfade
     End Sub
 
     Private Sub HelpIcon_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HelpIcon.Click
-        DatabaseUpdater.ShowHelp(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
 
