@@ -9,7 +9,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub buildTableGefahrstoffe()
 
-        DataGridViewMain.ColumnHeadersHeight = 38
+        dgvMain.ColumnHeadersHeight = 38
         With New DBDaten(AppGlobals.FDB)
 
             If GridViewType = enumGridViewType.singleObject Then
@@ -127,17 +127,17 @@ Partial Public Class frmMain
 
             ' Column settings are applied after binding and after autoAnpassen, because the grid
             ' columns only exist once the table is bound and these settings must win.
-            Me.DataGridViewMain.DataSource = (.Tabelle)
-            With DataGridViewMain
+            Me.dgvMain.DataSource = (.Tabelle)
+            With dgvMain
                 autoAnpassen()
 
 
-                Me.DataGridViewMain.Columns("Produktname").Visible = True : Me.DataGridViewMain.Columns("Produktname").HeaderText = "Produktname" : DataGridViewMain.Columns("Produktname").FillWeight = 50 : DataGridViewMain.Columns("Produktname").DisplayIndex = 0
-                Me.DataGridViewMain.Columns("NameHersteller").Visible = True : Me.DataGridViewMain.Columns("NameHersteller").HeaderText = "Hersteller" : DataGridViewMain.Columns("NameHersteller").FillWeight = 15 : DataGridViewMain.Columns("NameHersteller").DisplayIndex = 1
-                Me.DataGridViewMain.Columns("NameLieferant").Visible = True : Me.DataGridViewMain.Columns("NameLieferant").HeaderText = "Lieferant" : DataGridViewMain.Columns("NameLieferant").FillWeight = 15 : DataGridViewMain.Columns("NameLieferant").DisplayIndex = 2
+                Me.dgvMain.Columns("Produktname").Visible = True : Me.dgvMain.Columns("Produktname").HeaderText = "Produktname" : dgvMain.Columns("Produktname").FillWeight = 50 : dgvMain.Columns("Produktname").DisplayIndex = 0
+                Me.dgvMain.Columns("NameHersteller").Visible = True : Me.dgvMain.Columns("NameHersteller").HeaderText = "Hersteller" : dgvMain.Columns("NameHersteller").FillWeight = 15 : dgvMain.Columns("NameHersteller").DisplayIndex = 1
+                Me.dgvMain.Columns("NameLieferant").Visible = True : Me.dgvMain.Columns("NameLieferant").HeaderText = "Lieferant" : dgvMain.Columns("NameLieferant").FillWeight = 15 : dgvMain.Columns("NameLieferant").DisplayIndex = 2
 
                 If GridViewType = enumGridViewType.allObjects Then
-                    Me.DataGridViewMain.Columns("Bemerkung").Visible = True : Me.DataGridViewMain.Columns("Bemerkung").HeaderText = "Bemerkung" : DataGridViewMain.Columns("Bemerkung").FillWeight = 35
+                    Me.dgvMain.Columns("Bemerkung").Visible = True : Me.dgvMain.Columns("Bemerkung").HeaderText = "Bemerkung" : dgvMain.Columns("Bemerkung").FillWeight = 35
                 End If
 
 
@@ -157,7 +157,7 @@ Partial Public Class frmMain
         Dim liDel As New List(Of Integer)
 
         ' Only a tag with exactly two parts updates objID; otherwise it keeps its previous value.
-        Dim arrNodeInfo = Split(TreeViewMain.SelectedNode.Tag.ToString, "|")
+        Dim arrNodeInfo = Split(NavigationTree.SelectedNode.Tag.ToString, "|")
 
         If arrNodeInfo.Count = 2 Then
             objID = arrNodeInfo(1)
@@ -165,7 +165,7 @@ Partial Public Class frmMain
         Me.LabelSeventeen.Visible = DatabaseUpdater.UseCustomDataPath
 
         ' Unbind first so the grid does not show the old table while the new one is being built.
-        DataGridViewMain.DataSource = Nothing
+        dgvMain.DataSource = Nothing
 
         Try
             ' Object rows used below to resolve "Object" links to their ObjektID.
@@ -174,7 +174,7 @@ Partial Public Class frmMain
             If GridViewType = enumGridViewType.allObjects Then
 
                 Dim liste As New List(Of String)
-                TreeView_GetAllChildIDs(TreeViewMain.SelectedNode.Tag.ToString, liste)
+                TreeView_GetAllChildIDs(NavigationTree.SelectedNode.Tag.ToString, liste)
 
                 'löschen, was nicht gebraucht wird..
                 daten.HoleDaten("select * from Dokumente", True, False)
@@ -224,7 +224,7 @@ Partial Public Class frmMain
 
             Else
                 'Dataview einer Arbeitsmittel-Liste Holen
-                dt.HoleDaten("SELECT * FROM dbo.Arbeitsmittel INNER JOIN dbo.ArbeitsmittelListen ON ArbeitsmittelListen.ID = Arbeitsmittel.ArbeitsmittelListenID WHERE ArbeitsmittelListen.ID = " & TreeViewMain.SelectedNode.Tag.ToString.ToString, True, False)
+                dt.HoleDaten("SELECT * FROM dbo.Arbeitsmittel INNER JOIN dbo.ArbeitsmittelListen ON ArbeitsmittelListen.ID = Arbeitsmittel.ArbeitsmittelListenID WHERE ArbeitsmittelListen.ID = " & NavigationTree.SelectedNode.Tag.ToString.ToString, True, False)
 
                 ' The list must return at least one row. Otherwise this throws, and the Try
                 ' reports it through jvErr with the grid left unbound.
@@ -232,7 +232,7 @@ Partial Public Class frmMain
 
                 ' Without a SpeicherortID, the node tag itself is used as the DMSID.
                 If dar.Item("SpeicherortID") Is DBNull.Value Then
-                    daten.HoleDaten("SELECT * FROM dbo.Dokumente WHERE DMSID =" & TreeViewMain.SelectedNode.Tag.ToString, True, False)
+                    daten.HoleDaten("SELECT * FROM dbo.Dokumente WHERE DMSID =" & NavigationTree.SelectedNode.Tag.ToString, True, False)
                 Else
                     daten.HoleDaten("SELECT * FROM dbo.Dokumente WHERE DMSID =" & dar.Item("SpeicherortID").ToString, True, False)
                 End If
@@ -360,11 +360,11 @@ Partial Public Class frmMain
 
             ' Bind only after all rows are marked. Deleted rows stay in the table, but the grid's
             ' default view leaves them out.
-            Me.DataGridViewMain.DataSource = (daten.Tabelle)
+            Me.dgvMain.DataSource = (daten.Tabelle)
 
             autoAnpassen()
 
-            With Me.DataGridViewMain
+            With Me.dgvMain
                 .Columns("CSSStyle").Visible = True
                 .Columns("CSSStyle").HeaderText = "Existiert"
                 .Columns("CSSStyle").ToolTipText = "Existiert..."
@@ -402,7 +402,7 @@ Partial Public Class frmMain
 
         Dim liIdDel As New List(Of Integer)
 
-        Dim arrNodeInfo = Split(TreeViewMain.SelectedNode.Tag.ToString, "|")
+        Dim arrNodeInfo = Split(NavigationTree.SelectedNode.Tag.ToString, "|")
 
         If arrNodeInfo.Count = 2 Then
             objID = arrNodeInfo(1)
@@ -411,7 +411,7 @@ Partial Public Class frmMain
         Me.LabelSeventeen.Visible = DatabaseUpdater.UseCustomDataPath
 
 
-        DataGridViewMain.DataSource = Nothing
+        dgvMain.DataSource = Nothing
         ' Only folder links of activities whose Notiz ends in "#BA".
         Dim strSQL As String = "SELECT * FROM dbo.Dokumente WHERE LinkTyp = 'Ordner' AND DokuArt = 'Tätigkeit' AND Notiz LIKE '%#BA' "
 
@@ -419,7 +419,7 @@ Partial Public Class frmMain
         If GridViewType = enumGridViewType.allObjects Then
 
             Dim liste As New List(Of String)
-            TreeView_GetAllChildIDs(TreeViewMain.SelectedNode.Tag.ToString, liste)
+            TreeView_GetAllChildIDs(NavigationTree.SelectedNode.Tag.ToString, liste)
 
             ' For example, IDs 3 and 8 give " AND (ObjektID = 3 OR ObjektID = 8)". With no IDs, no
             ' object filter is added and the query covers every object.
@@ -432,7 +432,7 @@ Partial Public Class frmMain
             End If
 
         Else
-            strWhere = " AND ObjektID = " & TreeViewMain.SelectedNode.Tag.ToString
+            strWhere = " AND ObjektID = " & NavigationTree.SelectedNode.Tag.ToString
 
         End If
         strSQL = strSQL & strWhere
@@ -539,11 +539,11 @@ Partial Public Class frmMain
 
             Next
 
-            Me.DataGridViewMain.DataSource = (daten.Tabelle)
+            Me.dgvMain.DataSource = (daten.Tabelle)
 
             autoAnpassen()
 
-            With Me.DataGridViewMain
+            With Me.dgvMain
                 .Columns("CSSStyle").Visible = True : .Columns("CSSStyle").HeaderText = "Existiert" : .Columns("CSSStyle").ToolTipText = "Ordner existiert..." : .Columns("CSSStyle").FillWeight = 15
                 .Columns("ObjektName").Visible = True : .Columns("ObjektName").HeaderText = "Ordner" : .Columns("ObjektName").FillWeight = 30
                 .Columns("Bearbeiter").Visible = True : .Columns("Bearbeiter").HeaderText = "Erstellt von" : .Columns("Bearbeiter").ToolTipText = "Benutzer, der die Teilarbeitsanleitung angepasst oder eingefügt hat." : .Columns("Bearbeiter").FillWeight = 28

@@ -14,7 +14,7 @@ Partial Public Class frmMain
         Dim Tabelle As String
         Dim dbdaten As DBDaten
 
-        With ObjectGrid
+        With dgvMain
 
             .MultiSelect = False
 
@@ -161,7 +161,7 @@ Partial Public Class frmMain
                 End If
             Next
 
-            With ObjectGrid
+            With dgvMain
                 .DataSource = objTabellesmall
 
                 ' The column settings below come after Tabellenformat, so they are applied last.
@@ -171,8 +171,8 @@ Partial Public Class frmMain
                 If GridViewType <> enumGridViewType.allObjects Then
                     ' 31 px is reserved for each assignment-type column, matching Column.Width
                     ' below. With a width of 1000 and 4 types, 876 px remain, split 292 and 583.
-                    .Columns(ResourceStrings.LookupString(12600)).Width = (ObjectGrid.Width - (31 * ZWDB.AnzahlZeilen)) / 3
-                    .Columns(ResourceStrings.LookupString(12576)).Width = CInt((ObjectGrid.Width - (31 * ZWDB.AnzahlZeilen)) / 3) * 2 - 1
+                    .Columns(ResourceStrings.LookupString(12600)).Width = (dgvMain.Width - (31 * ZWDB.AnzahlZeilen)) / 3
+                    .Columns(ResourceStrings.LookupString(12576)).Width = CInt((dgvMain.Width - (31 * ZWDB.AnzahlZeilen)) / 3) * 2 - 1
                 Else
                     .Columns(ResourceStrings.LookupString(273722)).Visible = True
                     .Columns(ResourceStrings.LookupString(273722)).HeaderText = ResourceStrings.LookupString(53167)
@@ -181,9 +181,9 @@ Partial Public Class frmMain
                     ' In the allObjects view the remaining width is split into quarters for the
                     ' two text columns and a half for 273722. With 876 px remaining that gives
                     ' 219, 219 and 437.
-                    .Columns(ResourceStrings.LookupString(12576)).Width = (ObjectGrid.Width - (31 * ZWDB.AnzahlZeilen)) / 4.0
-                    .Columns(ResourceStrings.LookupString(12600)).Width = (ObjectGrid.Width - (31 * ZWDB.AnzahlZeilen)) / 4.0
-                    .Columns(ResourceStrings.LookupString(273722)).Width = CInt((ObjectGrid.Width - (31 * ZWDB.AnzahlZeilen)) / 2.0) - 1
+                    .Columns(ResourceStrings.LookupString(12576)).Width = (dgvMain.Width - (31 * ZWDB.AnzahlZeilen)) / 4.0
+                    .Columns(ResourceStrings.LookupString(12600)).Width = (dgvMain.Width - (31 * ZWDB.AnzahlZeilen)) / 4.0
+                    .Columns(ResourceStrings.LookupString(273722)).Width = CInt((dgvMain.Width - (31 * ZWDB.AnzahlZeilen)) / 2.0) - 1
 
                 End If
                 .Columns(ResourceStrings.LookupString(12576)).Visible = True
@@ -231,7 +231,7 @@ Partial Public Class frmMain
                     Column.MinimumWidth = 24
                     ' A column with the same name from an earlier build is removed first, so
                     ' rebuilding replaces it instead of adding a second one.
-                    If Me.ObjectGrid.Columns.Contains(R(ResourceStrings.LookupString(54413)).ToString) Then Me.ObjectGrid.Columns.Remove(R(ResourceStrings.LookupString(54413)).ToString)
+                    If Me.dgvMain.Columns.Contains(R(ResourceStrings.LookupString(54413)).ToString) Then Me.dgvMain.Columns.Remove(R(ResourceStrings.LookupString(54413)).ToString)
                     .Columns.Add(Column)
 
                 Next
@@ -251,13 +251,13 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub buildTableGefBu()
-        With ObjectGrid
-            ' ProjectTree must have a selected node, because its Tag is passed on as text.
-            FillGridGefBu(ObjectGrid, GridViewType, ProjectTree.SelectedNode.Tag.ToString)
+        With dgvMain
+            ' NavigationTree must have a selected node, because its Tag is passed on as text.
+            FillGridGefBu(dgvMain, GridViewType, NavigationTree.SelectedNode.Tag.ToString)
 
             Tabellenformat()
 
-            With ObjectGrid
+            With dgvMain
                 .Columns(ResourceStrings.LookupString(13887)).Visible = True
                 .Columns(ResourceStrings.LookupString(13887)).HeaderText = ResourceStrings.LookupString(13887)
                 ' Relative weights of 65:35, or 65:35:30 when the column 53167 is also shown in
@@ -316,7 +316,7 @@ Partial Public Class frmMain
             'für dieses Objekte
             'UNTERLAGEN für Paket (egal ob Gewerk oder Kostengruppe) auswählen
 
-            If ProjectTree.SelectedNode.Parent Is Nothing Then
+            If NavigationTree.SelectedNode.Parent Is Nothing Then
                 Tabelle = ResourceStrings.LookupString(265837)
                 dbdaten.HoleDaten(Tabelle, True, False)
                 rootSelected = True
@@ -355,7 +355,7 @@ Partial Public Class frmMain
             End If
         Next
 
-        With ObjectGrid
+        With dgvMain
             'Grid Füllen
             .DataSource = dbdaten.Tabelle
             Tabellenformat()
@@ -418,7 +418,7 @@ Partial Public Class frmMain
             'UNTERLAGEN für Paket (egal ob Gewerk oder Kostengruppe) auswählen
 
 
-            If ProjectTree.SelectedNode.Parent Is Nothing Then
+            If NavigationTree.SelectedNode.Parent Is Nothing Then
                 If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.SiGePlanAlternative Then SigePlanTyp = 1
                 If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.SiGePlanClassic Then SigePlanTyp = 0
                 If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.SiGePlanNeu Then SigePlanTyp = 2
@@ -471,7 +471,7 @@ Partial Public Class frmMain
 
 
         'Grid Füllen
-        With ObjectGrid
+        With dgvMain
             .DataSource = dbdaten.Tabelle
             Tabellenformat()
             .Columns(ResourceStrings.LookupString(58040)).Visible = True
@@ -499,7 +499,7 @@ Partial Public Class frmMain
 
         ' Below the root the list is built from the parent ids of the selected nodes. At the root,
         ' ThisObjectCheckBox chooses between two fixed queries.
-        hasParent = ProjectTree.SelectedNode.Parent IsNot Nothing
+        hasParent = NavigationTree.SelectedNode.Parent IsNot Nothing
         If hasParent Then
 
             Dim path As String
@@ -576,7 +576,7 @@ Partial Public Class frmMain
             Next
         End If
 
-        With ObjectGrid
+        With dgvMain
             .DataSource = dbdaten.Tabelle
 
             Tabellenformat()

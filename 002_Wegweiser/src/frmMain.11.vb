@@ -74,11 +74,11 @@ Partial Public Class frmMain
             If e.RowIndex = -1 Then Exit Sub
 
             ' Tag is checked for Nothing first, so ToString is never called on Nothing.
-            If jGrid.Columns(e.ColumnIndex).Tag IsNot Nothing Then
-                If jGrid.Columns(e.ColumnIndex).Tag.ToString = "Voll" Then
+            If dgvMain.Columns(e.ColumnIndex).Tag IsNot Nothing Then
+                If dgvMain.Columns(e.ColumnIndex).Tag.ToString = "Voll" Then
                     ' In "Voll" columns, a LightGray cell marks an object that a deputy may not
                     ' edit.
-                    If jGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Color.LightGray Then MsgBox("Kann als Vertreter kein Objekt bearbeiten!") : Exit Sub
+                    If dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Color.LightGray Then MsgBox("Kann als Vertreter kein Objekt bearbeiten!") : Exit Sub
                 End If
             End If
 
@@ -90,15 +90,15 @@ Partial Public Class frmMain
                     ' same gate guards the Qualifikationen, examination and UnterwNachweis tabs,
                     ' but not Arbeitsmittel2 or PSA.
                     If CInt(CType(ComboBoxOne.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then Exit Sub
-                    If jGrid.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewCheckBoxColumn" Then
+                    If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewCheckBoxColumn" Then
                         Dim lngUsage As Integer = AppGlobals.CheckAccessAndClose(Me.Controls, My.Application.MainForm, "tpgMitarbeiter")
                         ' A click is refused when CheckAccessAndClose returns 1, when the tree
                         ' node has the deputy colour, or when the company cell contains "(VV)".
-                        If lngUsage = 1 Or trMain.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or jGrid.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If lngUsage = 1 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             MsgBox("Keine (auch offizielle) Zugeh" & ChrW(246) & "rigkeitsdefinitionen durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
-                        Dim lngPers As String = jGrid.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
+                        Dim lngPers As String = dgvMain.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
                         ' In VB a string equals Nothing when it is empty, so a row with no
                         ' ID_Personal leaves here.
                         If lngPers = Nothing Then Exit Sub
@@ -107,7 +107,7 @@ Partial Public Class frmMain
                         ' "42" gives 42. If no Personal row matches, Rows(0) below throws and the
                         ' Catch reports it.
                         db.HoleDaten("Select * From Personal Where ID_Personal = " & Val(lngPers), True, False)
-                        Dim chkCell As DataGridViewCheckBoxColumn = jGrid.Columns(e.ColumnIndex)
+                        Dim chkCell As DataGridViewCheckBoxColumn = dgvMain.Columns(e.ColumnIndex)
                         ' The column's DataPropertyName is also the Personal field being toggled.
                         ' The field cycles like this: empty or "+" becomes "x" and runs
                         ' SynchronizeLinkedRecords, and any other value becomes "+". So "x" goes
@@ -118,17 +118,17 @@ Partial Public Class frmMain
                             db.Tabelle.Rows(0).Item(strFldName) = "x"
                             ' The grid cell gets the same value as the data row, so the display
                             ' matches without a reload.
-                            jGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "x"
-                            SynchronizeLinkedRecords(jGrid.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString, strFldName, chkCell.ToolTipText)
+                            dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "x"
+                            SynchronizeLinkedRecords(dgvMain.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString, strFldName, chkCell.ToolTipText)
                         Else
                             Dim strVal As String = db.Tabelle.Rows(0).Item(strFldName).ToString
                             If db.Tabelle.Rows(0).Item(strFldName).ToString = "+" Then
                                 db.Tabelle.Rows(0).Item(strFldName) = "x"
-                                jGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "x"
-                                SynchronizeLinkedRecords(jGrid.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString, strFldName, chkCell.ToolTipText)
+                                dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "x"
+                                SynchronizeLinkedRecords(dgvMain.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString, strFldName, chkCell.ToolTipText)
                             Else
                                 db.Tabelle.Rows(0).Item(strFldName) = "+"
-                                jGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "+"
+                                dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = "+"
                             End If
                         End If
                         ' A single save covers whichever branch changed the row.
@@ -138,26 +138,26 @@ Partial Public Class frmMain
                     If EnableCheckBox.Checked Then ApplyRowColors(True)
                 Case AppGlobals.SelectedTabNames.Qualifikationen
                     If CInt(CType(ComboBoxOne.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then Exit Sub
-                    If jGrid.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
+                    If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Qualifikation")
                         ' Assignment needs a right of at least 2. It is also refused for
                         ' deputy-coloured tree nodes and for companies containing "(VV)".
-                        If ZWBerechtigung < 2 Or trMain.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or jGrid.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
                         Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
-                        Dim dgv As DataGridViewButtonColumn = jGrid.Columns(e.ColumnIndex)
+                        Dim dgv As DataGridViewButtonColumn = dgvMain.Columns(e.ColumnIndex)
                         Dim strFldName As String = dgv.DataPropertyName
-                        Dim lngPers As String = jGrid.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
+                        Dim lngPers As String = dgvMain.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
                         ' Finds an existing assignment of this qualification to this person. Both
                         ' IDs pass through Val.
                         db.HoleDaten("Select * From Mitarbeiter_Quali Where ID_Quali = " & Val(strFldName) & " And ID_Personal = " & Val(lngPers), False, False)
                         ' With no assignment yet, one is created; otherwise the existing one is
                         ' edited.
                         If db.AnzahlZeilen = 0 Then
-                            Dim strMAName As String = jGrid.Rows(e.RowIndex).Cells("SPersonal").Value.ToString & ", " & jGrid.Rows(e.RowIndex).Cells("VPersonal").Value.ToString
-                            Dim strQuali As String = jGrid.Columns(e.ColumnIndex).ToolTipText
+                            Dim strMAName As String = dgvMain.Rows(e.RowIndex).Cells("SPersonal").Value.ToString & ", " & dgvMain.Rows(e.RowIndex).Cells("VPersonal").Value.ToString
+                            Dim strQuali As String = dgvMain.Columns(e.ColumnIndex).ToolTipText
                             Dim dlgres As DialogResult
                             ' Nothing equals DialogResult.None, meaning no remembered choice, so
                             ' the dialog is shown. A remembered choice is reused without asking.
@@ -197,28 +197,28 @@ Partial Public Class frmMain
                         End If
                     End If
                 Case AppGlobals.SelectedTabNames.Arbeitsmittel2
-                    If jGrid.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
+                    If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Arbeitsmittel")
-                        If ZWBerechtigung < 2 Or trMain.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or jGrid.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
-                        Dim dgv As DataGridViewButtonColumn = jGrid.Columns(e.ColumnIndex)
+                        Dim dgv As DataGridViewButtonColumn = dgvMain.Columns(e.ColumnIndex)
                         Dim strFldName As String = dgv.DataPropertyName
                         Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
                         ' The key comes from column ID_MA_Arbeitsmittel_VAZuw and is matched
                         ' against ID_MA_Arbeitsmittel.
-                        Dim lngPers As String = jGrid.Rows(e.RowIndex).Cells("ID_MA_Arbeitsmittel_VAZuw").Value.ToString
+                        Dim lngPers As String = dgvMain.Rows(e.RowIndex).Cells("ID_MA_Arbeitsmittel_VAZuw").Value.ToString
                         db.HoleDaten("Select * From MA_Arbeitsmittel_VAZuw Where ID_Arbeitsmittel = " & Val(strFldName) & " And ID_MA_Arbeitsmittel = " & Val(lngPers), False, False)
 
                         If db.AnzahlZeilen = 0 Then
-                            Dim strMAName As String = jGrid.Rows(e.RowIndex).Cells("Bezeichnung").Value.ToString
-                            Dim strArbeitsmittel As String = jGrid.Columns(e.ColumnIndex).ToolTipText
+                            Dim strMAName As String = dgvMain.Rows(e.RowIndex).Cells("Bezeichnung").Value.ToString
+                            Dim strArbeitsmittel As String = dgvMain.Columns(e.ColumnIndex).ToolTipText
                             Dim dlgres As DialogResult
 
-                            Dim cCount As Integer = jGrid.Columns.GetColumnCount(DataGridViewElementStates.Displayed) - 1
+                            Dim cCount As Integer = dgvMain.Columns.GetColumnCount(DataGridViewElementStates.Displayed) - 1
                             For i As Integer = 0 To cCount
-                                Dim cTest As String = jGrid.Columns(i).Name
+                                Dim cTest As String = dgvMain.Columns(i).Name
                             Next
                             ' ExportDialogResult is also read and written by the PSA tab. A choice
                             ' remembered here applies there too, and the other way round.
@@ -253,26 +253,26 @@ Partial Public Class frmMain
                         End If
                     End If
                 Case AppGlobals.SelectedTabNames.PSA
-                    If jGrid.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
+                    If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("PSA")
-                        If ZWBerechtigung < 2 Or trMain.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Then
                             MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
-                        Dim dgv As DataGridViewButtonColumn = jGrid.Columns(e.ColumnIndex)
+                        Dim dgv As DataGridViewButtonColumn = dgvMain.Columns(e.ColumnIndex)
                         Dim strFldName As String = dgv.DataPropertyName
                         Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
                         ' The key comes from column ID_MA_PSA_VAZuw and is matched against
                         ' ID_MA_PSA.
-                        Dim lngPers As String = jGrid.Rows(e.RowIndex).Cells("ID_MA_PSA_VAZuw").Value.ToString
+                        Dim lngPers As String = dgvMain.Rows(e.RowIndex).Cells("ID_MA_PSA_VAZuw").Value.ToString
                         db.HoleDaten("Select * From MA_PSA_VAZuw Where ID_PSA_Typ = " & Val(strFldName) & " And ID_MA_PSA = " & Val(lngPers), False, False)
                         If db.AnzahlZeilen = 0 Then
-                            Dim strMAName As String = jGrid.Rows(e.RowIndex).Cells("MA_Name").Value.ToString
-                            Dim strQuali As String = jGrid.Columns(e.ColumnIndex).ToolTipText
+                            Dim strMAName As String = dgvMain.Rows(e.RowIndex).Cells("MA_Name").Value.ToString
+                            Dim strQuali As String = dgvMain.Columns(e.ColumnIndex).ToolTipText
                             Dim dlgres As DialogResult
-                            Dim cCount As Integer = jGrid.Columns.GetColumnCount(DataGridViewElementStates.Displayed) - 1
+                            Dim cCount As Integer = dgvMain.Columns.GetColumnCount(DataGridViewElementStates.Displayed) - 1
                             For i As Integer = 0 To cCount
-                                Dim cTest As String = jGrid.Columns(i).Name
+                                Dim cTest As String = dgvMain.Columns(i).Name
                             Next
                             ' This remembered choice is shared with the Arbeitsmittel2 tab.
                             If AppGlobals.TableNames.ExportDialogResult = Nothing Then
@@ -313,10 +313,10 @@ Partial Public Class frmMain
                     ' The right is read before the column check because it is also passed to the
                     ' detail form as PrmSt.
                     Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Qualifikation")
-                    If jGrid.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
+                    If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         ' The same refusal rule applies to both tabs. Only the message wording
                         ' differs.
-                        If ZWBerechtigung < 2 Or trMain.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or jGrid.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.AMVUntersuchung Then
                                 MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Else
@@ -324,14 +324,14 @@ Partial Public Class frmMain
                             End If
                             Exit Sub
                         End If
-                        Dim dgv As DataGridViewButtonColumn = jGrid.Columns(e.ColumnIndex)
+                        Dim dgv As DataGridViewButtonColumn = dgvMain.Columns(e.ColumnIndex)
                         Dim strFldName As String = dgv.DataPropertyName
-                        Dim lngPers As String = jGrid.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
+                        Dim lngPers As String = dgvMain.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
                         Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
                         db.HoleDaten("Select * From Mitarbeiter_Untersuchungen Where ID_AMVUnters_Kat = " & Val(strFldName) & " And ID_Personal = " & Val(lngPers), False, False)
                         If db.AnzahlZeilen = 0 Then
-                            Dim strMAName As String = jGrid.Rows(e.RowIndex).Cells("SPersonal").Value.ToString & ", " & jGrid.Rows(e.RowIndex).Cells("VPersonal").Value.ToString
-                            Dim strQuali As String = jGrid.Columns(e.ColumnIndex).ToolTipText
+                            Dim strMAName As String = dgvMain.Rows(e.RowIndex).Cells("SPersonal").Value.ToString & ", " & dgvMain.Rows(e.RowIndex).Cells("VPersonal").Value.ToString
+                            Dim strQuali As String = dgvMain.Columns(e.ColumnIndex).ToolTipText
                             Dim dlgres As DialogResult
                             ' Each examination tab keeps its own remembered choice:
                             ' SaveDialogResult for AMVUntersuchung, ImportDialogResult for
@@ -389,20 +389,20 @@ Partial Public Class frmMain
                     ' Like the other assignment tabs, this one needs combo value 1 and a right of
                     ' at least 2.
                     If CInt(CType(ComboBoxOne.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then Exit Sub
-                    If jGrid.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
+                    If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Qualifikation")
-                        If ZWBerechtigung < 2 Or trMain.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or jGrid.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
-                        Dim dgv As DataGridViewButtonColumn = jGrid.Columns(e.ColumnIndex)
+                        Dim dgv As DataGridViewButtonColumn = dgvMain.Columns(e.ColumnIndex)
                         Dim strFldName As String = dgv.DataPropertyName
-                        Dim lngPers As String = jGrid.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
+                        Dim lngPers As String = dgvMain.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
                         Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
                         db.HoleDaten("Select * From Mitarbeiter_Unterweisungen Where ID_UnterweisungInterv = " & Val(strFldName) & " And ID_Personal = " & Val(lngPers), False, False)
                         If db.AnzahlZeilen = 0 Then
-                            Dim strMAName As String = jGrid.Rows(e.RowIndex).Cells("SPersonal").Value.ToString & ", " & jGrid.Rows(e.RowIndex).Cells("VPersonal").Value.ToString
-                            Dim strQuali As String = jGrid.Columns(e.ColumnIndex).ToolTipText
+                            Dim strMAName As String = dgvMain.Rows(e.RowIndex).Cells("SPersonal").Value.ToString & ", " & dgvMain.Rows(e.RowIndex).Cells("VPersonal").Value.ToString
+                            Dim strQuali As String = dgvMain.Columns(e.ColumnIndex).ToolTipText
                             Dim dlgres As DialogResult
 
                             ' Briefings keep their own remembered choice in

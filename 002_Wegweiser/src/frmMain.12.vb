@@ -273,7 +273,7 @@ Partial Public Class frmMain
 #Region "neu mit den gröberen Schrift"
 
     ''' <summary>
-    ''' Paints the status icons, the level icons and the rotated headers of MainGrid.
+    ''' Paints the status icons, the level icons and the rotated headers of dgvMain.
     ''' </summary>
     Private Sub OnGridCellPainting(ByVal sender As Object, ByVal e As DataGridViewCellPaintingEventArgs)
 
@@ -290,9 +290,9 @@ Partial Public Class frmMain
 
 
 
-            If e.RowIndex > -1 And e.ColumnIndex = MainGrid.Columns(ResourceStrings.LookupString(102165)).Index Then
+            If e.RowIndex > -1 And e.ColumnIndex = dgvMain.Columns(ResourceStrings.LookupString(102165)).Index Then
 
-                Dim vc As DataGridViewRow = MainGrid.Rows(e.RowIndex)
+                Dim vc As DataGridViewRow = dgvMain.Rows(e.RowIndex)
                 ' The icon is assigned only while the cell is still empty, so each row is
                 ' classified once. A later change of the status does not refresh the icon unless
                 ' the cell is cleared.
@@ -335,7 +335,7 @@ Partial Public Class frmMain
 ende:
 
 
-            If MainGrid.Columns(e.ColumnIndex).CellType.FullName = ResourceStrings.LookupString(324615) Then
+            If dgvMain.Columns(e.ColumnIndex).CellType.FullName = ResourceStrings.LookupString(324615) Then
                 If e.RowIndex > -1 And e.ColumnIndex > 0 Then
                     ' The scaled 15 is reduced by the scale's excess over 1. At scale 1 this gives
                     ' 15 - 0 = 15, at scale 2 it gives 30 - 9 = 21, and since CInt rounds halves
@@ -344,8 +344,8 @@ ende:
                     ' Color equality also compares how the color was created. A cell only matches
                     ' when its style holds the same Color value as this field, not merely the same
                     ' ARGB.
-                    If MainGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Level1BackColor Then
-                        MainGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(319769)
+                    If dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Level1BackColor Then
+                        dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(319769)
 
                         ' The cell is painted normally first and the icon is drawn on top of it.
                         ' Handled keeps the grid from painting over the icon afterwards.
@@ -355,9 +355,9 @@ ende:
                         Dim Farbe As Color = Level1BackColor
                         e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
                         e.Handled = True
-                    ElseIf MainGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Level2BackColor Then
+                    ElseIf dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Level2BackColor Then
 
-                        MainGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(319868)
+                        dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(319868)
 
                         e.Paint(e.CellBounds, DataGridViewPaintParts.All)
 
@@ -365,9 +365,9 @@ ende:
                         Dim black As Image = My.Resources.vxz.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
                         e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
                         e.Handled = True
-                    ElseIf MainGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Level3BackColor Then
+                    ElseIf dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Level3BackColor Then
 
-                        MainGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(319819)
+                        dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(319819)
 
                         e.Paint(e.CellBounds, DataGridViewPaintParts.All)
 
@@ -376,7 +376,7 @@ ende:
                         e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
                         e.Handled = True
                     Else
-                        MainGrid.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(321161)
+                        dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(321161)
 
                     End If
                 End If
@@ -409,7 +409,7 @@ ende:
 ende2:
 
             ' Both paths reach this block, so headers of this cell type are rotated on every tab.
-            If MainGrid.Columns(e.ColumnIndex).CellType.FullName = ResourceStrings.LookupString(51329) Then
+            If dgvMain.Columns(e.ColumnIndex).CellType.FullName = ResourceStrings.LookupString(51329) Then
                 If e.RowIndex = -1 And ColumnHeadersRotated Then
                     e.PaintBackground(e.CellBounds, True)
                     e.Graphics.TranslateTransform(e.CellBounds.Left, e.CellBounds.Bottom)

@@ -220,7 +220,7 @@ Partial Public Class frmMain
 
 
             'Tabellenblatt Umschalten
-            If tabAnsicht.SelectedTab.Name = ResourceStrings.LookupString(274773) Then NavigationTree.ExpandAll()
+            If MainTabControl.SelectedTab.Name = ResourceStrings.LookupString(274773) Then NavigationTree.ExpandAll()
 
             'Nach Einfügen eines Knotens Baum online ausklappen 
             If CInt(NavigationTree.SelectedNode.Tag) = NeuTag Then
@@ -454,8 +454,8 @@ Partial Public Class frmMain
             NavigationTree.SelectedNode.Expand()
             ExpandAllNodes(NavigationTree.SelectedNode)
             ' Only the opposite action stays enabled.
-            cmdAufklappen.Enabled = False
-            cmdZuklappen.Enabled = True
+            ExpandButton.Enabled = False
+            CollapseButton.Enabled = True
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -466,8 +466,8 @@ Partial Public Class frmMain
         If NavigationTree.SelectedNode.IsExpanded Then
             NavigationTree.SelectedNode.Collapse()
         End If
-        cmdZuklappen.Enabled = False
-        cmdAufklappen.Enabled = True
+        CollapseButton.Enabled = False
+        ExpandButton.Enabled = True
     End Sub
 
     Private Sub DeleteSelectedNodes()

@@ -44,7 +44,7 @@ Partial Public Class frmMain
 
             ' The folder branch leaves through Exit Sub. That skips the _flagOne overrides and the
             ' two syncs at the end, so it sets tbaSubelementEinfuegen and ThirdSeparator itself.
-            If .IsInFolderBranch(.vExtendetTreeView.SelectedNode) Then
+            If .IsInFolderBranch(.NavigationTree.SelectedNode) Then
                 .tpStarteinstellungen.Visible = True
                 .tpEbeneEinfuegen.Visible = True
                 .tpSubelementEinfuegen.Visible = True
@@ -309,12 +309,12 @@ Partial Public Class frmMain
         ' and red gives 0, and both are rejected below. When the grid has focus, _intFour supplies
         ' the code for the selected row.
         Dim iEvent As Integer
-        If vExtendetTreeView.Focused Then
+        If NavigationTree.Focused Then
             iEvent = 2
-            If vExtendetTreeView.SelectedNode.ForeColor = DatabaseUpdater.xtSysGrn Then
+            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.xtSysGrn Then
                 iEvent = 1
             End If
-            If vExtendetTreeView.SelectedNode.ForeColor = DatabaseUpdater.xtSysRot Then
+            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.xtSysRot Then
                 iEvent = 0
             End If
         Else
@@ -327,18 +327,18 @@ Partial Public Class frmMain
         End If
 
         ' TreeView ausgewählt
-        If vExtendetTreeView.Focused Then
+        If NavigationTree.Focused Then
             _actionStructure.Aktion = ResourceStrings.LookupString(316420)
             ' Nodes on level 0 cannot be marked for assignment; RelocateObject does not apply this
             ' check.
-            If vExtendetTreeView.SelectedNode.Level = 0 Then
+            If NavigationTree.SelectedNode.Level = 0 Then
                 MsgBox(ResourceStrings.LookupString(316416), vbInformation, ResourceStrings.LookupString(29299))
                 Exit Sub
 
             End If
             ' When the tree has focus, the node Tag records the source and ObjektID is cleared.
             ' Only the grid path fills ObjektID.
-            _actionStructure.AlteEinheit = vExtendetTreeView.SelectedNode.Tag.ToString
+            _actionStructure.AlteEinheit = NavigationTree.SelectedNode.Tag.ToString
             _actionStructure.ObjektID = Nothing
 
         Else
@@ -348,7 +348,7 @@ Partial Public Class frmMain
             ' below are still shown.
             If Not clAktion Is Nothing Then
                 clAktion.Aktion = ResourceStrings.LookupString(316420)
-                With dgvObjekte.SelectedRows
+                With dgvMain.SelectedRows
                     Dim myStr As String = Nothing
                     For i As Integer = 0 To .Count - 1
                         ' Builds a list of the IDs in column _intEight, each preceded by the
@@ -368,12 +368,12 @@ Partial Public Class frmMain
                     ' The previous unit comes from the grid column when that column exists.
                     ' Otherwise, on the company documents tab, it comes from the database record
                     ' of the selected node.
-                    If dgvObjekte.Columns.Contains(ResourceStrings.LookupString(273717)) Then
+                    If dgvMain.Columns.Contains(ResourceStrings.LookupString(273717)) Then
                         clAktion.AlteEinheit = .Item(0).Cells(ResourceStrings.LookupString(273717)).Value.ToString
                     Else
                         If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.DokumenteFirma Then
                             Dim pgdbSchaMa As New lorreVel.DBDaten(AppGlobals.FDB)
-                            pgdbSchaMa.HoleDaten(ResourceStrings.LookupString(322051) & vExtendetTreeView.SelectedNode.Tag.ToString, True, False)
+                            pgdbSchaMa.HoleDaten(ResourceStrings.LookupString(322051) & NavigationTree.SelectedNode.Tag.ToString, True, False)
                             ' The query must return at least one row for Rows(0). Nodes of type 5
                             ' or 8 take their unit from a field of that record, and all other
                             ' types use the node's own Tag.
@@ -381,10 +381,10 @@ Partial Public Class frmMain
                                 Case 5, 8
                                     clAktion.AlteEinheit = pgdbSchaMa.Tabelle.Rows(0)(ResourceStrings.LookupString(216888)).ToString
                                 Case Else
-                                    clAktion.AlteEinheit = vExtendetTreeView.SelectedNode.Tag.ToString
+                                    clAktion.AlteEinheit = NavigationTree.SelectedNode.Tag.ToString
                             End Select
                         Else
-                            clAktion.AlteEinheit = vExtendetTreeView.SelectedNode.Tag.ToString
+                            clAktion.AlteEinheit = NavigationTree.SelectedNode.Tag.ToString
 
                         End If
                     End If
@@ -409,12 +409,12 @@ Partial Public Class frmMain
     End Sub
     Private Sub RelocateObject()
         Dim iEvent As Integer
-        If vExtendetTreeView.Focused Then
+        If NavigationTree.Focused Then
             iEvent = 2
-            If vExtendetTreeView.SelectedNode.ForeColor = DatabaseUpdater.xtSysGrn Then
+            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.xtSysGrn Then
                 iEvent = 1
             End If
-            If vExtendetTreeView.SelectedNode.ForeColor = DatabaseUpdater.xtSysRot Then
+            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.xtSysRot Then
                 iEvent = 0
             End If
         Else
@@ -427,9 +427,9 @@ Partial Public Class frmMain
         End If
 
         ' TreeView ausgewählt
-        If vExtendetTreeView.Focused Then
+        If NavigationTree.Focused Then
             _actionStructure.Aktion = ResourceStrings.LookupString(316857)
-            _actionStructure.AlteEinheit = vExtendetTreeView.SelectedNode.Tag.ToString
+            _actionStructure.AlteEinheit = NavigationTree.SelectedNode.Tag.ToString
             _actionStructure.ObjektID = Nothing
 
         Else
@@ -441,10 +441,10 @@ Partial Public Class frmMain
             clAktion.Aktion = ResourceStrings.LookupString(316857)
             ' With no selected rows the user gets a message, but the paste commands below are
             ' still shown.
-            If dgvObjekte.SelectedRows.Count = 0 Then
+            If dgvMain.SelectedRows.Count = 0 Then
                 MsgBox(ResourceStrings.LookupString(316836), vbInformation, ResourceStrings.LookupString(13757))
             Else
-                With dgvObjekte.SelectedRows
+                With dgvMain.SelectedRows
                     Dim myStr As String = Nothing
                     For i As Integer = 0 To .Count - 1
                         myStr &= ResourceStrings.LookupString(58150) & .Item(i).Cells(_intEight).Value.ToString

@@ -86,7 +86,7 @@ Partial Public Class frmMain
             Case 11
                 Select Case AppGlobals.ActiveTab
                     Case AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung
-                        Dim selRows As DataGridViewSelectedRowCollection = EntriesGrid.SelectedRows
+                        Dim selRows As DataGridViewSelectedRowCollection = dgvMain.SelectedRows
                         Dim sItems As String = Nothing
                         For i As Integer = 0 To selRows.Count - 1
                             sItems = sItems & ResourceStrings.LookupString(58150) & selRows.Item(i).Cells(Me._intEight).Value.ToString

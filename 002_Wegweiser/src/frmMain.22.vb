@@ -206,12 +206,12 @@ Partial Public Class frmMain
                                     strGoTo = ShowGroupCopySelection(boo, SelectedTabNames.Gefaehrdungsbeurteilung, True, True)
                                 Case SelectedTabNames.Mitarbeiter
                                     Dim intM As New List(Of Integer)
-                                    For k = 0 To zda.Rows.Count - 1
-                                        ' Each distinct value of the first zda column is passed
+                                    For k = 0 To dgvMain.Rows.Count - 1
+                                        ' Each distinct value of the first dgvMain column is passed
                                         ' once. The text is converted implicitly to Integer both
                                         ' for Contains and for Add, so every cell must hold a
                                         ' whole number.
-                                        If Not intM.Contains(zda.Rows(k).Cells(0).Value.ToString) Then intM.Add(zda.Rows(k).Cells(0).Value.ToString)
+                                        If Not intM.Contains(dgvMain.Rows(k).Cells(0).Value.ToString) Then intM.Add(dgvMain.Rows(k).Cells(0).Value.ToString)
                                     Next
                                     strGoTo = ShowSelectionDialogWithUnit(SelectedTabNames.Mitarbeiter, False, CurrentUserLevel, False, True, True, intM, "", "", Nothing)
                                 Case SelectedTabNames.Nachunternehmer

@@ -513,9 +513,9 @@ Partial Public Class frmMain
                 ' Looks for the first visible column whose header is longer than one character and
                 ' starts with the looked-up prefix. Exit For keeps textIndex on that column. If no
                 ' column matches, hasText stays False and textIndex is never used.
-                For textIndex = 0 To MainGrid.ColumnCount - 1
-                    If MainGrid.Columns(textIndex).HeaderText.Length > 1 And MainGrid.Columns(textIndex).Visible Then
-                        If MainGrid.Columns(textIndex).HeaderText.StartsWith(ResourceStrings.LookupString(53167)) Then
+                For textIndex = 0 To dgvMain.ColumnCount - 1
+                    If dgvMain.Columns(textIndex).HeaderText.Length > 1 And dgvMain.Columns(textIndex).Visible Then
+                        If dgvMain.Columns(textIndex).HeaderText.StartsWith(ResourceStrings.LookupString(53167)) Then
 
                             'mindestens eine Ampel vorhanden
                             hasText = True
@@ -524,11 +524,11 @@ Partial Public Class frmMain
                     End If
                 Next
                 If hasText Then
-                    For Each zeile As DataGridViewRow In MainGrid.SelectedRows
+                    For Each zeile As DataGridViewRow In dgvMain.SelectedRows
                         ' One matching row is enough to block the letter. The wording of the
                         ' message depends on whether one row or several are selected.
                         If zeile.Cells(textIndex).Value.ToString.Contains(ResourceStrings.LookupString(78636)) Then
-                            If MainGrid.SelectedRows.Count > 1 Then
+                            If dgvMain.SelectedRows.Count > 1 Then
                                 MsgBox(ResourceStrings.LookupString(302874), MsgBoxStyle.Information, ResourceStrings.LookupString(23800))
                             Else
                                 MsgBox(ResourceStrings.LookupString(302218), MsgBoxStyle.Information, ResourceStrings.LookupString(23800))

@@ -51,7 +51,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Opens the role assignment dialog for the node selected in zcz and rebuilds the table only
+    ''' Opens the role assignment dialog for the node selected in NavigationTree and rebuilds the table only
     ''' when the dialog returns OK.
     ''' </summary>
     Private Sub EditFunctionForUnit(ByVal sender As Object, ByVal e As System.EventArgs) Handles zpt.Click, zqj.Click, zqv.Click, zrh.Click, zro.Click, zta.Click
@@ -61,17 +61,17 @@ Partial Public Class frmMain
         ' has nodes.
         Dim Modus As Integer = 2
         If DatabaseUpdater.AlreadyResolved Then
-            If zcz.Nodes.Count > 0 Then
+            If NavigationTree.Nodes.Count > 0 Then
                 ' A node drawn in DatabaseUpdater.urk cannot be edited. The user gets a message
                 ' and no dialog opens.
-                If zcz.SelectedNode.ForeColor = DatabaseUpdater.urk Then
+                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.urk Then
                     MsgBox(ResourceStrings.LookupString(295388), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                If zcz.SelectedNode.ForeColor = DatabaseUpdater.urj Then Modus = 1
+                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.urj Then Modus = 1
             End If
         End If
-        Dim NeueQualifikation As New frmMAFunktionzuOE(CInt(zcz.SelectedNode.Tag), zcz.SelectedNode.Text, Modus)
+        Dim NeueQualifikation As New frmMAFunktionzuOE(CInt(NavigationTree.SelectedNode.Tag), NavigationTree.SelectedNode.Text, Modus)
         ' The fade-in starts before the modal dialog and the fade-out runs after it closes,
         ' whatever the result.
         FadeEffect.BeginFadeIn(Me, False)
@@ -91,15 +91,15 @@ Partial Public Class frmMain
 
         Dim Modus As Integer = 2
         If DatabaseUpdater.AlreadyResolved Then
-            If zcz.Nodes.Count > 0 Then
-                If zcz.SelectedNode.ForeColor = DatabaseUpdater.urk Then
+            If NavigationTree.Nodes.Count > 0 Then
+                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.urk Then
                     MsgBox(ResourceStrings.LookupString(295388), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                If zcz.SelectedNode.ForeColor = DatabaseUpdater.urj Then Modus = 1
+                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.urj Then Modus = 1
             End If
         End If
-        Dim NeueQualifikation As New frmMAFunktionzuOE(CInt(zcz.SelectedNode.Tag), zcz.SelectedNode.Text, Modus)
+        Dim NeueQualifikation As New frmMAFunktionzuOE(CInt(NavigationTree.SelectedNode.Tag), NavigationTree.SelectedNode.Text, Modus)
         FadeEffect.BeginFadeIn(Me, False)
         Dim DR As DialogResult = NeueQualifikation.ShowDialog()
 
@@ -125,44 +125,44 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        For i = 0 To zda.SelectedRows.Count - 1
-            Zeilen.Add(zda.SelectedRows(i).Index)
+        For i = 0 To dgvMain.SelectedRows.Count - 1
+            Zeilen.Add(dgvMain.SelectedRows(i).Index)
         Next
 
-        zda.ClearSelection()
-        For ZeileI = 0 To zda.Rows.Count - 1
-            For SpaltenI = 0 To zda.Columns.Count - 1
-                If zda.Columns(SpaltenI).Visible Then
+        dgvMain.ClearSelection()
+        For ZeileI = 0 To dgvMain.Rows.Count - 1
+            For SpaltenI = 0 To dgvMain.Columns.Count - 1
+                If dgvMain.Columns(SpaltenI).Visible Then
                     ' Assigning Nothing to a Color gives Color.Empty, so the cell falls back to
                     ' the inherited grid style. Hidden columns keep whatever colours they had.
-                    zda.Rows(ZeileI).Cells(SpaltenI).Style.BackColor = Nothing
-                    zda.Rows(ZeileI).Cells(SpaltenI).Style.SelectionBackColor = Nothing
+                    dgvMain.Rows(ZeileI).Cells(SpaltenI).Style.BackColor = Nothing
+                    dgvMain.Rows(ZeileI).Cells(SpaltenI).Style.SelectionBackColor = Nothing
                 End If
             Next
         Next
         ' Repaint first, then reselect, so the cleared colours show on the restored selection too.
-        zda.Refresh()
+        dgvMain.Refresh()
         For i = 0 To Zeilen.Count - 1
-            zda.Rows(Zeilen(i)).Selected = True
+            dgvMain.Rows(Zeilen(i)).Selected = True
         Next
     End Sub
 
     ''' <summary>
-    ''' Rates every button or checkbox cell in zda by status code (0 to 3) and colours it. With
+    ''' Rates every button or checkbox cell in dgvMain by status code (0 to 3) and colours it. With
     ''' FarbenAuch False, only the status values are written and cell styles stay unchanged.
     ''' </summary>
     Private Sub ApplyRowColors(Optional ByVal FarbenAuch As Boolean = True)
         Dim Zellfarbe As Color
         Dim Auswahlfarbe As Color
-        Dim AnzZeilen As Integer = zda.Rows.Count
+        Dim AnzZeilen As Integer = dgvMain.Rows.Count
         Dim Zeilen As New List(Of Integer)
         Try
             ' The selection is cleared while cells are recoloured and restored by index at the
             ' end. On an exception the catch is reached first, so the selection stays cleared.
-            For i = 0 To zda.SelectedRows.Count - 1
-                Zeilen.Add(zda.SelectedRows(i).Index)
+            For i = 0 To dgvMain.SelectedRows.Count - 1
+                Zeilen.Add(dgvMain.SelectedRows(i).Index)
             Next
-            zda.ClearSelection()
+            dgvMain.ClearSelection()
             Dim Wert As String = ""
             Dim Eignung As String = ""
             Dim Funktion As String = ""
@@ -255,8 +255,8 @@ Partial Public Class frmMain
             Dim Spaltenname As String
             ' Every row times every column, with several table Select calls per edit cell. Cost
             ' grows with rows × columns.
-            For ZeileI = 0 To zda.Rows.Count - 1
-                For Each aktColumn As DataGridViewColumn In zda.Columns
+            For ZeileI = 0 To dgvMain.Rows.Count - 1
+                For Each aktColumn As DataGridViewColumn In dgvMain.Columns
 
                     Dim istEditCell As Boolean = False
                     ' Only button and checkbox columns count as status cells. All other columns
@@ -276,14 +276,14 @@ Partial Public Class frmMain
                             Case AppGlobals.SelectedTabNames.Qualifikationen, AppGlobals.SelectedTabNames.PSA, _
                                 AppGlobals.SelectedTabNames.UnterwNachweis, AppGlobals.SelectedTabNames.AMVUntersuchung, _
                                 AppGlobals.SelectedTabNames.Eignungsuntersuchung, AppGlobals.SelectedTabNames.Arbeitsmittel2
-                                If zda.Columns(aktColumn.Index).Visible = True Then
+                                If dgvMain.Columns(aktColumn.Index).Visible = True Then
                                     eineUZeile = True
                                 End If
                             ' On this tab a column is rated only if its name is a key in at least
                             ' one of the three lookup lists. Count > 0 means the joined value
                             ' string is not empty.
                             Case AppGlobals.SelectedTabNames.MitarbeiterEinsatz
-                                aktSpalte = zda.Columns(aktColumn.Index).Name
+                                aktSpalte = dgvMain.Columns(aktColumn.Index).Name
                                 FärbungWert = LiFunkQuali.Get(aktSpalte)
                                 If FärbungWert IsNot Nothing Then
                                     If FärbungWert.Count > 0 Then
@@ -308,16 +308,16 @@ Partial Public Class frmMain
 
                         If eineUZeile Then
                             'Kann eine Edit-Zelle sein.
-                            aktQualifikation = zda.Columns(aktColumn.Index).Name
+                            aktQualifikation = dgvMain.Columns(aktColumn.Index).Name
 
                             If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Arbeitsmittel2 Then
                                 ' The employee key column differs per tab, and the cell must hold
                                 ' a value, or ToString throws.
-                                aktMA = zda.Rows(ZeileI).Cells(ResourceStrings.LookupString(49221)).Value.ToString
+                                aktMA = dgvMain.Rows(ZeileI).Cells(ResourceStrings.LookupString(49221)).Value.ToString
                             ElseIf AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.PSA Then
-                                aktMA = zda.Rows(ZeileI).Cells(ResourceStrings.LookupString(49557)).Value.ToString
+                                aktMA = dgvMain.Rows(ZeileI).Cells(ResourceStrings.LookupString(49557)).Value.ToString
                             Else
-                                aktMA = zda.Rows(ZeileI).Cells(ResourceStrings.LookupString(81017)).Value.ToString
+                                aktMA = dgvMain.Rows(ZeileI).Cells(ResourceStrings.LookupString(81017)).Value.ToString
                             End If
 
                             alleDa = False
@@ -449,19 +449,19 @@ Partial Public Class frmMain
                             ' prefix plus this column's name. That column must exist on these
                             ' tabs, or the pass stops in the catch.
                             If Not (AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Arbeitsmittel) And Not (AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.MitarbeiterEinsatz) Then
-                                Spaltenname = zda.Columns(aktColumn.Index).Name
-                                zda.Rows(ZeileI).Cells(ResourceStrings.LookupString(135918) & Spaltenname).Value = Farbcode
+                                Spaltenname = dgvMain.Columns(aktColumn.Index).Name
+                                dgvMain.Rows(ZeileI).Cells(ResourceStrings.LookupString(135918) & Spaltenname).Value = Farbcode
                             End If
 
                             If FarbenAuch Then
                                 ' Code 0 is shown grey. Codes 1 to 3 use the configured level
                                 ' colours.
                                 If Farbcode > 0 Then
-                                    zda.Rows(ZeileI).Cells(aktColumn.Index).Style.BackColor = Zellfarbe
-                                    zda.Rows(ZeileI).Cells(aktColumn.Index).Style.SelectionBackColor = Auswahlfarbe
+                                    dgvMain.Rows(ZeileI).Cells(aktColumn.Index).Style.BackColor = Zellfarbe
+                                    dgvMain.Rows(ZeileI).Cells(aktColumn.Index).Style.SelectionBackColor = Auswahlfarbe
                                 Else
-                                    zda.Rows(ZeileI).Cells(aktColumn.Index).Style.BackColor = Color.LightGray
-                                    zda.Rows(ZeileI).Cells(aktColumn.Index).Style.SelectionBackColor = Color.Gray
+                                    dgvMain.Rows(ZeileI).Cells(aktColumn.Index).Style.BackColor = Color.LightGray
+                                    dgvMain.Rows(ZeileI).Cells(aktColumn.Index).Style.SelectionBackColor = Color.Gray
                                 End If
                             End If
 
@@ -469,8 +469,8 @@ Partial Public Class frmMain
                             ' Edit cells that are not rated, such as hidden columns on the listed
                             ' tabs, are reset to white.
                             If FarbenAuch Then
-                                zda.Rows(ZeileI).Cells(aktColumn.Index).Style.BackColor = Color.White
-                                zda.Rows(ZeileI).Cells(aktColumn.Index).Style.SelectionBackColor = Color.LightGray
+                                dgvMain.Rows(ZeileI).Cells(aktColumn.Index).Style.BackColor = Color.White
+                                dgvMain.Rows(ZeileI).Cells(aktColumn.Index).Style.SelectionBackColor = Color.LightGray
 
                             End If
                         End If
@@ -479,7 +479,7 @@ Partial Public Class frmMain
 
             Next
             For i = 0 To Zeilen.Count - 1
-                zda.Rows(Zeilen(i)).Selected = True
+                dgvMain.Rows(Zeilen(i)).Selected = True
             Next
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -495,7 +495,7 @@ Partial Public Class frmMain
     ''' Shutdown sequence. An exception in any step is logged and skips all later steps, and it does
     ''' not cancel the close.
     ''' </summary>
-    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+    Private Sub HandleFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         Try
 
             Me.Cursor = Cursors.WaitCursor
@@ -585,9 +585,9 @@ Partial Public Class frmMain
             DatabaseUpdater.vak(Me, PunktFormAufPositionA)
             My.Settings.frmMain = PunktFormAufPositionA
 
-            ' The tree width is taken from the splitter distance of zeu and restored from
+            ' The tree width is taken from the splitter distance of MainSplitContainer and restored from
             ' MainTreeWidth.
-            My.Settings.MainTreeWidth = zeu.SplitterDistance
+            My.Settings.MainTreeWidth = MainSplitContainer.SplitterDistance
 
             My.Settings.Save()
         Catch ex As Exception

@@ -119,7 +119,7 @@ Partial Public Class frmMain
     ''' Runs on the menu item click, not on form load. ShowDialog blocks, so the fade-out starts
     ''' only after the dialog is closed.
     ''' </summary>
-    Private Sub OnFormLoad(sender As Object, e As EventArgs) Handles MenuItemMobileCloud.Click
+    Private Sub OnFormLoad(sender As Object, e As EventArgs) Handles tsmiMblCld.Click
         FadeEffect.BeginFadeIn(Me, False)
         mblCldDialogOpen()
         FadeEffect.BeginFadeOut(Me)
@@ -142,7 +142,7 @@ Partial Public Class frmMain
         frm.ShowDialog()
     End Sub
 
-    Private Sub OnUserGuiMenuClick(sender As Object, e As EventArgs) Handles MenuItemUserGui.Click
+    Private Sub OnUserGuiMenuClick(sender As Object, e As EventArgs) Handles tsmiUsrGui.Click
         Dim bloodframe As New frmUsrGuiMain
         FadeEffect.BeginFadeIn(Me, False)
         bloodframe.ShowDialog()
@@ -455,7 +455,7 @@ Partial Public Class frmMain
                 If Debugger.IsAttached Then MsgBox(ResourceStrings.LookupString(353478))
                 Exit Sub
             End If
-            NavigationTree.ContextMenuStrip = TreeContextMenu
+            NavigationTree.ContextMenuStrip = cmsTree
             NavigationTree.SelectedNode = clickedNode
             ' Forces the new selection to be drawn before the details are loaded.
             NavigationTree.Refresh()
@@ -513,7 +513,7 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Sub OnFormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub OnFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' Everything here runs only when a restart is pending. The registry value and the
         ' in-memory flag are both cleared before Application.Restart.
         If DatabaseUpdater.RestartPending Then
@@ -560,7 +560,7 @@ Partial Public Class frmMain
     Private Sub OnTreeClickClearSelection(ByVal sender As Object, ByVal e As MouseEventArgs)
         ' Only a left click on the tree clears the grid selection.
         If e.Button = MouseButtons.Left Then
-            SelectionGrid.ClearSelection()
+            dgvMain.ClearSelection()
         End If
 
     End Sub

@@ -15,7 +15,7 @@ Partial Public Class frmMain
 
             ' The grid must be sorted, because the sort column is the one compared. Every row
             ' needs a value in it; otherwise the Catch below reports the error.
-            mCol = ResultGrid.SortedColumn
+            mCol = dgvMain.SortedColumn
             sColName = mCol.Name
 
             iTextLen = suchtext.Length
@@ -27,9 +27,9 @@ Partial Public Class frmMain
             If (suchtext.Length > 0) Then
                 Dim i As Integer
 
-                For i = 0 To ResultGrid.Rows.Count - 1
+                For i = 0 To dgvMain.Rows.Count - 1
 
-                    sText = ResultGrid.Rows(i).Cells(sColName).Value.ToString
+                    sText = dgvMain.Rows(i).Cells(sColName).Value.ToString
                     ' Mid keeps the first iTextLen characters and returns shorter values whole, so
                     ' such a value never equals a longer search text. Example: "Leiter" with
                     ' search "le" gives "Le", and both become "LE".
@@ -46,19 +46,19 @@ Partial Public Class frmMain
 
                 If (iFound > -1) Then
                     ' Auswahl aller Zeilen aufheben
-                    For i = 0 To ResultGrid.Rows.Count - 1
-                        ResultGrid.Rows(i).Selected = False
+                    For i = 0 To dgvMain.Rows.Count - 1
+                        dgvMain.Rows(i).Selected = False
                     Next
 
                     ' scrollen und selektieren
-                    ResultGrid.FirstDisplayedScrollingRowIndex = iFound
+                    dgvMain.FirstDisplayedScrollingRowIndex = iFound
 
-                    ResultGrid.Rows(iFound).Selected = True
+                    dgvMain.Rows(iFound).Selected = True
                     ' CurrentCell may only be set to a visible cell, so the first visible column
                     ' of the found row is taken.
-                    For i = 0 To ResultGrid.Columns.Count - 1
-                        If ResultGrid.Columns(i).Visible = True Then
-                            ResultGrid.CurrentCell = ResultGrid.Rows(iFound).Cells(i)
+                    For i = 0 To dgvMain.Columns.Count - 1
+                        If dgvMain.Columns(i).Visible = True Then
+                            dgvMain.CurrentCell = dgvMain.Rows(iFound).Cells(i)
                             Exit For
                         End If
                     Next
@@ -74,7 +74,7 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Sub ShowSqlUsers(sender As Object, e As EventArgs) Handles SqlUsersMenuItem.Click
+    Private Sub ShowSqlUsers(sender As Object, e As EventArgs) Handles tsmiBenutzerAnzeige.Click
 #Region "Benutzer anzeigen"
 
         Dim frmSqlUser As New frmSqlUserAnzeige
@@ -86,7 +86,7 @@ Partial Public Class frmMain
 #End Region
     End Sub
 
-    Private Sub ShowNews(sender As Object, e As EventArgs) Handles NewsMenuItem.Click
+    Private Sub ShowNews(sender As Object, e As EventArgs) Handles tsmiWasIstNeu.Click
 #Region "News lesen"
 
         Dim frm As New frmShowNews
@@ -337,7 +337,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub SaveAppAgeTestValue(sender As Object, e As EventArgs)
-        gUsrDatAppAgeTest = AppAgeTestDatePicker.Value
+        gUsrDatAppAgeTest = dtpAppAge.Value
     End Sub
 
     Private Enum GridRowMode

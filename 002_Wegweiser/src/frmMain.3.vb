@@ -4,11 +4,11 @@ Imports Gefährdungsbeurteilungen
 Partial Public Class frmMain
 	Inherits Form
 
-	Private Sub HandleSelectedTabChanged()
+	Private Sub HandleSelectedTabChanged() Handles MainTabControl.SelectedIndexChanged, AccidentTabControl.SelectedIndexChanged, TabControlOne.SelectedIndexChanged, SafetyTabControl.SelectedIndexChanged
 		Try
-			Select Case selTabContainer.SelectedTab.Name
+			Select Case MainTabControl.SelectedTab.Name
 				Case ResourceStrings.LookupString(289378)
-					Select Case selTabStickySeite.SelectedTab.Name.ToString
+					Select Case AccidentTabControl.SelectedTab.Name.ToString
 						Case ResourceStrings.LookupString(279961)
 							AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Mitarbeiter
 						Case ResourceStrings.LookupString(280020)
@@ -49,7 +49,7 @@ Partial Public Class frmMain
 					AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung
 					OpenRiskAssessmentEditor()
 				Case ResourceStrings.LookupString(274773)
-					Select Case selTabDokumente.SelectedTab.Name
+					Select Case SafetyTabControl.SelectedTab.Name
 						Case ResourceStrings.LookupString(276093)
 
 							AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.SiGePlanClassic
@@ -119,8 +119,8 @@ Partial Public Class frmMain
 					tabContainerSelTab = ResourceStrings.LookupString(274773)
 			End Select
 			If tabContainerSelTab.Length > 0 Then
-				For i As Integer = 0 To selTabContainer.TabPages.Count - 1
-					If selTabContainer.TabPages(i).Name = tabContainerSelTab Then
+				For i As Integer = 0 To MainTabControl.TabPages.Count - 1
+					If MainTabControl.TabPages(i).Name = tabContainerSelTab Then
 						result = i
 						Exit For
 					End If
@@ -144,15 +144,15 @@ Partial Public Class frmMain
 					Case ResourceStrings.LookupString(270519)
 						AppGlobals.AccessMode = AppGlobals.TableMode.Nachweise
 						AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.MitarbeiterEinsatz
-						selTabContainer.SelectedIndex = dbIndex
+						MainTabControl.SelectedIndex = dbIndex
 					Case ResourceStrings.LookupString(171869)
 						AppGlobals.AccessMode = AppGlobals.TableMode.Gefaehrdungsbeurteilung
 						AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung
-						selTabContainer.SelectedIndex = dbIndex
+						MainTabControl.SelectedIndex = dbIndex
 					Case ResourceStrings.LookupString(270516)
 						AppGlobals.AccessMode = AppGlobals.TableMode.SiGePlan
 						AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.SiGePlanClassic
-						selTabContainer.SelectedIndex = dbIndex
+						MainTabControl.SelectedIndex = dbIndex
 				End Select
 			End If
 		Catch ex As Exception

@@ -165,7 +165,7 @@ Partial Public Class frmMain
         DetailView.Font = gFntStd
         ResultList.Font = gFntStd
         NavigationTree.Font = gFntStd
-        TopMenu.Font = gFntStd
+        MenuStrip1.Font = gFntStd
         LvsOutButton.Font = gFntStd
         LvsOutButton.Font = gFntStdBld
         VersionLabel.Font = gFntStdBld
@@ -705,16 +705,16 @@ Partial Public Class frmMain
                 Case 1
                     SafetyTabControl.TabPages.Remove(SafetyTabPage1)
                 Case 2
-                    MainTabControl.TabPages.Remove(SiGeTabPage)
+                    MainTabControl.TabPages.Remove(Sigeplan)
                 Case Else
             End Select
 
             If Not My.Settings.showSiGeCl Then
-                SafetyTabControl.TabPages.Remove(SiGeChecklistTabPage)
+                SafetyTabControl.TabPages.Remove(TabClassic)
             End If
 
             If Not My.Settings.showSiGeAl Then
-                SafetyTabControl.TabPages.Remove(SiGeAllTabPage)
+                SafetyTabControl.TabPages.Remove(TabAlternative)
             End If
 
         Catch ex As Exception

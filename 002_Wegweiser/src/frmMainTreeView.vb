@@ -159,7 +159,7 @@ Partial Public Class frmMain
 
                     Dim eintragsTyp As String = ""
 
-                    ' Which dgvEntries column holds the entry type depends on the active tab;
+                    ' Which dgvMain column holds the entry type depends on the active tab;
                     ' other tabs use LookupString(324715).
                     Select Case ActiveTab
 
@@ -177,7 +177,7 @@ Partial Public Class frmMain
                     ' Only the first selected row is tested. The drop is refused if that row's
                     ' type contains LookupString(78636) or if the target's colour name differs
                     ' from LookupString(29313).
-                    If dgvEntries.SelectedRows(0).Cells(eintragsTyp).Value.ToString.Contains(LookupString(78636)) _
+                    If dgvMain.SelectedRows(0).Cells(eintragsTyp).Value.ToString.Contains(LookupString(78636)) _
                             Or ziel.ForeColor.Name <> LookupString(29313) Then
 
                         MsgBox(LookupString(321884), MsgBoxStyle.Information, LookupString(29299))

@@ -1,0 +1,282 @@
+' Routines the pieces of frmMain call that no piece defines, written from their callers: opening the
+' company database, the view without and with a database, the tree and the table of the active tab,
+' and what the tab groups and the start call on the way.
+Imports lorreVel
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The overview panel of the hazard assessments, shown in pnlInhalt by OpenRiskAssessmentEditor.
+    ''' </summary>
+    Friend WithEvents badOL As Panel = New Panel With {.Name = "badOL", .Dock = DockStyle.Fill}
+
+    ''' <summary>
+    ''' Opens the company database file dbOpen on the local connection (fdbVerbinden's path when no
+    ''' database server is used). An empty name opens nothing, and fdbVerbinden then shows the view
+    ''' without a database.
+    ''' </summary>
+    Private Sub verbindenLocalInstance(ByVal dbOpen As String)
+        If dbOpen = Nothing OrElse dbOpen.Trim = "" Then Exit Sub
+        If AppGlobals.ImportConnection Is Nothing Then Exit Sub
+        AppGlobals.FDB = AppGlobals.ImportConnection
+        If AppGlobals.FDB.Verbinden(dbOpen, "", True, True, True) Then
+            AppGlobals.SecondaryConnection = AppGlobals.BackupConnection
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the window as it is with or without a connected company database: without one, the
+    ''' tree is empty, the grid gives way to the notice and the menus that need a database are
+    ''' switched off; with one, tree and table are built for the selected tab.
+    ''' </summary>
+    Public Sub dbVerbundenAnsicht()
+        Dim verbunden As Boolean = AppGlobals.FDB IsNot Nothing AndAlso AppGlobals.FDB.IstVerbunden
+        lblNoDbTxt.Visible = Not verbunden
+        dgvMain.Visible = verbunden
+        MainTabControl.Enabled = verbunden
+        If Not verbunden Then
+            NavigationTree.Nodes.Clear()
+            ansichtLeeren()
+        End If
+        showTsmiOnConnect(verbunden)
+        If verbunden Then FormUpdate(False, True)
+        UpdateStatusDisplay()
+    End Sub
+
+    ''' <summary>
+    ''' Builds the organisation tree from the tree table of the company database: every row is a
+    ''' node (text, id as Tag, image) under the node of its parent id, in the stored order.
+    ''' </summary>
+    Public Sub BuildTree()
+        Dim selectedTag As String = Nothing
+        If NavigationTree.SelectedNode IsNot Nothing Then selectedTag = NavigationTree.SelectedNode.Tag.ToString
+        NavigationTree.BeginUpdate()
+        Try
+            NavigationTree.Nodes.Clear()
+            If AppGlobals.FDB Is Nothing OrElse Not AppGlobals.FDB.IstVerbunden Then Exit Sub
+            Dim data As New DBDaten(AppGlobals.FDB)
+            data.HoleDaten(ResourceStrings.LookupString(274060), True, False)
+            Dim nodes As New Dictionary(Of String, TreeNode)
+            Dim rows() As DataRow = data.Tabelle.Select("", ResourceStrings.LookupString(1760))
+            For Each row As DataRow In rows
+                Dim node As New TreeNode(row(ResourceStrings.LookupString(1783)).ToString)
+                node.Name = row(ResourceStrings.LookupString(1777)).ToString
+                node.Tag = node.Name
+                If Not row(ResourceStrings.LookupString(1669)) Is DBNull.Value Then
+                    node.ImageIndex = CInt(row(ResourceStrings.LookupString(1669)))
+                    node.SelectedImageIndex = node.ImageIndex
+                End If
+                nodes(node.Name) = node
+            Next
+            For Each row As DataRow In rows
+                Dim node As TreeNode = nodes(row(ResourceStrings.LookupString(1777)).ToString)
+                Dim parentId As String = row(ResourceStrings.LookupString(1786)).ToString
+                If nodes.ContainsKey(parentId) Then
+                    nodes(parentId).Nodes.Add(node)
+                Else
+                    NavigationTree.Nodes.Add(node)
+                End If
+            Next
+            If NavigationTree.Nodes.Count > 0 Then
+                Dim found() As TreeNode = Nothing
+                If selectedTag IsNot Nothing Then found = NavigationTree.Nodes.Find(selectedTag, True)
+                If found IsNot Nothing AndAlso found.Length > 0 Then
+                    NavigationTree.SelectedNode = found(0)
+                Else
+                    NavigationTree.SelectedNode = NavigationTree.Nodes(0)
+                End If
+                NavigationTree.SelectedNode.Expand()
+            End If
+        Catch ex As Exception
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            NavigationTree.EndUpdate()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fills the grid with the records of the active tab for the selected tree node, through the
+    ''' buildTable routine of that tab. Without a database or a selected node the grid stays empty.
+    ''' </summary>
+    Public Sub BuildTable()
+        Try
+            If AppGlobals.FDB Is Nothing OrElse Not AppGlobals.FDB.IstVerbunden Then Exit Sub
+            If NavigationTree.SelectedNode Is Nothing Then Exit Sub
+            Select Case AppGlobals.ActiveTab
+                Case AppGlobals.SelectedTabNames.Mitarbeiter, AppGlobals.SelectedTabNames.Personaleinsatz
+                    buildTableMitarbeiter()
+                Case AppGlobals.SelectedTabNames.Nachunternehmer
+                    buildTableNachunternehmer()
+                Case AppGlobals.SelectedTabNames.Arbeitsmittel
+                    buildTableArbeitsmittel()
+                Case AppGlobals.SelectedTabNames.Arbeitsmittel2
+                    buildTableArbeitsmittel2()
+                Case AppGlobals.SelectedTabNames.PSA
+                    buildTablePSA()
+                Case AppGlobals.SelectedTabNames.Unfaelle
+                    buildTableUnfaelle()
+                Case AppGlobals.SelectedTabNames.Qualifikationen
+                    buildTableQualifikationen()
+                Case AppGlobals.SelectedTabNames.Schulungen
+                    buildTableSchulungen()
+                Case AppGlobals.SelectedTabNames.UnterwNachweis
+                    buildTableUnterwNachweis()
+                Case AppGlobals.SelectedTabNames.MitarbeiterEinsatz
+                    buildTableMitarbeitereinsatz()
+                Case AppGlobals.SelectedTabNames.Unterweisungen
+                    buildTableUnterweisung()
+                Case AppGlobals.SelectedTabNames.AMVUntersuchung, AppGlobals.SelectedTabNames.Eignungsuntersuchung
+                    buildTableAmvEUntersuchung()
+                Case AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung
+                    buildTableGefBu()
+                Case AppGlobals.SelectedTabNames.SiGePlanDirekt
+                    buildTableSiGeDi()
+                Case AppGlobals.SelectedTabNames.SiGePlanAlternative, AppGlobals.SelectedTabNames.SiGePlanClassic, AppGlobals.SelectedTabNames.SiGePlanNeu
+                    buildTableSiGeAlClC2()
+                Case AppGlobals.SelectedTabNames.Unterlagen
+                    buildTableUnterlagen()
+                Case Else
+                    ansichtLeeren()
+            End Select
+        Catch ex As Exception
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Empties the grid and the overview panel before another view is shown.
+    ''' </summary>
+    Private Sub ansichtLeeren()
+        dgvMain.DataSource = Nothing
+        dgvMain.Columns.Clear()
+        pnlInhalt.Controls.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Sets the detail flag and shows the panel of the view: 2 is the hazard-assessment panel,
+    ''' every other value the standard one.
+    ''' </summary>
+    Private Sub setzeAnsicht(ByVal bDetail As Boolean, ByVal iAnsicht As Integer)
+        DetailViewIsActive = bDetail
+        pnlStandard.Visible = iAnsicht <> 2
+        pnlGefaehrdung.Visible = iAnsicht = 2
+    End Sub
+
+    ''' <summary>
+    ''' Selects and shows the grid row of the record with the given id (column _intEight).
+    ''' </summary>
+    Private Sub anzeigenBG(ByVal id As Integer)
+        For Each row As DataGridViewRow In dgvMain.Rows
+            If row.Cells(_intEight).Value IsNot Nothing AndAlso row.Cells(_intEight).Value.ToString = id.ToString Then
+                dgvMain.ClearSelection()
+                row.Selected = True
+                dgvMain.FirstDisplayedScrollingRowIndex = row.Index
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The Stammdaten pages: the tab was set by HandleSelectedTabChanged; the table follows.
+    ''' </summary>
+    Private Sub hauptSeiteOL()
+        ShowTabGroup()
+    End Sub
+
+    ''' <summary>
+    ''' The pages of the Arbeitsschutzorganisation (proofs): access mode and table.
+    ''' </summary>
+    Private Sub backOfficeOL()
+        ShowTabGroup()
+    End Sub
+
+    ''' <summary>
+    ''' The SiGe-Plan and document pages: access mode and table.
+    ''' </summary>
+    Private Sub dokumenteOL()
+        ShowTabGroup()
+    End Sub
+
+    ''' <summary>
+    ''' Shared by the three tab groups: the tree is rebuilt when the group needs another tree
+    ''' (NeedsTreeRebuild), the group is remembered, and the table is built for the active tab.
+    ''' </summary>
+    Private Sub ShowTabGroup()
+        ansichtLeeren()
+        setzeAnsicht(False, MainTabControl.SelectedIndex)
+        Dim rebuild As Boolean = NeedsTreeRebuild()
+        _activeMode = MainTabControl.SelectedIndex
+        If rebuild Then BuildTree()
+        BuildTable()
+    End Sub
+
+    ''' <summary>
+    ''' After a new database was chosen in the "new" start mode: tree and table of the fresh
+    ''' database.
+    ''' </summary>
+    Private Sub fvNewStyle()
+        FormUpdate(False, True)
+    End Sub
+
+    ''' <summary>
+    ''' Applies the start mode chosen in the selection dialog: its page.
+    ''' </summary>
+    Private Sub modusAnwenden()
+        SelectStartupTab()
+    End Sub
+
+    ''' <summary>
+    ''' Brings the menus in line with the connection and the user's interface settings.
+    ''' </summary>
+    Private Sub menueAktualisieren()
+        showTsmiOnConnect(AppGlobals.FDB IsNot Nothing AndAlso AppGlobals.FDB.IstVerbunden)
+        usrGuiTsmi()
+    End Sub
+
+    ''' <summary>
+    ''' Renews the list of recent databases in the Datei menu from SettingsStore.DatabaseList; a
+    ''' database given here goes to the top of the list first.
+    ''' </summary>
+    Private Sub ErneuereDatenToolStrip(ByVal sDb As String)
+        If sDb <> "" Then
+            SettingsStore.DatabaseList.Remove(sDb)
+            SettingsStore.DatabaseList.Insert(0, sDb)
+        End If
+        Dim items() As ToolStripMenuItem = {Datei1ToolStripMenuItem, Datei2ToolStripMenuItem, Datei3ToolStripMenuItem, Datei4ToolStripMenuItem, Datei5ToolStripMenuItem,
+                                            Datei6ToolStripMenuItem, Datei7ToolStripMenuItem, Datei8ToolStripMenuItem, Datei9ToolStripMenuItem, Datei10ToolStripMenuItem}
+        For i As Integer = 0 To items.Length - 1
+            If i < SettingsStore.DatabaseList.Count Then
+                items(i).Text = SettingsStore.DatabaseList(i).ToString
+                items(i).Visible = True
+            Else
+                items(i).Visible = False
+            End If
+        Next
+        tssrDat1.Visible = SettingsStore.DatabaseList.Count > 0
+    End Sub
+
+    ''' <summary>
+    ''' Whether the user may work in the company database just opened: asks for its password when
+    ''' one is set.
+    ''' </summary>
+    Private Function anwenderAllowLogin() As Boolean
+        Return AppGlobals.CheckLoginRequired(AppGlobals.FDB.AnwenderDBName, Me)
+    End Function
+
+    ''' <summary>
+    ''' The Firmenstruktur page has no table of its own: the grid is emptied.
+    ''' </summary>
+    Private Sub updFirmenstruktur()
+        ansichtLeeren()
+    End Sub
+
+    ''' <summary>
+    ''' The status line: program version and the data folder.
+    ''' </summary>
+    Private Sub UpdateStatusDisplay()
+        VersionLabel.Text = MyVersion
+        PathLabel.Text = "l.Verz.: " & DatabaseUpdater.DataFolderPath
+    End Sub
+
+End Class
