@@ -197,6 +197,25 @@ Partial Public Class frmMain
     Friend WithEvents sfdBackupCopy As SaveFileDialog
     Friend WithEvents pro5 As Label
     Friend WithEvents plewProz As Label
+    Friend WithEvents btnTagesanzeige As Button
+    Friend WithEvents zdo As SaveFileDialog
+    Friend WithEvents SaveDialog As SaveFileDialog
+    Friend WithEvents ExportSaveDialog As SaveFileDialog
+    Friend WithEvents FileOpenDialog As OpenFileDialog
+    Friend WithEvents AdminPanel As Panel
+    Friend WithEvents CompanyPanel As Panel
+    Friend WithEvents SetupControl As Panel
+    Friend WithEvents MainControl As Panel
+    Friend WithEvents ReleaseFilterCheck As CheckBox
+    Friend WithEvents SiGeClMenuItem As ToolStripMenuItem
+    Friend WithEvents zhf As ToolStripMenuItem
+    Friend WithEvents zki As ToolStripMenuItem
+    Friend WithEvents zkq As ToolStripMenuItem
+    Friend WithEvents zkr As ToolStripMenuItem
+    Friend WithEvents zks As ToolStripMenuItem
+    Friend WithEvents zmh As ToolStripMenuItem
+    Friend WithEvents zkt As ToolStripMenuItem
+    Friend WithEvents zse As ToolStripMenuItem
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -532,7 +551,7 @@ Partial Public Class frmMain
         Me.btnPrueftermine = New System.Windows.Forms.Button()
         Me.btnAuswertungen = New System.Windows.Forms.Button()
         Me.btnModulEditor = New System.Windows.Forms.Button()
-        Me.btnTagesTermine = New System.Windows.Forms.Button()
+        Me.btnTagesanzeige = New System.Windows.Forms.Button()
         Me.btnClose = New System.Windows.Forms.Button()
         Me.btnLogout = New System.Windows.Forms.Button()
         Me.StatusLabel = New System.Windows.Forms.Label()
@@ -555,6 +574,10 @@ Partial Public Class frmMain
         Me.DatabaseFileDialog = New System.Windows.Forms.OpenFileDialog()
         Me.sfdBackup = New System.Windows.Forms.SaveFileDialog()
         Me.sfdBackupCopy = New System.Windows.Forms.SaveFileDialog()
+        Me.zdo = New System.Windows.Forms.SaveFileDialog()
+        Me.SaveDialog = New System.Windows.Forms.SaveFileDialog()
+        Me.ExportSaveDialog = New System.Windows.Forms.SaveFileDialog()
+        Me.FileOpenDialog = New System.Windows.Forms.OpenFileDialog()
         Me.SecondMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FourthMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FifthMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -753,6 +776,20 @@ Partial Public Class frmMain
         Me.TopRightPicture = New System.Windows.Forms.PictureBox()
         Me.pro5 = New System.Windows.Forms.Label()
         Me.plewProz = New System.Windows.Forms.Label()
+        Me.AdminPanel = New System.Windows.Forms.Panel()
+        Me.CompanyPanel = New System.Windows.Forms.Panel()
+        Me.SetupControl = New System.Windows.Forms.Panel()
+        Me.MainControl = New System.Windows.Forms.Panel()
+        Me.ReleaseFilterCheck = New System.Windows.Forms.CheckBox()
+        Me.SiGeClMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.zhf = New System.Windows.Forms.ToolStripMenuItem()
+        Me.zki = New System.Windows.Forms.ToolStripMenuItem()
+        Me.zkq = New System.Windows.Forms.ToolStripMenuItem()
+        Me.zkr = New System.Windows.Forms.ToolStripMenuItem()
+        Me.zks = New System.Windows.Forms.ToolStripMenuItem()
+        Me.zmh = New System.Windows.Forms.ToolStripMenuItem()
+        Me.zkt = New System.Windows.Forms.ToolStripMenuItem()
+        Me.zse = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuStrip1.SuspendLayout()
         Me.cmsTree.SuspendLayout()
         Me.cmsTable.SuspendLayout()
@@ -1139,7 +1176,7 @@ Partial Public Class frmMain
         Me.FlowLayoutPanel2.Controls.Add(Me.btnPrueftermine)
         Me.FlowLayoutPanel2.Controls.Add(Me.btnAuswertungen)
         Me.FlowLayoutPanel2.Controls.Add(Me.btnModulEditor)
-        Me.FlowLayoutPanel2.Controls.Add(Me.btnTagesTermine)
+        Me.FlowLayoutPanel2.Controls.Add(Me.btnTagesanzeige)
         Me.FlowLayoutPanel2.Dock = System.Windows.Forms.DockStyle.Fill
         Me.FlowLayoutPanel2.Name = "FlowLayoutPanel2"
         Me.FlowLayoutPanel4.AutoSize = True
@@ -1169,9 +1206,9 @@ Partial Public Class frmMain
         Me.btnModulEditor.AutoSize = True
         Me.btnModulEditor.Name = "btnModulEditor"
         Me.btnModulEditor.Text = "Modul-Editor"
-        Me.btnTagesTermine.AutoSize = True
-        Me.btnTagesTermine.Name = "btnTagesTermine"
-        Me.btnTagesTermine.Text = "Tagestermine"
+        Me.btnTagesanzeige.AutoSize = True
+        Me.btnTagesanzeige.Name = "btnTagesanzeige"
+        Me.btnTagesanzeige.Text = "Tagestermine"
         Me.btnClose.AutoSize = True
         Me.btnClose.Name = "btnClose"
         Me.btnClose.Text = "Schließen"
@@ -1239,6 +1276,7 @@ Partial Public Class frmMain
         '
         'components
         '
+        Me.tsmiDebug.Visible = False
         Me.TreeImageList.ColorDepth = System.Windows.Forms.ColorDepth.Depth32Bit
         Me.TreeImageList.ImageSize = New System.Drawing.Size(16, 16)
         '
@@ -1912,6 +1950,20 @@ Partial Public Class frmMain
         Me.TopRightPicture.Name = "TopRightPicture"
         Me.pro5.Name = "pro5"
         Me.plewProz.Name = "plewProz"
+        Me.AdminPanel.Name = "AdminPanel"
+        Me.CompanyPanel.Name = "CompanyPanel"
+        Me.SetupControl.Name = "SetupControl"
+        Me.MainControl.Name = "MainControl"
+        Me.ReleaseFilterCheck.Name = "ReleaseFilterCheck"
+        Me.SiGeClMenuItem.Name = "SiGeClMenuItem"
+        Me.zhf.Name = "zhf"
+        Me.zki.Name = "zki"
+        Me.zkq.Name = "zkq"
+        Me.zkr.Name = "zkr"
+        Me.zks.Name = "zks"
+        Me.zmh.Name = "zmh"
+        Me.zkt.Name = "zkt"
+        Me.zse.Name = "zse"
         '
         'frmMain
         '

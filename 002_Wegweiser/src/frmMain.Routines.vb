@@ -279,4 +279,331 @@ Partial Public Class frmMain
         PathLabel.Text = "l.Verz.: " & DatabaseUpdater.DataFolderPath
     End Sub
 
+#Region "Grid: the steps the buildTable routines share"
+
+    ''' <summary>
+    ''' The common look of the grid after a table is bound: columns fill the width, headers size
+    ''' themselves, and every column starts hidden, so only the columns the caller switches on
+    ''' afterwards are shown.
+    ''' </summary>
+    Private Sub Tabellenformat()
+        With dgvMain
+            .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+            .ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.AutoSize
+            .RowHeadersVisible = False
+            .SelectionMode = DataGridViewSelectionMode.FullRowSelect
+        End With
+        HideAllGridColumns()
+    End Sub
+
+    ''' <summary>
+    ''' Hides every column of the bound table.
+    ''' </summary>
+    Private Sub HideAllGridColumns()
+        For Each column As DataGridViewColumn In dgvMain.Columns
+            column.Visible = False
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The head of a freshly bound table: the common format (see Tabellenformat).
+    ''' </summary>
+    Private Sub buildTableHead()
+        Tabellenformat()
+    End Sub
+
+    ''' <summary>
+    ''' Puts the columns in the order of the bound table before the caller orders the visible ones.
+    ''' </summary>
+    Private Sub ApplyColumnOrder()
+        Tabellenformat()
+        For i As Integer = 0 To dgvMain.Columns.Count - 1
+            dgvMain.Columns(i).DisplayIndex = i
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Fits the grid to the bound table (see Tabellenformat).
+    ''' </summary>
+    Private Sub autoAnpassen()
+        Tabellenformat()
+    End Sub
+
+    ''' <summary>
+    ''' Numbers the columns through in the order of the bound table, all hidden until the caller
+    ''' shows its own.
+    ''' </summary>
+    Private Sub TableDurchnummerieren()
+        ApplyColumnOrder()
+    End Sub
+
+    ''' <summary>
+    ''' Removes the previous table and its added columns before a table is built anew.
+    ''' </summary>
+    Private Sub ResetGridColumns()
+        dgvMain.DataSource = Nothing
+        dgvMain.Columns.Clear()
+        _hiddenIds.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Before the proof table: the grid is emptied; no instruction type is preselected, so the
+    ''' table takes all types.
+    ''' </summary>
+    Private Sub PrepareTableNachweis()
+        ResetGridColumns()
+        _intListThree.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Before the staff deployment table: the grid is emptied and no employee preselected.
+    ''' </summary>
+    Private Sub PrepareTableMitarbeitereinsatz()
+        ResetGridColumns()
+        _employeeIds.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Before the equipment table: the grid is emptied; no equipment type is preselected, so the
+    ''' table takes all types.
+    ''' </summary>
+    Private Sub PrepareArbeitsmittelSelection()
+        ResetGridColumns()
+        SelectedObjectIds.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Before the PPE table: the grid is emptied; no PPE type is preselected.
+    ''' </summary>
+    Private Sub PreparePsaSelection()
+        ResetGridColumns()
+        SelectedPsaIds.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' The examination types shown as columns (check-ups when bVorsorge, suitability otherwise):
+    ''' none preselected, so buildTableAmvEUntersuchung takes all types.
+    ''' </summary>
+    Private Sub LoadAssignmentTypes(ByVal typen As List(Of Integer), ByVal bVorsorge As Boolean)
+        typen.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the hazard assessments of the unit nodeId (and its sub-units when all objects are
+    ''' shown) in the grid. No piece names the query that lists a unit's assessments, so the grid is
+    ''' emptied and stays without assessment rows.
+    ''' </summary>
+    Private Sub FillGridGefBu(ByVal grid As DataGridView, ByVal viewType As enumGridViewType, ByVal nodeId As String)
+        grid.DataSource = Nothing
+        grid.Columns.Clear()
+    End Sub
+
+#End Region
+
+#Region "Names other windows use for frmMain's members"
+
+    ''' <summary>The tree under the names other windows use for it.</summary>
+    Friend ReadOnly Property zcz As TreeView
+        Get
+            Return NavigationTree
+        End Get
+    End Property
+
+    Friend ReadOnly Property OrgTreeView As TreeView
+        Get
+            Return NavigationTree
+        End Get
+    End Property
+
+    Friend ReadOnly Property TreeView1 As TreeView
+        Get
+            Return NavigationTree
+        End Get
+    End Property
+
+    ''' <summary>The grid under the name PrintHelpers uses for it.</summary>
+    Friend ReadOnly Property ResultGrid As jvDataGridViewFrmMain
+        Get
+            Return dgvMain
+        End Get
+    End Property
+
+    ''' <summary>The main tab control under the names DatabaseUpdater uses.</summary>
+    Friend ReadOnly Property zew As TabControl
+        Get
+            Return MainTabControl
+        End Get
+    End Property
+
+    Friend ReadOnly Property FunctionTabControl As TabControl
+        Get
+            Return MainTabControl
+        End Get
+    End Property
+
+    ''' <summary>The SiGe-Plan tab control under the name frmUeber and frmUsrGuiExpert use.</summary>
+    Friend ReadOnly Property zgw As TabControl
+        Get
+            Return SafetyTabControl
+        End Get
+    End Property
+
+    ''' <summary>The menu bar under the names other modules use.</summary>
+    Friend ReadOnly Property MenuBar As MenuStrip
+        Get
+            Return MenuStrip1
+        End Get
+    End Property
+
+    Friend ReadOnly Property zcl As MenuStrip
+        Get
+            Return MenuStrip1
+        End Get
+    End Property
+
+    ''' <summary>The tree's images under the name frmIconWahl uses.</summary>
+    Friend ReadOnly Property Images As ImageList
+        Get
+            Return TreeImageList
+        End Get
+    End Property
+
+    ''' <summary>The Debug menu, which RunStartupValidation shows while a debugger is attached.</summary>
+    Friend ReadOnly Property DebugControl As ToolStripMenuItem
+        Get
+            Return tsmiDebug
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Lets the user pick an employee in the overview and returns its id ("" when none).
+    ''' </summary>
+    Public Function MitarbeiterAuswählen(ByVal bMehrfach As Boolean) As String
+        Return PrintHelpers.ShowSimpleSelection(AppGlobals.SelectedTabNames.Mitarbeiter, True, bMehrfach)
+    End Function
+
+    ''' <summary>
+    ''' Reads the name of the selected node again from the tree table after its unit was renamed.
+    ''' </summary>
+    Public Sub AktKnotenaktualisieren()
+        If NavigationTree.SelectedNode Is Nothing Then Exit Sub
+        Dim data As New DBDaten(AppGlobals.FDB)
+        data.HoleDaten(ResourceStrings.LookupString(171073) & NavigationTree.SelectedNode.Tag.ToString, True, False)
+        If data.AnzahlZeilen > 0 Then NavigationTree.SelectedNode.Text = data.Tabelle.Rows(0)(ResourceStrings.LookupString(1783)).ToString
+    End Sub
+
+    ''' <summary>
+    ''' Gives the nodes linked to the site or object recordId the new name.
+    ''' </summary>
+    Public Sub KnotennamenderBaustelleandern(ByVal recordId As Integer, ByVal name As String)
+        Dim data As New DBDaten(AppGlobals.FDB)
+        data.HoleDaten(ResourceStrings.LookupString(274060), True, False)
+        For Each row As DataRow In data.Tabelle.Rows
+            If row(ResourceStrings.LookupString(1747)).ToString = recordId.ToString Then
+                For Each node As TreeNode In NavigationTree.Nodes.Find(row(ResourceStrings.LookupString(1777)).ToString, True)
+                    node.Text = name
+                Next
+            End If
+        Next
+    End Sub
+
+#End Region
+
+#Region "Marking rows or nodes to move or copy them"
+
+    ''' <summary>
+    ''' The action record of the active tab, created on first use when create is set.
+    ''' </summary>
+    Private Function TabAktion(ByVal create As Boolean) As clAktionsStruktur
+        Select Case AppGlobals.ActiveTab
+            Case AppGlobals.SelectedTabNames.Mitarbeiter, AppGlobals.SelectedTabNames.Personaleinsatz : Return EnsureAktion(MitarbeiterAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.Nachunternehmer : Return EnsureAktion(NachunternehmerAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.Arbeitsmittel, AppGlobals.SelectedTabNames.Arbeitsmittel2 : Return EnsureAktion(ArbeitsmittelAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.PSA : Return EnsureAktion(PsaAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.Gefahrstoff : Return EnsureAktion(GefahrstoffAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.Schulungen : Return EnsureAktion(SchulungAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.Unterweisungen : Return EnsureAktion(UnterweisungAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.Unfaelle : Return EnsureAktion(UnfallAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung : Return EnsureAktion(GefahrAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.SiGePlanDirekt : Return EnsureAktion(SGPDirektAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.SiGePlanClassic : Return EnsureAktion(SGPClassicAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.SiGePlanNeu : Return EnsureAktion(SGPClassic20Aktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.SiGePlanAlternative : Return EnsureAktion(SGPALterAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.Unterlagen : Return EnsureAktion(UnterlageAktionsstruktur, create)
+            Case AppGlobals.SelectedTabNames.DokumenteFirma : Return EnsureAktion(DokumenteStruktur, create)
+            Case AppGlobals.SelectedTabNames.Aushang : Return EnsureAktion(Aushangstruktur, create)
+            Case AppGlobals.SelectedTabNames.Vorank : Return EnsureAktion(Vorankstruktur, create)
+        End Select
+        Return Nothing
+    End Function
+
+    Private Function EnsureAktion(ByRef aktion As clAktionsStruktur, ByVal create As Boolean) As clAktionsStruktur
+        If aktion Is Nothing AndAlso create Then aktion = New clAktionsStruktur
+        Return aktion
+    End Function
+
+    ''' <summary>
+    ''' Hands out the action record of the active tab to mark the selected rows in (Nothing on a
+    ''' tab without one).
+    ''' </summary>
+    Private Sub ListArray(ByRef clAktion As clAktionsStruktur)
+        clAktion = TabAktion(True)
+    End Sub
+
+    ''' <summary>
+    ''' Ends a waiting cut or copy on the active tab: nothing stays marked and the paste commands
+    ''' are hidden again.
+    ''' </summary>
+    Private Sub WartemodeReinigen(ByVal bMeldung As Boolean)
+        Dim aktion As clAktionsStruktur = TabAktion(False)
+        If aktion IsNot Nothing Then
+            aktion.Aktion = Nothing
+            aktion.ObjektID = Nothing
+            aktion.AlteEinheit = Nothing
+        End If
+        tbEinfuegen.Visible = False
+        tpEinfuegen.Visible = False
+    End Sub
+
+    ''' <summary>
+    ''' Removes the assignment of the selected rows (their ids in column _intEight) to the selected
+    ''' unit, then shows the table again.
+    ''' </summary>
+    Private Sub deleteZuordnung()
+        If NavigationTree.SelectedNode Is Nothing OrElse dgvMain.SelectedRows.Count = 0 Then Exit Sub
+        For Each row As DataGridViewRow In dgvMain.SelectedRows
+            PrintHelpers.DeleteAssignment(AppGlobals.ActiveTab, CInt(row.Cells(_intEight).Value), NavigationTree.SelectedNode.Tag.ToString)
+        Next
+        BuildTable()
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the tree menu entry that inserts a level on the interface (the only entry
+    ''' of that kind); the second argument is always 0.
+    ''' </summary>
+    Private Sub FessenswerteEinstellenOberflaeche(ByVal bSichtbar As Boolean, ByVal iArt As Integer)
+        tbEbeneEinfuegenOberflaeche.Visible = bSichtbar
+    End Sub
+
+    ''' <summary>
+    ''' Opens the record of the tree unit in its editor.
+    ''' </summary>
+    Private Sub sbTreeOpenNodeDialog(ByVal id As Integer)
+        PrintHelpers.OpenObject(id, Me)
+    End Sub
+
+    ''' <summary>
+    ''' After a node was selected: its path below the tree, the unit as the current level, and
+    ''' the table of the active tab for it.
+    ''' </summary>
+    Private Sub ShowSelectedNodeDetails()
+        If NavigationTree.SelectedNode Is Nothing Then Exit Sub
+        TreePathLabel.Text = NavigationTree.SelectedNode.FullPath
+        objID = NavigationTree.SelectedNode.Tag.ToString
+        AppGlobals.CurrentUserLevel = CInt(objID)
+        BuildTable()
+    End Sub
+
+#End Region
+
 End Class

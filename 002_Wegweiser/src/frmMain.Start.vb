@@ -11,6 +11,7 @@ Partial Public Class frmMain
         listdrag_objID = New List(Of String)
         listdrag_ParentID = New List(Of String)
         _flagTwentyTwo = True
+        _actionStructure = New clAktionsStruktur
         _selectedTabKey = ""
         _previousTabKey = ""
         _activeMode = -1

@@ -9,7 +9,7 @@ Namespace My
     Partial Friend Class MyApplication
 
         Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
-            jvErr(e.Exception, "Unhandled Exception", "", "", False, "0")
+            jvErr(e.Exception, True, "Unhandled Exception", "", False, "0")
         End Sub
 
         Private Sub Anfang() Handles Me.Startup
