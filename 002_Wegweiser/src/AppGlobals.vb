@@ -60,6 +60,8 @@ Module AppGlobals
     Public GroupColor As Color = Color.FromArgb(0, 88, 176)
     Public ViewState As Integer = 0
     Public WarningColor As Color = Color.OrangeRed
+    ''' <summary>Type name of the text columns the check-up lists build (Type.GetType).</summary>
+    Public DesundPunkt As String = "System.String"
 
     Public ThumbnailCallback As Image.GetThumbnailImageAbort = Nothing
 
@@ -140,6 +142,21 @@ Module AppGlobals
         Warning = 2
         [Error] = 3
         Critical = 4
+        Abzeichnungsliste = 5
+        Abzeichnungsplan = 6
+        Balkenplan = 7
+        Bauablaufplan = 8
+        Befugni = 9
+        Detailed = 10
+        GefaehrdungsbeurteilungVollstaendig = 11
+        Kreuzplan = 12
+        None = 13
+        Ohne = 14
+        Punkte = 15
+        SeldarioSiGePlan = 16
+        Sonderplan = 17
+        Standard = 18
+        Verknuepfungen = 19
     End Enum
 
     ''' <summary>
@@ -151,6 +168,9 @@ Module AppGlobals
         [ReadOnly] = 1
         Restricted = 2
         Hidden = 3
+        Gefaehrdungsbeurteilung = 4
+        Nachweise = 5
+        SiGePlan = 6
     End Enum
 
     ''' <summary>

@@ -106,7 +106,7 @@ Partial Module DatabaseMaintenance
             EDVP = Wegweiser.clsVerschl.TextVerschluesseln(EDVP)
             DRFirma.Item(ResourceStrings.LookupString(292414)) = EDVP
             Dim drFirmaO As Object = DRFirma
-            DBFirma.DatensatzAktualisieren(drFirmaO, Nothing)
+            DBFirma.DatensatzAktualisieren(drFirmaO)
 
             If Not ExportDatabaseScript(ProgPfad) Then Return False
             If Not UpdateLinkedRows() Then Return False
@@ -119,12 +119,12 @@ Partial Module DatabaseMaintenance
                 If DRAO0rt.Item(ResourceStrings.LookupString(200393)) Is DBNull.Value Then
                     DRAO0rt.Item(ResourceStrings.LookupString(200393)) = DRAO0rt.Item(ResourceStrings.LookupString(43860))
                     Dim drDRAO0rt As Object = DRAO0rt
-                    DBAOrt.DatensatzAktualisieren(drDRAO0rt, Nothing)
+                    DBAOrt.DatensatzAktualisieren(drDRAO0rt)
                 Else
                     If Trim(DRAO0rt.Item(ResourceStrings.LookupString(200393)).ToString).Length = 0 Then
                         DRAO0rt.Item(ResourceStrings.LookupString(200393)) = DRAO0rt.Item(ResourceStrings.LookupString(43860))
                         Dim drDRAO0rt As Object = DRAO0rt
-                        DBAOrt.DatensatzAktualisieren(drDRAO0rt, Nothing)
+                        DBAOrt.DatensatzAktualisieren(drDRAO0rt)
                     End If
                 End If
             Next
@@ -163,7 +163,7 @@ Partial Module DatabaseMaintenance
                         If Integer.Parse(DRMitarbeiter.Item(ResourceStrings.LookupString(79913)).ToString) = 1 Then
                             DRMitarbeiter.Item(ResourceStrings.LookupString(80090)) = DRMitarbeiter.Item(ResourceStrings.LookupString(80109))
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                         End If
 
                 End Select
@@ -375,12 +375,12 @@ Partial Module DatabaseMaintenance
                             Dim lfn As String = DRAOrt.Item(ResourceStrings.LookupString(43860)).ToString & ResourceStrings.LookupString(570321)
                             DRAOrt.Item(ResourceStrings.LookupString(43860)) = lfn
                             Dim drDRAOrt As Object = DRAOrt
-                            DBAOrt.DatensatzAktualisieren(drDRAOrt, Nothing)
+                            DBAOrt.DatensatzAktualisieren(drDRAOrt)
                             Dim DBMitarbeiter As New Basisklassen.DatenbankDaten(ResourceStrings.LookupString(81541), Basisklassen.Globales.Datenbank, New Basisklassen.KeyWerte(New Basisklassen.DatenbankSpalte(ResourceStrings.LookupString(1777), DTSQL1.Rows(i).Item(ResourceStrings.LookupString(1777)), DbType.VarNumeric)), "")
                             Dim DRMitarbeiter As DataRow = DBMitarbeiter.DatenZeilen(0)
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1783)) = lfn
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                             listuid.Add(lfn)
                         Else
                             Dim SabtName As String = ""
@@ -393,7 +393,7 @@ Partial Module DatabaseMaintenance
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1783)) = SabtName
                             DRMitarbeiter.Item(ResourceStrings.LookupString(1747)) = SETZEINHEITEN_ID
                             Dim drDRMitarbeiter As Object = DRMitarbeiter
-                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter, Nothing)
+                            DBMitarbeiter.DatensatzAktualisieren(drDRMitarbeiter)
                             listuid.Add(SabtName)
                         End If
                     Next

@@ -90,7 +90,7 @@ Public Class frmAushang
             If DatabaseUpdater.DebugMode Then
                 DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
-            If Not DatabaseUpdater.RestoreFormPosition(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Me.CenterToParent()
             End If
 
@@ -1220,7 +1220,7 @@ Public Class frmAushang
             strAdd = "Betrieb"
         End If
 
-        DatabaseUpdater.ShowHelpNamedDest(Me.Name & strAdd)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name & strAdd)
     End Sub
 
     Private Sub CameraPictureBox_Click(sender As Object, e As EventArgs) Handles CameraPictureBox.Click

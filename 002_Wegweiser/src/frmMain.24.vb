@@ -62,13 +62,13 @@ Partial Public Class frmMain
         Dim Modus As Integer = 2
         If DatabaseUpdater.AlreadyResolved Then
             If NavigationTree.Nodes.Count > 0 Then
-                ' A node drawn in DatabaseUpdater.urk cannot be edited. The user gets a message
+                ' A node drawn in DatabaseUpdater.LockedNodeColor cannot be edited. The user gets a message
                 ' and no dialog opens.
-                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.urk Then
+                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.LockedNodeColor Then
                     MsgBox(ResourceStrings.LookupString(295388), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.urj Then Modus = 1
+                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then Modus = 1
             End If
         End If
         Dim NeueQualifikation As New frmMAFunktionzuOE(CInt(NavigationTree.SelectedNode.Tag), NavigationTree.SelectedNode.Text, Modus)
@@ -92,11 +92,11 @@ Partial Public Class frmMain
         Dim Modus As Integer = 2
         If DatabaseUpdater.AlreadyResolved Then
             If NavigationTree.Nodes.Count > 0 Then
-                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.urk Then
+                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.LockedNodeColor Then
                     MsgBox(ResourceStrings.LookupString(295388), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.urj Then Modus = 1
+                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then Modus = 1
             End If
         End If
         Dim NeueQualifikation As New frmMAFunktionzuOE(CInt(NavigationTree.SelectedNode.Tag), NavigationTree.SelectedNode.Text, Modus)

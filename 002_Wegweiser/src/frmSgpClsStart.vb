@@ -105,7 +105,7 @@ Public Class frmSgpClsStart
                 clsSigePlanTools.Sigeplanbelegen(ObjID, prmst)
             End If
 
-            AmsHelper.checkAmsNr(AmsHelper.getAmsNr, True)
+            clsAms.checkAmsNr(clsAms.getAmsNr, True)
             ModShared.chkAppAge("")
             ' Set again because prmst may have been lowered by sgret or OrgRecht after the first
             ' assignment.
@@ -154,9 +154,9 @@ Public Class frmSgpClsStart
                 Me.WindowState = FormWindowState.Maximized
             ElseIf My.Settings.SgpClassic20Size.Width <> 0 Then
                 Me.Size = My.Settings.SgpClassic20Size
-                If Not DatabaseUpdater.Positionieren(Me, "") Then Me.CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             Else
-                If Not DatabaseUpdater.Positionieren(Me, "") Then Me.CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             End If
             ' Below level 2 the name cannot be edited.
             If prmst < 2 Then
@@ -372,9 +372,9 @@ Public Class frmSgpClsStart
             ' refresh runs.
             If sgret < 2 Then
                 Me.Speichern()
-                DatabaseUpdater.AppointmentManager.TagesTermineholen(DatabaseUpdater.AppointmentManager.DicTClassic20H, DatabaseUpdater.AppointmentManager.AnzahlTClassic20H, My.Settings.TagesSClas20Anfang, My.Settings.TagesSClas20Ende, My.Settings.TagesSClas20Voraus, TerminArt.SigeClassic20)
+                DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTClassic20H, DatabaseUpdater.TagesTermine.AnzahlTClassic20H, My.Settings.TagesSClas20Anfang, My.Settings.TagesSClas20Ende, My.Settings.TagesSClas20Voraus, TerminArt.SigeClassic20)
                 If My.Settings.Tagesanzeige = True Then
-                    DatabaseUpdater.AppointmentManager.gTgsTrmAnzeigeSetzen()
+                    DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
                 End If
             End If
             ' Writes the -1 by -1 marker that Load reads back as "open maximized".

@@ -345,9 +345,9 @@ Partial Public Class frmUeber
 
                     ' The AMS flag and logo are passed only when the number check succeeds.
                     ' Otherwise the form keeps its own defaults for both.
-                    If AmsHelper.checkAmsNr(AmsHelper.getAmsNr(), True, False) Then
+                    If clsAms.checkAmsNr(clsAms.getAmsNr(), True, False) Then
                         CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).AmsIstScharf = True
-                        CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).AmsLogoDatei = DatabaseUpdater.AmsLogoDatei
+                        CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).AmsLogoDatei = DatabaseUpdater.AmsLogoFile
                     End If
 
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).Editorrecht = AppGlobals.GetAccessRight(ResourceStrings.LookupString(310))
