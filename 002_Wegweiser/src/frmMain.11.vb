@@ -91,10 +91,10 @@ Partial Public Class frmMain
                     ' but not Arbeitsmittel2 or PSA.
                     If CInt(CType(ComboBoxOne.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then Exit Sub
                     If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewCheckBoxColumn" Then
-                        Dim lngUsage As Integer = AppGlobals.CheckAccessAndClose(Me.Controls, My.Application.MainForm, "tpgMitarbeiter")
+                        Dim lngUsage As Integer = AppGlobals.CheckAccessAndClose(Me.Controls, Me, "tpgMitarbeiter")
                         ' A click is refused when CheckAccessAndClose returns 1, when the tree
                         ' node has the deputy colour, or when the company cell contains "(VV)".
-                        If lngUsage = 1 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If lngUsage = 1 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             MsgBox("Keine (auch offizielle) Zugeh" & ChrW(246) & "rigkeitsdefinitionen durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
@@ -142,7 +142,7 @@ Partial Public Class frmMain
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Qualifikation")
                         ' Assignment needs a right of at least 2. It is also refused for
                         ' deputy-coloured tree nodes and for companies containing "(VV)".
-                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
@@ -199,7 +199,7 @@ Partial Public Class frmMain
                 Case AppGlobals.SelectedTabNames.Arbeitsmittel2
                     If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Arbeitsmittel")
-                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
@@ -255,7 +255,7 @@ Partial Public Class frmMain
                 Case AppGlobals.SelectedTabNames.PSA
                     If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("PSA")
-                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Then
                             MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If
@@ -316,7 +316,7 @@ Partial Public Class frmMain
                     If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         ' The same refusal rule applies to both tabs. Only the message wording
                         ' differs.
-                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.AMVUntersuchung Then
                                 MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Else
@@ -391,7 +391,7 @@ Partial Public Class frmMain
                     If CInt(CType(ComboBoxOne.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then Exit Sub
                     If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Qualifikation")
-                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.DeputyColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
+                        If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
                             Exit Sub
                         End If

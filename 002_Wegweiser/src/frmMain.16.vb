@@ -311,10 +311,10 @@ Partial Public Class frmMain
         Dim iEvent As Integer
         If NavigationTree.Focused Then
             iEvent = 2
-            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.xtSysGrn Then
+            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then
                 iEvent = 1
             End If
-            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.xtSysRot Then
+            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.LockedNodeColor Then
                 iEvent = 0
             End If
         Else
@@ -411,10 +411,10 @@ Partial Public Class frmMain
         Dim iEvent As Integer
         If NavigationTree.Focused Then
             iEvent = 2
-            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.xtSysGrn Then
+            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then
                 iEvent = 1
             End If
-            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.xtSysRot Then
+            If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.LockedNodeColor Then
                 iEvent = 0
             End If
         Else

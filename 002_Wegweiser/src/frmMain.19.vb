@@ -420,7 +420,7 @@ Partial Public Class frmMain
                         Call Me.OpenDatabaseFile(.FileName)
                     End If
                     ' The remembered folder changes even if the chosen file is then rejected.
-                    If Not DatabaseUpdater.UseFixedDataFolder Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(.FileName)
+                    If Not DatabaseUpdater.FixedDataPath Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(.FileName)
                     If Not ValidateDatabaseFile(.FileName) Then
                         success = False
                     End If

@@ -84,7 +84,7 @@ Partial Public Class frmMain
         End If
         If DocumentTools.ShowCompletionNotice() Then Exit Sub
         ' No new data file may be created in read-only mode.
-        If DatabaseUpdater.ReadOnlyMode Then
+        If AppGlobals.IsReadOnlyMode Then
             clsJvErr.jvErr(New Exception(ResourceStrings.LookupString(314094)), True, "", "", False, ResourceStrings.LookupString(29313))
             Exit Sub
         End If
@@ -120,7 +120,7 @@ Partial Public Class frmMain
                         ' The data folder follows the picked folder unless KeepDataFolder is set.
                         ' This happens before the same-file check, so a rejected pick still moves
                         ' it.
-                        If Not DatabaseUpdater.KeepDataFolder Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(.FileName)
+                        If Not DatabaseUpdater.FixedDataPath Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(.FileName)
                         If .FileName = AppGlobals.BackupSourcePath Then
                             MsgBox(ResourceStrings.LookupString(314297),
                                        MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
@@ -161,7 +161,7 @@ Partial Public Class frmMain
             ' The new data file is a copy of the empty template from the startup folder. The
             ' current file is disconnected first and FDB switched to the import connection, so the
             ' copy and reconnect do not run against the old connection.
-            FileCopy(System.Windows.Forms.Application.StartupPath & ResourceStrings.LookupString(22235) & DatabaseUpdater.EmptyDatabaseFileName, AppGlobals.RestoredDatabasePath)
+            FileCopy(System.Windows.Forms.Application.StartupPath & ResourceStrings.LookupString(22235) & DatabaseUpdater.DatabaseTemplate, AppGlobals.RestoredDatabasePath)
 
             fdbVerbinden(True)
 
@@ -181,7 +181,7 @@ Partial Public Class frmMain
         Dim fileToRestore = ""
         If DocumentTools.ShowCompletionNotice() Then Exit Sub
 
-        If DatabaseUpdater.ReadOnlyMode Then
+        If AppGlobals.IsReadOnlyMode Then
             clsJvErr.jvErr(New Exception(ResourceStrings.LookupString(314094)), True, "", "", False, ResourceStrings.LookupString(29313))
             Exit Sub
         End If
@@ -210,7 +210,7 @@ Partial Public Class frmMain
                     .InitialDirectory = fx.Replace(Splits.Last, "")
                     .FileName = Splits.Last
                 Else
-                    If Not DatabaseUpdater.KeepDataFolder Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(.FileName)
+                    If Not DatabaseUpdater.FixedDataPath Then DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(.FileName)
                     If .FileName = AppGlobals.BackupSourcePath Then
                         MsgBox(ResourceStrings.LookupString(313540),
                                    MsgBoxStyle.Information, ResourceStrings.LookupString(313435))

@@ -181,7 +181,7 @@ Partial Public Class frmMain
                 HazardAssessmentActions.ActiveAssessmentForm.MassSpeichern = AppGlobals.TableNames.IsSortEnabled
                 HazardAssessmentActions.ActiveAssessmentForm.GefBerechtigung = AppGlobals.GetAccessRight(ResourceStrings.LookupString(81815))
                 HazardAssessmentActions.ActiveAssessmentForm.UserDocPath = DatabaseUpdater.ReportFolderPath
-                HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.UserDocPathFixed
+                HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.FixedDocPath
                 HazardAssessmentActions.ActiveAssessmentForm.UserDataPath = DatabaseUpdater.DataFolderPath
                 HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                 HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
@@ -477,7 +477,7 @@ Partial Public Class frmMain
 
                 ' The folder of the chosen file is remembered for next time, unless the document
                 ' path is fixed.
-                If Not DatabaseUpdater.UserDocPathFixed Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(datei)
+                If Not DatabaseUpdater.FixedDocPath Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(datei)
             End With
             Dim merk As String
             merk = clsWINGIS.WGisDoImport(AppGlobals.FDB, datei.ToString)

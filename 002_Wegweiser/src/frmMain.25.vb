@@ -399,7 +399,7 @@ Partial Public Class frmMain
             ' click.
             If Date.Now.Subtract(_dateTime).TotalMilliseconds < ClickTimer.Interval Then
                 ClickTimer.Enabled = False
-                If NavigationTree.SelectedNode.ForeColor <> DatabaseUpdater.InactiveNodeColor Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.HighlightNodeColor Then
+                If NavigationTree.SelectedNode.ForeColor <> DatabaseUpdater.ReadOnlyNodeColor Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.HighlightNodeColor Then
                     ' Because _dateTime starts at Date.MinValue, the first click always takes the
                     ' Else branch below, so _lastClickedNode is set before it is compared here.
                     ' The edit starts only when both clicks hit the same record, compared by Tag.
@@ -516,9 +516,9 @@ Partial Public Class frmMain
     Private Sub OnFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' Everything here runs only when a restart is pending. The registry value and the
         ' in-memory flag are both cleared before Application.Restart.
-        If DatabaseUpdater.RestartPending Then
+        If DatabaseUpdater.RestartConfirmed Then
             DatabaseUpdater.SaveRegistryValue(False)
-            DatabaseUpdater.RestartPending = False
+            DatabaseUpdater.RestartConfirmed = False
             LISelKnoten = New List(Of TreeNode)
             LiselohneKinder = New List(Of TreeNode)
             SuppressNodeSelect = False

@@ -295,10 +295,10 @@ Partial Public Class frmMain
 
                 If s.ToUpper.EndsWith(ResourceStrings.LookupString(348271)) Then
                     If DatabaseUpdater.AlreadyResolved Then
-                        PrepareDroppedFile(s)
+                        OpenDatabaseFile(s)
                     End If
 
-                    If Not DatabaseUpdater.DataFolderLocked Then
+                    If Not DatabaseUpdater.FixedDataPath Then
                         ' The data folder follows the dropped file unless it is locked.
                         DatabaseUpdater.DataFolderPath = DocumentTools.GetDirectoryPart(s)
                     End If

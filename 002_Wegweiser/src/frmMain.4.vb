@@ -666,13 +666,13 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Uses the same digit positions as usrGuiTsmi, here for tab pages; only positions 0, 2, 4 and
-    ''' 6 are read.
+    ''' 6 are read. Shorter strings get usrGuiTsmi's default, which yields 1, 2, 1, 2.
     ''' </summary>
     Public Sub usrGuiTabs()
         Dim guiFlags As String = My.Settings.usrGui
         Try
             If guiFlags.Length < 7 Then
-                guiFlags = "122112"
+                guiFlags = "122112221121"
             End If
 
             Select Case CInt(guiFlags.Substring(0, 1))

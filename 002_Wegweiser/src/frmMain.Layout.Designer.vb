@@ -216,6 +216,15 @@ Partial Public Class frmMain
     Friend WithEvents zmh As ToolStripMenuItem
     Friend WithEvents zkt As ToolStripMenuItem
     Friend WithEvents zse As ToolStripMenuItem
+    Friend WithEvents OpenButton As Button
+    Friend WithEvents PrintButton As Button
+    Friend WithEvents ExportButton As Button
+    Friend WithEvents ImportButton As Button
+    Friend WithEvents CopyButton As Button
+    Friend WithEvents RightsButton As Button
+    Friend WithEvents PasswordButton As Button
+    Friend WithEvents SettingsButton As Button
+    Friend WithEvents CompanyLabel As Label
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -790,6 +799,15 @@ Partial Public Class frmMain
         Me.zmh = New System.Windows.Forms.ToolStripMenuItem()
         Me.zkt = New System.Windows.Forms.ToolStripMenuItem()
         Me.zse = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OpenButton = New System.Windows.Forms.Button()
+        Me.PrintButton = New System.Windows.Forms.Button()
+        Me.ExportButton = New System.Windows.Forms.Button()
+        Me.ImportButton = New System.Windows.Forms.Button()
+        Me.CopyButton = New System.Windows.Forms.Button()
+        Me.RightsButton = New System.Windows.Forms.Button()
+        Me.PasswordButton = New System.Windows.Forms.Button()
+        Me.SettingsButton = New System.Windows.Forms.Button()
+        Me.CompanyLabel = New System.Windows.Forms.Label()
         Me.MenuStrip1.SuspendLayout()
         Me.cmsTree.SuspendLayout()
         Me.cmsTable.SuspendLayout()
@@ -1964,6 +1982,15 @@ Partial Public Class frmMain
         Me.zmh.Name = "zmh"
         Me.zkt.Name = "zkt"
         Me.zse.Name = "zse"
+        Me.OpenButton.Name = "OpenButton"
+        Me.PrintButton.Name = "PrintButton"
+        Me.ExportButton.Name = "ExportButton"
+        Me.ImportButton.Name = "ImportButton"
+        Me.CopyButton.Name = "CopyButton"
+        Me.RightsButton.Name = "RightsButton"
+        Me.PasswordButton.Name = "PasswordButton"
+        Me.SettingsButton.Name = "SettingsButton"
+        Me.CompanyLabel.Name = "CompanyLabel"
         '
         'frmMain
         '

@@ -39,7 +39,9 @@ Partial Public Class frmMain
             NavigationTree.Nodes.Clear()
             ansichtLeeren()
         End If
-        showTsmiOnConnect(verbunden)
+        ' In server mode the menus are set by the server connection, which exists only once the
+        ' licence checks passed.
+        If Not DatabaseUpdater.AlreadyResolved OrElse AppGlobals.DataConnection IsNot Nothing Then showTsmiOnConnect(verbunden)
         If verbunden Then FormUpdate(False, True)
         UpdateStatusDisplay()
     End Sub
@@ -475,6 +477,25 @@ Partial Public Class frmMain
         End Get
     End Property
 
+    ''' <summary>The command buttons under the names AppGlobals sets their rights by.</summary>
+    Friend ReadOnly Property NewButton As Button
+        Get
+            Return btnNew
+        End Get
+    End Property
+
+    Friend ReadOnly Property EditButton As Button
+        Get
+            Return btnEdit
+        End Get
+    End Property
+
+    Friend ReadOnly Property DeleteButton As Button
+        Get
+            Return btnDelete
+        End Get
+    End Property
+
     ''' <summary>
     ''' Lets the user pick an employee in the overview and returns its id ("" when none).
     ''' </summary>
@@ -602,6 +623,75 @@ Partial Public Class frmMain
         objID = NavigationTree.SelectedNode.Tag.ToString
         AppGlobals.CurrentUserLevel = CInt(objID)
         BuildTable()
+    End Sub
+
+#End Region
+
+#Region "Tree and file helpers the pieces call"
+
+    ''' <summary>The caption of the main window's own message boxes: the program's title.</summary>
+    Private ReadOnly Property gws As String
+        Get
+            Return My.Application.Info.Title
+        End Get
+    End Property
+
+    ''' <summary>Whether the point lies in the rectangle (both in tree client coordinates).</summary>
+    Private Function IsPointInRectangle(ByVal pt As Point, ByVal rect As Rectangle) As Boolean
+        Return rect.Contains(pt)
+    End Function
+
+    ''' <summary>
+    ''' The site or object behind the node becomes the selected record of the main window.
+    ''' </summary>
+    Private Sub LoadObjectDetails(ByVal id As String)
+        selectedObjID = id
+    End Sub
+
+    ''' <summary>
+    ''' In server mode a company-database file the user chose or dropped is the database that
+    ''' fdbVerbinden opens next.
+    ''' </summary>
+    Private Sub OpenDatabaseFile(ByVal fileName As String)
+        AppGlobals.RestoredDatabasePath = fileName
+    End Sub
+
+    ''' <summary>
+    ''' Before the tree is changed: while the connection is marked dirty the company database is
+    ''' opened again, so the change goes to the current data.
+    ''' </summary>
+    Private Sub CommitPendingChanges(ByVal bMeldung As Boolean)
+        If Not AppGlobals.IsConnectionDirty Then Exit Sub
+        fdbVerbinden()
+        If bMeldung AndAlso AppGlobals.IsConnectionDirty Then
+            MsgBox(ResourceStrings.LookupString(29313), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Before a drop in the tree: pending changes first (CommitPendingChanges); lblStatus names the
+    ''' database when the connection could not be renewed, and stays empty otherwise.
+    ''' </summary>
+    Private Sub cutPaste(ByVal bMeldung As Boolean)
+        CommitPendingChanges(bMeldung)
+        If AppGlobals.IsConnectionDirty AndAlso AppGlobals.FDB IsNot Nothing Then
+            lblStatus.Text = AppGlobals.FDB.AnwenderDBName
+        Else
+            lblStatus.Text = ""
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The action waiting on the active tab (rows marked to move or copy), Nothing when none waits.
+    ''' </summary>
+    Private Sub HoleAktion(ByRef S As clAktionsStruktur)
+        S = TabAktion(False)
+        If S IsNot Nothing AndAlso String.IsNullOrEmpty(S.Aktion) Then S = Nothing
+    End Sub
+
+    ''' <summary>The action record of the active tab (created on first use).</summary>
+    Private Sub GetSelectedAction(ByRef objAktion As clAktionsStruktur)
+        objAktion = TabAktion(True)
     End Sub
 
 #End Region

@@ -54,19 +54,21 @@ Partial Public Class frmMain
             RestoreWindowLayout()
             ApplyColorsAndImages()
 
-            Dim startAllowed As Boolean = DatabaseUpdater.RunStartupValidation()
-            DatabaseUpdater.InitTracking()
-            If startAllowed Then
-                ' In server mode the company database is opened only after the SQL login.
+            ' The licence and registration checks. When they refuse, no company database is opened
+            ' and the window stays as it is without one.
+            If DatabaseUpdater.RunStartupValidation() Then
+                DatabaseUpdater.InitTracking()
+                ' The company database: the local file connection, or in server mode the server's
+                ' connection after the SQL login.
+                If AppGlobals.FDB Is Nothing Then AppGlobals.FDB = If(DatabaseUpdater.AlreadyResolved, AppGlobals.ExportConnection, AppGlobals.ImportConnection)
                 If Not DatabaseUpdater.AlreadyResolved OrElse EnsureSqlLogin() Then
                     SettingsStore.LoadSettings()
                     fdbVerbinden()
                 End If
+                SelectStartupTab()
+                showTsmiOnConnect(AppGlobals.FDB IsNot Nothing AndAlso AppGlobals.FDB.IstVerbunden)
             End If
             If AppGlobals.FDB Is Nothing OrElse Not AppGlobals.FDB.IstVerbunden Then dbVerbundenAnsicht()
-            SelectStartupTab()
-
-            showTsmiOnConnect(AppGlobals.FDB IsNot Nothing AndAlso AppGlobals.FDB.IstVerbunden)
             usrGuiTsmi()
             usrGuiTabs()
         Catch ex As Exception

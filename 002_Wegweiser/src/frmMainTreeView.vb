@@ -548,7 +548,7 @@ Partial Public Class frmMain
                     Case DatabaseUpdater.DefaultNodeColor
                         e.Graphics.DrawString(e.Node.Text,
                                               font, Brushes.White, e.Node.Bounds.Left, e.Node.Bounds.Top)
-                    Case DatabaseUpdater.GrayNodeColor
+                    Case DatabaseUpdater.LockedNodeColor
                         e.Graphics.DrawString(e.Node.Text,
                                               font, Brushes.Gray, e.Node.Bounds.Left, e.Node.Bounds.Top)
 
@@ -577,7 +577,7 @@ Partial Public Class frmMain
                         e.Graphics.DrawString(e.Node.Text,
                                               font, Brushes.Blue, e.Node.Bounds.Left, e.Node.Bounds.Top)
 
-                    Case DatabaseUpdater.GrayNodeColor
+                    Case DatabaseUpdater.LockedNodeColor
                         e.Graphics.DrawString(e.Node.Text,
                                               font, Brushes.Gray, e.Node.Bounds.Left, e.Node.Bounds.Top)
 

@@ -29,6 +29,8 @@ Public Class StartTests
     ''' </summary>
     Private Function RunStart(ByVal args As String()) As StartResult
         Dim result As New StartResult
+        ' The program's error log goes to the temporary folder, not next to the test host.
+        lorreVel.clsJvErr.jvErrPth(IO.Path.GetTempPath())
         Dim entry = GetType(Wegweiser.frmMain).Assembly.EntryPoint
         Dim ui As New Thread(Sub()
                                  Try
@@ -43,6 +45,8 @@ Public Class StartTests
 
         Dim deadline As Date = Date.Now.AddSeconds(90)
         Dim closing As Boolean = False
+        Dim hooked As Boolean = False
+        Dim shown As Boolean = False
         Do While ui.IsAlive AndAlso Date.Now < deadline
             Thread.Sleep(200)
             Dim forms As Form() = {}
@@ -55,7 +59,12 @@ Public Class StartTests
                     result.SplashSeen = True
                 ElseIf TypeOf f Is Wegweiser.frmMain Then
                     Dim main As Wegweiser.frmMain = CType(f, Wegweiser.frmMain)
-                    If Not closing AndAlso main.IsHandleCreated AndAlso main.Visible AndAlso Not HasOwnedDialog(forms, main) Then
+                    ' The window counts as shown once its Shown handlers (RunStartupChecks) ran.
+                    If Not hooked Then
+                        hooked = True
+                        AddHandler main.Shown, Sub() shown = True
+                    End If
+                    If Not closing AndAlso shown AndAlso Not HasOwnedDialog(forms, main) Then
                         closing = True
                         main.BeginInvoke(Sub()
                                              result.MainShown = main.Visible
@@ -93,16 +102,17 @@ Public Class StartTests
     Public Sub Start_shows_splash_then_main_window_with_menus_tabs_and_tree()
         Dim r As StartResult = RunStart(New String() {"gb"})
 
+        Dim seen As String = "dialogs: " & String.Join(" | ", r.Dialogs)
         Assert.Null(r.RunError)
-        Assert.True(r.SplashSeen, "splash")
-        Assert.True(r.MainShown, "main window; dialogs: " & String.Join(" | ", r.Dialogs))
+        Assert.True(r.SplashSeen, "splash; " & seen)
+        Assert.True(r.MainShown, "main window; " & seen)
         Assert.Equal(New String() {"tsmiDatei", "tsmiBearbeiten", "tsmiUebersichten", "tsmiExtras", "tsmiSQLFunktionen", "tsmiDebug", "tsmiHilfe"}, r.TopMenus.ToArray())
         Assert.Contains("Stammdaten", r.MainPages)
-        Assert.True(r.StammdatenPages > 0)
+        Assert.True(r.StammdatenPages > 0, "Stammdaten pages")
         Assert.True(r.TreeCreated, "tree")
         ' No company database opens here: the window shows so instead of the grid.
-        Assert.True(r.NoDatabaseNoticeVisible)
-        Assert.False(r.GridVisible)
+        Assert.True(r.NoDatabaseNoticeVisible, "notice")
+        Assert.False(r.GridVisible, "grid")
         ' A two-character first argument is the start option, upper-cased.
         Assert.Equal("GB", r.StartOption)
     End Sub
@@ -123,7 +133,7 @@ Public Class GuiSettingTests
     <Theory>
     <InlineData("2.2.1.1", True, True, True, True, True, True)>
     <InlineData("1.1.2.2", True, True, False, False, True, True)>
-    <InlineData("", False, False, False, True, False, False)>
+    <InlineData("", False, False, False, False, False, False)>
     Public Sub UsrGuiTabs_removes_the_pages_the_setting_names(ByVal usrGui As String, ByVal showSiGeCl As Boolean, ByVal showSiGeAl As Boolean,
                                                               ByVal unfaelle As Boolean, ByVal sigeplan As Boolean, ByVal classic As Boolean, ByVal alternative As Boolean)
         Dim s = Settings()
@@ -132,8 +142,11 @@ Public Class GuiSettingTests
             s("usrGui") = usrGui
             s("showSiGeCl") = showSiGeCl
             s("showSiGeAl") = showSiGeAl
-            Using main As New Wegweiser.frmMain
+            Using main As New Wegweiser.frmMain, watch As New DialogWatch
+                main.CreateControl()
                 main.usrGuiTabs()
+                ' usrGuiTabs reports a failure in a message box (jvErr); none may appear.
+                Assert.Empty(watch.Seen)
                 Assert.Equal(unfaelle, main.AccidentTabControl.TabPages.Contains(main.Unfaelle))
                 Assert.Equal(sigeplan, main.MainTabControl.TabPages.Contains(main.Sigeplan))
                 Assert.Equal(classic, main.SafetyTabControl.TabPages.Contains(main.TabClassic))
@@ -144,6 +157,49 @@ Public Class GuiSettingTests
             s("showSiGeCl") = saved(1)
             s("showSiGeAl") = saved(2)
         End Try
+    End Sub
+
+End Class
+
+''' <summary>
+''' Confirms the message boxes that code under test shows on the current thread, from a watching
+''' thread, and records their text.
+''' </summary>
+Friend Class DialogWatch
+    Implements IDisposable
+
+    Public ReadOnly Seen As New List(Of String)
+    Private _stop As Boolean
+    Private ReadOnly _thread As Threading.Thread
+
+    Public Sub New()
+        _thread = New Threading.Thread(AddressOf Watch) With {.IsBackground = True}
+        _thread.Start()
+    End Sub
+
+    Private Sub Watch()
+        Do While Not _stop
+            Threading.Thread.Sleep(100)
+            Dim forms As Form() = {}
+            Try
+                forms = Application.OpenForms.Cast(Of Form)().ToArray()
+            Catch ex As InvalidOperationException
+            End Try
+            For Each f As Form In forms
+                If f.Modal AndAlso f.IsHandleCreated Then
+                    Dim dialog As Form = f
+                    SyncLock Seen
+                        Seen.Add(dialog.GetType().Name & ": " & dialog.Text)
+                    End SyncLock
+                    dialog.BeginInvoke(Sub() dialog.DialogResult = DialogResult.OK)
+                End If
+            Next
+        Loop
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _stop = True
+        _thread.Join(1000)
     End Sub
 
 End Class
