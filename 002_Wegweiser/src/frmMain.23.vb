@@ -181,7 +181,7 @@ Partial Public Class frmMain
                 HazardAssessmentActions.ActiveAssessmentForm.MassSpeichern = AppGlobals.TableNames.IsSortEnabled
                 HazardAssessmentActions.ActiveAssessmentForm.GefBerechtigung = AppGlobals.GetAccessRight(ResourceStrings.LookupString(81815))
                 HazardAssessmentActions.ActiveAssessmentForm.UserDocPath = DatabaseUpdater.ReportFolderPath
-                HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.UserDocPathFixed
+                HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.FixedDocPath
                 HazardAssessmentActions.ActiveAssessmentForm.UserDataPath = DatabaseUpdater.DataFolderPath
                 HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                 HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
@@ -477,7 +477,7 @@ Partial Public Class frmMain
 
                 ' The folder of the chosen file is remembered for next time, unless the document
                 ' path is fixed.
-                If Not DatabaseUpdater.UserDocPathFixed Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(datei)
+                If Not DatabaseUpdater.FixedDocPath Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(datei)
             End With
             Dim merk As String
             merk = clsWINGIS.WGisDoImport(AppGlobals.FDB, datei.ToString)
@@ -513,9 +513,9 @@ Partial Public Class frmMain
                 ' Looks for the first visible column whose header is longer than one character and
                 ' starts with the looked-up prefix. Exit For keeps textIndex on that column. If no
                 ' column matches, hasText stays False and textIndex is never used.
-                For textIndex = 0 To MainGrid.ColumnCount - 1
-                    If MainGrid.Columns(textIndex).HeaderText.Length > 1 And MainGrid.Columns(textIndex).Visible Then
-                        If MainGrid.Columns(textIndex).HeaderText.StartsWith(ResourceStrings.LookupString(53167)) Then
+                For textIndex = 0 To dgvMain.ColumnCount - 1
+                    If dgvMain.Columns(textIndex).HeaderText.Length > 1 And dgvMain.Columns(textIndex).Visible Then
+                        If dgvMain.Columns(textIndex).HeaderText.StartsWith(ResourceStrings.LookupString(53167)) Then
 
                             'mindestens eine Ampel vorhanden
                             hasText = True
@@ -524,11 +524,11 @@ Partial Public Class frmMain
                     End If
                 Next
                 If hasText Then
-                    For Each zeile As DataGridViewRow In MainGrid.SelectedRows
+                    For Each zeile As DataGridViewRow In dgvMain.SelectedRows
                         ' One matching row is enough to block the letter. The wording of the
                         ' message depends on whether one row or several are selected.
                         If zeile.Cells(textIndex).Value.ToString.Contains(ResourceStrings.LookupString(78636)) Then
-                            If MainGrid.SelectedRows.Count > 1 Then
+                            If dgvMain.SelectedRows.Count > 1 Then
                                 MsgBox(ResourceStrings.LookupString(302874), MsgBoxStyle.Information, ResourceStrings.LookupString(23800))
                             Else
                                 MsgBox(ResourceStrings.LookupString(302218), MsgBoxStyle.Information, ResourceStrings.LookupString(23800))
