@@ -328,7 +328,7 @@ Partial Module DatabaseMaintenance
                 Dim rn2 = rna2.DatenZeilen()(0)
                 ' This is the same 114733 column that UpdateRecordStates sets on this table.
                 rn2(ResourceStrings.LookupString(114733)) = rp
-                rna2.DatensatzAktualisieren(CObj(rn2), Nothing)
+                rna2.DatensatzAktualisieren(CObj(rn2))
 
             Next
 
@@ -411,7 +411,7 @@ Partial Module DatabaseMaintenance
 
                         k1er(ResourceStrings.LookupString(34775)) = ResourceStrings.LookupString(228729)
                         Dim ddm As Object = k1er
-                        k1suche.DatensatzAktualisieren(ddm, Nothing)
+                        k1suche.DatensatzAktualisieren(ddm)
                     End If
 
                 Catch ex As Exception
@@ -449,7 +449,7 @@ Partial Module DatabaseMaintenance
                         End Select
                         k1zl(ResourceStrings.LookupString(34775)) = vpda
                         Dim ddm As Object = k1zl
-                        k1suche.DatensatzAktualisieren(ddm, Nothing)
+                        k1suche.DatensatzAktualisieren(ddm)
                     End If
                 Catch ex As Exception
                     lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
