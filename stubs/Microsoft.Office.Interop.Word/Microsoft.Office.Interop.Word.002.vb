@@ -1,7 +1,7 @@
 ' Stand-in for Word automation (namespace Microsoft.Office.Interop.Word), which can't be had here:
-' the document objects the program's form output, mail merge and print code use. There is no Word
-' behind it, so opening or adding a document ends with the host's "not available" error; the objects
-' below only carry the members the callers name.
+' what the program's form output, mail merge and print code use beside Word.003.vb's document model.
+' There is no Word behind it, so opening a document ends with the host's "not available" error,
+' as adding one does; the members below only carry what the callers set.
 Imports System.Runtime.InteropServices
 
 Namespace Microsoft.Office.Interop.Word
@@ -12,11 +12,6 @@ Namespace Microsoft.Office.Interop.Word
         wdAllowOnlyComments = 1
         wdAllowOnlyFormFields = 2
         wdAllowOnlyReading = 3
-    End Enum
-    Public Enum WdHeaderFooterIndex
-        wdHeaderFooterPrimary = 1
-        wdHeaderFooterFirstPage = 2
-        wdHeaderFooterEvenPages = 3
     End Enum
     Public Enum WdViewType
         wdNormalView = 1
@@ -36,28 +31,18 @@ Namespace Microsoft.Office.Interop.Word
         wdSendToPrinter = 1
         wdSendToEmail = 2
     End Enum
-    Public Enum WdSaveOptions
-        wdDoNotSaveChanges = 0
-        wdSaveChanges = -1
-        wdPromptToSaveChanges = -2
-    End Enum
 
     <ProgId("Word.Application")>
     Partial Public Class Application
-        Public ReadOnly Property Documents As New Documents
+        ''' <summary>No document can be open without Word, so there is none.</summary>
         Public ReadOnly Property ActiveDocument As Document
             Get
-                Return Documents.Active
+                Return Nothing
             End Get
         End Property
         Public ReadOnly Property NormalTemplate As New Template
         Public Property WindowState As WdWindowState = WdWindowState.wdWindowStateNormal
         Public Property DisplayAlerts As Object
-        Public ReadOnly Property Selection As Object
-            Get
-                Return Nothing
-            End Get
-        End Property
         Public Sub Activate()
         End Sub
         Public Sub PrintOut(Optional Background As Object = Nothing)
@@ -68,67 +53,54 @@ Namespace Microsoft.Office.Interop.Word
         Public Property Saved As Boolean
     End Class
 
-    ''' <summary>The open documents; with no Word here none can be opened or added.</summary>
-    Public Class Documents
-        Implements IEnumerable
-        Private ReadOnly _open As New List(Of Document)
-        Friend ReadOnly Property Active As Document
-            Get
-                Return If(_open.Count = 0, Nothing, _open(_open.Count - 1))
-            End Get
-        End Property
+    Partial Public Class Documents
+        ''' <summary>Word is needed to open a document; it is not on this host.</summary>
         Public Function Open(FileName As Object, Optional ConfirmConversions As Object = Nothing, Optional [ReadOnly] As Object = Nothing) As Document
-            Throw New COMException("Word ist auf diesem Rechner nicht verfügbar: " & CStr(FileName))
-        End Function
-        Public Function Add(Optional Template As Object = Nothing, Optional NewTemplate As Object = Nothing) As Document
-            Throw New COMException("Word ist auf diesem Rechner nicht verfügbar.")
-        End Function
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _open.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _open.GetEnumerator()
+            Throw New COMException("Microsoft Word is not available on this host: " & CStr(FileName))
         End Function
     End Class
 
-    Public Class _Document
+    Partial Public Class Document
         Public Property ProtectionType As WdProtectionType = WdProtectionType.wdNoProtection
         Public ReadOnly Property MailMerge As New MailMerge
-        Public Property Saved As Boolean
         Public Property ActiveWindow As Object
         Public Property Fields As Object
         Public Property Parent As Object
-        Public Property Sections As Object
-        Public Property Shapes As Object
-        Public Property InlineShapes As Object
-        Public Property Tables As Object
-        Public Property Bookmarks As Object
-        Public Property FormFields As Object
-        Public Property Content As Object
-        Public Function Range(Optional Start As Object = Nothing, Optional [End] As Object = Nothing) As Object
-            Return Content
-        End Function
         Public Sub Protect(Type As WdProtectionType, Optional NoReset As Object = Nothing, Optional Password As Object = Nothing)
             ProtectionType = Type
         End Sub
         Public Sub Unprotect(Optional Password As Object = Nothing)
             ProtectionType = WdProtectionType.wdNoProtection
         End Sub
-        Public Sub SaveAs(Optional FileName As Object = Nothing, Optional FileFormat As Object = Nothing, Optional LockComments As Object = Nothing, Optional Password As Object = Nothing, Optional AddToRecentFiles As Object = Nothing, Optional WritePassword As Object = Nothing, Optional ReadOnlyRecommended As Object = Nothing, Optional EmbedTrueTypeFonts As Object = Nothing, Optional SaveNativePictureFormat As Object = Nothing, Optional SaveFormsData As Object = Nothing, Optional SaveAsAOCELetter As Object = Nothing, Optional Encoding As Object = Nothing, Optional InsertLineBreaks As Object = Nothing, Optional AllowSubstitutions As Object = Nothing, Optional LineEnding As Object = Nothing, Optional AddBiDiMarks As Object = Nothing)
-            Saved = True
-        End Sub
-        Public Sub Close(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing)
-        End Sub
         Public Sub Activate()
         End Sub
         Public Sub PrintOut(Optional Background As Object = Nothing)
         End Sub
+        ''' <summary>Saving with Word's save options; there is nothing to write without Word.</summary>
+        Public Sub SaveAs(FileName As Object, ReadOnlyRecommended As Object, Optional EmbedTrueTypeFonts As Object = Nothing, Optional SaveNativePictureFormat As Object = Nothing, Optional SaveFormsData As Object = Nothing, Optional SaveAsAOCELetter As Object = Nothing, Optional Encoding As Object = Nothing, Optional InsertLineBreaks As Object = Nothing, Optional AllowSubstitutions As Object = Nothing, Optional LineEnding As Object = Nothing, Optional AddBiDiMarks As Object = Nothing)
+            SaveAs(FileName)
+        End Sub
     End Class
 
-    Public Class Document
-        Inherits _Document
+    Partial Public Class Section
+        Private ReadOnly _Kopfzeilen As New Dictionary(Of WdHeaderFooterIndex, HeaderFooter)
+        Public ReadOnly Property Headers(ByVal Index As WdHeaderFooterIndex) As HeaderFooter
+            Get
+                If Not _Kopfzeilen.ContainsKey(Index) Then _Kopfzeilen(Index) = New HeaderFooter(Nothing)
+                Return _Kopfzeilen(Index)
+            End Get
+        End Property
+    End Class
+
+    Partial Public Class Cell
+        Public Property Height As Single
+        Public Sub [Select]()
+        End Sub
+    End Class
+
+    Partial Public Class Table
+        Public Sub [Select]()
+        End Sub
     End Class
 
     Public Class MailMerge
@@ -144,22 +116,6 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
         Public Sub Execute(Optional Pause As Object = Nothing)
         End Sub
-    End Class
-
-    Public Class Paragraph
-        Public Property Range As Object
-    End Class
-
-    Public Class Shape
-        Public Property Left As Single
-        Public Property Top As Single
-        Public Property Width As Single
-        Public Property Height As Single
-        Public Property LockAspectRatio As Object
-        Public Property WrapFormat As Object
-        Public Property RelativeHorizontalPosition As Object
-        Public Property RelativeVerticalPosition As Object
-        Public Property Parent As Object
     End Class
 
 End Namespace
