@@ -19,7 +19,7 @@ Partial Public Class frmUnterweisung
     Friend WithEvents DescriptionLabel As System.Windows.Forms.Label
     Friend WithEvents NoteLabel2 As System.Windows.Forms.Label
     Protected Friend WithEvents Label13 As System.Windows.Forms.Label
-    Friend WithEvents ExtraInfoLabel As System.Windows.Forms.Label
+    Friend WithEvents ReadOnlyNotesCaptionLabel As System.Windows.Forms.Label
     Friend WithEvents ValueLabel As System.Windows.Forms.Label
     Friend WithEvents UnitLabel As System.Windows.Forms.Label
     Friend WithEvents EntryGrid As System.Windows.Forms.DataGridView

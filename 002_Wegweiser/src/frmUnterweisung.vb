@@ -22,9 +22,6 @@ Partial Class frmUnterweisung
     Friend WithEvents Label6 As Label
     Friend WithEvents FormButton As Button
     Friend WithEvents _mainPanel As Panel
-    Friend WithEvents _titleLabel As TitleLabelControl
-    Friend WithEvents _endDateTimePicker As jvDatumZeit
-    Friend WithEvents _startDateTimePicker As jvDatumZeit
     Friend WithEvents _referenceComboBox As ComboBox
     Friend WithEvents StatusButton As Button
     Friend WithEvents _followUpComboBox As ComboBox
@@ -46,8 +43,6 @@ Partial Class frmUnterweisung
     Friend WithEvents _followUpLabel As Label
     Friend WithEvents InvitationButton As Button
     Friend WithEvents _statusButtonLabel As Label
-    Friend WithEvents _spellChecker As C1.Win.C1SpellChecker.C1SpellChecker
-    Friend WithEvents _mainTabControl As TabControl
     Friend WithEvents _firstTabPage As TabPage
     Friend WithEvents _secondTabPage As TabPage
     Friend WithEvents Label7 As Label
@@ -57,7 +52,6 @@ Partial Class frmUnterweisung
     Friend WithEvents _printGroupBox As GroupBox
     Friend WithEvents ListPrintButton As Button
     Friend WithEvents _showAssignmentsCheckBox As CheckBox
-    Friend WithEvents _statusLabel As Label
     Friend WithEvents Label9 As Label
     Friend WithEvents Label11 As Label
     Friend WithEvents Label12 As Label
@@ -66,8 +60,6 @@ Partial Class frmUnterweisung
     Friend WithEvents Label15 As Label
     Friend WithEvents Label16 As Label
     Friend WithEvents _participantsGrid1 As DataGridView
-    Friend WithEvents _titleTextBox As TextBox
-    Friend WithEvents _descriptionTextBox As TextBox
     Friend WithEvents _instructorTextBox As TextBox
     Friend WithEvents _instructionTextBox As TextBox
     Friend WithEvents _shortTitleTextBox As TextBox

@@ -1,0 +1,57 @@
+Partial Class frmSchulungen
+    Inherits System.Windows.Forms.Form
+
+    ' Controls that InitializeComponent creates and no other piece declares.
+    Friend WithEvents btnzuHist As System.Windows.Forms.Button
+    Friend WithEvents btnAbbrechen As System.Windows.Forms.Button
+    Friend WithEvents txtMaximal As System.Windows.Forms.TextBox
+    Friend WithEvents btnEditTrainer As System.Windows.Forms.Button
+    Friend WithEvents chkDeleteTerm As System.Windows.Forms.CheckBox
+    Friend WithEvents btnEditTermin As System.Windows.Forms.Button
+    Friend WithEvents dgTermine As System.Windows.Forms.DataGridView
+    Friend WithEvents btnWeitereTeilnehmer As System.Windows.Forms.Button
+    Friend WithEvents btnEditParticipant As System.Windows.Forms.TextBox
+    Friend WithEvents txtKosten As System.Windows.Forms.TextBox
+    Friend WithEvents btnKillParticipant As System.Windows.Forms.TextBox
+    Friend WithEvents txtDauer As System.Windows.Forms.TextBox
+    Friend WithEvents txtLocation As System.Windows.Forms.TextBox
+    Friend WithEvents btnNewTermin As System.Windows.Forms.TextBox
+    Friend WithEvents lblBasisInfo As System.Windows.Forms.Label
+    Friend WithEvents btnBasisZusatz As System.Windows.Forms.Button
+    Friend WithEvents lblBasisKopf As System.Windows.Forms.Label
+    Friend WithEvents lblMaximal As System.Windows.Forms.Label
+    Friend WithEvents SpellChecker1 As C1.Win.C1SpellChecker.C1SpellChecker
+    Friend WithEvents gbTrainer As System.Windows.Forms.GroupBox
+    Friend WithEvents gbTermine As System.Windows.Forms.GroupBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents tbBasis As System.Windows.Forms.TabPage
+    Friend WithEvents txtBasisDatum As System.Windows.Forms.Label
+    Friend WithEvents tbTermine As System.Windows.Forms.TabPage
+    Friend WithEvents lblSkd As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents txtSkd As System.Windows.Forms.TextBox
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+
+    ' Names the code uses for controls of the designer (InitializeCodeControls joins them to those
+    ' controls) and for controls the designer does not create (InitializeCodeControls creates them).
+    Friend WithEvents HoverButton1 As System.Windows.Forms.Button
+    Friend WithEvents HoverButton2 As System.Windows.Forms.Button
+    Friend WithEvents aapy As System.Windows.Forms.Button
+    Friend WithEvents aapz As System.Windows.Forms.Button
+    Friend WithEvents AddButton As System.Windows.Forms.Button
+    Friend WithEvents RemoveButton As System.Windows.Forms.Button
+    Friend WithEvents aaqk As System.Windows.Forms.Button
+    Friend WithEvents aaqj As System.Windows.Forms.Button
+    Friend WithEvents aaqi As System.Windows.Forms.Button
+    Friend WithEvents AddQualifikationButton As System.Windows.Forms.Button
+    Friend WithEvents ShowParticipantsButton As System.Windows.Forms.Button
+    Friend WithEvents NotesContextMenu As System.Windows.Forms.ContextMenuStrip
+
+End Class
