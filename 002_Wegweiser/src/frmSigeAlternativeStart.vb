@@ -276,9 +276,9 @@ Public Class frmSigeAlternativeStart
 
             Sigeplaneintragen()
 
-            DatabaseUpdater.Appointments.TagesTermineholen(DatabaseUpdater.Appointments.DicTAlterH, DatabaseUpdater.Appointments.AnzahlTAlterH, My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde _
+            DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTAlterH, DatabaseUpdater.TagesTermine.AnzahlTAlterH, My.Settings.TagesSAlterAnfang, My.Settings.TagesSAlterEnde _
                               , My.Settings.TagesSAlterVoraus, TerminArt.SigeAlter)
-            If My.Settings.Tagesanzeige Then DatabaseUpdater.Appointments.gTgsTrmAnzeigeSetzen()
+            If My.Settings.Tagesanzeige Then DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
 
             ' Stored as -1/-1 so that Load maximizes again instead of applying a restored size.
             If WindowState = FormWindowState.Maximized Then
@@ -577,15 +577,15 @@ Public Class frmSigeAlternativeStart
         ' Each part has its own film. Nothing plays when no part is active.
         If Me.ActiveMdiChild Is fSeldario Then
             Dim sFilm As String = "frmSigeAlterBauplan"
-            DatabaseUpdater.PlayFilm(sFilm)
+            lorreVel.Hilfe.showFilm(sFilm)
             Exit Sub
         End If
         If Me.ActiveMdiChild Is fSige Then
-            DatabaseUpdater.PlayFilm("Sigeplan_SiGe")
+            lorreVel.Hilfe.showFilm("Sigeplan_SiGe")
             Exit Sub
         Else
             If Me.ActiveMdiChild Is fTeil2 Then
-                DatabaseUpdater.PlayFilm("frmSige_Sigeplan_Nach_der_Ausführung")
+                lorreVel.Hilfe.showFilm("frmSige_Sigeplan_Nach_der_Ausführung")
             Else
                 Exit Sub
             End If
