@@ -56,7 +56,7 @@ Partial Public Class frmMitarbeiter_II
             ApplyStatusIcons(Me.DetailGrid)
         ElseIf MainTabControl.SelectedIndex = 2 Then
             ApplyStatusIcons(RosterGrid)
-            ApplyStatusIcons(StatusGrid)
+            ApplyStatusIcons(DeploymentStatusGrid)
             ApplyStatusIcons(ArchiveGrid)
             ApplyStatusIcons(HistoryGrid)
         End If
@@ -541,7 +541,7 @@ Partial Public Class frmMitarbeiter_II
         _boolValue3 = False
     End Sub
 
-    Private Sub ContextMenuStripItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles TextContextMenu.ItemClicked
+    Private Sub ContextMenuStripItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles ContextMenu.ItemClicked
         Dim notHandledYet As Boolean
         notHandledYet = _boolValue2 = False
 
@@ -574,7 +574,7 @@ Partial Public Class frmMitarbeiter_II
 
 #Region "Navigation"
 
-    Private Sub ClearFieldAndSave() Handles NavigationKeyControl.Tastendruck
+    Private Sub ClearFieldAndSave() Handles DatumControl.Tastendruck
 
         Try
             ' _dbData.Tabelle must hold at least one row; with none, Rows(0) throws and the error

@@ -54,7 +54,7 @@ Partial Public Class frmMitarbeiter_II
     End Sub
 
     ''' <summary>
-    ''' lstl True prints RosterGrid and False prints SecondRosterGrid, each with its own title and
+    ''' lstl True prints RosterGrid and False prints DeploymentStatusGrid, each with its own title and
     ''' list name. An empty grid only shows a message and nothing is printed.
     ''' </summary>
     Private Sub PrintReport(ByVal lstl As Boolean)
@@ -68,7 +68,7 @@ Partial Public Class frmMitarbeiter_II
                     druckenMoeglich = True
                 End If
             Else
-                If SecondRosterGrid.Rows.Count = 0 Then
+                If DeploymentStatusGrid.Rows.Count = 0 Then
                     MsgBox(keineDaten, MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Else
                     druckenMoeglich = True
@@ -158,7 +158,7 @@ Partial Public Class frmMitarbeiter_II
 
             Else
                 Parameter.Add(ResourceStrings.LookupString(102398), ResourceStrings.LookupString(333721)) 'Nicht unterweisungsfähig
-                For Each dgr As DataGridViewRow In SecondRosterGrid.Rows
+                For Each dgr As DataGridViewRow In DeploymentStatusGrid.Rows
                     qudb.HoleDaten(ResourceStrings.LookupString(333804) & CInt(dgr.Cells(ResourceStrings.LookupString(268419)).Value.ToString), True, False) 'Select * from Ma_Und_ilv where id =
                     ' Same rule as the other list: only single matches are printed. No Mandant
                     ' value is copied into this list.
@@ -325,7 +325,7 @@ Partial Public Class frmMitarbeiter_II
         End Try
     End Sub
 
-    Private Sub OnCellClickOpenSchulung(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SchulungGrid.CellDoubleClick
+    Private Sub OnCellClickOpenSchulung(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SummaryGrid.CellDoubleClick
         ' RowIndex is -1 for a double-click on the header row, which must not open an entry.
         If e.RowIndex > -1 Then
             openSchulung()
@@ -336,7 +336,7 @@ Partial Public Class frmMitarbeiter_II
         openSchulung()
     End Sub
 
-    Private Sub OnCellClickOpenUnterweisung(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles UnterweisungGrid.CellDoubleClick
+    Private Sub OnCellClickOpenUnterweisung(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ReviewGrid.CellDoubleClick
         If e.RowIndex > -1 Then
             openUnterweisung()
         End If
@@ -424,17 +424,17 @@ Partial Public Class frmMitarbeiter_II
 
     Private Sub OnAabvHeaderClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
         Try
-            If SecondRosterGrid.Columns(e.ColumnIndex).Name = ResourceStrings.LookupString(102165) Then
-                If SecondRosterGrid.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
-                    SecondRosterGrid.Sort(SecondRosterGrid.Columns(ResourceStrings.LookupString(152219)), System.ComponentModel.ListSortDirection.Descending)
-                    SecondRosterGrid.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Descending
+            If DeploymentStatusGrid.Columns(e.ColumnIndex).Name = ResourceStrings.LookupString(102165) Then
+                If DeploymentStatusGrid.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
+                    DeploymentStatusGrid.Sort(DeploymentStatusGrid.Columns(ResourceStrings.LookupString(152219)), System.ComponentModel.ListSortDirection.Descending)
+                    DeploymentStatusGrid.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Descending
 
                 Else
-                    SecondRosterGrid.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Ascending
-                    SecondRosterGrid.Sort(SecondRosterGrid.Columns(ResourceStrings.LookupString(152219)), System.ComponentModel.ListSortDirection.Ascending)
+                    DeploymentStatusGrid.Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Ascending
+                    DeploymentStatusGrid.Sort(DeploymentStatusGrid.Columns(ResourceStrings.LookupString(152219)), System.ComponentModel.ListSortDirection.Ascending)
                 End If
             End If
-            ApplyStatusIcons(SecondRosterGrid)
+            ApplyStatusIcons(DeploymentStatusGrid)
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try

@@ -349,7 +349,7 @@ Partial Public Class frmMitarbeiter_II
         Try
             Dim naming As String = CType(sender, System.Windows.Forms.Control).Name
 
-            ' As above for the second group. ExtraGrid is cleared here as well, though it does not
+            ' As above for the second group. dgvMbK is cleared here as well, though it does not
             ' raise this event.
             If Not naming = ResourceStrings.LookupString(346448) Then
                 For i As Integer = 0 To RosterGrid.Rows.Count - 1
@@ -358,8 +358,8 @@ Partial Public Class frmMitarbeiter_II
             End If
 
             If Not naming = ResourceStrings.LookupString(346455) Then
-                For i As Integer = 0 To ExtraGrid.Rows.Count - 1
-                    ExtraGrid.Rows(i).Selected = False
+                For i As Integer = 0 To dgvMbK.Rows.Count - 1
+                    dgvMbK.Rows(i).Selected = False
                 Next
             End If
 
@@ -473,7 +473,7 @@ Partial Public Class frmMitarbeiter_II
         End If
     End Sub
 
-    Private Sub OnFileDragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DocumentDropTarget.DragEnter
+    Private Sub OnFileDragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DragDropButton.DragEnter
         ' Users below access level 2 get no drop effect, so the drop is not offered at all.
         If _accessLevel < 2 Then Exit Sub
         If ObjID = Nothing Then
@@ -491,7 +491,7 @@ Partial Public Class frmMitarbeiter_II
         End If
     End Sub
 
-    Private Sub OnMultipleFilesDropped(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DocumentDropTarget.DragDrop
+    Private Sub OnMultipleFilesDropped(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles DragDropButton.DragDrop
 
         ' The same access check as on drag enter, because DragDrop can still be raised.
         If _accessLevel < 2 Then Exit Sub

@@ -729,16 +729,16 @@ Partial Public Class frmMitarbeiter_II
                 Next
             End If
 
-            fields.Add(ResourceStrings.LookupString(342848), TrainingGrid.Rows.Count) ' Training off the Job
+            fields.Add(ResourceStrings.LookupString(342848), DeploymentStatusGrid.Rows.Count) ' Training off the Job
             If trainingTable Is Nothing = False Then
-                For rowIndex = 0 To TrainingGrid.Rows.Count - 1
+                For rowIndex = 0 To DeploymentStatusGrid.Rows.Count - 1
 
                     Dim newRow As DataRow = trainingTable.NewRow
-                    newRow(ResourceStrings.LookupString(152957)) = TrainingGrid.Rows(rowIndex).Cells(ResourceStrings.LookupString(342198)).Value.ToString
+                    newRow(ResourceStrings.LookupString(152957)) = DeploymentStatusGrid.Rows(rowIndex).Cells(ResourceStrings.LookupString(342198)).Value.ToString
                     newRow(ResourceStrings.LookupString(152926)) = ""
-                    newRow(ResourceStrings.LookupString(152902)) = TrainingGrid.Rows(rowIndex).Cells(ResourceStrings.LookupString(342207)).Value.ToString ' Beginn
-                    newRow(ResourceStrings.LookupString(152910)) = TrainingGrid.Rows(rowIndex).Cells(ResourceStrings.LookupString(15960)).Value.ToString
-                    Select Case CType(TrainingGrid.Rows(rowIndex).Cells(ResourceStrings.LookupString(152219)).Value.ToString, DatabaseMaintenance.ReportSection)
+                    newRow(ResourceStrings.LookupString(152902)) = DeploymentStatusGrid.Rows(rowIndex).Cells(ResourceStrings.LookupString(342207)).Value.ToString ' Beginn
+                    newRow(ResourceStrings.LookupString(152910)) = DeploymentStatusGrid.Rows(rowIndex).Cells(ResourceStrings.LookupString(15960)).Value.ToString
+                    Select Case CType(DeploymentStatusGrid.Rows(rowIndex).Cells(ResourceStrings.LookupString(152219)).Value.ToString, DatabaseMaintenance.ReportSection)
                         Case DatabaseMaintenance.ReportSection.KindTwo : newRow(ResourceStrings.LookupString(102165)) = imagePath & _pathForKindTwo
                         Case DatabaseMaintenance.ReportSection.Attest : newRow(ResourceStrings.LookupString(102165)) = imagePath & _attestPath
                         Case DatabaseMaintenance.ReportSection.Letter : newRow(ResourceStrings.LookupString(102165)) = imagePath & _letterPath

@@ -31,7 +31,7 @@ Partial Public Class frmMitarbeiter_II
     End Function
 
     Private Sub OpenDocumentsClick(e As Object, a As System.EventArgs) _
-                                   Handles OpenDocumentsButton.Click
+                                   Handles DragDropButton.Click
         ' Documents are stored under the record id, so an unsaved record must be saved first.
         ' Declining or a failed save cancels the click.
         If ObjID Is Nothing Then

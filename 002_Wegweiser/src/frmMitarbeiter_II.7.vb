@@ -698,17 +698,17 @@ Partial Public Class frmMitarbeiter_II
         If newSelectedKurs > 0 Then
 
             'all deselect
-            Me.CourseGrid.Update()
+            Me.DeploymentStatusGrid.Update()
             ' Clears the selection, then selects every row whose course number matches the new
             ' entry.
-            For i As Integer = 0 To CourseGrid.Rows.Count - 1
-                CourseGrid.Rows(i).Selected = False
+            For i As Integer = 0 To DeploymentStatusGrid.Rows.Count - 1
+                DeploymentStatusGrid.Rows(i).Selected = False
             Next
 
             'select newly inserted Kurs
-            For i As Integer = 0 To CourseGrid.Rows.Count - 1
-                If CInt(CourseGrid.Rows(i).Cells(ResourceStrings.LookupString(49557)).Value.ToString) = newSelectedKurs Then
-                    CourseGrid.Rows(i).Selected = True
+            For i As Integer = 0 To DeploymentStatusGrid.Rows.Count - 1
+                If CInt(DeploymentStatusGrid.Rows(i).Cells(ResourceStrings.LookupString(49557)).Value.ToString) = newSelectedKurs Then
+                    DeploymentStatusGrid.Rows(i).Selected = True
                 End If
             Next
 
@@ -731,7 +731,7 @@ Partial Public Class frmMitarbeiter_II
     Private Function AddNewTabEntry() As Integer
         Try
             Dim kyz As New List(Of Integer)
-            For Each dgvRow As DataGridViewRow In CourseGrid.Rows
+            For Each dgvRow As DataGridViewRow In DeploymentStatusGrid.Rows
                 kyz.Add(CInt(dgvRow.Cells(ResourceStrings.LookupString(15966)).Value.ToString))
             Next
 

@@ -238,11 +238,11 @@ Partial Public Class frmMitarbeiter_II
 
     Private Sub EditPsaEntry()
         Try
-            If PsaGrid.SelectedRows.Count = 0 Then
+            If dgvMbK.SelectedRows.Count = 0 Then
                 MsgBox(ResourceStrings.LookupString(339642), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Exit Sub
             End If
-            Dim psaRow As DataGridViewRow = PsaGrid.SelectedRows(0)
+            Dim psaRow As DataGridViewRow = dgvMbK.SelectedRows(0)
             ' Integer.Parse throws on an empty or non-numeric cell. The exception goes to the
             ' handler below.
             Dim psaId As Integer = Integer.Parse(psaRow.Cells(ResourceStrings.LookupString(339615)).Value.ToString) ' PSA-Id
@@ -256,8 +256,8 @@ Partial Public Class frmMitarbeiter_II
             Dim navRow As DataGridViewRow
             ' Every row of the grid goes into the editor's navigation list, so the user can step
             ' through all entries.
-            For Each navRow In PsaGrid.Rows
-                ErSaInsp.JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(PsaGrid.Rows(navRow.Index).Cells(ResourceStrings.LookupString(49557)).Value.ToString), PsaGrid.Rows(navRow.Index).Cells(ResourceStrings.LookupString(78865)).Value.ToString))
+            For Each navRow In dgvMbK.Rows
+                ErSaInsp.JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(dgvMbK.Rows(navRow.Index).Cells(ResourceStrings.LookupString(49557)).Value.ToString), dgvMbK.Rows(navRow.Index).Cells(ResourceStrings.LookupString(78865)).Value.ToString))
             Next
             ' The fade surrounds the modal dialog: fade in before ShowDialog, fade out after it
             ' returns.
@@ -282,11 +282,11 @@ Partial Public Class frmMitarbeiter_II
             Exit Sub
         End If
         Try
-            If PsaGrid.SelectedRows.Count = 0 Then
+            If dgvMbK.SelectedRows.Count = 0 Then
                 MsgBox(ResourceStrings.LookupString(339642), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Exit Sub
             End If
-            Dim psaRow As DataGridViewRow = PsaGrid.SelectedRows(0)
+            Dim psaRow As DataGridViewRow = dgvMbK.SelectedRows(0)
             Dim psaId As Integer
             ' The link is deleted only after a Yes answer. The grid is reloaded either way.
             If MsgBox(ResourceStrings.LookupString(339609) + psaRow.Cells(ResourceStrings.LookupString(342198)).Value.ToString + ResourceStrings.LookupString(154674), MsgBoxStyle.YesNo, ResourceStrings.LookupString(339706)) = MsgBoxResult.Yes Then

@@ -273,7 +273,7 @@ Partial Public Class frmMitarbeiter_II
         Dim accessLevel As Integer = Me.PsaRight
         Dim reload As Boolean = False
         Try
-            Dim SingleGrid As System.Windows.Forms.DataGridView = dgvPSA
+            Dim SingleGrid As System.Windows.Forms.DataGridView = dgvMbK
             ' Adding needs only level 2 and no selected row.
             If e.KeyCode = Keys.Insert Or (e.Alt And e.KeyCode = Keys.H) Then
                 If accessLevel = 2 Then

@@ -10,8 +10,8 @@ Partial Public Class frmSchulungen
     ''' Restores the picture when the pointer leaves the button. The cast assumes every handled
     ''' sender is a Button.
     ''' </summary>
-    Private Sub ApplyButtonPicture(sender As Object, e As EventArgs) Handles HoverButton1.MouseLeave,
-                                                                             HoverButton2.MouseLeave
+    Private Sub ApplyButtonPicture(sender As Object, e As EventArgs) Handles DragTargetButton.MouseLeave,
+                                                                             InfoButton.MouseLeave
         Dim btnMm As Button
         btnMm = CType(sender, Button)
         btnMm.Image = modShared.btnPics.getBtnPic(btnMm.Image, False)
@@ -81,8 +81,8 @@ Partial Public Class frmSchulungen
             SessionGrid.Columns(ResourceStrings.LookupString(59800)).FillWeight = 48
         End With
 
-        DatabaseUpdater.ControlHighlighter.ResetGrid(EmptyGrid)
-        With EmptyGrid
+        DatabaseUpdater.ControlHighlighter.ResetGrid(dgTermine)
+        With dgTermine
             .Columns.Add(ResourceStrings.LookupString(59800), ResourceStrings.LookupString(16170))
             .Columns(0).Visible = True
             .Columns(0).FillWeight = 88
@@ -123,7 +123,7 @@ Partial Public Class frmSchulungen
 
             .Columns(ResourceStrings.LookupString(59800)).FillWeight = 48
 
-            ' Only EmptyGrid gets the light gray selection colours.
+            ' Only dgTermine gets the light gray selection colours.
             .RowsDefaultCellStyle.SelectionBackColor = Color.LightGray
             .RowsDefaultCellStyle.SelectionForeColor = Color.Black
 
@@ -170,8 +170,8 @@ Partial Public Class frmSchulungen
 
         ' The last three characters of the default date text are cut off before the suffix is
         ' added. For example, a time ending in "14:30:00" becomes "14:30".
-        EndDateLabel.Text = EndDateTime.Datum.Value.ToString.Substring(0, EndDateTime.Datum.Value.ToString.Length - 3) & ResourceStrings.LookupString(108887)
-        StartDateLabel.Text = StartDateTime.Datum.Value.ToString.Substring(0, StartDateTime.Datum.Value.ToString.Length - 3) & ResourceStrings.LookupString(108887)
+        Label17.Text = EndDateTime.Datum.Value.ToString.Substring(0, EndDateTime.Datum.Value.ToString.Length - 3) & ResourceStrings.LookupString(108887)
+        Label15.Text = StartDateTime.Datum.Value.ToString.Substring(0, StartDateTime.Datum.Value.ToString.Length - 3) & ResourceStrings.LookupString(108887)
     End Sub
 
     ''' <summary>
@@ -215,8 +215,8 @@ Partial Public Class frmSchulungen
         Try
             ' Paired with ResumeLayout near the end, after both grids are filled.
             SessionGrid.SuspendLayout()
-            EmptyGrid.SuspendLayout()
-            ActionButton.Text = ResourceStrings.LookupString(376173)
+            dgTermine.SuspendLayout()
+            btnzuHist.Text = ResourceStrings.LookupString(376173)
 
             'Liste vorbereiten
             _selectedIds.Clear()
@@ -358,9 +358,9 @@ Partial Public Class frmSchulungen
 
                 If Database.Tabelle.Rows(0)(ResourceStrings.LookupString(152260)) Is DBNull.Value Then
 
-                    IntervalTextBox.Text = ""
+                    txtMaximal.Text = ""
                 Else
-                    IntervalTextBox.Text = Database.Tabelle.Rows(0)(ResourceStrings.LookupString(152260)).ToString
+                    txtMaximal.Text = Database.Tabelle.Rows(0)(ResourceStrings.LookupString(152260)).ToString
                 End If
 
                 Dim DbSchMA As New DBDaten(AppGlobals.FDB)
@@ -384,8 +384,8 @@ Partial Public Class frmSchulungen
                     ' the outer handler reports it.
                     If doCopy = True Then
                         sEntryId = ResourceStrings.LookupString(29313)
-                        If Not IsDBNull(sEDatum) Then sEDatum = sEDatum.AddMonths(CInt(IntervalTextBox.Text))
-                        If Not IsDBNull(sADatum) Then sADatum = sADatum.AddMonths(CInt(IntervalTextBox.Text))
+                        If Not IsDBNull(sEDatum) Then sEDatum = sEDatum.AddMonths(CInt(txtMaximal.Text))
+                        If Not IsDBNull(sADatum) Then sADatum = sADatum.AddMonths(CInt(txtMaximal.Text))
                     End If
 
                     ' sEDatum comes from EndDateTime and sADatum from StartDateTime, and they
@@ -565,10 +565,10 @@ Partial Public Class frmSchulungen
             LoadButtonTexts()
 
             If ObjID = Nothing Then
-                ParentLabel.Visible = False
+                Label28.Visible = False
             Else
                 If Database.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)) Is DBNull.Value Then
-                    ParentLabel.Visible = False
+                    Label28.Visible = False
                 Else
                     Dim VorgDBenge As New DBDaten(AppGlobals.FDB)
                     ParentObjectId = Database.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString
@@ -579,8 +579,8 @@ Partial Public Class frmSchulungen
                     ' its first 36.
                     If sTitelArt.Length > 36 Then sTitelArt = sTitelArt.Substring(0, 36)
 
-                    ParentLabel.Visible = True
-                    ParentLabel.Text = ResourceStrings.LookupString(371439) & sTitelArt & ResourceStrings.LookupString(14645)
+                    Label28.Visible = True
+                    Label28.Text = ResourceStrings.LookupString(371439) & sTitelArt & ResourceStrings.LookupString(14645)
 
                 End If
 
@@ -622,17 +622,17 @@ Partial Public Class frmSchulungen
 
             End If
             SessionGrid.ClearSelection()
-            EmptyGrid.ClearSelection()
+            dgTermine.ClearSelection()
             SessionGrid.ResumeLayout()
-            EmptyGrid.ResumeLayout()
+            dgTermine.ResumeLayout()
 
             ' These controls are disabled after all access handling, whatever the level.
-            LockedControl3.Enabled = False
-            LockedControl2.Enabled = False
-            LockedControl1.Enabled = False
-            LockedControl6.Enabled = False
-            LockedControl4.Enabled = False
-            LockedControl5.Enabled = False
+            btnEditParticipant.Enabled = False
+            txtKosten.Enabled = False
+            btnKillParticipant.Enabled = False
+            txtDauer.Enabled = False
+            btnNewTermin.Enabled = False
+            txtLocation.Enabled = False
 
             ' HasChanged is reset again because the control updates since the first reset run
             ' while _isLoading may still be set.

@@ -39,19 +39,39 @@ Partial Class frmSchulungen
     Friend WithEvents Label37 As System.Windows.Forms.Label
     Friend WithEvents Label41 As System.Windows.Forms.Label
 
-    ' Names the code uses for controls of the designer (InitializeCodeControls joins them to those
-    ' controls) and for controls the designer does not create (InitializeCodeControls creates them).
-    Friend WithEvents HoverButton1 As System.Windows.Forms.Button
-    Friend WithEvents HoverButton2 As System.Windows.Forms.Button
-    Friend WithEvents aapy As System.Windows.Forms.Button
-    Friend WithEvents aapz As System.Windows.Forms.Button
+    ' Buttons whose handlers the code has but the designer does not create: InitializeCodeControls
+    ' creates them and sets them in a row above the tabs.
     Friend WithEvents AddButton As System.Windows.Forms.Button
     Friend WithEvents RemoveButton As System.Windows.Forms.Button
     Friend WithEvents aaqk As System.Windows.Forms.Button
     Friend WithEvents aaqj As System.Windows.Forms.Button
-    Friend WithEvents aaqi As System.Windows.Forms.Button
-    Friend WithEvents AddQualifikationButton As System.Windows.Forms.Button
     Friend WithEvents ShowParticipantsButton As System.Windows.Forms.Button
-    Friend WithEvents NotesContextMenu As System.Windows.Forms.ContextMenuStrip
+
+    ' The designer leaves the constructor to the compiler; the code's own buttons are added after it.
+    Public Sub New()
+        InitializeComponent()
+        InitializeCodeControls()
+    End Sub
+
+    Private Sub InitializeCodeControls()
+        Me.AddButton = New System.Windows.Forms.Button()
+        Me.RemoveButton = New System.Windows.Forms.Button()
+        Me.aaqk = New System.Windows.Forms.Button()
+        Me.aaqj = New System.Windows.Forms.Button()
+        Me.ShowParticipantsButton = New System.Windows.Forms.Button()
+        Dim x As Integer = 140
+        For Each b As System.Windows.Forms.Button In New System.Windows.Forms.Button() {AddButton, RemoveButton, aaqk, aaqj, ShowParticipantsButton}
+            b.Location = New System.Drawing.Point(x, 44)
+            b.Size = New System.Drawing.Size(72, 24)
+            b.UseVisualStyleBackColor = True
+            Me.Controls.Add(b)
+            x += 75
+        Next
+        Me.AddButton.Name = "AddButton"
+        Me.RemoveButton.Name = "RemoveButton"
+        Me.aaqk.Name = "aaqk"
+        Me.aaqj.Name = "aaqj"
+        Me.ShowParticipantsButton.Name = "ShowParticipantsButton"
+    End Sub
 
 End Class

@@ -73,8 +73,8 @@ Partial Public Class frmSchulungen
                 Database.Tabelle.Rows(iCpy).Item(ResourceStrings.LookupString(79913)) = 0
             End If
             DatabaseUpdater.SaveControlsToRow(Database.Tabelle.Rows(iCpy), Me.Controls)
-            If aard.Text.Length > 0 Then
-                Database.Tabelle.Rows(iCpy).Item(ResourceStrings.LookupString(152260)) = aard.Text
+            If txtMaximal.Text.Length > 0 Then
+                Database.Tabelle.Rows(iCpy).Item(ResourceStrings.LookupString(152260)) = txtMaximal.Text
             Else
                 Database.Tabelle.Rows(iCpy).Item(ResourceStrings.LookupString(152260)) = DBNull.Value
             End If
@@ -175,7 +175,7 @@ Partial Public Class frmSchulungen
     ''' An unsaved session must be saved before a location can be attached. Declining aborts. The
     ''' location dialog still opens when SaveRecord returns False.
     ''' </summary>
-    Private Sub AddLocation(e As Object, g As System.EventArgs) Handles aapy.Click
+    Private Sub AddLocation(e As Object, g As System.EventArgs) Handles SaveButton.Click
         Try
             Dim blDoAdd As Boolean = (ObjID = vbNullString)
 
@@ -189,7 +189,7 @@ Partial Public Class frmSchulungen
             End If
 
             Dim SO As New frmSchulungsort
-            SO.ObjAction = ucObjAction.NeuesObjekt
+            SO.ObjAction = Gefährdungsbeurteilungen.EditMode.Neu
             SO.ObjID = Nothing
             FadeEffect.BeginFadeIn(Me, False)
             SO.ShowDialog()
@@ -230,7 +230,7 @@ Partial Public Class frmSchulungen
     ''' iAuswahl 0 creates a new employee and adds them to TrainerComboBox. 1 picks from the
     ''' approved list into cboRefNr. 2 cancels.
     ''' </summary>
-    Private Sub AddTrainee(e As Object, g As System.EventArgs) Handles aapz.Click
+    Private Sub AddTrainee(e As Object, g As System.EventArgs) Handles CancelButton.Click
         Try
             Dim blDoAdd As Boolean = (ObjID = vbNullString)
 
@@ -299,7 +299,7 @@ Partial Public Class frmSchulungen
 
                 Case 0 ' In reg Mitarbeiter der Ersteller dieses Auswahlfensters neuen Mitarbeiter anlegen und dann einlesen
                     AM = New frmMitarbeiter_II
-                    AM.ObjAction = ucObjAction.NeuesObjekt
+                    AM.ObjAction = Gefährdungsbeurteilungen.EditMode.Neu
                     AM.ObjID = Nothing
                     FadeEffect.BeginFadeIn(Me, False)
 

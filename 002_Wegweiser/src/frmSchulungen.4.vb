@@ -108,7 +108,7 @@ Partial Public Class frmSchulungen
                     frmMain.TreeView_GetChildIDs(masch(0), strLg)
 
                     strSQL = ResourceStrings.LookupString(371783) & ParentObjectId
-                    For Each str In strLg
+                    For Each str As String In strLg
                         strSQL = strSQL & ResourceStrings.LookupString(19217) & str
                     Next
                     strSQL = strSQL & ResourceStrings.LookupString(54824)
@@ -476,7 +476,7 @@ Partial Public Class frmSchulungen
             If DescriptionTextBox.Text.Length > 0 Then
                 DragTargetButton.Enabled = True
             End If
-            DescriptionMirrorLabel.Text = DescriptionTextBox.Text
+            btnEditParticipant.Text = DescriptionTextBox.Text
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -488,20 +488,20 @@ Partial Public Class frmSchulungen
             ButtonBar.HasChanged = True
         End If
         ApplyTextColors()
-        TitleMirrorLabel.Text = TitleTextBox.Text
+        txtKosten.Text = TitleTextBox.Text
     End Sub
 
     Private Sub OnDateChanged(sender As Object, e As EventArgs)
         If _isLoading = False Then
             ButtonBar.HasChanged = True
         End If
-        DateMirrorLabel.Text = DateTextBox.Text
+        txtLocation.Text = TrainerComboBox.Text
     End Sub
     Private Sub OnCodeChanged(sender As Object, e As EventArgs) Handles NotesTextBox.TextChanged
         If _isLoading = False Then
             ButtonBar.HasChanged = True
         End If
-        NotesMirrorLabel.Text = NotesTextBox.Text
+        btnKillParticipant.Text = NotesTextBox.Text
     End Sub
 
     Private Function CountTokens(text As String) As Integer
@@ -582,11 +582,11 @@ Partial Public Class frmSchulungen
     End Sub
 
     Private Sub CopyRowsToTemplate()
-        With TemplateGrid.Rows
+        With dgTermine.Rows
             .Clear()
             For o = 0 To SessionGrid.Rows.Count - 1
                 ' Clone copies the cell structure but not the values, hence the copy cell by cell.
-                ' TemplateGrid must match SessionGrid's column layout.
+                ' dgTermine must match SessionGrid's column layout.
                 Dim dgvr As DataGridViewRow = SessionGrid.Rows(o).Clone
                 For oo = 0 To SessionGrid.Rows(o).Cells.Count - 1
 
@@ -596,7 +596,7 @@ Partial Public Class frmSchulungen
 
                 Next
 
-                TemplateGrid.Rows.Add(dgvr)
+                dgTermine.Rows.Add(dgvr)
             Next
 
         End With

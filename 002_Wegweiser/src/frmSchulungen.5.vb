@@ -37,7 +37,7 @@ Partial Public Class frmSchulungen
                 ' (format differs from the empty-date format), the end must not be after the
                 ' start, and the start must not be in the future.
                 If StartDateTime.Datum.CustomFormat <> ResourceStrings.LookupString(29325) And EndDateTime.Datum.CustomFormat <> ResourceStrings.LookupString(29325) And EndDateTime.Datum.Value <= StartDateTime.Datum.Value And StartDateTime.Datum.Value <= Now Then
-                    Me.aara.Enabled = True
+                    Me.btnzuHist.Enabled = True
                     Me.SetRowsReadOnly(True)
                     Me.HelpToolTip.SetToolTip(Me.ActiveCheckBox, ResourceStrings.LookupString(364571))
                 Else
@@ -193,9 +193,9 @@ Partial Public Class frmSchulungen
 
                 ' The editing controls follow the inverse of ActiveCheckBox. The three controls
                 ' below follow it directly.
-                .aaqy.Enabled = Not Me.ActiveCheckBox.Checked
+                .gbTrainer.Enabled = Not Me.ActiveCheckBox.Checked
 
-                .aara.Enabled = Not Me.ActiveCheckBox.Checked
+                .btnzuHist.Enabled = Not Me.ActiveCheckBox.Checked
 
                 .DescriptionTextBox.Enabled = Not Me.ActiveCheckBox.Checked
                 .TitleTextBox.Enabled = Not Me.ActiveCheckBox.Checked
@@ -214,18 +214,18 @@ Partial Public Class frmSchulungen
                 .SaveButton.Enabled = Not Me.ActiveCheckBox.Checked
 
                 'Property "Enabled" nur bei ausgeblendeten tabPages
-                .aaqz.Enabled = Me.ActiveCheckBox.Checked
-                .aarf.Enabled = Me.ActiveCheckBox.Checked
-                .aard.Enabled = Me.ActiveCheckBox.Checked
+                .gbTermine.Enabled = Me.ActiveCheckBox.Checked
+                .btnAbbrechen.Enabled = Me.ActiveCheckBox.Checked
+                .txtMaximal.Enabled = Me.ActiveCheckBox.Checked
 
                 If ActiveCheckBox.Checked = True Then
-                    Me.aarn.SelectTab(1)
-                    Me.aasc.ClearSelection()
+                    Me.TabControl1.SelectTab(1)
+                    Me.dgTermine.ClearSelection()
                 Else
                     ' A failure to select the first tab is ignored, so the grid selection is still
                     ' cleared.
                     Try
-                        Me.aarn.SelectTab(0)
+                        Me.TabControl1.SelectTab(0)
                     Catch ex As Exception
                     End Try
 
@@ -340,7 +340,7 @@ Partial Public Class frmSchulungen
             mpStop_Ret = 1
         End If
 
-        Dim myCall As String = Me.aasd.Tag.ToString
+        Dim myCall As String = Me.btnBasisZusatz.Tag.ToString
 
         ' Gibt es den Schulungs-Datensatz noch nicht oder hat der SchulungsDatensatz geänderte Werte?
         ' Wenn ja, wird der Schulungs-Datensatz zuerst gespeichert.
@@ -422,7 +422,7 @@ Partial Public Class frmSchulungen
 
                         Dim neuLf As New frmQualifVergabe
 
-                        Me.aarm.Visible = False
+                        Me.txtBasisDatum.Visible = False
 
                         ' This is paired with BeginFadeOut after the dialog closes.
                         Call FadeEffect.BeginFadeIn(Me, False)
@@ -538,7 +538,7 @@ Partial Public Class frmSchulungen
     End Sub
 
     Private Sub ValidateLocation(sender As Object, e As CancelEventArgs)
-        DatabaseUpdater.ValidateField(Me.aasj)
+        DatabaseUpdater.ValidateField(Me.NotesTextBox)
     End Sub
 
     Private Sub BuildPersonTable(ByRef tabQZSelektion As DataTable)
@@ -621,7 +621,7 @@ Partial Public Class frmSchulungen
 
     End Sub
 
-    Private Sub OnCompleteClick(sender As Object, e As EventArgs) Handles aaqi.Click
+    Private Sub OnCompleteClick(sender As Object, e As EventArgs) Handles ImportButton.Click
 
         Dim mpFreies_Ablaufdatum As Boolean = False
 

@@ -189,7 +189,7 @@ Partial Public Class frmSchulungen
         SortDirection = SessionGrid.Columns.Item(0).HeaderCell.SortGlyphDirection
     End Sub
 
-    Private Sub OnAddQualifikation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddQualifikationButton.Click
+    Private Sub OnAddQualifikation(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
         Try
             Dim CbI As Integer = RoomComboBox.SelectedIndex
             Dim fQ As New frmQualifikation
@@ -369,18 +369,18 @@ Partial Public Class frmSchulungen
         If Not _isLoading Then
             ButtonBar.HasChanged = True
         Else
-            CourseLabel.Text = ""
+            btnNewTermin.Text = ""
         End If
-        CourseLabel.Text = CourseComboBox.Text
+        btnNewTermin.Text = CourseComboBox.Text
     End Sub
 
     Private Sub CopyCourseTextToLabel(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RoomComboBox.TextChanged
         If Not _isLoading Then
             ButtonBar.HasChanged = True
         Else
-            RoomLabel.Text = ""
+            txtDauer.Text = ""
         End If
-        RoomLabel.Text = RoomComboBox.Text
+        txtDauer.Text = RoomComboBox.Text
     End Sub
 
     ''' <summary>
@@ -462,7 +462,7 @@ Partial Public Class frmSchulungen
             Dim ok = RoomComboBox.Focus
         End If
         NotesTextBox.Height = CInt(NotesTextBox.Height / DatabaseUpdater.UiScale)
-        NotesPanel.Height = CInt(NotesPanel.Height / DatabaseUpdater.UiScale)
+        btnKillParticipant.Height = CInt(btnKillParticipant.Height / DatabaseUpdater.UiScale)
     End Sub
 
     ''' <summary>
@@ -507,7 +507,7 @@ Partial Public Class frmSchulungen
         ContextActionPending = False
     End Sub
 
-    Private Sub OnContextMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles NotesContextMenu.ItemClicked
+    Private Sub OnContextMenuItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles ItemContextMenu.ItemClicked
         If ContextMenuHandled = False Then
             ' Controls.Find searches nested containers by name. The first match is taken as the
             ' text box the menu was opened on.

@@ -13,7 +13,7 @@ Partial Public Class frmSchulungen
                     ' This text is the one SetToggleState sets for allSelected = True. While it
                     ' shows, visible rows are cleared; otherwise they are set. Hidden rows keep
                     ' their value.
-                    If SelectAllButton.Text = ResourceStrings.LookupString(366634) Then
+                    If btnzuHist.Text = ResourceStrings.LookupString(366634) Then
                         row.Cells(1).Value = 0
                     Else
                         row.Cells(1).Value = 1
@@ -37,7 +37,7 @@ Partial Public Class frmSchulungen
 
             ' An empty interval is allowed by ValidateMonthsInput but rejected here, before
             ' anything is saved.
-            If MonthsTextBox.Text = "" Then
+            If txtMaximal.Text = "" Then
 
                 MsgBox(ResourceStrings.LookupString(366967), vbInformation, ResourceStrings.LookupString(366932))
                 Exit Sub
@@ -53,7 +53,7 @@ Partial Public Class frmSchulungen
             dlg.OrgId = Me.OrgId
             dlg.ParameterState = Me.ParameterState
             dlg.doCopy = True
-            dlg.ChecklistTab.Visible = False 'Checkliste ausblenden wg. schnellerer Laufzeit bei grossen Verteilern
+            dlg.btnAbbrechen.Visible = False 'Checkliste ausblenden wg. schnellerer Laufzeit bei grossen Verteilern
             If dlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 MsgBox(ResourceStrings.LookupString(366926), vbInformation, ResourceStrings.LookupString(29299))
             End If
@@ -72,13 +72,13 @@ Partial Public Class frmSchulungen
 
         If allSelected = True Then
             ' MarkVisibleRows compares against this text, so the two must stay the same string.
-            SelectAllButton.Text = ResourceStrings.LookupString(366634)
+            btnzuHist.Text = ResourceStrings.LookupString(366634)
             s = ResourceStrings.LookupString(366620)
         Else
-            SelectAllButton.Text = ResourceStrings.LookupString(367000)
+            btnzuHist.Text = ResourceStrings.LookupString(367000)
             s = ResourceStrings.LookupString(366985)
         End If
-        HelpToolTip.SetToolTip(SelectAllButton, s)
+        HelpToolTip.SetToolTip(btnzuHist, s)
     End Sub
 
     ''' <summary>
@@ -107,7 +107,7 @@ Partial Public Class frmSchulungen
 
             'Titel anpassen
             Me.Text = ResourceStrings.LookupString(366932)
-            InfoPanel.Visible = True 'Panel einblenden
+            Label39.Visible = True 'Panel einblenden
             AppGlobals.SetViewMode(2, Me)
 
             ' The copy starts unchecked and the user cannot tick it here.
@@ -119,11 +119,11 @@ Partial Public Class frmSchulungen
                 ' AddMonths clamps to the month end: 31 Jan plus 1 month gives 28 or 29 Feb. CInt
                 ' rounds fractions to the nearest even number, so "2.5" becomes 2. A negative
                 ' value moves the dates backwards.
-                EndDateTime.Datum.Value = EndDateTime.Datum.Value.AddMonths(CInt(MonthsTextBox.Text))
+                EndDateTime.Datum.Value = EndDateTime.Datum.Value.AddMonths(CInt(txtMaximal.Text))
             End If
 
             If Not IsDBNull(StartDateTime.Datum.Value) Then
-                StartDateTime.Datum.Value = StartDateTime.Datum.Value.AddMonths(CInt(MonthsTextBox.Text))
+                StartDateTime.Datum.Value = StartDateTime.Datum.Value.AddMonths(CInt(txtMaximal.Text))
             End If
 
             'HasChanged Trigger
@@ -140,11 +140,11 @@ Partial Public Class frmSchulungen
     Private Sub ValidateMonthsInput(sender As Object, e As EventArgs)
         ' An empty field passes; only non-numeric text is cleared, and focus goes back to the
         ' field.
-        If MonthsTextBox.Text <> "" Then
-            If IsNumeric(MonthsTextBox.Text) = False Then
+        If txtMaximal.Text <> "" Then
+            If IsNumeric(txtMaximal.Text) = False Then
                 MsgBox(ResourceStrings.LookupString(368301))
-                MonthsTextBox.Text = ""
-                MonthsTextBox.Focus()
+                txtMaximal.Text = ""
+                txtMaximal.Focus()
             End If
         End If
     End Sub

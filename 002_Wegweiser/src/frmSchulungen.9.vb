@@ -21,26 +21,26 @@ Partial Public Class frmSchulungen
             If gesperrt Then
                 vTooltip = ResourceStrings.LookupString(360968)
 
-                StatusFrame.BackColor = AppGlobals.WarningColor
+                txtBasisDatum.BackColor = AppGlobals.WarningColor
                 StatusLabel.ForeColor = Color.DarkBlue
 
-                StatusFrame.Visible = True
-                StatusLabel.Font = New Drawing.Font(FontSourceLabel.Font, FontStyle.Regular)
+                txtBasisDatum.Visible = True
+                StatusLabel.Font = New Drawing.Font(btnAbbrechen.Font, FontStyle.Regular)
                 StatusLabel.Tag = ResourceStrings.LookupString(366170)
             Else
                 vTooltip = ResourceStrings.LookupString(361391)
 
-                StatusFrame.Visible = False
+                txtBasisDatum.Visible = False
                 StatusLabel.BackColor = Nothing
                 StatusLabel.ForeColor = Color.Black
-                StatusLabel.Font = New Drawing.Font(FontSourceLabel.Font, FontStyle.Regular)
+                StatusLabel.Font = New Drawing.Font(btnAbbrechen.Font, FontStyle.Regular)
                 StatusLabel.Tag = ""
             End If
 
             StatusLabel.Text = vText
-            StatusCaption.Text = vText
+            btnWeitereTeilnehmer.Text = vText
 
-            ModeButton.Text = ResourceStrings.LookupString(361266)
+            Label41.Text = ResourceStrings.LookupString(361266)
 
         Else
 
@@ -48,32 +48,32 @@ Partial Public Class frmSchulungen
 
             vTooltip = ResourceStrings.LookupString(361244)
 
-            StatusFrame.Visible = False
+            txtBasisDatum.Visible = False
             StatusLabel.BackColor = Nothing
             StatusLabel.ForeColor = Color.Black
-            StatusLabel.Font = New Drawing.Font(FontSourceLabel.Font, FontStyle.Regular)
+            StatusLabel.Font = New Drawing.Font(btnAbbrechen.Font, FontStyle.Regular)
             StatusLabel.Tag = ""
 
             StatusLabel.Text = vText
-            StatusCaption.Text = vText
+            btnWeitereTeilnehmer.Text = vText
 
-            ModeButton.Text = ResourceStrings.LookupString(370591)
+            Label41.Text = ResourceStrings.LookupString(370591)
 
         End If
 
         HelpToolTip.SetToolTip(StatusLabel, vTooltip)
 
-        HelpToolTip.SetToolTip(StatusCaption, vTooltip)
+        HelpToolTip.SetToolTip(btnWeitereTeilnehmer, vTooltip)
 
         ' The frame sits one pixel outside the label on every side to draw a border: a label at
         ' (10,20) sized 100x15 gives a frame at (9,19) sized 102x17.
         vpos.X = StatusLabel.Location.X - 1
         vpos.Y = StatusLabel.Location.Y - 1
 
-        StatusFrame.Location = vpos
-        StatusFrame.Width = StatusLabel.Width + 2
+        txtBasisDatum.Location = vpos
+        txtBasisDatum.Width = StatusLabel.Width + 2
 
-        StatusFrame.Height = StatusLabel.Height + 2
+        txtBasisDatum.Height = StatusLabel.Height + 2
 
     End Sub
 
@@ -85,9 +85,9 @@ Partial Public Class frmSchulungen
 
         Try
 
-            If SelectionCombo.SelectedIndex = 0 Then
-                For ix As Integer = 0 To TemplateGrid.Rows.Count - 1
-                    If TemplateGrid.Rows(ix).Selected = True Then
+            If TabControl1.SelectedIndex = 0 Then
+                For ix As Integer = 0 To dgTermine.Rows.Count - 1
+                    If dgTermine.Rows(ix).Selected = True Then
                         SessionGrid.Rows(ix).Selected = True
                     Else
                         SessionGrid.Rows(ix).Selected = False
@@ -100,9 +100,9 @@ Partial Public Class frmSchulungen
                 For ix As Integer = 0 To SessionGrid.Rows.Count - 1
 
                     If SessionGrid.Rows(ix).Selected = True Then
-                        TemplateGrid.Rows(ix).Selected = True
+                        dgTermine.Rows(ix).Selected = True
                     Else
-                        TemplateGrid.Rows(ix).Selected = False
+                        dgTermine.Rows(ix).Selected = False
                     End If
                 Next ix
             End If

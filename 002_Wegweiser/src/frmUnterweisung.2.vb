@@ -104,7 +104,7 @@ Partial Public Class frmUnterweisung
             If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
 
             JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
-            HeaderTitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
+            TitleLabel2.Visible = Not DatabaseUpdater.ShowNavigation
 
             'Vorgabe ist zentriert zum Übergeber
             If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
@@ -118,21 +118,21 @@ Partial Public Class frmUnterweisung
             AddHandler DialogButtons.SchliessenClick, AddressOf Schliessen
             ' Both the Schliessen event and the AlteWerteSetzen event lead to closing the dialog.
             AddHandler DialogButtons.AlteWerteSetzen, AddressOf CloseForm
-            AddHandler FromDatePicker.Tastendruck, AddressOf ConfirmPendingValue
-            AddHandler FromDatePicker.DatumSchliessen, AddressOf ConfirmPendingValue
-            AddHandler FromDatePicker.Wertneu, AddressOf UpdateDateTexts
+            AddHandler EndDateTimePicker.Tastendruck, AddressOf ConfirmPendingValue
+            AddHandler EndDateTimePicker.DatumSchliessen, AddressOf ConfirmPendingValue
+            AddHandler EndDateTimePicker.Wertneu, AddressOf UpdateDateTexts
             ' Each picker points to the other through AnderesDatum, and only Davor differs between
             ' them. Change both pickers together to keep the pair consistent.
-            FromDatePicker.Davor = True
-            FromDatePicker.AnderesDatum = ToDatePicker
-            FromDatePicker.jvFormat = ResourceStrings.LookupString(389157)
+            EndDateTimePicker.Davor = True
+            EndDateTimePicker.AnderesDatum = StartDateTimePicker
+            EndDateTimePicker.jvFormat = ResourceStrings.LookupString(389157)
 
-            AddHandler ToDatePicker.Tastendruck, AddressOf ConfirmPendingValue
-            AddHandler ToDatePicker.DatumSchliessen, AddressOf ConfirmPendingValue
-            AddHandler ToDatePicker.Wertneu, AddressOf UpdateDateTexts
-            ToDatePicker.Davor = False
-            ToDatePicker.AnderesDatum = FromDatePicker
-            ToDatePicker.jvFormat = ResourceStrings.LookupString(389157)
+            AddHandler StartDateTimePicker.Tastendruck, AddressOf ConfirmPendingValue
+            AddHandler StartDateTimePicker.DatumSchliessen, AddressOf ConfirmPendingValue
+            AddHandler StartDateTimePicker.Wertneu, AddressOf UpdateDateTexts
+            StartDateTimePicker.Davor = False
+            StartDateTimePicker.AnderesDatum = EndDateTimePicker
+            StartDateTimePicker.jvFormat = ResourceStrings.LookupString(389157)
 
             'Navigation initiieren
             AddHandler JvCboNavII1.indexChanged, AddressOf OnIndexChanged
@@ -320,9 +320,9 @@ Partial Public Class frmUnterweisung
         ' The header shows InputTextBox when it is filled and falls back to the secondary input
         ' otherwise.
         If InputTextBox.Text = "" Then
-            HeaderTitleLabel.setText(SecondaryInputTextBox.Text, 40)
+            TitleLabel2.setText(SecondaryInputTextBox.Text, 40)
         Else
-            HeaderTitleLabel.setText(InputTextBox.Text, 40)
+            TitleLabel2.setText(InputTextBox.Text, 40)
         End If
     End Sub
 

@@ -419,7 +419,7 @@ Partial Public Class frmUnterweisung
             FadeEffect.BeginFadeOut(Me)
         End Try
     End Sub
-    Private Sub AddEmployee(sender As Object, e As EventArgs) Handles ClearSecondComboButton.Click
+    Private Sub AddEmployee(sender As Object, e As EventArgs) Handles PrimaryButton.Click
         Dim strMeld As String
         Dim sID As String
         If ObjID = vbNullString Then

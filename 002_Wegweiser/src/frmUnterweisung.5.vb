@@ -660,7 +660,7 @@ Partial Public Class frmUnterweisung
         End If
 
     End Sub
-    Private Sub AddEvidenceItem(sender As Object, e As EventArgs) Handles ClearTeacherButton.Click
+    Private Sub AddEvidenceItem(sender As Object, e As EventArgs) Handles CloseButton.Click
         Try
             Dim previousIndex As Integer = ModeComboBox.SelectedIndex
 

@@ -131,11 +131,11 @@ Partial Public Class frmUnterweisung
         Me.AmountTextBox.Height /= DatabaseUpdater.UiScale
     End Sub
 
-    Private Sub LogFormName(sender As Object, e As EventArgs) Handles InfoPictureBox.Click
+    Private Sub LogFormName(sender As Object, e As EventArgs) Handles LogoPictureBox.Click
         lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
-    Private Sub HandleCheckedChanged(sender As Object, e As EventArgs) Handles CancelButton.Click, SaveButton.Click
+    Private Sub HandleCheckedChanged(sender As Object, e As EventArgs) Handles CancelButton.Click, AddButton.Click
         Dim valid As Boolean = True
         Dim isChecked As Boolean = True
         Try
@@ -449,7 +449,7 @@ Partial Public Class frmUnterweisung
             clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
         End Try
     End Sub
-    Private Sub AttachContextMenuHandlers(sender As Object, e As C1.Win.C1SpellChecker.ContextMenuEventArgs) Handles SpellChecker2.ContextMenuCreated
+    Private Sub AttachContextMenuHandlers(sender As Object, e As C1.Win.C1SpellChecker.ContextMenuEventArgs) Handles SpellChecker.ContextMenuCreated
         Dim foundAs As New List(Of ToolStripMenuItem)
         For Each menuItem As Object In e.Menu.Items
             If menuItem.GetType() Is GetType(ToolStripMenuItem) Then
@@ -472,7 +472,7 @@ Partial Public Class frmUnterweisung
 
     Private Sub OnContextMenuItemClick(sender As Object, e As EventArgs)
         Dim clicker As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
-        ' DontCheckKontext is set when TextContextMenu already handled this click. It is cleared
+        ' DontCheckKontext is set when ItemContextMenu already handled this click. It is cleared
         ' below either way, so it skips only one click.
         If DontCheckKontext = False Then
             If lorreVel.modShared.KontextmenüBehandlung(CommentTextBox, clicker.Text) Then
@@ -483,7 +483,7 @@ Partial Public Class frmUnterweisung
         DontCheckKontext = False
     End Sub
 
-    Private Sub OnContextItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles TextContextMenu.ItemClicked
+    Private Sub OnContextItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles ItemContextMenu.ItemClicked
         ' This is skipped when the spell checker menu handler already acted. The flag is reset
         ' below for the next click.
         If _contextMenuUsed = False Then

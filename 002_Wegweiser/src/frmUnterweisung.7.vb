@@ -78,16 +78,16 @@ Partial Public Class frmUnterweisung
             Me.OptionCheckBox.Enabled = False
             Me.OptionCheckBox.Checked = False
 
-            If Not IsDBNull(Me.FromDatePicker.Datum.Value) Then
+            If Not IsDBNull(Me.EndDateTimePicker.Datum.Value) Then
                 ' NameTextBox holds the month count here. CInt rounds to even, so "2.5" becomes 2
                 ' and "3.5" becomes 4, and a negative count moves the dates back. AddMonths clamps
                 ' to the month end, so 31 January plus 1 gives the last day of February. An empty
                 ' box makes CInt throw before either date changes, but the steps above have
                 ' already run.
-                Me.FromDatePicker.Datum.Value = Me.FromDatePicker.Datum.Value.AddMonths(CInt(Me.NameTextBox.Text))
+                Me.EndDateTimePicker.Datum.Value = Me.EndDateTimePicker.Datum.Value.AddMonths(CInt(Me.NameTextBox.Text))
             End If
-            If Not IsDBNull(Me.ToDatePicker.Datum.Value) Then
-                Me.ToDatePicker.Datum.Value = Me.ToDatePicker.Datum.Value.AddMonths(CInt(Me.NameTextBox.Text))
+            If Not IsDBNull(Me.StartDateTimePicker.Datum.Value) Then
+                Me.StartDateTimePicker.Datum.Value = Me.StartDateTimePicker.Datum.Value.AddMonths(CInt(Me.NameTextBox.Text))
             End If
 
             ' The copied and shifted data counts as changed even though the user typed nothing.
@@ -270,7 +270,7 @@ Partial Public Class frmUnterweisung
                 ul1 = ResourceStrings.LookupString(463476) & uzl & ResourceStrings.LookupString(463483) & Me.TitleTextBox.Text & ResourceStrings.LookupString(22237)
             End If
 
-            db &= ResourceStrings.LookupString(368613) & apZ & ResourceStrings.LookupString(463460) & uzl & ResourceStrings.LookupString(463377) & Me.SecondaryInputTextBox.Text & ResourceStrings.LookupString(368401) & apZ & ResourceStrings.LookupString(463436) & uzl & ResourceStrings.LookupString(463794) & uzl & ResourceStrings.LookupString(463783) & Me.ModeComboBox.Text & ResourceStrings.LookupString(295962) & apZ & ResourceStrings.LookupString(463787) & uzl & ResourceStrings.LookupString(463766) & DatabaseUpdater.FormatDateAndTime(Me.FromDatePicker.Datum) & ResourceStrings.LookupString(368455) & DatabaseUpdater.FormatDateAndTime(Me.ToDatePicker.Datum) & ResourceStrings.LookupString(22237) & apZ & apZ & ul1 & apZ & apZ & ResourceStrings.LookupString(463769) & Me.CategoryComboBox.Text & ResourceStrings.LookupString(22237) & apZ & apZ & ResourceStrings.LookupString(463871) & apZ & apZ & ResourceStrings.LookupString(367670) & apZ & awGesp
+            db &= ResourceStrings.LookupString(368613) & apZ & ResourceStrings.LookupString(463460) & uzl & ResourceStrings.LookupString(463377) & Me.SecondaryInputTextBox.Text & ResourceStrings.LookupString(368401) & apZ & ResourceStrings.LookupString(463436) & uzl & ResourceStrings.LookupString(463794) & uzl & ResourceStrings.LookupString(463783) & Me.ModeComboBox.Text & ResourceStrings.LookupString(295962) & apZ & ResourceStrings.LookupString(463787) & uzl & ResourceStrings.LookupString(463766) & DatabaseUpdater.FormatDateAndTime(Me.EndDateTimePicker.Datum) & ResourceStrings.LookupString(368455) & DatabaseUpdater.FormatDateAndTime(Me.StartDateTimePicker.Datum) & ResourceStrings.LookupString(22237) & apZ & apZ & ul1 & apZ & apZ & ResourceStrings.LookupString(463769) & Me.CategoryComboBox.Text & ResourceStrings.LookupString(22237) & apZ & apZ & ResourceStrings.LookupString(463871) & apZ & apZ & ResourceStrings.LookupString(367670) & apZ & awGesp
 
             ' This replaces text in the whole message built so far, including names, the title and
             ' the responsible person.
@@ -447,8 +447,8 @@ Partial Public Class frmUnterweisung
 
                         sheet.Range(ResourceStrings.LookupString(47873) & leerzaehler.ToString).Value = foundRows(0)(ResourceStrings.LookupString(341439)).ToString
                         sheet.Range(ResourceStrings.LookupString(44661) & leerzaehler.ToString).Value = Me.SecondaryInputTextBox.Text
-                        sheet.Range(ResourceStrings.LookupString(44740) & leerzaehler.ToString).Value = DatabaseUpdater.FormatDateAndTime(Me.FromDatePicker.Datum)
-                        sheet.Range(ResourceStrings.LookupString(54188) & leerzaehler.ToString).Value = DatabaseUpdater.FormatDateAndTime(Me.ToDatePicker.Datum)
+                        sheet.Range(ResourceStrings.LookupString(44740) & leerzaehler.ToString).Value = DatabaseUpdater.FormatDateAndTime(Me.EndDateTimePicker.Datum)
+                        sheet.Range(ResourceStrings.LookupString(54188) & leerzaehler.ToString).Value = DatabaseUpdater.FormatDateAndTime(Me.StartDateTimePicker.Datum)
                         sheet.Range(ResourceStrings.LookupString(44736) & leerzaehler.ToString).Value = awAp
                         sheet.Range(ResourceStrings.LookupString(7952) & leerzaehler.ToString).Value = Me.CategoryComboBox.Text
                         sheet.Range(ResourceStrings.LookupString(7962) & leerzaehler.ToString).Value = Me.ModeComboBox.Text

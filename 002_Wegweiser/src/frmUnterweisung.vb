@@ -119,6 +119,7 @@ Partial Class frmUnterweisung
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
+        InitializeCodeControls()
 
     End Sub
 
