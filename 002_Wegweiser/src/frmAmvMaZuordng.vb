@@ -41,8 +41,8 @@ Public Class frmAmvMaZuordng
                 ' Scales the top offset by UiScale. CShort rounds half to even, so at 1.25 the
                 ' value 62.5 becomes 62.
                 .offTop = CShort(50 * DatabaseUpdater.UiScale)
-                .JvCboNavII1.Visible = DatabaseUpdater.bBerichtEmpfaenger
-                .JvLblTtl1.Visible = Not DatabaseUpdater.bBerichtEmpfaenger
+                .JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+                .JvLblTtl1.Visible = Not DatabaseUpdater.ShowNavigation
                 bolLoading = True
                 .DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
                 .Panel1.BackgroundImage = My.Resources.Logo.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX), CInt(DatabaseUpdater.ScaledOffsetY), AppGlobals.ThumbnailCallback, System.IntPtr.Zero)
@@ -50,7 +50,7 @@ Public Class frmAmvMaZuordng
                 .CloseButton.Image.Tag = ResourceStrings.LookupString(30569)
                 .ReportButton.Image = My.Resources.PrintButtonImage.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, System.IntPtr.Zero)
                 .ReportButton.Image.Tag = ResourceStrings.LookupString(30587)
-                DatabaseUpdater.ControlHighlighter.Highlight(NamesGrid)
+                DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(NamesGrid)
                 liZeilenIndex = New Dictionary(Of Integer, Integer)
                 liZeilenselected = New List(Of Integer)
 
@@ -316,9 +316,9 @@ Public Class frmAmvMaZuordng
     End Sub
     Private Sub PhotoBox_Click(sender As Object, e As System.EventArgs) Handles PhotoBox.Click
         If bVorsorge = True Then
-            DatabaseUpdater.AuferstehungFormDesignFrm(Me.Name)
+            lorreVel.Hilfe.pdfNamedDest(Me.Name)
         Else
-            DatabaseUpdater.AuferstehungFormDesignFrm(Me.Name & "_Design")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name & "_Design")
         End If
     End Sub
     Private Sub btnDesign_Click(sender As Object, e As System.EventArgs) Handles DesignButton.Click

@@ -112,8 +112,8 @@ Public Class frmAmvUntersuchung
             Me.ReportButton.Image = My.Resources.vtr.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             Me.ReportButton.Image.Tag = AppGlobals.BtnText_Bericht
 
-            Me.JvCboNavII1.Visible = DatabaseUpdater.ContextSc
-            Me.JvLblTtl1.Visible = Not DatabaseUpdater.ContextSc
+            Me.JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
+            Me.JvLblTtl1.Visible = Not DatabaseUpdater.ShowNavigation
 
             Me.DesignButton.Visible = DatabaseUpdater.SkipRegistryCheck
 
@@ -231,7 +231,7 @@ Public Class frmAmvUntersuchung
             If Me.FollowUpCheck.Checked = False Then Me.MonthsBox.Enabled = False
 
             Me.bolStatusinit = False
-            DatabaseUpdater.ControlHighlighter.InitializeGrid(Me.OwnerGrid)
+            DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(Me.OwnerGrid)
 
             Me.Spellcheck.UserDictionary.FileName = DatabaseUpdater.ResultFilePath
             Me.Spellcheck.MainDictionary.FileName = System.Windows.Forms.Application.StartupPath & AppGlobals.rsnamMainDict
@@ -1074,7 +1074,7 @@ Public Class frmAmvUntersuchung
     End Sub
     Private Sub LinkLabel5_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles FirstLink.LinkClicked
         Try
-            DatabaseUpdater.OpenFile(AppGlobals.VorsorgeKDBlätter)
+            modAPI.OpenDoc(AppGlobals.VorsorgeKDBlätter)
         Catch ex As Exception
 
         End Try

@@ -55,7 +55,7 @@ Public Class frmAmvVorKarteiMaLoeschen
       Try
          With Me
             .Font = gFntStd
-            If Not DatabaseUpdater.setLanguage(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             Me.Icon = My.Resources.Icon_AU
             Me.OkButton.Image = My.Resources.TipText64.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             Me.CancelButton.Image = My.Resources.ButtonCancel64.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
@@ -134,7 +134,7 @@ Public Class frmAmvVorKarteiMaLoeschen
             Me.DirectoryTextBox.Text = Me.FolderDialog.SelectedPath
             ' The remembered start folder changes only when gIsMmc is False. The path box still
             ' gets the full selection.
-            If Not DatabaseUpdater.gIsMmc Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(Me.FolderDialog.SelectedPath)
+            If Not DatabaseUpdater.KeepReportFolderPath Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(Me.FolderDialog.SelectedPath)
 
          End If
 
@@ -169,7 +169,7 @@ Public Class frmAmvVorKarteiMaLoeschen
 
       If Me.FolderDialog.ShowDialog = DialogResult.OK Then
          Me.DirectoryTextBox.Text = Me.FolderDialog.SelectedPath
-         If Not DatabaseUpdater.gIsMmc Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(Me.FolderDialog.SelectedPath)
+         If Not DatabaseUpdater.KeepReportFolderPath Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(Me.FolderDialog.SelectedPath)
       End If
    End Sub
 

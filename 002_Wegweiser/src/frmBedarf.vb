@@ -29,7 +29,7 @@ Public Class frmBedarf
         ' whether it is enabled.
         PrintButton.Visible = DatabaseUpdater.SkipRegistryCheck
         offTop = 48 * DatabaseUpdater.UiScale
-        DatabaseUpdater.ControlHighlighter.Apply(MainGrid)
+        DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(MainGrid)
 
         If Not strTitel = "" Then JvLblTtl1.setText(strTitel, 40)                     'überschrift mit Dokumentenname in Formcaption schreiben
         ' When an organisation is given, this title replaces the one set on the line above.

@@ -48,7 +48,7 @@ Public Class frmMaFunktionen
 
         Me.Panel2.BackgroundImage = My.Resources.vwr.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX), CInt(DatabaseUpdater.ScaledOffsetY), AppGlobals.ThumbnailCallback, IntPtr.Zero)
 
-        DatabaseUpdater.ControlHighlighter.RegisterControls(Me.Controls)
+        DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(Me.Controls)
 
         ' setObjId may override this and show the title label when the list has one entry or
         ' fewer, or when ObjId is 0.

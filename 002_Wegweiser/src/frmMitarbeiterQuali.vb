@@ -40,7 +40,7 @@ Public Class frmMitarbeiterQuali
                 ' The saved size overrides the designer size, within the form's MinimumSize and
                 ' MaximumSize.
                 .Size = My.Settings.frmMitarbeiterQualiSize
-                Call DatabaseUpdater.ControlHighlighter.vbs(.TrainingGrid)
+                Call DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(.TrainingGrid)
 
                 Me.QualiNavigator.Visible = DatabaseUpdater.ShowNavigation
                 Me.QualiLabel.Visible = Not (DatabaseUpdater.ShowNavigation)
@@ -50,12 +50,12 @@ Public Class frmMitarbeiterQuali
                 AddHandler .ButtonBar.SchliessenClick, AddressOf Schliessen
                 AddHandler .ButtonBar.AlteWerteSetzen, AddressOf AlteWerteSetzen
 
-                .AcceptButton = .ButtonBar.wlx
-                .CancelButton = .ButtonBar.wly
+                .AcceptButton = .ButtonBar.AcceptControl
+                .CancelButton = .ButtonBar.CancelControl
 
                 If DatabaseUpdater.DebugMode Then Call DatabaseUpdater.IncrementEntryCount(Me.Name)
-                ' The dialog is centred on its parent only when vaj returns False.
-                If DatabaseUpdater.vaj(Me, "") = False Then Me.CenterToParent()
+                ' The dialog is centred on its parent only when pfcCenterFrm returns False.
+                If ModGlobal.pfcCenterFrm(Me, "") = False Then Me.CenterToParent()
             End With
             Call FormClear()
             isInit = False                  ' ja ich habe den Schalter gerade auf 'false' gesetzt ;-)

@@ -61,7 +61,7 @@ Public Class frmMitarbeiterUNachweis
             kkkMADaten = New lorreVel.DBDaten(FDB)
             kkkUwDaten = New lorreVel.DBDaten(FDB)
 
-            ControlHighlighter.vbs(UnterweisungenGrid)
+            ControlHighlighter.InitializeControlHandlers(UnterweisungenGrid)
             Me.Icon = My.Resources.vzk
 
             PanelLeft.BackgroundImage = My.Resources.vwo.GetThumbnailImage(CInt(ScaledOffsetX / 2), CInt(ScaledOffsetY / 2), ThumbnailCallback, IntPtr.Zero)
@@ -76,21 +76,21 @@ Public Class frmMitarbeiterUNachweis
             Me.Size = My.Settings.frmMitarbeiterUNachweisSize
 
             With NavCombo
-                .Visible = uqy
-                InfoLabel.Visible = Not uqy
+                .Visible = ShowNavigation
+                InfoLabel.Visible = Not ShowNavigation
             End With
 
             AddHandler NavCombo.indexChanged, AddressOf kkkindexChanged
             AddHandler ButtonBar.SchliessenClick, AddressOf Schliessen
             AddHandler ButtonBar.AlteWerteSetzen, AddressOf OnAlteWerteSetzen
 
-            Me.AcceptButton = ButtonBar.wlx
-            Me.CancelButton = ButtonBar.wly
+            Me.AcceptButton = ButtonBar.AcceptControl
+            Me.CancelButton = ButtonBar.CancelControl
 
             'positioniert das Formular zum Formular davor
             If DebugMode Then IncrementEntryCount(Me.Name)
-            ' When vaj returns False, the form is centered on its parent instead.
-            If vaj(Me, "") Then
+            ' When pfcCenterFrm returns False, the form is centered on its parent instead.
+            If ModGlobal.pfcCenterFrm(Me, "") Then
             Else
                 Me.CenterToParent()
             End If
@@ -613,7 +613,7 @@ WeiterMit:
             e.Cancel = True
         End If
 
-        ShowSelectionDialog(Me.Name)
+        DatabaseUpdater.ShowSelectionDialog(Me.Name)
 
         Application.DoEvents()
     End Sub
@@ -643,7 +643,7 @@ WeiterMit:
     End Sub
 
     Private Sub ErrorProviderControl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picF1.Click
-        vap(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub PictureBox9_Click(sender As Object, e As EventArgs)

@@ -555,7 +555,7 @@ Partial Public Class frmMitarbeiter_II
     Private Sub ValidateRequiredField(e As Object, a As System.EventArgs) _
                                       Handles ItemComboBox.Leave
         ' This runs on Leave, which has no cancel, so it cannot keep focus in the box.
-        DatabaseUpdater.vac(Me.ItemComboBox, ResourceStrings.LookupString(343177))
+        DatabaseUpdater.IsComboSelectionValid(Me.ItemComboBox, ResourceStrings.LookupString(343177))
     End Sub
 
     ''' <summary>

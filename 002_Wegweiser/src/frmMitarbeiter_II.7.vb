@@ -271,7 +271,7 @@ Partial Public Class frmMitarbeiter_II
 
                 Me.FirstActionButton.Visible = False
 
-            Case DatabaseUpdater.Zustand.geändert
+            Case DatabaseUpdater.Zustand.Geaendert
                 Me.ThirdOptionRadioButton.Checked = False
                 Me.SecondOptionRadioButton.Checked = True
                 Me.FirstOptionRadioButton.Checked = False
@@ -302,7 +302,7 @@ Partial Public Class frmMitarbeiter_II
             Case DatabaseUpdater.Zustand.neu
                 Exit Sub
 
-            Case DatabaseUpdater.Zustand.geändert
+            Case DatabaseUpdater.Zustand.Geaendert
                 ResetFormState()
 
             Case DatabaseUpdater.Zustand.geschlossen
@@ -336,7 +336,7 @@ Partial Public Class frmMitarbeiter_II
             End If
         End If
 
-        If _currentState = DatabaseUpdater.Zustand.geändert Then
+        If _currentState = DatabaseUpdater.Zustand.Geaendert Then
             Exit Sub
         End If
 
@@ -367,7 +367,7 @@ Partial Public Class frmMitarbeiter_II
         If Ausgeschieden = MsgBoxResult.Yes Then
             TwoButtonsControl.HasChanged = True
 
-            _currentState = DatabaseUpdater.Zustand.geändert
+            _currentState = DatabaseUpdater.Zustand.Geaendert
             Me.DatumControl.Datum.Format = DateTimePickerFormat.Custom
             Me.DatumControl.Datum.CustomFormat = ResourceStrings.LookupString(29325)
         End If

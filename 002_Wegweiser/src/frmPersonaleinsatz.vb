@@ -43,12 +43,12 @@ Public Class frmPersonaleinsatz
             End If
             JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
             SubtitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
-            If Not DatabaseUpdater.vaj(Me, "") Then CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToParent()
             Me.Icon = My.Resources.vzk
             TopPanel.BackgroundImage = My.Resources.vwo.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             DocumentsButton.Image = My.Resources.vts.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             DocumentsButton.Image.Tag = "0"
-            CameraPicture.Visible = DatabaseUpdater.uoe
+            CameraPicture.Visible = DatabaseUpdater.FilmVisible
             ToolTipHelp.SetToolTip(CameraPicture, "Die bewegliche Ausstattung kann über die Zubehörliste auf dem Arbeitsblatt eingesehen und gepflegt werden.")
             ' Set before Daten_holen fills the text boxes, so the TextChanged events raised while
             ' loading do not flag a change.
@@ -56,7 +56,7 @@ Public Class frmPersonaleinsatz
             AddHandler ButtonBar.SchliessenClick, AddressOf Schliessen
             AddHandler ButtonBar.AlteWerteSetzen, AddressOf mitEsc_Schliessen
             AddHandler JvCboNavII1.indexChanged, AddressOf JvCboNavII1_indexChanged
-            Me.CancelButton = ButtonBar.wly
+            Me.CancelButton = ButtonBar.CancelControl
 
             QualificationsList.Columns.Add("Qualifikation")
             ProofsList.Columns.Add("Untersuchung/Nachweis")

@@ -15,7 +15,7 @@ Public Class frmQualiZuweisen
         Try
             If DatabaseUpdater.DebugMode = True Then DatabaseUpdater.IncrementEntryCount(Me.Name)
             ' The form is centred on its parent only when this call returns False.
-            If Not DatabaseUpdater.changeControlpropertiesVisual(Me, "") Then Me.CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 
             Me.Icon = My.Resources.favicon
 

@@ -33,7 +33,7 @@ Partial Public Class frmSchulungen
     ''' add or move columns only at the end.
     ''' </summary>
     Private Sub InitGridColumns()
-        DatabaseUpdater.ControlHighlighter.ResetGrid(SessionGrid)
+        DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(SessionGrid)
         With SessionGrid
             .Columns.Add(ResourceStrings.LookupString(59800), ResourceStrings.LookupString(16170))
             .Columns(0).Visible = True
@@ -81,7 +81,7 @@ Partial Public Class frmSchulungen
             SessionGrid.Columns(ResourceStrings.LookupString(59800)).FillWeight = 48
         End With
 
-        DatabaseUpdater.ControlHighlighter.ResetGrid(dgTermine)
+        DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(dgTermine)
         With dgTermine
             .Columns.Add(ResourceStrings.LookupString(59800), ResourceStrings.LookupString(16170))
             .Columns(0).Visible = True

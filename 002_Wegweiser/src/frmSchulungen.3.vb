@@ -34,9 +34,9 @@ Partial Public Class frmSchulungen
                 End If
             End If
 
-            If Not DatabaseUpdater.vad(CourseComboBox) Then IsSaved = False : Return myReturn        'Schulungsort
-            If Not DatabaseUpdater.vad(TrainerComboBox) Then IsSaved = False : Return myReturn       'Durchführung von
-            If Not DatabaseUpdater.vad(RoomComboBox) Then IsSaved = False : Return myReturn          'Thema 1
+            If Not DatabaseUpdater.IsComboSelectionValid(CourseComboBox) Then IsSaved = False : Return myReturn        'Schulungsort
+            If Not DatabaseUpdater.IsComboSelectionValid(TrainerComboBox) Then IsSaved = False : Return myReturn       'Durchführung von
+            If Not DatabaseUpdater.IsComboSelectionValid(RoomComboBox) Then IsSaved = False : Return myReturn          'Thema 1
 
             'SCHULUNG
             iCpy = 0

@@ -393,7 +393,7 @@ Partial Public Class frmSchulungen
             Dim sF As Boolean = False
             Dim cLcB As Boolean = ButtonBar.HasChanged
             If cLcB Then
-                If ButtonBar.SaveButton.Enabled Then
+                If ButtonBar.btnOK.Enabled Then
                     Dim mb As MsgBoxResult = MsgBox("Datensatz wirklich ändern ohne zu sichern ?",
                          MsgBoxStyle.YesNo, "Daten wurden geändert")
                     If mb = MsgBoxResult.Yes Then
@@ -453,7 +453,7 @@ Partial Public Class frmSchulungen
         End Try
     End Sub
     Private Sub OnFormActivated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picF1.Click
-        DatabaseUpdater.RegisterActiveForm(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub OnFormResize(ByVal sender As Object, ByVal e As System.EventArgs)

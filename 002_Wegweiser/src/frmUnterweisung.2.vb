@@ -212,7 +212,7 @@ Partial Public Class frmUnterweisung
     Private Sub SetupGrids()
         Dim colCk As New DataGridViewCheckBoxColumn
 
-        DatabaseUpdater.ControlHighlighter.InitializeGrid(EntriesGrid)
+        DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(EntriesGrid)
         With EntriesGrid
             .Columns.Add(ResourceStrings.LookupString(59800), ResourceStrings.LookupString(16170))
             .Columns(0).Visible = True
@@ -262,7 +262,7 @@ Partial Public Class frmUnterweisung
 
         Dim colCk2 As New DataGridViewCheckBoxColumn
 
-        DatabaseUpdater.ControlHighlighter.InitializeGrid(EntryGrid)
+        DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(EntryGrid)
         With EntryGrid
             .Columns.Add(ResourceStrings.LookupString(59800), ResourceStrings.LookupString(16170))
             .Columns(0).Visible = True

@@ -97,7 +97,7 @@ Partial Public Class frmUnterweisung
     Private Sub ToggleCellValue(sender As Object, e As DataGridViewCellEventArgs) Handles EntriesGrid.CellClick
 
         ' Values below 2 mean the entry is open read-only, including ParentPrmSt 1 from a
-        ' LeseSchutzZusätzlich lock. Clicks then change nothing.
+        ' LeseSchutzZus lock. Clicks then change nothing.
         If ParentPrmSt < 2 Then
             Exit Sub
         End If
@@ -416,7 +416,7 @@ Partial Public Class frmUnterweisung
                         dueText = ""
 
                         If parts.Length > 1 Then
-                            dueText = DatabaseUpdater.usi(parts(1), suffix)
+                            dueText = DatabaseUpdater.SplitString(parts(1), suffix)
                             dataRow.Item(ResourceStrings.LookupString(12600)) = dueText
                         Else
                             dataRow.Item(ResourceStrings.LookupString(12600)) = ResourceStrings.LookupString(29325)
@@ -541,7 +541,7 @@ Partial Public Class frmUnterweisung
                 Dim changesPending As Boolean = .DialogButtons.HasChanged
                 If changesPending Then
 
-                    If .DialogButtons.wlx.Enabled Then
+                    If .DialogButtons.btnOK.Enabled Then
                         If MsgBox(ResourceStrings.LookupString(15360), MsgBoxStyle.YesNo, ResourceStrings.LookupString(15481)) = MsgBoxResult.Yes Then
                             Speichern()
 
@@ -604,7 +604,7 @@ Partial Public Class frmUnterweisung
                 Else
                     ' ParentPrmSt 1 puts the form in the read-only state that ToggleCellValue
                     ' checks for. Otherwise the caller's Mode applies.
-                    If _lockResult = DatabaseMaintenance.LockResult.LeseSchutzZusätzlich Then
+                    If _lockResult = DatabaseMaintenance.LockResult.LeseSchutzZus Then
                         ParentPrmSt = 1
                     Else
                         ParentPrmSt = Mode
