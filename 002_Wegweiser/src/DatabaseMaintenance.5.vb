@@ -80,7 +80,7 @@ Partial Module DatabaseMaintenance
             Next
             SyncRecordNames = True
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
     End Function
@@ -140,7 +140,7 @@ Partial Module DatabaseMaintenance
             UpgradeDatabase = True
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Function
@@ -169,7 +169,7 @@ Partial Module DatabaseMaintenance
                 End Select
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
@@ -177,14 +177,14 @@ Partial Module DatabaseMaintenance
         Try
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577507), "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
     Public Function ReadSettingValue() As String
         ReadSettingValue = ""
         Try
-            Dim We As New AppGlobals2.DBDaten(AppGlobals.FDB)
+            Dim We As New lorreVel.DBDaten(AppGlobals.FDB)
             We.HoleDaten(ResourceStrings.LookupString(43247), True, False)
             ' Only the first row is read. The result is an empty string when there is no row or an
             ' error occurs.
@@ -195,7 +195,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577496), "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(577496), "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -206,7 +206,7 @@ Partial Module DatabaseMaintenance
         ' The help content is read through the given connection, but the update runs on the global
         ' database connection. That connection must be an OleDbConnection, or the cast throws and
         ' False is returned.
-        DTHelpDatei = DatabaseGateway.RohZugriff(Verbindung, ResourceStrings.LookupString(37723), True)
+        DTHelpDatei = lorreVel.JVDB.RohZugriff(Verbindung, ResourceStrings.LookupString(37723), True)
         If DTHelpDatei.Rows.Count > 0 Then
             Try
                 Dim OleDbCommand As New Data.OleDb.OleDbCommand
@@ -266,7 +266,7 @@ Partial Module DatabaseMaintenance
                 Return True
             Catch ex As Exception
                 DatabaseUpdater.HelpFileMissing = True
-                AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
                 Return False
             Finally
                 ' Runs on every path, so the table is released even when the write fails.
@@ -302,7 +302,7 @@ Partial Module DatabaseMaintenance
             End If
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
 
@@ -353,10 +353,10 @@ Partial Module DatabaseMaintenance
 
             ' Abteilungen auf eindeutig aktualisieren(Ergebnis zeigt die Zuordnung)
 
-            DTSQL = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570258), True)
+            DTSQL = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570258), True)
             For Each DRSQL As Data.DataRow In DTSQL.Rows
                 Dim lfd As Integer = Integer.Parse(DRSQL.Item(ResourceStrings.LookupString(1747)).ToString)
-                DTSQL1 = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(353152) & lfd.ToString & ResourceStrings.LookupString(574346), True)
+                DTSQL1 = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(353152) & lfd.ToString & ResourceStrings.LookupString(574346), True)
                 If DTSQL1.Rows.Count > 1 Then
                     Häufigkeit = True
                     ' Reset for each group so that only the first row of a duplicate group keeps
@@ -411,7 +411,7 @@ Partial Module DatabaseMaintenance
             If Not DatabaseGateway.pfcSqlCmd(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(570136)) Then Throw New Exception(ResourceStrings.LookupString(570198))
 
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         Finally
             If SW IsNot Nothing Then SW.Close()
@@ -462,7 +462,7 @@ Partial Module DatabaseMaintenance
                         End If
 
                         If mmj Then
-                            DTTest = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
+                            DTTest = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
                             ' More than one result row means the family is still in use. Exactly
                             ' one is allowed only when its name equals the marker string.
                             If DTTest.Rows.Count > 1 Then mmj = False
@@ -508,7 +508,7 @@ Partial Module DatabaseMaintenance
                     ' This check runs even when the row has already been rejected. More than one
                     ' result row keeps the family. A single row keeps it unless its name equals
                     ' the marker string compared above.
-                    DTTest = DatabaseGateway.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
+                    DTTest = lorreVel.JVDB.RohZugriff(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569488) & laufendeNummer, True)
                     If DTTest.Rows.Count > 1 Then mmj = False
                     If DTTest.Rows.Count = 1 Then
                         If Not Object.Equals(DTTest.Rows(0).Item(ResourceStrings.LookupString(1783)), ResourceStrings.LookupString(569594)) Then mmj = False
@@ -529,7 +529,7 @@ Partial Module DatabaseMaintenance
                 DatabaseGateway.pfcSqlCmd(Basisklassen.Globales.Datenbank.Connection, ResourceStrings.LookupString(569394) & Fall)
             Next
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Return False
         End Try
     End Function
@@ -560,7 +560,7 @@ Partial Module DatabaseMaintenance
                 Next
             End If
         Catch ex As Exception
-            AppGlobals2.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 End Module
