@@ -11,7 +11,7 @@ Partial Public Class frmUnterlage
     ''' fills header, addresses, free text, table rows and photos, then saves and shows Excel. The
     ''' row-group lists are fields and are emptied in Finally, so each run starts with empty lists.
     ''' </summary>
-    Private Sub ExportWorkbookToExcel(sender As Object, e As EventArgs) Handles abzm.Click
+    Private Sub ExportWorkbookToExcel(sender As Object, e As EventArgs) Handles UnderlayButton.Click
         Dim strFile As String = ""
         Dim rng As Excel.Range, street As String = "", zipCity As String = "", poBox As String = "", name2 As String = "", billingPoBox As String = "", billingAddress As String = "", companyName As String = "", companyStreet As String = ""
         Dim companyZip As String = "", companyCity As String = ""

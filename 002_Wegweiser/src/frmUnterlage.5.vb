@@ -382,7 +382,7 @@ Partial Public Class frmUnterlage
         End Try
     End Sub
 
-    Private Sub OnSelectionDialogClick(ByVal sender As Object, ByVal e As EventArgs) Handles abzp.Click
+    Private Sub OnSelectionDialogClick(ByVal sender As Object, ByVal e As EventArgs) Handles NewRowButton.Click
         Try
             If (abzl.Rows.Count > 0) Then
                 Dim key As Int32

@@ -63,7 +63,7 @@ Partial Public Class frmUnterlage
       End Try
    End Sub
 
-   Private Sub EditTitle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles abzz.Click
+   Private Sub EditTitle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdjustButton.Click
       Try
 
          Dim dlg As New frmUnterlageTitel
@@ -188,7 +188,7 @@ Partial Public Class frmUnterlage
       PositionEditBox()
    End Sub
 
-   Private Sub RecordFormOpened(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles acak.Click
+   Private Sub RecordFormOpened(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpPictureBox.Click
       DatabaseUpdater.vap(Me.Name)
    End Sub
 
