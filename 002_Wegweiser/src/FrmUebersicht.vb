@@ -421,15 +421,15 @@ Partial Public Class frmUeber
 
 #End Region
 
-    Private Sub OnSelectionButtonClick(sender As Object, e As EventArgs) Handles adpu.Click
+    Private Sub OnSelectionButtonClick(sender As Object, e As EventArgs) Handles FileMenuItem.Click
         GatherSelectedIds()
     End Sub
 
-    Private Sub OnSecondActionClick(sender As Object, e As EventArgs) Handles adpv.Click
+    Private Sub OnSecondActionClick(sender As Object, e As EventArgs) Handles EditMenuItem.Click
         RunTabAction()
     End Sub
 
-    Private Sub OnAutoRefresh(sender As Object, e As EventArgs) Handles adps.SelectedIndexChanged
+    Private Sub OnAutoRefresh(sender As Object, e As EventArgs) Handles SelectionComboBox.SelectedIndexChanged
         ' While _expandedFlag is set, index changes do not reload data.
         If _expandedFlag Then Exit Sub
         RefreshTabData()

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 Imports lorreVel
-Imports c = Basisklassen.clsKonstanten
+Imports c = Wegweiser.frmBaustelle.Konstanten
 
 Public Class frmBaustelle
     Public ObjID As String = Nothing
@@ -107,8 +107,8 @@ Public Class frmBaustelle
             AddHandler JvCboNavII1.indexChanged, AddressOf JvCboNavII1_indexChanged
 
             ' Enter triggers the save button and Esc the close button of ButtonPanelControl.
-            Me.AcceptButton = ButtonPanelControl.SaveButton
-            Me.CancelButton = ButtonPanelControl.CloseButton
+            Me.AcceptButton = ButtonPanelControl.btnOK
+            Me.CancelButton = ButtonPanelControl.btnClose
 
             Dim dbtTbl As New DBDaten(AppGlobals.SecondaryConnection)
             dbtTbl.HoleDaten(c.vpaCmb.ProjSeldarioH2.Schema, True, False)
@@ -352,7 +352,7 @@ Public Class frmBaustelle
         If ObjID = Nothing Then
             ' A new record first asks for confirmation when the name already exists in
             ' tblBaustelle.
-            If Not DocumentImporter.ConfirmExistingRecord("tblBaustelle", c.vbSpl.TblBaustelle, SiteNameBox.Text, "Neue Baustelle mit diesem namen anlegen?", prDatExists) Then
+            If Not DocumentTools.ConfirmExistingRecord("tblBaustelle", c.vbSpl.TblBaustelle, SiteNameBox.Text, "Neue Baustelle mit diesem namen anlegen?", prDatExists) Then
                 SiteNameBox.Focus()
                 _gespeichert = False
                 Exit Sub
@@ -703,7 +703,7 @@ Public Class frmBaustelle
                 ' Each non-empty path opens its own document form. The button text is refreshed
                 ' after each file.
                 If strDateiName.Length > 0 Then
-                    DocumentImporter.OpenDocumentForm(strDateiName, "tblBaustelle", ObjID)
+                    DocumentTools.OpenDocumentForm(strDateiName, "tblBaustelle", ObjID)
                     ButtonsBaulenHeber()
                 End If
             Next

@@ -130,8 +130,8 @@ Public Class frmNachunternehmer
             AddHandler JvCboNavII1.indexChanged, AddressOf JvCboNavII1_indexChanged
 
             ' Enter saves and Esc aborts through the button bar.
-            Me.AcceptButton = Me.ButtonBar.SaveButton
-            Me.CancelButton = Me.ButtonBar.AbortButton
+            Me.AcceptButton = Me.ButtonBar.btnOK
+            Me.CancelButton = Me.ButtonBar.btnCancel
 
             ' Tooltip
             Me.ToolTips.SetToolTip(Me.HomepageBox, "Durch Doppelklick wird das URL im Browser geöffnet")
@@ -799,7 +799,7 @@ Public Class frmNachunternehmer
             Dim Abbruch As Boolean = False
 
             ' Hat es eine Veränderung gegeben, bevor gewechselt wird?
-            If Me.ButtonBar.HasChanged = True AndAlso Me.ButtonBar.SaveButton.Enabled = True Then
+            If Me.ButtonBar.HasChanged = True AndAlso Me.ButtonBar.btnOK.Enabled = True Then
                 Dim dlgRes As Microsoft.VisualBasic.MsgBoxResult = MsgBox(csYesNoDiscard, MsgBoxStyle.YesNo, csCancel)
                 If dlgRes = MsgBoxResult.Yes Then
                     ' Und speichern

@@ -89,8 +89,8 @@ Partial Public Class frmObjekt
             AddHandler CtlButtons.SchliessenClick, AddressOf Schliessen
             AddHandler CtlButtons.AlteWerteSetzen, AddressOf Raus
             '------------- Enter und Esc aktivieren
-            Me.AcceptButton = CtlButtons.cmdOK
-            Me.CancelButton = CtlButtons.cmdAbbruch
+            Me.AcceptButton = CtlButtons.btnOK
+            Me.CancelButton = CtlButtons.btnCancel
             '-------------- Icon setzen
             Me.Icon = My.Resources.vzk
             '-------------- Bilder in Buttons
@@ -187,7 +187,7 @@ Partial Public Class frmObjekt
         Else
             Me.Text = "bestehende Baustelle"
             'die Daten holen:
-            cdt.HoleDaten(tbl.tBaustellen & sOrd & CInt(ObjID).ToString(), True, True)
+            cdt.HoleDaten("SELECT * FROM " & tbl.tBaustellen & sOrd & CInt(ObjID).ToString(), True, True)
             ' Rows(0) is read without a row count check. Both the load path and the navigation
             ' path call HasExistingLock before they reach this point.
             DatabaseUpdater.LoadControlsFromRow(cdt.Tabelle.Rows(0), Controls)

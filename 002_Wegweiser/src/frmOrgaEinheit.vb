@@ -76,8 +76,8 @@ Public Class frmOrgaEinheit
             AddHandler TwoButtons.SchliessenClick, AddressOf Schliessen
             AddHandler TwoButtons.AlteWerteSetzen, AddressOf AltWerteSetzen
 
-            Me.AcceptButton = TwoButtons.btnSpeichern
-            Me.CancelButton = TwoButtons.btnAbbrechen
+            Me.AcceptButton = TwoButtons.btnOK
+            Me.CancelButton = TwoButtons.btnCancel
 
             ' In VB, = Nothing is also true for an empty string, so an empty ObjID counts as a new
             ' unit.

@@ -37,7 +37,7 @@ Public Class frmSqlPwNeu
             ' Enter and Esc go through the ButtonBar's own buttons, so both paths run the same
             ' handlers as a click.
             Me.AcceptButton = ButtonBar.btnOK
-            Me.CancelButton = ButtonBar.brnAbbruch
+            Me.CancelButton = ButtonBar.btnCancel
 
             ' Caption!
             Me.Text = "Passwort"

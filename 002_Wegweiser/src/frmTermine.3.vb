@@ -74,7 +74,7 @@ Partial Public Class frmTermine
         EntriesGrid.Update()
         EntriesGrid.Visible = True
 
-        UpdateStatusDisplay()
+        UpdateSummary()
 
     End Sub
 

@@ -212,7 +212,7 @@ Partial Public Class frmTermine
         ToolTipHelp.SetToolTip(EditButton, ResourceStrings.LookupString(484782))
         ToolTipHelp.SetToolTip(NewButton, ResourceStrings.LookupString(484766))
 
-        Call LoadAppointments(True)
+        Call UpdateView(True)
 
     End Sub
 
@@ -250,7 +250,7 @@ Partial Public Class frmTermine
             StartDate.Datum.Value = zwda
         End If
 
-        Call LoadAppointments(True)
+        Call UpdateView(True)
 
     End Sub
 
@@ -287,7 +287,7 @@ Partial Public Class frmTermine
             StartDate.Datum.Value = zd
         End If
 
-        Call LoadAppointments(True)
+        Call UpdateView(True)
     End Sub
 
     Private Sub OnYearButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FilterButton.Click
@@ -320,7 +320,7 @@ Partial Public Class frmTermine
             StartDate.Datum.Value = zd
         End If
 
-        Call LoadAppointments(True)
+        Call UpdateView(True)
     End Sub
 
     Private Sub OnUnlimitedButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintButton.Click
@@ -331,7 +331,7 @@ Partial Public Class frmTermine
     ''' Zeitintervall Alles
     ''' </summary>
     Private Sub ActivateUnlimitedView()
-        ' Unlike the other views, this one does not call LoadAppointments.
+        ' Unlike the other views, this one does not call UpdateView.
         SettingsStore.TimeSpanValue = SettingsStore.TimeSpanUnit.alles
 
         Call ResetButtonStyles()

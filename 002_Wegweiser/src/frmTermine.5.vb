@@ -15,7 +15,7 @@ Partial Public Class frmTermine
     Private Sub InitializeControls()
         'Zeiten durchblättern.
         '-------------------------------------------------------------------------------------------
-        SettingsStore.TimeSpanValue = SettingsStore.TimeSpanUnit.Quarter
+        SettingsStore.TimeSpanValue = SettingsStore.TimeSpanUnit.einQuartal
         ResetButtonStyles()
         RefreshButton.ForeColor = _headerColor
         RefreshButton.FlatStyle = FlatStyle.Flat

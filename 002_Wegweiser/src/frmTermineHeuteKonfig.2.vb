@@ -59,8 +59,8 @@ Partial Public Class frmTermineHeuteKonfig
                 'Buttons verbinden
                 AddHandler OkCancelButtons.SchliessenClick, AddressOf OkButtonClick
                 AddHandler OkCancelButtons.AlteWerteSetzen, AddressOf CloseForm
-                .AcceptButton = OkCancelButtons.SaveButton
-                .CancelButton = OkCancelButtons.CloseButton
+                .AcceptButton = OkCancelButtons.btnOK
+                .CancelButton = OkCancelButtons.btnClose
                 If Not DatabaseUpdater.NoCentering(Me, "") Then .CenterToScreen()
                 'Prüfung, ob AM oder PSA
                 If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then NotifyGroup.Text = ResourceStrings.LookupString(157977) Else NotifyGroup.Text = ResourceStrings.LookupString(256210) : AbmRadioFirst.Visible = False : AbmRadioSecond.Visible = False : My.Settings.TagesAbmEnde = False : NotifyEnabledBox.Checked = My.Settings.TagesAbmAnfang

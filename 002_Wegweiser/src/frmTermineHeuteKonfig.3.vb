@@ -538,7 +538,7 @@ Partial Public Class frmTermineHeuteKonfig
     ''' event and keep their radio choice. The showSiGeCl and showSiGeAl rows are ticked only while
     ''' shown.
     ''' </summary>
-    Private Sub CheckAllItems(sender As Object, e As EventArgs) Handles CheckAllButton.Click
+    Private Sub CheckAllItems(sender As Object, e As EventArgs) Handles FirstActionButton.Click
         If Not (CategoryGroup.BackColor <> Color.LightGray) Then
             CategoryEnabledCheck.Checked = True
         End If
@@ -569,7 +569,7 @@ Partial Public Class frmTermineHeuteKonfig
     ''' LightGray, and the showSiGeCl and showSiGeAl rows only while shown. Inverting can leave
     ''' nothing ticked. With PrinterOtherRadio selected, OK then refuses to save.
     ''' </summary>
-    Private Sub InvertCheckItems(sender As Object, e As EventArgs) Handles InvertButton.Click
+    Private Sub InvertCheckItems(sender As Object, e As EventArgs) Handles SecondActionButton.Click
         If NotifyEnabledBox.Checked = True Then
             NotifyEnabledBox.Checked = False
         Else
@@ -658,12 +658,12 @@ Partial Public Class frmTermineHeuteKonfig
         End If
     End Sub
 
-    Private Sub OpenFormDetails(sender As Object, e As EventArgs) Handles DetailsButton.Click
+    Private Sub OpenFormDetails(sender As Object, e As EventArgs) Handles PreviewPicture.Click
         DatabaseUpdater.ShowFormHelp(Me.Name)
     End Sub
 
 
-    Private Sub ShowFilmHelp(sender As Object, e As EventArgs) Handles FilmButton.Click
+    Private Sub ShowFilmHelp(sender As Object, e As EventArgs) Handles PreviewPicture2.Click
         lorreVel.Hilfe.showFilm(Me.Name.ToString)
     End Sub
 

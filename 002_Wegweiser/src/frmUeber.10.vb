@@ -11,7 +11,7 @@ Partial Public Class frmUeber
 
     ''' <summary>
     ''' Builds the query from the area, group and selection boxes, adds the Bearbeiter, istDatum and
-    ''' VH columns, then binds the grid and lays it out. In overview mode AreaComboBox must hold an
+    ''' VH columns, then binds the grid and lays it out. In overview mode StatusComboBox must hold an
     ''' AppGlobals.ComboItem.
     ''' </summary>
     Private Sub LoadSearchGrid()
@@ -24,13 +24,13 @@ Partial Public Class frmUeber
             Dim strSQL As String
 
             If blnOverView Then
-                If CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
-                    strSQL = ResourceStrings.LookupString(542735) & CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value)
+                If CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
+                    strSQL = ResourceStrings.LookupString(542735) & CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
                 Else
                     strSQL = ResourceStrings.LookupString(542802)
                 End If
 
-                If OrgGroupCheckBox.Checked Then
+                If ShowAllCheckBox.Checked Then
                     ' The query is upper-cased before this test, so the 383199 keyword must be
                     ' stored in upper case to match. Once a WHERE is present, the connector
                     ' switches to the 541524 form.
@@ -132,7 +132,7 @@ Partial Public Class frmUeber
                     SaveButton.Text = ResourceStrings.LookupString(384426)
                     ' The alternative caption applies only when the period panel is shown and its
                     ' box is ticked.
-                    If PeriodPanel.Visible And PeriodCheckBox.Checked Then
+                    If ExtendedOptionsPanel.Visible And ExtendedCheckBox.Checked Then
                         SaveButton.Text = ResourceStrings.LookupString(543239)
                     End If
                     If Not Mehrerewaehlen Then
@@ -207,8 +207,8 @@ Partial Public Class frmUeber
                     .Columns(9).FillWeight = 13
                 End If
 
-                If AreaComboBox.Visible Then
-                    If CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then               'nach OrgGr auslesen
+                If StatusComboBox.Visible Then
+                    If CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then               'nach OrgGr auslesen
                         .Columns(ResourceStrings.LookupString(551740)).Visible = True     'Bereich
                         .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
                         ' DisplayIndex 17 requires at least 18 columns in the grid, otherwise the
@@ -216,7 +216,7 @@ Partial Public Class frmUeber
                         .Columns(ResourceStrings.LookupString(551740)).DisplayIndex = 17
                         .Columns(ResourceStrings.LookupString(551740)).FillWeight = 12
 
-                    ElseIf CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                    ElseIf CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                         .Columns(ResourceStrings.LookupString(14400)).Visible = True      '"Bereich3"
                         .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(273763)
                         .Columns(ResourceStrings.LookupString(14400)).FillWeight = 25
@@ -232,7 +232,7 @@ Partial Public Class frmUeber
 
                 ' The VH column exists only because the overview branch adds it above. This block
                 ' must therefore stay limited to OverViewProcess.
-                If OverViewProcess And Not OrgGroupCheckBox.Checked Then
+                If OverViewProcess And Not ShowAllCheckBox.Checked Then
                     .Columns(ResourceStrings.LookupString(53167)).Visible = True     '"VH"
                     .Columns(ResourceStrings.LookupString(53167)).FillWeight = 35     'VH
                     .Columns(ResourceStrings.LookupString(53167)).HeaderText = ResourceStrings.LookupString(157162)      'Herkunftsbesch.
@@ -247,7 +247,7 @@ Partial Public Class frmUeber
     End Sub
 
     ''' <summary>
-    ''' Loads the category list for the selected area value. AreaComboBox.SelectedItem must be a
+    ''' Loads the category list for the selected area value. StatusComboBox.SelectedItem must be a
     ''' ComboItem, or the load ends in the error handler.
     ''' </summary>
     Private Sub LoadCategoryGrid()
@@ -257,9 +257,9 @@ Partial Public Class frmUeber
             'dbU As DBDaten
             Dim dbU As New DBDaten(AppGlobals.FDB)
             'NurAktuelle As Boolean
-            Dim NurAktuelle As Boolean = (CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0)
+            Dim NurAktuelle As Boolean = (CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0)
             If NurAktuelle Then
-                dbU.HoleDaten(ResourceStrings.LookupString(543097) & CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
+                dbU.HoleDaten(ResourceStrings.LookupString(543097) & CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
             Else
                 strSQL = ResourceStrings.LookupString(543051)
                 dbU.HoleDaten(strSQL, True, False)
@@ -280,7 +280,7 @@ Partial Public Class frmUeber
                 .Columns(ResourceStrings.LookupString(369711)).Visible = True      'Thema
                 .Columns(ResourceStrings.LookupString(369711)).HeaderText = ResourceStrings.LookupString(59804)
 
-                If CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then        'Bereich
+                If CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then        'Bereich
                     .Columns(ResourceStrings.LookupString(551740)).Visible = True       '"Bereich"
                     .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
 
@@ -293,7 +293,7 @@ Partial Public Class frmUeber
                     .Columns(ResourceStrings.LookupString(369711)).FillWeight = 20       'Thema
                     .Columns(ResourceStrings.LookupString(551740)).FillWeight = 10      'OrgEinheit
 
-                ElseIf CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then    'MACH
+                ElseIf CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then    'MACH
                     .Columns(ResourceStrings.LookupString(369722)).FillWeight = 40      'MA
                     .Columns(ResourceStrings.LookupString(365945)).FillWeight = 30      'DatEins
                     .Columns(ResourceStrings.LookupString(365694)).FillWeight = 12      'VeranstaltNummer
@@ -363,8 +363,8 @@ Partial Public Class frmUeber
                 Else
                     bez1 = ResourceStrings.LookupString(544602)
                 End If
-                If CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
-                    dbU.HoleDaten(ResourceStrings.LookupString(543904) & CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) & bez1, True, False)
+                If CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
+                    dbU.HoleDaten(ResourceStrings.LookupString(543904) & CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) & bez1, True, False)
 
                 Else
                     ' With no area condition, the 543999 fragment in bez1 is replaced by the
@@ -393,12 +393,12 @@ Partial Public Class frmUeber
                 ' selected the method stops here with only the common columns shown. In the
                 ' standard branch a missing selection would already have thrown at 319 and been
                 ' caught.
-                If AreaComboBox.SelectedItem Is Nothing Then Exit Sub
-                If CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If StatusComboBox.SelectedItem Is Nothing Then Exit Sub
+                If CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     .Columns(ResourceStrings.LookupString(551740)).Visible = True  '"Bereich"
                     .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
                     .Columns(ResourceStrings.LookupString(551740)).FillWeight = 12
-                ElseIf CInt(DirectCast(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                ElseIf CInt(DirectCast(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                     .Columns(ResourceStrings.LookupString(14400)).Visible = True     '"Bereich3"
                     .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(543826)
                     .Columns(ResourceStrings.LookupString(14400)).FillWeight = 25

@@ -182,7 +182,7 @@ Partial Public Class frmUeber
                     SaveButton.Text = ResourceStrings.LookupString(384426)
                     ' The copy caption replaces the add caption only when the copy panel is
                     ' visible and its box is checked.
-                    If CopyOptionsPanel.Visible = True And CopyCheckBox.Checked = True Then
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then
                         SaveButton.Text = ResourceStrings.LookupString(543239)
                     End If
 
@@ -399,7 +399,7 @@ Partial Public Class frmUeber
 
                 SaveButton.Visible() = True
                 SaveButton.Text = ResourceStrings.LookupString(384426)
-                If CopyOptionsPanel.Visible = True And CopyCheckBox.Checked = True Then
+                If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then
                     SaveButton.Text = ResourceStrings.LookupString(543239)
                 End If
 
@@ -528,7 +528,7 @@ Partial Public Class frmUeber
 
                     SaveButton.Visible() = True
                     SaveButton.Text = ResourceStrings.LookupString(384426)
-                    If CopyOptionsPanel.Visible = True And CopyCheckBox.Checked = True Then
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then
                         SaveButton.Text = ResourceStrings.LookupString(543239)
                     End If
                     If Not Mehrerewaehlen Then
@@ -617,7 +617,7 @@ Partial Public Class frmUeber
                 .Columns(ResourceStrings.LookupString(35555)).Visible = True
                 .Columns(ResourceStrings.LookupString(35555)).HeaderText = ResourceStrings.LookupString(265378)
 
-                If OverViewProcess And CopyCheckBox.Checked Then
+                If OverViewProcess And ExtendedCheckBox.Checked Then
 
                     .Columns(ResourceStrings.LookupString(136186)).Visible = True
                     .Columns(ResourceStrings.LookupString(136186)).HeaderText = ResourceStrings.LookupString(157162)
@@ -646,7 +646,7 @@ Partial Public Class frmUeber
                 If listForForms = False Then
                     SaveButton.Visible() = True
                     SaveButton.Text = ResourceStrings.LookupString(384426)
-                    If CopyOptionsPanel.Visible = True And CopyCheckBox.Checked = True Then
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then
                         SaveButton.Text = ResourceStrings.LookupString(543239)
                     End If
 
@@ -733,7 +733,7 @@ Partial Public Class frmUeber
 
                 ' The weights 39 + 44 + 17 and 40 + 40 + 20 each sum to 100; in fill mode they
                 ' split the width in those proportions.
-                If OverViewProcess And CopyCheckBox.Checked = True Then
+                If OverViewProcess And ExtendedCheckBox.Checked = True Then
                     .Columns(ResourceStrings.LookupString(1783)).Visible = True
                     .Columns(ResourceStrings.LookupString(1783)).HeaderText = ResourceStrings.LookupString(157162)
                     .Columns(ResourceStrings.LookupString(1783)).FillWeight = 39

@@ -16,7 +16,7 @@ Partial Public Class frmUeber
             If Not listForForms Then
                 SaveButton.Visible = True
                 SaveButton.Text = ResourceStrings.LookupString(384426)
-                If OptionsPanel.Visible = True And LinkCheckBox.Checked = True Then SaveButton.Text = ResourceStrings.LookupString(543239)
+                If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then SaveButton.Text = ResourceStrings.LookupString(543239)
                 If Not Mehrerewaehlen Then
                 Else
                     PagesGrid.MultiSelect = True
@@ -77,7 +77,7 @@ ff:
                 .Columns(ResourceStrings.LookupString(265975)).Visible = True
                 .Columns(ResourceStrings.LookupString(265975)).HeaderText = ResourceStrings.LookupString(538259)
 
-                If OverViewProcess And LinkCheckBox.Checked Then
+                If OverViewProcess And ExtendedCheckBox.Checked Then
                     .Columns(ResourceStrings.LookupString(1783)).Visible = True
                     .Columns(ResourceStrings.LookupString(1783)).HeaderText = ResourceStrings.LookupString(157162)
                     ' Both weight sets add up to 100 (39 + 44 + 17 and 40 + 40 + 20), so they
@@ -168,7 +168,7 @@ ff:
                 If Not listForForms Then
                     SaveButton.Visible = True
                     SaveButton.Text = ResourceStrings.LookupString(384426)
-                    If OptionsPanel.Visible = True And LinkCheckBox.Checked = True Then SaveButton.Text = ResourceStrings.LookupString(543239)
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then SaveButton.Text = ResourceStrings.LookupString(543239)
                 Else
                     SaveButton.Visible = False
                 End If
@@ -682,7 +682,7 @@ ff:
             Me.PrintButton.Visible = False
             Me.SaveButton.Visible = True
             Me.SaveButton.Text = ResourceStrings.LookupString(384426)
-            If Me.OptionsPanel.Visible = True And Me.LinkCheckBox.Checked = True Then
+            If Me.ExtendedOptionsPanel.Visible = True And Me.ExtendedCheckBox.Checked = True Then
                 Me.SaveButton.Text = ResourceStrings.LookupString(543239)
             End If
             Me.HelpButton.Text = ResourceStrings.LookupString(546)

@@ -1,7 +1,9 @@
+Imports Gefährdungsbeurteilungen
+
 Partial Public Class frmUeber
     Inherits Form
 
-    Private Sub CreateNewEntry(ByVal e As Object, ByVal g As System.EventArgs) Handles NewButton.Click
+    Private Sub CreateNewEntry(ByVal e As Object, ByVal g As System.EventArgs) Handles ApplyButton.Click
         'neuen Datensatz anlegen
         Dim R As Integer
         Try
@@ -355,7 +357,7 @@ Partial Public Class frmUeber
                 End If
         End Select
     End Sub
-    Private Sub ShowTabHelp(e As Object, g As System.EventArgs) Handles HelpButton.Click
+    Private Sub ShowTabHelp(e As Object, g As System.EventArgs) Handles pbHi.Click
         If noButtons Then
             DatabaseUpdater.vap(ResourceStrings.LookupString(540009))
         Else
@@ -398,7 +400,7 @@ Partial Public Class frmUeber
             selectedObjID = DocumentTools.ResolveMatchingIds(selectedObjID, OverviewItems, FromDate, ToDate)
 
             'selectedObjID als selectedObjID zusammenbauen und als CommandButton darstellen
-            SelectionButton.Text = ResourceStrings.LookupString(51241) + selectedObjID + ResourceStrings.LookupString(51230) + CStr(PagesGrid.RowCount)
+            RowInfoLabel.Text = ResourceStrings.LookupString(51241) + selectedObjID + ResourceStrings.LookupString(51230) + CStr(PagesGrid.RowCount)
 
             ' Full-row selection and programmatic edit mode are set before EndEdit, so the grid no
             ' longer accepts cell edits once a choice is made.
@@ -445,7 +447,7 @@ Partial Public Class frmUeber
     ''' <summary>
     ''' The close button closes the form without touching selectedObjID.
     ''' </summary>
-    Private Sub OnCloseButtonClick(e As Object, g As System.EventArgs) Handles CloseButton.Click
+    Private Sub OnCloseButtonClick(e As Object, g As System.EventArgs) Handles HelpButton.Click
         CloseForm()
     End Sub
     Private Sub CloseForm()

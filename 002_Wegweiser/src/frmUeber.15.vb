@@ -9,7 +9,7 @@ Partial Public Class frmUeber
     ''' <summary>
     ''' Delete all rows, selected in the DatagridView, from the DB
     ''' </summary>
-    Private Sub ConfirmSelectedEntries(sender As Object, e As EventArgs) Handles DeleteButton.Click
+    Private Sub ConfirmSelectedEntries(sender As Object, e As EventArgs) Handles CancelButton.Click
         Try
 
 
@@ -19,10 +19,10 @@ Partial Public Class frmUeber
                 Exit Sub
             End If
 
-            If FilterComboBox.Visible Then
+            If StatusComboBox.Visible Then
                 ' A filter value of 0 blocks deletion, and the user is asked to choose a filter
                 ' first.
-                If CInt(CType(FilterComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     MsgBox(ResourceStrings.LookupString(533281), , ResourceStrings.LookupString(216436))
                     Exit Sub
                 End If
@@ -122,7 +122,7 @@ Partial Public Class frmUeber
 
             Me.Cursor = Cursors.WaitCursor
             Me.Cursor = Cursors.WaitCursor
-            If FilterComboBox.Visible = False Or (FilterComboBox.Visible = True And (String.Equals(FilterComboBox.Text, ResourceStrings.LookupString(49503)) Or String.Equals(FilterComboBox.Text, ResourceStrings.LookupString(49503)) Or String.Equals(FilterComboBox.Text, ResourceStrings.LookupString(549435)))) Then
+            If StatusComboBox.Visible = False Or (StatusComboBox.Visible = True And (String.Equals(StatusComboBox.Text, ResourceStrings.LookupString(49503)) Or String.Equals(StatusComboBox.Text, ResourceStrings.LookupString(49503)) Or String.Equals(StatusComboBox.Text, ResourceStrings.LookupString(549435)))) Then
                 DatabaseMaintenance.DeleteSelectedRows2(PagesGrid, True) 'Löschung direkt aus der Datenbank
             Else
                 'Löschung aus der Datenbank und nach dem Löschen Filter wieder aktiv
@@ -241,7 +241,7 @@ Partial Public Class frmUeber
         End Try
 
     End Function
-    Private Sub OnRefreshClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles RefreshButton.Click
+    Private Sub OnRefreshClicked(ByVal sender As Object, ByVal e As System.EventArgs) Handles OkButton.Click
 
         OpenSelectedRecord()
 

@@ -558,12 +558,12 @@ Partial Public Class frmUeber
                         Next
 
                         For Each kvp As KeyValuePair(Of String, Integer) In resort
-                            CType(Editor, UserGroupRightsForm).NavigationCombo.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(kvp.Value, kvp.Key))
+                            CType(Editor, UserGroupRightsForm)._navigationCombo.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(kvp.Value, kvp.Key))
 
                         Next
                         ' If no name survived the query loop there is nothing to navigate, so
                         ' the form is not shown.
-                        If CType(Editor, UserGroupRightsForm).NavigationCombo.jvCboNavLst.Count = 0 Then
+                        If CType(Editor, UserGroupRightsForm)._navigationCombo.jvCboNavLst.Count = 0 Then
                             MsgBox(ResourceStrings.LookupString(510001), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                             Exit Sub
                         End If

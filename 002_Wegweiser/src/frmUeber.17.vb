@@ -10,7 +10,7 @@ Partial Public Class frmUeber
         RestoreRowSelection()
     End Sub
 
-    Private Sub OnOkClick(ByVal e As Object, ByVal g As System.EventArgs) Handles OkActionButton.Click
+    Private Sub OnOkClick(ByVal e As Object, ByVal g As System.EventArgs) Handles PrintButton.Click
         ShowPreview = True
         RestoreRowSelection()
     End Sub

@@ -29,7 +29,7 @@ Partial Public Class frmUeber
                 Case AppGlobals.SelectedTabNames.PSA
                     ' Index 0 and 2 pick their own layout. Any other index, including -1 when
                     ' nothing is selected, falls to the Case Else layout.
-                    Select Case OptionComboBox.SelectedIndex
+                    Select Case StatusComboBox.SelectedIndex
                         Case 0
                             'Männlich
                             s = ResourceStrings.LookupString(532288)
@@ -42,7 +42,7 @@ Partial Public Class frmUeber
                     End Select
 
                 Case AppGlobals.SelectedTabNames.AMVUntersuchung
-                    Select Case OptionComboBox.SelectedIndex
+                    Select Case StatusComboBox.SelectedIndex
                         Case 0
                             'Männlich
                             s = ResourceStrings.LookupString(524384)
@@ -56,7 +56,7 @@ Partial Public Class frmUeber
 
                 Case AppGlobals.SelectedTabNames.Schulungsorte
 
-                    Select Case OptionComboBox.SelectedIndex
+                    Select Case StatusComboBox.SelectedIndex
                         Case 0
                             'Männlich
                             s = ResourceStrings.LookupString(528127)
@@ -70,7 +70,7 @@ Partial Public Class frmUeber
 
 
                 Case AppGlobals.SelectedTabNames.Arbeitsmittelpruefung
-                    Select Case OptionComboBox.SelectedIndex
+                    Select Case StatusComboBox.SelectedIndex
                         Case 0
                             'Männlich
                             s = ResourceStrings.LookupString(530377)
@@ -83,7 +83,7 @@ Partial Public Class frmUeber
                     End Select
 
                 Case AppGlobals.SelectedTabNames.PSAPruefung
-                    Select Case OptionComboBox.SelectedIndex
+                    Select Case StatusComboBox.SelectedIndex
                         Case 0
                             'Männlich
                             s = ResourceStrings.LookupString(531214)
@@ -97,7 +97,7 @@ Partial Public Class frmUeber
 
 
                 Case AppGlobals.SelectedTabNames.Eignungsuntersuchung
-                    Select Case OptionComboBox.SelectedIndex
+                    Select Case StatusComboBox.SelectedIndex
                         Case 0
                             'Männlich
                             s = ResourceStrings.LookupString(527095)
@@ -214,7 +214,7 @@ Partial Public Class frmUeber
 
             ' The replacements work on the whole raw string before splitting, so they can change
             ' any field that contains the text, not only titles.
-            If OptionComboBox.Text.ToLower = ResourceStrings.LookupString(165741) Then
+            If StatusComboBox.Text.ToLower = ResourceStrings.LookupString(165741) Then
 
                 s = s.Replace(ResourceStrings.LookupString(586400), ResourceStrings.LookupString(586384))
                 s = s.Replace(ResourceStrings.LookupString(586368), ResourceStrings.LookupString(586480))
@@ -244,7 +244,7 @@ Partial Public Class frmUeber
 
                 ' This column is kept only when the option text matches. A skipped record still
                 ' moves u on by six below, so the following records stay aligned.
-                If sw.Spaltenname <> ResourceStrings.LookupString(49628) OrElse OptionComboBox.Text.ToLower = ResourceStrings.LookupString(165741) Then
+                If sw.Spaltenname <> ResourceStrings.LookupString(49628) OrElse StatusComboBox.Text.ToLower = ResourceStrings.LookupString(165741) Then
                     sw.Gewicht = CInt(arr(u + 1))
                     Dim Bereich = CInt(arr(u + 2))
                     ' The area number is also stored as the display order.
@@ -409,7 +409,7 @@ Partial Public Class frmUeber
 
             ' This runs for every tab, including tabs that never use the status. With nothing
             ' selected, SelectedItem is Nothing, .Value throws, and no report is printed.
-            Dim statusauswahl = CInt(CType(OptionComboBox.SelectedItem, AppGlobals.ComboItem).Value)
+            Dim statusauswahl = CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
 
             Select Case PrintHelpers.CurrentTab
 
@@ -418,7 +418,7 @@ Partial Public Class frmUeber
                     ' The Fill call runs before StatusFuerAusdruck here, so the status keys must
                     ' not already be added by FillWeightEntries.
                     Call FillWeightEntries(oDataTableLocal, hashVarWerte)
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, StatusComboBox.Visible, statusauswahl)
 
                     r = ResourceStrings.LookupString(586288)
                     addMitarbeiterQualifiaktionen = False
@@ -426,7 +426,7 @@ Partial Public Class frmUeber
                 Case AppGlobals.SelectedTabNames.Nachunternehmer
 
                     hashVarWerte.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(586273))
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
 
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
@@ -442,7 +442,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(484785), ResourceStrings.LookupString(354229))
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
 
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
@@ -457,7 +457,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(484785), ResourceStrings.LookupString(586339))
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
 
                     FillScaledEntriesAlt(oDataTableLocal, hashVarWerte, False)
 
@@ -476,7 +476,7 @@ Partial Public Class frmUeber
 
                         hashVarWerte.Add(ResourceStrings.LookupString(374982), ResourceStrings.LookupString(586663))
 
-                        StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                        StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
 
                         FillDetailTable(oDataTableLocal)
 
@@ -498,7 +498,7 @@ Partial Public Class frmUeber
                             hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
 
-                            StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                            StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
 
                             FillScaledEntriesAlt(oDataTableLocal, hashVarWerte, False)
 
@@ -522,7 +522,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
 
                     FillScaledEntriesAlt(oDataTableLocal, hashVarWerte, False)
 
@@ -569,7 +569,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(1783), ResourceStrings.LookupString(289378))
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, StatusComboBox.Visible, statusauswahl)
 
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
@@ -588,7 +588,7 @@ Partial Public Class frmUeber
 
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
 
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
@@ -604,7 +604,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(484785), ResourceStrings.LookupString(585909))
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
                     r = ResourceStrings.LookupString(586268)
@@ -618,7 +618,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(484785), ResourceStrings.LookupString(585876))
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
                     r = ResourceStrings.LookupString(586268)
@@ -632,7 +632,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(484785), ResourceStrings.LookupString(585968))
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
                     r = ResourceStrings.LookupString(586268)
@@ -646,7 +646,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(484785), ResourceStrings.LookupString(585949))
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
                     FillScaledEntriesAlt(oDataTableLocal, hashVarWerte, False)
 
                     r = ResourceStrings.LookupString(586268)
@@ -673,7 +673,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(1783), ResourceStrings.LookupString(289378))
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
                     FillScaledEntriesAlt(oDataTableLocal, hashVarWerte, False)
 
                     r = ResourceStrings.LookupString(586268)
@@ -697,7 +697,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(586252), ResourceStrings.LookupString(586353))
                     hashVarWerte.Add(ResourceStrings.LookupString(1783), ResourceStrings.LookupString(289378))
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
 
                     FillStatusTable(oDataTableLocal)
 
@@ -728,7 +728,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(484785), "")
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, StatusComboBox.Visible, statusauswahl)
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
                     r = ResourceStrings.LookupString(586268)
@@ -755,7 +755,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, StatusComboBox.Visible, statusauswahl)
 
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
@@ -771,7 +771,7 @@ Partial Public Class frmUeber
                     hashVarWerte.Add(ResourceStrings.LookupString(374982), "")
 
 
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, StatusComboBox.Visible, statusauswahl)
 
                     FillScaledEntries(oDataTableLocal, hashVarWerte, False)
 
@@ -810,7 +810,7 @@ Partial Public Class frmUeber
 
                     ' The status keys are added before 46883. Both calls use Add, so their keys
                     ' must differ.
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante2, StatusComboBox.Visible, statusauswahl)
                     hashVarWerte.Add(ResourceStrings.LookupString(46883), ResourceStrings.LookupString(289983))
 
                     FillLinkTable(oDataTableLocal, True)
@@ -822,7 +822,7 @@ Partial Public Class frmUeber
                 Case AppGlobals.SelectedTabNames.Benutzergruppe
 
                     hashVarWerte.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(587414))
-                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, OptionComboBox.Visible, statusauswahl)
+                    StatusFuerAusdruck(hashVarWerte, Variante.Variante1, StatusComboBox.Visible, statusauswahl)
                     hashVarWerte.Add(ResourceStrings.LookupString(46883), ResourceStrings.LookupString(289937))
 
                     FillLinkTable(oDataTableLocal, False)

@@ -10,18 +10,18 @@ Imports lorreVel.modGlobals
 Partial Public Class frmUeber
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents variant2Button As Button
+    Friend WithEvents ExtraButton As Button
     Friend WithEvents statusComboBox As ComboBox
-    Friend WithEvents constructionStatusComboBox As ComboBox
+    Friend WithEvents SecondaryComboBox As ComboBox
     Friend WithEvents statusLabel As Label
-    Friend WithEvents countLabel As Label
-    Friend WithEvents pictureBox As PictureBox
-    Friend WithEvents copyGroupBox As GroupBox
-    Friend WithEvents directRadioButton As RadioButton
-    Friend WithEvents copyRadioButton As RadioButton
-    Friend WithEvents mnoLabel As Label
+    Friend WithEvents RowInfoLabel As Label
+    Friend WithEvents pbHi As PictureBox
+    Friend WithEvents GroupBox1 As GroupBox
+    Friend WithEvents RadioButton1 As RadioButton
+    Friend WithEvents RadioButton2 As RadioButton
+    Friend WithEvents Label5 As Label
     Friend WithEvents bindingSource As BindingSource
-    Private WithEvents spellChecker As C1.Win.C1SpellChecker.C1SpellChecker
+    Private WithEvents spe As C1.Win.C1SpellChecker.C1SpellChecker
 
     ''' <summary>
     ''' MyBase.OnPaint is not called here, so handlers attached to this form's Paint event are not

@@ -293,7 +293,7 @@ Partial Public Class frmUeber
 
             ' SelectedItem must be a ComboItem whose Value converts to an integer. The state text
             ' is filled only when the filter is 0; otherwise it stays empty.
-            If CInt(CType(FilterComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+            If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                 ' States 2 and 3 share one text. Any other value leaves the column unset.
                 Select Case CInt(drv.Cells(ResourceStrings.LookupString(49628)).Value.ToString)
                     Case 1
@@ -396,7 +396,7 @@ Partial Public Class frmUeber
                         neuDRV(ResourceStrings.LookupString(386932)) = ResourceStrings.LookupString(388682)
                 End Select
 
-                If CInt(CType(FilterComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     Select Case CInt(drv.Cells(ResourceStrings.LookupString(49628)).Value.ToString)
                         Case 1
                             neuDRV(ResourceStrings.LookupString(16143)) = ResourceStrings.LookupString(49495)

@@ -304,7 +304,7 @@ Partial Public Class frmUeber
         My.Settings.Save()
         ' Processes pending window messages after saving, before the close continues.
         Application.DoEvents()
-        If CopyGroupCheckBox.Checked Then
+        If ExtendedModeCheckBox.Checked Then
             showGrpBxCopy = True
         Else
             showGrpBxCopy = False
@@ -319,7 +319,7 @@ Partial Public Class frmUeber
     ''' <summary>
     ''' Clears every grid selection and puts the print button tooltip back to its default text.
     ''' </summary>
-    Private Sub ResetGridSelection(sender As Object, e As EventArgs) Handles DeselectButton.Click
+    Private Sub ResetGridSelection(sender As Object, e As EventArgs) Handles HelpMenuItem.Click
         PagesGrid.ClearSelection()
         HintToolTip.SetToolTip(PrintButton, ResourceStrings.LookupString(587920))
     End Sub
@@ -327,7 +327,7 @@ Partial Public Class frmUeber
     ''' <summary>
     ''' Runs the tab-specific action and then restores the previous row selection.
     ''' </summary>
-    Private Sub OnSelectionActionClicked(sender As Object, e As EventArgs) Handles SelectionActionButton.Click
+    Private Sub OnSelectionActionClicked(sender As Object, e As EventArgs) Handles DetailsButton.Click
         Dim selectedIds As New List(Of Integer)
         ' Collects the ids of the selected rows before the action runs. Column 0 must hold a value
         ' that CInt can parse; an empty cell throws here.
@@ -401,7 +401,7 @@ Partial Public Class frmUeber
                     Case 1
                         My.Forms.frmUnfallstatistik.UnfallGrafik()
                     Case 2
-                        My.Forms.frmUnfallstatistik.UnfallUebersicht()
+                        My.Forms.frmUnfallstatistik.ShowTmqDialog()
                 End Select
             Case AppGlobals.SelectedTabNames.Gefahrstoff
                 ImportGisFile()
@@ -480,7 +480,7 @@ Partial Public Class frmUeber
     ''' Opens the tab-specific document, report or detail view, then restores the row selection the
     ''' same way as the selection action.
     ''' </summary>
-    Private Sub OnOpenActionClicked(sender As Object, e As EventArgs) Handles OpenActionButton.Click
+    Private Sub OnOpenActionClicked(sender As Object, e As EventArgs) Handles ExtraButton.Click
         Dim selectedIds As New List(Of Integer)
         For rowIndex As Integer = 0 To PagesGrid.Rows.Count - 1
             If PagesGrid.Rows(rowIndex).Selected Then

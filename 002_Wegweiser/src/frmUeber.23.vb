@@ -469,7 +469,7 @@ Partial Public Class frmUeber
         DatabaseUpdater.TagesTermine.gTgsTrmAnzeigeSetzen()
     End Sub
 
-    Private Sub OnStateComboChanged(ByVal sender As Object, ByVal e As EventArgs) Handles StateComboBox.SelectedIndexChanged
+    Private Sub OnStateComboChanged(ByVal sender As Object, ByVal e As EventArgs) Handles StatusComboBox.SelectedIndexChanged
         ' While _expandedFlag is set, filter changes are ignored and nothing is reloaded.
         If _expandedFlag Then Exit Sub
 
@@ -478,7 +478,7 @@ Partial Public Class frmUeber
         ' An item must be selected. Otherwise SelectedItem is Nothing and reading .Value throws.
         ' _modeFlag is set before RefreshTabData so the refresh sees it. Any other Zustand leaves
         ' the previous value.
-        Select Case CType(CType(StateComboBox.SelectedItem, AppGlobals.ComboItem).Value, DatabaseUpdater.Zustand)
+        Select Case CType(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value, DatabaseUpdater.Zustand)
             Case DatabaseUpdater.Zustand.inaktiv
                 _modeFlag = 2
             Case DatabaseUpdater.Zustand.archiviert
@@ -491,7 +491,7 @@ Partial Public Class frmUeber
 
         ' After the refresh, _modeFlag is overwritten: it becomes 2 for item value 3 and 0
         ' otherwise. The 1 set for archiviert therefore lasts only during the refresh.
-        If CInt(CType(StateComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 3 Then
+        If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 3 Then
             If OverViewProcess Then CancelButton.Visible = True
             _modeFlag = 0
         Else
@@ -507,20 +507,20 @@ Partial Public Class frmUeber
 
     End Sub
 
-    Private Sub OnFirstOptionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles FirstOptionRadio.CheckedChanged
+    Private Sub OnFirstOptionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RadioButton1.CheckedChanged
 
         ' CheckedChanged fires on both the radio being cleared and the one being set. The Checked
         ' test limits this to one refresh per switch.
-        If Not _expandedFlag And FirstOptionRadio.Checked Then
+        If Not _expandedFlag And RadioButton1.Checked Then
             RefreshTabData()
 
         End If
 
     End Sub
 
-    Private Sub OnSecondOptionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SecondOptionRadio.CheckedChanged
+    Private Sub OnSecondOptionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RadioButton2.CheckedChanged
 
-        If Not _expandedFlag And SecondOptionRadio.Checked Then
+        If Not _expandedFlag And RadioButton2.Checked Then
             RefreshTabData()
 
         End If

@@ -18,7 +18,7 @@ Partial Public Class frmUeber
     ''' DoEvents runs before and after Refresh so the reloaded data is painted before the handler
     ''' returns. Pending input can also run during these calls, including this handler again.
     ''' </summary>
-    Private Sub ToggleAndRefresh(sender As Object, e As EventArgs) Handles adql.SelectedIndexChanged
+    Private Sub ToggleAndRefresh(sender As Object, e As EventArgs) Handles SecondaryComboBox.SelectedIndexChanged
         If Not _expandedFlag Then
             _modeFlag = 0
             RefreshTabData()
@@ -32,14 +32,14 @@ Partial Public Class frmUeber
     ''' The sender must be a Button or the cast throws. Every button listed here is also listed in
     ''' the MouseLeave handler, so its normal image comes back.
     ''' </summary>
-    Private Sub SetPressedButtonImage(sender As Object, e As EventArgs) Handles adoz.MouseHover, adpa.MouseHover, adpb.MouseHover, adpc.MouseHover, adpd.MouseHover, adpe.MouseHover, adpf.MouseHover, adpi.MouseHover, adpo.MouseHover, adqi.MouseHover, adqj.MouseHover
+    Private Sub SetPressedButtonImage(sender As Object, e As EventArgs) Handles OkButton.MouseHover, CancelButton.MouseHover, HelpButton.MouseHover, PrintButton.MouseHover, SaveButton.MouseHover, ExitButton.MouseHover, CopyButton.MouseHover, ApplyButton.MouseHover, BackButton.MouseHover, DetailsButton.MouseHover, ExtraButton.MouseHover
 
         With CType(sender, Button)
             .Image = btnPics.getBtnPic(.Image, True)
         End With
     End Sub
 
-    Private Sub SetNormalButtonImage(sender As Object, e As EventArgs) Handles adoz.MouseLeave, adpa.MouseLeave, adpb.MouseLeave, adpc.MouseLeave, adpd.MouseLeave, adpe.MouseLeave, adpf.MouseLeave, adpi.MouseLeave, adpo.MouseLeave, adqi.MouseLeave, adqj.MouseLeave
+    Private Sub SetNormalButtonImage(sender As Object, e As EventArgs) Handles OkButton.MouseLeave, CancelButton.MouseLeave, HelpButton.MouseLeave, PrintButton.MouseLeave, SaveButton.MouseLeave, ExitButton.MouseLeave, CopyButton.MouseLeave, ApplyButton.MouseLeave, BackButton.MouseLeave, DetailsButton.MouseLeave, ExtraButton.MouseLeave
 
         With CType(sender, Button)
             .Image = btnPics.getBtnPic(.Image, False)
@@ -77,9 +77,9 @@ Partial Public Class frmUeber
         Select Case PrintHelpers.CurrentTab
 
             Case AppGlobals.SelectedTabNames.Arbeitsmittel
-                ' An item must be selected in adqk, because its Value is read directly. Only the
+                ' An item must be selected in StatusComboBox, because its Value is read directly. Only the
                 ' value 1 continues.
-                If CInt(CType(adqk.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then
                     MsgBox(ResourceStrings.LookupString(582844))
                     Exit Sub
                 End If
@@ -90,7 +90,7 @@ Partial Public Class frmUeber
                 dtResArbmPrf.HoleDaten(ResourceStrings.LookupString(582354), True, False)
 
                 ' The check above guarantees that the value appended here is 1.
-                strSQL = ResourceStrings.LookupString(582900) & CInt(CType(adqk.SelectedItem, AppGlobals.ComboItem).Value)
+                strSQL = ResourceStrings.LookupString(582900) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
 
                 dtHersteller.HoleDaten(strSQL, True, False)
 
@@ -245,7 +245,7 @@ Partial Public Class frmUeber
 
                 ' Same rule as for Arbeitsmittel: an item must be selected and its value must be
                 ' 1.
-                If CInt(CType(adqk.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 1 Then
                     MsgBox(ResourceStrings.LookupString(582844))
                     Exit Sub
                 End If
@@ -256,7 +256,7 @@ Partial Public Class frmUeber
 
                 dtResPsa.HoleDaten(ResourceStrings.LookupString(583075), True, False)
 
-                strSQL = ResourceStrings.LookupString(583159) & CInt(CType(adqk.SelectedItem, AppGlobals.ComboItem).Value)
+                strSQL = ResourceStrings.LookupString(583159) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
                 dtHerstellerPsa.HoleDaten(strSQL, True, False)
 
                 If dtHerstellerPsa.AnzahlZeilen = 0 Then

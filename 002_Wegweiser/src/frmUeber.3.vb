@@ -12,7 +12,7 @@ Partial Public Class frmUeber
     Private Sub InitializeTabs(e As Object, g As EventArgs) Handles MyBase.Load
         Try
             Me.Font = gFntStd
-            HeadingLabel.Font = gFntStdBld
+            DescriptionLabel.Font = gFntStdBld
 
             ' The list is created anew on every load and holds at most one id, added near the end
             ' of this method.
@@ -27,11 +27,11 @@ Partial Public Class frmUeber
 
             ' Both branches check the automatic option; only the copy group's visibility differs.
             If Not showGrpBxCopy Then
-                grpBx4Copy.Visible = False
-                rdbtnAutoMatic.Checked = True
+                GroupBox1.Visible = False
+                RadioButton1.Checked = True
             Else
-                grpBx4Copy.Visible = True
-                rdbtnAutoMatic.Checked = True
+                GroupBox1.Visible = True
+                RadioButton1.Checked = True
             End If
 
 
@@ -518,7 +518,7 @@ Partial Public Class frmUeber
             ' A visible copy group overrides the filter visibility that the category block set
             ' earlier. Because this runs last, the copy group and the filter controls never show
             ' together.
-            If grpBx4Copy.Visible Then
+            If GroupBox1.Visible Then
                 cmbBxFunktion.Visible = False
                 GrpBxFunktionZusatz.Visible = False
             End If

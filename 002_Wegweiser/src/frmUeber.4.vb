@@ -114,7 +114,7 @@ Partial Public Class frmUeber
         SelectionComboBox.Visible = False
         TitleLabel.Visible = False
         _selectedIds.Clear()
-        ActionButton.Visible = False
+        ExtraButton.Visible = False
         DetailsButton.Visible = False
         StatusComboBox.Items.Clear()
         SecondaryComboBox.Items.Clear()
@@ -131,7 +131,7 @@ Partial Public Class frmUeber
 
     Private Sub ApplyFonts()
         Me.Font = lorreVel.modShared.gFntStd
-        InfoLabel.Font = lorreVel.modShared.gFntStdBld
+        CopyrightLabel.Font = lorreVel.modShared.gFntStdBld
         StatusLabel.Font = lorreVel.modShared.gFntStdBld
         TitleLabel.Font = lorreVel.modShared.gFntStdBld
         CopyrightLabel.Font = lorreVel.modShared.gFntTtl2

@@ -89,11 +89,11 @@ Partial Public Class frmUeber
             ' text column is shown later instead of filtering by status.
             Dim beschriftung As Boolean = False
             If OverViewProcess Then
-                If CInt(CType(StatusFilterComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
                     If Not queryText.ToUpper.Contains(ResourceStrings.LookupString(383199)) Then
-                        queryText &= ResourceStrings.LookupString(551113) & CInt(CType(StatusFilterComboBox.SelectedItem, AppGlobals.ComboItem).Value)
+                        queryText &= ResourceStrings.LookupString(551113) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
                     Else
-                        queryText &= ResourceStrings.LookupString(550948) & CInt(CType(StatusFilterComboBox.SelectedItem, AppGlobals.ComboItem).Value)
+                        queryText &= ResourceStrings.LookupString(550948) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
                     End If
                 Else
                     beschriftung = True
@@ -328,7 +328,7 @@ Partial Public Class frmUeber
                     .Columns(ResourceStrings.LookupString(16143)).Visible = True
                 End If
                 ' Only status value 3 shows these two extra columns.
-                If CInt(CType(StatusFilterComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                     .Columns(ResourceStrings.LookupString(14400)).Visible = True
                     .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(273763)
                     .Columns(ResourceStrings.LookupString(14400)).FillWeight = 18
@@ -370,10 +370,10 @@ Partial Public Class frmUeber
         Try
             Dim queryText As String = ""
             Dim exclusionData As New DBDaten(AppGlobals.FDB)
-            If CInt(CType(StatusFilterComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+            If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                 queryText = ResourceStrings.LookupString(552156)
             Else
-                queryText = ResourceStrings.LookupString(552026) & CInt(CType(StatusFilterComboBox.SelectedItem, AppGlobals.ComboItem).Value)
+                queryText = ResourceStrings.LookupString(552026) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
             End If
             If OhneListe IsNot Nothing AndAlso OhneListe.Count > 0 Then
                 Dim idList As String = ""
@@ -395,8 +395,8 @@ Partial Public Class frmUeber
                 ' Statusst is True only when a status item is selected and its value is 0. Only
                 ' then is the status column shown.
                 Dim Statusst As Boolean = False
-                If Not StatusFilterComboBox.SelectedItem Is Nothing Then
-                    If CInt(CType(StatusFilterComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then Statusst = True
+                If Not StatusComboBox.SelectedItem Is Nothing Then
+                    If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then Statusst = True
                 End If
                 .Columns(ResourceStrings.LookupString(78865)).Visible = True
                 .Columns(ResourceStrings.LookupString(552444)).HeaderText = ResourceStrings.LookupString(13887)

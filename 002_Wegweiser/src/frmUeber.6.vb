@@ -14,8 +14,8 @@ Partial Public Class frmUeber
       su = ResourceStrings.LookupString(552421) 'setze das Criterium danach, wonach die Daten nach WHERE gefiltert werden
       ' A view value of 0 adds no view condition. The erst flag tells later conditions whether
       ' they are the first one appended, which picks the joining string.
-      If CInt(CType(cboAnsicht.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
-        su &= ResourceStrings.LookupString(549971) & CInt(CType(cboAnsicht.SelectedItem, AppGlobals.ComboItem).Value)
+      If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
+        su &= ResourceStrings.LookupString(549971) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
         erst = True
       End If
 
@@ -207,7 +207,7 @@ Partial Public Class frmUeber
 
         ' Fill weights are relative to each other. View 0 adds a column and narrows two others to
         ' make room, and view 3 adds two columns instead.
-        If CInt(CType(cboAnsicht.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+        If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
           .Columns(ResourceStrings.LookupString(16143)).Visible = True
           .Columns(ResourceStrings.LookupString(16143)).HeaderText = ResourceStrings.LookupString(16143)
           .Columns(ResourceStrings.LookupString(16143)).FillWeight = 20
@@ -215,7 +215,7 @@ Partial Public Class frmUeber
           .Columns(ResourceStrings.LookupString(78865)).FillWeight = 45
           .Columns(ResourceStrings.LookupString(289983)).FillWeight = 50
 
-        ElseIf CInt(CType(cboAnsicht.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+        ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
           .Columns(ResourceStrings.LookupString(14400)).Visible = True
           .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(273763)
           .Columns(ResourceStrings.LookupString(14400)).FillWeight = 32

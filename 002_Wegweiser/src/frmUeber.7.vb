@@ -23,7 +23,7 @@ Partial Public Class frmUeber
                 ' When OverViewProcess is True, a level must be selected here. A Nothing
                 ' SelectedItem fails the cast chain and ends in the catch. Level 0 uses its own
                 ' query; any other level appends its number to the query text.
-                If CInt(CType(cboLevel.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     'neighbour Process
 
                     ProcTxt = ResourceStrings.LookupString(547426)
@@ -31,7 +31,7 @@ Partial Public Class frmUeber
                     'Überblick
 
                     ProcTxt = ResourceStrings.LookupString(547824)
-                    ProcTxt += ResourceStrings.LookupString(551563) & CInt(CType(cboLevel.SelectedItem, AppGlobals.ComboItem).Value)
+                    ProcTxt += ResourceStrings.LookupString(551563) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
 
                 End If
 
@@ -194,15 +194,15 @@ Partial Public Class frmUeber
 
                     ' Unlike the query step above, this layout step tolerates a missing selection
                     ' and keeps the default weights.
-                    If cboLevel.SelectedItem IsNot Nothing Then
+                    If StatusComboBox.SelectedItem IsNot Nothing Then
 
 
-                        If CInt(CType(cboLevel.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                        If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                             .Columns(ResourceStrings.LookupString(551740)).Visible = True
                             .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
                             .Columns(ResourceStrings.LookupString(551740)).FillWeight = 7
                             .Columns(ResourceStrings.LookupString(551740)).DisplayIndex = 3
-                        ElseIf CInt(CType(cboLevel.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                        ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                             .Columns(ResourceStrings.LookupString(14400)).Visible = True
                             .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(273763)
                             .Columns(ResourceStrings.LookupString(14400)).FillWeight = 10
@@ -497,7 +497,7 @@ Partial Public Class frmUeber
 
     ''' <summary>
     ''' Fills PagesGrid with norm requirement assignments, their dates and a fulfilled label. Rows
-    ''' are dropped when they have no counterpart in the full list or, unless chkShowAll is checked,
+    ''' are dropped when they have no counterpart in the full list or, unless ShowAllCheckBox is checked,
     ''' when their norm is excluded.
     ''' </summary>
     Private Sub LoadAssignments()
@@ -510,15 +510,15 @@ Partial Public Class frmUeber
 
             'Überblick
             Dim ProcTxt As String = ResourceStrings.LookupString(548425)
-            ' A visible cboLevel means the overview of all objects. Otherwise the query is limited
+            ' A visible StatusComboBox means the overview of all objects. Otherwise the query is limited
             ' to selectedObjID.
-            Dim bOverViewAll As Boolean = cboLevel.Visible
+            Dim bOverViewAll As Boolean = StatusComboBox.Visible
 
 
             If bOverViewAll Then
-                ' A level must be selected when cboLevel is visible. Only levels 1 and 2 add a
+                ' A level must be selected when StatusComboBox is visible. Only levels 1 and 2 add a
                 ' filter fragment.
-                Dim level As Integer = CInt(CType(cboLevel.SelectedItem, AppGlobals.ComboItem).Value)
+                Dim level As Integer = CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
 
                 If level = 2 Then
 
@@ -603,8 +603,8 @@ Partial Public Class frmUeber
 
             Next
 
-            ' With chkShowAll checked, no row is hidden for its norm and no marker is added.
-            If chkShowAll.Checked = False Then
+            ' With ShowAllCheckBox checked, no row is hidden for its norm and no marker is added.
+            If ShowAllCheckBox.Checked = False Then
                 For iZei As Integer = 0 To OverView.Tabelle.Rows.Count - 1
                     If OverView.Tabelle.Rows(iZei).RowState = DataRowState.Deleted Then
                         Continue For

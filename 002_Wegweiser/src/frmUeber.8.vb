@@ -165,9 +165,9 @@ Partial Public Class frmUeber
             Else
                 ' Unlike the later checks, this path needs a selected category. With none, CType
                 ' yields Nothing and reading Value throws into the Catch.
-                If CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     tb = ResourceStrings.LookupString(541614)
-                Else : tb = ResourceStrings.LookupString(541481) & CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value)
+                Else : tb = ResourceStrings.LookupString(541481) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
                 End If
             End If
 
@@ -224,12 +224,12 @@ Partial Public Class frmUeber
                     .Columns.Insert(3, cbc)
                     .Columns(3).FillWeight = ziw
                 End If
-                If CategoryComboBox.SelectedItem IsNot Nothing Then
-                    If CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If StatusComboBox.SelectedItem IsNot Nothing Then
+                    If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                         .Columns(ResourceStrings.LookupString(551740)).Visible = True
                         .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
                         .Columns(ResourceStrings.LookupString(551740)).FillWeight = 10
-                    ElseIf CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                    ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                         ' For category 3 the main column gives up weight to make room for the two
                         ' extra columns.
                         .Columns(ResourceStrings.LookupString(12669)).FillWeight = 55
@@ -269,9 +269,9 @@ Partial Public Class frmUeber
                 PagesGrid.DataSource = obj.Tabelle
             Else
                 Dim obj_1 As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
-                If CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     obj_1.HoleDaten(ResourceStrings.LookupString(541083), True, False)
-                Else : obj_1.HoleDaten(ResourceStrings.LookupString(540953) & CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
+                Else : obj_1.HoleDaten(ResourceStrings.LookupString(540953) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
                 End If
                 PagesGrid.DataSource = obj_1.Tabelle
             End If
@@ -309,15 +309,15 @@ Partial Public Class frmUeber
                 chckbx.SortMode = DataGridViewColumnSortMode.Programmatic
                 chckbx.Visible = True
                 .Columns.Insert(4, chckbx)
-                If CategoryComboBox.SelectedItem IsNot Nothing Then
-                    If CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If StatusComboBox.SelectedItem IsNot Nothing Then
+                    If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                         .Columns(ResourceStrings.LookupString(551740)).Visible = True
                         .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
                         .Columns(ResourceStrings.LookupString(12567)).FillWeight = 60
                         .Columns(ResourceStrings.LookupString(16272)).FillWeight = 12
                         .Columns(ResourceStrings.LookupString(81372)).FillWeight = 12
                         .Columns(ResourceStrings.LookupString(551740)).FillWeight = 9
-                    ElseIf CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                    ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                         .Columns(ResourceStrings.LookupString(14400)).Visible = True
                         .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(273763)
                         .Columns(ResourceStrings.LookupString(14400)).FillWeight = 45
@@ -358,10 +358,10 @@ Partial Public Class frmUeber
                 obj.HoleDaten(s, True, False)
                 PagesGrid.DataSource = obj.Tabelle
             Else
-                If CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     obj.HoleDaten(ResourceStrings.LookupString(542247), True, False)
                 Else
-                    obj.HoleDaten(ResourceStrings.LookupString(542626) & CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
+                    obj.HoleDaten(ResourceStrings.LookupString(542626) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
                 End If
 
                 Dim __objekteZU As lorreVel.DBDaten = New lorreVel.DBDaten(AppGlobals.FDB)
@@ -421,12 +421,12 @@ Partial Public Class frmUeber
                 ' stz records whether a category is selected, because the weight branch below
                 ' depends on it.
                 Dim stz As Boolean = False
-                If CategoryComboBox.SelectedItem IsNot Nothing Then
+                If StatusComboBox.SelectedItem IsNot Nothing Then
                     stz = True
-                    If CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                    If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                         .Columns(ResourceStrings.LookupString(551740)).Visible = True
                         .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
-                    ElseIf CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                    ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                         .Columns(ResourceStrings.LookupString(14400)).Visible = True
                         .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(273763)
                         .Columns(ResourceStrings.LookupString(14400)).ToolTipText = ResourceStrings.LookupString(273749)
@@ -446,10 +446,10 @@ Partial Public Class frmUeber
                         .Columns(ResourceStrings.LookupString(62182)).FillWeight = 40
                         .Columns(ResourceStrings.LookupString(81372)).FillWeight = 15
                         .Columns(ResourceStrings.LookupString(153743)).FillWeight = 40
-                        If CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                        If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                             .Columns(ResourceStrings.LookupString(551740)).FillWeight = 11
                             .Columns(ResourceStrings.LookupString(551740)).DisplayIndex = 9
-                        ElseIf CInt(CType(CategoryComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                        ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                             .Columns(ResourceStrings.LookupString(62182)).FillWeight = 38
                             .Columns(ResourceStrings.LookupString(153743)).FillWeight = 38
                             .Columns(ResourceStrings.LookupString(14400)).FillWeight = 17

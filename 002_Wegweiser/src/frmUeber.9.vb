@@ -27,12 +27,12 @@ Partial Public Class frmUeber
                 ' SelectedItem must be set here. If it is Nothing, the cast throws and the handler
                 ' ends the binding, because the Nothing check further down does not guard this
                 ' branch.
-                If CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                     'Anlage Wefas
                     x.HoleDaten(ResourceStrings.LookupString(541766), True, False)
                 Else
                     'Anlage613
-                    x.HoleDaten(ResourceStrings.LookupString(542148) & CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
+                    x.HoleDaten(ResourceStrings.LookupString(542148) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value), True, False)
                 End If
                 persons.HoleDaten(ResourceStrings.LookupString(541976), False, False)      'Alle Personen als virtuelle Spalte
                 x.Tabelle.Columns.Add(ResourceStrings.LookupString(153743))    'Virtuelle Spalte
@@ -98,15 +98,15 @@ Partial Public Class frmUeber
             ' applied only then.
             Dim rr As Boolean = False
 
-            If AreaComboBox.SelectedItem IsNot Nothing Then
+            If StatusComboBox.SelectedItem IsNot Nothing Then
                 rr = True
 
                 With PagesGrid
-                    If CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                    If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                         .Columns(ResourceStrings.LookupString(551740)).Visible = True
                         .Columns(ResourceStrings.LookupString(551740)).DisplayIndex = 5
                         .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
-                    ElseIf CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                    ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                         .Columns(ResourceStrings.LookupString(14400)).Visible = True
                         .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(273763)
                         .Columns(ResourceStrings.LookupString(14400)).FillWeight = 25
@@ -129,10 +129,10 @@ Partial Public Class frmUeber
                     PagesGrid.Columns(ResourceStrings.LookupString(81372)).FillWeight = 15
                     PagesGrid.Columns(ResourceStrings.LookupString(153743)).FillWeight = 40
 
-                    If CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                    If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                         PagesGrid.Columns(ResourceStrings.LookupString(551740)).FillWeight = 11
                         PagesGrid.Columns(ResourceStrings.LookupString(551740)).DisplayIndex = 9
-                    ElseIf CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                    ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                         ' With area 3 the weights become 38, 15, 38, 14 and 12, a total of 117.
                         PagesGrid.Columns(ResourceStrings.LookupString(14463)).FillWeight = 38
                         PagesGrid.Columns(ResourceStrings.LookupString(153743)).FillWeight = 38
@@ -177,11 +177,11 @@ Partial Public Class frmUeber
                 If listForForms = False Then
                     SaveButton.Visible = True
                     SaveButton.Text = ResourceStrings.LookupString(384426)
-                    If ModePanel.Visible = True And ModeCheckBox.Checked = True Then SaveButton.Text = ResourceStrings.LookupString(543239)
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then SaveButton.Text = ResourceStrings.LookupString(543239)
                 Else
                     SaveButton.Visible = False
                 End If
-                If UeRadioButton.Checked Then
+                If RadioButton1.Checked Then
                     'ÜR
                     x.HoleDaten(ResourceStrings.LookupString(543240), True, False)
                 Else
@@ -296,15 +296,15 @@ Partial Public Class frmUeber
             Dim x As New DBDaten(AppGlobals.FDB)
 
             If OverViewProcess Then
-                If CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
+                If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) <> 0 Then
                     'Anlage613 Filter
-                    sql = ResourceStrings.LookupString(543534) & CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value)
+                    sql = ResourceStrings.LookupString(543534) & CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value)
                 Else
                     'Anlage Wefas
                     sql = ResourceStrings.LookupString(543605)
                 End If
 
-                If UeRadioButton.Checked Then
+                If RadioButton1.Checked Then
                     'ÜR
                     If sql.ToLower.Contains(ResourceStrings.LookupString(541546)) = True Then
                         sql = sql & ResourceStrings.LookupString(542851)
@@ -390,7 +390,7 @@ Partial Public Class frmUeber
                 If listForForms = False Then
                     SaveButton.Visible = True
                     SaveButton.Text = ResourceStrings.LookupString(384426)
-                    If ModePanel.Visible = True And ModeCheckBox.Checked = True Then SaveButton.Text = ResourceStrings.LookupString(543239)
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then SaveButton.Text = ResourceStrings.LookupString(543239)
 
                     ' MultiSelect is changed only when listForForms is False. Otherwise the grid
                     ' keeps its current setting.
@@ -441,13 +441,13 @@ Partial Public Class frmUeber
                 .Columns(8).FillWeight = 13
 
                 ' The area columns are set only while the area box is visible.
-                If AreaComboBox.Visible = True Then   '   Bereich
-                    If CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                If StatusComboBox.Visible = True Then   '   Bereich
+                    If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                         .Columns(ResourceStrings.LookupString(551740)).Visible = True
                         .Columns(ResourceStrings.LookupString(551740)).HeaderText = ResourceStrings.LookupString(16143)
                         .Columns(ResourceStrings.LookupString(551740)).FillWeight = 12
                         .Columns(ResourceStrings.LookupString(551740)).DisplayIndex = 21
-                    ElseIf CInt(CType(AreaComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
+                    ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                         .Columns(ResourceStrings.LookupString(14400)).Visible = True
                         .Columns(ResourceStrings.LookupString(14400)).HeaderText = ResourceStrings.LookupString(273763)
                         .Columns(ResourceStrings.LookupString(14400)).FillWeight = 25
@@ -463,7 +463,7 @@ Partial Public Class frmUeber
 
             ' The category column is added only in overview mode, so this check must keep the
             ' OverViewProcess condition.
-            If OverViewProcess = True And UeRadioButton.Checked = False Then
+            If OverViewProcess = True And RadioButton1.Checked = False Then
                 'UB dazu wenn Überblick ausgewält wurde
                 PagesGrid.Columns(ResourceStrings.LookupString(53167)).Visible = True
                 PagesGrid.Columns(ResourceStrings.LookupString(53167)).FillWeight = 35

@@ -20,7 +20,7 @@ Partial Class frmUeber
         Me.BackButton = New System.Windows.Forms.Button()
         Me.PrintButton = New System.Windows.Forms.Button()
         Me.DetailsButton = New System.Windows.Forms.Button()
-        Me.btUp = New System.Windows.Forms.Button()
+        Me.ExtraButton = New System.Windows.Forms.Button()
         Me.HeaderPanel = New System.Windows.Forms.Panel()
         Me.PagesGrid = New System.Windows.Forms.DataGridView()
         Me.ButtonFlowPanel = New System.Windows.Forms.FlowLayoutPanel()
@@ -34,12 +34,12 @@ Partial Class frmUeber
         Me.SidePanel = New System.Windows.Forms.Panel()
         Me.SelectionComboBox = New System.Windows.Forms.ComboBox()
         Me.pbHi = New System.Windows.Forms.PictureBox()
-        Me.cbtyp = New System.Windows.Forms.ComboBox()
-        Me.cbpr = New System.Windows.Forms.ComboBox()
-        Me.lbt = New System.Windows.Forms.Label()
+        Me.StatusComboBox = New System.Windows.Forms.ComboBox()
+        Me.SecondaryComboBox = New System.Windows.Forms.ComboBox()
+        Me.StatusLabel = New System.Windows.Forms.Label()
         Me.TitleLabel = New System.Windows.Forms.Label()
         Me.CopyrightLabel = New System.Windows.Forms.Label()
-        Me.lbka2 = New System.Windows.Forms.Label()
+        Me.RowInfoLabel = New System.Windows.Forms.Label()
         Me.DescriptionLabel = New System.Windows.Forms.Label()
         Me.VersionLabel = New System.Windows.Forms.Label()
         Me.NextButton = New System.Windows.Forms.Button()
@@ -153,7 +153,7 @@ Partial Class frmUeber
         Me.TopFlowPanel.Controls.Add(Me.BackButton)
         Me.TopFlowPanel.Controls.Add(Me.PrintButton)
         Me.TopFlowPanel.Controls.Add(Me.DetailsButton)
-        Me.TopFlowPanel.Controls.Add(Me.btUp)
+        Me.TopFlowPanel.Controls.Add(Me.ExtraButton)
         Me.TopFlowPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TopFlowPanel.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
         Me.TopFlowPanel.Location = New System.Drawing.Point(732, 210)
@@ -252,19 +252,19 @@ Partial Class frmUeber
         '
         'btUp
         '
-        Me.btUp.BackColor = System.Drawing.SystemColors.Control
-        Me.btUp.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-        Me.btUp.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.btUp.Location = New System.Drawing.Point(6, 172)
-        Me.btUp.Margin = New System.Windows.Forms.Padding(6, 2, 0, 0)
-        Me.btUp.Name = "btUp"
-        Me.btUp.Size = New System.Drawing.Size(175, 32)
-        Me.btUp.TabIndex = 5
-        Me.btUp.Text = "Wo bin ich?"
-        Me.btUp.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.btUp.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
-        Me.HintToolTip.SetToolTip(Me.btUp, "zeige, wo du gerade bist")
-        Me.btUp.UseVisualStyleBackColor = True
+        Me.ExtraButton.BackColor = System.Drawing.SystemColors.Control
+        Me.ExtraButton.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.ExtraButton.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.ExtraButton.Location = New System.Drawing.Point(6, 172)
+        Me.ExtraButton.Margin = New System.Windows.Forms.Padding(6, 2, 0, 0)
+        Me.ExtraButton.Name = "btUp"
+        Me.ExtraButton.Size = New System.Drawing.Size(175, 32)
+        Me.ExtraButton.TabIndex = 5
+        Me.ExtraButton.Text = "Wo bin ich?"
+        Me.ExtraButton.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.ExtraButton.TextImageRelation = System.Windows.Forms.TextImageRelation.TextBeforeImage
+        Me.HintToolTip.SetToolTip(Me.ExtraButton, "zeige, wo du gerade bist")
+        Me.ExtraButton.UseVisualStyleBackColor = True
         '
         'HeaderPanel
         '
@@ -434,12 +434,12 @@ Partial Class frmUeber
         '
         Me.SidePanel.Controls.Add(Me.SelectionComboBox)
         Me.SidePanel.Controls.Add(Me.pbHi)
-        Me.SidePanel.Controls.Add(Me.cbtyp)
-        Me.SidePanel.Controls.Add(Me.cbpr)
-        Me.SidePanel.Controls.Add(Me.lbt)
+        Me.SidePanel.Controls.Add(Me.StatusComboBox)
+        Me.SidePanel.Controls.Add(Me.SecondaryComboBox)
+        Me.SidePanel.Controls.Add(Me.StatusLabel)
         Me.SidePanel.Controls.Add(Me.TitleLabel)
         Me.SidePanel.Controls.Add(Me.CopyrightLabel)
-        Me.SidePanel.Controls.Add(Me.lbka2)
+        Me.SidePanel.Controls.Add(Me.RowInfoLabel)
         Me.SidePanel.Controls.Add(Me.DescriptionLabel)
         Me.SidePanel.Controls.Add(Me.VersionLabel)
         Me.SidePanel.Controls.Add(Me.NextButton)
@@ -477,33 +477,33 @@ Partial Class frmUeber
         '
         'cbtyp
         '
-        Me.cbtyp.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbtyp.FormattingEnabled = True
-        Me.cbtyp.Location = New System.Drawing.Point(134, 64)
-        Me.cbtyp.Name = "cbtyp"
-        Me.cbtyp.Size = New System.Drawing.Size(124, 23)
-        Me.cbtyp.TabIndex = 6
-        Me.cbtyp.TabStop = False
+        Me.StatusComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.StatusComboBox.FormattingEnabled = True
+        Me.StatusComboBox.Location = New System.Drawing.Point(134, 64)
+        Me.StatusComboBox.Name = "cbtyp"
+        Me.StatusComboBox.Size = New System.Drawing.Size(124, 23)
+        Me.StatusComboBox.TabIndex = 6
+        Me.StatusComboBox.TabStop = False
         '
         'cbpr
         '
-        Me.cbpr.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbpr.FormattingEnabled = True
-        Me.cbpr.Location = New System.Drawing.Point(134, 64)
-        Me.cbpr.Name = "cbpr"
-        Me.cbpr.Size = New System.Drawing.Size(124, 23)
-        Me.cbpr.TabIndex = 6
-        Me.cbpr.TabStop = False
+        Me.SecondaryComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.SecondaryComboBox.FormattingEnabled = True
+        Me.SecondaryComboBox.Location = New System.Drawing.Point(134, 64)
+        Me.SecondaryComboBox.Name = "cbpr"
+        Me.SecondaryComboBox.Size = New System.Drawing.Size(124, 23)
+        Me.SecondaryComboBox.TabIndex = 6
+        Me.SecondaryComboBox.TabStop = False
         '
         'lbt
         '
-        Me.lbt.AutoSize = True
-        Me.lbt.Location = New System.Drawing.Point(3, 69)
-        Me.lbt.Name = "lbt"
-        Me.lbt.Size = New System.Drawing.Size(128, 15)
-        Me.lbt.TabIndex = 5
-        Me.lbt.Text = "Übergeordneter Ast"
-        Me.lbt.TextAlign = System.Drawing.ContentAlignment.TopRight
+        Me.StatusLabel.AutoSize = True
+        Me.StatusLabel.Location = New System.Drawing.Point(3, 69)
+        Me.StatusLabel.Name = "lbt"
+        Me.StatusLabel.Size = New System.Drawing.Size(128, 15)
+        Me.StatusLabel.TabIndex = 5
+        Me.StatusLabel.Text = "Übergeordneter Ast"
+        Me.StatusLabel.TextAlign = System.Drawing.ContentAlignment.TopRight
         '
         'TitleLabel
         '
@@ -530,16 +530,16 @@ Partial Class frmUeber
         '
         'lbka2
         '
-        Me.lbka2.AutoSize = True
-        Me.lbka2.BackColor = System.Drawing.Color.Transparent
-        Me.lbka2.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Bold)
-        Me.lbka2.ForeColor = System.Drawing.Color.Tomato
-        Me.lbka2.Location = New System.Drawing.Point(7, 68)
-        Me.lbka2.Name = "lbka2"
-        Me.lbka2.Size = New System.Drawing.Size(163, 16)
-        Me.lbka2.TabIndex = 93
-        Me.lbka2.Text = "Charakter muss geändert werden!"
-        Me.lbka2.Visible = False
+        Me.RowInfoLabel.AutoSize = True
+        Me.RowInfoLabel.BackColor = System.Drawing.Color.Transparent
+        Me.RowInfoLabel.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Bold)
+        Me.RowInfoLabel.ForeColor = System.Drawing.Color.Tomato
+        Me.RowInfoLabel.Location = New System.Drawing.Point(7, 68)
+        Me.RowInfoLabel.Name = "lbka2"
+        Me.RowInfoLabel.Size = New System.Drawing.Size(163, 16)
+        Me.RowInfoLabel.TabIndex = 93
+        Me.RowInfoLabel.Text = "Charakter muss geändert werden!"
+        Me.RowInfoLabel.Visible = False
         '
         'DescriptionLabel
         '

@@ -154,6 +154,7 @@ Partial Public Class frmUeber
     Sub New()
         bShowTUeb = False
         InitializeComponent()
+        ErgaenzeSteuerelemente()
     End Sub
 
     'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.

@@ -112,7 +112,7 @@ Partial Public Class frmUnfallstatistik
         Try
             Dim bolUnGültig As Boolean = False
             If ButtonPanel.HasChanged = True Then
-                If ButtonPanel.SaveButton.Enabled = True Then
+                If ButtonPanel.btnOK.Enabled = True Then
                     Dim eintrageaendert As MsgBoxResult = MsgBox(ResourceStrings.LookupString(15360), MsgBoxStyle.YesNo, ResourceStrings.LookupString(15481))
                     If eintrageaendert = MsgBoxResult.Yes Then
                         SaveChanges()

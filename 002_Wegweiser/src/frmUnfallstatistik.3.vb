@@ -6,7 +6,7 @@ Partial Public Class frmUnfallstatistik
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub LoadEmployeeData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadEmployeeButton.Click
+    Private Sub LoadEmployeeData(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SearchButton.Click
         Dim t As lorreVel.DBDaten
         Dim ID As String
         ' Asks before overwriting when year or month already hold text. The other fields are
@@ -194,7 +194,7 @@ Partial Public Class frmUnfallstatistik
     End Sub
 
     Private Sub OnSeventhValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
-        SeventhValueTextBox.TextChanged
+        ShareTextBox.TextChanged
 
         If _isLoading = True Then Exit Sub
 
@@ -210,7 +210,7 @@ Partial Public Class frmUnfallstatistik
     ''' Ignores _isInitialized2, so after loading, any edit here marks the record changed.
     ''' </summary>
     Private Sub OnLoadingStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
-    LoadingStateTextBox.TextChanged
+    RegionTextBox.TextChanged
 
         If _isLoading = True Then Exit Sub
 
@@ -218,7 +218,7 @@ Partial Public Class frmUnfallstatistik
 
     End Sub
 
-    Private Sub OnEighthValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EighthValueTextBox.TextChanged
+    Private Sub OnEighthValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DistrictTextBox.TextChanged
 
         If _isLoading = True Then Exit Sub
 
@@ -229,7 +229,7 @@ Partial Public Class frmUnfallstatistik
         End If
     End Sub
 
-    Private Sub OnNinthValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NinthValueTextBox.TextChanged
+    Private Sub OnNinthValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CityTextBox.TextChanged
 
         If _isLoading = True Then Exit Sub
 
@@ -240,7 +240,7 @@ Partial Public Class frmUnfallstatistik
         End If
     End Sub
 
-    Private Sub OnTenthValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TenthValueTextBox.TextChanged
+    Private Sub OnTenthValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StreetTextBox.TextChanged
 
         If _isLoading = True Then Exit Sub
 
@@ -251,7 +251,7 @@ Partial Public Class frmUnfallstatistik
         End If
     End Sub
 
-    Private Sub OnEleventhValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EleventhValueTextBox.TextChanged
+    Private Sub OnEleventhValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PostalCodeTextBox.TextChanged
 
         If _isLoading = True Then Exit Sub
 
@@ -262,7 +262,7 @@ Partial Public Class frmUnfallstatistik
         End If
     End Sub
 
-    Private Sub OnTwelfthValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TwelfthValueTextBox.TextChanged
+    Private Sub OnTwelfthValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NotesTextBox.TextChanged
 
         If _isLoading = True Then Exit Sub
 
@@ -273,20 +273,20 @@ Partial Public Class frmUnfallstatistik
         End If
     End Sub
 
-    Private Sub SelectFirstView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FirstViewButton.Click
+    Private Sub SelectFirstView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton.Click
 
         SelectView(0)
     End Sub
 
-    Private Sub SelectSecondView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SecondViewButton.Click
+    Private Sub SelectSecondView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         SelectView(1)
     End Sub
 
-    Private Sub SelectThirdView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThirdViewButton.Click
+    Private Sub SelectThirdView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton.Click
         SelectView(2)
     End Sub
 
-    Private Sub SelectFourthView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FourthViewButton.Click
+    Private Sub SelectFourthView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
         SelectView(3)
 
     End Sub
@@ -764,7 +764,7 @@ Partial Public Class frmUnfallstatistik
 
     End Sub
 
-    Private Sub ExportReportTable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportReportButton.Click
+    Private Sub ExportReportTable(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         Dim t As DataTable = Nothing
         Dim HeaderFelder As New List(Of String)
         Try

@@ -8,7 +8,7 @@ Partial Public Class frmUnfallstatistik
 
 
 #Region "BerichtintegrierenClick"
-    Private Sub OnCreateReportClick(sender As Object, e As System.EventArgs) Handles CreateReportButton.Click
+    Private Sub OnCreateReportClick(sender As Object, e As System.EventArgs) Handles ConfirmButton.Click
         Dim DT As DataTable = Nothing
         Dim DT1 As DataTable = Nothing
         Dim STR As New List(Of String)
@@ -63,7 +63,7 @@ Partial Public Class frmUnfallstatistik
 
     End Sub
 
-    Private Sub OnShowFilmClick(sender As Object, e As EventArgs) Handles FilmButton.Click
+    Private Sub OnShowFilmClick(sender As Object, e As EventArgs) Handles ThumbnailPicture.Click
         Hilfe.showFilm(Me.Name.ToString)
 
     End Sub
@@ -239,7 +239,7 @@ End Sub
 #End Region
 
 #Region "Klick im Kontextmenü-Strip"
-    Private Sub OnContextMenuStripItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles TextContextMenu.ItemClicked
+    Private Sub OnContextMenuStripItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles ItemMenu.ItemClicked
 
         ' This skips when the item Click handler already handled the entry. Otherwise it handles
         ' it here and sets _contextItemPicked so the item Click that follows does nothing.

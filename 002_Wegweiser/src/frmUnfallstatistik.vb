@@ -133,8 +133,8 @@ Partial Public Class frmUnfallstatistik
             AddHandler Me.JvCboNavII1.indexChanged, AddressOf HandleIndexChanged
 
             ' With these set, Enter presses OK and Esc presses Cancel.
-            Me.AcceptButton = ButtonPanel.btn_OK
-            Me.CancelButton = ButtonPanel.btn_Abbrechen
+            Me.AcceptButton = ButtonPanel.btnOK
+            MyBase.CancelButton = ButtonPanel.btnCancel
 
             JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
             TitleLabel.Visible = Not DatabaseUpdater.ShowNavigation

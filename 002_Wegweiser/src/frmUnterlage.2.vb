@@ -49,8 +49,8 @@ Partial Public Class frmUnterlage
 			HelpToolTip.SetToolTip(CameraPictureBox, ResourceStrings.LookupString(53087))
 			AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
 			AddHandler ButtonPanel.AlteWerteSetzen, AddressOf CloseForm
-			Me.AcceptButton = ButtonPanel.OKBtn
-			Me.CancelButton = ButtonPanel.cancelBtn
+			Me.AcceptButton = ButtonPanel.btnOK
+			Me.CancelButton = ButtonPanel.btnCancel
 			Me.Icon = My.Resources.GBU32
 
 			ContentPanel.BackgroundImage = My.Resources.gefStn.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, IntPtr.Zero)

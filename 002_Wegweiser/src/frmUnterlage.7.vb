@@ -506,14 +506,14 @@ Partial Public Class frmUnterlage
          If e.KeyCode = System.Windows.Forms.Keys.Escape Then
             CallByName(sender, ResourceStrings.LookupString(44523), CallType.Let, _editBoxText)
             zielControl.Focus()
-            CancelButton = ButtonPanel.wly
+            CancelButton = ButtonPanel.btnCancel
             e.Handled = True
          End If
 
          ' Ctrl+Enter keeps focus in the text box. Either way the Accept button is restored.
          If e.KeyCode = System.Windows.Forms.Keys.Return Then
             If e.KeyCode = System.Windows.Forms.Keys.Return And Not e.Control Then zielControl.Focus()
-            AcceptButton = ButtonPanel.wlx
+            AcceptButton = ButtonPanel.btnOK
             e.Handled = True
          End If
       Catch ex As Exception
@@ -579,7 +579,7 @@ Partial Public Class frmUnterlage
             Case System.Windows.Forms.Keys.Return
                e.Handled = True
             Case System.Windows.Forms.Keys.Escape
-               CancelButton = ButtonPanel.wly
+               CancelButton = ButtonPanel.btnCancel
                e.Handled = True
          End Select
       Catch ex As Exception

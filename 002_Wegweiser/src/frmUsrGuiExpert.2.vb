@@ -72,8 +72,8 @@ Partial Public Class frmUsrGuiExpert
             For iCnt As Int32 = 0 To Me.WizardTabs.TabCount - 1
                 Me.WizardTabs.TabPages(iCnt).BackColor = tcol
             Next
-            Me.AcceptButton = Me.ButtonPanel.wlx
-            Me.CancelButton = Me.ButtonPanel.wly
+            Me.AcceptButton = Me.ButtonPanel.btnOK
+            Me.CancelButton = Me.ButtonPanel.btnCancel
             Me.Icon = My.Resources.vzk
             _currentKey = My.Settings.usrGui
             LoadUsageRows()

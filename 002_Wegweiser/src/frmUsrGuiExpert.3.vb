@@ -277,14 +277,14 @@ Partial Public Class frmUsrGuiExpert
     ''' The flags are set for the whole bulk change and cleared afterwards. SetTabRadioStates
     ''' catches its own exceptions, so the flags are always cleared.
     ''' </summary>
-    Private Sub OnTab0OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ackb.Click
+    Private Sub OnTab0OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles FourthNextButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(0, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab0OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ackd.Click
+    Private Sub OnTab0OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles FourthBackButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(0, False)
@@ -294,91 +294,91 @@ Partial Public Class frmUsrGuiExpert
     ''' <summary>
     ''' Only the checking direction is wired; no handler here clears a page's CheckBoxes.
     ''' </summary>
-    Private Sub OnTab0CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ackp.Click
+    Private Sub OnTab0CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles PreviewButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabCheckBoxStates(0, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab1OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles acjz.Click
+    Private Sub OnTab1OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ThirdBackButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(1, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab1OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles acjx.Click
+    Private Sub OnTab1OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ThirdNextButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(1, False)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab1CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ackv.Click
+    Private Sub OnTab1CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles HelpButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabCheckBoxStates(1, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab2OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles acju.Click
+    Private Sub OnTab2OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles SecondBackButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(2, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab2OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles acjt.Click
+    Private Sub OnTab2OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles SecondNextButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(2, False)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab2CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ackt.Click
+    Private Sub OnTab2CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles CancelButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabCheckBoxStates(2, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab3OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles acjq.Click
+    Private Sub OnTab3OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles FirstBackButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(3, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab3OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles acjp.Click
+    Private Sub OnTab3OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles FirstNextButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(3, False)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab3CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ackr.Click
+    Private Sub OnTab3CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ApplyButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabCheckBoxStates(3, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab4OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles aclb.Click
+    Private Sub OnTab4OptionOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles CloseButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(4, True)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab4OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles acla.Click
+    Private Sub OnTab4OptionOffClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles OpenButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabRadioStates(4, False)
         _enableNext = False
         _changeTracking = False
     End Sub
-    Private Sub OnTab4CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ackx.Click
+    Private Sub OnTab4CheckBoxOnClick(ByVal e As System.Object, ByVal g As System.EventArgs) Handles ExitButton.Click
         _enableNext = True
         _changeTracking = True
         SetTabCheckBoxStates(4, True)

@@ -22,10 +22,10 @@ Public Class frmUsrGuiMain
         Me.JvLblTtl1.setText("Willkommen", 40)
         Me.JvLblTtl1.Visible = True
 
-        ' Enter triggers btn1 (OK) and Esc triggers btn2 (back), the same as clicking those
+        ' Enter triggers btnOK and Esc triggers btnCancel, the same as clicking those
         ' buttons in the panel.
-        Me.AcceptButton = Me.ButtonPanel.btn1
-        Me.CancelButton = Me.ButtonPanel.btn2
+        Me.AcceptButton = Me.ButtonPanel.btnOK
+        Me.CancelButton = Me.ButtonPanel.btnCancel
 
         ' Klick auf OK Button
         AddHandler Me.ButtonPanel.SchliessenClick, AddressOf SchliessenClick

@@ -59,8 +59,8 @@ Public Class frmUsrMngr : Inherits frmParGrand
             AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
             AddHandler ButtonPanel.AlteWerteSetzen, AddressOf AlteWerteSetzen
 
-            Me.AcceptButton = ButtonPanel.wlx
-            Me.CancelButton = ButtonPanel.wly
+            Me.AcceptButton = ButtonPanel.btnOK
+            Me.CancelButton = ButtonPanel.btnCancel
 
             If Not ObjID = Nothing Then
 
@@ -679,10 +679,10 @@ Public Class frmUsrMngr : Inherits frmParGrand
         Next
 
         For Each kvpForm As KeyValuePair(Of String, Integer) In slsFormulare
-            frr.acmc.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(kvpForm.Value, kvpForm.Key))
+            frr._navigationCombo.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(kvpForm.Value, kvpForm.Key))
         Next
 
-        If frr.acmc.jvCboNavLst.Count = 0 Then
+        If frr._navigationCombo.jvCboNavLst.Count = 0 Then
             MsgBox("Bisher gibt es keine weiteren Benutzer, die Sie bearbeiten dürfen.", MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             Exit Sub
         End If

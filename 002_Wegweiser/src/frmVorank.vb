@@ -163,8 +163,8 @@ Public Class frmVorank
                 Code_Vorbelegung_Beteiligt()
                 ' In this layout Enter and Esc go to the save and abort buttons of ButtonsControl
                 ' instead of CloseButtonControl.
-                Me.AcceptButton = ButtonsControl.SaveButton
-                Me.CancelButton = ButtonsControl.AbortButton
+                Me.AcceptButton = ButtonsControl.btnOK
+                Me.CancelButton = ButtonsControl.btnCancel
         End Select
     End Sub
 
