@@ -596,9 +596,9 @@ Public Class frmAmvUntersuchung
     ''' <remarks></remarks>
     Private Sub Hilfe_Click(sender As Object, e As EventArgs) Handles picF1.Click
         If bVorsorge Then
-            DatabaseUpdater.ShowHelp(Me.Name)
+            lorreVel.Hilfe.pdfNamedDest(Me.Name)
         Else
-            DatabaseUpdater.ShowHelp(Me.Name & "_Untergrand")
+            lorreVel.Hilfe.pdfNamedDest(Me.Name & "_Untergrand")
         End If
     End Sub
     Private Sub btnFilm_Click(sender As Object, e As EventArgs)
@@ -939,16 +939,16 @@ Public Class frmAmvUntersuchung
         End If
     End Sub
     Private Sub DescriptionBox_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles DescriptionBox.Validating
-        DatabaseUpdater.ValidateInput(Me.DescriptionBox)
+        DatabaseUpdater.ValidateField(Me.DescriptionBox)
     End Sub
     Private Sub MonthsBox_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles MonthsBox.Validating
-        DatabaseUpdater.ValidateInput(Me.MonthsBox)
+        DatabaseUpdater.ValidateField(Me.MonthsBox)
     End Sub
     Private Sub FeaturesBox_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles FeaturesBox.Validating
-        DatabaseUpdater.ValidateInput(Me.FeaturesBox)
+        DatabaseUpdater.ValidateField(Me.FeaturesBox)
     End Sub
     Private Sub OtherBox_Validating(ByVal sender As Object, ByVal e As CancelEventArgs) Handles OtherBox.Validating
-        DatabaseUpdater.ValidateInput(Me.OtherBox)
+        DatabaseUpdater.ValidateField(Me.OtherBox)
     End Sub
 
     ''' <summary>

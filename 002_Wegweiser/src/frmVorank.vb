@@ -45,7 +45,7 @@ Public Class frmVorank
                 Exit Sub
             Else
                 If DatabaseUpdater.DebugMode Then Call DatabaseUpdater.IncrementEntryCount(Me.Name)
-                If DatabaseUpdater.PositionForm(Me, "") = False Then Me.CenterToParent()
+                If ModGlobal.pfcCenterFrm(Me, "") = False Then Me.CenterToParent()
                 Me.Icon = My.Resources.dach
                 ' The thumbnail is half the scaled offsets. The sizes are converted to Integer, so
                 ' fractional halves are rounded.
@@ -551,7 +551,7 @@ Public Class frmVorank
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
         Dim strLink As String = ""
         If usecase = 1 Then strLink = cLINKElement
-        DatabaseUpdater.ShowHelp(Me.Name & strLink)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name & strLink)
     End Sub
     Private Sub LinkClickedEventHandler(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles LinkLabel.LinkClicked
         ' strKat is filled only in site-list mode, from foSPAG.
