@@ -201,8 +201,8 @@ Partial Public Class frmUeber
                         Dim nonsense As String = geändert
                         ' VB's And binds tighter than Or, so this reads (Arbeitsmittel And uof) Or
                         ' (PSA And uog). Both sides are always evaluated.
-                        If PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Arbeitsmittel And DatabaseUpdater.uof = ResourceStrings.LookupString(23764) Or
-                            PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.PSA And DatabaseUpdater.uog = ResourceStrings.LookupString(23764) Then
+                        If PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Arbeitsmittel And DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Or
+                            PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.PSA And DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
                             Select Case aktuRow.Cells(dgv.Value.Spaltenname).Value.ToString
                                 Case ResourceStrings.LookupString(23882)
                                     nonsense &= markKone

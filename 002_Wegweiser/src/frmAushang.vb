@@ -40,7 +40,7 @@ Public Class frmAushang
     ''' </summary>
     Dim _lockResult As DatabaseMaintenance.LockResult = DatabaseMaintenance.LockResult.Bearbeiten
     ''' <summary>
-    ''' 1 when the record id is in DatabaseUpdater.LockedRatingIds, otherwise 2.
+    ''' 1 when the record id is in DatabaseUpdater.ReadOnlyIds, otherwise 2.
     ''' </summary>
     Dim _rateAccess As Integer = 2                              'Zugriffsrecht auf den Bewertungs-Datensatz
 
@@ -101,7 +101,7 @@ Public Class frmAushang
             Me.HeaderPanel.BackgroundImage = My.Resources.BannerHell.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, IntPtr.Zero)
             Me.WordButton.Image = My.Resources.Details.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
 
-            Me.CameraPictureBox.Visible = DatabaseUpdater.ShowVideoIcons          'Kamerasymbol sichtbar steuern 
+            Me.CameraPictureBox.Visible = DatabaseUpdater.ShowHelpVideos          'Kamerasymbol sichtbar steuern 
             ToolTipHelper.SetToolTip(Me.CameraPictureBox, CCTL_RECORDING_TOOLTIP)
 
             Me.JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
@@ -349,7 +349,7 @@ Public Class frmAushang
 
                 _rateAccess = 2 'default
 
-                If DatabaseUpdater.LockedRatingIds.Contains(CInt(ObjID)) Then
+                If DatabaseUpdater.ReadOnlyIds.Contains(CInt(ObjID)) Then
 
                     _rateAccess = 1 'Datensatz ist fürs Bewerten gesperrt
                 End If

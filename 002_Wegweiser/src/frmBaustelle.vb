@@ -83,7 +83,7 @@ Public Class frmBaustelle
             MasterDataButton.Image = My.Resources.Personal_h2.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             MasterDataButton.Image.Tag = "Personal_h2"
 
-            CameraPhotoBox.Visible = DatabaseUpdater.CameraEnabled
+            CameraPhotoBox.Visible = DatabaseUpdater.ShowHelpVideos
             ToolTipHelper.SetToolTip(CameraPhotoBox, "Bild in diesen Datensatz ablegen")
 
             AddHandler ButtonPanelControl.SchliessenClick, AddressOf Me.Schliessen
@@ -549,10 +549,10 @@ Public Class frmBaustelle
 
         ' A False SelectionOnClose suppresses the selection dialog for this one close only and is
         ' then set back to True.
-        If DatabaseUpdater.SelectionOnClose Then
+        If DatabaseUpdater.ReturnToSelection Then
             DatabaseUpdater.ShowSelectionDialog(Me.Name)
         Else
-            DatabaseUpdater.SelectionOnClose = True
+            DatabaseUpdater.ReturnToSelection = True
         End If
 
         Application.DoEvents()
@@ -653,7 +653,7 @@ Public Class frmBaustelle
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles FrontPhotoBox.Click
-        DatabaseUpdater.OpenDesigner(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub picCam_Click(sender As Object, e As EventArgs) Handles CameraPhotoBox.Click

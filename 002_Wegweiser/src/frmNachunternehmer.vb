@@ -519,10 +519,10 @@ Public Class frmNachunternehmer
 
         ' When the flag is off, it is only re-armed, so the selection dialog is skipped for this
         ' one close.
-        If DatabaseUpdater.SelectionDialogArmed Then
+        If DatabaseUpdater.ReturnToSelection Then
             DatabaseUpdater.ShowSelectionDialog(Me.Name)
         Else
-            DatabaseUpdater.SelectionDialogArmed = True
+            DatabaseUpdater.ReturnToSelection = True
         End If
         Application.DoEvents()
 
@@ -862,7 +862,7 @@ Public Class frmNachunternehmer
     End Sub
 
     Private Sub picFOS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpPicture.Click
-        DatabaseUpdater.ShowHelpVideo(Me.Name)
+        lorreVel.Hilfe.showFilm(Me.Name)
     End Sub
 
     Private Sub frmNachunternehmer_Enter(sender As Object, e As EventArgs)

@@ -231,7 +231,7 @@ Partial Public Class frmObjekt
         DokTextParameter()
         ' Sites listed in OpenObjectIds are shown read-only no matter what right the user has.
         If ObjID <> Nothing Then
-            If DatabaseUpdater.OpenObjectIds.Contains(CInt(ObjID)) Then AktuellesRecht = 1
+            If DatabaseUpdater.ReadOnlyIds.Contains(CInt(ObjID)) Then AktuellesRecht = 1
         End If
         '-------------- Wird nur zum Lesen freigegeben --------------------------
         If AktuellesRecht < 2 Then
@@ -452,7 +452,7 @@ Partial Public Class frmObjekt
             '-----------------------------------Druck aufrufen
             Call BerichteKreieren.DesignMitTable(TbllList _
                                                 , SpaltenNamen _
-                                                , ""
+                                                , "", ""
                                                 )
 
         Catch ex As Exception

@@ -69,7 +69,7 @@ Public Class frmOrgaEinheit
                                     DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             DocumentsButton.Image.Tag = "lcl"    'Grafikdatei wird aus Resourcen geladen
             'Kamera anpassen und ToolTip zuweisen
-            CameraPicture.Visible = DatabaseUpdater.jfvkam
+            CameraPicture.Visible = DatabaseUpdater.ShowHelpVideos
             HelpToolTipControl.SetToolTip(CameraPicture, "Kamera aufrufen")
 
             'Events der Buttons
@@ -288,7 +288,7 @@ Public Class frmOrgaEinheit
     End Sub
 
     Private Sub HelpPicture_Click(sender As Object, e As EventArgs) Handles HelpPicture.Click
-        DatabaseUpdater.SuchAktionAgieren(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub CameraPicture_Click(sender As Object, e As EventArgs) Handles CameraPicture.Click

@@ -39,12 +39,12 @@ Partial Public Class frmTermine
                 DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
             ' The form centers itself on its parent only when HasParentForm reports no parent.
-            If Not DatabaseUpdater.HasParentForm(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 CenterToParent()
             End If
             SearchButton.Visible = DatabaseUpdater.SkipRegistryCheck
-            DatabaseUpdater.ControlHighlighter.Apply(EntriesGrid)
-            CamPicture.Visible = DatabaseUpdater.ShowCamera
+            DatabaseUpdater.ControlHighlighter.InitializeGrid(EntriesGrid)
+            CamPicture.Visible = DatabaseUpdater.ShowHelpVideos
             ToolTipHelp.SetToolTip(CamPicture, ResourceStrings.LookupString(53087))
             ' _isBusy stays True until the end of this Try block; if an exception reaches the
             ' Catch, it is never cleared.

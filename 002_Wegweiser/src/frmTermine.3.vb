@@ -258,7 +258,7 @@ Partial Public Class frmTermine
             Dim Terminliste As Dictionary(Of Integer, InhaltinTermin) = Nothing
             ' The branches follow the same rule as the equipment loader, but keyed on
             ' SafetyFilterMode.
-            If DatabaseUpdater.SafetyFilterMode = ResourceStrings.LookupString(23764) Then
+            If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
                 '' mit Foto
                 If WeekRadio.Checked Then
                     ter.TermineHolen(TerminArt.PersSicherArb, Terminliste, False, True, False)

@@ -47,21 +47,21 @@ Partial Public Class frmTermineHeuteKonfig
             With Me
                 ._isInitialized = True
                 If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
-                If Not DatabaseUpdater.NoCentering(Me, "") Then .CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then .CenterToParent()
                 If DatabaseUpdater.AlreadyResolved Then PreviewLabel.Visible = True
                 HintLabel.ForeColor = AppGlobals.HeaderColor
                 HintLabel.Font = modShared.gFntTtl
                 ContentPanel.BackgroundImage = My.Resources.vww.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX, DatabaseUpdater.ScaledOffsetY, AppGlobals.ThumbnailCallback, IntPtr.Zero)
                 .Icon = My.Resources.vzk
                 'Anzeigemodus prüfen
-                .PreviewPicture2.Visible = DatabaseUpdater.DisplayModeActive
+                .PreviewPicture2.Visible = DatabaseUpdater.ShowHelpVideos
                 HelpToolTip.SetToolTip(PreviewPicture2, ResourceStrings.LookupString(53087))
                 'Buttons verbinden
                 AddHandler OkCancelButtons.SchliessenClick, AddressOf OkButtonClick
                 AddHandler OkCancelButtons.AlteWerteSetzen, AddressOf CloseForm
                 .AcceptButton = OkCancelButtons.btnOK
                 .CancelButton = OkCancelButtons.btnClose
-                If Not DatabaseUpdater.NoCentering(Me, "") Then .CenterToScreen()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then .CenterToScreen()
                 'Prüfung, ob AM oder PSA
                 If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then NotifyGroup.Text = ResourceStrings.LookupString(157977) Else NotifyGroup.Text = ResourceStrings.LookupString(256210) : AbmRadioFirst.Visible = False : AbmRadioSecond.Visible = False : My.Settings.TagesAbmEnde = False : NotifyEnabledBox.Checked = My.Settings.TagesAbmAnfang
                 ' The same single-line Else rule applies. Outside PSA case mode TagesPSAEnde is

@@ -519,7 +519,7 @@ Partial Public Class frmUeber
             For i = 0 To PagesGrid.Rows.Count - 1
                 ' Cells(0) must hold an integer ID. Rows whose ID is in _level3Ids are removed
                 ' from this view.
-                If DatabaseUpdater._level3Ids.Contains(CInt(PagesGrid.Rows(i).Cells(0).Value.ToString)) Then         'Level3ID
+                If DatabaseUpdater._excludedIds.Contains(CInt(PagesGrid.Rows(i).Cells(0).Value.ToString)) Then         'Level3ID
                     ListForDel.Add(PagesGrid.Rows(i))
                 End If
             Next

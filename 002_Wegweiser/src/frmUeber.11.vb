@@ -52,7 +52,7 @@ Partial Public Class frmUeber
             For ir As Integer = 0 To PagesGrid.Rows.Count - 1
                 ' Cells(0) must hold an integer; an empty or non-numeric value makes CInt throw
                 ' and the Catch ends the load.
-                If DatabaseUpdater._removedIds.Contains(CInt(PagesGrid.Rows(ir).Cells(0).Value.ToString)) = True Then
+                If DatabaseUpdater._excludedIds.Contains(CInt(PagesGrid.Rows(ir).Cells(0).Value.ToString)) = True Then
                     listDrToDelete.Add(PagesGrid.Rows(ir))
                 End If
             Next
@@ -426,14 +426,14 @@ Partial Public Class frmUeber
                     Else
                         ' Here any _accessLevel above 0 adds the marker; the resource list
                         ' requires exactly 2.
-                        If DatabaseUpdater._referenceIds.Contains(CInt(adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(78626)).ToString)) And _accessLevel > 0 Then
+                        If DatabaseUpdater._primaryIds.Contains(CInt(adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(78626)).ToString)) And _accessLevel > 0 Then
                             adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(136186)) = adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(58040)).ToString + ResourceStrings.LookupString(78636)
                         Else
                             adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(136186)) = adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(58040)).ToString
 
                         End If
 
-                        If DatabaseUpdater._removedIds.Contains(CInt(adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(78626)).ToString)) = True Then
+                        If DatabaseUpdater._excludedIds.Contains(CInt(adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(78626)).ToString)) = True Then
                             adp.Tabelle.Rows(ir).Delete()
                         End If
                     End If

@@ -25,12 +25,12 @@ Partial Public Class frmUeber
                         frmNew = New frmMitarbeiter_II
                         CType(frmNew, frmMitarbeiter_II).ObjID = Nothing
                         CType(frmNew, frmMitarbeiter_II).ObjAction = EditMode.eNew
-                        DatabaseUpdater.uro = False
+                        DatabaseUpdater.ReturnToSelection = False
                     Case AppGlobals.SelectedTabNames.Nachunternehmer
                         frmNew = New frmNachunternehmer
                         CType(frmNew, frmNachunternehmer).ObjID = Nothing
                         CType(frmNew, frmNachunternehmer).ObjAction = EditMode.eNew
-                        DatabaseUpdater.uro = False
+                        DatabaseUpdater.ReturnToSelection = False
 
                     Case AppGlobals.SelectedTabNames.Arbeitsmittel
                         frmNew = New frmArbeitsmittel
@@ -180,7 +180,7 @@ Partial Public Class frmUeber
                         If GbGewAuswahl.DialogResult = Windows.Forms.DialogResult.Cancel Then Exit Sub
                         frmNew = New Gefährdungsbeurteilungen.frmGefährdungsfenster(AppGlobals.FDB, AppGlobals.SecondaryConnection)
                         HazardAssessmentActions.ActiveAssessmentForm = frmNew
-                        HazardAssessmentActions.ActiveAssessmentForm.txtGbModule = DatabaseUpdater.uru
+                        HazardAssessmentActions.ActiveAssessmentForm.txtGbModule = DatabaseUpdater.GbModuleText
                         HazardAssessmentActions.ActiveAssessmentForm.MassLoe = AppGlobals.TableNames.IsGridEditable
                         HazardAssessmentActions.ActiveAssessmentForm.GefBerechtigung = AppGlobals.GetAccessRight(ResourceStrings.LookupString(81815))
                         HazardAssessmentActions.ActiveAssessmentForm.MassSpeichern = AppGlobals.TableNames.IsSortEnabled
@@ -188,13 +188,13 @@ Partial Public Class frmUeber
                         HazardAssessmentActions.ActiveAssessmentForm.ReportDef = DatabaseUpdater.UserReportName
                         HazardAssessmentActions.ActiveAssessmentForm.UserDataPath = DatabaseUpdater.DataFolderPath
                         HazardAssessmentActions.ActiveAssessmentForm.UserDocPath = DatabaseUpdater.ReportFolderPath
-                        HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.uqo
+                        HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.FixedDocPath
                         HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                         HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
                         HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = My.Settings.Rechtschreib
                         If clsAms.checkAmsNr(clsAms.getAmsNr(), True, False) Then
                             HazardAssessmentActions.ActiveAssessmentForm.AmsIstScharf = True
-                            HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.upq
+                            HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.AmsLogoFile
                         End If
                         ' A new assessment starts with ObjId 0. The id read back after the dialog
                         ' is taken from ObjId.
@@ -244,7 +244,7 @@ Partial Public Class frmUeber
                     Me.KeyPreview = False
                     ' With showGrpBxCopy set, uro keeps the value the case above may have given
                     ' it.
-                    If Not showGrpBxCopy Then DatabaseUpdater.uro = False
+                    If Not showGrpBxCopy Then DatabaseUpdater.ReturnToSelection = False
                     ' Baumrecht is forced to 2 only while the modal dialog is open. The previous
                     ' value is restored straight after ShowDialog returns.
                     OldbCurrentUserHasRight = My.Forms.frmMain.Baumrecht

@@ -294,7 +294,7 @@ Partial Public Class frmUeber
                 If datei <> Nothing Then
                     ' The chosen folder becomes the next starting folder unless a fixed folder is
                     ' configured.
-                    If DatabaseUpdater.UseFixedFolder = False Then DatabaseUpdater.BackupFolderPath = DocumentTools.GetDirectoryPart(datei)
+                    If DatabaseUpdater.FixedImpExPath = False Then DatabaseUpdater.BackupFolderPath = DocumentTools.GetDirectoryPart(datei)
                     ' ExportMain receives the grid itself, which at this point still carries the
                     ' user's selection.
                     lorreVel.clsImpEx.ExportMain(datei, PagesGrid, ExpDsMtr)
@@ -337,7 +337,7 @@ Partial Public Class frmUeber
 
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Dim datei As String = OpenFileDialog1.FileName
-            If DatabaseUpdater.UseFixedFolder = False Then DatabaseUpdater.BackupFolderPath = DocumentTools.GetDirectoryPart(datei)
+            If DatabaseUpdater.FixedImpExPath = False Then DatabaseUpdater.BackupFolderPath = DocumentTools.GetDirectoryPart(datei)
             If datei <> Nothing Then
                 Dim BetreffImpDS As String = ""
                 Dim FoundCount As Integer = 0

@@ -470,7 +470,7 @@ Partial Public Class frmUeber
             ' dialog leaves FileName empty, so the method returns without importing.
             If dateiName = Nothing Then Return
             ' Unless the report folder is fixed, it moves to the folder of the imported file.
-            If Not DatabaseUpdater.KeepReportFolder Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(dateiName)
+            If Not DatabaseUpdater.FixedDocPath Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(dateiName)
         End With
         lorreVel.clsWINGIS.WGisDoImport(AppGlobals.FDB, dateiName.ToString())
         RefreshTabData()
@@ -500,7 +500,7 @@ Partial Public Class frmUeber
             Case AppGlobals.SelectedTabNames.PSA
                 ExportSummaryReport()
             Case AppGlobals.SelectedTabNames.Gefahrstoff
-                DatabaseUpdater.OpenHelpDocument(ResourceStrings.LookupString(294970))
+                lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(294970))
             Case AppGlobals.SelectedTabNames.Unfaelle
                 ' If opening the document fails, the error is passed to jvErr and not rethrown.
                 ' The selection is still restored afterwards.

@@ -570,7 +570,7 @@ Partial Public Class frmUeber
         btn_btnWeiter.Image.Tag = ResourceStrings.LookupString(29822)
 
         ' The grid styling is applied after the buttons are set up.
-        Call DatabaseUpdater.ControlHighlighter.Apply(PagesGrid)
+        Call DatabaseUpdater.ControlHighlighter.InitializeGrid(PagesGrid)
 
     End Sub
 

@@ -614,12 +614,12 @@ Partial Public Class frmUeber
                     If Not (OverView.Tabelle.Rows(iZei).Item(ResourceStrings.LookupString(78626)) Is System.DBNull.Value) Then
                         ' For norms, the marker needs only a level above 0, while the other lists
                         ' require level 2.
-                        If DatabaseUpdater._primaryNormIds.Contains(CInt(OverView.Tabelle.Rows(iZei).Item(ResourceStrings.LookupString(78626)).ToString())) And _accessLevel > 0 Then
+                        If DatabaseUpdater._primaryIds.Contains(CInt(OverView.Tabelle.Rows(iZei).Item(ResourceStrings.LookupString(78626)).ToString())) And _accessLevel > 0 Then
                             OverView.Tabelle.Rows(iZei).Item(ResourceStrings.LookupString(43860)) =
                                 OverView.Tabelle.Rows(iZei).Item(ResourceStrings.LookupString(43860)).ToString & ResourceStrings.LookupString(78636)
                         End If
 
-                        If DatabaseUpdater._excludedNormIds.Contains(CInt(OverView.Tabelle.Rows(iZei).Item(ResourceStrings.LookupString(78626)).ToString())) Then
+                        If DatabaseUpdater._excludedIds.Contains(CInt(OverView.Tabelle.Rows(iZei).Item(ResourceStrings.LookupString(78626)).ToString())) Then
                             OverView.Tabelle.Rows(iZei).Delete()
                         End If
                     End If

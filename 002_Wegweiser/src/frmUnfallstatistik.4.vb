@@ -98,7 +98,7 @@ Partial Public Class frmUnfallstatistik
     End Sub
 
     Private Sub OnOpenCalendarClick(sender As Object, e As System.EventArgs) Handles PeriodComboBox.Leave
-        DatabaseUpdater.Replace1To0(PeriodComboBox, ResourceStrings.LookupString(343177))
+        DatabaseUpdater.ReplaceUnknownEntry(PeriodComboBox, ResourceStrings.LookupString(343177))
 
     End Sub
 

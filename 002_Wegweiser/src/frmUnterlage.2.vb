@@ -39,13 +39,13 @@ Partial Public Class frmUnterlage
 			Else
 				If My.Settings.frmUnterlageSize.Width <> 0 Then
 					Me.Size = My.Settings.frmUnterlageSize
-					If Not DatabaseUpdater.CheckFormSize(Me, "") Then Me.CenterToParent()
+					If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 				Else
-					If Not DatabaseUpdater.CheckFormSize(Me, "") Then Me.CenterToParent()
+					If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
 				End If
 			End If
 
-			CameraPictureBox.Visible = DatabaseUpdater.ShowCamera
+			CameraPictureBox.Visible = DatabaseUpdater.ShowHelpVideos
 			HelpToolTip.SetToolTip(CameraPictureBox, ResourceStrings.LookupString(53087))
 			AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
 			AddHandler ButtonPanel.AlteWerteSetzen, AddressOf CloseForm
@@ -205,7 +205,7 @@ Partial Public Class frmUnterlage
 			End If
 
 			IsLoaded = True
-			ControlHighlighter.ApplyStyle(abzl)
+			ControlHighlighter.InitializeGrid(abzl)
 			DisableColumnSorting(CurrentColumnGrid)
 			DisableColumnSorting(NextColumnGrid)
 			BuildColumnKeys()
@@ -248,7 +248,7 @@ Partial Public Class frmUnterlage
 	End Sub
 
 	Private Sub DisableColumnSorting(ByRef grid As DataGridView)
-		ControlHighlighter.ApplyStyle(grid)
+		ControlHighlighter.InitializeGrid(grid)
 		' Header clicks no longer sort these columns, but code can still sort them.
 		grid.Columns(0).SortMode = DataGridViewColumnSortMode.Programmatic
 		grid.Columns(1).SortMode = DataGridViewColumnSortMode.Programmatic

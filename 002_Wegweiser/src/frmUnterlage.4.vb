@@ -38,7 +38,7 @@ Partial Public Class frmUnterlage
                 strFile = sfd.FileName
                 ' The chosen folder is remembered as the next report folder only while uqo is
                 ' False.
-                If DatabaseUpdater.uqo = False Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(sfd.FileName)
+                If DatabaseUpdater.FixedDocPath = False Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(sfd.FileName)
                 sfd.OverwritePrompt = True
             Else
                 Exit Sub

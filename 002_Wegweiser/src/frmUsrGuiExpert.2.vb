@@ -59,7 +59,7 @@ Partial Public Class frmUsrGuiExpert
             '*** noch richtige Breitenzuweisung, nicht Seitlich
             offSide = CShort(Width / 3)
 
-            If Not DatabaseUpdater.vaj(Me, "") Then
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then
                 Me.CenterToParent()
             End If
 
@@ -166,7 +166,7 @@ Partial Public Class frmUsrGuiExpert
                 Exit Sub
             End If
             SaveSelection()
-            If Not _changedByUser Then DatabaseUpdater.urn = True
+            If Not _changedByUser Then DatabaseUpdater.RestartRequired = True
         End If
         If _isInitialized Then
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -414,7 +414,7 @@ Partial Public Class frmUsrGuiExpert
         If _changeTracking Then
             ButtonPanel.HasChanged = True
             ' Any control other than the named one clears _changedByUser, so Schliessen then sets
-            ' DatabaseUpdater.urn after saving.
+            ' DatabaseUpdater.RestartRequired after saving.
             If sName <> ResourceStrings.LookupString(1659) Then _changedByUser = False
         ElseIf Not _enableNext Then
             ButtonPanel.HasChanged = True

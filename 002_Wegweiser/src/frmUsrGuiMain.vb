@@ -304,7 +304,7 @@ Public Class frmUsrGuiMain
                 If Debugger.IsAttached Then
                     MsgBox(ResourceStrings.LookupString(516384), MsgBoxStyle.OkOnly)
                 Else
-                    DatabaseUpdater.RestartConfirmed = True
+                    DatabaseUpdater.RestartPending = True
                     ' This dialog is closed before the main form.
                     Me.Close()
                     My.Forms.frmMain.Close()

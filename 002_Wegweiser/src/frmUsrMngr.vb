@@ -51,10 +51,10 @@ Public Class frmUsrMngr : Inherits frmParGrand
             Me.offTop = CShort(DatabaseUpdater.UiScale * 48)
 
             Me.Panel1.BackgroundImage = My.Resources.WWFaceLessImg.GetThumbnailImage(CInt(Fix(DatabaseUpdater.ScaledOffsetX)), CInt(Fix(DatabaseUpdater.ScaledOffsetY)), AppGlobals.ThumbnailCallback, IntPtr.Zero)
-            CameraPicture.Visible = DatabaseUpdater.uoe
+            CameraPicture.Visible = DatabaseUpdater.ShowHelpVideos
             HelpToolTip.SetToolTip(CameraPicture, "Videoanleitung für dieses Formular starten.")
 
-            DatabaseUpdater.ControlHighlighter.vbs(dgvBenutzer)
+            DatabaseUpdater.ControlHighlighter.InitializeGrid(dgvBenutzer)
 
             AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
             AddHandler ButtonPanel.AlteWerteSetzen, AddressOf AlteWerteSetzen

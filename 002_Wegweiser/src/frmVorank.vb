@@ -556,7 +556,7 @@ Public Class frmVorank
     Private Sub LinkClickedEventHandler(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles LinkLabel.LinkClicked
         ' strKat is filled only in site-list mode, from foSPAG.
         If strKat <> "" Then
-            DatabaseUpdater.OpenWorkingGroup(strKat)
+            modAPI.OpenDoc(strKat)
         Else
             MsgBox("Zu dieser Firma ist keine Arbeitsgruppe erfasst.", MsgBoxStyle.OkOnly)
         End If

@@ -1,0 +1,56 @@
+''' <summary>
+''' Settings and helpers of DatabaseUpdater that the windows of the overview, site, user,
+''' document, accident, notice and appointment group use and nothing defined; other names of the
+''' same things in those windows are pointed at these.
+''' </summary>
+Partial Module DatabaseUpdater
+
+    ''' <summary>The windows show their camera icon (video help of the window, Hilfe.showFilm).</summary>
+    Public ShowHelpVideos As Boolean
+
+    ''' <summary>
+    ''' Closing a record window brings up the selection dialog again (ShowSelectionDialog); a
+    ''' window that was opened from a list sets it False for its one close.
+    ''' </summary>
+    Public ReturnToSelection As Boolean = True
+
+    ''' <summary>Changed settings of the program parts need a restart of the program.</summary>
+    Public RestartRequired As Boolean
+    ''' <summary>The user agreed to the restart: the main window restarts the program as it closes.</summary>
+    Public RestartPending As Boolean
+
+    ''' <summary>The modules text a new hazard assessment starts with.</summary>
+    Public GbModuleText As String = ""
+
+    ''' <summary>Where the overview of processes takes its state from, and the product variant its reports are for.</summary>
+    Public ProcessMode As String = ""
+    Public ProductVariant As String = ""
+    ''' <summary>Which list the overview of the norms shows: the exclusion list or the overview grid.</summary>
+    Public ViewMode As String = ""
+
+    ''' <summary>Milliseconds the overview waits after a key in its search before it searches.</summary>
+    Public ActionInterval As Integer = 500
+
+    ''' <summary>
+    ''' An entry typed into combo that is none of its items is replaced by text (the combo's
+    ''' default).
+    ''' </summary>
+    Public Sub ReplaceUnknownEntry(ByVal combo As ComboBox, ByVal text As String)
+        If combo.FindStringExact(combo.Text) < 0 Then combo.Text = text
+    End Sub
+
+    Partial Public Class ControlHighlighter
+
+        ''' <summary>
+        ''' One grid gets the focus colours of InitializeControlHandlers: no row looks selected
+        ''' until the grid is entered.
+        ''' </summary>
+        Public Shared Sub InitializeGrid(ByVal grid As DataGridView)
+            grid.ClearSelection()
+            AddHandler grid.Enter, AddressOf HandleGridEnter
+            AddHandler grid.Leave, AddressOf HandleGridLeave
+        End Sub
+
+    End Class
+
+End Module
