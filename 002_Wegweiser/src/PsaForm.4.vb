@@ -223,7 +223,7 @@ Partial Public Class PsaForm
                 ' carry newId in this column, so ObjID is the same either way.
                 ObjID = newRow(ResourceStrings.LookupString(49557)).ToString
 
-                If DatabaseUpdater.ActiveModule = ResourceStrings.LookupString(23764) Then
+                If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
                     LoadPsaGrid()
                 Else
                     FormatCaseGrid()
@@ -526,9 +526,9 @@ Partial Public Class PsaForm
         Try
             EmployeeComboBox.Text = ""
 
-            AcceptButton = ZweiButtonPanel.SaveButton
+            AcceptButton = ZweiButtonPanel.btnOK
 
-            CancelButton = ZweiButtonPanel.CloseButton
+            CancelButton = ZweiButtonPanel.btnClose
             Exit Sub
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
