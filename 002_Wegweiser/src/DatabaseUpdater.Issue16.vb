@@ -5,15 +5,6 @@
 ''' </summary>
 Partial Module DatabaseUpdater
 
-    ''' <summary>The windows show their camera icon (video help of the window, Hilfe.showFilm).</summary>
-    Public ShowHelpVideos As Boolean
-
-    ''' <summary>
-    ''' Closing a record window brings up the selection dialog again (ShowSelectionDialog); a
-    ''' window that was opened from a list sets it False for its one close.
-    ''' </summary>
-    Public ReturnToSelection As Boolean = True
-
     ''' <summary>Changed settings of the program parts need a restart of the program.</summary>
     Public RestartRequired As Boolean
     ''' <summary>The user agreed to the restart: the main window restarts the program as it closes.</summary>

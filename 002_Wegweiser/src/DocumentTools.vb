@@ -550,26 +550,26 @@ Module DocumentTools
                         If AppGlobals.ConfigEntries(ResourceStrings.LookupString(51874)).IndexOf(AppGlobals.GetLastSubSegment(fileName), StringComparison.OrdinalIgnoreCase) = -1 Then
                             'Reine Dokumentation soweit möglich anbieten
                             .BildVerwaltung = False
-                            .xzg.Text = ResourceStrings.LookupString(228729)
+                            .docTypeLabel.Text = ResourceStrings.LookupString(228729)
                         Else
                             .BildVerwaltung = True
-                            .xzg.Text = ResourceStrings.LookupString(102165)
+                            .docTypeLabel.Text = ResourceStrings.LookupString(102165)
                         End If
-                        .xyt.Text = AppGlobals.DropLastSubSegment(fileName)
-                        .xyr.Text = AppGlobals.DropLastSegment(fileName) & ResourceStrings.LookupString(22235)
-                        .xys.Text = AppGlobals.DropLastSubSegment(fileName) & ResourceStrings.LookupString(22237) & AppGlobals.GetLastSubSegment(fileName)
+                        .titleTextBox.Text = AppGlobals.DropLastSubSegment(fileName)
+                        .FolderTextBox.Text = AppGlobals.DropLastSegment(fileName) & ResourceStrings.LookupString(22235)
+                        .FileNameTextBox.Text = AppGlobals.DropLastSubSegment(fileName) & ResourceStrings.LookupString(22237) & AppGlobals.GetLastSubSegment(fileName)
                     Else
-                        .xys.Text = ResourceStrings.LookupString(52133)
-                        .xzg.Text = ResourceStrings.LookupString(52106)
-                        .xyt.Text = fileName
-                        .xyr.Text = fileName
+                        .FileNameTextBox.Text = ResourceStrings.LookupString(52133)
+                        .docTypeLabel.Text = ResourceStrings.LookupString(52106)
+                        .titleTextBox.Text = fileName
+                        .FolderTextBox.Text = fileName
                         'Wenn letztes Zeichen kein Trennzeichen dann anhängen.
                         If Not fileName.ToString.EndsWith(ResourceStrings.LookupString(22235)) Then
-                            .xyr.Text &= ResourceStrings.LookupString(22235)
+                            .FolderTextBox.Text &= ResourceStrings.LookupString(22235)
                         End If
                         .BildVerwaltung = False
                     End If
-                    .xyo.Text = Dns.GetHostName
+                    .HostBox.Text = Dns.GetHostName
                     .frmDkmntDtChgd = True
                     .bOpndByDD = True
                     .ObjAction = 1

@@ -238,25 +238,25 @@ Module HazardAssessmentActions
                     If pfadArt = 1 Then
                         If AppGlobals.ConfigEntries(LookupString(51874)).IndexOf(AppGlobals.GetLastSubSegment(DokuPath), StringComparison.OrdinalIgnoreCase) = -1 Then
                             .BildVerwaltung = False
-                            .lblBereich.Text = LookupString(228729)
+                            .docTypeLabel.Text = LookupString(228729)
                         Else
                             .BildVerwaltung = True
-                            .lblBereich.Text = LookupString(102165)
+                            .docTypeLabel.Text = LookupString(102165)
                         End If
-                        .txtOrdner.Text = AppGlobals.DropLastSubSegment(DokuPath)
-                        .txtPfad.Text = AppGlobals.DropLastSegment(DokuPath) & LookupString(22235)
-                        .txtDatei.Text = AppGlobals.DropLastSubSegment(DokuPath) & LookupString(22237) & AppGlobals.GetLastSubSegment(DokuPath)
+                        .titleTextBox.Text = AppGlobals.DropLastSubSegment(DokuPath)
+                        .FolderTextBox.Text = AppGlobals.DropLastSegment(DokuPath) & LookupString(22235)
+                        .FileNameTextBox.Text = AppGlobals.DropLastSubSegment(DokuPath) & LookupString(22237) & AppGlobals.GetLastSubSegment(DokuPath)
                     Else
-                        .txtDatei.Text = LookupString(52133)
-                        .lblBereich.Text = LookupString(52106)
-                        .txtOrdner.Text = DokuPath
-                        .txtPfad.Text = DokuPath
+                        .FileNameTextBox.Text = LookupString(52133)
+                        .docTypeLabel.Text = LookupString(52106)
+                        .titleTextBox.Text = DokuPath
+                        .FolderTextBox.Text = DokuPath
                         If Not DokuPath.ToString().EndsWith(LookupString(22235)) Then
-                            .txtPfad.Text += LookupString(22235)
+                            .FolderTextBox.Text += LookupString(22235)
                         End If
                         .BildVerwaltung = False
                     End If
-                    .txtRechner.Text = System.Net.Dns.GetHostName()
+                    .HostBox.Text = System.Net.Dns.GetHostName()
                     .frmDkmntDtChgd = True
                     .bOpndByDD = True
                     .ObjAction = 1
@@ -270,7 +270,7 @@ Module HazardAssessmentActions
                     If IstAbnahme Then
                         .DokTyp = LookupString(214709)
                         .BildVerwaltung = False
-                        .lblBereich.Text = LookupString(50451)
+                        .docTypeLabel.Text = LookupString(50451)
                     End If
                     .ShowDialog()
                 End With

@@ -891,11 +891,11 @@ Friend Module PrintHelpers
                             ' recordId must be numeric here. Integer.Parse throws otherwise, and
                             ' the outer Catch handles it.
                             .ExtNr = Integer.Parse(recordId)
-                            .FileNameBox.Text = AppGlobals.DropLastSubSegment(fileName)
-                            .FolderBox.Text = AppGlobals.DropLastSegment(fileName) & Res.LookupString(22235)
+                            .titleTextBox.Text = AppGlobals.DropLastSubSegment(fileName)
+                            .FolderTextBox.Text = AppGlobals.DropLastSegment(fileName) & Res.LookupString(22235)
                             .HostBox.Text = System.Net.Dns.GetHostName()
-                            .FullNameBox.Text = AppGlobals.DropLastSubSegment(fileName) & Res.LookupString(22237) & AppGlobals.GetLastSubSegment(fileName)
-                            .CopyForEditCheck.HasChanged = True  'Checkbox: Datei zur Bearbeitung kopieren
+                            .FileNameTextBox.Text = AppGlobals.DropLastSubSegment(fileName) & Res.LookupString(22237) & AppGlobals.GetLastSubSegment(fileName)
+                            .ctlDreiButtons.HasChanged = True  'Checkbox: Datei zur Bearbeitung kopieren
                         End With
                         editor = docForm
                     Else

@@ -101,7 +101,7 @@ Public Class frmAushang
             Me.HeaderPanel.BackgroundImage = My.Resources.BannerHell.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, IntPtr.Zero)
             Me.WordButton.Image = My.Resources.Details.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
 
-            Me.CameraPictureBox.Visible = DatabaseUpdater.ShowHelpVideos          'Kamerasymbol sichtbar steuern 
+            Me.CameraPictureBox.Visible = DatabaseUpdater.show4WegweiserFilm          'Kamerasymbol sichtbar steuern 
             ToolTipHelper.SetToolTip(Me.CameraPictureBox, CCTL_RECORDING_TOOLTIP)
 
             Me.JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation

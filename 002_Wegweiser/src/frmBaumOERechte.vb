@@ -36,12 +36,12 @@ Public Class frmBaumOERechte
             ' builds no grid, and the first selection asks nothing.
             OENr = 0
             ' Single quotes are doubled so the name fits inside the SQL literal.
-            tabDb.HoleDaten("Select * from tblDBs where dbName = '" & Replace(NeuDatenBank.AnwenderDBName, "'", "''") & "'", True, False)
+            tabDb.HoleDaten("Select * from tblDBs where dbName = '" & Replace(AppGlobals.FDB.AnwenderDBName, "'", "''") & "'", True, False)
             ' DBNummer stays 0 unless exactly one database row has the current name.
             If tabDb.AnzahlZeilen = 1 Then DBNummer = CInt(tabDb.Tabelle.Rows(0).Item("idDB").ToString)
 
             rbUser.Checked = True
-            Ganzerbaum.Baumaufbau(NeuDatenBank)
+            Ganzerbaum.Baumaufbau(AppGlobals.FDB)
             Ganzerbaum.Baum.SelectedNode = Ganzerbaum.Baum.Nodes(0)
             Icon = My.Resources.ww12
             AddHandler Me.ctlZweiButtons.SchliessenClick, AddressOf Me.Schliessen

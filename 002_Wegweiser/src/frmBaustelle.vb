@@ -83,7 +83,7 @@ Public Class frmBaustelle
             MasterDataButton.Image = My.Resources.Personal_h2.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             MasterDataButton.Image.Tag = "Personal_h2"
 
-            CameraPhotoBox.Visible = DatabaseUpdater.ShowHelpVideos
+            CameraPhotoBox.Visible = DatabaseUpdater.show4WegweiserFilm
             ToolTipHelper.SetToolTip(CameraPhotoBox, "Bild in diesen Datensatz ablegen")
 
             AddHandler ButtonPanelControl.SchliessenClick, AddressOf Me.Schliessen

@@ -164,7 +164,7 @@ Partial Public Class frmMain
                     MsgBox(ResourceStrings.LookupString(301989), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                Dim GBZuordn As New frmGbGewAuswahl
+                Dim GBZuordn As New frmGbAuswahl
                 ' Only Cancel aborts. Any other result continues, and the dialog's choice is not
                 ' read here.
                 GBZuordn.ShowDialog()

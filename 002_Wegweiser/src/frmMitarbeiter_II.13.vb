@@ -26,10 +26,10 @@ Partial Public Class frmMitarbeiter_II
                 ' Hier geht es rein um die Verwaltung des Bildes, nicht um die Anzeige in der Tabelle
                 .BildVerwaltung = True
 
-                .CategoryTextBox.Text = ResourceStrings.LookupString(333685)
+                .titleTextBox.Text = ResourceStrings.LookupString(333685)
                 .FolderTextBox.Text = AppGlobals.DropLastSegment(fileName) & ResourceStrings.LookupString(22235)
                 .FileNameTextBox.Text = AppGlobals.DropLastSubSegment(fileName) & ResourceStrings.LookupString(22237) & AppGlobals.GetLastSubSegment(fileName)
-                .BrowseButton.Visible = False
+                .loadImageButton.Visible = False
                 .OpenButton.Visible = False
                 Dim fPath As String = ""
                 If Not AppGlobals.FileExists(fPath) Then
@@ -38,12 +38,12 @@ Partial Public Class frmMitarbeiter_II
                     fPath += AppGlobals.DropLastSubSegment(fileName) & ResourceStrings.LookupString(22237) & AppGlobals.GetLastSubSegment(fileName)
                 End If
                 Dim extFileStream As New IO.FileStream(fPath, IO.FileMode.Open)
-                .PreviewPictureBox.BackgroundImage = New System.Drawing.Bitmap(extFileStream)
+                .previewPanel.BackgroundImage = New System.Drawing.Bitmap(extFileStream)
                 extFileStream.Close()
 
-                .PreviewPictureBox.Visible = True
-                .PreviewPlaceholder.Visible = False
-                .DescriptionTextBox.Text = ResourceStrings.LookupString(155323)
+                .previewPanel.Visible = True
+                .fileMissingLabel.Visible = False
+                .captionLabel.Text = ResourceStrings.LookupString(155323)
                 .frmDkmntDtChgd = True
                 .bOpndByDD = True
             End With

@@ -84,7 +84,7 @@ Partial Public Class frmObjekt
             '------------------------ Pos einstellen?
             If ModGlobal.pfcCenterFrm(Me, "") = False Then CenterToParent()
             BtnDesign.Visible = DatabaseUpdater.SkipRegistryCheck
-            PicCam.Visible = DatabaseUpdater.ShowHelpVideos
+            PicCam.Visible = DatabaseUpdater.show4WegweiserFilm
             Tooltips.SetToolTip(Me.PicCam, "neues Objekt anlegen")
             AddHandler CtlButtons.SchliessenClick, AddressOf Schliessen
             AddHandler CtlButtons.AlteWerteSetzen, AddressOf Raus
@@ -299,7 +299,7 @@ Partial Public Class frmObjekt
             End If
             CtlButtons.HasChanged = False
             ' The site's node in the main form is renamed to match the saved name.
-            Global.My.Forms.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), TxtBaustelle.Text)
+            My.Forms.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), TxtBaustelle.Text)
             bolOK = True
         Catch ex As Exception
             Call clsJvErr.jvErr(ex, True, "", "", False)

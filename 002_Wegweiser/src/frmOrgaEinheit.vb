@@ -69,7 +69,7 @@ Public Class frmOrgaEinheit
                                     DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             DocumentsButton.Image.Tag = "lcl"    'Grafikdatei wird aus Resourcen geladen
             'Kamera anpassen und ToolTip zuweisen
-            CameraPicture.Visible = DatabaseUpdater.ShowHelpVideos
+            CameraPicture.Visible = DatabaseUpdater.show4WegweiserFilm
             HelpToolTipControl.SetToolTip(CameraPicture, "Kamera aufrufen")
 
             'Events der Buttons

@@ -44,7 +44,7 @@ Partial Public Class frmTermine
             End If
             SearchButton.Visible = DatabaseUpdater.SkipRegistryCheck
             DatabaseUpdater.ControlHighlighter.InitializeGrid(EntriesGrid)
-            CamPicture.Visible = DatabaseUpdater.ShowHelpVideos
+            CamPicture.Visible = DatabaseUpdater.show4WegweiserFilm
             ToolTipHelp.SetToolTip(CamPicture, ResourceStrings.LookupString(53087))
             ' _isBusy stays True until the end of this Try block; if an exception reaches the
             ' Catch, it is never cleared.

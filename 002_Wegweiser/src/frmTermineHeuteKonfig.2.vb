@@ -54,7 +54,7 @@ Partial Public Class frmTermineHeuteKonfig
                 ContentPanel.BackgroundImage = My.Resources.vww.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX, DatabaseUpdater.ScaledOffsetY, AppGlobals.ThumbnailCallback, IntPtr.Zero)
                 .Icon = My.Resources.vzk
                 'Anzeigemodus prüfen
-                .PreviewPicture2.Visible = DatabaseUpdater.ShowHelpVideos
+                .PreviewPicture2.Visible = DatabaseUpdater.show4WegweiserFilm
                 HelpToolTip.SetToolTip(PreviewPicture2, ResourceStrings.LookupString(53087))
                 'Buttons verbinden
                 AddHandler OkCancelButtons.SchliessenClick, AddressOf OkButtonClick

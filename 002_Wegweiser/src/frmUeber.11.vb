@@ -301,7 +301,7 @@ Partial Public Class frmUeber
 
                 ' An index other than 0 or 1 leaves strCol empty, so the base query text runs
                 ' alone.
-                Select Case Global.My.Forms.frmMain.MainTabControl.SelectedIndex
+                Select Case My.Forms.frmMain.MainTabControl.SelectedIndex
 
                     Case 0
                         strCol = ResourceStrings.LookupString(537178)

@@ -19,7 +19,7 @@ Partial Public Class frmUeber
                 If PagesGrid.SelectedRows.Count > 0 Then
                     RSel = CInt(PagesGrid.SelectedRows(0).Cells(0).Value.ToString)
                 End If
-                Dim GbGewAuswahl As frmGbGewAuswahl
+                Dim GbGewAuswahl As frmGbAuswahl
                 Select Case PrintHelpers.CurrentTab
                     Case AppGlobals.SelectedTabNames.Mitarbeiter
                         frmNew = New frmMitarbeiter_II
@@ -173,7 +173,7 @@ Partial Public Class frmUeber
 
                         End If
                     Case AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung
-                        GbGewAuswahl = New frmGbGewAuswahl
+                        GbGewAuswahl = New frmGbAuswahl
                         GbGewAuswahl.ShowDialog()
                         ' Cancelling the selection dialog leaves the method before any form is
                         ' built, so the grid selection is left as it was.

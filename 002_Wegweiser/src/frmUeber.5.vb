@@ -220,7 +220,7 @@ Partial Public Class frmUeber
                                 Continue For
                             End If
                             Dim stepKey As String = adsdAlle.Tabelle.Rows(stepIndex)(ResourceStrings.LookupString(1092)).ToString
-                            rowStatus = DatabaseMaintenance.GetRecordStatus(dataRow(ResourceStrings.LookupString(49221)).ToString, stepKey, statusText, detailText, AppGlobals.SelectedTabNames.Projektvorbereitung, adsdAlle.Tabelle, stepData.Tabelle, Nothing, "")
+                            rowStatus = DatabaseMaintenance.GetRecordStatus(dataRow(ResourceStrings.LookupString(49221)).ToString, stepKey, statusText, detailText, AppGlobals.SelectedTabNames.Arbeitsmittel2, adsdAlle.Tabelle, stepData.Tabelle, Nothing, "")
                             ' maxStatusText is statusText as it stands after the call. Ties keep
                             ' the text of the first step that reached the maximum, because the
                             ' test is strictly greater.

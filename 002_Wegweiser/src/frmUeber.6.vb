@@ -111,7 +111,7 @@ Partial Public Class frmUeber
                 Dim statB As String
                 statB = alt.Tabelle.Rows(lo).Item(ResourceStrings.LookupString(14864)).ToString
 
-                maxStatusUnResolved = DatabaseMaintenance.GetRecordStatus(row.Item(ResourceStrings.LookupString(49557)).ToString, statB, inVorb, wid, AppGlobals.SelectedTabNames.MBU, alt.Tabelle, gv.Tabelle, Nothing, "")
+                maxStatusUnResolved = DatabaseMaintenance.GetRecordStatus(row.Item(ResourceStrings.LookupString(49557)).ToString, statB, inVorb, wid, AppGlobals.SelectedTabNames.PSA, alt.Tabelle, gv.Tabelle, Nothing, "")
 
                 ' Only a strictly higher status replaces max and takes inVorb as the remark, so
                 ' among equal statuses the first row read keeps its remark.

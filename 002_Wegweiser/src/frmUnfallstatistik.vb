@@ -69,7 +69,7 @@ Partial Public Class frmUnfallstatistik
             If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToScreen()
 
             ConfirmButton.Visible = DatabaseUpdater.SkipRegistryCheck
-            ThumbnailPicture.Visible = DatabaseUpdater.ShowHelpVideos
+            ThumbnailPicture.Visible = DatabaseUpdater.show4WegweiserFilm
             HelpToolTip.SetToolTip(ThumbnailPicture, ResourceStrings.LookupString(53087))
 
             ImageButton.Image = My.Resources.vts.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)

@@ -45,7 +45,7 @@ Partial Public Class frmUnterlage
 				End If
 			End If
 
-			CameraPictureBox.Visible = DatabaseUpdater.ShowHelpVideos
+			CameraPictureBox.Visible = DatabaseUpdater.show4WegweiserFilm
 			HelpToolTip.SetToolTip(CameraPictureBox, ResourceStrings.LookupString(53087))
 			AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
 			AddHandler ButtonPanel.AlteWerteSetzen, AddressOf CloseForm

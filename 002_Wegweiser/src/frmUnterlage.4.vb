@@ -165,7 +165,7 @@ Partial Public Class frmUnterlage
                 Next
             Next
             'Logo einfügen
-            clsBauzeitenExcel.LogoInExcel(ExcelSheet, ResourceStrings.LookupString(471343), True)
+            clsBauzeitenExcel.LogoInExcel2(ExcelSheet, ResourceStrings.LookupString(471343))
 
             ' The suffix is appended only when missing, so it appears exactly once.
             If FreeTextGroup.Text.EndsWith(ResourceStrings.LookupString(44738)) Then

@@ -51,7 +51,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
             Me.offTop = CShort(DatabaseUpdater.UiScale * 48)
 
             Me.Panel1.BackgroundImage = My.Resources.WWFaceLessImg.GetThumbnailImage(CInt(Fix(DatabaseUpdater.ScaledOffsetX)), CInt(Fix(DatabaseUpdater.ScaledOffsetY)), AppGlobals.ThumbnailCallback, IntPtr.Zero)
-            CameraPicture.Visible = DatabaseUpdater.ShowHelpVideos
+            CameraPicture.Visible = DatabaseUpdater.show4WegweiserFilm
             HelpToolTip.SetToolTip(CameraPicture, "Videoanleitung für dieses Formular starten.")
 
             DatabaseUpdater.ControlHighlighter.InitializeGrid(dgvBenutzer)

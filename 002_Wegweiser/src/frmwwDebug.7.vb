@@ -487,7 +487,7 @@ Partial Public Class frmWwDebug
     End Function
 
     Private Sub HandleGbGewAuswahlClick(sender As Object, e As EventArgs) Handles adix.Click
-        Dim frm As New frmGbGewAuswahl
+        Dim frm As New frmGbAuswahl
         frm.ShowDialog()
     End Sub
 
