@@ -4,15 +4,6 @@
 ''' </summary>
 Partial Module DatabaseUpdater
 
-    ''' <summary>The user pinned the report folder: a folder chosen in a file dialog does not replace it.</summary>
-    Public KeepReportFolderPath As Boolean
-
-    ''' <summary>The windows show the camera picture that plays the module's film.</summary>
-    Public FilmVisible As Boolean
-
-    ''' <summary>Set by the first closing of the employee window; a later closing then offers the selection of its name.</summary>
-    Public FormWasClosed As Boolean
-
     ''' <summary>
     ''' Where the employee window's deployment grid takes its status from: the value the grid's
     ''' loader compares with (status tables) or empty (the assignments themselves).
@@ -62,19 +53,5 @@ Partial Module DatabaseUpdater
         Dim frm As Form = CType(Activator.CreateInstance(t), Form)
         frm.Show()
     End Sub
-
-    Partial Public Class ControlHighlighter
-
-        ''' <summary>
-        ''' The single-grid form of InitializeControlHandlers: the grid starts with no row selected
-        ''' and gets the focus colours on Enter and Leave.
-        ''' </summary>
-        Overloads Shared Sub InitializeControlHandlers(ByVal grid As DataGridView)
-            grid.ClearSelection()
-            AddHandler grid.Enter, AddressOf HandleGridEnter
-            AddHandler grid.Leave, AddressOf HandleGridLeave
-        End Sub
-
-    End Class
 
 End Module

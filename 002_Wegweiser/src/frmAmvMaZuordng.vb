@@ -50,7 +50,7 @@ Public Class frmAmvMaZuordng
                 .CloseButton.Image.Tag = ResourceStrings.LookupString(30569)
                 .ReportButton.Image = My.Resources.PrintButtonImage.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, System.IntPtr.Zero)
                 .ReportButton.Image.Tag = ResourceStrings.LookupString(30587)
-                DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(NamesGrid)
+                DatabaseUpdater.ControlHighlighter.InitializeGrid(NamesGrid)
                 liZeilenIndex = New Dictionary(Of Integer, Integer)
                 liZeilenselected = New List(Of Integer)
 

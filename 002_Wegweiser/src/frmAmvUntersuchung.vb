@@ -231,7 +231,7 @@ Public Class frmAmvUntersuchung
             If Me.FollowUpCheck.Checked = False Then Me.MonthsBox.Enabled = False
 
             Me.bolStatusinit = False
-            DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(Me.OwnerGrid)
+            DatabaseUpdater.ControlHighlighter.InitializeGrid(Me.OwnerGrid)
 
             Me.Spellcheck.UserDictionary.FileName = DatabaseUpdater.ResultFilePath
             Me.Spellcheck.MainDictionary.FileName = System.Windows.Forms.Application.StartupPath & AppGlobals.rsnamMainDict

@@ -40,7 +40,7 @@ Public Class frmMitarbeiterQuali
                 ' The saved size overrides the designer size, within the form's MinimumSize and
                 ' MaximumSize.
                 .Size = My.Settings.frmMitarbeiterQualiSize
-                Call DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(.TrainingGrid)
+                Call DatabaseUpdater.ControlHighlighter.InitializeGrid(.TrainingGrid)
 
                 Me.QualiNavigator.Visible = DatabaseUpdater.ShowNavigation
                 Me.QualiLabel.Visible = Not (DatabaseUpdater.ShowNavigation)

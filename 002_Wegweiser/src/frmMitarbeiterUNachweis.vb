@@ -61,7 +61,7 @@ Public Class frmMitarbeiterUNachweis
             kkkMADaten = New lorreVel.DBDaten(FDB)
             kkkUwDaten = New lorreVel.DBDaten(FDB)
 
-            ControlHighlighter.InitializeControlHandlers(UnterweisungenGrid)
+            ControlHighlighter.InitializeGrid(UnterweisungenGrid)
             Me.Icon = My.Resources.vzk
 
             PanelLeft.BackgroundImage = My.Resources.vwo.GetThumbnailImage(CInt(ScaledOffsetX / 2), CInt(ScaledOffsetY / 2), ThumbnailCallback, IntPtr.Zero)

@@ -516,10 +516,10 @@ Partial Public Class frmMitarbeiter_II
     Private Sub OnFormClosing(sender As System.Object, e As System.ComponentModel.CancelEventArgs)
         ' The first call only sets the flag. Any later call while it is still True shows the
         ' selection dialog for this form's Name. The close is never cancelled here.
-        If DatabaseUpdater.FormWasClosed Then
+        If DatabaseUpdater.ReturnToSelection Then
             DatabaseUpdater.ShowSelectionDialog(Me.Name)
         Else
-            DatabaseUpdater.FormWasClosed = True
+            DatabaseUpdater.ReturnToSelection = True
         End If
     End Sub
 

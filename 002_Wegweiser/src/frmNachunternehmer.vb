@@ -130,8 +130,8 @@ Public Class frmNachunternehmer
             AddHandler JvCboNavII1.indexChanged, AddressOf JvCboNavII1_indexChanged
 
             ' Enter saves and Esc aborts through the button bar.
-            Me.AcceptButton = Me.ButtonBar.SaveButton
-            Me.CancelButton = Me.ButtonBar.AbortButton
+            Me.AcceptButton = Me.ButtonBar.btnOK
+            Me.CancelButton = Me.ButtonBar.btnCancel
 
             ' Tooltip
             Me.ToolTips.SetToolTip(Me.HomepageBox, "Durch Doppelklick wird das URL im Browser geöffnet")
@@ -519,10 +519,10 @@ Public Class frmNachunternehmer
 
         ' When the flag is off, it is only re-armed, so the selection dialog is skipped for this
         ' one close.
-        If DatabaseUpdater.SelectionDialogArmed Then
+        If DatabaseUpdater.ReturnToSelection Then
             DatabaseUpdater.ShowSelectionDialog(Me.Name)
         Else
-            DatabaseUpdater.SelectionDialogArmed = True
+            DatabaseUpdater.ReturnToSelection = True
         End If
         Application.DoEvents()
 
@@ -799,7 +799,7 @@ Public Class frmNachunternehmer
             Dim Abbruch As Boolean = False
 
             ' Hat es eine Veränderung gegeben, bevor gewechselt wird?
-            If Me.ButtonBar.HasChanged = True AndAlso Me.ButtonBar.SaveButton.Enabled = True Then
+            If Me.ButtonBar.HasChanged = True AndAlso Me.ButtonBar.btnOK.Enabled = True Then
                 Dim dlgRes As Microsoft.VisualBasic.MsgBoxResult = MsgBox(csYesNoDiscard, MsgBoxStyle.YesNo, csCancel)
                 If dlgRes = MsgBoxResult.Yes Then
                     ' Und speichern
@@ -862,7 +862,7 @@ Public Class frmNachunternehmer
     End Sub
 
     Private Sub picFOS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpPicture.Click
-        DatabaseUpdater.ShowHelpVideo(Me.Name)
+        lorreVel.Hilfe.showFilm(Me.Name)
     End Sub
 
     Private Sub frmNachunternehmer_Enter(sender As Object, e As EventArgs)

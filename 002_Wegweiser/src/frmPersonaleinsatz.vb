@@ -48,7 +48,7 @@ Public Class frmPersonaleinsatz
             TopPanel.BackgroundImage = My.Resources.vwo.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             DocumentsButton.Image = My.Resources.vts.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             DocumentsButton.Image.Tag = "0"
-            CameraPicture.Visible = DatabaseUpdater.FilmVisible
+            CameraPicture.Visible = DatabaseUpdater.show4WegweiserFilm
             ToolTipHelp.SetToolTip(CameraPicture, "Die bewegliche Ausstattung kann über die Zubehörliste auf dem Arbeitsblatt eingesehen und gepflegt werden.")
             ' Set before Daten_holen fills the text boxes, so the TextChanged events raised while
             ' loading do not flag a change.

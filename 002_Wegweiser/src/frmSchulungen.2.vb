@@ -33,7 +33,7 @@ Partial Public Class frmSchulungen
     ''' add or move columns only at the end.
     ''' </summary>
     Private Sub InitGridColumns()
-        DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(SessionGrid)
+        DatabaseUpdater.ControlHighlighter.InitializeGrid(SessionGrid)
         With SessionGrid
             .Columns.Add(ResourceStrings.LookupString(59800), ResourceStrings.LookupString(16170))
             .Columns(0).Visible = True
@@ -81,7 +81,7 @@ Partial Public Class frmSchulungen
             SessionGrid.Columns(ResourceStrings.LookupString(59800)).FillWeight = 48
         End With
 
-        DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(dgTermine)
+        DatabaseUpdater.ControlHighlighter.InitializeGrid(dgTermine)
         With dgTermine
             .Columns.Add(ResourceStrings.LookupString(59800), ResourceStrings.LookupString(16170))
             .Columns(0).Visible = True

@@ -1,7 +1,9 @@
+Imports Gefährdungsbeurteilungen
+
 Partial Public Class frmUeber
     Inherits Form
 
-    Private Sub CreateNewEntry(ByVal e As Object, ByVal g As System.EventArgs) Handles NewButton.Click
+    Private Sub CreateNewEntry(ByVal e As Object, ByVal g As System.EventArgs) Handles ApplyButton.Click
         'neuen Datensatz anlegen
         Dim R As Integer
         Try
@@ -17,18 +19,18 @@ Partial Public Class frmUeber
                 If PagesGrid.SelectedRows.Count > 0 Then
                     RSel = CInt(PagesGrid.SelectedRows(0).Cells(0).Value.ToString)
                 End If
-                Dim GbGewAuswahl As frmGbGewAuswahl
+                Dim GbGewAuswahl As frmGbAuswahl
                 Select Case PrintHelpers.CurrentTab
                     Case AppGlobals.SelectedTabNames.Mitarbeiter
                         frmNew = New frmMitarbeiter_II
                         CType(frmNew, frmMitarbeiter_II).ObjID = Nothing
                         CType(frmNew, frmMitarbeiter_II).ObjAction = EditMode.eNew
-                        DatabaseUpdater.uro = False
+                        DatabaseUpdater.ReturnToSelection = False
                     Case AppGlobals.SelectedTabNames.Nachunternehmer
                         frmNew = New frmNachunternehmer
                         CType(frmNew, frmNachunternehmer).ObjID = Nothing
                         CType(frmNew, frmNachunternehmer).ObjAction = EditMode.eNew
-                        DatabaseUpdater.uro = False
+                        DatabaseUpdater.ReturnToSelection = False
 
                     Case AppGlobals.SelectedTabNames.Arbeitsmittel
                         frmNew = New frmArbeitsmittel
@@ -171,14 +173,14 @@ Partial Public Class frmUeber
 
                         End If
                     Case AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung
-                        GbGewAuswahl = New frmGbGewAuswahl
+                        GbGewAuswahl = New frmGbAuswahl
                         GbGewAuswahl.ShowDialog()
                         ' Cancelling the selection dialog leaves the method before any form is
                         ' built, so the grid selection is left as it was.
                         If GbGewAuswahl.DialogResult = Windows.Forms.DialogResult.Cancel Then Exit Sub
                         frmNew = New Gefährdungsbeurteilungen.frmGefährdungsfenster(AppGlobals.FDB, AppGlobals.SecondaryConnection)
                         HazardAssessmentActions.ActiveAssessmentForm = frmNew
-                        HazardAssessmentActions.ActiveAssessmentForm.txtGbModule = DatabaseUpdater.uru
+                        HazardAssessmentActions.ActiveAssessmentForm.txtGbModule = DatabaseUpdater.GbModuleText
                         HazardAssessmentActions.ActiveAssessmentForm.MassLoe = AppGlobals.TableNames.IsGridEditable
                         HazardAssessmentActions.ActiveAssessmentForm.GefBerechtigung = AppGlobals.GetAccessRight(ResourceStrings.LookupString(81815))
                         HazardAssessmentActions.ActiveAssessmentForm.MassSpeichern = AppGlobals.TableNames.IsSortEnabled
@@ -186,13 +188,13 @@ Partial Public Class frmUeber
                         HazardAssessmentActions.ActiveAssessmentForm.ReportDef = DatabaseUpdater.UserReportName
                         HazardAssessmentActions.ActiveAssessmentForm.UserDataPath = DatabaseUpdater.DataFolderPath
                         HazardAssessmentActions.ActiveAssessmentForm.UserDocPath = DatabaseUpdater.ReportFolderPath
-                        HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.uqo
+                        HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.FixedDocPath
                         HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                         HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
                         HazardAssessmentActions.ActiveAssessmentForm.Rechtschreib = My.Settings.Rechtschreib
                         If clsAms.checkAmsNr(clsAms.getAmsNr(), True, False) Then
                             HazardAssessmentActions.ActiveAssessmentForm.AmsIstScharf = True
-                            HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.upq
+                            HazardAssessmentActions.ActiveAssessmentForm.AmsLogoDatei = DatabaseUpdater.AmsLogoFile
                         End If
                         ' A new assessment starts with ObjId 0. The id read back after the dialog
                         ' is taken from ObjId.
@@ -242,7 +244,7 @@ Partial Public Class frmUeber
                     Me.KeyPreview = False
                     ' With showGrpBxCopy set, uro keeps the value the case above may have given
                     ' it.
-                    If Not showGrpBxCopy Then DatabaseUpdater.uro = False
+                    If Not showGrpBxCopy Then DatabaseUpdater.ReturnToSelection = False
                     ' Baumrecht is forced to 2 only while the modal dialog is open. The previous
                     ' value is restored straight after ShowDialog returns.
                     OldbCurrentUserHasRight = My.Forms.frmMain.Baumrecht
@@ -355,7 +357,7 @@ Partial Public Class frmUeber
                 End If
         End Select
     End Sub
-    Private Sub ShowTabHelp(e As Object, g As System.EventArgs) Handles HelpButton.Click
+    Private Sub ShowTabHelp(e As Object, g As System.EventArgs) Handles pbHi.Click
         If noButtons Then
             lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(540009))
         Else
@@ -398,7 +400,7 @@ Partial Public Class frmUeber
             selectedObjID = DocumentTools.ResolveMatchingIds(selectedObjID, OverviewItems, FromDate, ToDate)
 
             'selectedObjID als selectedObjID zusammenbauen und als CommandButton darstellen
-            SelectionButton.Text = ResourceStrings.LookupString(51241) + selectedObjID + ResourceStrings.LookupString(51230) + CStr(PagesGrid.RowCount)
+            RowInfoLabel.Text = ResourceStrings.LookupString(51241) + selectedObjID + ResourceStrings.LookupString(51230) + CStr(PagesGrid.RowCount)
 
             ' Full-row selection and programmatic edit mode are set before EndEdit, so the grid no
             ' longer accepts cell edits once a choice is made.
@@ -445,7 +447,7 @@ Partial Public Class frmUeber
     ''' <summary>
     ''' The close button closes the form without touching selectedObjID.
     ''' </summary>
-    Private Sub OnCloseButtonClick(e As Object, g As System.EventArgs) Handles CloseButton.Click
+    Private Sub OnCloseButtonClick(e As Object, g As System.EventArgs) Handles HelpButton.Click
         CloseForm()
     End Sub
     Private Sub CloseForm()

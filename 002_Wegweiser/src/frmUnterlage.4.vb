@@ -11,7 +11,7 @@ Partial Public Class frmUnterlage
     ''' fills header, addresses, free text, table rows and photos, then saves and shows Excel. The
     ''' row-group lists are fields and are emptied in Finally, so each run starts with empty lists.
     ''' </summary>
-    Private Sub ExportWorkbookToExcel(sender As Object, e As EventArgs) Handles abzm.Click
+    Private Sub ExportWorkbookToExcel(sender As Object, e As EventArgs) Handles UnderlayButton.Click
         Dim strFile As String = ""
         Dim rng As Excel.Range, street As String = "", zipCity As String = "", poBox As String = "", name2 As String = "", billingPoBox As String = "", billingAddress As String = "", companyName As String = "", companyStreet As String = ""
         Dim companyZip As String = "", companyCity As String = ""
@@ -38,7 +38,7 @@ Partial Public Class frmUnterlage
                 strFile = sfd.FileName
                 ' The chosen folder is remembered as the next report folder only while uqo is
                 ' False.
-                If DatabaseUpdater.uqo = False Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(sfd.FileName)
+                If DatabaseUpdater.FixedDocPath = False Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(sfd.FileName)
                 sfd.OverwritePrompt = True
             Else
                 Exit Sub
@@ -165,7 +165,7 @@ Partial Public Class frmUnterlage
                 Next
             Next
             'Logo einfügen
-            clsBauzeitenExcel.LogoInExcel(ExcelSheet, ResourceStrings.LookupString(471343), True)
+            clsBauzeitenExcel.LogoInExcel2(ExcelSheet, ResourceStrings.LookupString(471343))
 
             ' The suffix is appended only when missing, so it appears exactly once.
             If FreeTextGroup.Text.EndsWith(ResourceStrings.LookupString(44738)) Then

@@ -63,7 +63,7 @@ Partial Public Class frmUnterlage
       End Try
    End Sub
 
-   Private Sub EditTitle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles abzz.Click
+   Private Sub EditTitle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdjustButton.Click
       Try
 
          Dim dlg As New frmUnterlageTitel
@@ -188,7 +188,7 @@ Partial Public Class frmUnterlage
       PositionEditBox()
    End Sub
 
-   Private Sub RecordFormOpened(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles acak.Click
+   Private Sub RecordFormOpened(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpPictureBox.Click
       lorreVel.Hilfe.pdfNamedDest(Me.Name)
    End Sub
 
@@ -506,14 +506,14 @@ Partial Public Class frmUnterlage
          If e.KeyCode = System.Windows.Forms.Keys.Escape Then
             CallByName(sender, ResourceStrings.LookupString(44523), CallType.Let, _editBoxText)
             zielControl.Focus()
-            CancelButton = ButtonPanel.wly
+            CancelButton = ButtonPanel.btnCancel
             e.Handled = True
          End If
 
          ' Ctrl+Enter keeps focus in the text box. Either way the Accept button is restored.
          If e.KeyCode = System.Windows.Forms.Keys.Return Then
             If e.KeyCode = System.Windows.Forms.Keys.Return And Not e.Control Then zielControl.Focus()
-            AcceptButton = ButtonPanel.wlx
+            AcceptButton = ButtonPanel.btnOK
             e.Handled = True
          End If
       Catch ex As Exception
@@ -579,7 +579,7 @@ Partial Public Class frmUnterlage
             Case System.Windows.Forms.Keys.Return
                e.Handled = True
             Case System.Windows.Forms.Keys.Escape
-               CancelButton = ButtonPanel.wly
+               CancelButton = ButtonPanel.btnCancel
                e.Handled = True
          End Select
       Catch ex As Exception

@@ -1,14 +1,14 @@
 ''' <summary>
-''' The check the employee window's questionnaire report makes before it prints a picture.
+''' The picture check the report callers make before they hand a picture document to a report.
 ''' </summary>
-Partial Public Class clsBerichteKreieren
+Partial Class clsBerichteKreieren
 
     ''' <summary>
-    ''' A picture file for the report must have a whole-numbered resolution (dpi), which the report
-    ''' engine needs to scale it. Text that names no existing file is not a picture and passes.
+    ''' True when the picture file has a whole-number resolution (dots per inch) in both directions,
+    ''' as the reports need to place it; False for another resolution or a file that is no readable
+    ''' picture. The callers only warn on False.
     ''' </summary>
     Public Shared Function isBtmpRsoltnInt(ByVal datei As String) As Boolean
-        If String.IsNullOrEmpty(datei) OrElse Not IO.File.Exists(datei) Then Return True
         Try
             Using bild As Image = Image.FromFile(datei)
                 Return bild.HorizontalResolution = Math.Round(bild.HorizontalResolution) AndAlso bild.VerticalResolution = Math.Round(bild.VerticalResolution)
