@@ -481,6 +481,7 @@ Partial Class frmMitarbeiter_II
         Me.ItemComboBox.Size = New System.Drawing.Size(250, 21)
         Me.ItemComboBox.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
         Me.ItemComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.ItemComboBox.Items.AddRange(New Object() {ResourceStrings.LookupString(108893), ResourceStrings.LookupString(347764), ResourceStrings.LookupString(29327)})
         '
         ' MainLabel
         '

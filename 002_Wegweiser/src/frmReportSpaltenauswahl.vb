@@ -7,8 +7,8 @@ Public Class frmReportSpaltenauswahl
 
     Public parentalForm As String = ""
 
-    ' The window that was active when the dialog was made, i.e. the caller.
-    Private ReadOnly _aufrufer As Form = Form.ActiveForm
+    ' The caller: the window that was active when the dialog was made, else the last one opened.
+    Private ReadOnly _aufrufer As Form = If(Form.ActiveForm, Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible))
     Private _liste As DataGridView
 
     Private Sub frmReportSpaltenauswahl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
