@@ -28,6 +28,19 @@ Partial Public Class frmMitarbeiter_II
             AddHandler Me.FormClosing, AddressOf HandleFormClosing
             AddHandler Me.Shown, AddressOf ResizeLayout
             AddHandler Me.KeyDown, AddressOf OnHelpKeyDown
+            ' The grids' and fields' own handlers, which no Handles clause attaches.
+            AddHandler dgvPersEinsatz.CellDoubleClick, AddressOf OnCellClick
+            AddHandler dgvPersEinsatz.KeyDown, AddressOf PersEinsatzKeyDown
+            AddHandler dgvQuali.CellDoubleClick, AddressOf OnQualiCellDoubleClick
+            AddHandler dgvQuali.KeyDown, AddressOf QualifikationKeyDown
+            AddHandler dgvQuali.ColumnHeaderMouseClick, AddressOf OnQualiHeaderClick
+            AddHandler dgvMbK.KeyDown, AddressOf PsaKeyDown
+            AddHandler DeploymentStatusGrid.ColumnHeaderMouseClick, AddressOf OnAabvHeaderClick
+            AddHandler PhotoButton.Click, AddressOf ChoosePhotoClick
+            ' The deleted-entries filter the user chose last time (OnShowDeletedChanged stores it).
+            ShowDeletedCheckBox.Checked = My.Settings.showMaDeletedItems
+            AddHandler ShowDeletedCheckBox.CheckedChanged, AddressOf OnShowDeletedChanged
+            AddHandler EmailTextBox.Leave, AddressOf ValidateEmailAddress
 
             _docRight = AppGlobals.CheckAccessAndClose(Me.Controls, Me, ObjID)
 

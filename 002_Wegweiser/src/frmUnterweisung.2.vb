@@ -139,7 +139,7 @@ Partial Public Class frmUnterweisung
 
             ' Enter and Esc trigger the controls of DialogButtons.
             Me.AcceptButton = DialogButtons.AcceptControl
-            Me.CancelButton = DialogButtons.CancelControl
+            MyBase.CancelButton = DialogButtons.CancelControl
 
             '************************************************************************
             'Die Formularinhalte anzeigen
