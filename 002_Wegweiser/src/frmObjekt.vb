@@ -84,13 +84,13 @@ Partial Public Class frmObjekt
             '------------------------ Pos einstellen?
             If ModGlobal.pfcCenterFrm(Me, "") = False Then CenterToParent()
             BtnDesign.Visible = DatabaseUpdater.SkipRegistryCheck
-            PicCam.Visible = DatabaseUpdater.ShowHelpVideos
+            PicCam.Visible = DatabaseUpdater.show4WegweiserFilm
             Tooltips.SetToolTip(Me.PicCam, "neues Objekt anlegen")
             AddHandler CtlButtons.SchliessenClick, AddressOf Schliessen
             AddHandler CtlButtons.AlteWerteSetzen, AddressOf Raus
             '------------- Enter und Esc aktivieren
-            Me.AcceptButton = CtlButtons.cmdOK
-            Me.CancelButton = CtlButtons.cmdAbbruch
+            Me.AcceptButton = CtlButtons.btnOK
+            Me.CancelButton = CtlButtons.btnCancel
             '-------------- Icon setzen
             Me.Icon = My.Resources.vzk
             '-------------- Bilder in Buttons
@@ -187,7 +187,7 @@ Partial Public Class frmObjekt
         Else
             Me.Text = "bestehende Baustelle"
             'die Daten holen:
-            cdt.HoleDaten(tbl.tBaustellen & sOrd & CInt(ObjID).ToString(), True, True)
+            cdt.HoleDaten("SELECT * FROM " & tbl.tBaustellen & sOrd & CInt(ObjID).ToString(), True, True)
             ' Rows(0) is read without a row count check. Both the load path and the navigation
             ' path call HasExistingLock before they reach this point.
             DatabaseUpdater.LoadControlsFromRow(cdt.Tabelle.Rows(0), Controls)
@@ -231,7 +231,7 @@ Partial Public Class frmObjekt
         DokTextParameter()
         ' Sites listed in OpenObjectIds are shown read-only no matter what right the user has.
         If ObjID <> Nothing Then
-            If DatabaseUpdater.OpenObjectIds.Contains(CInt(ObjID)) Then AktuellesRecht = 1
+            If DatabaseUpdater.ReadOnlyIds.Contains(CInt(ObjID)) Then AktuellesRecht = 1
         End If
         '-------------- Wird nur zum Lesen freigegeben --------------------------
         If AktuellesRecht < 2 Then
@@ -299,7 +299,7 @@ Partial Public Class frmObjekt
             End If
             CtlButtons.HasChanged = False
             ' The site's node in the main form is renamed to match the saved name.
-            Global.My.Forms.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), TxtBaustelle.Text)
+            My.Forms.frmMain.KnotennamenderBaustelleandern(CInt(ObjID), TxtBaustelle.Text)
             bolOK = True
         Catch ex As Exception
             Call clsJvErr.jvErr(ex, True, "", "", False)
@@ -452,7 +452,7 @@ Partial Public Class frmObjekt
             '-----------------------------------Druck aufrufen
             Call BerichteKreieren.DesignMitTable(TbllList _
                                                 , SpaltenNamen _
-                                                , ""
+                                                , "", ""
                                                 )
 
         Catch ex As Exception

@@ -52,7 +52,7 @@ Partial Public Class frmUeber
             For ir As Integer = 0 To PagesGrid.Rows.Count - 1
                 ' Cells(0) must hold an integer; an empty or non-numeric value makes CInt throw
                 ' and the Catch ends the load.
-                If DatabaseUpdater._removedIds.Contains(CInt(PagesGrid.Rows(ir).Cells(0).Value.ToString)) = True Then
+                If DatabaseUpdater._excludedIds.Contains(CInt(PagesGrid.Rows(ir).Cells(0).Value.ToString)) = True Then
                     listDrToDelete.Add(PagesGrid.Rows(ir))
                 End If
             Next
@@ -182,7 +182,7 @@ Partial Public Class frmUeber
                     SaveButton.Text = ResourceStrings.LookupString(384426)
                     ' The copy caption replaces the add caption only when the copy panel is
                     ' visible and its box is checked.
-                    If CopyOptionsPanel.Visible = True And CopyCheckBox.Checked = True Then
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then
                         SaveButton.Text = ResourceStrings.LookupString(543239)
                     End If
 
@@ -301,7 +301,7 @@ Partial Public Class frmUeber
 
                 ' An index other than 0 or 1 leaves strCol empty, so the base query text runs
                 ' alone.
-                Select Case Global.My.Forms.frmMain.MainTabControl.SelectedIndex
+                Select Case My.Forms.frmMain.MainTabControl.SelectedIndex
 
                     Case 0
                         strCol = ResourceStrings.LookupString(537178)
@@ -399,7 +399,7 @@ Partial Public Class frmUeber
 
                 SaveButton.Visible() = True
                 SaveButton.Text = ResourceStrings.LookupString(384426)
-                If CopyOptionsPanel.Visible = True And CopyCheckBox.Checked = True Then
+                If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then
                     SaveButton.Text = ResourceStrings.LookupString(543239)
                 End If
 
@@ -426,14 +426,14 @@ Partial Public Class frmUeber
                     Else
                         ' Here any _accessLevel above 0 adds the marker; the resource list
                         ' requires exactly 2.
-                        If DatabaseUpdater._referenceIds.Contains(CInt(adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(78626)).ToString)) And _accessLevel > 0 Then
+                        If DatabaseUpdater._primaryIds.Contains(CInt(adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(78626)).ToString)) And _accessLevel > 0 Then
                             adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(136186)) = adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(58040)).ToString + ResourceStrings.LookupString(78636)
                         Else
                             adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(136186)) = adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(58040)).ToString
 
                         End If
 
-                        If DatabaseUpdater._removedIds.Contains(CInt(adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(78626)).ToString)) = True Then
+                        If DatabaseUpdater._excludedIds.Contains(CInt(adp.Tabelle.Rows(ir).Item(ResourceStrings.LookupString(78626)).ToString)) = True Then
                             adp.Tabelle.Rows(ir).Delete()
                         End If
                     End If
@@ -528,7 +528,7 @@ Partial Public Class frmUeber
 
                     SaveButton.Visible() = True
                     SaveButton.Text = ResourceStrings.LookupString(384426)
-                    If CopyOptionsPanel.Visible = True And CopyCheckBox.Checked = True Then
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then
                         SaveButton.Text = ResourceStrings.LookupString(543239)
                     End If
                     If Not Mehrerewaehlen Then
@@ -617,7 +617,7 @@ Partial Public Class frmUeber
                 .Columns(ResourceStrings.LookupString(35555)).Visible = True
                 .Columns(ResourceStrings.LookupString(35555)).HeaderText = ResourceStrings.LookupString(265378)
 
-                If OverViewProcess And CopyCheckBox.Checked Then
+                If OverViewProcess And ExtendedCheckBox.Checked Then
 
                     .Columns(ResourceStrings.LookupString(136186)).Visible = True
                     .Columns(ResourceStrings.LookupString(136186)).HeaderText = ResourceStrings.LookupString(157162)
@@ -646,7 +646,7 @@ Partial Public Class frmUeber
                 If listForForms = False Then
                     SaveButton.Visible() = True
                     SaveButton.Text = ResourceStrings.LookupString(384426)
-                    If CopyOptionsPanel.Visible = True And CopyCheckBox.Checked = True Then
+                    If ExtendedOptionsPanel.Visible = True And ExtendedCheckBox.Checked = True Then
                         SaveButton.Text = ResourceStrings.LookupString(543239)
                     End If
 
@@ -733,7 +733,7 @@ Partial Public Class frmUeber
 
                 ' The weights 39 + 44 + 17 and 40 + 40 + 20 each sum to 100; in fill mode they
                 ' split the width in those proportions.
-                If OverViewProcess And CopyCheckBox.Checked = True Then
+                If OverViewProcess And ExtendedCheckBox.Checked = True Then
                     .Columns(ResourceStrings.LookupString(1783)).Visible = True
                     .Columns(ResourceStrings.LookupString(1783)).HeaderText = ResourceStrings.LookupString(157162)
                     .Columns(ResourceStrings.LookupString(1783)).FillWeight = 39

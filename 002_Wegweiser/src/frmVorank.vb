@@ -163,8 +163,8 @@ Public Class frmVorank
                 Code_Vorbelegung_Beteiligt()
                 ' In this layout Enter and Esc go to the save and abort buttons of ButtonsControl
                 ' instead of CloseButtonControl.
-                Me.AcceptButton = ButtonsControl.SaveButton
-                Me.CancelButton = ButtonsControl.AbortButton
+                Me.AcceptButton = ButtonsControl.btnOK
+                Me.CancelButton = ButtonsControl.btnCancel
         End Select
     End Sub
 
@@ -556,7 +556,7 @@ Public Class frmVorank
     Private Sub LinkClickedEventHandler(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles LinkLabel.LinkClicked
         ' strKat is filled only in site-list mode, from foSPAG.
         If strKat <> "" Then
-            DatabaseUpdater.OpenWorkingGroup(strKat)
+            modAPI.OpenDoc(strKat)
         Else
             MsgBox("Zu dieser Firma ist keine Arbeitsgruppe erfasst.", MsgBoxStyle.OkOnly)
         End If
