@@ -509,14 +509,14 @@ Partial Class frmBaustelle
         Me.Controls.Add(Me.PostalCodeLabel)
         Me.Controls.Add(Me.StreetLabel)
         Me.Controls.Add(Me.NameLabel)
-        Me.DataBindings.Add(New System.Windows.Forms.Binding("Tag", Global.Wegweiser.My.MySettings.Default, "frmBaustelleTag", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", Global.Wegweiser.My.MySettings.Default, "frmBaustelle", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.KeyPreview = True
         Me.Location = Global.Wegweiser.My.MySettings.Default.frmBaustelle
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmBaustelleTag"
+        Me.Name = "frmBaustelle"
         Me.ShowInTaskbar = False
         Me.Text = "frmBaustelle"
         DirectCast(Me.FrontPhotoBox, System.ComponentModel.ISupportInitialize).EndInit()

@@ -100,7 +100,7 @@ Partial Public Class frmTermine
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub PrintReport(ByVal sender As Object, ByVal e As System.EventArgs) Handles ReportButton.Click
+    Private Sub PrintReport(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         Dim parameter As New Hashtable()
         Try
             Dim s As String
@@ -599,7 +599,7 @@ Partial Public Class frmTermine
     ''' Needs at least one selected row. ExportSelectedRows writes the file first, and the header
     ''' and rows are then appended to it in the system default encoding.
     ''' </summary>
-    Private Sub ExportSelectedToCsv(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportListButton.Click
+    Private Sub ExportSelectedToCsv(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         Dim savDat As StreamWriter = Nothing
         Dim datei As String
         Dim gzT As String
@@ -719,7 +719,7 @@ Partial Public Class frmTermine
 
 #End Region
 
-    Private Sub OnCloseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExitButton.Click
+    Private Sub OnCloseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
         Me.Close()
     End Sub
 

@@ -63,7 +63,7 @@ Partial Public Class frmTermine
 
 
     '-------------------------------------------------------------------------------------------
-    Private Sub OnShowReportDesignClick(sender As Object, e As EventArgs) Handles ReportDesignButton.Click
+    Private Sub OnShowReportDesignClick(sender As Object, e As EventArgs) Handles SearchButton.Click
         '-------------------------------------------------------------------------------------------
         Dim items As List(Of String) = New List(Of String)
         Dim clsB As clsBerichteKreieren = New clsBerichteKreieren

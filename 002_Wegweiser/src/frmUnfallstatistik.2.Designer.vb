@@ -90,15 +90,9 @@ Partial Class frmUnfallstatistik
         '
         'IconImages
         '
-        Me.IconImages.ImageStream = CType(resources.GetObject(ResourceStrings.LookupString(481489)), System.Windows.Forms.ImageListStreamer)
+        ' The list's images and their keys come from the hidden string table, which is not here; nothing
+        ' shows the list, so it stays empty.
         Me.IconImages.TransparentColor = System.Drawing.Color.Transparent
-        Me.IconImages.Images.SetKeyName(0, ResourceStrings.LookupString(481482))
-        Me.IconImages.Images.SetKeyName(1, ResourceStrings.LookupString(481340))
-        Me.IconImages.Images.SetKeyName(2, ResourceStrings.LookupString(481312))
-        Me.IconImages.Images.SetKeyName(3, ResourceStrings.LookupString(481285))
-        Me.IconImages.Images.SetKeyName(4, ResourceStrings.LookupString(481291))
-        Me.IconImages.Images.SetKeyName(5, ResourceStrings.LookupString(481393))
-        Me.IconImages.Images.SetKeyName(6, ResourceStrings.LookupString(481383))
         '
         'YearTextBox
         '
@@ -903,13 +897,13 @@ Partial Class frmUnfallstatistik
         Me.Controls.Add(Me.ConfirmButton)
         Me.Controls.Add(Me.ButtonPanel)
         Me.Controls.Add(Me.DescriptionLabel)
-        Me.DataBindings.Add(New System.Windows.Forms.Binding(ResourceStrings.LookupString(15080), My.MySettings.Default, ResourceStrings.LookupString(25197), True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", My.MySettings.Default, "frmUnfallstatistik", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.Font = New System.Drawing.Font(ResourceStrings.LookupString(19988), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.KeyPreview = True
         Me.Location = My.MySettings.Default.frmUnfallstatistik
         Me.MinimizeBox = False
-        Me.Name = ResourceStrings.LookupString(25197)
+        Me.Name = "frmUnfallstatistik"
         Me.ShowInTaskbar = False
         Me.Text = ResourceStrings.LookupString(80167)
         Me.ItemMenu.ResumeLayout(False)

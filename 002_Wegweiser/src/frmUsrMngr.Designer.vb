@@ -37,7 +37,7 @@ Partial Class frmUsrMngr
         Me.UserAdminLabel = New System.Windows.Forms.Label()
         Me.FirmaFileDialog = New System.Windows.Forms.OpenFileDialog()
         Me.dgvBenutzer = New System.Windows.Forms.DataGridView()
-        Me.ButtonPanel = New Global.jvZweiButtons()
+        Me.ButtonPanel = New Global.Wegweiser.jvZweiButtons()
         Me.Label11 = New System.Windows.Forms.Label()
         Me.NameLabel = New System.Windows.Forms.Label()
         Me.UserNameBox = New System.Windows.Forms.TextBox()

@@ -1,0 +1,229 @@
+Imports Wegweiser
+
+''' <summary>
+''' Issue 16's windows that wait for the shared layer's database globals (AppGlobals and the modules
+''' in Wegweiser.vbproj's NeedWindows groups): each opened the way its caller opens it (editors
+''' modal with ObjID Nothing and ObjAction 1 as frmUeber.14 creates them, frmDokuVerwaltung as
+''' frmBaustelle does), checked for its controls, then closed. No company database is here: loading
+''' ends at that host and the window shows its own message, which the driver closes. Then the rules
+''' the document and appointment windows rest on. The file is in NeedWindows16 of the test project
+''' until those windows are in the build.
+''' </summary>
+Public Class Issue16WindowsTests
+
+    ''' <summary>
+    ''' Notes every modal window, runs the check on the first one of type T once it is visible, and
+    ''' closes every other modal window (message boxes) and then T itself.
+    ''' </summary>
+    Private NotInheritable Class WindowDriver16(Of T As Form)
+        Implements IDisposable
+        Private WithEvents _timer As New Timer With {.Interval = 40}
+        Private ReadOnly _check As Action(Of T)
+        Public Checked As Boolean
+        Public ReadOnly Seen As New List(Of String)
+        Public Sub New(check As Action(Of T))
+            _check = check
+            _timer.Start()
+        End Sub
+        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If Not frm.Modal OrElse frm.IsDisposed Then Continue For
+                Dim name As String = frm.GetType().Name & ": " & frm.Text
+                If Not Seen.Contains(name) Then Seen.Add(name)
+                If TypeOf frm Is T Then
+                    ' Message boxes of the load come first; T is checked once nothing is above it.
+                    If Application.OpenForms.Cast(Of Form).Any(Function(o) o IsNot frm AndAlso o.Modal AndAlso o.Visible AndAlso Not TypeOf o Is T) Then Continue For
+                    If frm.Visible AndAlso Not Checked Then
+                        Checked = True
+                        _check(DirectCast(frm, T))
+                    End If
+                    If Checked Then frm.Close()
+                ElseIf frm.Visible Then
+                    frm.Close()
+                End If
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop()
+            _timer.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>The window's control field of that name is set and placed on the window.</summary>
+    Private Shared Function Has(frm As Form, field As String) As Boolean
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly
+        Dim t As Type = frm.GetType()
+        While t IsNot Nothing
+            Dim f = If(t.GetField(field, flags), t.GetField("_" & field, flags))
+            If f IsNot Nothing Then
+                Dim c = TryCast(f.GetValue(frm), Control)
+                Return c IsNot Nothing AndAlso frm.Contains(c)
+            End If
+            t = t.BaseType
+        End While
+        Return False
+    End Function
+
+    ''' <summary>Shows frm modally as its caller does and checks that it shows with the named controls.</summary>
+    Private Shared Sub OpensWith(Of T As Form)(frm As T, ParamArray controls() As String)
+        Dim missing As New List(Of String)
+        Dim visible As Boolean
+        Using driver As New WindowDriver16(Of T)(Sub(f)
+                                                     visible = f.Visible
+                                                     missing.AddRange(controls.Where(Function(c) Not Has(f, c)))
+                                                 End Sub)
+            frm.ShowDialog()
+            Assert.True(driver.Checked, "never shown; seen: " & String.Join(" | ", driver.Seen))
+        End Using
+        Assert.True(visible)
+        Assert.Empty(missing)
+        frm.Dispose()
+    End Sub
+
+    ' --- windows -------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub DokuVerwaltung_opens_as_the_site_window_opens_it_read_only()
+        Dim frm As New frmDokuVerwaltung With {.Tabelle = "tblBaustelle", .ExtNr = "7", .Aufruftext = "Speicherort Baustellen, Baustelle: Test.", .PrmSt = 1}
+        Dim neuAktiv As Boolean = True
+        Using driver As New WindowDriver16(Of frmDokuVerwaltung)(Sub(f) neuAktiv = f.btnNeu.Enabled)
+            frm.ShowDialog()
+            Assert.True(driver.Checked)
+        End Using
+        Assert.Equal("Speicherort Baustellen, Baustelle: Test.", frm.lblTitel.Text)
+        Assert.False(neuAktiv)
+        Assert.Equal(0, frm.anzahlDokumente)
+        frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Dokumente_opens_for_a_new_document()
+        OpensWith(New frmDokumente With {.ObjAction = 1, .Tabelle = "tblBaustelle", .ExtNr = 7}, "titleTextBox", "FileNameTextBox", "FolderTextBox", "ctlDreiButtons")
+    End Sub
+
+    <Fact>
+    Public Sub Baustelle_opens_new_from_the_overview()
+        OpensWith(New frmBaustelle With {.ObjID = Nothing, .ObjAction = 1}, "SiteStreetBox", "SitePostalCodeBox", "SiteCityBox")
+    End Sub
+
+    <Fact>
+    Public Sub Nachunternehmer_opens_new_for_an_org_unit()
+        OpensWith(New frmNachunternehmer("12") With {.ObjID = Nothing, .ObjAction = 1}, "DesignationBox", "ZipBox", "CityBox")
+    End Sub
+
+    <Fact>
+    Public Sub Unfallstatistik_opens_new_from_the_overview()
+        OpensWith(New frmUnfallstatistik With {.ObjID = Nothing, .ObjAction = 1}, "YearTextBox", "MonthTextBox", "CountTextBox")
+    End Sub
+
+    <Fact>
+    Public Sub Unterlage_opens_new_from_the_overview()
+        OpensWith(New frmUnterlage With {.ObjID = Nothing, .ObjAction = 1}, "txtUnterlage_Name", "abzl")
+    End Sub
+
+    <Fact>
+    Public Sub UsrGrpMngr_opens_new()
+        OpensWith(New frmUsrGrpMngr With {.ObjID = Nothing, .ObjAction = 1}, "NameBox", "DescriptionBox")
+    End Sub
+
+    <Fact>
+    Public Sub UsrMngr_opens_with_the_user_list()
+        OpensWith(New frmUsrMngr With {.ObjID = Nothing, .ObjAction = 1}, "dgvBenutzer", "UserNameBox")
+    End Sub
+
+    <Fact>
+    Public Sub Aushang_opens_new()
+        OpensWith(New frmAushang With {.ObjID = Nothing}, "NameTextBox01", "PhoneTextBox01")
+    End Sub
+
+    <Fact>
+    Public Sub Vorank_opens()
+        OpensWith(New frmVorank, "PhoneBox", "EmailBox")
+    End Sub
+
+    <Fact>
+    Public Sub Objekt_opens_new()
+        OpensWith(New frmObjekt With {.ObjID = Nothing, .ObjAction = 1}, "TxtBauherrName", "TxtBauherrOrt")
+    End Sub
+
+    <Fact>
+    Public Sub Termine_opens_with_its_list()
+        OpensWith(New frmTermine, "EntriesGrid", "StartDate", "EndDate")
+    End Sub
+
+    <Fact>
+    Public Sub Ueber_opens_as_the_selection_dialog()
+        ' Without the company database the right of the tab can't be read: the overview then says so
+        ' and closes during Load, as it does for a user without the right.
+        Dim frm As New frmUeber
+        frm.OrgUnit = Nothing
+        frm.PagesGrid.MultiSelect = True
+        frm.listForForms = False
+        frm.showBtnNew = True
+        Dim missing As New List(Of String)
+        Using driver As New WindowDriver16(Of frmUeber)(Sub(f) missing.AddRange({"PagesGrid", "SearchTextBox"}.Where(Function(c) Not Has(f, c))))
+            frm.ShowDialog()
+            Assert.Contains(driver.Seen, Function(s) s.StartsWith("frmUeber"))
+            Assert.True(driver.Checked OrElse driver.Seen.Any(Function(s) s.StartsWith("MessageBoxForm")))
+        End Using
+        Assert.Empty(missing)
+        frm.Dispose()
+    End Sub
+
+    ' --- rules ---------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub DokumentAbfrage_selects_the_records_documents_with_parameters()
+        Dim werte As New List(Of Object)
+        Dim sql As String = frmDokuVerwaltung.DokumentAbfrage("tblBaustelle", "7", "Plan", True, 4, werte)
+        Assert.Contains("WHERE Tabelle = @p0 AND ExtNr = @p1 AND DokTyp = @p2 AND ModID = @p3", sql)
+        Assert.Equal(New Object() {"tblBaustelle", "7", "Plan", 4}, werte.ToArray())
+        sql = frmDokuVerwaltung.DokumentAbfrage("tblBaustelle", "7", "", False, 0, werte)
+        Assert.EndsWith("WHERE Tabelle = @p0 AND ExtNr = @p1 ORDER BY DokBez", sql)
+        Assert.Equal(2, werte.Count)
+    End Sub
+
+    <Theory>
+    <InlineData("C:\Doku", "a.pdf", "C:\Doku\a.pdf")>
+    <InlineData("C:\Doku\", "a.pdf", "C:\Doku\a.pdf")>
+    <InlineData("", "a.pdf", "a.pdf")>
+    Public Sub DateiPfad_joins_folder_and_file(pfad As String, datei As String, expected As String)
+        Assert.Equal(expected, frmDokuVerwaltung.DateiPfad(pfad, datei))
+    End Sub
+
+    <Fact>
+    Public Sub WirksamesRecht_is_the_lower_right_and_read_only_for_listed_ids()
+        Assert.Equal(1, frmDokumente.WirksamesRecht(2, 1, Nothing, Nothing))
+        Assert.Equal(2, frmDokumente.WirksamesRecht(2, 3, "5", New List(Of Integer) From {4}))
+        Assert.Equal(1, frmDokumente.WirksamesRecht(2, 3, "5", New List(Of Integer) From {5}))
+    End Sub
+
+    <Fact>
+    Public Sub Dokumente_needs_a_designation_and_a_file()
+        Assert.Equal("Keine Bezeichnung angegeben", frmDokumente.Pruefen(" ", "a.pdf"))
+        Assert.Equal("Keine Datei angegeben", frmDokumente.Pruefen("Plan", ""))
+        Assert.Equal("", frmDokumente.Pruefen("Plan", "a.pdf"))
+    End Sub
+
+    <Fact>
+    Public Sub PeriodenEnde_follows_the_chosen_period()
+        Dim start As New Date(2024, 1, 31)
+        Assert.Equal(New Date(2024, 1, 31), frmTermine.PeriodenEnde(start, SettingsStore.TimeSpanUnit.einTag).Value)
+        Assert.Equal(New Date(2024, 2, 6), frmTermine.PeriodenEnde(start, SettingsStore.TimeSpanUnit.eineWoche).Value)
+        Assert.Equal(New Date(2024, 2, 28), frmTermine.PeriodenEnde(start, SettingsStore.TimeSpanUnit.einMonat).Value)
+        Assert.Equal(New Date(2024, 4, 29), frmTermine.PeriodenEnde(start, SettingsStore.TimeSpanUnit.einQuartal).Value)
+        Assert.Equal(New Date(2025, 1, 30), frmTermine.PeriodenEnde(start, SettingsStore.TimeSpanUnit.einJahr).Value)
+    End Sub
+
+    <Fact>
+    Public Sub Druckbaum_prints_the_checked_documents_in_tree_order()
+        Using tree As New TreeView
+            Dim root = tree.Nodes.Add("Baustelle")
+            root.Nodes.Add(New TreeNode("a") With {.Tag = "C:\a.pdf", .Checked = True})
+            root.Nodes.Add(New TreeNode("b") With {.Tag = "C:\b.pdf", .Checked = False})
+            root.Nodes.Add(New TreeNode("c") With {.Tag = "C:\c.pdf", .Checked = True})
+            Assert.Equal(New String() {"C:\a.pdf", "C:\c.pdf"}, frmDruckbaum.GewaehlteDateien(tree.Nodes).ToArray())
+        End Using
+    End Sub
+
+End Class
