@@ -33,6 +33,7 @@ Partial Public Class frmUeber
                 GroupBox1.Visible = True
                 RadioButton1.Checked = True
             End If
+            ExtendedModeCheckBox.Checked = showGrpBxCopy
 
 
             ' Access level 0 shows a message and closes the window during Load. Exit Sub skips all

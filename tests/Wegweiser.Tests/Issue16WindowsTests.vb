@@ -118,7 +118,7 @@ Public Class Issue16WindowsTests
 
     <Fact>
     Public Sub Unterlage_opens_new_from_the_overview()
-        OpensWith(New frmUnterlage With {.ObjID = Nothing, .ObjAction = 1}, "txtUnterlage_Name", "abzl")
+        OpensWith(New frmUnterlage With {.ObjID = Nothing, .ObjAction = 1}, "NameTextBox", "abzl", "CatalogComboBox")
     End Sub
 
     <Fact>
