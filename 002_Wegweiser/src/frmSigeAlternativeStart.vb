@@ -159,9 +159,9 @@ Public Class frmSigeAlternativeStart
                 Me.WindowState = FormWindowState.Maximized
             ElseIf My.Settings.SigeAlterSize.Width <> 0 Then
                 Me.Size = My.Settings.SigeAlterSize
-                If Not DatabaseUpdater.PositionRestored(Me, "") Then Me.CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             Else
-                If Not DatabaseUpdater.PositionRestored(Me, "") Then Me.CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             End If
 
             ' The plan name can only be edited with right 2 or higher.

@@ -19,7 +19,7 @@ Public Class frmSigeClsGefLoesch
                 Dim MeName As String = Me.Name
                 DatabaseUpdater.IncrementEntryCount(MeName)
             End If
-            If Not DatabaseUpdater.xXFStart(Me, "") Then CenterToParent()
+            If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToParent()
 
             Icon = My.Resources.wege_64
             ImagePanel.BackgroundImage = My.Resources.appWegweiser.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX / 2), CInt(DatabaseUpdater.ScaledOffsetY / 2), AppGlobals.ThumbnailCallback, IntPtr.Zero)

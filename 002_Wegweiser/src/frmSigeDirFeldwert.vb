@@ -33,6 +33,7 @@ Public Class frmSigeDirFeldwert
         SiGeDir = 0
         SiGeCl = 1
         SiGeCl2 = 2
+        KonkretisierenNachweis = 3
     End Enum
     Public Enum Spaltennamen
         Gefahr = 0
@@ -42,6 +43,7 @@ Public Class frmSigeDirFeldwert
         Kontrolle = 4
         Unterlage = 5
         Unternehmen = 6
+        Flächenverteilung = 7
     End Enum
     Public elternForm As Elternformular
     Public Dokuspalte As Spaltennamen
@@ -59,7 +61,7 @@ Public Class frmSigeDirFeldwert
             AddHandler CtlDreiButtons.AlteWerteSetzen, AddressOf raus
             KeyPreview = True
             AcceptButton = CtlDreiButtons.btnOK
-            CancelButton = CtlDreiButtons.btnESC
+            CancelButton = CtlDreiButtons.btnCancel
             Icon = My.Resources.vzk
             CtlDreiButtons.HasChanged = False
             C1CmbWerte.Visible = False
@@ -811,7 +813,7 @@ Public Class frmSigeDirFeldwert
             CbStandard.Text = ""
 
             AcceptButton = CtlDreiButtons.btnOK
-            CancelButton = CtlDreiButtons.btnESC
+            CancelButton = CtlDreiButtons.btnCancel
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, "M29313")
         End Try

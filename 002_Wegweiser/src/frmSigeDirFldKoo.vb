@@ -13,8 +13,8 @@ Public Class frmSigeDirFldKoo
 
         Me.KeyPreview = True
 
-        Me.AcceptButton = Me.ButtonPanel.WertSetzenButton
-        Me.CancelButton = Me.ButtonPanel.SchliessenButton
+        Me.AcceptButton = Me.ButtonPanel.btnOK
+        Me.CancelButton = Me.ButtonPanel.btnClose
 
         Me.Icon = My.Resources.vzk
 
@@ -257,7 +257,7 @@ Public Class frmSigeDirFldKoo
     End Sub
 
     Private Sub C1CmbKoord_Leave(sender As Object, e As EventArgs) Handles CoordCombo.Leave
-        AcceptButton = Me.ButtonPanel.WertSetzenButton
+        AcceptButton = Me.ButtonPanel.btnOK
     End Sub
 
     Private Sub C1CmbGewerke_Enter(sender As Object, e As EventArgs) Handles TradeCombo.Enter
@@ -265,7 +265,7 @@ Public Class frmSigeDirFldKoo
     End Sub
 
     Private Sub C1CmbGewerke_Leave(sender As Object, e As EventArgs) Handles TradeCombo.Leave
-        AcceptButton = Me.ButtonPanel.WertSetzenButton
+        AcceptButton = Me.ButtonPanel.btnOK
     End Sub
     Private Sub C1CmbGewerke_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TradeCombo.KeyUp
         ' Enter only inserts when an item is actually selected.

@@ -6,7 +6,7 @@ Public Class frmSigeoderAlter
     Private iBckColEnd As Short = Me.Width / 3
 
     Private Sub frmSigeoderAlter_Load(sender As Object, e As EventArgs) Handles Me.Load
-        If Not DatabaseUpdater.SetzeUserUndLoginDB(Me, "") Then
+        If Not ModGlobal.pfcCenterFrm(Me, "") Then
             Me.CenterToParent()
         End If
         If DatabaseUpdater.DebugMode Then
