@@ -204,17 +204,17 @@ Partial Module DatabaseUpdater
         Option2 = 1
         Option3 = 2
         Option4 = 3
-        Auffangbegehung = 4
+        Auffangbegehung = 3
         Bearbeitung = 5
-        Crossed = 6
-        [Edit] = 7
+        Crossed = 3
+        [Edit] = 1
         Gef = 8
         Gefaehrdungsbeschreibung = 9
         H = 10
-        iActiv = 11
-        iBegehung = 12
-        iMangel = 13
-        iPruefliste = 14
+        iActiv = 2
+        iBegehung = 1
+        iMangel = 3
+        iPruefliste = 0
         jvADB = 15
         Kanal = 16
         M1 = 17
@@ -227,7 +227,7 @@ Partial Module DatabaseUpdater
         mlx = 24
         mstandard = 25
         mvz = 26
-        Neu = 27
+        Neu = 0
         Spalt = 28
         Standard = 29
         T = 30
@@ -237,7 +237,10 @@ Partial Module DatabaseUpdater
         VsETPL = 34
         VsEx = 35
         VsExI = 36
-        Wartung = 37
+        Wartung = 2
+        Tätigkeit = 1
+        [ReadOnly] = 2
+        Gefährdungbeurteilung = 0
     End Enum
     Public Enum SelectionKind
         Mode1 = 0

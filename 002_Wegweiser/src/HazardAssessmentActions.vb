@@ -125,8 +125,8 @@ Module HazardAssessmentActions
     End Sub
 
     Public Sub OpenBeginProcessSelection(ByVal BegehungID As Integer, ByVal FensterOeffnen As Boolean, ByVal hauptname As String) Handles ActiveAssessmentForm.BegehungBearbeiten
-        Dim frm As New frmBegProAuswahl
-        frm.Nr = BegehungID
+        Dim frm As New BeginProcessForm
+        frm.HauptNr = BegehungID
         frm.Begartpara = 1
         frm.Hauptname = hauptname
 
@@ -138,9 +138,9 @@ Module HazardAssessmentActions
         If result = 2 Then
             Exit Sub
         ElseIf result = 1 Then
-            frm.Prmst = 1
+            frm.PermissionLevel = 1
         Else
-            frm.Prmst = prmst
+            frm.PermissionLevel = prmst
         End If
 
         frm.OrgUnit = AppGlobals.CurrentUserLevel

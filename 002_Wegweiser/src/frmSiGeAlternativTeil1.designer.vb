@@ -77,7 +77,6 @@ Partial Public Class frmSiGeAlternativTeil1
     Friend WithEvents _measureButton As System.Windows.Forms.Button
     Friend WithEvents _nameGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents _tradeVersionGroupBox As System.Windows.Forms.GroupBox
-    Friend WithEvents _iconImageList As System.Windows.Forms.ImageList
     Friend WithEvents _takeOverButton As System.Windows.Forms.Button
     Friend WithEvents _reportButton As System.Windows.Forms.Button
     Friend WithEvents _classicGroupBox As System.Windows.Forms.GroupBox
@@ -85,7 +84,6 @@ Partial Public Class frmSiGeAlternativTeil1
     Friend WithEvents _seventhLabel As System.Windows.Forms.Label
     Friend WithEvents _yellowFolderListBox As System.Windows.Forms.ListBox
     Friend WithEvents _inspectionButton As System.Windows.Forms.Button
-    Friend WithEvents _closeButton As System.Windows.Forms.Button
 
     Public bGanzAnders As Boolean
     Public bRechtsAnders As Boolean

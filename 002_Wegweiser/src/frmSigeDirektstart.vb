@@ -30,7 +30,7 @@ Public Class frmSigeDirektstart
     Private WithEvents fDirKopf As frmSiGeDirektKopf = Nothing
     Private WithEvents fDirKoord As frmSigeDirKoord = Nothing
     Private WithEvents fDirDoku As frmSigeDirDoku = Nothing
-    Private WithEvents fSgpBegProWahl As frmBegProAuswahl = Nothing
+    Private WithEvents fSgpBegProWahl As BeginProcessForm = Nothing
 
     Dim PosX As Int32
 
@@ -144,7 +144,7 @@ Public Class frmSigeDirektstart
 
                 ' Begehungsbereich/Begehungpersonen: Auswahl für SigeDirekt laden
                 ' einblenden immer
-                fSgpBegProWahl = New frmBegProAuswahl
+                fSgpBegProWahl = New BeginProcessForm
                 fSgpBegProWahl.bAusSige = True
 
                 fSgpBegProWahl.FormBorderStyle = FormBorderStyle.None
@@ -153,10 +153,10 @@ Public Class frmSigeDirektstart
                 fSgpBegProWahl.StartPosition = FormStartPosition.WindowsDefaultLocation
                 fSgpBegProWahl.WindowState = FormWindowState.Maximized
                 ' The selection view works on this object's ID and right, set before Show.
-                fSgpBegProWahl.Nr = ObjID 'Die Objekt id wird übergeben an die Begehungsform 
+                fSgpBegProWahl.HauptNr = ObjID 'Die Objekt id wird übergeben an die Begehungsform 
                 fSgpBegProWahl.Begartpara = 2
                 fSgpBegProWahl.MdiParent = CType(Me, Form)
-                fSgpBegProWahl.Prmst = berechtigung
+                fSgpBegProWahl.PermissionLevel = berechtigung
                 fSgpBegProWahl.btpf.Visible = True
 
                 ' Begehungsbereiche in Extrapanel 

@@ -385,16 +385,16 @@ Partial Public Class frmUeber
                         am = 1
                     End If
 
-                    Editor = New frmBegProAuswahl
-                    CType(Editor, frmBegProAuswahl).Nr = CInt(NeueId)
-                    CType(Editor, frmBegProAuswahl).Begartpara = 1
-                    CType(Editor, frmBegProAuswahl).Hauptname = Me.Name
-                    CType(Editor, frmBegProAuswahl).Prmst = am
-                    CType(Editor, frmBegProAuswahl).meShow = False
+                    Editor = New BeginProcessForm
+                    CType(Editor, BeginProcessForm).HauptNr = CInt(NeueId)
+                    CType(Editor, BeginProcessForm).Begartpara = 1
+                    CType(Editor, BeginProcessForm).Hauptname = Me.Name
+                    CType(Editor, BeginProcessForm).PermissionLevel = am
+                    CType(Editor, BeginProcessForm).meShow = False
 
-                    CType(Editor, frmBegProAuswahl).SuspendLayout()
+                    CType(Editor, BeginProcessForm).SuspendLayout()
 
-                    CType(Editor, frmBegProAuswahl).Visible = False
+                    CType(Editor, BeginProcessForm).Visible = False
 
                     ' The entry counter is incremented only in debug mode.
                     If DatabaseUpdater.DebugMode Then
