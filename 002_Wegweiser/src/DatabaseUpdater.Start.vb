@@ -40,7 +40,6 @@ Partial Module DatabaseUpdater
     Public SelectionDone As Boolean
 
     ''' <summary>A restart is wanted (frmUsrGuiMain) and confirmed; the main window restarts the program when it closes.</summary>
-    Public RestartRequired As Boolean
     Public RestartConfirmed As Boolean
 
     ''' <summary>Further id lists that are emptied with _excludedIds and _primaryIds when another company database opens.</summary>

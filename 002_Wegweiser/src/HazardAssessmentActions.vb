@@ -110,7 +110,7 @@ Module HazardAssessmentActions
             AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.MAundFunktion
 
             Dim dlg As New frmMAFunktionzuOE(0, hauptname, 2)
-            dlg.LiBestehendeModule = bestehendeModule
+            dlg.LiBestehendeModule = bestehendeModule.Select(Function(m) CInt(m)).ToList()
             dlg.DicNeu = dic_Mod_Oe
             dlg.ShowDialog()
             dic_Mod_Oe = dlg.DicNeu
@@ -501,7 +501,7 @@ Module HazardAssessmentActions
             End If
 
             ' The name carries the time to the second, without zero padding.
-            Dim protokollDatei As String = DatabaseUpdater.ReportFolderPath & LookupString(676867) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
+            Dim protokollDatei As String = DatabaseUpdater.ReportFolderPath & LookupString(676867) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & DateAndTime.Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
             ProtokollKopfSchreiben(protokollDatei)
 
             Dim zugriffNr As Integer
@@ -978,9 +978,9 @@ Module HazardAssessmentActions
 
             Dim protokollDatei As String
             If mitProtokoll Then
-                protokollDatei = DatabaseUpdater.ReportFolderPath & LookupString(676867) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
+                protokollDatei = DatabaseUpdater.ReportFolderPath & LookupString(676867) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & DateAndTime.Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
             Else
-                protokollDatei = DatabaseUpdater.ReportFolderPath & LookupString(672344) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
+                protokollDatei = DatabaseUpdater.ReportFolderPath & LookupString(672344) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & DateAndTime.Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
             End If
 
             If mitProtokoll Then

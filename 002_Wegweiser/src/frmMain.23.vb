@@ -64,12 +64,12 @@ Partial Public Class frmMain
             Case AppGlobals.SelectedTabNames.Arbeitsmittel, AppGlobals.SelectedTabNames.Arbeitsmittel2
                 Editor = New frmArbeitsmittel(knStr)
                 CType(Editor, frmArbeitsmittel).ObjID = Nothing
-                CType(Editor, frmArbeitsmittel).ObjAction = EditMode.[New]
+                CType(Editor, frmArbeitsmittel).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.PSA
                 Editor = New PsaForm(knStr)
                 CType(Editor, PsaForm).ObjID = Nothing
-                CType(Editor, PsaForm).ObjAction = EditMode.[New]
+                CType(Editor, PsaForm).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.Unfaelle
                 ' Accidents, trainings, instructions, company documents, assessments, notices,
@@ -81,7 +81,7 @@ Partial Public Class frmMain
                 End If
                 Editor = New frmUnfallstatistik
                 CType(Editor, frmUnfallstatistik).ObjID = Nothing
-                CType(Editor, frmUnfallstatistik).ObjAction = EditMode.[New]
+                CType(Editor, frmUnfallstatistik).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.Schulungen
                 If LISelKnoten.Count > 1 Then
@@ -90,7 +90,7 @@ Partial Public Class frmMain
                 End If
                 Editor = New frmSchulungen
                 CType(Editor, frmSchulungen).ObjID = Nothing
-                CType(Editor, frmSchulungen).ObjAction = EditMode.[New]
+                CType(Editor, frmSchulungen).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
                 CType(Editor, frmSchulungen).OrgId = AppGlobals.CurrentUserLevel
 
             Case AppGlobals.SelectedTabNames.Unterweisungen
@@ -100,7 +100,7 @@ Partial Public Class frmMain
                 End If
                 Editor = New frmUnterweisung
                 CType(Editor, frmUnterweisung).ObjID = Nothing
-                CType(Editor, frmUnterweisung).ObjAction = EditMode.[New]
+                CType(Editor, frmUnterweisung).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
                 CType(Editor, frmUnterweisung).OrgId = AppGlobals.CurrentUserLevel
 
             Case AppGlobals.SelectedTabNames.DokumenteFirma
@@ -132,12 +132,12 @@ Partial Public Class frmMain
             Case AppGlobals.SelectedTabNames.Mitarbeiter, AppGlobals.SelectedTabNames.Personaleinsatz
                 Editor = New frmMitarbeiter_II(knStr)
                 CType(Editor, frmMitarbeiter_II).ObjID = Nothing
-                CType(Editor, frmMitarbeiter_II).ObjAction = EditMode.[New]
+                CType(Editor, frmMitarbeiter_II).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.Nachunternehmer
                 Editor = New frmNachunternehmer(knStr)
                 CType(Editor, frmNachunternehmer).ObjID = Nothing
-                CType(Editor, frmNachunternehmer).ObjAction = EditMode.[New]
+                CType(Editor, frmNachunternehmer).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.Unterlagen
                 Dim BST As New DBDaten(AppGlobals.FDB)
@@ -154,7 +154,7 @@ Partial Public Class frmMain
                 If Not isNumeric Then FirmaId = -1
                 Editor = New frmUnterlage
                 CType(Editor, frmUnterlage).ObjID = Nothing
-                CType(Editor, frmUnterlage).ObjAction = EditMode.[New]
+                CType(Editor, frmUnterlage).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
                 CType(Editor, frmUnterlage).CategoryId = FirmaId
                 CType(Editor, frmUnterlage).NameTextBox.Text = DatabaseMaintenance.GetDescriptionText(FirmaId)
                 CType(Editor, frmUnterlage).AboutLabel1.Text = ResourceStrings.LookupString(302005) & BST.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1783)).ToString
@@ -248,7 +248,7 @@ Partial Public Class frmMain
                 isNumeric = Integer.TryParse(BST.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1747)).ToString, FirmaId)
                 If Not isNumeric Then FirmaId = -1
                 Editor = New frmVorank
-                CType(Editor, frmVorank).usecase = EditMode.[New]
+                CType(Editor, frmVorank).usecase = Gefährdungsbeurteilungen.EditMode.[New]
                 CType(Editor, frmVorank).BstId = FirmaId
 
             Case AppGlobals.SelectedTabNames.SiGePlanClassic, AppGlobals.SelectedTabNames.SiGePlanAlternative, AppGlobals.SelectedTabNames.SiGePlanDirekt, AppGlobals.SelectedTabNames.SiGePlanNeu
@@ -390,7 +390,7 @@ Partial Public Class frmMain
                         If CType(Editor, frmGefahrstoff).ObjID <> Nothing Then
 
                             Dim Menge As New frmGefahrstoffMenge
-                            Menge.ObjAction = EditMode.Edit
+                            Menge.ObjAction = Gefährdungsbeurteilungen.EditMode.Edit
                             Menge.ObjID = CType(Editor, frmGefahrstoff).ObjID
                             Menge.UorgZugeordnet = AppGlobals.CurrentUserLevel
                             DatabaseUpdater.CopiedTargetIds.Add(CInt(CType(Editor, frmGefahrstoff).ObjID))

@@ -556,7 +556,7 @@ Partial Public Class frmSqlServerAuswahl
             ' A six-character version is judged only by the application's major version, which
             ' gives True when it is above 14.
             If versionNo.Length = 6 Then
-              If Global.My.Application.Info.Version.Major > 14 Then
+              If My.Application.Info.Version.Major > 14 Then
                 erg = True
               Else
                 erg = False
@@ -566,7 +566,7 @@ Partial Public Class frmSqlServerAuswahl
               ' makes Substring throw, and a non-numeric ending makes CInt throw. A value ending
               ' in "12" gives True for application major version 15 and False for 12.
               versionNo = versionNo.Substring(versionNo.Length - 2, 2)
-              If CInt(versionNo) < Global.My.Application.Info.Version.Major Then
+              If CInt(versionNo) < My.Application.Info.Version.Major Then
                 erg = True
               Else
                 erg = False

@@ -22,12 +22,12 @@ Module modProgBar
                 sp.Text = txt.txtTitle
             End If
 
-            sp.jvProgBar.Style = ProgressBarStyle.Marquee
+            sp.ProgressBar.Style = ProgressBarStyle.Marquee
             sp.Show()
             sp.BringToFront()
             Dim a As Integer
             For a = 0 To 100
-                sp.jvProgBar.Value = a
+                sp.ProgressBar.Value = a
                 sp.Update()
                 System.Threading.Thread.Sleep(50)
                 If (a Mod 10) = 0 Then
