@@ -59,7 +59,7 @@ Partial Public Class AmsConstructionForm
         Dim lgMitarbeiterDatenAuftrageber As Long
 
         Try
-            If DocumentImporter.ShowCompletionNotice() Then Exit Sub
+            If DocumentTools.ShowCompletionNotice() Then Exit Sub
 
             Dim fAbfrage As frmAMSFrage = New frmAMSFrage
             Dim PfaMangDB As New lorreVel.DBDaten(AppGlobals.FDB)

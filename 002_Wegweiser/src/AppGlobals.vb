@@ -133,6 +133,36 @@ Module AppGlobals
         GefBuWk = 41
         PSAPruefung = 42
         Betriebsanweisung = 43
+        ' Tabs of the overview menu (frmMain.20/.25, HazardAssessmentActions) that no page of this version carries
+        Betrieb = 44
+        Akte = 45
+        Dokument = 46
+        Abteilung = 47
+        Vorsorge = 48
+        Arbeitsplatz = 49
+        Gefaehrdung = 50
+        Pruefung = 51
+        Wartung = 52
+        Koopliste = 53
+        Antwort = 54
+        Unterweisung = 55
+        Anlage = 56
+        Sitzung = 57
+        GefaehrdungMassnahme = 58
+        Team = 59
+        FachRisikoBewertung = 60
+        Status = 61
+        Massnahme = 62
+        Bericht = 63
+        Termin = 64
+        buBewert = 65
+        EvaKontrollen = 66
+        Schulung = 67
+        Taetigkeit = 68
+        BVU = 69
+        BVUE = 70
+        ZuPBewertungBB = 71
+        MAundFunktion = 72
         None = -1
     End Enum
 
@@ -203,6 +233,8 @@ Module AppGlobals
     ''' every form.
     ''' </summary>
     Public Class TableNames
+        ' The choice a briefing's ShowChoiceDialog remembers for the following rows (frmMain.11)
+        Public Shared InstructionDialogResult As DialogResult
         ' Im Tabellen-Bereich Gefährdungsbeurteilungen
         Public Const TradesTable As String = "SGPGewerke"
         Public Const TradeModulesTable As String = "SGPGewMod"

@@ -54,7 +54,7 @@ Public Class frmDatenAustausch
             .HeaderTitle.ForeColor = AppGlobals.ButtonColor
             .HeaderTitle.Font = lorreVel.modShared.gFntTtl2
 
-            .CameraIcon.Visible = DatabaseUpdater.FilmVisible
+            .CameraIcon.Visible = DatabaseUpdater.show4WegweiserFilm
             .ToolTips.SetToolTip(Me.CameraIcon, ResourceStrings.LookupString(53087))
 
             ' This preliminary list is replaced by sbCmbProgTeil_Add once a source has connected.

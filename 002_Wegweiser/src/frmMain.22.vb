@@ -662,7 +662,7 @@ Partial Public Class frmMain
                                                     Dim dlgR As DialogResult
 
                                                     objFRM = New frmGefahrstoffMenge
-                                                    objFRM.ObjAction = enmDBAction.insert
+                                                    objFRM.ObjAction = objActionEnum.Add
                                                     ' The quantity dialog opens in insert mode for the
                                                     ' unit and substance pair just linked.
                                                     objFRM.UorgZugeordnet = CInt(itm)

@@ -161,7 +161,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnFcOffAppErrClick(sender As Object, e As EventArgs) Handles MenuItemFcOffAppErr.Click
-        My.Forms.frmAppErrors.fcOffAppErr()
+        My.Forms.frmWwDebug.fcOffAppErr()
     End Sub
 
     Private Sub OnTab39Click(sender As Object, e As EventArgs) Handles MenuItemTab39.Click
@@ -497,7 +497,7 @@ Partial Public Class frmMain
                 accessLevel = AppGlobals.GetAccessLevel(editor.Controls, editor)
             End If
             If MainTabControl.SelectedTab.Name = ResourceStrings.LookupString(274773) Then
-                accessLevel = AppGlobals.GetAccessLevel(My.Forms.frmDetailEditor.Controls, My.Forms.frmDetailEditor)
+                accessLevel = AppGlobals.GetAccessLevel(My.Forms.frmSigePlanStart.Controls, My.Forms.frmSigePlanStart)
             End If
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))

@@ -71,7 +71,7 @@ Public Class frmSpeicherpfade
             ' The thumbnail is half the scaled offsets; the divisions produce fractions that are
             ' converted to whole pixels.
             ImagePanel.BackgroundImage = My.Resources.Logo.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)
-            CameraIcon.Visible = DatabaseUpdater.FilmVisible
+            CameraIcon.Visible = DatabaseUpdater.show4WegweiserFilm
             Me.HelpTips.SetToolTip(CameraIcon, "Beispielvideo zur Formularfunktion abspielen")
 
             AddHandler Me.ButtonBar.SchliessenClick, AddressOf ButtonBar_SchliessenClick

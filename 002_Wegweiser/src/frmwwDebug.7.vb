@@ -487,7 +487,7 @@ Partial Public Class frmWwDebug
     End Function
 
     Private Sub HandleGbGewAuswahlClick(sender As Object, e As EventArgs) Handles ToolbarButton4.Click
-        Dim frm As New frmGbGewAuswahl
+        Dim frm As New frmSigeGewAuswahl
         frm.ShowDialog()
     End Sub
 

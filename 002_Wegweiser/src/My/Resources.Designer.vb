@@ -934,15 +934,15 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend ReadOnly Property vto() As System.Drawing.Bitmap
+        Friend ReadOnly Property vto() As System.Drawing.Icon
             Get
-                Return CType(ResourceManager.GetObject("vto", resourceCulture), System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("vto", resourceCulture), System.Drawing.Icon)
             End Get
         End Property
 
-        Friend ReadOnly Property vtp() As System.Drawing.Bitmap
+        Friend ReadOnly Property vtp() As System.Drawing.Icon
             Get
-                Return CType(ResourceManager.GetObject("vtp", resourceCulture), System.Drawing.Bitmap)
+                Return CType(ResourceManager.GetObject("vtp", resourceCulture), System.Drawing.Icon)
             End Get
         End Property
 
