@@ -375,7 +375,7 @@ Partial Module DatabaseMaintenance
             Try
                 ' This replaces the global connection. Later steps read Globales.Datenbank and
                 ' depend on it now pointing at targetPath.
-                Globales.Datenbank = New DBVerbindung(DatenbankTyp.sqlSvrCe, targetPath, False, False)
+                Globales.Datenbank = New DBVerbindung(DatenbankTyp.Access, targetPath, False, False)
                 result = True
                 If Globales.Datenbank.IstVerbunden = False Then
                     result = False
