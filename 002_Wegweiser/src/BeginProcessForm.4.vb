@@ -256,7 +256,7 @@ Partial Public Class BeginProcessForm
 
             If CompanyDatabaseExists() Then
                 SaveChanges()
-                RefreshData(True)
+                FillMeasureGrid(True)
             End If
 
             Dim lcDBBilder As String
