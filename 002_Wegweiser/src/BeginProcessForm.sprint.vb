@@ -233,4 +233,12 @@ Partial Class BeginProcessForm
         Me.ResumeLayout(False)
     End Sub
 
+    ''' <summary>
+    ''' The mobile entries of the record's customer (storage id, address, key), read as the sync
+    ''' click reloads them (clsMbl.mblFillLiCust); an empty list when the customer has none.
+    ''' </summary>
+    Private Function GetCustomerPaths() As List(Of String)
+        Return lorreVel.clsMbl.mblFillLiCust(_recordData.Tabelle.Rows(0)(ResourceStrings.LookupString(135791)).ToString, AppGlobals.FDB)
+    End Function
+
 End Class
