@@ -190,9 +190,9 @@ Public Class frmSigeDirektstart
                 Else
                     If My.Settings.frmSigeDiStartSize.Width <> 0 Then
                         Me.Size = My.Settings.frmSigeDiStartSize
-                        If DatabaseUpdater.Core_AppSettingReadBoolean(Me, "") = False Then Me.CenterToParent()
+                        If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
                     Else
-                        If DatabaseUpdater.Core_AppSettingReadBoolean(Me, "") = False Then Me.CenterToParent()
+                        If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
                     End If
                 End If
 
@@ -640,7 +640,7 @@ Public Class frmSigeDirektstart
 
             If esc Then Exit Sub
             If ObjID = 0 Then
-                x = MsgBox(strDirektstartUeber, MsgBoxStyle.YesNo, txtHinweis)
+                x = MsgBox(strDirektstartUeber, MsgBoxStyle.YesNo, strWegweiser)
                 If x = MsgBoxResult.Yes Then Me.NewObjID() Else Exit Sub
             End If
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then
