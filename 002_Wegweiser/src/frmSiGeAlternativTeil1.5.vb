@@ -9,13 +9,13 @@ Partial Public Class frmSiGeAlternativTeil1
                 Return
             End If
 
-            If StructureTreeView.SelectedNode Is Nothing Then
+            If _structureTreeView.SelectedNode Is Nothing Then
                 MsgBox(ResourceStrings.LookupString(403292), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Return
             End If
 
             ' Selected node im Baum
-            Dim ndItem As TreeNode = StructureTreeView.SelectedNode
+            Dim ndItem As TreeNode = _structureTreeView.SelectedNode
 
             ' The first character of a node name is its kind and the rest is its number.
             ' Workplace, activity and hazard nodes are walked up to their department, so the
@@ -80,7 +80,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Dim nodeNeuesGewerk As TreeNode = BuildTreeBranch(ndItem, ResourceStrings.LookupString(46895), nAbtNr, nGewNr)
             SelectTreeNode(nodeNeuesGewerk)
 
-            StructureTreeView.Focus()
+            _structureTreeView.Focus()
 
         Catch exx As Exception
             lorreVel.clsJvErr.jvErr(exx, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -110,7 +110,7 @@ Partial Public Class frmSiGeAlternativTeil1
         If ndItem IsNot Nothing Then
             ' evtl. Knoten manuell expandieren
             If ndItem.IsExpanded = False Then ndItem.Expand()
-            StructureTreeView.SelectedNode = ndItem
+            _structureTreeView.SelectedNode = ndItem
             LoadNodeDetails(ndItem)
         End If
     End Sub
@@ -176,7 +176,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
             InfoPanel.Visible = False
             SelectedNodeName = ndItem.Name
-            StructureTreeView.SelectedNode = ndItem
+            _structureTreeView.SelectedNode = ndItem
             CloseButton.Enabled = True
             ContextMenuItemSix.Enabled = True
 
@@ -213,7 +213,7 @@ Partial Public Class frmSiGeAlternativTeil1
                         End If
                     End If
                     HighlightStepLabel(sNodeKennung)
-                    StructureTreeView.LabelEdit = True
+                    _structureTreeView.LabelEdit = True
                     SearchTextBox.Enabled = True
                     NodeActionButton.Enabled = True
                     NodeActionButton.Text = ResourceStrings.LookupString(400119)
@@ -270,7 +270,7 @@ Partial Public Class frmSiGeAlternativTeil1
                     End If
                     HighlightStepLabel(sNodeKennung)
                     ' Workplace nodes are the only kind whose label cannot be edited.
-                    StructureTreeView.LabelEdit = False
+                    _structureTreeView.LabelEdit = False
                     SuppressCheckEvents = False
                     EnableCheckBox.Checked = False
                     SuppressCheckEvents = True
@@ -289,7 +289,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
                 Case ResourceStrings.LookupString(108911)     ' Tätigkeit
                     HighlightStepLabel(sNodeKennung)
-                    StructureTreeView.LabelEdit = True
+                    _structureTreeView.LabelEdit = True
                     SearchTextBox.Enabled = True
                     NodeActionButton.Enabled = True
                     NodeActionButton.Text = ResourceStrings.LookupString(399938)
@@ -314,7 +314,7 @@ Partial Public Class frmSiGeAlternativTeil1
                     LoadAlternativeList()
                     ShowDetails()
                     HighlightStepLabel(sNodeKennung)
-                    StructureTreeView.LabelEdit = True
+                    _structureTreeView.LabelEdit = True
                     SearchTextBox.Enabled = True
                     NodeActionButton.Enabled = True
                     NodeActionButton.Text = ResourceStrings.LookupString(400297)
@@ -539,9 +539,9 @@ Partial Public Class frmSiGeAlternativTeil1
         Try
             Dim ndItem As TreeNode
             Dim tbTSIGew As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
-            If StructureTreeView.SelectedNode Is Nothing Then Return
+            If _structureTreeView.SelectedNode Is Nothing Then Return
 
-            ndItem = StructureTreeView.SelectedNode
+            ndItem = _structureTreeView.SelectedNode
             ' This method reads the node kind from Tag, not Name. A node without a Tag throws
             ' into the handler.
             Dim sNodeKennung As String = Mid(ndItem.Tag.ToString, 1, 1)
@@ -554,16 +554,16 @@ Partial Public Class frmSiGeAlternativTeil1
                     ndItem = ndItem.Parent.Parent.Parent
             End Select
 
-            TradeComboBox.Items.Clear()
+            _tradeComboBox.Items.Clear()
             tbTSIGew.HoleDaten(ResourceStrings.LookupString(398498), True, False)
             For Each rwTSIGew As DataRow In tbTSIGew.Tabelle.Rows
-                TradeComboBox.Items.Add(New AppGlobals.ComboItem(rwTSIGew.Item(ResourceStrings.LookupString(40747)), rwTSIGew.Item(ResourceStrings.LookupString(9759)).ToString & ResourceStrings.LookupString(46737) & rwTSIGew.Item(ResourceStrings.LookupString(57551)).ToString))
+                _tradeComboBox.Items.Add(New AppGlobals.ComboItem(rwTSIGew.Item(ResourceStrings.LookupString(40747)), rwTSIGew.Item(ResourceStrings.LookupString(9759)).ToString & ResourceStrings.LookupString(46737) & rwTSIGew.Item(ResourceStrings.LookupString(57551)).ToString))
             Next
 
             Dim tbTOMGew As New lorreVel.DBDaten(AppGlobals.FDB)
             tbTOMGew.HoleDaten(ResourceStrings.LookupString(399721), True, False)
             For Each rwTOMGew As DataRow In tbTOMGew.Tabelle.Rows
-                TradeComboBox.Items.Add(New AppGlobals.ComboItem(rwTOMGew.Item(ResourceStrings.LookupString(47103)), rwTOMGew.Item(ResourceStrings.LookupString(57376)).ToString & ResourceStrings.LookupString(46737) & rwTOMGew.Item(ResourceStrings.LookupString(58310)).ToString))
+                _tradeComboBox.Items.Add(New AppGlobals.ComboItem(rwTOMGew.Item(ResourceStrings.LookupString(47103)), rwTOMGew.Item(ResourceStrings.LookupString(57376)).ToString & ResourceStrings.LookupString(46737) & rwTOMGew.Item(ResourceStrings.LookupString(58310)).ToString))
             Next
             ' A freshly filled list counts as unchanged.
             IsDirty = False
@@ -583,7 +583,7 @@ Partial Public Class frmSiGeAlternativTeil1
     End Sub
 
     Private Sub ClearItemList(sender As System.Object, e As System.EventArgs)
-        TradeComboBox.Items.Clear()
+        _tradeComboBox.Items.Clear()
     End Sub
 
     ''' <summary>

@@ -55,15 +55,15 @@ Partial Public Class frmSiGeAlternativTeil2
             Dim data As DBDaten = New DBDaten(AppGlobals.FDB)
             ' A date field whose text is shorter than 2 characters counts as empty. If exactly one
             ' date is filled, its value is copied to the other so both carry the same day.
-            If FirstDateField.Datum.Text.Length > 2 And SecondDateField.Datum.Text.Length < 2 Then
-                SecondDateField.Datum.Format = DateTimePickerFormat.Short
-                SecondDateField.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                SecondDateField.Datum.Value = FirstDateField.Datum.Value
+            If jedStart.Datum.Text.Length > 2 And jedEnde.Datum.Text.Length < 2 Then
+                jedEnde.Datum.Format = DateTimePickerFormat.Short
+                jedEnde.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
+                jedEnde.Datum.Value = jedStart.Datum.Value
             End If
-            If FirstDateField.Datum.Text.Length < 2 And SecondDateField.Datum.Text.Length > 2 Then
-                FirstDateField.Datum.Format = DateTimePickerFormat.Short
-                FirstDateField.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                FirstDateField.Datum.Value = SecondDateField.Datum.Value
+            If jedStart.Datum.Text.Length < 2 And jedEnde.Datum.Text.Length > 2 Then
+                jedStart.Datum.Format = DateTimePickerFormat.Short
+                jedStart.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
+                jedStart.Datum.Value = jedEnde.Datum.Value
             End If
             ' Without a current record only the on-screen dates are aligned; nothing is written.
             If Me._currentRow Is Nothing Then Exit Try
@@ -71,19 +71,19 @@ Partial Public Class frmSiGeAlternativTeil2
             data.HoleDaten(ResourceStrings.LookupString(450966) & _currentRow(ResourceStrings.LookupString(92355)).ToString, True, False)
             ' The value goes into both the loaded table row and _currentRow, so the cached row
             ' keeps matching what Speichern stores.
-            If FirstDateField.Datum.Text.Length < 2 Then
+            If jedStart.Datum.Text.Length < 2 Then
                 data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = DBNull.Value
                 _currentRow(ResourceStrings.LookupString(37862)) = DBNull.Value
             Else
-                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = FirstDateField.Datum.Value
-                _currentRow(ResourceStrings.LookupString(37862)) = FirstDateField.Datum.Value
+                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = jedStart.Datum.Value
+                _currentRow(ResourceStrings.LookupString(37862)) = jedStart.Datum.Value
             End If
-            If SecondDateField.Datum.Text.Length < 2 Then
+            If jedEnde.Datum.Text.Length < 2 Then
                 data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = DBNull.Value
                 _currentRow(ResourceStrings.LookupString(37334)) = DBNull.Value
             Else
-                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = SecondDateField.Datum.Value
-                _currentRow(ResourceStrings.LookupString(37334)) = SecondDateField.Datum.Value
+                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = jedEnde.Datum.Value
+                _currentRow(ResourceStrings.LookupString(37334)) = jedEnde.Datum.Value
             End If
             data.Speichern("", Nothing)
             bRechtsAnders = True
@@ -157,10 +157,10 @@ Partial Public Class frmSiGeAlternativTeil2
             ' While a date picker has the focus, both pickers are disabled and the empty-text
             ' message is suppressed once. The pickers are enabled again only when EditMode is 2 or
             ' through OnButtonEnableClicked.
-            If FirstDateField.Datum.Focused Or SecondDateField.Datum.Focused Then
+            If jedStart.Datum.Focused Or jedEnde.Datum.Focused Then
                 SuppressMessage = True
-                FirstDateField.Datum.Enabled = False
-                SecondDateField.Datum.Enabled = False
+                jedStart.Datum.Enabled = False
+                jedEnde.Datum.Enabled = False
             End If
 
             Dim index As Integer
@@ -232,10 +232,10 @@ Partial Public Class frmSiGeAlternativTeil2
             End If
             bRechtsAnders = True
 
-            If Not SecondDateField.Datum.Enabled Or Not FirstDateField.Datum.Enabled Then
+            If Not jedEnde.Datum.Enabled Or Not jedStart.Datum.Enabled Then
                 If EditMode = 2 Then
-                    SecondDateField.Datum.Enabled = True
-                    FirstDateField.Datum.Enabled = True
+                    jedEnde.Datum.Enabled = True
+                    jedStart.Datum.Enabled = True
                 End If
             End If
         Catch ex As Exception
@@ -254,8 +254,8 @@ Partial Public Class frmSiGeAlternativTeil2
         Dim index As Integer
         If Integer.TryParse(CType(sender, Button).Name, index) Then
             DeleteRow(index)
-            FirstDateField.Datum.Enabled = True
-            SecondDateField.Datum.Enabled = True
+            jedStart.Datum.Enabled = True
+            jedEnde.Datum.Enabled = True
         End If
     End Sub
 

@@ -190,8 +190,8 @@ Partial Public Class frmSiGeAlternativTeil2
                 FifthInputBox.Enabled = best
                 ValueDropDown.Enabled = best
                 FourthInputBox.Enabled = best
-                FirstDatePicker.Enabled = best
-                SecondDatePicker.Enabled = best
+                jedStart.Enabled = best
+                jedEnde.Enabled = best
             'Reitkarte Detailinfo
                 SecondDetailControl.Enabled = best
                 HeaderPanel.Enabled = best
@@ -328,22 +328,22 @@ Partial Public Class frmSiGeAlternativTeil2
             If _currentRow(ResourceStrings.LookupString(37862)) Is DBNull.Value Then
                 ' A date picker cannot hold null, so a missing date switches to the custom format
                 ' and the value is only filled with Now.
-                FirstDatePicker.Datum.Format = DateTimePickerFormat.Custom
-                FirstDatePicker.Datum.CustomFormat = ResourceStrings.LookupString(29325)
-                FirstDatePicker.Datum.Value = Now
+                jedStart.Datum.Format = DateTimePickerFormat.Custom
+                jedStart.Datum.CustomFormat = ResourceStrings.LookupString(29325)
+                jedStart.Datum.Value = Now
             Else
-                FirstDatePicker.Datum.Format = DateTimePickerFormat.Short
-                FirstDatePicker.Datum.Value = CDate(_currentRow(ResourceStrings.LookupString(37862)))
+                jedStart.Datum.Format = DateTimePickerFormat.Short
+                jedStart.Datum.Value = CDate(_currentRow(ResourceStrings.LookupString(37862)))
             End If
 
             If _currentRow(ResourceStrings.LookupString(37334)) Is DBNull.Value Then
-                SecondDatePicker.Datum.Format = DateTimePickerFormat.Custom
-                SecondDatePicker.Datum.CustomFormat = ResourceStrings.LookupString(29325)
-                SecondDatePicker.Datum.Value = Now
+                jedEnde.Datum.Format = DateTimePickerFormat.Custom
+                jedEnde.Datum.CustomFormat = ResourceStrings.LookupString(29325)
+                jedEnde.Datum.Value = Now
             Else
-                SecondDatePicker.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                SecondDatePicker.Datum.Format = DateTimePickerFormat.Short
-                SecondDatePicker.Datum.Value = CDate(_currentRow(ResourceStrings.LookupString(37334)))
+                jedEnde.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
+                jedEnde.Datum.Format = DateTimePickerFormat.Short
+                jedEnde.Datum.Value = CDate(_currentRow(ResourceStrings.LookupString(37334)))
             End If
 
             ' Rebuilt from all rows of CountQuery each time so entry i matches row i.
@@ -377,10 +377,10 @@ Partial Public Class frmSiGeAlternativTeil2
         ' Both row areas are rebuilt with record ID 0 while no record is current.
         LoadPositionRows(0)
         LoadRows(0)
-        FirstDatePicker.Datum.Format = DateTimePickerFormat.Custom
-        FirstDatePicker.Datum.CustomFormat = ResourceStrings.LookupString(29325)
-        SecondDatePicker.Datum.Format = DateTimePickerFormat.Custom
-        SecondDatePicker.Datum.CustomFormat = ResourceStrings.LookupString(29325)
+        jedStart.Datum.Format = DateTimePickerFormat.Custom
+        jedStart.Datum.CustomFormat = ResourceStrings.LookupString(29325)
+        jedEnde.Datum.Format = DateTimePickerFormat.Custom
+        jedEnde.Datum.CustomFormat = ResourceStrings.LookupString(29325)
 
     End Sub
 
