@@ -32,15 +32,15 @@ Partial Public Class frmSiGeAlternativTeil2
     End Sub
 
     Private Sub OnNavigateFirst(ByVal sender As Object, ByVal e As System.EventArgs) Handles NavigateFirstButton.Click
-        NavigateTo(0)
+        NavigateRecord(0, 0)
     End Sub
 
     Private Sub OnNavigateSecond(ByVal sender As Object, ByVal e As System.EventArgs) Handles NavigateSecondButton.Click
-        NavigateTo(1)
+        NavigateRecord(0, 1)
     End Sub
 
     Private Sub OnNavigateThird(ByVal sender As Object, ByVal e As System.EventArgs) Handles NavigateThirdButton.Click
-        NavigateTo(2)
+        NavigateRecord(0, 2)
     End Sub
 
     Private Sub OnPositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionBox.SelectedIndexChanged
