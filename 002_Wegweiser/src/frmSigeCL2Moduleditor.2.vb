@@ -94,10 +94,10 @@ Partial Public Class frmSigeCL2Moduleditor
             iconSize = CShort(DatabaseUpdater.BaseIconSize * DatabaseUpdater.UiScale)
             ' The abort delegate and IntPtr.Zero are the arguments GetThumbnailImage requires.
             Me.BackgroundPanel.BackgroundImage = My.Resources.vwt.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX, DatabaseUpdater.ScaledOffsetY,
-                                      New System.Drawing.Image.GetThumbnailImageAbort(AddressOf AppGlobals.ThumbnailCallback),
+                                      AppGlobals.ThumbnailCallback,
                                       IntPtr.Zero)
 
-            Me.SecondPictureBox.Visible = DatabaseUpdater.ShowVideoHelp
+            Me.SecondPictureBox.Visible = DatabaseUpdater.show4WegweiserFilm
             Me.HelpToolTip.SetToolTip(SecondPictureBox, ResourceStrings.LookupString(53087))
             ' These stay disabled until UpdateSelection decides what the current selection allows.
             Me.FourthButton.Enabled = False

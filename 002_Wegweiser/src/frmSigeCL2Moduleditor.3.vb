@@ -602,11 +602,11 @@ Partial Public Class frmSigeCL2Moduleditor
                 question = New frmSigeEdiLoeFrage
 
                 If related.AnzahlZeilen > 0 Then
-                    question.yhj.Text = typeTitle & ResourceStrings.LookupString(183303) & typeName & ResourceStrings.LookupString(183422) & itemName & ResourceStrings.LookupString(29325) _
+                    question.lblFrageLoeschenEigenHinweisLang.Text = typeTitle & ResourceStrings.LookupString(183303) & typeName & ResourceStrings.LookupString(183422) & itemName & ResourceStrings.LookupString(29325) _
                              & typeName & ResourceStrings.LookupString(183701) & relatedName & ResourceStrings.LookupString(183695) & itemName & ResourceStrings.LookupString(183650) _
                              & typeName & ResourceStrings.LookupString(183635)
                 Else
-                    question.yhj.Text = ResourceStrings.LookupString(183631) & itemName & ResourceStrings.LookupString(183650) _
+                    question.lblFrageLoeschenEigenHinweisLang.Text = ResourceStrings.LookupString(183631) & itemName & ResourceStrings.LookupString(183650) _
                              & typeName & ResourceStrings.LookupString(183635)
                     ' The shorter text has no second paragraph, so the dialog is made 50 pixels
                     ' shorter.

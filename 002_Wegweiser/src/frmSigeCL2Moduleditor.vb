@@ -135,6 +135,7 @@ Partial Public Class frmSigeCL2Moduleditor
 
         ' This call is required by the designer.
         InitializeComponent()
+        InitializeExtraControls()
 
     End Sub
 

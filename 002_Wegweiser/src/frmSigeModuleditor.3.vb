@@ -100,7 +100,7 @@ Partial Public Class frmSigeModuleditor
             ' The thumbnail is cut to the panel's size at load time and is not rebuilt if the
             ' panel is resized later.
             PreviewPanel.BackgroundImage = My.Resources.Download_Logo_nein.GetThumbnailImage(PreviewPanel.Width, PreviewPanel.Height, AppGlobals.ThumbnailCallback, IntPtr.Zero)
-            ThumbnailPictureBox.Visible = DatabaseUpdater.PicturesView
+            ThumbnailPictureBox.Visible = DatabaseUpdater.show4WegweiserFilm
             HelpTooltip.SetToolTip(ThumbnailPictureBox, ResourceStrings.LookupString(53087))
 
             'List-Controls füllen

@@ -626,14 +626,14 @@ Partial Public Class frmSigeModuleditor
             If AppGlobals.TableNames.IsRefreshEnabled = True Then
                 dlg = New frmSigeEdiLoeFrage
                 If bSigePlan_Anhang_Alle_Temp.AnzahlZeilen > 0 Then
-                    dlg.QuestionLabel.Text = fdeCurFieldNameUcase_Temp & ResourceStrings.LookupString(183303) & fdeCurFieldName_Temp & ResourceStrings.LookupString(443576) & fdeDisplayName_Temp & ResourceStrings.LookupString(29325) & fdeCurFieldName_Temp & ResourceStrings.LookupString(183701) & fdeLabel_Temp & ResourceStrings.LookupString(183695) & fdeDisplayName_Temp & ResourceStrings.LookupString(183650) & fdeCurFieldName_Temp & ResourceStrings.LookupString(183635)
+                    dlg.lblFrageLoeschenEigenHinweisLang.Text = fdeCurFieldNameUcase_Temp & ResourceStrings.LookupString(183303) & fdeCurFieldName_Temp & ResourceStrings.LookupString(443576) & fdeDisplayName_Temp & ResourceStrings.LookupString(29325) & fdeCurFieldName_Temp & ResourceStrings.LookupString(183701) & fdeLabel_Temp & ResourceStrings.LookupString(183695) & fdeDisplayName_Temp & ResourceStrings.LookupString(183650) & fdeCurFieldName_Temp & ResourceStrings.LookupString(183635)
                 Else
-                    dlg.QuestionLabel.Text = ResourceStrings.LookupString(443603) & fdeDisplayName_Temp & ResourceStrings.LookupString(183650) & fdeCurFieldName_Temp & ResourceStrings.LookupString(183635)
+                    dlg.lblFrageLoeschenEigenHinweisLang.Text = ResourceStrings.LookupString(443603) & fdeDisplayName_Temp & ResourceStrings.LookupString(183650) & fdeCurFieldName_Temp & ResourceStrings.LookupString(183635)
                     ' The short question needs less space, so the hint, both buttons and the form
                     ' move up by the same 50 pixels. Changing one offset alone leaves a gap or an
                     ' overlap.
-                    dlg.QuestionLabel.Height = 25
-                    dlg.HintLabel.Top = dlg.HintLabel.Top - 50
+                    dlg.lblFrageLoeschenEigenHinweisLang.Height = 25
+                    dlg.lblBedUnterweis.Top = dlg.lblBedUnterweis.Top - 50
                     dlg.YesButton.Top = dlg.YesButton.Top - 50
                     dlg.NoButton.Top = dlg.NoButton.Top - 50
                     dlg.Height = dlg.Height - 50

@@ -134,6 +134,7 @@ Partial Public Class frmSigeModuleditor
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        InitializeExtraControls()
     End Sub
 
     'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
