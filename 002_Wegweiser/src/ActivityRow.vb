@@ -11,8 +11,10 @@ Partial Public Class ActivityRow
     Public moveUpButton As Button
     Public moveDownButton As Button
     Public goalsButton As Button
-    Public optionPanel1 As Panel
-    Public optionPanel2 As Panel
+    Public optionPanel1 As Label
+    Public optionPanel2 As Label
+    Public ceabarbeitz As CheckBox
+    Public checeabarbeitbei As CheckBox
     Public entries As New List(Of GanttBar)
     Public rowId As String = ""
 End Class

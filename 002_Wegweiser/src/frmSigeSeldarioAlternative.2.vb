@@ -26,7 +26,7 @@ Partial Public Class frmSigeSeldarioAlternative
                     Dim lt As New GanttBar
                     ' Integer.Parse throws on a non-numeric row number, and the exception ends
                     ' the whole load, so later rows get no bars.
-                    lt.rowIndex = Integer.Parse(de.einzug.Text) - 1
+                    lt.rowIndex = Integer.Parse(de.numberLabel.Text) - 1
                     lt.startDate = CDate(zeile.Item(ResourceStrings.LookupString(36882))).Date
                     lt.endDate = CDate(zeile.Item(ResourceStrings.LookupString(36870))).Date
                     lt.dbId = CInt(zeile.Item(ResourceStrings.LookupString(36977)).ToString)
@@ -41,8 +41,8 @@ Partial Public Class frmSigeSeldarioAlternative
                     lt.displayEndDate = lt.endDate
                     If lt.startDate < startdatum Then startdatum = lt.startDate
                     If lt.endDate > enddatum Then enddatum = lt.endDate
-                    lt.label = New LabelMitBorderColor(planPanel)
-                    clsSigePlanTools.CopyLabel(templateLabel, lt.label, AddressOf OnBarMouseDown)
+                    lt.label = New LabelMitBorderColor(PanelTimeline)
+                    clsSigePlanTools.CopyLabel(LabelDummyBar, lt.label, AddressOf OnBarMouseDown)
                     lt.label.BorderColor = Color.White
                     lt.label.BackColor = lt.color
                     lt.label.Name = ResourceStrings.LookupString(75023) & CStr(lt.dbId)
@@ -114,7 +114,7 @@ Partial Public Class frmSigeSeldarioAlternative
             End Select
             ' DisplayRectangle.X follows the panel's horizontal scroll, so the bar is placed
             ' relative to the scrolled content rather than the visible edge.
-            balkendressler.label.Left = tagdiffstart + planPanel.DisplayRectangle.X
+            balkendressler.label.Left = tagdiffstart + PanelTimeline.DisplayRectangle.X
             balkendressler.label.Width = tagdiffende - tagdiffstart + 1
             balkendressler.labelLeft = balkendressler.label.Left
             balkendressler.labelWidth = balkendressler.label.Width
@@ -138,7 +138,7 @@ Partial Public Class frmSigeSeldarioAlternative
 
                 gg = New LinieGR()
                 ScaleLines.Add(gg)
-                planPanel.Controls.Add(gg)
+                PanelTimeline.Controls.Add(gg)
 
                 k = New Label()
                 k.Visible = False
@@ -163,19 +163,19 @@ Partial Public Class frmSigeSeldarioAlternative
 
             e = New ActivityRow
             e.entries = New List(Of GanttBar)
-            e.einzug = New Label()
-            clsSigePlanTools.CopyLabel(ValueLabel, e.einzug)
+            e.numberLabel = New Label()
+            clsSigePlanTools.CopyLabel(ValueLabel, e.numberLabel)
             ' Groups.Count still excludes the new row here because the caller adds it
             ' afterwards, so every position is taken from the previous row's header plus
             ' _rowHeight. Labels sit one pixel lower than the combo box and the buttons.
             If Groups.Count = 0 Then
-                e.einzug.Top = 1
+                e.numberLabel.Top = 1
             Else
-                e.einzug.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight + 1
+                e.numberLabel.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight + 1
             End If
             ' The row number is 1-based, and Balkeneinlesen parses this text back into a
             ' 0-based rowIndex, so it must stay a plain integer.
-            e.einzug.Text = (Groups.Count + 1).ToString
+            e.numberLabel.Text = (Groups.Count + 1).ToString
             e.headerLabel = New ComboBox
             clsSigePlanTools.CopyComboBox(ProfileCombo, e.headerLabel, HintTip)
             If Groups.Count = 0 Then
@@ -186,62 +186,62 @@ Partial Public Class frmSigeSeldarioAlternative
             e.headerLabel.Name = ResourceStrings.LookupString(75016)
             e.headerLabel.Items.Clear()
             e.headerLabel.DropDownStyle = ComboBoxStyle.DropDown
-            e.bnplus = New Button
-            clsSigePlanTools.CopyButton(ResetButton, e.bnplus, AddressOf OnDeleteRowClicked)
+            e.deleteButton = New Button
+            clsSigePlanTools.CopyButton(ResetButton, e.deleteButton, AddressOf OnDeleteRowClicked)
             If Groups.Count = 0 Then
-                e.bnplus.Top = 0
+                e.deleteButton.Top = 0
             Else
-                e.bnplus.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight
+                e.deleteButton.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight
             End If
-            e.bnplus.Enabled = False
-            HintTip.SetToolTip(e.bnplus, ResourceStrings.LookupString(74870))
-            e.bnminus = New Button
-            clsSigePlanTools.CopyButton(HelpButton, e.bnminus, AddressOf OnMoveRowUpClicked)
+            e.deleteButton.Enabled = False
+            HintTip.SetToolTip(e.deleteButton, ResourceStrings.LookupString(74870))
+            e.upButton = New Button
+            clsSigePlanTools.CopyButton(HelpButton, e.upButton, AddressOf OnMoveRowUpClicked)
             If Groups.Count = 0 Then
-                e.bnminus.Top = 0
+                e.upButton.Top = 0
             Else
-                e.bnminus.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight
+                e.upButton.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight
             End If
-            e.bnminus.Enabled = False
-            HintTip.SetToolTip(e.bnminus, ResourceStrings.LookupString(75165))
-            e.bndown = New Button
-            clsSigePlanTools.CopyButton(ClearButton, e.bndown, AddressOf OnMoveRowDownClicked)
+            e.upButton.Enabled = False
+            HintTip.SetToolTip(e.upButton, ResourceStrings.LookupString(75165))
+            e.downButton = New Button
+            clsSigePlanTools.CopyButton(ClearButton, e.downButton, AddressOf OnMoveRowDownClicked)
             If Groups.Count = 0 Then
-                e.bndown.Top = 0
+                e.downButton.Top = 0
             Else
-                e.bndown.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight
+                e.downButton.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight
             End If
-            e.bndown.Enabled = False
-            HintTip.SetToolTip(e.bndown, ResourceStrings.LookupString(75165))
-            e.lbabarbeit = New Label
-            clsSigePlanTools.CopyLabel(CaptionOneLabel, e.lbabarbeit)
+            e.downButton.Enabled = False
+            HintTip.SetToolTip(e.downButton, ResourceStrings.LookupString(75165))
+            e.optionPanel1 = New Label
+            clsSigePlanTools.CopyLabel(CaptionOneLabel, e.optionPanel1)
             If Groups.Count = 0 Then
-                e.lbabarbeit.Top = 1
+                e.optionPanel1.Top = 1
             Else
-                e.lbabarbeit.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight + 1
+                e.optionPanel1.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight + 1
             End If
-            e.lbabarbeit.Visible = True
+            e.optionPanel1.Visible = True
             e.ceabarbeitz = New CheckBox
             clsSigePlanTools.CopyCheckbox(ShowHiddenCheck, e.ceabarbeitz)
             AddHandler e.ceabarbeitz.Click, AddressOf OnFirstCheckClicked
-            e.lbabarbeit.Controls.Add(e.ceabarbeitz)
+            e.optionPanel1.Controls.Add(e.ceabarbeitz)
             e.ceabarbeitz.Left = 2
             e.ceabarbeitz.Top = 3
             e.ceabarbeitz.BringToFront()
             HintTip.SetToolTip(e.ceabarbeitz, ResourceStrings.LookupString(453478))
-            e.lahabarbeitbei = New Label
-            clsSigePlanTools.CopyLabel(CaptionTwoLabel, e.lahabarbeitbei)
+            e.optionPanel2 = New Label
+            clsSigePlanTools.CopyLabel(CaptionTwoLabel, e.optionPanel2)
             If Groups.Count = 0 Then
-                e.lahabarbeitbei.Top = 1
+                e.optionPanel2.Top = 1
             Else
-                e.lahabarbeitbei.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight + 1
+                e.optionPanel2.Top = Groups(Groups.Count - 1).headerLabel.Top + _rowHeight + 1
             End If
-            e.lahabarbeitbei.Visible = True
+            e.optionPanel2.Visible = True
 
             e.checeabarbeitbei = New CheckBox
             clsSigePlanTools.CopyCheckbox(CompressCheck, e.checeabarbeitbei)
             AddHandler e.checeabarbeitbei.Click, AddressOf OnSecondCheckClicked
-            e.lahabarbeitbei.Controls.Add(e.checeabarbeitbei)
+            e.optionPanel2.Controls.Add(e.checeabarbeitbei)
             e.checeabarbeitbei.Left = 2
             e.checeabarbeitbei.Top = 3
             e.checeabarbeitbei.BringToFront()
@@ -317,7 +317,7 @@ Partial Public Class frmSigeSeldarioAlternative
             ' TitleLabel2 is created only once; later calls reuse it and only reposition and
             ' resize it.
             If TitleLabel2 Is Nothing Then
-                TitleLabel2 = New LabelMitBorderColor(planPanel)
+                TitleLabel2 = New LabelMitBorderColor(PanelTimeline)
 
                 TitleLabel2.BackColor = Color.White
                 TitleLabel2.BorderColor = Color.Gray
@@ -666,8 +666,8 @@ Partial Public Class frmSigeSeldarioAlternative
             End If
             'den zu zeigenden bereich geringhalten
             If e = False Then
-                planPanel.SuspendLayout()
-                planPanel.Visible = False
+                PanelTimeline.SuspendLayout()
+                PanelTimeline.Visible = False
             End If
             HeaderPanel.SuspendLayout()
             HeaderPanel.Visible = False
@@ -709,8 +709,8 @@ Partial Public Class frmSigeSeldarioAlternative
             KPunkteAnzeigen(EnableCheck.Checked)
 
             If e = False Then
-                planPanel.ResumeLayout()
-                planPanel.Visible = True
+                PanelTimeline.ResumeLayout()
+                PanelTimeline.Visible = True
             End If
             HeaderPanel.ResumeLayout()
             HeaderPanel.HorizontalScroll.Visible = False
@@ -731,7 +731,7 @@ Partial Public Class frmSigeSeldarioAlternative
 
             ' The plan and content panels are moved to the same vertical position so rows,
             ' bars and row controls stay aligned.
-            planPanel.VerticalScroll.Value = VerticalScroll.Value
+            PanelTimeline.VerticalScroll.Value = VerticalScroll.Value
             ContentPanel.VerticalScroll.Value = VerticalScroll.Value
 
         Catch ex As Exception

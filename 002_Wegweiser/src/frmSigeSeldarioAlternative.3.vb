@@ -10,13 +10,13 @@ Partial Public Class frmSigeSeldarioAlternative
 
         If HorizontalScroll.Value > 1 Then
             HorizontalScroll.Value = 1
-            planPanel.HorizontalScroll.Value = 1
+            PanelTimeline.HorizontalScroll.Value = 1
             HeaderPanel.HorizontalScroll.Value = 1
         End If
 
         If VerticalScroll.Value > 1 Then
             ContentPanel.VerticalScroll.Value = 1
-            planPanel.VerticalScroll.Value = 1
+            PanelTimeline.VerticalScroll.Value = 1
         End If
 
     End Sub
@@ -107,7 +107,7 @@ Partial Public Class frmSigeSeldarioAlternative
                 Datenbank.Speichern()
 
                 For k = 0 To Groups(posi).entries.Count - 1
-                    planPanel.Controls.Remove(Groups(posi).entries(k).label)
+                    PanelTimeline.Controls.Remove(Groups(posi).entries(k).label)
                 Next
 
                 Dim toRemove As New List(Of RowMarker)
@@ -115,7 +115,7 @@ Partial Public Class frmSigeSeldarioAlternative
                 For Each ma In ScheduleGroups
 
                     If ma.groupIndex = posi Then
-                        planPanel.Controls.Remove(ma.markerLabel)
+                        PanelTimeline.Controls.Remove(ma.markerLabel)
                         toRemove.Add(ma)
                     End If
 
@@ -618,13 +618,13 @@ Partial Public Class frmSigeSeldarioAlternative
 
             ' The rectangle is shifted by the panel's AutoScrollPosition before it is compared
             ' with bar locations.
-            Dim undk As Point = planPanel.AutoScrollPosition
+            Dim undk As Point = PanelTimeline.AutoScrollPosition
             Dim undX As Integer
             Dim undY As Integer
 
             undY = undk.Y
 
-            undk = planPanel.AutoScrollPosition
+            undk = PanelTimeline.AutoScrollPosition
             undX = undk.X
 
             If StatusLabel2.Visible Then

@@ -92,8 +92,8 @@ Partial Class frmSigeSeldarioAlternative
                 oNewRow.Item("Verknuepfung") = (alVerknuepfung + 1)
                 ' The new trade is always treated as the last group, so its checkbox and button
                 ' are taken from there.
-                Dim elf As CheckBox = CType(Groups.Item(Groups.Count - 1).checkPanel.Controls.Item(0), CheckBox)
-                Dim ach As CheckBox = CType(Groups.Item(Groups.Count - 1).buttonPanel.Controls.Item(0), CheckBox)
+                Dim elf As CheckBox = CType(Groups.Item(Groups.Count - 1).optionPanel1.Controls.Item(0), CheckBox)
+                Dim ach As CheckBox = CType(Groups.Item(Groups.Count - 1).optionPanel2.Controls.Item(0), CheckBox)
                 If Not istGanzAnders Then
                     oNewRow.Item("GanzAnders") = 0
                 Else
@@ -259,7 +259,7 @@ Partial Class frmSigeSeldarioAlternative
                         ohswo = Groups.Item(ira).entries(rowind1).label.PointToClient(Cursor.Position).X
                         injw = Groups.Item(ira).entries(rowind1).label.PointToClient(Cursor.Position).Y
                         ContextBarIndex = rowind1
-                        Groups.Item(ira).rowPanel.Focus()
+                        Groups.Item(ira).headerLabel.Focus()
 
                         ' A right press only records the context indices. It never starts a drag.
                         If (Control.MouseButtons And System.Windows.Forms.MouseButtons.Right) <> 0 Then
@@ -392,7 +392,7 @@ Partial Class frmSigeSeldarioAlternative
                             olg.labelLeft = olg.label.Left
                             olg.labelWidth = olg.label.Width
                         Next
-                        planPanel.Update()
+                        PanelTimeline.Update()
                         HeaderPanel.Update()
                     Else
                         'Horizontale Scrollbar
@@ -401,7 +401,7 @@ Partial Class frmSigeSeldarioAlternative
                         Else
                             HorizontalScroll.Value = scrollx
                         End If
-                        planPanel.HorizontalScroll.Value = HorizontalScroll.Value
+                        PanelTimeline.HorizontalScroll.Value = HorizontalScroll.Value
                         HeaderPanel.HorizontalScroll.Value = HorizontalScroll.Value
                         HeaderPanel.HorizontalScroll.Visible = False
                         HeaderPanel.Update()
@@ -411,7 +411,7 @@ Partial Class frmSigeSeldarioAlternative
                         Else
                             VerticalScroll.Value = scrolly
                         End If
-                        planPanel.VerticalScroll.Value = VerticalScroll.Value
+                        PanelTimeline.VerticalScroll.Value = VerticalScroll.Value
                         ContentPanel.VerticalScroll.Value = VerticalScroll.Value
                     End If
                 End If
@@ -474,7 +474,7 @@ Partial Class frmSigeSeldarioAlternative
                 Dim xwegs As Integer
                 Dim breitealt As Integer
                 xwegs = Cursor.Position.X - DragStartX2
-                breitealt = planPanel.PreferredSize.Width
+                breitealt = PanelTimeline.PreferredSize.Width
                 Dim swl, swr As Integer
                 If IsBarPressed Then
                     swl = 0

@@ -41,14 +41,14 @@ Partial Public Class frmSigeSeldarioAlternative
             End If
             ' The plan and header panels follow the outer scroll bar so that the columns stay
             ' aligned with the header.
-            planPanel.HorizontalScroll.Value = HorizontalScroll.Value
+            PanelTimeline.HorizontalScroll.Value = HorizontalScroll.Value
             HeaderPanel.HorizontalScroll.Value = HorizontalScroll.Value
             If verticalValue > VerticalScroll.Maximum Then
                VerticalScroll.Value = VerticalScroll.Maximum
             Else
                VerticalScroll.Value = verticalValue
             End If
-            planPanel.VerticalScroll.Value = VerticalScroll.Value
+            PanelTimeline.VerticalScroll.Value = VerticalScroll.Value
             ContentPanel.VerticalScroll.Value = VerticalScroll.Value
          End If
 
@@ -70,7 +70,7 @@ Partial Public Class frmSigeSeldarioAlternative
          data.Speichern("", Nothing)
          bRechtsanders = True
 
-         planPanel.Controls.Remove(bar.label)
+         PanelTimeline.Controls.Remove(bar.label)
          ' Only the row's entries list changes here, not SelectedBars, so the For Each loop in
          ' DeleteSelected can keep iterating.
          Groups(bar.rowIndex).entries.Remove(bar)
@@ -120,8 +120,8 @@ Partial Public Class frmSigeSeldarioAlternative
          End If
          For Each source As GanttBar In TimeSpanItems
             Dim newBar As New GanttBar
-            newBar.label = New LabelMitBorderColor(planPanel)
-            clsSigePlanTools.CopyLabel(templateLabel, newBar.label, New MouseEventHandler(AddressOf OnBarMouseDown))
+            newBar.label = New LabelMitBorderColor(PanelTimeline)
+            clsSigePlanTools.CopyLabel(LabelDummyBar, newBar.label, New MouseEventHandler(AddressOf OnBarMouseDown))
 
             newBar.label.BackColor = source.color
             AddHandler newBar.label.MouseUp, AddressOf OnBarMouseUp
@@ -167,7 +167,7 @@ Partial Public Class frmSigeSeldarioAlternative
          okg()
          SelectedBars.Clear()
          bRechtsanders = True
-         planPanel.Update()
+         PanelTimeline.Update()
       Catch ex As Exception
          clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
       End Try
@@ -243,11 +243,11 @@ Partial Public Class frmSigeSeldarioAlternative
    End Function
 
    Private Sub OnHorizontalScroll(sender As Object, e As ScrollEventArgs) Handles HorizontalScroll.Scroll
-      Scrollbalkenneu.AltHorizontalscrollen(e, HorizontalScroll, planPanel, HeaderPanel)
+      Scrollbalkenneu.AltHorizontalscrollen(e, HorizontalScroll, PanelTimeline, HeaderPanel)
    End Sub
 
    Private Sub OnVerticalScroll(sender As Object, e As ScrollEventArgs) Handles VerticalScroll.Scroll
-      Scrollbalkenneu.AltVertikalscrollen(e, VerticalScroll, planPanel, ContentPanel)
+      Scrollbalkenneu.AltVertikalscrollen(e, VerticalScroll, PanelTimeline, ContentPanel)
    End Sub
 
    Public Sub Nachoben()
@@ -256,10 +256,10 @@ Partial Public Class frmSigeSeldarioAlternative
          If VerticalScroll.Maximum > VerticalScroll.Minimum Then
             VerticalScroll.Value = 1
             ContentPanel.VerticalScroll.Value = 1
-            planPanel.VerticalScroll.Value = 1
+            PanelTimeline.VerticalScroll.Value = 1
 
 
-            planPanel.Update()
+            PanelTimeline.Update()
             ContentPanel.Update()
          End If
 
@@ -275,10 +275,10 @@ Partial Public Class frmSigeSeldarioAlternative
             ' Each scroll bar is set to its own Maximum, because their ranges can differ.
             VerticalScroll.Value = VerticalScroll.Maximum
             ContentPanel.VerticalScroll.Value = ContentPanel.VerticalScroll.Maximum
-            planPanel.VerticalScroll.Value = planPanel.VerticalScroll.Maximum
+            PanelTimeline.VerticalScroll.Value = PanelTimeline.VerticalScroll.Maximum
 
 
-            planPanel.Update()
+            PanelTimeline.Update()
             ContentPanel.Update()
          End If
 
@@ -303,7 +303,7 @@ Partial Public Class frmSigeSeldarioAlternative
             e.Handled = True
          End If
 
-         ' MousePosition is in screen coordinates, so it is converted to planArea coordinates
+         ' MousePosition is in screen coordinates, so it is converted to PanelTimeline coordinates
          ' before the hit test on VolumeTrack.
          Dim mousePoint As Point = New Point(MousePosition.X, MousePosition.Y)
          If SelectedBars.Count > 0 Then
@@ -342,8 +342,8 @@ Partial Public Class frmSigeSeldarioAlternative
             CommitBarDates(Nothing)
             IsSuspended = False
          End If
-         Dim mouseX As Int32 = planArea.PointToClient(mousePoint).X
-         Dim mouseY As Int32 = planArea.PointToClient(mousePoint).Y
+         Dim mouseX As Int32 = PanelTimeline.PointToClient(mousePoint).X
+         Dim mouseY As Int32 = PanelTimeline.PointToClient(mousePoint).Y
          ' With the pointer over VolumeTrack, Left and Right shift the plan by one unit of the
          ' current scale: 1, 7 or 30 days. A month is counted as 30 days. Ctrl+arrow can both move
          ' the selected bars and shift the plan.
