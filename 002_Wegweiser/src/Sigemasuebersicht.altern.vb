@@ -5,9 +5,9 @@ Partial Public Class frmSigeSeldarioAlternative
     ''' Private, so only code inside frmSigeSeldarioAlternative can use these modes.
     ''' </summary>
     Private Enum BuildMode
-        OptionOne
-        OptionTwo
-        OptionThree
+        Move
+        ResizeStart
+        ResizeEnd
     End Enum
 
 

@@ -67,9 +67,9 @@ Partial Public Class frmSigeSeldarioAlternative
                 If endget > enddatum Then enddatum = endget
             End If
             If startdatum < System.DateTime.MaxValue Then
-                DateRangeText.Text = clsSigePlanTools.DatumInTT_MM_JJJJ(startdatum) & ResourceStrings.LookupString(46737) & clsSigePlanTools.DatumInTT_MM_JJJJ(enddatum)
+                LabelCurrentRange.Text = clsSigePlanTools.DatumInTT_MM_JJJJ(startdatum) & ResourceStrings.LookupString(46737) & clsSigePlanTools.DatumInTT_MM_JJJJ(enddatum)
             Else
-                DateRangeText.Text = ""
+                LabelCurrentRange.Text = ""
             End If
 
         Catch ex As Exception
@@ -377,11 +377,11 @@ Partial Public Class frmSigeSeldarioAlternative
             AnchorX = 0
             ' Text shorter than 16 characters, including the empty text set when no bars
             ' exist, falls back to a range from today to today plus 100 days.
-            If DateRangeText.Text.Length < 16 Then
+            If LabelCurrentRange.Text.Length < 16 Then
                 RangeStart = Now
                 RangeEnd = Now.AddDays(100)
             Else
-                clsSigePlanTools.GesamtddauerinDatums(DateRangeText.Text, gesamtstart, gesamtende)
+                clsSigePlanTools.GesamtddauerinDatums(LabelCurrentRange.Text, gesamtstart, gesamtende)
                 Select Case Costs
                     ' The padding around the loaded range grows with the view: 2, 14 or 30
                     ' days on each side. An unknown view leaves the previous range in place.

@@ -96,7 +96,7 @@ Partial Public Class frmSigeSeldarioAlternative
    Private Sub CopySelection(sender As Object, e As EventArgs) Handles abfk.Click
       Try
          Dim currentBar As GanttBar = Groups(ContextGroupIndex).entries(ContextBarIndex)
-         okq(currentBar)
+         SelectBar(currentBar, True)
          For i As Int32 = 0 To SelectedBars.Count - 1
             Dim bar As GanttBar = SelectedBars(i)
             ' Contains prevents duplicates when the same bar is copied more than once before a
@@ -164,7 +164,7 @@ Partial Public Class frmSigeSeldarioAlternative
          Next
          ' The copy buffer is emptied after a paste, so each copy can be pasted only once.
          TimeSpanItems.Clear()
-         okg()
+         ClearBarSelection()
          SelectedBars.Clear()
          bRechtsanders = True
          PanelTimeline.Update()
@@ -176,7 +176,7 @@ Partial Public Class frmSigeSeldarioAlternative
    Private Sub HandleSelectionChanged(sender As Object, e As EventArgs) Handles abfm.Click
       Try
          If ContextBarIndex > -1 Then
-            okq(Groups(ContextGroupIndex).entries(ContextBarIndex))
+            SelectBar(Groups(ContextGroupIndex).entries(ContextBarIndex), True)
          End If
       Catch ex As Exception
          clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
@@ -185,14 +185,14 @@ Partial Public Class frmSigeSeldarioAlternative
    End Sub
 
    Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles abfn.Click
-      okg()
+      ClearBarSelection()
    End Sub
 
    Private Sub PickColor(sender As Object, e As EventArgs) Handles abfo.Click
       ' There is no error handler here, so an invalid context index throws out of the click
       ' handler.
       Dim currentBar As GanttBar = Groups(ContextGroupIndex).entries(ContextBarIndex)
-      okq(currentBar)
+      SelectBar(currentBar, True)
       ApplyColorToSelection()
    End Sub
 
