@@ -43,7 +43,7 @@ Public Class frmSigeAlternativeStart
         Me.Icon = My.Resources.vzk
 
 
-        CamPicture.Visible = DatabaseUpdater.ShowCamera
+        CamPicture.Visible = DatabaseUpdater.show4WegweiserFilm
         HelpToolTip.SetToolTip(Me.CamPicture, "Bautagebuchansicht aufrufen")
 
         Me.Cursor = Cursors.WaitCursor

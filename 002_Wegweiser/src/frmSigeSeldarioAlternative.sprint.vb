@@ -7,6 +7,35 @@ Imports lorreVel
 ''' </summary>
 Partial Class frmSigeSeldarioAlternative
 
+    ''' <summary>
+    ''' Raised to open part 2 of the plan at a record (frmSigeAlternativeStart.VonBauplanzuTeil2).
+    ''' </summary>
+    Public Event BauplanLeft(ByVal e As SigeAltSeldarioEventArg)
+
+    ''' <summary>
+    ''' Opens the schedule of a plan with the user's right on it (1 read only), as frmSigeAlternativeStart does.
+    ''' </summary>
+    Public Sub New(ByVal SigeplanID As Integer, ByVal iRechte As Integer)
+        ConstructionId = SigeplanID
+        AccessLevel = iRechte
+        Groups = New List(Of ActivityRow)
+        ScheduleGroups = New List(Of RowMarker)
+        TimeSpanItems = New List(Of GanttBar)
+        LabelList = New List(Of Label)
+        GridLines = New List(Of LinieGR)
+        HeaderLines = New List(Of LinieGR)
+        ScaleLines = New List(Of LinieGR)
+        SelectedBars = New List(Of GanttBar)
+    End Sub
+
+    ''' <summary>
+    ''' After the start window's size changed: the scroll bars are set to the new size, keeping their places.
+    ''' </summary>
+    Public Sub NeueGroesse()
+        Dim iScroll As Integer
+        Scrollbalkenneu.ApplyScrollBarPositions(PanelTimeline, ContentPanel, HeaderPanel, VerticalScroll, HorizontalScroll, Costs, iScroll)
+    End Sub
+
     ' Shows the dates of the bar under the pointer; HideDragLabel empties it.
     Friend WithEvents txtOhM As TextBox
 
