@@ -28,12 +28,12 @@ Partial Public Class frmSigeSeldarioAlternative
             DeleteEntry(bar)
          Next
 
-         ' The scroll positions are read after the deletions but before oku(). When oku() returns
+         ' The scroll positions are read after the deletions but before CheckZoom(). When it returns
          ' True they are clamped to the new Maximum, because a shorter plan would otherwise make
          ' the Value assignment throw ArgumentOutOfRangeException.
          Dim horizontalValue As Int32 = HorizontalScroll.Value
          Dim verticalValue As Int32 = VerticalScroll.Value
-         If oku() Then
+         If CheckZoom() Then
             If horizontalValue > HorizontalScroll.Maximum Then
                HorizontalScroll.Value = HorizontalScroll.Maximum
             Else

@@ -93,6 +93,95 @@ Partial Class frmSigeSeldarioAlternative
     End Sub
 
     ''' <summary>
+    ''' After bars were saved or deleted: when the plan's whole range (all bars; with EnableCheck also the overall
+    ''' duration, as in Balkeneinlesen) differs from the shown one, it is shown anew, the chart is redrawn and the
+    ''' result is True; otherwise nothing changes and the result is False.
+    ''' </summary>
+    Private Function CheckZoom() As Boolean
+        Dim startdatum As Date = System.DateTime.MaxValue
+        Dim enddatum As Date = System.DateTime.MinValue
+        Dim startget, endget As Date
+        For Each row As ActivityRow In Groups
+            For Each bar As GanttBar In row.entries
+                If bar.startDate < startdatum Then startdatum = bar.startDate
+                If bar.endDate > enddatum Then enddatum = bar.endDate
+            Next
+        Next
+        If EnableCheck.Checked = True Then
+            clsSigePlanTools.AlternativSigeGesamtDauerholen(ConstructionId, True, startget, endget)
+            If startget < startdatum Then startdatum = startget
+            If endget > enddatum Then enddatum = endget
+        End If
+        Dim rangeText As String = ""
+        If startdatum < System.DateTime.MaxValue Then
+            rangeText = clsSigePlanTools.DatumInTT_MM_JJJJ(startdatum) & ResourceStrings.LookupString(46737) & clsSigePlanTools.DatumInTT_MM_JJJJ(enddatum)
+        End If
+        If rangeText = LabelCurrentRange.Text Then Return False
+        LabelCurrentRange.Text = rangeText
+        RefreshChart(False)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Shifts the whole plan by a number of days: every bar is moved and saved (SaveBarDates), then the range
+    ''' and the chart follow (CheckZoom).
+    ''' </summary>
+    Public Sub PlanVerschieben(ByVal Verschiebetage As Integer)
+        Dim minStart As DateTime = DateTime.MaxValue
+        Dim maxEnde As DateTime = DateTime.MinValue
+        Dim geaendert As Boolean = False
+        If AccessLevel < 2 Then Exit Sub
+        Try
+            Me.Cursor = Cursors.WaitCursor
+            For Each row As ActivityRow In Groups
+                For Each bar As GanttBar In row.entries
+                    bar.displayStartDate = bar.startDate.AddDays(Verschiebetage)
+                    bar.displayEndDate = bar.endDate.AddDays(Verschiebetage)
+                    SaveBarDates(bar, minStart, maxEnde, geaendert)
+                Next
+            Next
+            If geaendert AndAlso Not CheckZoom() Then
+                For Each row As ActivityRow In Groups
+                    For Each bar As GanttBar In row.entries
+                        PositionBar(bar, RangeStart)
+                    Next
+                Next
+            End If
+        Catch ex As Exception
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        End Try
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' For a press at a screen point on the plan: the row under it (-1 below the last row) and its day
+    ''' (RangeStart plus the pixels from the plan's scrolled start, SnapUnit pixels a day).
+    ''' </summary>
+    Private Sub DetermineClickTarget(ByVal x As Integer, ByVal y As Integer, ByRef rowIndex As Integer, ByRef day As DateTime)
+        Dim pt As Point = PanelTimeline.PointToClient(New Point(x, y))
+        Dim contentY As Integer = pt.Y - PanelTimeline.DisplayRectangle.Y
+        Dim contentX As Integer = pt.X - PanelTimeline.DisplayRectangle.X
+        rowIndex = -1
+        For i As Integer = 0 To Groups.Count - 1
+            If contentY >= Groups(i).headerLabel.Top AndAlso contentY < Groups(i).headerLabel.Top + _rowHeight Then
+                rowIndex = i
+                Exit For
+            End If
+        Next
+        If SnapUnit > 0 Then day = RangeStart.Date.AddDays(contentX \ SnapUnit) Else day = RangeStart.Date
+    End Sub
+
+    ''' <summary>
+    ''' Ctrl+Tab / Ctrl+Shift+Tab: the focus goes from the row heading being edited to the next / previous row's.
+    ''' </summary>
+    Private Sub Combotextverschieben(ByVal vorwaerts As Boolean)
+        Dim i As Integer = Groups.FindIndex(Function(r) r.headerLabel Is ActiveComboBox)
+        If i < 0 Then Exit Sub
+        If vorwaerts Then i += 1 Else i -= 1
+        If i >= 0 AndAlso i < Groups.Count Then Groups(i).headerLabel.Focus()
+    End Sub
+
+    ''' <summary>
     ''' Takes every bar label off the plan panel and empties the rows' bar lists before Balkeneinlesen reads them anew.
     ''' </summary>
     Private Sub ResetBars()
