@@ -182,6 +182,21 @@ Partial Class frmSigeSeldarioAlternative
     End Sub
 
     ''' <summary>
+    ''' Before the calendar grid is drawn: SnapUnit becomes the pixels a day of the current view, the factors
+    ''' PositionBar places the bars with (day 14, week 2, month 1), so grid and bars line up.
+    ''' </summary>
+    Private Sub PrepareTimeline()
+        Select Case Costs
+            Case DatabaseUpdater.SelectionKind.Tag
+                SnapUnit = 14
+            Case DatabaseUpdater.SelectionKind.Woche
+                SnapUnit = 2
+            Case DatabaseUpdater.SelectionKind.Monat
+                SnapUnit = 1
+        End Select
+    End Sub
+
+    ''' <summary>
     ''' Takes every bar label off the plan panel and empties the rows' bar lists before Balkeneinlesen reads them anew.
     ''' </summary>
     Private Sub ResetBars()
