@@ -54,8 +54,8 @@ Partial Class frmSigeSeldarioAlternative
                     ' The handler is detached so that restoring Text after the dialog does not
                     ' re-enter this method and insert a second row.
                     RemoveHandler CType(e, ComboBox).TextChanged, AddressOf HandleComboTextChanged
-                    frmsgsAltverk.Label14.Text = "Soll diese Verknüpfung nur angepasst werden oder übernehmen ?"
-                    frmsgsAltverk.Label8.Text = "ALTERNATIVVORLAGE weitere Verknüpfungen nicht abfragen (bis Map/Programmende)"
+                    frmsgsAltverk.QuestionLabel.Text = "Soll diese Verknüpfung nur angepasst werden oder übernehmen ?"
+                    frmsgsAltverk.HintLabel.Text = "ALTERNATIVVORLAGE weitere Verknüpfungen nicht abfragen (bis Map/Programmende)"
                     frmsgsAltverk.ShowDialog()
                     CType(e, ComboBox).Text = NeuName
                     AddHandler CType(e, ComboBox).TextChanged, AddressOf HandleComboTextChanged
@@ -92,8 +92,8 @@ Partial Class frmSigeSeldarioAlternative
                 oNewRow.Item("Verknuepfung") = (alVerknuepfung + 1)
                 ' The new trade is always treated as the last group, so its checkbox and button
                 ' are taken from there.
-                Dim elf As CheckBox = CType(Groups.Item(Groups.Count - 1).checkPanel.Controls.Item(0), CheckBox)
-                Dim ach As CheckBox = CType(Groups.Item(Groups.Count - 1).buttonPanel.Controls.Item(0), CheckBox)
+                Dim elf As CheckBox = CType(Groups.Item(Groups.Count - 1).optionPanel1.Controls.Item(0), CheckBox)
+                Dim ach As CheckBox = CType(Groups.Item(Groups.Count - 1).optionPanel2.Controls.Item(0), CheckBox)
                 If Not istGanzAnders Then
                     oNewRow.Item("GanzAnders") = 0
                 Else
@@ -176,7 +176,7 @@ Partial Class frmSigeSeldarioAlternative
         If AccessLevel < 2 Then Exit Sub
         PreviousText = CType(e, ComboBox).Text
         ActiveComboBox = e
-        Ges_Ganttfarben()
+        ClearBarSelection()
     End Sub
 
     Private Sub LoadTradesList(e As Object, args As EventArgs)
@@ -259,7 +259,7 @@ Partial Class frmSigeSeldarioAlternative
                         ohswo = Groups.Item(ira).entries(rowind1).label.PointToClient(Cursor.Position).X
                         injw = Groups.Item(ira).entries(rowind1).label.PointToClient(Cursor.Position).Y
                         ContextBarIndex = rowind1
-                        Groups.Item(ira).rowPanel.Focus()
+                        Groups.Item(ira).headerLabel.Focus()
 
                         ' A right press only records the context indices. It never starts a drag.
                         If (Control.MouseButtons And System.Windows.Forms.MouseButtons.Right) <> 0 Then
@@ -341,10 +341,10 @@ Partial Class frmSigeSeldarioAlternative
             End If
             If ogx Then
                 If (Control.ModifierKeys And System.Windows.Forms.Keys.Control) = 0 Then
-                    Ges_Ganttfarben()
+                    ClearBarSelection()
                 End If
 
-                GetGesLabelNeuFarbe(Groups.Item(mit).entries(inx), True)
+                SelectBar(Groups.Item(mit).entries(inx), True)
             End If
             IsBarPressed = False
         Catch ex As Exception
@@ -392,7 +392,7 @@ Partial Class frmSigeSeldarioAlternative
                             olg.labelLeft = olg.label.Left
                             olg.labelWidth = olg.label.Width
                         Next
-                        planPanel.Update()
+                        PanelTimeline.Update()
                         HeaderPanel.Update()
                     Else
                         'Horizontale Scrollbar
@@ -401,7 +401,7 @@ Partial Class frmSigeSeldarioAlternative
                         Else
                             HorizontalScroll.Value = scrollx
                         End If
-                        planPanel.HorizontalScroll.Value = HorizontalScroll.Value
+                        PanelTimeline.HorizontalScroll.Value = HorizontalScroll.Value
                         HeaderPanel.HorizontalScroll.Value = HorizontalScroll.Value
                         HeaderPanel.HorizontalScroll.Visible = False
                         HeaderPanel.Update()
@@ -411,7 +411,7 @@ Partial Class frmSigeSeldarioAlternative
                         Else
                             VerticalScroll.Value = scrolly
                         End If
-                        planPanel.VerticalScroll.Value = VerticalScroll.Value
+                        PanelTimeline.VerticalScroll.Value = VerticalScroll.Value
                         ContentPanel.VerticalScroll.Value = VerticalScroll.Value
                     End If
                 End If
@@ -474,7 +474,7 @@ Partial Class frmSigeSeldarioAlternative
                 Dim xwegs As Integer
                 Dim breitealt As Integer
                 xwegs = Cursor.Position.X - DragStartX2
-                breitealt = planPanel.PreferredSize.Width
+                breitealt = PanelTimeline.PreferredSize.Width
                 Dim swl, swr As Integer
                 If IsBarPressed Then
                     swl = 0
