@@ -271,7 +271,7 @@ Public Class frmMblVorgang
                         Dim slt As New clsJvSqLite
                         Dim art As String = datMblStat.Tabelle.Rows(0)(FID_Mbl.mblLstArt).ToString
                         Dim mblCd As String = datMblStat.Tabelle.Rows(0)(FID_Mbl.mblLstMbl).ToString
-                        Dim dbhash As String = AppGlobals.DropLastSegment(slt.slGetFullDBName(mblCd & Seperatorzeich & art,
+                        Dim dbhash As String = AppGlobals.DropLastSegment(slt.slGetFullDBName(mblCd & ResourceStrings.LookupString(29327) & art,
                                                                        DocumentTools.GetFileNamePart(AppGlobals.BackupSourcePath, False), 1)) & clsResourceManager.getMsg("VAR_JSON")
                         clsMbl.updateJson2(DatabaseUpdater.AlreadyResolved, _uid, art, dbhash, AppGlobals.FDB)
                         Dim lstMsg As Generic.List(Of String) = clsMbl.mblChkCloud(AppGlobals.FDB, False)
