@@ -129,7 +129,7 @@ Partial Public Class BeginProcessForm
                         clsWeb.ClearCstVrgDirs(AppGlobals.FDB, CInt(Paths(0)))
                         Me.Cursor = Cursors.WaitCursor
 
-                        Dim MySaveSqlBackup As String = SaveSqlBackup()
+                        Dim MySaveSqlBackup As String = ExportDatabase()
 
                         If MySaveSqlBackup <> "" Then
                             Dim rFile As String = _cloudSettings(1) & _
@@ -137,8 +137,8 @@ Partial Public Class BeginProcessForm
                                 _currentCustomerId & ResourceStrings.LookupString(58318) & _
                                 _currentCustomerId & ResourceStrings.LookupString(222822)
 
-                            RsltCloudConnection = UploadFile(_cloudSettings(2), _cloudSettings(3), _cloudSettings(1), _
-                                                    _currentCustomerId, rFile, MySaveSqlBackup)
+                            RsltCloudConnection = clsWeb.httpWebRqPut(_cloudSettings(2), _cloudSettings(3), _
+                                                    rFile, MySaveSqlBackup, _currentCustomerId, "")
                             ' The local backup is deleted whether or not the upload succeeded.
                             If File.Exists(MySaveSqlBackup) Then
                                 File.Delete(MySaveSqlBackup)
@@ -293,7 +293,7 @@ Partial Public Class BeginProcessForm
                     If RsltCloudConnection.StartsWith(ResourceStrings.LookupString(603)) Then
                         Me.Cursor = Cursors.WaitCursor
 
-                        Dim mySaveSqlBackup As String = SaveSqlBackup()
+                        Dim mySaveSqlBackup As String = ExportDatabase()
 
                         If mySaveSqlBackup <> "" Then
                             Dim rFile As String = _cloudSettings(1) & _
@@ -301,8 +301,8 @@ Partial Public Class BeginProcessForm
                                 _currentCustomerId & ResourceStrings.LookupString(58318) & _
                                 _currentCustomerId & ResourceStrings.LookupString(222822)
 
-                            RsltCloudConnection = UploadFile(_cloudSettings(2), _cloudSettings(3), _cloudSettings(1), _
-                                                    _currentCustomerId, rFile, mySaveSqlBackup)
+                            RsltCloudConnection = clsWeb.httpWebRqPut(_cloudSettings(2), _cloudSettings(3), _
+                                                    rFile, mySaveSqlBackup, _currentCustomerId, "")
                             If File.Exists(mySaveSqlBackup) Then
                                 File.Delete(mySaveSqlBackup)
                             End If
