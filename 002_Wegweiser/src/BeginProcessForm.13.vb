@@ -70,7 +70,7 @@ Partial Public Class BeginProcessForm
         ' checked, the standard font otherwise.
         For Each rb In {ThirdRadioButton}
             If rb.Checked Then
-                Dim whoFont As New Drawing.Font(FixedFontAllBasic, 9, FontStyle.Bold, GraphicsUnit.Point, CType(1, Byte))
+                Dim whoFont As New Drawing.Font(modShared.gFntStd.FontFamily, 9, FontStyle.Bold, GraphicsUnit.Point, CType(1, Byte))
 
                 rb.ForeColor = Color.Red
                 rb.Font = whoFont
@@ -678,7 +678,7 @@ Partial Public Class BeginProcessForm
     End Function
 
     ''' <summary>
-    ''' True gives level 1 and False gives 2. gfk and RefreshStatusDisplay run before
+    ''' True gives level 1 and False gives 2. FillMeasureGrid and RefreshStatusDisplay run before
     ''' SetControlsEnabled, which uses the new level.
     ''' </summary>
     Private Sub setPrmSt(ByVal value As Boolean)
@@ -691,7 +691,7 @@ Partial Public Class BeginProcessForm
             Me.PermissionLevel = 2
         End If
 
-        Call gfk(False)
+        Call FillMeasureGrid(False)
         Call RefreshStatusDisplay()
 
         Call SetControlsEnabled(Me.PermissionLevel)

@@ -268,7 +268,7 @@ Partial Public Class BeginProcessForm
                         End If
                     End If
 
-                    sollAPISachstand(False)
+                    FillMeasureGrid(False)
 
                 Case (DatabaseUpdater.HighlightKind.iPruefliste)
                     Me.Panel1.BackgroundImage = My.Resources._16puef_n.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX), CInt(DatabaseUpdater.ScaledOffsetY), AppGlobals.ThumbnailCallback, IntPtr.Zero)

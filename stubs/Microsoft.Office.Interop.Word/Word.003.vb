@@ -845,6 +845,7 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Enum WdHeaderFooterIndex
         wdHeaderFooterPrimary
+        wdHeaderFooterFirstPage = 2
     End Enum
 
     Public Enum WdInformation
