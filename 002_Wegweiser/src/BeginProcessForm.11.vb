@@ -51,7 +51,7 @@ Partial Public Class BeginProcessForm
             parameters.Add(ResourceStrings.LookupString(59804), PathTextBox.Text)
             parameters.Add(ResourceStrings.LookupString(2076), DataItemValue.Datum.Text)
             parameters.Add(ResourceStrings.LookupString(59800), NameTextBox.Text)
-            parameters.Add(ResourceStrings.LookupString(229049), JvLblTtl1.wlw.Text)
+            parameters.Add(ResourceStrings.LookupString(229049), JvLblTtl1.TitleLabel.Text)
             parameters.Add(ResourceStrings.LookupString(43860), _linkedName)
 
             ' Hashtable.Add raises on a duplicate key, so each parameter may be added only once.

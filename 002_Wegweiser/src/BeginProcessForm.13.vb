@@ -691,7 +691,7 @@ Partial Public Class BeginProcessForm
             Me.PermissionLevel = 2
         End If
 
-        Call gfk(False)
+        Call sollAPISachstand(False)
         Call RefreshStatusDisplay()
 
         Call SetControlsEnabled(Me.PermissionLevel)

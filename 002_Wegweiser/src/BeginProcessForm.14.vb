@@ -129,7 +129,7 @@ Partial Public Class BeginProcessForm
                         clsWeb.ClearCstVrgDirs(AppGlobals.FDB, CInt(Paths(0)))
                         Me.Cursor = Cursors.WaitCursor
 
-                        Dim MySaveSqlBackup As String = SaveSqlBackup()
+                        Dim MySaveSqlBackup As String = ExportDatabase()
 
                         If MySaveSqlBackup <> "" Then
                             Dim rFile As String = _cloudSettings(1) & _
@@ -293,7 +293,7 @@ Partial Public Class BeginProcessForm
                     If RsltCloudConnection.StartsWith(ResourceStrings.LookupString(603)) Then
                         Me.Cursor = Cursors.WaitCursor
 
-                        Dim mySaveSqlBackup As String = SaveSqlBackup()
+                        Dim mySaveSqlBackup As String = ExportDatabase()
 
                         If mySaveSqlBackup <> "" Then
                             Dim rFile As String = _cloudSettings(1) & _
@@ -508,14 +508,14 @@ Partial Public Class BeginProcessForm
                 ' If validation does not return success, the file is still passed to
                 ' LoadServerData with other flags and status 6 is written. The validation's own
                 ' non-success text is returned.
-                Rslt = ValidateDownloadedFile(localFile)
+                Rslt = CheckDatabaseVersion(localFile)
                 If Not Rslt.StartsWith(ResourceStrings.LookupString(603)) Then
                     LoadServerData(False, localFile, True)
                     SetMobileStatus(6, _currentCustomerId)
                 Else
                     ' Status 3 is written before the load and status 5 only after it succeeds. A
                     ' failed load therefore leaves status 3 stored.
-                    If ExtractDownloadedFile(localFile) Then
+                    If ImportExport(localFile) Then
                         SetMobileStatus(3, _currentCustomerId)
                         If LoadServerData(True, localFile, False) Then
                             SetMobileStatus(5, _currentCustomerId)

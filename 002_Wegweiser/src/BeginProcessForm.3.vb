@@ -295,9 +295,9 @@ Partial Public Class BeginProcessForm
                         ' This first load only feeds the RTF comparison. dbGefaehrdung is reloaded
                         ' with the final query further down.
                         dbGefaehrdung.HoleDaten(sql, True, False)
-                        filterZusatz = ger()
+                        filterZusatz = GetLicenseFilter()
                         Dim dtAbgleich As New DataTable
-                        dtAbgleich = My.Forms.vpm.HilfsfunktionRTFAbgleichDB(dbGefaehrdung)
+                        dtAbgleich = HilfsfunktionRTFAbgleichDB(dbGefaehrdung)
                         Dim filter As String = ""
                         If dtAbgleich.Rows.Count > 0 Then
                             ' Zustaendig and Sonstiges narrow the query to the IDs found in the
@@ -350,7 +350,7 @@ Partial Public Class BeginProcessForm
                                 rg = DataGrid.GetCellRange(row.Index, 2, row.Index, DataGrid.Cols.Count - 1)
                                 rg.Style = DataGrid.Styles(ResourceStrings.LookupString(165118))
                                 DataGrid.MergedRanges.Add(rg)
-                                geq(drGef, drGef(ResourceStrings.LookupString(11740)).ToString())
+                                AddDetailRows(drGef, drGef(ResourceStrings.LookupString(11740)).ToString())
                             End If
                         Next
                     End If

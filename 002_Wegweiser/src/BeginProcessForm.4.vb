@@ -270,12 +270,12 @@ Partial Public Class BeginProcessForm
     End Function
 
     Private Sub ShowQrCode(ByVal acURL As String)
-        Dim lobjQrCode As New frmQrCode()
+        Dim lobjQrCode As New frmMblQrCode()
         Dim lobjPn As Panel = lobjQrCode.Panel1
         Dim lobjBm As Bitmap = clsWeb.makeQrCode(acURL)
         lobjPn.BackgroundImage = lobjBm
         With lobjQrCode
-            .UrlText.Text = acURL
+            .UrlTextBox.Text = acURL
         End With
         lobjQrCode.ShowDialog()
     End Sub

@@ -57,7 +57,7 @@ Partial Public Class BeginProcessForm
             Me.EighthHoverButton.Image = My.Resources._49activX.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
             Me.EighthHoverButton.Image.Tag = ResourceStrings.LookupString(29822)
 
-            Me.PreviewPictureBox.Visible = DatabaseUpdater.ShowExcel
+            Me.PreviewPictureBox.Visible = DatabaseUpdater.show4WegweiserFilm
             HelpTooltip.SetToolTip(Me.PreviewPictureBox, ResourceStrings.LookupString(53087))
 
             Control.CheckForIllegalCrossThreadCalls = False

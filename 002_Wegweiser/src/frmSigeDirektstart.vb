@@ -190,9 +190,9 @@ Public Class frmSigeDirektstart
                 Else
                     If My.Settings.frmSigeDiStartSize.Width <> 0 Then
                         Me.Size = My.Settings.frmSigeDiStartSize
-                        If DatabaseUpdater.Core_AppSettingReadBoolean(Me, "") = False Then Me.CenterToParent()
+                        If ModGlobal.pfcCenterFrm(Me, "") = False Then Me.CenterToParent()
                     Else
-                        If DatabaseUpdater.Core_AppSettingReadBoolean(Me, "") = False Then Me.CenterToParent()
+                        If ModGlobal.pfcCenterFrm(Me, "") = False Then Me.CenterToParent()
                     End If
                 End If
 

@@ -29,8 +29,14 @@ Public Class Issue18Tests
         End Sub
     End Class
 
-    ''' <summary>The scale the start sets from the screen (400 = 1.0); the windows size their parts by it.</summary>
+    ''' <summary>
+    ''' The sizes the start sets (icon size 32 as ApplyUiScale describes it, picture offsets) and the
+    ''' scale from the screen (400 = 1.0); the windows size their buttons and pictures by them.
+    ''' </summary>
     Public Sub New()
+        DatabaseUpdater.BaseIconSize = 32
+        DatabaseUpdater.BaseOffsetX = 48
+        DatabaseUpdater.BaseOffsetY = 48
         DatabaseUpdater.ApplyUiScale(400)
     End Sub
 
@@ -137,6 +143,33 @@ Public Class Issue18Tests
             Assert.Equal(Not tick, AppGlobals.TableNames.ConfirmOnExit)
         End Using
         AppGlobals.TableNames.ConfirmOnExit = True
+    End Sub
+
+    <Fact>
+    Public Sub Direct_plan_opens_from_the_main_window_with_its_four_views()
+        Using closer As New ModalCloser, frm As New frmSigeDirektstart
+            frm.OrgRecht = 3
+            frm.ObjID = -1
+            ShowAndSettle(frm)
+            Dim kinds = frm.MdiChildren.Select(Function(c) c.GetType().Name).ToList()
+            Assert.True(frm.Visible, String.Join(" | ", closer.Seen))
+            Assert.True(kinds.SequenceEqual({"frmSiGeDirektKopf", "frmSigeDirKoord", "frmSigeDirDoku", "BeginProcessForm"}), String.Join(", ", kinds) & " / " & String.Join(" | ", closer.Seen))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Inspection_opens_as_the_overview_opens_it()
+        Using closer As New ModalCloser, frm As New BeginProcessForm
+            frm.HauptNr = 7
+            frm.BegartPara = 1
+            frm.Hauptname = "frmUeber"
+            frm.PermissionLevel = 2
+            frm.meShow = False
+            ShowAndSettle(frm)
+            Assert.True(frm.Visible, String.Join(" | ", closer.Seen))
+            Assert.NotNull(FindControl(frm, "DataGrid"))
+            Assert.True(frm.PairButtons.Visible)
+        End Using
     End Sub
 
 End Class
