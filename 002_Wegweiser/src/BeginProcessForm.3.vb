@@ -297,7 +297,7 @@ Partial Public Class BeginProcessForm
                         dbGefaehrdung.HoleDaten(sql, True, False)
                         filterZusatz = GetLicenseFilter()
                         Dim dtAbgleich As New DataTable
-                        dtAbgleich = My.Forms.vpm.HilfsfunktionRTFAbgleichDB(dbGefaehrdung)
+                        dtAbgleich = HilfsfunktionRTFAbgleichDB(dbGefaehrdung)
                         Dim filter As String = ""
                         If dtAbgleich.Rows.Count > 0 Then
                             ' Zustaendig and Sonstiges narrow the query to the IDs found in the
