@@ -334,7 +334,7 @@ Partial Public Class BeginProcessForm
                 .r1 = lngRowLoop,
                 .r2 = lngRowLoop
             }
-                Me.DataGrid.Select(csSicht3.r1, csSicht3.c1, csSicht3.r2, csSicht3.c2)
+                Me.DataGrid.Select(csSicht3)
                 Me._isInitializing = False
 
 
