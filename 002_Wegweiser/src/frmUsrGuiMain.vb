@@ -140,10 +140,13 @@ Public Class frmUsrGuiMain
             Next
 
         Catch ex As Exception
-            ' On any failure the error is reported, and the list holds only the categories reached
-            ' before it.
+            ' On any failure the error is reported; the categories not reached before it count as
+            ' none shown (1), so feldInit can still set every box.
             clsJvErr.jvErr(ex, True, "(frmUsrGuiMain.maxAnzahlWeiser)", "", False, ResourceStrings.LookupString(29313))
         End Try
+        For i As Integer = 0 To Me.anzahlWweiser
+            If Not returnWert.ContainsKey(i) Then returnWert.Add(i, 1)
+        Next
 
         Me.soSotiertEinzeln = returnWert
         Return returnWert

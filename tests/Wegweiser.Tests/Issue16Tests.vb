@@ -27,7 +27,9 @@ Public Class Issue16Tests
                     _done = True
                     _step(frm)
                 End If
-                If Not frm.IsDisposed AndAlso frm.Visible Then frm.Close()
+                ' Closed after the tick, so a window that asks something while closing is closed by
+                ' the next one.
+                If Not frm.IsDisposed AndAlso frm.Visible Then frm.BeginInvoke(New MethodInvoker(AddressOf frm.Close))
             Next
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose

@@ -37,11 +37,18 @@ Public Class Issue16WindowsTests
                         Checked = True
                         _check(DirectCast(frm, T))
                     End If
-                    If Checked Then frm.Close()
+                    If Checked Then CloseLater(frm)
                 ElseIf frm.Visible Then
-                    frm.Close()
+                    CloseLater(frm)
                 End If
             Next
+        End Sub
+        ''' <summary>
+        ''' Closes after the tick: a window that asks something while closing (a message box in
+        ''' FormClosing) is then closed by the next tick.
+        ''' </summary>
+        Private Shared Sub CloseLater(frm As Form)
+            frm.BeginInvoke(New MethodInvoker(AddressOf frm.Close))
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
             _timer.Stop()
@@ -168,6 +175,61 @@ Public Class Issue16WindowsTests
         End Using
         Assert.Empty(missing)
         frm.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub UserGroupRightsForm_opens_as_the_group_window_opens_it()
+        Dim frm As New UserGroupRightsForm
+        frm._navigationCombo.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(3, "Bauleitung"))
+        frm.ID = 3
+        frm.bPerson = False
+        frm.txtSubject = "Bauleitung"
+        OpensWith(frm, "_navigationCombo", "_employeeNoneRadio")
+    End Sub
+
+    <Fact>
+    Public Sub Firma_opens_for_editing_as_the_main_window_opens_it()
+        OpensWith(New frmFirma With {.ObjID = "1", .ObjAction = 2, .bShowInfo = True}, "txtFirmenname", "txtInhaber")
+    End Sub
+
+    <Fact>
+    Public Sub UnterlageTitel_opens_for_a_saved_document_list()
+        OpensWith(New frmUnterlageTitel With {.usaKey = 5, .strName = "Unterlage"}, "Column1Box", "Column5Box")
+    End Sub
+
+    <Fact>
+    Public Sub Druckbaum_opens_as_the_hazard_assessment_opens_it()
+        OpensWith(New frmDruckbaum With {.Element = 7, .FuerTitel = "GB 7", .Unterart = 4}, "DocTree", "PrintButton")
+    End Sub
+
+    <Fact>
+    Public Sub TermineHeuteKonfig_opens()
+        OpensWith(New frmTermineHeuteKonfig, "PeriodSelector", "ReminderOptionOne")
+    End Sub
+
+    <Fact>
+    Public Sub OrgaEinheit_opens()
+        OpensWith(New frmOrgaEinheit, "CommentBox", "DocumentsButton")
+    End Sub
+
+    <Fact>
+    Public Sub BaumOERechte_opens()
+        OpensWith(New frmBaumOERechte, "dgvOERechte", "rbGruppe", "rbUser")
+    End Sub
+
+    <Fact>
+    Public Sub SqlPwNeu_opens_as_the_user_window_opens_it()
+        OpensWith(New frmSqlPwNeu With {.AltPW = "", .Anwender = "test"}, "OldPwBox", "NewPwBox2")
+    End Sub
+
+    <Fact>
+    Public Sub UsrGuiMain_opens_as_the_main_menu_opens_it()
+        OpensWith(New frmUsrGuiMain, "StdCheck", "AllVisibleButton")
+    End Sub
+
+    <Fact>
+    Public Sub UsrGuiExpert_opens_as_the_view_settings_open_it()
+        OpensWith(New frmUsrGuiExpert, "WizardTabs", "ButtonPanel")
     End Sub
 
     ' --- rules ---------------------------------------------------------------------------------
