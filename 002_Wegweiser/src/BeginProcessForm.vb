@@ -57,7 +57,7 @@ Partial Public Class BeginProcessForm
             Me.EighthHoverButton.Image = My.Resources._49activX.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
             Me.EighthHoverButton.Image.Tag = ResourceStrings.LookupString(29822)
 
-            Me.PreviewPictureBox.Visible = DatabaseUpdater.ShowExcel
+            Me.PreviewPictureBox.Visible = DatabaseUpdater.show4WegweiserFilm
             HelpTooltip.SetToolTip(Me.PreviewPictureBox, ResourceStrings.LookupString(53087))
 
             Control.CheckForIllegalCrossThreadCalls = False
@@ -268,7 +268,7 @@ Partial Public Class BeginProcessForm
                         End If
                     End If
 
-                    sollAPISachstand(False)
+                    FillMeasureGrid(False)
 
                 Case (DatabaseUpdater.HighlightKind.iPruefliste)
                     Me.Panel1.BackgroundImage = My.Resources._16puef_n.GetThumbnailImage(CInt(DatabaseUpdater.ScaledOffsetX), CInt(DatabaseUpdater.ScaledOffsetY), AppGlobals.ThumbnailCallback, IntPtr.Zero)

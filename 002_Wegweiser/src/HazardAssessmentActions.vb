@@ -110,7 +110,7 @@ Module HazardAssessmentActions
             AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.MAundFunktion
 
             Dim dlg As New frmMAFunktionzuOE(0, hauptname, 2)
-            dlg.LiBestehendeModule = bestehendeModule
+            dlg.LiBestehendeModule = bestehendeModule.Select(Function(m) CInt(m)).ToList()
             dlg.DicNeu = dic_Mod_Oe
             dlg.ShowDialog()
             dic_Mod_Oe = dlg.DicNeu
@@ -125,8 +125,8 @@ Module HazardAssessmentActions
     End Sub
 
     Public Sub OpenBeginProcessSelection(ByVal BegehungID As Integer, ByVal FensterOeffnen As Boolean, ByVal hauptname As String) Handles ActiveAssessmentForm.BegehungBearbeiten
-        Dim frm As New frmBegProAuswahl
-        frm.Nr = BegehungID
+        Dim frm As New BeginProcessForm
+        frm.HauptNr = BegehungID
         frm.Begartpara = 1
         frm.Hauptname = hauptname
 
@@ -138,9 +138,9 @@ Module HazardAssessmentActions
         If result = 2 Then
             Exit Sub
         ElseIf result = 1 Then
-            frm.Prmst = 1
+            frm.PermissionLevel = 1
         Else
-            frm.Prmst = prmst
+            frm.PermissionLevel = prmst
         End If
 
         frm.OrgUnit = AppGlobals.CurrentUserLevel
@@ -238,25 +238,25 @@ Module HazardAssessmentActions
                     If pfadArt = 1 Then
                         If AppGlobals.ConfigEntries(LookupString(51874)).IndexOf(AppGlobals.GetLastSubSegment(DokuPath), StringComparison.OrdinalIgnoreCase) = -1 Then
                             .BildVerwaltung = False
-                            .lblBereich.Text = LookupString(228729)
+                            .docTypeLabel.Text = LookupString(228729)
                         Else
                             .BildVerwaltung = True
-                            .lblBereich.Text = LookupString(102165)
+                            .docTypeLabel.Text = LookupString(102165)
                         End If
-                        .txtOrdner.Text = AppGlobals.DropLastSubSegment(DokuPath)
-                        .txtPfad.Text = AppGlobals.DropLastSegment(DokuPath) & LookupString(22235)
-                        .txtDatei.Text = AppGlobals.DropLastSubSegment(DokuPath) & LookupString(22237) & AppGlobals.GetLastSubSegment(DokuPath)
+                        .titleTextBox.Text = AppGlobals.DropLastSubSegment(DokuPath)
+                        .FolderTextBox.Text = AppGlobals.DropLastSegment(DokuPath) & LookupString(22235)
+                        .FileNameTextBox.Text = AppGlobals.DropLastSubSegment(DokuPath) & LookupString(22237) & AppGlobals.GetLastSubSegment(DokuPath)
                     Else
-                        .txtDatei.Text = LookupString(52133)
-                        .lblBereich.Text = LookupString(52106)
-                        .txtOrdner.Text = DokuPath
-                        .txtPfad.Text = DokuPath
+                        .FileNameTextBox.Text = LookupString(52133)
+                        .docTypeLabel.Text = LookupString(52106)
+                        .titleTextBox.Text = DokuPath
+                        .FolderTextBox.Text = DokuPath
                         If Not DokuPath.ToString().EndsWith(LookupString(22235)) Then
-                            .txtPfad.Text += LookupString(22235)
+                            .FolderTextBox.Text += LookupString(22235)
                         End If
                         .BildVerwaltung = False
                     End If
-                    .txtRechner.Text = System.Net.Dns.GetHostName()
+                    .HostBox.Text = System.Net.Dns.GetHostName()
                     .frmDkmntDtChgd = True
                     .bOpndByDD = True
                     .ObjAction = 1
@@ -270,7 +270,7 @@ Module HazardAssessmentActions
                     If IstAbnahme Then
                         .DokTyp = LookupString(214709)
                         .BildVerwaltung = False
-                        .lblBereich.Text = LookupString(50451)
+                        .docTypeLabel.Text = LookupString(50451)
                     End If
                     .ShowDialog()
                 End With
@@ -501,7 +501,7 @@ Module HazardAssessmentActions
             End If
 
             ' The name carries the time to the second, without zero padding.
-            Dim protokollDatei As String = DatabaseUpdater.ReportFolderPath & LookupString(676867) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
+            Dim protokollDatei As String = DatabaseUpdater.ReportFolderPath & LookupString(676867) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & DateAndTime.Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
             ProtokollKopfSchreiben(protokollDatei)
 
             Dim zugriffNr As Integer
@@ -978,9 +978,9 @@ Module HazardAssessmentActions
 
             Dim protokollDatei As String
             If mitProtokoll Then
-                protokollDatei = DatabaseUpdater.ReportFolderPath & LookupString(676867) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
+                protokollDatei = DatabaseUpdater.ReportFolderPath & LookupString(676867) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & DateAndTime.Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
             Else
-                protokollDatei = DatabaseUpdater.ReportFolderPath & LookupString(672344) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
+                protokollDatei = DatabaseUpdater.ReportFolderPath & LookupString(672344) & dbKurzname & LookupString(34798) & Year(Now).ToString() & LookupString(34798) & Month(Now).ToString() & LookupString(34798) & DateAndTime.Day(Now) & LookupString(34798) & Hour(Now) & LookupString(34798) & Minute(Now) & LookupString(34798) & Second(Now) & LookupString(166604)
             End If
 
             If mitProtokoll Then

@@ -1,7 +1,7 @@
 Imports System.ComponentModel
 
 Imports lorreVel
-Imports c = Basisklassen.clsKonstanten
+Imports c = Wegweiser.frmBaustelle.Konstanten
 
 Public Class frmBaustelle
     Public ObjID As String = Nothing
@@ -83,7 +83,7 @@ Public Class frmBaustelle
             MasterDataButton.Image = My.Resources.Personal_h2.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             MasterDataButton.Image.Tag = "Personal_h2"
 
-            CameraPhotoBox.Visible = DatabaseUpdater.CameraEnabled
+            CameraPhotoBox.Visible = DatabaseUpdater.show4WegweiserFilm
             ToolTipHelper.SetToolTip(CameraPhotoBox, "Bild in diesen Datensatz ablegen")
 
             AddHandler ButtonPanelControl.SchliessenClick, AddressOf Me.Schliessen
@@ -107,8 +107,8 @@ Public Class frmBaustelle
             AddHandler JvCboNavII1.indexChanged, AddressOf JvCboNavII1_indexChanged
 
             ' Enter triggers the save button and Esc the close button of ButtonPanelControl.
-            Me.AcceptButton = ButtonPanelControl.SaveButton
-            Me.CancelButton = ButtonPanelControl.CloseButton
+            Me.AcceptButton = ButtonPanelControl.btnOK
+            Me.CancelButton = ButtonPanelControl.btnClose
 
             Dim dbtTbl As New DBDaten(AppGlobals.SecondaryConnection)
             dbtTbl.HoleDaten(c.vpaCmb.ProjSeldarioH2.Schema, True, False)
@@ -352,7 +352,7 @@ Public Class frmBaustelle
         If ObjID = Nothing Then
             ' A new record first asks for confirmation when the name already exists in
             ' tblBaustelle.
-            If Not DocumentImporter.ConfirmExistingRecord("tblBaustelle", c.vbSpl.TblBaustelle, SiteNameBox.Text, "Neue Baustelle mit diesem namen anlegen?", prDatExists) Then
+            If Not DocumentTools.ConfirmExistingRecord("tblBaustelle", c.vbSpl.TblBaustelle, SiteNameBox.Text, "Neue Baustelle mit diesem namen anlegen?", prDatExists) Then
                 SiteNameBox.Focus()
                 _gespeichert = False
                 Exit Sub
@@ -549,10 +549,10 @@ Public Class frmBaustelle
 
         ' A False SelectionOnClose suppresses the selection dialog for this one close only and is
         ' then set back to True.
-        If DatabaseUpdater.SelectionOnClose Then
+        If DatabaseUpdater.ReturnToSelection Then
             DatabaseUpdater.ShowSelectionDialog(Me.Name)
         Else
-            DatabaseUpdater.SelectionOnClose = True
+            DatabaseUpdater.ReturnToSelection = True
         End If
 
         Application.DoEvents()
@@ -653,7 +653,7 @@ Public Class frmBaustelle
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles FrontPhotoBox.Click
-        DatabaseUpdater.OpenDesigner(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub picCam_Click(sender As Object, e As EventArgs) Handles CameraPhotoBox.Click
@@ -703,7 +703,7 @@ Public Class frmBaustelle
                 ' Each non-empty path opens its own document form. The button text is refreshed
                 ' after each file.
                 If strDateiName.Length > 0 Then
-                    DocumentImporter.OpenDocumentForm(strDateiName, "tblBaustelle", ObjID)
+                    DocumentTools.OpenDocumentForm(strDateiName, "tblBaustelle", ObjID)
                     ButtonsBaulenHeber()
                 End If
             Next

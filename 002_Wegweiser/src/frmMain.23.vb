@@ -64,12 +64,12 @@ Partial Public Class frmMain
             Case AppGlobals.SelectedTabNames.Arbeitsmittel, AppGlobals.SelectedTabNames.Arbeitsmittel2
                 Editor = New frmArbeitsmittel(knStr)
                 CType(Editor, frmArbeitsmittel).ObjID = Nothing
-                CType(Editor, frmArbeitsmittel).ObjAction = EditMode.[New]
+                CType(Editor, frmArbeitsmittel).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.PSA
                 Editor = New PsaForm(knStr)
                 CType(Editor, PsaForm).ObjID = Nothing
-                CType(Editor, PsaForm).ObjAction = EditMode.[New]
+                CType(Editor, PsaForm).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.Unfaelle
                 ' Accidents, trainings, instructions, company documents, assessments, notices,
@@ -81,7 +81,7 @@ Partial Public Class frmMain
                 End If
                 Editor = New frmUnfallstatistik
                 CType(Editor, frmUnfallstatistik).ObjID = Nothing
-                CType(Editor, frmUnfallstatistik).ObjAction = EditMode.[New]
+                CType(Editor, frmUnfallstatistik).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.Schulungen
                 If LISelKnoten.Count > 1 Then
@@ -90,7 +90,7 @@ Partial Public Class frmMain
                 End If
                 Editor = New frmSchulungen
                 CType(Editor, frmSchulungen).ObjID = Nothing
-                CType(Editor, frmSchulungen).ObjAction = EditMode.[New]
+                CType(Editor, frmSchulungen).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
                 CType(Editor, frmSchulungen).OrgId = AppGlobals.CurrentUserLevel
 
             Case AppGlobals.SelectedTabNames.Unterweisungen
@@ -100,7 +100,7 @@ Partial Public Class frmMain
                 End If
                 Editor = New frmUnterweisung
                 CType(Editor, frmUnterweisung).ObjID = Nothing
-                CType(Editor, frmUnterweisung).ObjAction = EditMode.[New]
+                CType(Editor, frmUnterweisung).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
                 CType(Editor, frmUnterweisung).OrgId = AppGlobals.CurrentUserLevel
 
             Case AppGlobals.SelectedTabNames.DokumenteFirma
@@ -132,12 +132,12 @@ Partial Public Class frmMain
             Case AppGlobals.SelectedTabNames.Mitarbeiter, AppGlobals.SelectedTabNames.Personaleinsatz
                 Editor = New frmMitarbeiter_II(knStr)
                 CType(Editor, frmMitarbeiter_II).ObjID = Nothing
-                CType(Editor, frmMitarbeiter_II).ObjAction = EditMode.[New]
+                CType(Editor, frmMitarbeiter_II).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.Nachunternehmer
                 Editor = New frmNachunternehmer(knStr)
                 CType(Editor, frmNachunternehmer).ObjID = Nothing
-                CType(Editor, frmNachunternehmer).ObjAction = EditMode.[New]
+                CType(Editor, frmNachunternehmer).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
 
             Case AppGlobals.SelectedTabNames.Unterlagen
                 Dim BST As New DBDaten(AppGlobals.FDB)
@@ -154,7 +154,7 @@ Partial Public Class frmMain
                 If Not isNumeric Then FirmaId = -1
                 Editor = New frmUnterlage
                 CType(Editor, frmUnterlage).ObjID = Nothing
-                CType(Editor, frmUnterlage).ObjAction = EditMode.[New]
+                CType(Editor, frmUnterlage).ObjAction = Gefährdungsbeurteilungen.EditMode.[New]
                 CType(Editor, frmUnterlage).CategoryId = FirmaId
                 CType(Editor, frmUnterlage).NameTextBox.Text = DatabaseMaintenance.GetDescriptionText(FirmaId)
                 CType(Editor, frmUnterlage).AboutLabel1.Text = ResourceStrings.LookupString(302005) & BST.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1783)).ToString
@@ -164,7 +164,7 @@ Partial Public Class frmMain
                     MsgBox(ResourceStrings.LookupString(301989), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                Dim GBZuordn As New frmGbGewAuswahl
+                Dim GBZuordn As New frmGbAuswahl
                 ' Only Cancel aborts. Any other result continues, and the dialog's choice is not
                 ' read here.
                 GBZuordn.ShowDialog()
@@ -181,7 +181,7 @@ Partial Public Class frmMain
                 HazardAssessmentActions.ActiveAssessmentForm.MassSpeichern = AppGlobals.TableNames.IsSortEnabled
                 HazardAssessmentActions.ActiveAssessmentForm.GefBerechtigung = AppGlobals.GetAccessRight(ResourceStrings.LookupString(81815))
                 HazardAssessmentActions.ActiveAssessmentForm.UserDocPath = DatabaseUpdater.ReportFolderPath
-                HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.UserDocPathFixed
+                HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.FixedDocPath
                 HazardAssessmentActions.ActiveAssessmentForm.UserDataPath = DatabaseUpdater.DataFolderPath
                 HazardAssessmentActions.ActiveAssessmentForm.StrMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
                 HazardAssessmentActions.ActiveAssessmentForm.StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
@@ -248,7 +248,7 @@ Partial Public Class frmMain
                 isNumeric = Integer.TryParse(BST.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1747)).ToString, FirmaId)
                 If Not isNumeric Then FirmaId = -1
                 Editor = New frmVorank
-                CType(Editor, frmVorank).usecase = EditMode.[New]
+                CType(Editor, frmVorank).usecase = Gefährdungsbeurteilungen.EditMode.[New]
                 CType(Editor, frmVorank).BstId = FirmaId
 
             Case AppGlobals.SelectedTabNames.SiGePlanClassic, AppGlobals.SelectedTabNames.SiGePlanAlternative, AppGlobals.SelectedTabNames.SiGePlanDirekt, AppGlobals.SelectedTabNames.SiGePlanNeu
@@ -390,7 +390,7 @@ Partial Public Class frmMain
                         If CType(Editor, frmGefahrstoff).ObjID <> Nothing Then
 
                             Dim Menge As New frmGefahrstoffMenge
-                            Menge.ObjAction = EditMode.Edit
+                            Menge.ObjAction = Gefährdungsbeurteilungen.EditMode.Edit
                             Menge.ObjID = CType(Editor, frmGefahrstoff).ObjID
                             Menge.UorgZugeordnet = AppGlobals.CurrentUserLevel
                             DatabaseUpdater.CopiedTargetIds.Add(CInt(CType(Editor, frmGefahrstoff).ObjID))
@@ -477,7 +477,7 @@ Partial Public Class frmMain
 
                 ' The folder of the chosen file is remembered for next time, unless the document
                 ' path is fixed.
-                If Not DatabaseUpdater.UserDocPathFixed Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(datei)
+                If Not DatabaseUpdater.FixedDocPath Then DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(datei)
             End With
             Dim merk As String
             merk = clsWINGIS.WGisDoImport(AppGlobals.FDB, datei.ToString)
@@ -513,9 +513,9 @@ Partial Public Class frmMain
                 ' Looks for the first visible column whose header is longer than one character and
                 ' starts with the looked-up prefix. Exit For keeps textIndex on that column. If no
                 ' column matches, hasText stays False and textIndex is never used.
-                For textIndex = 0 To MainGrid.ColumnCount - 1
-                    If MainGrid.Columns(textIndex).HeaderText.Length > 1 And MainGrid.Columns(textIndex).Visible Then
-                        If MainGrid.Columns(textIndex).HeaderText.StartsWith(ResourceStrings.LookupString(53167)) Then
+                For textIndex = 0 To dgvMain.ColumnCount - 1
+                    If dgvMain.Columns(textIndex).HeaderText.Length > 1 And dgvMain.Columns(textIndex).Visible Then
+                        If dgvMain.Columns(textIndex).HeaderText.StartsWith(ResourceStrings.LookupString(53167)) Then
 
                             'mindestens eine Ampel vorhanden
                             hasText = True
@@ -524,11 +524,11 @@ Partial Public Class frmMain
                     End If
                 Next
                 If hasText Then
-                    For Each zeile As DataGridViewRow In MainGrid.SelectedRows
+                    For Each zeile As DataGridViewRow In dgvMain.SelectedRows
                         ' One matching row is enough to block the letter. The wording of the
                         ' message depends on whether one row or several are selected.
                         If zeile.Cells(textIndex).Value.ToString.Contains(ResourceStrings.LookupString(78636)) Then
-                            If MainGrid.SelectedRows.Count > 1 Then
+                            If dgvMain.SelectedRows.Count > 1 Then
                                 MsgBox(ResourceStrings.LookupString(302874), MsgBoxStyle.Information, ResourceStrings.LookupString(23800))
                             Else
                                 MsgBox(ResourceStrings.LookupString(302218), MsgBoxStyle.Information, ResourceStrings.LookupString(23800))

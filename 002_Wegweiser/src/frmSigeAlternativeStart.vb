@@ -43,7 +43,7 @@ Public Class frmSigeAlternativeStart
         Me.Icon = My.Resources.vzk
 
 
-        CamPicture.Visible = DatabaseUpdater.ShowCamera
+        CamPicture.Visible = DatabaseUpdater.show4WegweiserFilm
         HelpToolTip.SetToolTip(Me.CamPicture, "Bautagebuchansicht aufrufen")
 
         Me.Cursor = Cursors.WaitCursor
@@ -159,9 +159,9 @@ Public Class frmSigeAlternativeStart
                 Me.WindowState = FormWindowState.Maximized
             ElseIf My.Settings.SigeAlterSize.Width <> 0 Then
                 Me.Size = My.Settings.SigeAlterSize
-                If Not DatabaseUpdater.PositionRestored(Me, "") Then Me.CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             Else
-                If Not DatabaseUpdater.PositionRestored(Me, "") Then Me.CenterToParent()
+                If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
             End If
 
             ' The plan name can only be edited with right 2 or higher.
@@ -414,10 +414,10 @@ Public Class frmSigeAlternativeStart
             End If
             If nMandatoryBerecht = 1 Then bGanzAnders1 = True
             ' Loads the tree if it is empty or if another part changed it.
-            If fSige.PlanTree.Nodes.Count = 0 Or bGanzAnders1 Then fSige.TSiGeladen()
+            If fSige._structureTreeView.Nodes.Count = 0 Or bGanzAnders1 Then fSige.TSiGeladen()
             fSige.bGanzAnders = False
             fSige.bRechtsAnders = False
-            fSige.PlanTree.Focus()
+            fSige._structureTreeView.Focus()
             fSige.BringToFront()
             bGanzAnders1 = False
             Me.Cursor = Cursors.Default

@@ -30,7 +30,7 @@ Public Class frmSigeDirektstart
     Private WithEvents fDirKopf As frmSiGeDirektKopf = Nothing
     Private WithEvents fDirKoord As frmSigeDirKoord = Nothing
     Private WithEvents fDirDoku As frmSigeDirDoku = Nothing
-    Private WithEvents fSgpBegProWahl As frmBegProAuswahl = Nothing
+    Private WithEvents fSgpBegProWahl As BeginProcessForm = Nothing
 
     Dim PosX As Int32
 
@@ -144,7 +144,7 @@ Public Class frmSigeDirektstart
 
                 ' Begehungsbereich/Begehungpersonen: Auswahl für SigeDirekt laden
                 ' einblenden immer
-                fSgpBegProWahl = New frmBegProAuswahl
+                fSgpBegProWahl = New BeginProcessForm
                 fSgpBegProWahl.bAusSige = True
 
                 fSgpBegProWahl.FormBorderStyle = FormBorderStyle.None
@@ -153,10 +153,10 @@ Public Class frmSigeDirektstart
                 fSgpBegProWahl.StartPosition = FormStartPosition.WindowsDefaultLocation
                 fSgpBegProWahl.WindowState = FormWindowState.Maximized
                 ' The selection view works on this object's ID and right, set before Show.
-                fSgpBegProWahl.Nr = ObjID 'Die Objekt id wird übergeben an die Begehungsform 
+                fSgpBegProWahl.HauptNr = ObjID 'Die Objekt id wird übergeben an die Begehungsform 
                 fSgpBegProWahl.Begartpara = 2
                 fSgpBegProWahl.MdiParent = CType(Me, Form)
-                fSgpBegProWahl.Prmst = berechtigung
+                fSgpBegProWahl.PermissionLevel = berechtigung
                 fSgpBegProWahl.btpf.Visible = True
 
                 ' Begehungsbereiche in Extrapanel 
@@ -190,9 +190,9 @@ Public Class frmSigeDirektstart
                 Else
                     If My.Settings.frmSigeDiStartSize.Width <> 0 Then
                         Me.Size = My.Settings.frmSigeDiStartSize
-                        If DatabaseUpdater.Core_AppSettingReadBoolean(Me, "") = False Then Me.CenterToParent()
+                        If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
                     Else
-                        If DatabaseUpdater.Core_AppSettingReadBoolean(Me, "") = False Then Me.CenterToParent()
+                        If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToParent()
                     End If
                 End If
 
@@ -640,7 +640,7 @@ Public Class frmSigeDirektstart
 
             If esc Then Exit Sub
             If ObjID = 0 Then
-                x = MsgBox(strDirektstartUeber, MsgBoxStyle.YesNo, txtHinweis)
+                x = MsgBox(strDirektstartUeber, MsgBoxStyle.YesNo, strWegweiser)
                 If x = MsgBoxResult.Yes Then Me.NewObjID() Else Exit Sub
             End If
             If e.Data.GetDataPresent(DataFormats.FileDrop) Then

@@ -69,7 +69,7 @@ Partial Public Class frmUnfallstatistik
             If Not ModGlobal.pfcCenterFrm(Me, "") Then CenterToScreen()
 
             ConfirmButton.Visible = DatabaseUpdater.SkipRegistryCheck
-            ThumbnailPicture.Visible = DatabaseUpdater.ShowVideoButtons
+            ThumbnailPicture.Visible = DatabaseUpdater.show4WegweiserFilm
             HelpToolTip.SetToolTip(ThumbnailPicture, ResourceStrings.LookupString(53087))
 
             ImageButton.Image = My.Resources.vts.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
@@ -133,8 +133,8 @@ Partial Public Class frmUnfallstatistik
             AddHandler Me.JvCboNavII1.indexChanged, AddressOf HandleIndexChanged
 
             ' With these set, Enter presses OK and Esc presses Cancel.
-            Me.AcceptButton = ButtonPanel.btn_OK
-            Me.CancelButton = ButtonPanel.btn_Abbrechen
+            Me.AcceptButton = ButtonPanel.btnOK
+            MyBase.CancelButton = ButtonPanel.btnCancel
 
             JvCboNavII1.Visible = DatabaseUpdater.ShowNavigation
             TitleLabel.Visible = Not DatabaseUpdater.ShowNavigation
