@@ -229,11 +229,11 @@ Partial Public Class frmSiGeAlternativTeil1
       Dim t As String = ""
       Try
          If AccessLevel < 2 Then Return     'Nur in Gefährdungsbeurteilung zulässig
-         If abal.SelectedNode Is Nothing Then
+         If NodeTreeView.SelectedNode Is Nothing Then
             MsgBox(ResourceStrings.LookupString(403402), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             Return
          End If
-         o = abal.SelectedNode
+         o = NodeTreeView.SelectedNode
          ' Whatever is selected, o ends at the owning 'Gefahren' node, and the new entry is added
          ' under it. A title selection is refused.
          Select Case o.Name.Substring(0, 1)
@@ -292,12 +292,12 @@ Partial Public Class frmSiGeAlternativTeil1
       Try
          If AccessLevel < 2 Then Return     'Nur in Gefährdungsbeurteilung zulässig
 
-         If abal.SelectedNode Is Nothing Then
+         If NodeTreeView.SelectedNode Is Nothing Then
             MsgBox(ResourceStrings.LookupString(403292), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             Return
          End If
          Dim o As TreeNode
-         o = abal.SelectedNode
+         o = NodeTreeView.SelectedNode
          ' Only 'Rechsgrundlagen' and 'Schutzmaßnahmen' selections are accepted; o ends at the
          ' 'Rechsgrundlagen' node that becomes the parent.
          Select Case Mid(o.Name, 1, 1)

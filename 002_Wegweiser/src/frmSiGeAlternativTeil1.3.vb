@@ -72,8 +72,8 @@ Partial Public Class frmSiGeAlternativTeil1
     GetSelectedNodeNumber = 0
     Try
 
-      If HazardTreeView.SelectedNode Is Nothing Then MsgBox("Sie müssen einen Knoten auswählen!", MsgBoxStyle.Exclamation, "Wegweiser") : Exit Function
-      If Not String.Equals(Mid(HazardTreeView.SelectedNode.Name, 1, 1), "B") Then
+      If NodeTreeView.SelectedNode Is Nothing Then MsgBox("Sie müssen einen Knoten auswählen!", MsgBoxStyle.Exclamation, "Wegweiser") : Exit Function
+      If Not String.Equals(Mid(NodeTreeView.SelectedNode.Name, 1, 1), "B") Then
         'es wurde nicht eine Baustelle ausgewählt!
         MsgBox("Sie müssen einen Knoten auswählen!", MsgBoxStyle.Exclamation, "Wegweiser")
         Exit Function
@@ -82,7 +82,7 @@ Partial Public Class frmSiGeAlternativTeil1
       ' Mid(name, 2, IndexOf("G") - 1) returns the digits between B and G. For "B42G7", IndexOf is
       ' 3 and Mid(name, 2, 2) gives "42". Without a G, the length is -2, Mid throws, the error is
       ' logged and 0 is returned.
-      Dim s As String = Mid(HazardTreeView.SelectedNode.Name, 2, HazardTreeView.SelectedNode.Name.IndexOf("G") - 1)
+      Dim s As String = Mid(NodeTreeView.SelectedNode.Name, 2, NodeTreeView.SelectedNode.Name.IndexOf("G") - 1)
 
       If Not Integer.TryParse(s, GetSelectedNodeNumber) Then Exit Function
     Catch x As Exception
@@ -282,17 +282,17 @@ Partial Public Class frmSiGeAlternativTeil1
     GetSelectedNodeKey = 0
     Try
 
-      If HazardTreeView.SelectedNode Is Nothing Then
+      If NodeTreeView.SelectedNode Is Nothing Then
         MsgBox("Sie müssen einen Knoten auswählen!", MsgBoxStyle.Exclamation, "Wegweiser")
         Exit Function
       End If
-      If Not String.Equals(Mid(HazardTreeView.SelectedNode.Name, 1, 1), "G") Then
+      If Not String.Equals(Mid(NodeTreeView.SelectedNode.Name, 1, 1), "G") Then
         MsgBox("Sie müssen einen Knoten auswählen!", MsgBoxStyle.Exclamation, "Wegweiser")
         Exit Function
       End If
       ' Same rule as GetSelectedNodeNumber, for "G<number>Z…". For "G15Z3", Mid(name, 2, 2) gives
       ' "15".
-      Dim s As String = Mid(HazardTreeView.SelectedNode.Name, 2, HazardTreeView.SelectedNode.Name.IndexOf("Z") - 1)
+      Dim s As String = Mid(NodeTreeView.SelectedNode.Name, 2, NodeTreeView.SelectedNode.Name.IndexOf("Z") - 1)
 
       If Not Integer.TryParse(s, GetSelectedNodeKey) Then Exit Function
     Catch x As Exception
@@ -378,7 +378,7 @@ Partial Public Class frmSiGeAlternativTeil1
   Public Sub TSiGeladen()
     Try
       Dim zlc As String = ""
-      HazardTreeView.Nodes.Clear()
+      NodeTreeView.Nodes.Clear()
       Dim e As TreeNode
       Dim olc As Integer
       Dim slc As Integer
@@ -477,7 +477,7 @@ Partial Public Class frmSiGeAlternativTeil1
       ContextMenuItemOne.Enabled = True
 
       ' Only the first root node's details are loaded, and only if the tree has any node.
-      If HazardTreeView.Nodes.Count > 0 Then LoadNodeDetails(HazardTreeView.Nodes(0))
+      If NodeTreeView.Nodes.Count > 0 Then LoadNodeDetails(NodeTreeView.Nodes(0))
 
     Catch z As Exception
       lorreVel.clsJvErr.jvErr(z, True, "", "", False, "Fehler beim bearbeiten des Formulars ")

@@ -27,16 +27,16 @@ Start:
             ' The loop body runs once: it ends at Exit Do and only gives the checks a block, and
             ' each failed check leaves the method.
             Do While 1
-                If abal.Nodes.Count = 0 Then
+                If NodeTreeView.Nodes.Count = 0 Then
                     MsgBox(ResourceStrings.LookupString(405023), MsgBoxStyle.Exclamation, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
 
-                If abal.SelectedNode Is Nothing Then
+                If NodeTreeView.SelectedNode Is Nothing Then
                     MsgBox(ResourceStrings.LookupString(405086), MsgBoxStyle.Exclamation, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
-                Dim Node As TreeNode = abal.SelectedNode
+                Dim Node As TreeNode = NodeTreeView.SelectedNode
                 ' Only nodes whose name starts with the prefix that AddTreeNode assigns can be
                 ' moved; the rest of the name is parsed as their record number.
                 If Not String.Equals(Mid(Node.Name, 1, 1), ResourceStrings.LookupString(21530)) Then
@@ -46,7 +46,7 @@ Start:
                 ' With fewer than two siblings there is nothing to change places with, so the
                 ' method returns without a message.
                 If Node.Parent Is Nothing Then
-                    If abal.Nodes.Count < 2 Then
+                    If NodeTreeView.Nodes.Count < 2 Then
                         Exit Sub
                     End If
                 Else
@@ -66,33 +66,33 @@ Start:
             ' two neighbour cases use 3 and 2 and the two wrap cases use 2 and 3, so the enum's
             ' numbering decides on which side of Nodeneu the node lands.
             If e Then
-                If abal.SelectedNode.PrevNode IsNot Nothing Then
-                    Nodeneu = abal.SelectedNode.PrevNode
+                If NodeTreeView.SelectedNode.PrevNode IsNot Nothing Then
+                    Nodeneu = NodeTreeView.SelectedNode.PrevNode
                     nrneu = Integer.Parse(Mid(Nodeneu.Name, 2))
                     bzg = 3
                     bzga = 1
                 Else
-                    Dim Pa As TreeNode = abal.SelectedNode.Parent
+                    Dim Pa As TreeNode = NodeTreeView.SelectedNode.Parent
                     If Pa Is Nothing Then
-                        Nodeneu = abal.Nodes.Item(abal.Nodes.Count - 1)
+                        Nodeneu = NodeTreeView.Nodes.Item(NodeTreeView.Nodes.Count - 1)
                     Else
-                        Nodeneu = Pa.Nodes.Item(abal.Nodes.Count - 1)
+                        Nodeneu = Pa.Nodes.Item(NodeTreeView.Nodes.Count - 1)
                     End If
                     bzg = 2
                     nrneu = Integer.Parse(Mid(Nodeneu.Name, 2))
                     bzga = 2
                 End If
             Else
-                If abal.SelectedNode.NextNode IsNot Nothing Then
-                    Nodeneu = abal.SelectedNode.NextNode
+                If NodeTreeView.SelectedNode.NextNode IsNot Nothing Then
+                    Nodeneu = NodeTreeView.SelectedNode.NextNode
                     bzg = 2
                     nrneu = Integer.Parse(Mid(Nodeneu.Name, 2))
                     bzga = 4
                 Else
-                    If abal.SelectedNode.Parent Is Nothing Then
-                        Nodeneu = abal.Nodes.Item(0)
+                    If NodeTreeView.SelectedNode.Parent Is Nothing Then
+                        Nodeneu = NodeTreeView.Nodes.Item(0)
                     Else
-                        Dim Pa As TreeNode = abal.SelectedNode.Parent
+                        Dim Pa As TreeNode = NodeTreeView.SelectedNode.Parent
                         Nodeneu = Pa.Nodes.Item(0)
                     End If
                     nrneu = Integer.Parse(Mid(Nodeneu.Name, 2))
@@ -102,19 +102,19 @@ Start:
             End If
             ' Read before the removal, because once the node is removed SelectedNode no longer
             ' refers to it.
-            nrAlt = Integer.Parse(Mid(abal.SelectedNode.Name, 2))
-            Dim ac As Integer = abal.Nodes.Count
+            nrAlt = Integer.Parse(Mid(NodeTreeView.SelectedNode.Name, 2))
+            Dim ac As Integer = NodeTreeView.Nodes.Count
             Dim Nodez As TreeNode
             'Menge entfernen
-            If abal.SelectedNode.Parent Is Nothing Then
+            If NodeTreeView.SelectedNode.Parent Is Nothing Then
                 ' The node is not reinserted as an object; AddTreeNode rebuilds it from its record
                 ' below.
-                abal.Nodes.Remove(abal.SelectedNode)
+                NodeTreeView.Nodes.Remove(NodeTreeView.SelectedNode)
             Else
-                Nodez = abal.SelectedNode.Parent
-                Nodez.Nodes.Remove(abal.SelectedNode)
+                Nodez = NodeTreeView.SelectedNode.Parent
+                Nodez.Nodes.Remove(NodeTreeView.SelectedNode)
             End If
-            Dim acb As Integer = abal.Nodes.Count
+            Dim acb As Integer = NodeTreeView.Nodes.Count
             'Menge einfügen
             AddTreeNode(Nodeneu, bzg, nrAlt, True)
             Dim rstz As New DBDaten(AppGlobals.FDB)
@@ -122,8 +122,8 @@ Start:
             ' three nodes get 1, 2 and 3. The loop does not descend into child nodes. A missing
             ' record makes Rows(0) throw, which ends the loop in the handler with the earlier
             ' positions already saved.
-            For z = 0 To abal.Nodes.Count - 1
-                Dim NodeAkt As TreeNode = abal.Nodes(z)
+            For z = 0 To NodeTreeView.Nodes.Count - 1
+                Dim NodeAkt As TreeNode = NodeTreeView.Nodes(z)
                 Dim ze As String = NodeAkt.Name
                 Dim nrx As Integer = CInt(NodeAkt.Name.Substring(1, NodeAkt.Name.Length - 1).ToString)
                 rstz.HoleDaten(ResourceStrings.LookupString(405403) + nrx.ToString, True, False)
@@ -133,7 +133,7 @@ Start:
 
 Fertig:
             bGanzAnders = True
-            UpdateMoveButtons(abal.SelectedNode)
+            UpdateMoveButtons(NodeTreeView.SelectedNode)
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -161,19 +161,19 @@ Start:
             ' Without a reference node, or for BaumBezug.Kind, the node is appended at the end of
             ' the top level.
             If e Is Nothing Or g = BaumBezug.Kind Then
-                abal.Nodes.Add(Node1NEU)
+                NodeTreeView.Nodes.Add(Node1NEU)
             Else
                 Dim Pa As TreeNode = e.Parent
                 If Pa Is Nothing Then
                     ' IndexOf returns -1 when e is not in the collection. Vorheriger then inserts
                     ' at 0, and Naechster inserts at -1 + 1 = 0 as well.
-                    Dim ix = abal.Nodes.IndexOf(e)
-                    If g = BaumBezug.Naechster Then abal.Nodes.Insert(ix + 1, Node1NEU)
+                    Dim ix = NodeTreeView.Nodes.IndexOf(e)
+                    If g = BaumBezug.Naechster Then NodeTreeView.Nodes.Insert(ix + 1, Node1NEU)
                     If g = BaumBezug.Vorheriger Then
                         If ix > 0 Then
-                            abal.Nodes.Insert(ix, Node1NEU)
+                            NodeTreeView.Nodes.Insert(ix, Node1NEU)
                         Else
-                            abal.Nodes.Insert(0, Node1NEU)
+                            NodeTreeView.Nodes.Insert(0, Node1NEU)
                         End If
                     End If
 
@@ -199,7 +199,7 @@ Start:
             For Each rend As DataRow In rst12.Tabelle.Rows
                 AddTreeNode(ResourceStrings.LookupString(108897), rend(ResourceStrings.LookupString(92085)).ToString + ResourceStrings.LookupString(46737) + rend(ResourceStrings.LookupString(92091)).ToString, CInt(rend(ResourceStrings.LookupString(92148)).ToString), Node1NEU, BaumBezug.Kind)
             Next
-            If s Then abal.SelectedNode = Node1NEU
+            If s Then NodeTreeView.SelectedNode = Node1NEU
 
 Fertig:
 
@@ -213,17 +213,17 @@ Fertig:
 
 
 Start:
-            If abal.SelectedNode Is Nothing Then Exit Sub
+            If NodeTreeView.SelectedNode Is Nothing Then Exit Sub
 
             AddNewAlternativeNode()
             AddNewSubNode()
 
-            Dim n As TreeNode = abal.SelectedNode
+            Dim n As TreeNode = NodeTreeView.SelectedNode
             ' After the calls above, a selected 108909-level item is replaced by its parent and
             ' the parent's details are loaded.
             If String.Equals(Mid(n.Name, 1, 1), ResourceStrings.LookupString(108909)) Then
-                abal.SelectedNode = n.Parent
-                LoadNodeDetails(abal.SelectedNode)
+                NodeTreeView.SelectedNode = n.Parent
+                LoadNodeDetails(NodeTreeView.SelectedNode)
             End If
 
 
@@ -245,12 +245,12 @@ Start:
             ' Below access level 2 the method returns without a message.
             If AccessLevel < 2 Then Exit Sub
 
-            If abal.SelectedNode Is Nothing Then
+            If NodeTreeView.SelectedNode Is Nothing Then
                 MsgBox(ResourceStrings.LookupString(403292), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Exit Sub
             End If
 
-            Dim z As TreeNode = abal.SelectedNode
+            Dim z As TreeNode = NodeTreeView.SelectedNode
             Dim nrzz As Integer
             ' The tree has four levels, told apart by the first character of the node name: the
             ' prefix from string 21530 at the top, then 108897, 108911 and 108909. A title is
@@ -373,9 +373,9 @@ Start:
                     Else
                         ' The major version number becomes part of the statement text, so a new
                         ' major version changes the name the statement refers to.
-                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91147) + CStr(nrUT) + ResourceStrings.LookupString(404809) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(401742) + CStr(nrs), False)
-                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91535) + CStr(nrUT) + ResourceStrings.LookupString(397972) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(401620) + CStr(nrs), False)
-                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrUT) + ResourceStrings.LookupString(398077) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(173007) & CStr(Nr), False)
+                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91147) + CStr(nrUT) + ResourceStrings.LookupString(404809) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(401742) + CStr(nrs), False)
+                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91535) + CStr(nrUT) + ResourceStrings.LookupString(397972) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(401620) + CStr(nrs), False)
+                        SQL.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrUT) + ResourceStrings.LookupString(398077) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(173007) & CStr(Nr), False)
                     End If
                 End If
                 ' Every copied row becomes a child of GewNode and is selected in turn. If the
@@ -387,11 +387,11 @@ Fertig:
 
             ' A selected 108909-level item is replaced by its parent, and the parent's details are
             ' then loaded.
-            If abal.SelectedNode Is Nothing Then Exit Sub
-            Dim n As TreeNode = abal.SelectedNode
+            If NodeTreeView.SelectedNode Is Nothing Then Exit Sub
+            Dim n As TreeNode = NodeTreeView.SelectedNode
             If String.Equals(Mid(n.Name, 1, 1), ResourceStrings.LookupString(108909)) Then
-                abal.SelectedNode = n.Parent
-                LoadNodeDetails(abal.SelectedNode)
+                NodeTreeView.SelectedNode = n.Parent
+                LoadNodeDetails(NodeTreeView.SelectedNode)
             End If
 
         Catch ex As Exception
@@ -410,11 +410,11 @@ Start:
             Dim nr As Integer
             Dim nrs As Integer
             Dim rst77 As New DBDaten(AppGlobals.FDB)
-            If abal.SelectedNode Is Nothing Then
+            If NodeTreeView.SelectedNode Is Nothing Then
                 MsgBox(ResourceStrings.LookupString(403292), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Exit Sub
             Else
-                Dim n As TreeNode = abal.SelectedNode
+                Dim n As TreeNode = NodeTreeView.SelectedNode
                 Select Case Mid(n.Name, 1, 1)
                     ' Items can only be added under a 108911-level node; on the two upper levels
                     ' the user gets a message instead.
@@ -422,9 +422,9 @@ Start:
                         MsgBox(ResourceStrings.LookupString(398021), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                         Exit Sub
                     Case ResourceStrings.LookupString(108911)
-                        ps = abal.SelectedNode
+                        ps = NodeTreeView.SelectedNode
                     Case ResourceStrings.LookupString(108909)
-                        ps = abal.SelectedNode.Parent
+                        ps = NodeTreeView.SelectedNode.Parent
                     Case Else
                         Exit Sub
                 End Select
@@ -484,20 +484,20 @@ Start:
                     rst05.HoleDaten(ResourceStrings.LookupString(399042) + CStr(Nra), True, False)
                     rst04.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrs) + ResourceStrings.LookupString(398864) & AppGlobals.SecondaryConnection.Verbindung.DataSource & ResourceStrings.LookupString(83571) & rst05.Tabelle.Rows(0)(ResourceStrings.LookupString(57578)).ToString, False)
                 Else
-                    rst04.pfcSqlCmd(ResourceStrings.LookupString(91147) + CStr(nrs) + ResourceStrings.LookupString(404809) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(401742) + CStr(Nra), False)
-                    rst04.pfcSqlCmd(ResourceStrings.LookupString(397596) + CStr(nrs) + ResourceStrings.LookupString(398945) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(398922) + CStr(Nra), False)
+                    rst04.pfcSqlCmd(ResourceStrings.LookupString(91147) + CStr(nrs) + ResourceStrings.LookupString(404809) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(401742) + CStr(Nra), False)
+                    rst04.pfcSqlCmd(ResourceStrings.LookupString(397596) + CStr(nrs) + ResourceStrings.LookupString(398945) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(398922) + CStr(Nra), False)
                     Dim rst06 As New DBDaten(AppGlobals.SecondaryConnection)
                     rst06.HoleDaten(ResourceStrings.LookupString(399042) + CStr(Nra), True, False)
-                    rst04.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrs) + ResourceStrings.LookupString(399254) + CStr(Global.My.Application.Info.Version.Major) + ResourceStrings.LookupString(399358) + rst06.Tabelle.Rows(0)(ResourceStrings.LookupString(57578)).ToString, False)
+                    rst04.pfcSqlCmd(ResourceStrings.LookupString(91265) + CStr(nrs) + ResourceStrings.LookupString(399254) + CStr(My.Application.Info.Version.Major) + ResourceStrings.LookupString(399358) + rst06.Tabelle.Rows(0)(ResourceStrings.LookupString(57578)).ToString, False)
                 End If
             End If
 
 Fertig:
-            If abal.SelectedNode Is Nothing Then Exit Sub
-            Dim n2 As TreeNode = abal.SelectedNode
+            If NodeTreeView.SelectedNode Is Nothing Then Exit Sub
+            Dim n2 As TreeNode = NodeTreeView.SelectedNode
             If String.Equals(Mid(n2.Name, 1, 1), ResourceStrings.LookupString(108909)) Then
-                abal.SelectedNode = n2.Parent
-                LoadNodeDetails(abal.SelectedNode)
+                NodeTreeView.SelectedNode = n2.Parent
+                LoadNodeDetails(NodeTreeView.SelectedNode)
             End If
 
         Catch ex As Exception

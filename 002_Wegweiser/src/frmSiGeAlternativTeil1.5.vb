@@ -9,13 +9,13 @@ Partial Public Class frmSiGeAlternativTeil1
                 Return
             End If
 
-            If StructureTreeView.SelectedNode Is Nothing Then
+            If NodeTreeView.SelectedNode Is Nothing Then
                 MsgBox(ResourceStrings.LookupString(403292), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Return
             End If
 
             ' Selected node im Baum
-            Dim ndItem As TreeNode = StructureTreeView.SelectedNode
+            Dim ndItem As TreeNode = NodeTreeView.SelectedNode
 
             ' The first character of a node name is its kind and the rest is its number.
             ' Workplace, activity and hazard nodes are walked up to their department, so the
@@ -80,7 +80,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Dim nodeNeuesGewerk As TreeNode = BuildTreeBranch(ndItem, ResourceStrings.LookupString(46895), nAbtNr, nGewNr)
             SelectTreeNode(nodeNeuesGewerk)
 
-            StructureTreeView.Focus()
+            NodeTreeView.Focus()
 
         Catch exx As Exception
             lorreVel.clsJvErr.jvErr(exx, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -110,7 +110,7 @@ Partial Public Class frmSiGeAlternativTeil1
         If ndItem IsNot Nothing Then
             ' evtl. Knoten manuell expandieren
             If ndItem.IsExpanded = False Then ndItem.Expand()
-            StructureTreeView.SelectedNode = ndItem
+            NodeTreeView.SelectedNode = ndItem
             LoadNodeDetails(ndItem)
         End If
     End Sub
@@ -176,7 +176,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
             InfoPanel.Visible = False
             SelectedNodeName = ndItem.Name
-            StructureTreeView.SelectedNode = ndItem
+            NodeTreeView.SelectedNode = ndItem
             CloseButton.Enabled = True
             ContextMenuItemSix.Enabled = True
 
@@ -213,7 +213,7 @@ Partial Public Class frmSiGeAlternativTeil1
                         End If
                     End If
                     HighlightStepLabel(sNodeKennung)
-                    StructureTreeView.LabelEdit = True
+                    NodeTreeView.LabelEdit = True
                     SearchTextBox.Enabled = True
                     NodeActionButton.Enabled = True
                     NodeActionButton.Text = ResourceStrings.LookupString(400119)
@@ -270,7 +270,7 @@ Partial Public Class frmSiGeAlternativTeil1
                     End If
                     HighlightStepLabel(sNodeKennung)
                     ' Workplace nodes are the only kind whose label cannot be edited.
-                    StructureTreeView.LabelEdit = False
+                    NodeTreeView.LabelEdit = False
                     SuppressCheckEvents = False
                     EnableCheckBox.Checked = False
                     SuppressCheckEvents = True
@@ -289,7 +289,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
                 Case ResourceStrings.LookupString(108911)     ' Tätigkeit
                     HighlightStepLabel(sNodeKennung)
-                    StructureTreeView.LabelEdit = True
+                    NodeTreeView.LabelEdit = True
                     SearchTextBox.Enabled = True
                     NodeActionButton.Enabled = True
                     NodeActionButton.Text = ResourceStrings.LookupString(399938)
@@ -314,7 +314,7 @@ Partial Public Class frmSiGeAlternativTeil1
                     LoadAlternativeList()
                     ShowDetails()
                     HighlightStepLabel(sNodeKennung)
-                    StructureTreeView.LabelEdit = True
+                    NodeTreeView.LabelEdit = True
                     SearchTextBox.Enabled = True
                     NodeActionButton.Enabled = True
                     NodeActionButton.Text = ResourceStrings.LookupString(400297)
@@ -539,9 +539,9 @@ Partial Public Class frmSiGeAlternativTeil1
         Try
             Dim ndItem As TreeNode
             Dim tbTSIGew As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
-            If StructureTreeView.SelectedNode Is Nothing Then Return
+            If NodeTreeView.SelectedNode Is Nothing Then Return
 
-            ndItem = StructureTreeView.SelectedNode
+            ndItem = NodeTreeView.SelectedNode
             ' This method reads the node kind from Tag, not Name. A node without a Tag throws
             ' into the handler.
             Dim sNodeKennung As String = Mid(ndItem.Tag.ToString, 1, 1)

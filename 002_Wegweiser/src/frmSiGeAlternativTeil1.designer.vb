@@ -53,7 +53,6 @@ Partial Public Class frmSiGeAlternativTeil1
     Friend WithEvents _moveDownButton As System.Windows.Forms.Button
     Friend WithEvents _deleteButton As System.Windows.Forms.Button
     Friend WithEvents _fieldLabel As System.Windows.Forms.Label
-    Friend WithEvents _tradeComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents _moduleComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents _firstLabel As System.Windows.Forms.Label
     Friend WithEvents _structureTreeView As System.Windows.Forms.TreeView

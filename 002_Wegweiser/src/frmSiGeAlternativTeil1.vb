@@ -20,8 +20,8 @@ Partial Public Class frmSiGeAlternativTeil1
 
             ' Editing needs access level 2 or higher. Lower levels return silently.
             If AccessLevel < 2 Then Exit Sub
-            If Me.AlternativeTreeView.SelectedNode Is Nothing Then Exit Sub
-            node = Me.AlternativeTreeView.SelectedNode
+            If Me.NodeTreeView.SelectedNode Is Nothing Then Exit Sub
+            node = Me.NodeTreeView.SelectedNode
             prefix = Mid(node.Name, 1, 1)
             If prefix = ResourceStrings.LookupString(21530) Then
                 gewerkId = Integer.Parse(Mid(node.Name, 2))
@@ -153,16 +153,16 @@ Partial Public Class frmSiGeAlternativTeil1
             parentNode = node.Parent
 
             If parentNode Is Nothing Then
-                Me.AlternativeTreeView.Nodes.Remove(node)
+                Me.NodeTreeView.Nodes.Remove(node)
             Else
                 parentNode.Nodes.Remove(node)
             End If
 
             ' After a removal the tree may already have selected another node. If so, its details
             ' are reloaded. If not, the detail controls are cleared and disabled.
-            If Me.AlternativeTreeView.SelectedNode IsNot Nothing Then
+            If Me.NodeTreeView.SelectedNode IsNot Nothing Then
                 SuppressWarnings = True
-                LoadNodeDetails(Me.AlternativeTreeView.SelectedNode)
+                LoadNodeDetails(Me.NodeTreeView.SelectedNode)
                 SuppressWarnings = False
             Else
                 HighlightStepLabel("")
@@ -288,8 +288,8 @@ Partial Public Class frmSiGeAlternativTeil1
 
             clsSiGePlanAlter.GewerkPruefungAlter(linkText, newId, True, Me.CurrentRecordId)
             Me.SuppressWarnings = True
-            AlternativeTreeView.SelectedNode = newNode
-            LoadNodeDetails(Me.AlternativeTreeView.SelectedNode)
+            NodeTreeView.SelectedNode = newNode
+            LoadNodeDetails(Me.NodeTreeView.SelectedNode)
             Me.SuppressWarnings = False
             ' The list is cleared after every successful link, whatever kind was linked.
             Me.QualificationListBox.Items.Clear()
@@ -393,8 +393,8 @@ Partial Public Class frmSiGeAlternativTeil1
 
             clsSiGePlanAlter.GewerkPruefungAlter(linkText, newId, True, Me.CurrentRecordId)
             Me.SuppressWarnings = True
-            AlternativeTreeView.SelectedNode = newNode
-            LoadNodeDetails(Me.AlternativeTreeView.SelectedNode)
+            NodeTreeView.SelectedNode = newNode
+            LoadNodeDetails(Me.NodeTreeView.SelectedNode)
             Me.SuppressWarnings = False
             Me.QualificationListBox.Items.Clear()
             Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -415,13 +415,13 @@ Partial Public Class frmSiGeAlternativTeil1
             Dim catalogId As Integer
 
             If AccessLevel < 2 Then Exit Sub
-            If Me.AlternativeTreeView.SelectedNode Is Nothing Then
+            If Me.NodeTreeView.SelectedNode Is Nothing Then
                 MsgBox(ResourceStrings.LookupString(409240), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 Exit Sub
             End If
             ' The gewerk id sits only in the trade root's name, so deeper nodes walk up one level
             ' per tree level. An unknown prefix ends the call.
-            node = Me.AlternativeTreeView.SelectedNode
+            node = Me.NodeTreeView.SelectedNode
             prefix = Mid(node.Name, 1, 1)
             If prefix = ResourceStrings.LookupString(21530) Then
             Else
@@ -466,7 +466,7 @@ Partial Public Class frmSiGeAlternativTeil1
             Me.IsDirty = True
             resultNode = BuildTreeBranch(node, ResourceStrings.LookupString(46895), gewerkId, catalogId)
             SelectTreeNode(resultNode)
-            Me.AlternativeTreeView.Focus()
+            Me.NodeTreeView.Focus()
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Exit Sub
@@ -508,12 +508,12 @@ Partial Public Class frmSiGeAlternativTeil1
                 newNode.SelectedImageIndex = 13
             End If
             If parentNode Is Nothing Then
-                AlternativeTreeView.Nodes.Add(newNode)
+                NodeTreeView.Nodes.Add(newNode)
             Else
                 targetNode = parentNode
 
                 If targetNode Is Nothing Then
-                    AlternativeTreeView.Nodes.Add(newNode)
+                    NodeTreeView.Nodes.Add(newNode)
                 Else
                     targetNode.Nodes.Add(newNode)
                 End If

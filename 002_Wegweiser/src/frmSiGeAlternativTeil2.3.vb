@@ -32,15 +32,15 @@ Partial Public Class frmSiGeAlternativTeil2
     End Sub
 
     Private Sub OnNavigateFirst(ByVal sender As Object, ByVal e As System.EventArgs) Handles NavigateFirstButton.Click
-        NavigateTo(0)
+        NavigateRecord(0, 0)
     End Sub
 
     Private Sub OnNavigateSecond(ByVal sender As Object, ByVal e As System.EventArgs) Handles NavigateSecondButton.Click
-        NavigateTo(1)
+        NavigateRecord(0, 1)
     End Sub
 
     Private Sub OnNavigateThird(ByVal sender As Object, ByVal e As System.EventArgs) Handles NavigateThirdButton.Click
-        NavigateTo(2)
+        NavigateRecord(0, 2)
     End Sub
 
     Private Sub OnPositionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectionBox.SelectedIndexChanged
@@ -55,15 +55,15 @@ Partial Public Class frmSiGeAlternativTeil2
             Dim data As DBDaten = New DBDaten(AppGlobals.FDB)
             ' A date field whose text is shorter than 2 characters counts as empty. If exactly one
             ' date is filled, its value is copied to the other so both carry the same day.
-            If FirstDateField.Datum.Text.Length > 2 And SecondDateField.Datum.Text.Length < 2 Then
-                SecondDateField.Datum.Format = DateTimePickerFormat.Short
-                SecondDateField.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                SecondDateField.Datum.Value = FirstDateField.Datum.Value
+            If FirstDatePicker.Datum.Text.Length > 2 And SecondDatePicker.Datum.Text.Length < 2 Then
+                SecondDatePicker.Datum.Format = DateTimePickerFormat.Short
+                SecondDatePicker.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
+                SecondDatePicker.Datum.Value = FirstDatePicker.Datum.Value
             End If
-            If FirstDateField.Datum.Text.Length < 2 And SecondDateField.Datum.Text.Length > 2 Then
-                FirstDateField.Datum.Format = DateTimePickerFormat.Short
-                FirstDateField.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                FirstDateField.Datum.Value = SecondDateField.Datum.Value
+            If FirstDatePicker.Datum.Text.Length < 2 And SecondDatePicker.Datum.Text.Length > 2 Then
+                FirstDatePicker.Datum.Format = DateTimePickerFormat.Short
+                FirstDatePicker.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
+                FirstDatePicker.Datum.Value = SecondDatePicker.Datum.Value
             End If
             ' Without a current record only the on-screen dates are aligned; nothing is written.
             If Me._currentRow Is Nothing Then Exit Try
@@ -71,19 +71,19 @@ Partial Public Class frmSiGeAlternativTeil2
             data.HoleDaten(ResourceStrings.LookupString(450966) & _currentRow(ResourceStrings.LookupString(92355)).ToString, True, False)
             ' The value goes into both the loaded table row and _currentRow, so the cached row
             ' keeps matching what Speichern stores.
-            If FirstDateField.Datum.Text.Length < 2 Then
+            If FirstDatePicker.Datum.Text.Length < 2 Then
                 data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = DBNull.Value
                 _currentRow(ResourceStrings.LookupString(37862)) = DBNull.Value
             Else
-                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = FirstDateField.Datum.Value
-                _currentRow(ResourceStrings.LookupString(37862)) = FirstDateField.Datum.Value
+                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = FirstDatePicker.Datum.Value
+                _currentRow(ResourceStrings.LookupString(37862)) = FirstDatePicker.Datum.Value
             End If
-            If SecondDateField.Datum.Text.Length < 2 Then
+            If SecondDatePicker.Datum.Text.Length < 2 Then
                 data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = DBNull.Value
                 _currentRow(ResourceStrings.LookupString(37334)) = DBNull.Value
             Else
-                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = SecondDateField.Datum.Value
-                _currentRow(ResourceStrings.LookupString(37334)) = SecondDateField.Datum.Value
+                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = SecondDatePicker.Datum.Value
+                _currentRow(ResourceStrings.LookupString(37334)) = SecondDatePicker.Datum.Value
             End If
             data.Speichern("", Nothing)
             bRechtsAnders = True
@@ -157,10 +157,10 @@ Partial Public Class frmSiGeAlternativTeil2
             ' While a date picker has the focus, both pickers are disabled and the empty-text
             ' message is suppressed once. The pickers are enabled again only when EditMode is 2 or
             ' through OnButtonEnableClicked.
-            If FirstDateField.Datum.Focused Or SecondDateField.Datum.Focused Then
+            If FirstDatePicker.Datum.Focused Or SecondDatePicker.Datum.Focused Then
                 SuppressMessage = True
-                FirstDateField.Datum.Enabled = False
-                SecondDateField.Datum.Enabled = False
+                FirstDatePicker.Datum.Enabled = False
+                SecondDatePicker.Datum.Enabled = False
             End If
 
             Dim index As Integer
@@ -232,10 +232,10 @@ Partial Public Class frmSiGeAlternativTeil2
             End If
             bRechtsAnders = True
 
-            If Not SecondDateField.Datum.Enabled Or Not FirstDateField.Datum.Enabled Then
+            If Not SecondDatePicker.Datum.Enabled Or Not FirstDatePicker.Datum.Enabled Then
                 If EditMode = 2 Then
-                    SecondDateField.Datum.Enabled = True
-                    FirstDateField.Datum.Enabled = True
+                    SecondDatePicker.Datum.Enabled = True
+                    FirstDatePicker.Datum.Enabled = True
                 End If
             End If
         Catch ex As Exception
@@ -254,15 +254,15 @@ Partial Public Class frmSiGeAlternativTeil2
         Dim index As Integer
         If Integer.TryParse(CType(sender, Button).Name, index) Then
             DeleteRow(index)
-            FirstDateField.Datum.Enabled = True
-            SecondDateField.Datum.Enabled = True
+            FirstDatePicker.Datum.Enabled = True
+            SecondDatePicker.Datum.Enabled = True
         End If
     End Sub
 
     Private Sub OnCopyClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If TemplateList.SelectedIndex > -1 Then
-                FourthInputBox.Text = TemplateList.Items(TemplateList.SelectedIndex).ToString
+            If ValueDropDown.SelectedIndex > -1 Then
+                FourthInputBox.Text = ValueDropDown.Items(ValueDropDown.SelectedIndex).ToString
                 SaveFieldValue(FourthInputBox.Text, FourthInputBox.Tag.ToString)
             End If
         Catch ex As Exception

@@ -410,7 +410,7 @@ Partial Public Class frmSiGeAlternativTeil2
             ClearDetailRows()
 
             For Each zeile As DataRow In listQuery.Tabelle.Rows
-                AddDetailRow()
+                AddPositionControls()
                 _detailButtons(_columnIndex - 1).Visible = True
                 ' IsDirty is False only during the programmatic Text assignment, so a change
                 ' raised by it can be told apart from a user edit.

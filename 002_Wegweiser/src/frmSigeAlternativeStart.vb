@@ -43,7 +43,7 @@ Public Class frmSigeAlternativeStart
         Me.Icon = My.Resources.vzk
 
 
-        CamPicture.Visible = DatabaseUpdater.ShowCamera
+        CamPicture.Visible = DatabaseUpdater.show4WegweiserFilm
         HelpToolTip.SetToolTip(Me.CamPicture, "Bautagebuchansicht aufrufen")
 
         Me.Cursor = Cursors.WaitCursor
@@ -414,10 +414,10 @@ Public Class frmSigeAlternativeStart
             End If
             If nMandatoryBerecht = 1 Then bGanzAnders1 = True
             ' Loads the tree if it is empty or if another part changed it.
-            If fSige.PlanTree.Nodes.Count = 0 Or bGanzAnders1 Then fSige.TSiGeladen()
+            If fSige.NodeTreeView.Nodes.Count = 0 Or bGanzAnders1 Then fSige.TSiGeladen()
             fSige.bGanzAnders = False
             fSige.bRechtsAnders = False
-            fSige.PlanTree.Focus()
+            fSige.NodeTreeView.Focus()
             fSige.BringToFront()
             bGanzAnders1 = False
             Me.Cursor = Cursors.Default

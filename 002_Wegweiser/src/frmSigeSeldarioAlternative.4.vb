@@ -54,8 +54,8 @@ Partial Class frmSigeSeldarioAlternative
                     ' The handler is detached so that restoring Text after the dialog does not
                     ' re-enter this method and insert a second row.
                     RemoveHandler CType(e, ComboBox).TextChanged, AddressOf HandleComboTextChanged
-                    frmsgsAltverk.Label14.Text = "Soll diese Verknüpfung nur angepasst werden oder übernehmen ?"
-                    frmsgsAltverk.Label8.Text = "ALTERNATIVVORLAGE weitere Verknüpfungen nicht abfragen (bis Map/Programmende)"
+                    frmsgsAltverk.QuestionLabel.Text = "Soll diese Verknüpfung nur angepasst werden oder übernehmen ?"
+                    frmsgsAltverk.HintLabel.Text = "ALTERNATIVVORLAGE weitere Verknüpfungen nicht abfragen (bis Map/Programmende)"
                     frmsgsAltverk.ShowDialog()
                     CType(e, ComboBox).Text = NeuName
                     AddHandler CType(e, ComboBox).TextChanged, AddressOf HandleComboTextChanged
