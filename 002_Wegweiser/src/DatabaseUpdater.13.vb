@@ -256,7 +256,7 @@ Partial Module DatabaseUpdater
         Medium = 10
         Mikro = 11
         Monat = 12
-        Monate = 13
+        Monate = 12
         Month = 14
         Quartal = 15
         Rabatte_oder_Steuern = 16
@@ -267,12 +267,12 @@ Partial Module DatabaseUpdater
         Stunden = 21
         T = 22
         Tag = 23
-        Tage = 24
+        Tage = 23
         Terminal = 25
         W = 26
         Week = 27
         Woche = 28
-        Wochen = 29
+        Wochen = 28
         x1Monat = 30
         x1Woche = 31
         x2Wochen = 32

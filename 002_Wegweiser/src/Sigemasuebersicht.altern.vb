@@ -8,6 +8,9 @@ Partial Public Class frmSigeSeldarioAlternative
         OptionOne
         OptionTwo
         OptionThree
+        ResizeStart
+        ResizeEnd
+        Move
     End Enum
 
 

@@ -176,7 +176,7 @@ Partial Class frmSigeSeldarioAlternative
         If AccessLevel < 2 Then Exit Sub
         PreviousText = CType(e, ComboBox).Text
         ActiveComboBox = e
-        Ges_Ganttfarben()
+        ClearBarSelection()
     End Sub
 
     Private Sub LoadTradesList(e As Object, args As EventArgs)
@@ -341,10 +341,10 @@ Partial Class frmSigeSeldarioAlternative
             End If
             If ogx Then
                 If (Control.ModifierKeys And System.Windows.Forms.Keys.Control) = 0 Then
-                    Ges_Ganttfarben()
+                    ClearBarSelection()
                 End If
 
-                GetGesLabelNeuFarbe(Groups.Item(mit).entries(inx), True)
+                SelectBar(Groups.Item(mit).entries(inx), True)
             End If
             IsBarPressed = False
         Catch ex As Exception

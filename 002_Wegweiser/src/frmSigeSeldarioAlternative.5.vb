@@ -28,12 +28,12 @@ Partial Public Class frmSigeSeldarioAlternative
             DeleteEntry(bar)
          Next
 
-         ' The scroll positions are read after the deletions but before oku(). When oku() returns
+         ' The scroll positions are read after the deletions but before CheckZoom(). When CheckZoom() returns
          ' True they are clamped to the new Maximum, because a shorter plan would otherwise make
          ' the Value assignment throw ArgumentOutOfRangeException.
          Dim horizontalValue As Int32 = HorizontalScroll.Value
          Dim verticalValue As Int32 = VerticalScroll.Value
-         If oku() Then
+         If CheckZoom() Then
             If horizontalValue > HorizontalScroll.Maximum Then
                HorizontalScroll.Value = HorizontalScroll.Maximum
             Else
@@ -96,7 +96,7 @@ Partial Public Class frmSigeSeldarioAlternative
    Private Sub CopySelection(sender As Object, e As EventArgs) Handles abfk.Click
       Try
          Dim currentBar As GanttBar = Groups(ContextGroupIndex).entries(ContextBarIndex)
-         okq(currentBar)
+         SelectBar(currentBar, True)
          For i As Int32 = 0 To SelectedBars.Count - 1
             Dim bar As GanttBar = SelectedBars(i)
             ' Contains prevents duplicates when the same bar is copied more than once before a
@@ -164,7 +164,7 @@ Partial Public Class frmSigeSeldarioAlternative
          Next
          ' The copy buffer is emptied after a paste, so each copy can be pasted only once.
          TimeSpanItems.Clear()
-         okg()
+         ClearBarSelection()
          SelectedBars.Clear()
          bRechtsanders = True
          planPanel.Update()
@@ -176,7 +176,7 @@ Partial Public Class frmSigeSeldarioAlternative
    Private Sub HandleSelectionChanged(sender As Object, e As EventArgs) Handles abfm.Click
       Try
          If ContextBarIndex > -1 Then
-            okq(Groups(ContextGroupIndex).entries(ContextBarIndex))
+            SelectBar(Groups(ContextGroupIndex).entries(ContextBarIndex), True)
          End If
       Catch ex As Exception
          clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
@@ -185,14 +185,14 @@ Partial Public Class frmSigeSeldarioAlternative
    End Sub
 
    Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles abfn.Click
-      okg()
+      ClearBarSelection()
    End Sub
 
    Private Sub PickColor(sender As Object, e As EventArgs) Handles abfo.Click
       ' There is no error handler here, so an invalid context index throws out of the click
       ' handler.
       Dim currentBar As GanttBar = Groups(ContextGroupIndex).entries(ContextBarIndex)
-      okq(currentBar)
+      SelectBar(currentBar, True)
       ApplyColorToSelection()
    End Sub
 
@@ -303,7 +303,7 @@ Partial Public Class frmSigeSeldarioAlternative
             e.Handled = True
          End If
 
-         ' MousePosition is in screen coordinates, so it is converted to planArea coordinates
+         ' MousePosition is in screen coordinates, so it is converted to planPanel coordinates
          ' before the hit test on VolumeTrack.
          Dim mousePoint As Point = New Point(MousePosition.X, MousePosition.Y)
          If SelectedBars.Count > 0 Then
@@ -342,8 +342,8 @@ Partial Public Class frmSigeSeldarioAlternative
             CommitBarDates(Nothing)
             IsSuspended = False
          End If
-         Dim mouseX As Int32 = planArea.PointToClient(mousePoint).X
-         Dim mouseY As Int32 = planArea.PointToClient(mousePoint).Y
+         Dim mouseX As Int32 = planPanel.PointToClient(mousePoint).X
+         Dim mouseY As Int32 = planPanel.PointToClient(mousePoint).Y
          ' With the pointer over VolumeTrack, Left and Right shift the plan by one unit of the
          ' current scale: 1, 7 or 30 days. A month is counted as 30 days. Ctrl+arrow can both move
          ' the selected bars and shift the plan.
