@@ -119,7 +119,7 @@ Partial Public Class frmMain
     ''' Runs on the menu item click, not on form load. ShowDialog blocks, so the fade-out starts
     ''' only after the dialog is closed.
     ''' </summary>
-    Private Sub OnFormLoad(sender As Object, e As EventArgs) Handles MenuItemMobileCloud.Click
+    Private Sub OnFormLoad(sender As Object, e As EventArgs) Handles tsmiMblCld.Click
         FadeEffect.BeginFadeIn(Me, False)
         mblCldDialogOpen()
         FadeEffect.BeginFadeOut(Me)
@@ -142,7 +142,7 @@ Partial Public Class frmMain
         frm.ShowDialog()
     End Sub
 
-    Private Sub OnUserGuiMenuClick(sender As Object, e As EventArgs) Handles MenuItemUserGui.Click
+    Private Sub OnUserGuiMenuClick(sender As Object, e As EventArgs) Handles tsmiUsrGui.Click
         Dim bloodframe As New frmUsrGuiMain
         FadeEffect.BeginFadeIn(Me, False)
         bloodframe.ShowDialog()
@@ -161,7 +161,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnFcOffAppErrClick(sender As Object, e As EventArgs) Handles MenuItemFcOffAppErr.Click
-        My.Forms.frmAppErrors.fcOffAppErr()
+        My.Forms.frmWwDebug.fcOffAppErr()
     End Sub
 
     Private Sub OnTab39Click(sender As Object, e As EventArgs) Handles MenuItemTab39.Click
@@ -399,7 +399,7 @@ Partial Public Class frmMain
             ' click.
             If Date.Now.Subtract(_dateTime).TotalMilliseconds < ClickTimer.Interval Then
                 ClickTimer.Enabled = False
-                If NavigationTree.SelectedNode.ForeColor <> DatabaseUpdater.InactiveNodeColor Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.HighlightNodeColor Then
+                If NavigationTree.SelectedNode.ForeColor <> DatabaseUpdater.ReadOnlyNodeColor Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.HighlightNodeColor Then
                     ' Because _dateTime starts at Date.MinValue, the first click always takes the
                     ' Else branch below, so _lastClickedNode is set before it is compared here.
                     ' The edit starts only when both clicks hit the same record, compared by Tag.
@@ -455,7 +455,7 @@ Partial Public Class frmMain
                 If Debugger.IsAttached Then MsgBox(ResourceStrings.LookupString(353478))
                 Exit Sub
             End If
-            NavigationTree.ContextMenuStrip = TreeContextMenu
+            NavigationTree.ContextMenuStrip = cmsTree
             NavigationTree.SelectedNode = clickedNode
             ' Forces the new selection to be drawn before the details are loaded.
             NavigationTree.Refresh()
@@ -497,7 +497,7 @@ Partial Public Class frmMain
                 accessLevel = AppGlobals.GetAccessLevel(editor.Controls, editor)
             End If
             If MainTabControl.SelectedTab.Name = ResourceStrings.LookupString(274773) Then
-                accessLevel = AppGlobals.GetAccessLevel(My.Forms.frmDetailEditor.Controls, My.Forms.frmDetailEditor)
+                accessLevel = AppGlobals.GetAccessLevel(My.Forms.frmSigePlanStart.Controls, My.Forms.frmSigePlanStart)
             End If
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -513,12 +513,12 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Sub OnFormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub OnFormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         ' Everything here runs only when a restart is pending. The registry value and the
         ' in-memory flag are both cleared before Application.Restart.
-        If DatabaseUpdater.RestartPending Then
+        If DatabaseUpdater.RestartConfirmed Then
             DatabaseUpdater.SaveRegistryValue(False)
-            DatabaseUpdater.RestartPending = False
+            DatabaseUpdater.RestartConfirmed = False
             LISelKnoten = New List(Of TreeNode)
             LiselohneKinder = New List(Of TreeNode)
             SuppressNodeSelect = False
@@ -560,7 +560,7 @@ Partial Public Class frmMain
     Private Sub OnTreeClickClearSelection(ByVal sender As Object, ByVal e As MouseEventArgs)
         ' Only a left click on the tree clears the grid selection.
         If e.Button = MouseButtons.Left Then
-            SelectionGrid.ClearSelection()
+            dgvMain.ClearSelection()
         End If
 
     End Sub

@@ -165,7 +165,7 @@ Partial Public Class frmMain
         DetailView.Font = gFntStd
         ResultList.Font = gFntStd
         NavigationTree.Font = gFntStd
-        TopMenu.Font = gFntStd
+        MenuStrip1.Font = gFntStd
         LvsOutButton.Font = gFntStd
         LvsOutButton.Font = gFntStdBld
         VersionLabel.Font = gFntStdBld
@@ -666,13 +666,13 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Uses the same digit positions as usrGuiTsmi, here for tab pages; only positions 0, 2, 4 and
-    ''' 6 are read.
+    ''' 6 are read. Shorter strings get usrGuiTsmi's default, which yields 1, 2, 1, 2.
     ''' </summary>
     Public Sub usrGuiTabs()
         Dim guiFlags As String = My.Settings.usrGui
         Try
             If guiFlags.Length < 7 Then
-                guiFlags = "122112"
+                guiFlags = "122112221121"
             End If
 
             Select Case CInt(guiFlags.Substring(0, 1))
@@ -705,16 +705,16 @@ Partial Public Class frmMain
                 Case 1
                     SafetyTabControl.TabPages.Remove(SafetyTabPage1)
                 Case 2
-                    MainTabControl.TabPages.Remove(SiGeTabPage)
+                    MainTabControl.TabPages.Remove(Sigeplan)
                 Case Else
             End Select
 
             If Not My.Settings.showSiGeCl Then
-                SafetyTabControl.TabPages.Remove(SiGeChecklistTabPage)
+                SafetyTabControl.TabPages.Remove(TabClassic)
             End If
 
             If Not My.Settings.showSiGeAl Then
-                SafetyTabControl.TabPages.Remove(SiGeAllTabPage)
+                SafetyTabControl.TabPages.Remove(TabAlternative)
             End If
 
         Catch ex As Exception

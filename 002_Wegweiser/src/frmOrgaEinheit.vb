@@ -69,15 +69,15 @@ Public Class frmOrgaEinheit
                                     DatabaseUpdater.ThumbnailSize, AppGlobals.ThumbnailCallback, IntPtr.Zero)
             DocumentsButton.Image.Tag = "lcl"    'Grafikdatei wird aus Resourcen geladen
             'Kamera anpassen und ToolTip zuweisen
-            CameraPicture.Visible = DatabaseUpdater.jfvkam
+            CameraPicture.Visible = DatabaseUpdater.show4WegweiserFilm
             HelpToolTipControl.SetToolTip(CameraPicture, "Kamera aufrufen")
 
             'Events der Buttons
             AddHandler TwoButtons.SchliessenClick, AddressOf Schliessen
             AddHandler TwoButtons.AlteWerteSetzen, AddressOf AltWerteSetzen
 
-            Me.AcceptButton = TwoButtons.btnSpeichern
-            Me.CancelButton = TwoButtons.btnAbbrechen
+            Me.AcceptButton = TwoButtons.btnOK
+            Me.CancelButton = TwoButtons.btnCancel
 
             ' In VB, = Nothing is also true for an empty string, so an empty ObjID counts as a new
             ' unit.
@@ -288,7 +288,7 @@ Public Class frmOrgaEinheit
     End Sub
 
     Private Sub HelpPicture_Click(sender As Object, e As EventArgs) Handles HelpPicture.Click
-        DatabaseUpdater.SuchAktionAgieren(Me.Name)
+        lorreVel.Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub CameraPicture_Click(sender As Object, e As EventArgs) Handles CameraPicture.Click

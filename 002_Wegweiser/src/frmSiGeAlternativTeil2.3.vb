@@ -55,15 +55,15 @@ Partial Public Class frmSiGeAlternativTeil2
             Dim data As DBDaten = New DBDaten(AppGlobals.FDB)
             ' A date field whose text is shorter than 2 characters counts as empty. If exactly one
             ' date is filled, its value is copied to the other so both carry the same day.
-            If FirstDatePicker.Datum.Text.Length > 2 And SecondDatePicker.Datum.Text.Length < 2 Then
-                SecondDatePicker.Datum.Format = DateTimePickerFormat.Short
-                SecondDatePicker.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                SecondDatePicker.Datum.Value = FirstDatePicker.Datum.Value
+            If jedStart.Datum.Text.Length > 2 And jedEnde.Datum.Text.Length < 2 Then
+                jedEnde.Datum.Format = DateTimePickerFormat.Short
+                jedEnde.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
+                jedEnde.Datum.Value = jedStart.Datum.Value
             End If
-            If FirstDatePicker.Datum.Text.Length < 2 And SecondDatePicker.Datum.Text.Length > 2 Then
-                FirstDatePicker.Datum.Format = DateTimePickerFormat.Short
-                FirstDatePicker.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                FirstDatePicker.Datum.Value = SecondDatePicker.Datum.Value
+            If jedStart.Datum.Text.Length < 2 And jedEnde.Datum.Text.Length > 2 Then
+                jedStart.Datum.Format = DateTimePickerFormat.Short
+                jedStart.Datum.CustomFormat = DatabaseUpdater.GetShortDatePattern()
+                jedStart.Datum.Value = jedEnde.Datum.Value
             End If
             ' Without a current record only the on-screen dates are aligned; nothing is written.
             If Me._currentRow Is Nothing Then Exit Try
@@ -71,19 +71,19 @@ Partial Public Class frmSiGeAlternativTeil2
             data.HoleDaten(ResourceStrings.LookupString(450966) & _currentRow(ResourceStrings.LookupString(92355)).ToString, True, False)
             ' The value goes into both the loaded table row and _currentRow, so the cached row
             ' keeps matching what Speichern stores.
-            If FirstDatePicker.Datum.Text.Length < 2 Then
+            If jedStart.Datum.Text.Length < 2 Then
                 data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = DBNull.Value
                 _currentRow(ResourceStrings.LookupString(37862)) = DBNull.Value
             Else
-                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = FirstDatePicker.Datum.Value
-                _currentRow(ResourceStrings.LookupString(37862)) = FirstDatePicker.Datum.Value
+                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37862)) = jedStart.Datum.Value
+                _currentRow(ResourceStrings.LookupString(37862)) = jedStart.Datum.Value
             End If
-            If SecondDatePicker.Datum.Text.Length < 2 Then
+            If jedEnde.Datum.Text.Length < 2 Then
                 data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = DBNull.Value
                 _currentRow(ResourceStrings.LookupString(37334)) = DBNull.Value
             Else
-                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = SecondDatePicker.Datum.Value
-                _currentRow(ResourceStrings.LookupString(37334)) = SecondDatePicker.Datum.Value
+                data.Tabelle.Rows(0)(ResourceStrings.LookupString(37334)) = jedEnde.Datum.Value
+                _currentRow(ResourceStrings.LookupString(37334)) = jedEnde.Datum.Value
             End If
             data.Speichern("", Nothing)
             bRechtsAnders = True
@@ -157,10 +157,10 @@ Partial Public Class frmSiGeAlternativTeil2
             ' While a date picker has the focus, both pickers are disabled and the empty-text
             ' message is suppressed once. The pickers are enabled again only when EditMode is 2 or
             ' through OnButtonEnableClicked.
-            If FirstDatePicker.Datum.Focused Or SecondDatePicker.Datum.Focused Then
+            If jedStart.Datum.Focused Or jedEnde.Datum.Focused Then
                 SuppressMessage = True
-                FirstDatePicker.Datum.Enabled = False
-                SecondDatePicker.Datum.Enabled = False
+                jedStart.Datum.Enabled = False
+                jedEnde.Datum.Enabled = False
             End If
 
             Dim index As Integer
@@ -232,10 +232,10 @@ Partial Public Class frmSiGeAlternativTeil2
             End If
             bRechtsAnders = True
 
-            If Not SecondDatePicker.Datum.Enabled Or Not FirstDatePicker.Datum.Enabled Then
+            If Not jedEnde.Datum.Enabled Or Not jedStart.Datum.Enabled Then
                 If EditMode = 2 Then
-                    SecondDatePicker.Datum.Enabled = True
-                    FirstDatePicker.Datum.Enabled = True
+                    jedEnde.Datum.Enabled = True
+                    jedStart.Datum.Enabled = True
                 End If
             End If
         Catch ex As Exception
@@ -254,15 +254,15 @@ Partial Public Class frmSiGeAlternativTeil2
         Dim index As Integer
         If Integer.TryParse(CType(sender, Button).Name, index) Then
             DeleteRow(index)
-            FirstDatePicker.Datum.Enabled = True
-            SecondDatePicker.Datum.Enabled = True
+            jedStart.Datum.Enabled = True
+            jedEnde.Datum.Enabled = True
         End If
     End Sub
 
     Private Sub OnCopyClicked(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            If ValueDropDown.SelectedIndex > -1 Then
-                FourthInputBox.Text = ValueDropDown.Items(ValueDropDown.SelectedIndex).ToString
+            If TemplateList.SelectedIndex > -1 Then
+                FourthInputBox.Text = TemplateList.Items(TemplateList.SelectedIndex).ToString
                 SaveFieldValue(FourthInputBox.Text, FourthInputBox.Tag.ToString)
             End If
         Catch ex As Exception
