@@ -2,6 +2,7 @@
 Partial Public Class frmSiGeAlternativTeil1
 
     Public Sub New(ObjID As Integer, Berecht As Integer)
+        InitializeComponent()
         CurrentRecordId = ObjID
         AccessLevel = Berecht
     End Sub

@@ -7,6 +7,7 @@ Partial Public Class frmSiGeAlternativTeil2
     ''' ObjID is the plan number, Berecht the effective right; EditMode 2 allows editing.
     ''' </summary>
     Public Sub New(ObjID As Integer, Berecht As Integer)
+        InitializeComponent()
         CurrentRecordId = ObjID
         EditMode = Berecht
         _detailButtons = New List(Of System.Windows.Forms.Button)

@@ -16,6 +16,7 @@ Partial Class frmSigeSeldarioAlternative
     ''' Opens the schedule of a plan with the user's right on it (1 read only), as frmSigeAlternativeStart does.
     ''' </summary>
     Public Sub New(ByVal SigeplanID As Integer, ByVal iRechte As Integer)
+        InitializeComponent()
         ConstructionId = SigeplanID
         AccessLevel = iRechte
         Groups = New List(Of ActivityRow)

@@ -172,4 +172,72 @@ Public Class Issue18Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Alternative_plan_opens_from_the_overview_and_answers_for_a_plan_it_cannot_find()
+        Using closer As New ModalCloser, frm As New frmSigeAlternativeStart
+            frm.ObjID = 5
+            frm.ObjAction = 2
+            ' The plan is read from the company database, which is not here: the window says the
+            ' plan no longer exists and closes; its closing releases the plan there too and ends
+            ' at that host.
+            Try
+                ShowAndSettle(frm)
+            Catch ex As NullReferenceException
+            End Try
+            Assert.Contains(closer.Seen, Function(s) s.StartsWith("MessageBoxForm"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Alternative_plan_parts_open_in_their_host_as_the_start_creates_them()
+        Using closer As New ModalCloser, host As New Form With {.IsMdiContainer = True}
+            ShowAndSettle(host)
+            Dim seldario As New frmSigeSeldarioAlternative(5, 2) With {.MdiParent = host}
+            seldario.Show()
+            seldario.Allesladen()
+            Dim sige As New frmSiGeAlternativTeil1(5, 2) With {.MdiParent = host}
+            sige.Show()
+            Dim teil2 As New frmSiGeAlternativTeil2(5, 2) With {.MdiParent = host}
+            teil2.Show()
+            Settle()
+            Assert.True(seldario.PanelTimeline.Visible And seldario.ContentPanel.Visible)
+            Assert.True(sige._structureTreeView.Visible)
+            Assert.Same(sige._structureTreeView, sige.NodeTreeView)
+            Assert.True(teil2.SelectionBox.Visible And teil2.FooterPanel.Visible)
+        End Using
+    End Sub
+
+    ''' <summary>The link question answers 1 (take over) or 2 (adapt); the box keeps the answer for later links.</summary>
+    <Theory>
+    <InlineData(True, False, 1, 0)>
+    <InlineData(False, False, 2, 0)>
+    <InlineData(True, True, 1, 1)>
+    Public Sub Link_question_answers_and_remembers(takeOver As Boolean, remember As Boolean, answer As Integer, kept As Integer)
+        AppGlobals.TableNames.ReportColumnCount = 0
+        Using dlg As New frmSigeAltVerknuepfung
+            ShowAndSettle(dlg)
+            dlg.NichtMehrFragenBox.Checked = remember
+            If takeOver Then dlg.UebernehmenButton.PerformClick() Else dlg.AnpassenButton.PerformClick()
+            Settle()
+            Assert.Equal(answer, AppGlobals.TableNames.ReportRowCount)
+            Assert.Equal(kept, AppGlobals.TableNames.ReportColumnCount)
+        End Using
+        AppGlobals.TableNames.ReportColumnCount = 0
+    End Sub
+
+    ''' <summary>SiGePlan direct highlights the menu item of the view that becomes active (TabIndex dispatch).</summary>
+    <Fact>
+    Public Sub Direct_plan_highlights_the_active_view()
+        Using closer As New ModalCloser, frm As New frmSigeDirektstart
+            frm.OrgRecht = 3
+            frm.ObjID = -1
+            ShowAndSettle(frm)
+            Dim koord = frm.MdiChildren.OfType(Of frmSigeDirKoord)().Single()
+            koord.Activate()
+            Settle()
+            Assert.Equal(Color.FromKnownColor(KnownColor.ControlLight), frm.SigeDirKoordMenuItem.BackColor)
+            Assert.Equal(Color.FromKnownColor(KnownColor.Control), frm.PlanKopfMenuItem.BackColor)
+        End Using
+    End Sub
+
 End Class
