@@ -102,11 +102,12 @@ Partial Public Class BeginProcessForm
     End Sub
 
     ''' <summary>
-    ''' The licence part of the module query: the modules the licence leaves out. No module list of
-    ''' the licence is known here, so nothing is added.
+    ''' The licence part of the module query: a licensed installation gets none, an unlicensed one
+    ''' a condition no row meets, so it sees no licensed content.
     ''' </summary>
     Private Function GetLicenseFilter() As String
-        Return ""
+        If AppGlobals.IsLicensed Then Return String.Empty
+        Return " AND 1 = 0"
     End Function
 
     ''' <summary>

@@ -45,6 +45,9 @@ Public Class Issue17WindowsTests
 
     Private Shared Sub ShowAndSettle(frm As Form)
         frm.ShowInTaskbar = False
+        ' Away from the pointer: a grid row under it that the failed load left empty would raise the hover error again and again.
+        frm.StartPosition = FormStartPosition.Manual
+        frm.Location = Cursor.Position + New Size(5, 5)
         frm.Show()
         For i As Integer = 1 To 20
             Application.DoEvents()
