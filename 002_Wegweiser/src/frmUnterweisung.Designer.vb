@@ -983,7 +983,9 @@ Partial Class frmUnterweisung
         Controls.Add(DragDropButton)
         Controls.Add(ContentPanel)
         Controls.Add(ParticipantCountLabel)
-        DataBindings.Add(New Binding(ResourceStrings.LookupString(15080), My.MySettings.Default, ResourceStrings.LookupString(27241), True, DataSourceUpdateMode.OnPropertyChanged))
+        ' The binding's property and setting names are hidden strings (empty here, which Binding refuses); the window
+        ' reads its position plainly below and stores it on closing (SaveFormOnClosing), so the binding is skipped.
+        'DataBindings.Add(New Binding(ResourceStrings.LookupString(15080), My.MySettings.Default, ResourceStrings.LookupString(27241), True, DataSourceUpdateMode.OnPropertyChanged))
         DoubleBuffered = True
         Font = New Drawing.Font(ResourceStrings.LookupString(19988), 9F)
         KeyPreview = True

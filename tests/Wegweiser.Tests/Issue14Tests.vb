@@ -8,6 +8,11 @@ Imports Wegweiser
 ''' </summary>
 Public Class Issue14Tests
 
+    ''' <summary>The start sets the screen scale and the sizes the windows scale by (the splash does it first).</summary>
+    Public Sub New()
+        DatabaseUpdater.ApplyUiScale(400)
+    End Sub
+
     ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
     Private NotInheritable Class ModalCloser
         Implements IDisposable
@@ -31,6 +36,9 @@ Public Class Issue14Tests
     End Class
 
     Private Shared Sub ShowAndSettle(frm As Form)
+        ' Beside the pointer: an empty grid row under it would raise a hover message again and again.
+        frm.StartPosition = FormStartPosition.Manual
+        frm.Location = Cursor.Position + New Size(5, 5)
         frm.Show()
         For i As Integer = 1 To 20
             Application.DoEvents()
@@ -118,9 +126,7 @@ Public Class Issue14Tests
     <InlineData("frmMitarbeiter_II")>
     <InlineData("frmSchulungen")>
     <InlineData("frmUnterweisung")>
-    <InlineData("frmMitarbeiterQuali")>
     <InlineData("frmMitarbeiterUNachweis")>
-    <InlineData("frmMaFunktionen")>
     <InlineData("frmPersonaleinsatz")>
     <InlineData("frmQualiZuweisen")>
     <InlineData("frmAmvUntersuchung")>
@@ -145,6 +151,41 @@ Public Class Issue14Tests
             Assert.NotNull(steuerelement)
             Assert.Same(frm, steuerelement.FindForm())
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The qualification dialog shows the employee, then its load ends at the company database (its own
+    ''' message) and Shown sizes the grid columns only the database's table brings.
+    ''' </summary>
+    <Fact>
+    Public Sub MitarbeiterQuali_shows_the_employee_and_ends_at_the_columns_of_the_database()
+        Dim steuerelement As Control = Nothing
+        Using closer As New ModalCloser, frm As frmMitarbeiterQuali = CType(OpenAsTheProgramDoes("frmMitarbeiterQuali", steuerelement), frmMitarbeiterQuali)
+            Assert.IsType(Of NullReferenceException)(Record.Exception(Sub() ShowAndSettle(frm)))
+            Assert.Equal("Muster, Max", frm.TitleLabel.Text)
+            Assert.NotEmpty(closer.Seen)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The function status has no catch in its load: the title lookup of the function needs the company
+    ''' database, so the error reaches the program's handler and the window closes.
+    ''' </summary>
+    <Fact>
+    Public Sub MaFunktionen_ends_its_load_at_the_database_in_the_program_error_handler()
+        Dim fehler As Exception = Nothing
+        Dim handler As New Threading.ThreadExceptionEventHandler(Sub(s, e) fehler = e.Exception)
+        AddHandler Application.ThreadException, handler
+        Try
+            Dim steuerelement As Control = Nothing
+            Using closer As New ModalCloser, frm As Form = OpenAsTheProgramDoes("frmMaFunktionen", steuerelement)
+                ShowAndSettle(frm)
+                Assert.IsType(Of NullReferenceException)(fehler)
+                Assert.True(frm.IsDisposed)
+            End Using
+        Finally
+            RemoveHandler Application.ThreadException, handler
+        End Try
     End Sub
 
     <Theory>

@@ -591,7 +591,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("0, 0")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("586, 480")> _
         Public Property frmMitarbeiterQualiSize() As System.Drawing.Size
             Get
                 Return CType(Me("frmMitarbeiterQualiSize"), System.Drawing.Size)
@@ -615,7 +615,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("0, 0")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("586, 480")> _
         Public Property frmMitarbeiterUNachweisSize() As System.Drawing.Size
             Get
                 Return CType(Me("frmMitarbeiterUNachweisSize"), System.Drawing.Size)
