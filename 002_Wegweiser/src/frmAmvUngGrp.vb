@@ -1,124 +1,22 @@
-Imports lorreVel
-
 ''' <summary>
-''' A group of occupational-medical check-ups (table UntersuchGruppe): its name and remarks; bVorsorge tells check-up (Vorsorge) groups from suitability (Eignung) groups.
-''' ObjAction 1 creates a record, 2 edits the record ObjID; after saving a new one ObjID holds its id.
-''' JvCboNavII1 steps through the list the overview hands in.
+''' A group of occupational-medical check-ups (table UntersuchGruppe): its name and remarks; bVorsorge tells
+''' check-up (Vorsorge) groups from suitability (Eignung) groups.
 ''' </summary>
 Public Class frmAmvUngGrp
+    Inherits Stammdatenfenster
 
-    Public ObjID As String = Nothing
-    Public ObjAction As Integer
     Public bVorsorge As Boolean
 
-    Private _laden As Boolean
-    Private _gespeichert As Boolean = True
-
-    Private Sub frmAmvUngGrp_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Try
-            AddHandler ButtonPanel.SchliessenClick, AddressOf Schliessen
-            AddHandler ButtonPanel.AlteWerteSetzen, AddressOf AlteWerteSetzen
-            Me.AcceptButton = ButtonPanel.AcceptControl
-            Me.CancelButton = ButtonPanel.CancelControl
-
-            If JvCboNavII1.jvCboNavLst.Count > 1 AndAlso Not ObjID = Nothing Then
-                JvCboNavII1.NavComboBox.SelectedValue = CInt(ObjID)
-                JvCboNavII1.bolInit = True
-                AddHandler JvCboNavII1.indexChanged, AddressOf IndexChanged
-            Else
-                JvCboNavII1.Visible = False
-            End If
-
-            If Not ObjID = Nothing Then LadeDatensatz()
-            FeldPruefen()
-            ButtonPanel.HasChanged = False
-        Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, Me.Name)
-        End Try
+    Public Sub New()
+        MyBase.New("UntersuchGruppe", "UGID", "UGBez", "UGSonstiges")
     End Sub
 
-    Private Sub LadeDatensatz()
-        _laden = True
-        Try
-            Dim tab As DataTable = StammdatenZugriff.Abfrage("SELECT * FROM UntersuchGruppe WHERE UGID = @p0", CInt(ObjID))
-            If tab.Rows.Count = 0 Then Exit Sub
-            NameBox.Text = tab.Rows(0)("UGBez").ToString
-            RemarkBox.Text = tab.Rows(0)("UGSonstiges").ToString
-            If tab.Rows(0)("IstVorsorge") IsNot DBNull.Value Then bVorsorge = CBool(tab.Rows(0)("IstVorsorge"))
-        Finally
-            _laden = False
-        End Try
-    End Sub
+    Protected Overrides Function WeitereSpalten() As KeyValuePair(Of String, Object)()
+        Return {New KeyValuePair(Of String, Object)("IstVorsorge", bVorsorge)}
+    End Function
 
-    ''' <summary>The name is required; the field is marked while it is empty.</summary>
-    Private Sub FeldPruefen()
-        NameBox.BackColor = If(NameBox.Text.Trim = "", lorreVel.modShared.colMndFld, Color.White)
-        TitleLabel.setText(NameBox.Text, 40)
-    End Sub
-
-    Private Sub Feld_TextChanged(sender As Object, e As EventArgs) Handles NameBox.TextChanged, RemarkBox.TextChanged
-        If _laden Then Exit Sub
-        ButtonPanel.HasChanged = True
-        FeldPruefen()
-    End Sub
-
-    Private Sub IndexChanged()
-        If ButtonPanel.HasChanged Then
-            If MsgBox("Wollen Sie die Änderungen speichern?", MsgBoxStyle.YesNo, Me.Text) = MsgBoxResult.Yes Then
-                Speichern()
-                If Not _gespeichert Then Exit Sub
-                JvCboNavII1.UpdateItem(CInt(ObjID), NameBox.Text)
-            End If
-        End If
-        ObjID = CType(JvCboNavII1.NavComboBox.SelectedItem, clsJvGlobe.clsDtNavLst).Id.ToString
-        ObjAction = 2
-        Try
-            LadeDatensatz()
-        Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, Me.Name)
-        End Try
-        FeldPruefen()
-        ButtonPanel.HasChanged = False
-    End Sub
-
-    Private Sub Speichern()
-        _gespeichert = False
-        If NameBox.Text.Trim = "" Then
-            MsgBox("Keine Bezeichnung angegeben", MsgBoxStyle.Critical, Me.Text)
-            NameBox.Focus()
-            Exit Sub
-        End If
-        Try
-            If ObjID = Nothing Then
-                ObjID = StammdatenZugriff.NeuerDatensatz("INSERT INTO UntersuchGruppe (UGBez, UGSonstiges, IstVorsorge) VALUES (@p0, @p1, @p2)", NameBox.Text.Trim, RemarkBox.Text, bVorsorge)
-                ObjAction = 2
-            Else
-                StammdatenZugriff.Befehl("UPDATE UntersuchGruppe SET UGBez = @p0, UGSonstiges = @p1, IstVorsorge = @p2 WHERE UGID = @p3", NameBox.Text.Trim, RemarkBox.Text, bVorsorge, CInt(ObjID))
-            End If
-            ButtonPanel.HasChanged = False
-            _gespeichert = True
-        Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, Me.Name)
-        End Try
-    End Sub
-
-    Public Sub Schliessen()
-        If ButtonPanel.HasChanged Then
-            Speichern()
-            If Not _gespeichert Then Exit Sub
-        End If
-        DialogResult = DialogResult.OK
-        Me.Close()
-    End Sub
-
-    Private Sub AlteWerteSetzen()
-        ButtonPanel.HasChanged = False
-        DialogResult = DialogResult.Cancel
-        Me.Close()
-    End Sub
-
-    Private Sub frmAmvUngGrp_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        If DialogResult = DialogResult.None AndAlso Not ButtonPanel.CloseNachricht() Then e.Cancel = True
+    Protected Overrides Sub WeitereSpaltenLesen(zeile As DataRow)
+        If zeile("IstVorsorge") IsNot DBNull.Value Then bVorsorge = CBool(zeile("IstVorsorge"))
     End Sub
 
 End Class

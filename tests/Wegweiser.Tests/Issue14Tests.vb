@@ -188,6 +188,21 @@ Public Class Issue14Tests
         End Try
     End Sub
 
+    ''' <summary>A master record needs its name: closing with an empty one saves nothing and the window stays.</summary>
+    <Fact>
+    Public Sub A_master_record_without_a_name_is_not_saved_and_the_window_stays()
+        Using closer As New ModalCloser, frm As New frmSchulungsort
+            frm.Text = "Schulungsort"
+            ShowAndSettle(frm)
+            frm.NameBox.Text = " "
+            frm.Schliessen()
+            Assert.Equal({"MessageBoxForm: Schulungsort"}, closer.Seen)
+            Assert.True(frm.Visible)
+            Assert.Null(frm.ObjID)
+            Assert.Equal(lorreVel.modShared.colMndFld, frm.NameBox.BackColor)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData("Ort B", True, 1)>
     <InlineData("ort b", True, 1)>

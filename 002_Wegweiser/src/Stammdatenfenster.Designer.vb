@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
-Partial Class frmAmvUngGrp
+Partial Class Stammdatenfenster
     Inherits System.Windows.Forms.Form
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -75,7 +75,7 @@ Partial Class frmAmvUngGrp
         Me.ButtonPanel.Size = New System.Drawing.Size(353, 34)
         Me.ButtonPanel.TabIndex = 2
         '
-        'frmAmvUngGrp
+        'Stammdatenfenster
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(446, 300)
@@ -89,7 +89,6 @@ Partial Class frmAmvUngGrp
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "frmAmvUngGrp"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.ResumeLayout(False)
         Me.PerformLayout()
