@@ -527,7 +527,7 @@ Partial Public Class frmUnterlage
       _cellEditSelection(1) = 0
    End Sub
 
-   Private Sub CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs)
+   Private Sub CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles abzl.CellBeginEdit
       Try
          ' The document column opens its dialog, and other visible columns use the pop-up editor.
          ' Both cancel the grid's own editor. Column 6 allows 5000 characters; the others use

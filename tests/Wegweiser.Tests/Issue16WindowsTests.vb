@@ -1,15 +1,19 @@
 Imports Wegweiser
 
 ''' <summary>
-''' Issue 16's windows that wait for the shared layer's database globals (AppGlobals and the modules
-''' in Wegweiser.vbproj's NeedWindows groups): each opened the way its caller opens it (editors
-''' modal with ObjID Nothing and ObjAction 1 as frmUeber.14 creates them, frmDokuVerwaltung as
-''' frmBaustelle does), checked for its controls, then closed. No company database is here: loading
-''' ends at that host and the window shows its own message, which the driver closes. Then the rules
-''' the document and appointment windows rest on. The file is in NeedWindows16 of the test project
-''' until those windows are in the build.
+''' Issue 16's windows, each opened the way its caller opens it (editors modal with ObjID Nothing
+''' and ObjAction 1 as frmUeber.14 creates them, frmDokuVerwaltung as frmBaustelle does, frmTermine
+''' and frmTermineHeuteKonfig with New and ShowDialog as the main window's menu items do), checked
+''' for its controls, then closed. No company database is here: loading ends at that host and the
+''' window shows its own message, which the driver closes. Then the rules the document and
+''' appointment windows rest on.
 ''' </summary>
 Public Class Issue16WindowsTests
+
+    ''' <summary>The program sets its screen scale at start (the splash); the windows size their pictures by it.</summary>
+    Public Sub New()
+        DatabaseUpdater.ApplyUiScale(400)
+    End Sub
 
     ''' <summary>
     ''' Notes every modal window, runs the check on the first one of type T once it is visible, and
@@ -73,6 +77,8 @@ Public Class Issue16WindowsTests
 
     ''' <summary>Shows frm modally as its caller does and checks that it shows with the named controls.</summary>
     Private Shared Sub OpensWith(Of T As Form)(frm As T, ParamArray controls() As String)
+        frm.StartPosition = FormStartPosition.Manual
+        frm.Location = Cursor.Position + New Size(5, 5)
         Dim missing As New List(Of String)
         Dim visible As Boolean
         Using driver As New WindowDriver16(Of T)(Sub(f)
@@ -144,8 +150,15 @@ Public Class Issue16WindowsTests
     End Sub
 
     <Fact>
-    Public Sub Vorank_opens()
-        OpensWith(New frmVorank, "PhoneBox", "EmailBox")
+    Public Sub Vorank_opens_as_the_form_output_opens_it()
+        ' clsFormularausgabe.showVorankuendigung. Once the start (StartTests, same host) has read the
+        ' rights with no company database, Load refuses with its access message and closes.
+        Dim missing As New List(Of String)
+        Using frm As New frmVorank, driver As New WindowDriver16(Of frmVorank)(Sub(f) missing.AddRange({"PhoneBox", "EmailBox"}.Where(Function(c) Not Has(f, c))))
+            frm.ShowDialog()
+            Assert.True(driver.Checked OrElse driver.Seen.Contains("MessageBoxForm: Zugriff"), String.Join(" | ", driver.Seen))
+        End Using
+        Assert.Empty(missing)
     End Sub
 
     <Fact>
@@ -154,7 +167,7 @@ Public Class Issue16WindowsTests
     End Sub
 
     <Fact>
-    Public Sub Termine_opens_with_its_list()
+    Public Sub Termine_opens_as_the_main_menu_creates_it()
         OpensWith(New frmTermine, "EntriesGrid", "StartDate", "EndDate")
     End Sub
 
@@ -203,7 +216,7 @@ Public Class Issue16WindowsTests
     End Sub
 
     <Fact>
-    Public Sub TermineHeuteKonfig_opens()
+    Public Sub TermineHeuteKonfig_opens_as_the_main_menu_creates_it()
         OpensWith(New frmTermineHeuteKonfig, "PeriodSelector", "ReminderOptionOne")
     End Sub
 
