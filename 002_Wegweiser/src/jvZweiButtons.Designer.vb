@@ -27,7 +27,7 @@ Partial Class jvZweiButtons
         'btnOK
         '
         Me.btnOK.Location = New System.Drawing.Point(3, 3)
-        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Name = "BAche"
         Me.btnOK.Size = New System.Drawing.Size(110, 26)
         Me.btnOK.TabIndex = 0
         Me.btnOK.Text = "OK"

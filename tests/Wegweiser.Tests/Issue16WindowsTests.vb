@@ -247,6 +247,19 @@ Public Class Issue16WindowsTests
 
     ' --- rules ---------------------------------------------------------------------------------
 
+    <Theory>
+    <InlineData(1, False)>
+    <InlineData(2, True)>
+    Public Sub SetViewMode_locks_the_save_button_of_the_button_bar_for_viewing(mode As Integer, enabled As Boolean)
+        ' The user window (frmUsrMngr) sets its mode so; the button bar's save button is "BAche".
+        Using frm As New Form, bar As New jvZweiButtons With {.Name = "ButtonPanel"}, watch As New DialogWatch
+            frm.Controls.Add(bar)
+            AppGlobals.SetViewMode(mode, frm)
+            Assert.Empty(watch.Seen)
+            Assert.Equal(enabled, DirectCast(bar.AcceptControl, Button).Enabled)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DokumentAbfrage_selects_the_records_documents_with_parameters()
         Dim werte As New List(Of Object)
