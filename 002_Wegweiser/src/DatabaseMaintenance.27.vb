@@ -4,49 +4,53 @@ Imports lorreVel
 Imports System.Text.RegularExpressions
 
 Partial Module DatabaseMaintenance
+    ''' <summary>
+    ''' The three answers of AcquireRecordLock, under the names each window compares them by: 0 the open
+    ''' is cancelled, 1 read-only, 2 editable (like the access levels; some windows compare with &lt; 2).
+    ''' </summary>
     Public Enum LockResult
         Standard = 0
         Extended = 1
         Compact = 2
-        Abbruch = 3
-        AmpelGruen = 4
-        AmpelRot = 5
-        Ansehen = 6
-        Ansicht = 7
-        Bearbeiten = 8
-        cancel = 9
-        Cancelled = 10
-        CANCLE = 11
-        [Edit] = 12
-        Editable = 13
-        Failed = 14
-        Fehler = 15
-        Geladen = 16
-        Ja = 17
-        Kein = 18
-        Keiner = 19
-        LeseSchutzZus = 20
-        LockedByOther = 21
-        Nein = 22
-        neue_id = 23
-        None = 24
-        NotLocked = 25
-        NurAnzeige = 26
-        Nurlesen = 27
-        OK = 28
-        [ReadOnly] = 29
-        ReadWrite = 30
-        RO = 31
-        Schreiben = 32
-        sperrung = 33
-        SperrungAbgebrochen = 34
-        Unlocked = 35
-        vbabort = 36
-        vbclose = 37
-        vbe_none = 38
-        vbe_ReadOnly = 39
-        vbe_ReadWrite = 40
-        ViewOnly = 41
+        Abbruch = 0
+        AmpelGruen = 2
+        AmpelRot = 1
+        Ansehen = 1
+        Ansicht = 1
+        Bearbeiten = 2
+        cancel = 0
+        Cancelled = 0
+        CANCLE = 0
+        [Edit] = 2
+        Editable = 2
+        Failed = 0
+        Fehler = 0
+        Geladen = 1
+        Ja = 2
+        Kein = 0
+        Keiner = 0
+        LeseSchutzZus = 1
+        LockedByOther = 1
+        Nein = 0
+        neue_id = 1
+        None = 0
+        NotLocked = 2
+        NurAnzeige = 1
+        Nurlesen = 1
+        OK = 1
+        [ReadOnly] = 1
+        ReadWrite = 2
+        RO = 1
+        Schreiben = 1
+        sperrung = 0
+        SperrungAbgebrochen = 0
+        Unlocked = 2
+        vbabort = 1
+        vbclose = 0
+        vbe_none = 0
+        vbe_ReadOnly = 1
+        vbe_ReadWrite = 2
+        ViewOnly = 1
     End Enum
 
     Public Enum ReportSection
