@@ -347,7 +347,7 @@ Partial Public Class frmMain
         lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(354518))
     End Sub
 
-    Private Sub OnShowSelectionDialog(sender As Object, e As EventArgs) Handles MenuItemRestoreDatabase.Click
+    Private Sub OnShowSelectionDialog(sender As Object, e As EventArgs) Handles tsmiFdbAnonymisieren.Click
         Dim frm As New lorreVel.frmAuswahl
         frm.Text = ResourceStrings.LookupString(354360)
         frm.btn1.Visible = False

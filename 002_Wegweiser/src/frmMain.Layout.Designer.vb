@@ -8,7 +8,6 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents FontMenuItem As ToolStripMenuItem
-    Friend WithEvents MenuItemRestoreDatabase As ToolStripMenuItem
     Friend WithEvents MenuItemProgramA As ToolStripMenuItem
     Friend WithEvents MenuItemProgramB As ToolStripMenuItem
     Friend WithEvents MenuItemProgramC As ToolStripMenuItem
@@ -249,7 +248,6 @@ Partial Public Class frmMain
         Me.tsmiDatenbankÖffnen = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiFirmendatenbankSpeichernUnter = New System.Windows.Forms.ToolStripMenuItem()
         Me.miAkteSichern = New System.Windows.Forms.ToolStripMenuItem()
-        Me.MenuItemRestoreDatabase = New System.Windows.Forms.ToolStripMenuItem()
         Me.tsmiDatenbankKomprimieren = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator12 = New System.Windows.Forms.ToolStripSeparator()
         Me.TestFirmendatenbankToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -1307,7 +1305,7 @@ Partial Public Class frmMain
         Me.cmsTable.Name = "cmsTable"
         Me.cmsBstOrg.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFirmaNeu, Me.mnuFirma1, Me.mnuFirmaGleich, Me.mnuFirmaTiefer, Me.ToolStripSeparator6, Me.mnuFirmaLoeschen, Me.mnuFirmaBericht})
         Me.cmsBstOrg.Name = "cmsBstOrg"
-        Me.tsmiDatei.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiNeueFirmendatenbank, Me.tsmiDatenbankÖffnen, Me.tsmiFirmendatenbankSpeichernUnter, Me.miAkteSichern, Me.MenuItemRestoreDatabase, Me.tsmiDatenbankKomprimieren, Me.ToolStripSeparator12, Me.TestFirmendatenbankToolStripMenuItem, Me.tsmiDatenbankExp, Me.tsmiDatenbankImp, Me.tsmiFdbAnonymisieren, Me.tsmiSqlFdbLoeschen, Me.ToolStripSeparator18, Me.tsmiPWAendern, Me.tsmiDbInfo, Me.tssrDat1, Me.Datei1ToolStripMenuItem, Me.Datei2ToolStripMenuItem, Me.Datei3ToolStripMenuItem, Me.Datei4ToolStripMenuItem, Me.Datei5ToolStripMenuItem, Me.Datei6ToolStripMenuItem, Me.Datei7ToolStripMenuItem, Me.Datei8ToolStripMenuItem, Me.Datei9ToolStripMenuItem, Me.Datei10ToolStripMenuItem, Me.ToolStripSeparator3, Me.menuCloseProgram})
+        Me.tsmiDatei.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiNeueFirmendatenbank, Me.tsmiDatenbankÖffnen, Me.tsmiFirmendatenbankSpeichernUnter, Me.miAkteSichern, Me.tsmiDatenbankKomprimieren, Me.ToolStripSeparator12, Me.TestFirmendatenbankToolStripMenuItem, Me.tsmiDatenbankExp, Me.tsmiDatenbankImp, Me.tsmiFdbAnonymisieren, Me.tsmiSqlFdbLoeschen, Me.ToolStripSeparator18, Me.tsmiPWAendern, Me.tsmiDbInfo, Me.tssrDat1, Me.Datei1ToolStripMenuItem, Me.Datei2ToolStripMenuItem, Me.Datei3ToolStripMenuItem, Me.Datei4ToolStripMenuItem, Me.Datei5ToolStripMenuItem, Me.Datei6ToolStripMenuItem, Me.Datei7ToolStripMenuItem, Me.Datei8ToolStripMenuItem, Me.Datei9ToolStripMenuItem, Me.Datei10ToolStripMenuItem, Me.ToolStripSeparator3, Me.menuCloseProgram})
         Me.tsmiDatei.Name = "tsmiDatei"
         Me.tsmiDatei.Text = "&Datei"
         Me.tsmiNeueFirmendatenbank.Name = "tsmiNeueFirmendatenbank"
@@ -1318,8 +1316,6 @@ Partial Public Class frmMain
         Me.tsmiFirmendatenbankSpeichernUnter.Text = "Firmendatenbank speichern unter..."
         Me.miAkteSichern.Name = "miAkteSichern"
         Me.miAkteSichern.Text = "Firmendatenbank sichern"
-        Me.MenuItemRestoreDatabase.Name = "MenuItemRestoreDatabase"
-        Me.MenuItemRestoreDatabase.Text = "Datenbank wiederherstellen..."
         Me.tsmiDatenbankKomprimieren.Name = "tsmiDatenbankKomprimieren"
         Me.tsmiDatenbankKomprimieren.Text = "Datenbank komprimieren"
         Me.ToolStripSeparator12.Name = "ToolStripSeparator12"
