@@ -46,8 +46,40 @@ Partial Public Class frmMain
         fdbVerbinden(False)
     End Sub
 
-    Private Sub menuCloseProgram_Click(sender As Object, e As EventArgs) Handles menuCloseProgram.Click
+    Private Sub menuCloseProgram_Click(sender As Object, e As EventArgs) Handles menuCloseProgram.Click, btnClose.Click
         Me.Close()
+    End Sub
+
+#End Region
+
+#Region "Bearbeiten and the command buttons"
+
+    ' Cut, copy and paste of the tree or the table, as their context menus do it: the routines
+    ' work on the tree when it has the focus and on the selected rows otherwise.
+    Private Sub tsAuMain_Click(sender As Object, e As EventArgs) Handles tsAuMain.Click
+        AssignObject()
+    End Sub
+
+    Private Sub tsKoMain_Click(sender As Object, e As EventArgs) Handles tsKoMain.Click
+        RelocateObject()
+    End Sub
+
+    Private Sub tsEiMain_Click(sender As Object, e As EventArgs) Handles tsEiMain.Click
+        ProcessTreeAction()
+    End Sub
+
+    ''' <summary>A new record on the active tab: a copy of existing ones or the editor of a new one.</summary>
+    Private Sub btnNew_Click(sender As Object, e As EventArgs) Handles btnNew.Click
+        ProcessSelectedTabAction(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Existing records of the active tab assigned to the selected unit: the overview in its
+    ''' assigning mode (PrintHelpers.OpenObject), then the table shows them.
+    ''' </summary>
+    Private Sub btnAdd_Click(sender As Object, e As EventArgs) Handles btnAdd.Click
+        PrintHelpers.OpenObject(AppGlobals.CurrentUserLevel, Me)
+        BuildTable()
     End Sub
 
 #End Region
@@ -180,6 +212,14 @@ Partial Public Class frmMain
         OpenOverview(AppGlobals.SelectedTabNames.SiGePlanDirekt)
     End Sub
 
+    Private Sub tsmiSigeKop_Click(sender As Object, e As EventArgs) Handles tsmiSigeKop.Click
+        Dim cSigeKop As New frmSigeKop
+        FadeEffect.BeginFadeIn(Me, False)
+        cSigeKop.ShowDialog()
+        FadeEffect.BeginFadeOut(Me)
+        BuildTable()
+    End Sub
+
     Private Sub tsmiUnterlage_Click(sender As Object, e As EventArgs) Handles tsmiUnterlage.Click
         OpenOverview(AppGlobals.SelectedTabNames.Unterlagen)
     End Sub
@@ -232,6 +272,10 @@ Partial Public Class frmMain
     Private Sub tsmiArbeitshilfen_Click(sender As Object, e As EventArgs) Handles tsmiArbeitshilfen.Click
         Dim frm As New frmArbeitshilfen
         frm.Show()
+    End Sub
+
+    Private Sub tsmibegpro_Click(sender As Object, e As EventArgs) Handles tsmibegpro.Click
+        OpenOverview(AppGlobals.SelectedTabNames.Begehungsprotokoll)
     End Sub
 
     Private Sub tsmiSpeicherpfade_Click(sender As Object, e As EventArgs) Handles tsmiSpeicherpfade.Click

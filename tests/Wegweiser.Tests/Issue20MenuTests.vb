@@ -49,8 +49,10 @@ Public Class Issue20MenuTests
         main.ShowInTaskbar = False
         main.StartPosition = FormStartPosition.Manual
         main.Location = Cursor.Position + New Size(5, 5)
-        main.Show()
-        Settle()
+        Using closer As New ModalCloser
+            main.Show()
+            Settle()
+        End Using
         Return main
     End Function
 
@@ -61,7 +63,7 @@ Public Class Issue20MenuTests
         Next
     End Sub
 
-    ''' <summary>Clicks the item and returns the modal windows the click opened.</summary>
+    ''' <summary>Clicks the item and returns the modal windows the click opened (one closer at a time, so none is missed).</summary>
     Private Shared Function Click(ByVal item As ToolStripItem) As List(Of String)
         Using closer As New ModalCloser
             item.PerformClick()
@@ -72,10 +74,7 @@ Public Class Issue20MenuTests
 
     <Fact>
     Public Sub Datei_anonymise_asks_before_the_anonymised_copy_and_Beenden_closes_the_window()
-        Dim main As frmMain
-        Using closer As New ModalCloser
-            main = OpenMain()
-        End Using
+        Dim main As frmMain = OpenMain()
         Dim seen As List(Of String) = Click(main.tsmiFdbAnonymisieren)
         Assert.Contains(seen, Function(s) s.StartsWith("frmAuswahl"))
         Click(main.menuCloseProgram)
@@ -84,7 +83,7 @@ Public Class Issue20MenuTests
 
     <Fact>
     Public Sub Uebersichten_item_opens_the_overview_of_its_tab()
-        Using closer As New ModalCloser, main As frmMain = OpenMain()
+        Using main As frmMain = OpenMain()
             Dim seen As List(Of String) = Click(main.TsmiNachunternehmer)
             Assert.Contains(seen, Function(s) s.StartsWith("frmUeber"))
             Assert.Equal(AppGlobals.SelectedTabNames.Nachunternehmer, PrintHelpers.CurrentTab)
@@ -93,7 +92,7 @@ Public Class Issue20MenuTests
 
     <Fact>
     Public Sub Extras_item_opens_the_storage_paths_window()
-        Using closer As New ModalCloser, main As frmMain = OpenMain()
+        Using main As frmMain = OpenMain()
             Dim seen As List(Of String) = Click(main.tsmiSpeicherpfade)
             Assert.Contains(seen, Function(s) s.StartsWith("frmSpeicherpfade"))
         End Using
@@ -101,7 +100,7 @@ Public Class Issue20MenuTests
 
     <Fact>
     Public Sub Hilfe_error_report_items_open_the_report_window_in_their_state()
-        Using closer As New ModalCloser, main As frmMain = OpenMain()
+        Using main As frmMain = OpenMain()
             Assert.Contains(Click(main.tsmiErrSenden), Function(s) s.StartsWith("frmErrSenden") AndAlso Not s.EndsWith("Bedienung kurz erläutern..."))
             Assert.Contains(Click(main.tsm2ErrSenden), Function(s) s = "frmErrSenden: Bedienung kurz erläutern...")
         End Using
