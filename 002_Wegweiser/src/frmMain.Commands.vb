@@ -196,12 +196,13 @@ Partial Public Class frmMain
         OpenOverview(AppGlobals.SelectedTabNames.SiGePlan)
     End Sub
 
+    ' The classic plans (frmSigePlanStart) and classic 2.0 (frmSgpClsStart), as OpenSelectedItem pairs them with their tabs.
     Private Sub tsmiSigePlanStart_Click(sender As Object, e As EventArgs) Handles tsmiSigePlanStart.Click
-        OpenOverview(AppGlobals.SelectedTabNames.SiGePlanNeu)
+        OpenOverview(AppGlobals.SelectedTabNames.SiGePlanClassic)
     End Sub
 
     Private Sub tsmiSgpClsStart_Click(sender As Object, e As EventArgs) Handles tsmiSgpClsStart.Click
-        OpenOverview(AppGlobals.SelectedTabNames.SiGePlanClassic)
+        OpenOverview(AppGlobals.SelectedTabNames.SiGePlanNeu)
     End Sub
 
     Private Sub tsmiSiGeAlternativeStart_Click(sender As Object, e As EventArgs) Handles tsmiSiGeAlternativeStart.Click
