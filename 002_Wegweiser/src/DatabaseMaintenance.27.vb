@@ -53,6 +53,14 @@ Partial Module DatabaseMaintenance
         ViewOnly = 1
     End Enum
 
+    ''' <summary>
+    ''' The values of a status column (0 to 3) under the names each window reads them by. The
+    ''' overviews' rating (GetRecordStatus, GetValidityState; frmMain paints 1 to 3 as levels and keeps
+    ''' the highest): 0 none/White/KNI/Form, 1 valid/Green/iO/Attest, 2 Mitarbeiter/Orange/Yellow/GelF/
+    ''' KindTwo (text 3710, icon vxz), 3 expired/Red/Due/kP/Letter (text 2401, icon vxx); the PSA status
+    ''' (PsaForm.3's comments: 0 never tested, 1 refused, 2 released, 3 in work) and the icon files the
+    ''' reports give it (frmArbeitsmittel.5 by number: 0 153510, 1 153130, 2 153148, 3 153280).
+    ''' </summary>
     Public Enum ReportSection
         Id = 0
         Type = 1
@@ -63,39 +71,39 @@ Partial Module DatabaseMaintenance
         Period = 6
         Status = 7
         Owner = 8
-        Abgelehnt = 9
-        Abwesend = 10
-        angf = 11
-        appr = 12
-        Attest = 13
-        Due = 14
-        Form = 15
-        Freigegeben = 16
-        GelF = 17
-        Geloescht = 18
-        Green = 19
-        InArbeit = 20
-        iO = 21
-        KindTwo = 22
-        KNI = 23
-        kP = 24
-        Krank = 25
-        Letter = 26
-        Mitarbeiter = 27
-        NochNiegepr_i_t = 28
-        None = 29
-        Orange = 30
-        Primary = 31
-        Red = 32
-        rewk = 33
-        rqst = 34
-        Secondary = 35
-        Tertiary = 36
-        Urlaub = 37
-        White = 38
-        Yellow = 39
-        [True] = 40
-        [False] = 41
+        Abgelehnt = 1
+        Abwesend = 1
+        angf = 3
+        appr = 2
+        Attest = 1
+        Due = 3
+        Form = 0
+        Freigegeben = 2
+        GelF = 2
+        Geloescht = 2
+        Green = 1
+        InArbeit = 3
+        iO = 1
+        KindTwo = 2
+        KNI = 0
+        kP = 3
+        Krank = 0
+        Letter = 3
+        Mitarbeiter = 2
+        NochNiegepr_i_t = 0
+        None = 0
+        Orange = 2
+        Primary = 1
+        Red = 3
+        rewk = 1
+        rqst = 0
+        Secondary = 0
+        Tertiary = 3
+        Urlaub = 3
+        White = 0
+        Yellow = 2
+        [True] = 1
+        [False] = 3
     End Enum
 
     ''' <summary>

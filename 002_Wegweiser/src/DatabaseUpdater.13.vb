@@ -145,6 +145,9 @@ Partial Module DatabaseUpdater
 
     ''' <summary>
     ''' Values are set explicitly, so reordering members does not change their numbers.
+    ''' frmAmvUntersuchung's status list holds neu, geplant, aktuell, archiv at the indexes 0 to 3 and
+    ''' compares its SelectedIndex with them; an employee's state (frmMitarbeiter_II) is 1 kreiert,
+    ''' 2 OEZugeordnet, 3 freigegeben, as its load reads the column and ranks them.
     ''' </summary>
     Public Enum Zustand
         Initial = 0
@@ -154,11 +157,11 @@ Partial Module DatabaseUpdater
         Abgelaufene = 4
         Abgeschlossen = 5
         Aktiv = 6
-        aktuell = 7
+        aktuell = 2
         Alle = 8
         Arbeitgeber = 9
         Arbeitnehmervertretung = 10
-        archiv = 11
+        archiv = 3
         archiviert = 12
         Ausgabe = 13
         Ausgeschrieben = 14
@@ -171,11 +174,11 @@ Partial Module DatabaseUpdater
         Eingeteilt = 21
         erinnert = 22
         FormInBearbeitung = 23
-        freigegeben = 24
+        freigegeben = 3
         ge = 25
         Geaendert = 26
         gel = 27
-        geplant = 28
+        geplant = 1
         geschlossen = 29
         Gesperrt = 30
         hole = 31
@@ -184,11 +187,11 @@ Partial Module DatabaseUpdater
         Inaktiv_In_Arbeit = 34
         InBearbeitung = 35
         Keine = 36
-        kreiert = 37
+        kreiert = 1
         Modu_Standard = 38
-        Neu = 39
+        Neu = 0
         nutzbar = 40
-        OEZugeordnet = 41
+        OEZugeordnet = 2
         Offen = 42
         Ohne = 43
         Vorhandene = 44
@@ -256,26 +259,29 @@ Partial Module DatabaseUpdater
         Medium = 10
         Mikro = 11
         Monat = 12
-        Monate = 13
+        ' The construction schedule (frmSgpClsSeldarioAblaufPlan) sets its scale under Tage, Wochen,
+        ' Stunden (settings 1, 2, 3) and Stufe1 to Stufe3 and reads it under Tag, Woche, Monat, under
+        ' Tage, Wochen, Monate and under x1Woche, x2Wochen, x1Monat: day, week and month scale.
+        Monate = Monat
         Month = 14
         Quartal = 15
         Rabatte_oder_Steuern = 16
         Standart = 17
-        Stufe1 = 18
-        Stufe2 = 19
-        Stufe3 = 20
-        Stunden = 21
+        Stufe1 = Tag
+        Stufe2 = Woche
+        Stufe3 = Monat
+        Stunden = Monat
         T = 22
         Tag = 23
-        Tage = 24
+        Tage = Tag
         Terminal = 25
         W = 26
         Week = 27
         Woche = 28
-        Wochen = 29
-        x1Monat = 30
-        x1Woche = 31
-        x2Wochen = 32
+        Wochen = Woche
+        x1Monat = Monat
+        x1Woche = Tag
+        x2Wochen = Woche
         Year = 33
         Zwei_Monate = 34
     End Enum
@@ -290,17 +296,21 @@ Partial Module DatabaseUpdater
         Column6 = 6
         Column7 = 7
         Column8 = 8
-        AMVUntersuchung = 9
-        Arbeitsmittel2 = 10
-        DossKeyLeer = 11
-        Eignung = 12
-        Eignungsuntersuchung = 13
+        ' The grid frmMitarbeiter_II focuses when it opens (AppGlobals.Theme): its callers (frmMain's tabs,
+        ' frmBedarf, frmAmvUntersuchung) name the topic, the window reads the grid: TabQf qualifications,
+        ' TabHeader instruction proofs, TabTheke trainings, tabnav instructions, tabdok PSA, tabnotiz
+        ' check-ups (the Vorsorge grid), Tabvorsorge suitability, tabtag the one left (Arbeitsmittel2).
+        AMVUntersuchung = tabnotiz
+        Arbeitsmittel2 = tabtag
+        DossKeyLeer = idle
+        Eignung = Tabvorsorge
+        Eignungsuntersuchung = Tabvorsorge
         idle = 14
-        MatKlau = 15
-        Mitarbeiter = 16
-        PSA = 17
-        Qualifikation = 18
-        Schulungen = 19
+        MatKlau = Tabvorsorge
+        Mitarbeiter = TabQf
+        PSA = tabdok
+        Qualifikation = TabQf
+        Schulungen = TabTheke
         tabdok = 20
         TabHeader = 21
         tabnav = 22
@@ -309,10 +319,10 @@ Partial Module DatabaseUpdater
         tabtag = 25
         TabTheke = 26
         Tabvorsorge = 27
-        Unternehmen = 28
-        Unterweisung = 29
-        UnterwNachweis = 30
-        Vorsorge = 31
-        WeisOrange = 32
+        Unternehmen = TabHeader
+        Unterweisung = tabnav
+        UnterwNachweis = TabHeader
+        Vorsorge = tabnotiz
+        WeisOrange = tabnotiz
     End Enum
 End Module

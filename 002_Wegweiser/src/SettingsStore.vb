@@ -29,17 +29,19 @@ Module SettingsStore
         Step5 = 5
         alles = 6
         Custom = 7
-        Day = 8
+        ' frmTermine's buttons store the span under the ein* names (and alles); its load reads
+        ' the stored value back under these.
+        Day = einTag
         eineWoche = 9
         einJahr = 10
         einMonat = 11
         einQuartal = 12
         einTag = 13
-        Month = 14
+        Month = einMonat
         Quarter = 15
-        Unlimited = 16
-        Week = 17
-        Year = 18
+        Unlimited = alles
+        Week = eineWoche
+        Year = einJahr
     End Enum
 
     Public DocPath As String

@@ -5,7 +5,8 @@ Public Enum enumLöschAuswahl As Integer
     LoOhneAbfrage
     LoMitAbfrage
     LoNicht
-    Alle
-    Einzeln
-    Abbrechen
+    ' frmLoeschAbfrage's buttons set these; DeleteSelectedRows reads them as the three above.
+    Alle = LoOhneAbfrage
+    Einzeln = LoMitAbfrage
+    Abbrechen = LoNicht
 End Enum
