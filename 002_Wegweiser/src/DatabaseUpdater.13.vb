@@ -147,7 +147,9 @@ Partial Module DatabaseUpdater
     ''' Values are set explicitly, so reordering members does not change their numbers.
     ''' frmAmvUntersuchung's status list holds neu, geplant, aktuell, archiv at the indexes 0 to 3 and
     ''' compares its SelectedIndex with them; an employee's state (frmMitarbeiter_II) is 1 kreiert,
-    ''' 2 OEZugeordnet, 3 freigegeben, as its load reads the column and ranks them.
+    ''' 2 OEZugeordnet, 3 freigegeben, as its load reads the column and ranks them, and the window
+    ''' writes and reads it by its three option buttons under more names: 1 erinnert, 2 Ausgabe or
+    ''' Geaendert, 3 gelöscht, geschlossen or Ausgetreten (neu stays the list's 0).
     ''' </summary>
     Public Enum Zustand
         Initial = 0
@@ -163,23 +165,23 @@ Partial Module DatabaseUpdater
         Arbeitnehmervertretung = 10
         archiv = 3
         archiviert = 12
-        Ausgabe = 13
+        Ausgabe = 2
         Ausgeschrieben = 14
-        Ausgetreten = 15
+        Ausgetreten = 3
         Aussortiert = 16
         Bearbeiten = 17
         Betriebsarzt = 18
         [Edit] = 19
         Editier = 20
         Eingeteilt = 21
-        erinnert = 22
+        erinnert = 1
         FormInBearbeitung = 23
         freigegeben = 3
         ge = 25
-        Geaendert = 26
+        Geaendert = 2
         gel = 27
         geplant = 1
-        geschlossen = 29
+        geschlossen = 3
         Gesperrt = 30
         hole = 31
         Inaktiv = 32
@@ -199,7 +201,7 @@ Partial Module DatabaseUpdater
         zstInArbeit = 46
         zstOK = 47
         Zugriff = 48
-        gelöscht = 49
+        gelöscht = 3
     End Enum
 
     Public Enum HighlightKind

@@ -153,4 +153,74 @@ Public Class Issue11Tests
         Assert.Equal(endung, AppGlobals.GetLastSubSegment(pfad) & "")
     End Sub
 
+    ' --- enums written from their callers, read through the code that reads them ----------------
+
+    ''' <summary>
+    ''' Answers the delete question (frmLoeschAbfrage) with the cancel button and closes every other
+    ''' modal window that comes up meanwhile.
+    ''' </summary>
+    Private NotInheritable Class CancelAnswerer
+        Implements IDisposable
+        Private WithEvents _timer As New Timer With {.Interval = 30}
+        Public Answered As Integer
+        Public Sub New()
+            _timer.Start()
+        End Sub
+        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If TypeOf frm Is frmLoeschAbfrage AndAlso frm.Visible Then
+                    Answered += 1
+                    CType(frm, frmLoeschAbfrage).BtnCancel.PerformClick()
+                ElseIf frm.Modal Then
+                    frm.Close()
+                End If
+            Next
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Stop()
+            _timer.Dispose()
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Deleting several rows asks how (frmLoeschAbfrage sets Alle, Einzeln or Abbrechen);
+    ''' DeleteSelectedRows reads the answer as LoOhneAbfrage, LoMitAbfrage or LoNicht. Cancelling
+    ''' keeps every row and takes the selection away, whatever the tab's question reads.
+    ''' </summary>
+    <Theory>
+    <InlineData(CInt(AppGlobals.SelectedTabNames.Schulungen))>
+    <InlineData(CInt(AppGlobals.SelectedTabNames.AMVUntersuchung))>
+    Public Sub Cancelling_the_delete_question_keeps_the_rows_and_clears_the_selection(reiter As Integer)
+        Dim savedTab = PrintHelpers.CurrentTab
+        PrintHelpers.CurrentTab = CType(reiter, AppGlobals.SelectedTabNames)
+        DatabaseUpdater.BaseIconSize = 32
+        DatabaseUpdater.ApplyUiScale(400)
+        Try
+            Using answerer As New CancelAnswerer, host As New Form, grid As New DataGridView
+                host.ShowInTaskbar = False
+                host.StartPosition = FormStartPosition.Manual
+                host.Location = Cursor.Position + New Size(5, 5)
+                grid.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+                grid.AllowUserToAddRows = False
+                host.Controls.Add(grid)
+                grid.Columns.Add("ID", "ID")
+                For i As Integer = 1 To 3
+                    grid.Rows.Add("Zeile " & i)
+                Next
+                host.Show()
+                grid.ClearSelection()
+                grid.Rows(0).Selected = True
+                grid.Rows(2).Selected = True
+
+                DatabaseMaintenance.DeleteSelectedRows(grid, True)
+
+                Assert.Equal(1, answerer.Answered)
+                Assert.Equal(3, grid.Rows.Count)
+                Assert.Equal(0, grid.SelectedRows.Count)
+            End Using
+        Finally
+            PrintHelpers.CurrentTab = savedTab
+        End Try
+    End Sub
+
 End Class
