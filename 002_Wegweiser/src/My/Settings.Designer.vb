@@ -291,7 +291,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("0")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("395")> _
         Public Property frmArbeitsmittelueberpruerfungHgt() As Integer
             Get
                 Return CType(Me("frmArbeitsmittelueberpruerfungHgt"), Integer)
@@ -735,7 +735,7 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
-         Global.System.Configuration.DefaultSettingValueAttribute("0, 0")> _
+         Global.System.Configuration.DefaultSettingValueAttribute("759, 395")> _
         Public Property frmPsaPruefSize() As System.Drawing.Size
             Get
                 Return CType(Me("frmPsaPruefSize"), System.Drawing.Size)
