@@ -69,6 +69,7 @@ Partial Class PsaForm
         Me.PsaEditButton = New System.Windows.Forms.Button()
         Me.PsaTerminButton = New System.Windows.Forms.Button()
         Me.PsaDeleteButton = New System.Windows.Forms.Button()
+        Me.btnAddPruef = New System.Windows.Forms.Button()
         Me.DocumentsButton = New System.Windows.Forms.Button()
         Me.SelectEmployeesButton = New System.Windows.Forms.Button()
         Me.EditBpButton = New System.Windows.Forms.Button()
@@ -105,6 +106,9 @@ Partial Class PsaForm
         Me.PsaDeleteButton.Name = "PsaDeleteButton"
         Me.PsaDeleteButton.Text = "Löschen"
         Me.PsaDeleteButton.AutoSize = True
+        Me.btnAddPruef.Name = "btnAddPruef"
+        Me.btnAddPruef.Text = "Prüfung zuordnen"
+        Me.btnAddPruef.AutoSize = True
         Me.DocumentsButton.Name = "DocumentsButton"
         Me.DocumentsButton.AutoSize = True
         Me.SelectEmployeesButton.Name = "SelectEmployeesButton"
@@ -135,7 +139,7 @@ Partial Class PsaForm
         Me.JoinedPanel.Name = "JoinedPanel"
         Me.JoinedPanel.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.JoinedPanel.AutoSize = True
-        Me.JoinedPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.PsaEditButton, Me.PsaTerminButton, Me.PsaDeleteButton, Me.DocumentsButton, Me.SelectEmployeesButton, Me.EditBpButton, Me.EditNuButton, Me.PruefControlA, Me.PruefControlB, Me.PruefControlC, Me.PruefControlD, Me.EmployeeComboBox, Me.PsaGrid, Me.PruefGrid, Me.StatusGrid})
+        Me.JoinedPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.PsaEditButton, Me.PsaTerminButton, Me.PsaDeleteButton, Me.btnAddPruef, Me.DocumentsButton, Me.SelectEmployeesButton, Me.EditBpButton, Me.EditNuButton, Me.PruefControlA, Me.PruefControlB, Me.PruefControlC, Me.PruefControlD, Me.EmployeeComboBox, Me.PsaGrid, Me.PruefGrid, Me.StatusGrid})
         Me.Controls.Add(Me.JoinedPanel)
         Me.JoinedPanel.ResumeLayout(False)
         Me.JoinedPanel.PerformLayout()
@@ -146,6 +150,7 @@ Partial Class PsaForm
         ' The list of the PPE records' inspections opens the inspection dialog; nothing wired these.
         AddHandler Me.PsaEditButton.Click, AddressOf OnEditButtonClick
         AddHandler Me.PsaDeleteButton.Click, AddressOf DeleteSelectedEntries
+        AddHandler Me.btnAddPruef.Click, AddressOf AssignTestsToPsa
         AddHandler Me.PsaGrid.CellDoubleClick, AddressOf OnGridCellDoubleClick
         AddHandler Me.PsaGrid.KeyDown, AddressOf OnGridKeyDown
     End Sub

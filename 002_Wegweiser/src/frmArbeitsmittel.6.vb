@@ -84,6 +84,8 @@ Partial Class frmArbeitsmittel
         Me.btnBerichtDesign = New System.Windows.Forms.Button()
         Me.bottomNewButton = New System.Windows.Forms.Button()
         Me.bottomDeleteButton = New System.Windows.Forms.Button()
+        Me.btnAddPruef = New System.Windows.Forms.Button()
+        Me.btnDelPruef = New System.Windows.Forms.Button()
         Me.clearLeftButton = New System.Windows.Forms.Button()
         Me.applyButton = New System.Windows.Forms.Button()
         Me.backButton = New System.Windows.Forms.Button()
@@ -115,6 +117,10 @@ Partial Class frmArbeitsmittel
         Me.bottomNewButton.Text = "Neu"
         Me.bottomDeleteButton.Name = "bottomDeleteButton"
         Me.bottomDeleteButton.Text = "Löschen"
+        Me.btnAddPruef.Name = "btnAddPruef"
+        Me.btnAddPruef.Text = "Prüfung zuordnen"
+        Me.btnDelPruef.Name = "btnDelPruef"
+        Me.btnDelPruef.Text = "Zuordnung löschen"
         Me.clearLeftButton.Name = "clearLeftButton"
         Me.clearLeftButton.Text = "Liste"
         Me.applyButton.Name = "applyButton"
@@ -123,7 +129,7 @@ Partial Class frmArbeitsmittel
         Me.browseButton.Name = "browseButton"
         Me.removeButton.Name = "removeButton"
         Me.removeButton.Tag = ""
-        For Each btn As System.Windows.Forms.Button In New System.Windows.Forms.Button() {Me.btnPruefTermin, Me.btnPruefungNeu, Me.btnPruefungBpBearb, Me.btnPruefungNuBearb, Me.btnPruefungLoeschen, Me.btnBerichtDrucken, Me.btnBerichtDesign, Me.bottomNewButton, Me.bottomDeleteButton, Me.clearLeftButton, Me.applyButton, Me.backButton, Me.browseButton, Me.removeButton}
+        For Each btn As System.Windows.Forms.Button In New System.Windows.Forms.Button() {Me.btnPruefTermin, Me.btnPruefungNeu, Me.btnPruefungBpBearb, Me.btnPruefungNuBearb, Me.btnPruefungLoeschen, Me.btnBerichtDrucken, Me.btnBerichtDesign, Me.bottomNewButton, Me.bottomDeleteButton, Me.btnAddPruef, Me.btnDelPruef, Me.clearLeftButton, Me.applyButton, Me.backButton, Me.browseButton, Me.removeButton}
             btn.AutoSize = True
         Next
         Me.lowerGrid.Name = "lowerGrid"
@@ -147,7 +153,7 @@ Partial Class frmArbeitsmittel
         Me.JoinedPanel.Name = "JoinedPanel"
         Me.JoinedPanel.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.JoinedPanel.AutoSize = True
-        Me.JoinedPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnPruefTermin, Me.btnPruefungNeu, Me.btnPruefungBpBearb, Me.btnPruefungNuBearb, Me.btnPruefungLoeschen, Me.btnBerichtDrucken, Me.btnBerichtDesign, Me.bottomNewButton, Me.bottomDeleteButton, Me.clearLeftButton, Me.applyButton, Me.backButton, Me.browseButton, Me.removeButton, Me.lowerGrid, Me.readOnlyTextBox, Me.notesTextBox, Me.previewPictureBox, Me.picVorschau, Me.dropHintLabel})
+        Me.JoinedPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnPruefTermin, Me.btnPruefungNeu, Me.btnPruefungBpBearb, Me.btnPruefungNuBearb, Me.btnPruefungLoeschen, Me.btnBerichtDrucken, Me.btnBerichtDesign, Me.bottomNewButton, Me.bottomDeleteButton, Me.btnAddPruef, Me.btnDelPruef, Me.clearLeftButton, Me.applyButton, Me.backButton, Me.browseButton, Me.removeButton, Me.lowerGrid, Me.readOnlyTextBox, Me.notesTextBox, Me.previewPictureBox, Me.picVorschau, Me.dropHintLabel})
         Me.Controls.Add(Me.JoinedPanel)
         Me.JoinedPanel.ResumeLayout(False)
         Me.JoinedPanel.PerformLayout()
@@ -156,7 +162,10 @@ Partial Class frmArbeitsmittel
         Me.MaximumSize = New System.Drawing.Size(Me.MaximumSize.Width, Math.Max(Me.MaximumSize.Height, Me.Height + Me.JoinedPanel.Height))
         Me.ClientSize = New System.Drawing.Size(Me.ClientSize.Width, Me.ClientSize.Height + Me.JoinedPanel.Height)
         ' The list of the equipment's inspection obligations opens the inspection dialog
-        ' (frmArbPruefZwng) on double-click or Enter; nothing wired these handlers.
+        ' (frmArbPruefZwng) on double-click or Enter, gets new ones from the selection dialog and
+        ' loses selected ones; nothing wired these handlers.
+        AddHandler Me.btnAddPruef.Click, AddressOf AssignInspections
+        AddHandler Me.btnDelPruef.Click, AddressOf DeleteSelectedRows
         AddHandler Me.lowerGrid.CellDoubleClick, AddressOf HandleCellDoubleClick
         AddHandler Me.lowerGrid.KeyDown, AddressOf HandleKeyDown
         AddHandler Me.lowerGrid.ColumnHeaderMouseClick, AddressOf HandleHeaderMouseDown

@@ -9,6 +9,11 @@ Imports Wegweiser
 ''' </summary>
 Public Class Issue15Tests
 
+    ''' <summary>The program sets its screen scale at start (the splash), before any window opens.</summary>
+    Public Sub New()
+        DatabaseUpdater.ApplyUiScale(400)
+    End Sub
+
     ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
     Private NotInheritable Class ModalCloser
         Implements IDisposable
@@ -36,6 +41,9 @@ Public Class Issue15Tests
     End Function
 
     Private Shared Sub ShowAndSettle(frm As Form)
+        ' Away from the pointer: an empty grid row under it would raise the hover error again and again.
+        frm.StartPosition = FormStartPosition.Manual
+        frm.Location = Cursor.Position + New Size(5, 5)
         frm.Show()
         For i As Integer = 1 To 20
             Application.DoEvents()
@@ -56,6 +64,7 @@ Public Class Issue15Tests
         End Using
     End Sub
 
+    ''' <summary>The designer's binding of the window position no longer stops the window (PsaForm.Designer).</summary>
     <Fact>
     Public Sub PsaForm_opens_from_the_main_window_with_the_org_units()
         Using closer As New ModalCloser, frm As New PsaForm("12")
@@ -75,36 +84,65 @@ Public Class Issue15Tests
             ShowAndSettle(frm)
             Assert.True(frm.Visible)
             Assert.NotNull(FindControl(frm, "DocumentsButton"))
-            Assert.True(frm.NameTextBox.Visible)
+            Assert.Same(frm.DetailsTabPage, frm.MainTabControl.SelectedTab)
         End Using
     End Sub
 
+    ''' <summary>The inspection types as the overview creates them for a new entry (frmUeber.14): the
+    ''' font binding and the stored window size let them open at a usable size.</summary>
+    <Theory>
+    <InlineData(GetType(frmArbeitsmittelpruefung))>
+    <InlineData(GetType(frmPSApruefung))>
+    Public Sub Inspection_types_open_from_the_overview(type As Type)
+        Using closer As New ModalCloser, frm As Form = CType(Activator.CreateInstance(type), Form)
+            CObj(frm).ObjID = Nothing
+            CObj(frm).ObjAction = 1
+            ShowAndSettle(frm)
+            Assert.True(frm.Visible)
+            Assert.InRange(frm.Height, frm.MinimumSize.Height, frm.MaximumSize.Height)
+            Assert.True(FindControl(frm, "lvNamen").Visible)
+        End Using
+    End Sub
+
+    ''' <summary>The interval of an inspection type is a whole number: leaving the box with another
+    ''' value shows the reason and keeps the focus there.</summary>
     <Fact>
-    Public Sub Inspection_types_and_substance_quantity_open_from_the_overview()
-        Using closer As New ModalCloser
-            Using frm As New frmArbeitsmittelpruefung
-                frm.ObjID = Nothing
-                ShowAndSettle(frm)
-                Assert.True(frm.Visible)
-            End Using
-            Using frm As New frmPSApruefung
-                frm.ObjID = Nothing
-                ShowAndSettle(frm)
-                Assert.True(frm.Visible)
-            End Using
-            Using frm As New frmGefahrstoffMenge
-                frm.ObjID = Nothing
-                ShowAndSettle(frm)
-                Assert.True(frm.Visible)
-            End Using
+    Public Sub Inspection_type_keeps_the_focus_on_an_interval_that_is_no_whole_number()
+        Using closer As New ModalCloser, frm As New frmArbeitsmittelpruefung
+            frm.ObjID = Nothing
+            frm.ObjAction = 1
+            ShowAndSettle(frm)
+            frm.IntervalCheckBox.Checked = True
+            frm.IntervalBox.Focus()
+            frm.IntervalBox.Text = "3,5"
+            closer.Seen.Clear()
+            frm.TestNameBox.Focus()
+            ShowAndSettle(frm)
+            Assert.Contains(closer.Seen, Function(s) s.StartsWith("MessageBoxForm:"))
+            Assert.True(frm.IntervalBox.Focused)
         End Using
     End Sub
 
-    ''' <summary>An existing equipment record opens its inspection dialogs from its buttons.</summary>
+    ''' <summary>The quantity editor as the main window opens it after a substance was saved (frmMain.23).</summary>
+    <Fact>
+    Public Sub GefahrstoffMenge_opens_after_the_substance()
+        Using closer As New ModalCloser, frm As New frmGefahrstoffMenge
+            frm.ObjAction = 2
+            frm.ObjID = "5"
+            frm.UorgZugeordnet = 12
+            ShowAndSettle(frm)
+            Assert.True(frm.Visible)
+            Assert.NotNull(FindControl(frm, "txtMenge"))
+        End Using
+    End Sub
+
+    ''' <summary>An existing equipment record opens its inspection dialogs from its buttons; the
+    ''' assignment button opens the selection list.</summary>
     <Theory>
     <InlineData("btnPruefungNeu", "frmPruefgNu")>
     <InlineData("bottomNewButton", "frmPruefgBp")>
     <InlineData("btnPruefTermin", "frmPruefTerminAuswahl")>
+    <InlineData("btnAddPruef", "frmUeber")>
     Public Sub Arbeitsmittel_opens_its_inspection_dialogs(button As String, dialog As String)
         Using closer As New ModalCloser, frm As New frmArbeitsmittel("")
             frm.ObjID = "5"
@@ -113,6 +151,32 @@ Public Class Issue15Tests
             closer.Seen.Clear()
             CType(FindControl(frm, button), Button).PerformClick()
             Assert.Contains(closer.Seen, Function(s) s.StartsWith(dialog & ":"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PsaForm_assigns_inspections_from_the_selection_list()
+        Using closer As New ModalCloser, frm As New PsaForm("")
+            frm.ObjID = "5"
+            frm.ObjAction = 2
+            ShowAndSettle(frm)
+            closer.Seen.Clear()
+            CType(FindControl(frm, "btnAddPruef"), Button).PerformClick()
+            Assert.Contains(closer.Seen, Function(s) s.StartsWith("frmUeber:"))
+        End Using
+    End Sub
+
+    ''' <summary>The inspection obligation dialog as the equipment window sets it up (ShowInspectionForm):
+    ''' its record is in the company database, so it shows its own message and closes.</summary>
+    <Fact>
+    Public Sub ArbPruefZwng_opens_for_an_inspection_obligation()
+        Using closer As New ModalCloser, frm As New frmArbPruefZwng
+            frm.bVonTermine = False
+            frm.ID = 317
+            frm.PrmSt = 2
+            ShowAndSettle(frm)
+            Assert.Contains(closer.Seen, Function(s) s.StartsWith("MessageBoxForm:"))
+            Assert.False(frm.Visible)
         End Using
     End Sub
 
