@@ -781,7 +781,9 @@ Partial Public Class PsaForm
         Me.Controls.Add(Me.ThirdInputBox)
         Me.Controls.Add(Me.EighthCaptionLabel)
         Me.Controls.Add(Me.Label4)
-        Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", Global.Wegweiser.My.MySettings.Default, "frmPsa", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        ' The binding's property and setting names are hidden strings (empty here, which Binding refuses); the window
+        ' reads its position plainly below and stores it on closing, so the binding is skipped.
+        'Me.DataBindings.Add(New System.Windows.Forms.Binding(ResourceStrings.LookupString(15080), Global.Wegweiser.My.MySettings.Default, ResourceStrings.LookupString(25064), True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.Icon = CType(resources.GetObject(ResourceStrings.LookupString(982)), System.Drawing.Icon)
         Me.Location = Global.Wegweiser.My.MySettings.Default.frmPsa
         Me.Margin = New System.Windows.Forms.Padding(4)
