@@ -53,7 +53,7 @@ Partial Public Class AmsConstructionForm : Inherits frmParGrand
     Private _remarkBoxes As New List(Of TextBox)
     Private _remarkLabels As New List(Of Label)
     Private _stepIndexes As New List(Of Integer)
-    Private _stepCounts As New List(Of Integer)
+    Private _stepCounts(11) As Integer
     Private _databases As New List(Of lorreVel.DBDaten)
     Private _pathOne As String = ResourceStrings.LookupString(34787)
     Friend PhotoFolderName As String = ResourceStrings.LookupString(68116)

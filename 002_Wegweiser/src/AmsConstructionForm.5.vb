@@ -436,7 +436,7 @@ Partial Public Class AmsConstructionForm
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub Grid_DataError(e As Object, g As DataGridViewDataErrorEventArgs) Handles Grid1.DataError, Grid2.DataError, Grid3.DataError, Grid4.DataError, Grid5.DataError
+    Private Sub Grid_DataError(e As Object, g As DataGridViewDataErrorEventArgs) Handles StepGrid1.DataError, StepGrid2.DataError, StepGrid3.DataError, StepGrid4.DataError, StepGrid5.DataError, FifthGrid.DataError, StepGrid7.DataError, MainGrid.DataError, SecondGrid.DataError, ThirdGrid.DataError, FourthGrid.DataError
         ' Handling DataError suppresses the grid's default error dialog, so errors in columns
         ' other than 4 and 5 pass without any message.
         If g.ColumnIndex = 4 Or g.ColumnIndex = 5 Then

@@ -294,7 +294,7 @@ Partial Public Class AmsConstructionForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles wnc.SelectedIndexChanged
         ' Button visibility is only adjusted for version 2015; for other versions it stays as it
         ' was.
         If DatabaseUpdater.AmsVersion = 2015 Then
@@ -544,7 +544,7 @@ Partial Public Class AmsConstructionForm
         lorreVel.Hilfe.pdfNamedDest(ResourceStrings.LookupString(114517))
     End Sub
 
-    Private Sub OnFormClosing(sender As Object, e As CancelEventArgs)
+    Private Sub OnFormClosing(sender As Object, e As CancelEventArgs) Handles Me.FormClosing
         ' The appointments of type Ams are reloaded before the size is saved; the day display is
         ' refreshed only when Tagesanzeige is set.
         DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTAms, DatabaseUpdater.TagesTermine.AnzahlTAms, My.Settings.TagesAmsAnfang, My.Settings.TagesAmsEnde, My.Settings.TagesAmsVoraus, TerminArt.Ams)

@@ -65,7 +65,7 @@ Partial Public Class AmsConstructionForm
 
     End Sub
 
-    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub HandleFormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         RefreshTimer.Stop()
     End Sub
 
@@ -259,10 +259,10 @@ Partial Public Class AmsConstructionForm
         DocumentsCopied = True
     End Sub
 
-    Sub HandleCellEventNoop(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles wrb.CellEnter, wrc.CellEnter, wrd.CellEnter, wre.CellEnter, wrf.CellEnter
+    Sub HandleCellEventNoop(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid1.CellEnter, StepGrid2.CellEnter, StepGrid3.CellEnter, StepGrid4.CellEnter, StepGrid5.CellEnter, FifthGrid.CellEnter, StepGrid7.CellEnter, MainGrid.CellEnter, SecondGrid.CellEnter, ThirdGrid.CellEnter, FourthGrid.CellEnter
     End Sub
 
-    Private Sub HandleCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles wrb.CellClick, wrc.CellClick, wrd.CellClick, wre.CellClick, wrf.CellClick
+    Private Sub HandleCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid1.CellClick, StepGrid2.CellClick, StepGrid3.CellClick, StepGrid4.CellClick, StepGrid5.CellClick, FifthGrid.CellClick, StepGrid7.CellClick, MainGrid.CellClick, SecondGrid.CellClick, ThirdGrid.CellClick, FourthGrid.CellClick
         Try
             Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
             Dim Rows As Boolean = False
@@ -294,7 +294,7 @@ Partial Public Class AmsConstructionForm
         DocumentsCopied = True
     End Sub
 
-    Private Sub CommitCellEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles wrb.CellLeave, wrc.CellLeave, wrd.CellLeave, wre.CellLeave, wrf.CellLeave
+    Private Sub CommitCellEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid1.CellLeave, StepGrid2.CellLeave, StepGrid3.CellLeave, StepGrid4.CellLeave, StepGrid5.CellLeave, FifthGrid.CellLeave, StepGrid7.CellLeave, MainGrid.CellLeave, SecondGrid.CellLeave, ThirdGrid.CellLeave, FourthGrid.CellLeave
         Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
         If vgTab Is Nothing Then Exit Sub
         Try
@@ -351,7 +351,7 @@ Partial Public Class AmsConstructionForm
         End Try
     End Sub
 
-    Private Sub HandleDeleteKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles wrb.KeyDown, wrc.KeyDown, wrd.KeyDown, wre.KeyDown, wrf.KeyDown
+    Private Sub HandleDeleteKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles StepGrid1.KeyDown, StepGrid2.KeyDown, StepGrid3.KeyDown, StepGrid4.KeyDown, StepGrid5.KeyDown, FifthGrid.KeyDown, StepGrid7.KeyDown, MainGrid.KeyDown, SecondGrid.KeyDown, ThirdGrid.KeyDown, FourthGrid.KeyDown
         Try
             If Not (e.KeyCode = Keys.Delete) Then Exit Sub
 
@@ -414,7 +414,7 @@ Partial Public Class AmsConstructionForm
         End Try
     End Sub
 
-    Private Sub HandleRowHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles wrb.RowHeaderMouseClick, wrc.RowHeaderMouseClick, wrd.RowHeaderMouseClick, wre.RowHeaderMouseClick, wrf.RowHeaderMouseClick
+    Private Sub HandleRowHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid1.RowHeaderMouseClick, StepGrid2.RowHeaderMouseClick, StepGrid3.RowHeaderMouseClick, StepGrid4.RowHeaderMouseClick, StepGrid5.RowHeaderMouseClick, FifthGrid.RowHeaderMouseClick, StepGrid7.RowHeaderMouseClick, MainGrid.RowHeaderMouseClick, SecondGrid.RowHeaderMouseClick, ThirdGrid.RowHeaderMouseClick, FourthGrid.RowHeaderMouseClick
         Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
         If vgTab Is Nothing Then Exit Sub
         Dim m1 As Boolean = (e.RowIndex < (vgTab.Rows.Count - 1))
