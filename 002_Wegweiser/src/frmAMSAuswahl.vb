@@ -10,7 +10,7 @@ Public Class frmAMSAuswahl
         bVorhandech = False
         bMusterch = False
 
-        offTop = CShort(50 * gScale)
+        offTop = CShort(50 * DatabaseUpdater.UiScale)
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click

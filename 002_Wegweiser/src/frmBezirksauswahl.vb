@@ -29,12 +29,12 @@ Public Class frmBezirksauswahl
         intWidth = CShort(My.Resources.piq.Width / 2)
         intHeigth = CShort(My.Resources.piq.Height / 2)
 
-        If gl_KeeperLogin(Me, "") = False Then Me.CenterToParent()
-        If gb_DEBUG Then gl_HdlCalled(Me.Name)
+        If ModGlobal.pfcCenterFrm(Me, "") = False Then Me.CenterToParent()
+        If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
         Me.Icon = My.Resources.pkr
         Panel2.BackgroundImage = My.Resources.piq.GetThumbnailImage(intWidth, intHeigth, Nothing, System.IntPtr.Zero)
 
-        Dim bz As New DBDaten(gl_strMainDB_unc)
+        Dim bz As New DBDaten(AppGlobals.FDB)
         bz.HoleDaten("SELECT bez_nr, bez_bezirk FROM tbl_bezirke", True, False)
         For Each News As DataRow In bz.Tabelle.Rows
             cboBezirk.Items.Add(News("bez_bezirk"))

@@ -21,7 +21,7 @@ Public Class frmF1Hinweis
   End Sub
 
   Private Sub frmF1Hinweis_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-    Me.Text = gsAppName
+    Me.Text = My.Application.Info.Title
 
     If Not ModGlobal.pfcCenterFrm(Me, "") Then Me.CenterToScreen()
     Me.Font = gFntStd

@@ -458,11 +458,11 @@ Public Class frmInfo
                 dlgAus.btn3.Text = "verlassen"
                 dlgAus.strTool2 = ResourceStrings.LookupString(232185)
                 dlgAus.strTool3 = ResourceStrings.LookupString(231960)
-                dlgAus.btn2.Image = My.Resources.shield.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+                dlgAus.btn2.Image = My.Resources.shield.ToBitmap.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
                 dlgAus.btn3.Image = My.Resources.imgLogoff.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
                 Call dlgAus.ShowDialog()
                 Select Case dlgAus.iAuswahl
-                    Case CType(Auswahl.Btn1, Integer)
+                    Case 1
 
                         ' Mode 1 targets AppGlobals.FDB and mode 2 targets
                         ' AppGlobals.SecondaryConnection. Mode 3 targets AppGlobals.CurrentData,
@@ -491,7 +491,7 @@ Public Class frmInfo
                             ExecuteSqlButton.Enabled = False
                         End If
 
-                    Case CType(Auswahl.Btn2, Integer)
+                    Case 2
                         MsgBox(ResourceStrings.LookupString(462), MsgBoxStyle.OkOnly)
                         ' Exit Sub still runs the Finally block, so the inputs are cleared and the
                         ' mode is reset here as well.

@@ -3,8 +3,8 @@ Imports lorreVel.modShared
 Imports lorreVel.clsJvErr
 
 Public Class frmInternetlinks
-    Dim offTop As Short = 40 * gScale 'LAYOUT
-    Dim offSide As Short = 150 * gScale 'LAYOUT
+    Dim offTop As Short = 40 * DatabaseUpdater.UiScale 'LAYOUT
+    Dim offSide As Short = 150 * DatabaseUpdater.UiScale 'LAYOUT
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         sbBckCol(Me, e, offTop, offSide, 0)
     End Sub
@@ -18,11 +18,11 @@ Public Class frmInternetlinks
 
             Me.Icon = My.Resources.ww12
             'Bilder skalieren
-            Me.Panel1.BackgroundImage = My.Resources.JvWaWw.GetThumbnailImage(gWaSzW / 2, gWaSzH / 2, abortDelegat, IntPtr.Zero)
-            btnClose.Image = My.Resources.jvBtnCls.GetThumbnailImage(gbtnSz, gbtnSz, abortDelegat, IntPtr.Zero)
+            Me.Panel1.BackgroundImage = My.Resources.JvWaWw.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, abortDelegat, IntPtr.Zero)
+            btnClose.Image = My.Resources.jvBtnCls.GetThumbnailImage(DatabaseUpdater.ThumbnailSize, DatabaseUpdater.ThumbnailSize, abortDelegat, IntPtr.Zero)
 
             'LAYOUT:
-            lblTtl2.ForeColor = gFntTtlCol2
+            lblTtl2.ForeColor = AppGlobals.ButtonColor
             lblTtl2.Font = gFntTtl2
             GroupBox1.BackColor = tCol
 
@@ -72,7 +72,7 @@ Public Class frmInternetlinks
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        ShowF1Info(Me.Name)
+        Hilfe.pdfNamedDest(Me.Name)
     End Sub
 
     Private Sub LinkLabel22_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel22.LinkClicked
