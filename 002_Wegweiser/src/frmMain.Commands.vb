@@ -349,6 +349,20 @@ Partial Public Class frmMain
         FadeEffect.BeginFadeOut(Me)
     End Sub
 
+    Private Sub tsmiInternetLinks_Click(sender As Object, e As EventArgs) Handles tsmiInternetLinks.Click
+        Dim frm As New frmInternetlinks
+        FadeEffect.BeginFadeIn(Me, False)
+        frm.ShowDialog()
+        FadeEffect.BeginFadeOut(Me)
+    End Sub
+
+    Private Sub tsmiInfo_Click(sender As Object, e As EventArgs) Handles tsmiInfo.Click
+        Dim frm As New frmInfo
+        FadeEffect.BeginFadeIn(Me, False)
+        frm.ShowDialog()
+        FadeEffect.BeginFadeOut(Me)
+    End Sub
+
     Private Sub tsmiServicePacks_Click(sender As Object, e As EventArgs) Handles tsmiServicePacks.Click
         Dim frm As New frmServicePacks
         FadeEffect.BeginFadeIn(Me, False)

@@ -99,10 +99,12 @@ Public Class Issue20MenuTests
     End Sub
 
     <Fact>
-    Public Sub Hilfe_error_report_items_open_the_report_window_in_their_state()
+    Public Sub Hilfe_items_open_the_error_report_in_its_state_the_info_and_the_links()
         Using main As frmMain = OpenMain()
             Assert.Contains(Click(main.tsmiErrSenden), Function(s) s.StartsWith("frmErrSenden") AndAlso Not s.EndsWith("Bedienung kurz erläutern..."))
             Assert.Contains(Click(main.tsm2ErrSenden), Function(s) s = "frmErrSenden: Bedienung kurz erläutern...")
+            Assert.Contains(Click(main.tsmiInfo), Function(s) s.StartsWith("frmInfo"))
+            Assert.Contains(Click(main.tsmiInternetLinks), Function(s) s.StartsWith("frmInternetlinks"))
         End Using
     End Sub
 
