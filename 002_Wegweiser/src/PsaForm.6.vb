@@ -62,91 +62,25 @@ Partial Class PsaForm
     End Sub
 
     Private Sub InitializeJoinedControls()
-        Me.JoinedPanel = New System.Windows.Forms.FlowLayoutPanel()
-        Me.PsaGrid = New System.Windows.Forms.DataGridView()
-        Me.PruefGrid = New System.Windows.Forms.DataGridView()
-        Me.StatusGrid = New System.Windows.Forms.DataGridView()
-        Me.PsaEditButton = New System.Windows.Forms.Button()
-        Me.PsaTerminButton = New System.Windows.Forms.Button()
-        Me.PsaDeleteButton = New System.Windows.Forms.Button()
-        Me.btnAddPruef = New System.Windows.Forms.Button()
-        Me.DocumentsButton = New System.Windows.Forms.Button()
-        Me.SelectEmployeesButton = New System.Windows.Forms.Button()
-        Me.EditBpButton = New System.Windows.Forms.Button()
-        Me.EditNuButton = New System.Windows.Forms.Button()
-        Me.PruefControlA = New System.Windows.Forms.Button()
-        Me.PruefControlB = New System.Windows.Forms.Button()
-        Me.PruefControlC = New System.Windows.Forms.Button()
-        Me.PruefControlD = New System.Windows.Forms.Button()
-        Me.EmployeeComboBox = New System.Windows.Forms.ComboBox()
-        Me.TextContextMenu = New System.Windows.Forms.ContextMenuStrip()
-        Me.JoinedPanel.SuspendLayout()
-        Me.SuspendLayout()
-        Me.PsaGrid.Name = "PsaGrid"
-        Me.PsaGrid.Size = New System.Drawing.Size(720, 110)
-        Me.PsaGrid.AllowUserToAddRows = False
-        Me.PsaGrid.ReadOnly = True
-        Me.PsaGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.PruefGrid.Name = "PruefGrid"
-        Me.PruefGrid.Size = New System.Drawing.Size(720, 110)
-        Me.PruefGrid.AllowUserToAddRows = False
-        Me.PruefGrid.ReadOnly = True
-        Me.PruefGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.StatusGrid.Name = "StatusGrid"
-        Me.StatusGrid.Size = New System.Drawing.Size(720, 110)
-        Me.StatusGrid.AllowUserToAddRows = False
-        Me.StatusGrid.ReadOnly = True
-        Me.StatusGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.PsaEditButton.Name = "PsaEditButton"
-        Me.PsaEditButton.Text = "Bearbeiten"
-        Me.PsaEditButton.AutoSize = True
-        Me.PsaTerminButton.Name = "PsaTerminButton"
-        Me.PsaTerminButton.Text = "Prüftermin"
-        Me.PsaTerminButton.AutoSize = True
-        Me.PsaDeleteButton.Name = "PsaDeleteButton"
-        Me.PsaDeleteButton.Text = "Löschen"
-        Me.PsaDeleteButton.AutoSize = True
-        Me.btnAddPruef.Name = "btnAddPruef"
-        Me.btnAddPruef.Text = "Prüfung zuordnen"
-        Me.btnAddPruef.AutoSize = True
-        Me.DocumentsButton.Name = "DocumentsButton"
-        Me.DocumentsButton.AutoSize = True
-        Me.SelectEmployeesButton.Name = "SelectEmployeesButton"
-        Me.SelectEmployeesButton.Text = "Mitarbeiter"
-        Me.SelectEmployeesButton.AutoSize = True
-        Me.EditBpButton.Name = "EditBpButton"
-        Me.EditBpButton.Text = "Prüfung bearbeiten"
-        Me.EditBpButton.AutoSize = True
-        Me.EditNuButton.Name = "EditNuButton"
-        Me.EditNuButton.Text = "Nutzung bearbeiten"
-        Me.EditNuButton.AutoSize = True
-        Me.PruefControlA.Name = "PruefControlA"
-        Me.PruefControlA.Text = "Prüfung zuordnen"
-        Me.PruefControlA.AutoSize = True
-        Me.PruefControlB.Name = "PruefControlB"
-        Me.PruefControlB.Text = "Prüfung bearbeiten"
-        Me.PruefControlB.AutoSize = True
-        Me.PruefControlC.Name = "PruefControlC"
-        Me.PruefControlC.Text = "Prüfung löschen"
-        Me.PruefControlC.AutoSize = True
-        Me.PruefControlD.Name = "PruefControlD"
-        Me.PruefControlD.Text = "Prüfungen drucken"
-        Me.PruefControlD.AutoSize = True
-        Me.EmployeeComboBox.Name = "EmployeeComboBox"
-        Me.EmployeeComboBox.Size = New System.Drawing.Size(200, 22)
-        Me.TextContextMenu.Name = "TextContextMenu"
+        Me.PsaGrid = JoinedControls.Liste("PsaGrid")
+        Me.PruefGrid = JoinedControls.Liste("PruefGrid")
+        Me.StatusGrid = JoinedControls.Liste("StatusGrid")
+        Me.PsaEditButton = JoinedControls.Knopf("PsaEditButton", "Bearbeiten")
+        Me.PsaTerminButton = JoinedControls.Knopf("PsaTerminButton", "Prüftermin")
+        Me.PsaDeleteButton = JoinedControls.Knopf("PsaDeleteButton", "Löschen")
+        Me.btnAddPruef = JoinedControls.Knopf("btnAddPruef", "Prüfung zuordnen")
+        Me.DocumentsButton = JoinedControls.Knopf("DocumentsButton")
+        Me.SelectEmployeesButton = JoinedControls.Knopf("SelectEmployeesButton", "Mitarbeiter")
+        Me.EditBpButton = JoinedControls.Knopf("EditBpButton", "Prüfung bearbeiten")
+        Me.EditNuButton = JoinedControls.Knopf("EditNuButton", "Nutzung bearbeiten")
+        Me.PruefControlA = JoinedControls.Knopf("PruefControlA", "Prüfung zuordnen")
+        Me.PruefControlB = JoinedControls.Knopf("PruefControlB", "Prüfung bearbeiten")
+        Me.PruefControlC = JoinedControls.Knopf("PruefControlC", "Prüfung löschen")
+        Me.PruefControlD = JoinedControls.Knopf("PruefControlD", "Prüfungen drucken")
+        Me.EmployeeComboBox = New System.Windows.Forms.ComboBox With {.Name = "EmployeeComboBox", .Size = New System.Drawing.Size(200, 22)}
+        Me.TextContextMenu = New System.Windows.Forms.ContextMenuStrip With {.Name = "TextContextMenu"}
         Me.FifthInputBox.ContextMenuStrip = Me.TextContextMenu
-        Me.JoinedPanel.Name = "JoinedPanel"
-        Me.JoinedPanel.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.JoinedPanel.AutoSize = True
-        Me.JoinedPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.PsaEditButton, Me.PsaTerminButton, Me.PsaDeleteButton, Me.btnAddPruef, Me.DocumentsButton, Me.SelectEmployeesButton, Me.EditBpButton, Me.EditNuButton, Me.PruefControlA, Me.PruefControlB, Me.PruefControlC, Me.PruefControlD, Me.EmployeeComboBox, Me.PsaGrid, Me.PruefGrid, Me.StatusGrid})
-        Me.Controls.Add(Me.JoinedPanel)
-        Me.JoinedPanel.ResumeLayout(False)
-        Me.JoinedPanel.PerformLayout()
-        Me.ResumeLayout(False)
-        ' The row takes room below the designed layout instead of covering it.
-        Me.MaximumSize = New System.Drawing.Size(Me.MaximumSize.Width, Math.Max(Me.MaximumSize.Height, Me.Height + Me.JoinedPanel.Height))
-        Me.ClientSize = New System.Drawing.Size(Me.ClientSize.Width, Me.ClientSize.Height + Me.JoinedPanel.Height)
+        Me.JoinedPanel = JoinedControls.Zeile(Me, Me.PsaEditButton, Me.PsaTerminButton, Me.PsaDeleteButton, Me.btnAddPruef, Me.DocumentsButton, Me.SelectEmployeesButton, Me.EditBpButton, Me.EditNuButton, Me.PruefControlA, Me.PruefControlB, Me.PruefControlC, Me.PruefControlD, Me.EmployeeComboBox, Me.PsaGrid, Me.PruefGrid, Me.StatusGrid)
         ' The list of the PPE records' inspections opens the inspection dialog; nothing wired these.
         AddHandler Me.PsaEditButton.Click, AddressOf OnEditButtonClick
         AddHandler Me.PsaDeleteButton.Click, AddressOf DeleteSelectedEntries

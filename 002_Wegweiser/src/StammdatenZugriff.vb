@@ -1,14 +1,19 @@
 ''' <summary>
 ''' Parameterised reads and writes on the company database (AppGlobals.FDB) for the small record
 ''' windows of the staff area that exist only through their callers (frmAmvUngGrp, frmQualifikation,
-''' frmSchulungsort, frmUnterwNachweis, frmAmvVorKartei and the assignment dialogs). Without a
-''' database the first call ends at the connection and the caller reports it.
+''' frmSchulungsort, frmUnterwNachweis, frmAmvVorKartei and the assignment dialogs) and the document
+''' windows (frmDokumente, frmDokuVerwaltung, frmUnterlageTitel); frmUsrGrpMngr hands in the rights
+''' database's connection. Without a database the first call ends at the connection and the caller reports it.
 ''' </summary>
 Friend Module StammdatenZugriff
 
     Friend Function Abfrage(ByVal sql As String, ByVal ParamArray werte() As Object) As DataTable
+        Return Abfrage(AppGlobals.FDB.Verbindung, sql, werte)
+    End Function
+
+    Friend Function Abfrage(ByVal verbindung As Common.DbConnection, ByVal sql As String, ByVal ParamArray werte() As Object) As DataTable
         Dim tab As New DataTable
-        Using cmd As Common.DbCommand = Kommando(sql, werte)
+        Using cmd As Common.DbCommand = Kommando(verbindung, sql, werte)
             Using leser As Common.DbDataReader = cmd.ExecuteReader()
                 tab.Load(leser)
             End Using
@@ -17,7 +22,11 @@ Friend Module StammdatenZugriff
     End Function
 
     Friend Sub Befehl(ByVal sql As String, ByVal ParamArray werte() As Object)
-        Using cmd As Common.DbCommand = Kommando(sql, werte)
+        Befehl(AppGlobals.FDB.Verbindung, sql, werte)
+    End Sub
+
+    Friend Sub Befehl(ByVal verbindung As Common.DbConnection, ByVal sql As String, ByVal ParamArray werte() As Object)
+        Using cmd As Common.DbCommand = Kommando(verbindung, sql, werte)
             cmd.ExecuteNonQuery()
         End Using
     End Sub
@@ -28,8 +37,12 @@ Friend Module StammdatenZugriff
         Return Abfrage("SELECT @@IDENTITY").Rows(0)(0).ToString
     End Function
 
-    Private Function Kommando(ByVal sql As String, ByVal werte() As Object) As Common.DbCommand
-        Dim cmd As Common.DbCommand = AppGlobals.FDB.Verbindung.CreateCommand()
+    Friend Function Kommando(ByVal sql As String, ByVal ParamArray werte() As Object) As Common.DbCommand
+        Return Kommando(AppGlobals.FDB.Verbindung, sql, werte)
+    End Function
+
+    Private Function Kommando(ByVal verbindung As Common.DbConnection, ByVal sql As String, ByVal werte() As Object) As Common.DbCommand
+        Dim cmd As Common.DbCommand = verbindung.CreateCommand()
         cmd.CommandText = sql
         For i As Integer = 0 To werte.Length - 1
             Dim p As Common.DbParameter = cmd.CreateParameter()

@@ -74,93 +74,30 @@ Partial Class frmArbeitsmittel
     End Sub
 
     Private Sub InitializeJoinedControls()
-        Me.JoinedPanel = New System.Windows.Forms.FlowLayoutPanel()
-        Me.btnPruefTermin = New System.Windows.Forms.Button()
-        Me.btnPruefungNeu = New System.Windows.Forms.Button()
-        Me.btnPruefungBpBearb = New System.Windows.Forms.Button()
-        Me.btnPruefungNuBearb = New System.Windows.Forms.Button()
-        Me.btnPruefungLoeschen = New System.Windows.Forms.Button()
-        Me.btnBerichtDrucken = New System.Windows.Forms.Button()
-        Me.btnBerichtDesign = New System.Windows.Forms.Button()
-        Me.bottomNewButton = New System.Windows.Forms.Button()
-        Me.bottomDeleteButton = New System.Windows.Forms.Button()
-        Me.btnAddPruef = New System.Windows.Forms.Button()
-        Me.btnDelPruef = New System.Windows.Forms.Button()
-        Me.clearLeftButton = New System.Windows.Forms.Button()
-        Me.applyButton = New System.Windows.Forms.Button()
-        Me.backButton = New System.Windows.Forms.Button()
-        Me.browseButton = New System.Windows.Forms.Button()
-        Me.removeButton = New System.Windows.Forms.Button()
-        Me.lowerGrid = New System.Windows.Forms.DataGridView()
-        Me.readOnlyTextBox = New System.Windows.Forms.TextBox()
-        Me.notesTextBox = New System.Windows.Forms.TextBox()
-        Me.previewPictureBox = New System.Windows.Forms.PictureBox()
-        Me.picVorschau = New System.Windows.Forms.PictureBox()
-        Me.dropHintLabel = New System.Windows.Forms.Label()
-        Me.JoinedPanel.SuspendLayout()
-        Me.SuspendLayout()
-        Me.btnPruefTermin.Name = "btnPruefTermin"
-        Me.btnPruefTermin.Text = "Prüftermin"
-        Me.btnPruefungNeu.Name = "btnPruefungNeu"
-        Me.btnPruefungNeu.Text = "Prüfung neu"
-        Me.btnPruefungBpBearb.Name = "btnPruefungBpBearb"
-        Me.btnPruefungBpBearb.Text = "Prüfung bearbeiten"
-        Me.btnPruefungNuBearb.Name = "btnPruefungNuBearb"
-        Me.btnPruefungNuBearb.Text = "Nutzung bearbeiten"
-        Me.btnPruefungLoeschen.Name = "btnPruefungLoeschen"
-        Me.btnPruefungLoeschen.Text = "Prüfung löschen"
-        Me.btnBerichtDrucken.Name = "btnBerichtDrucken"
-        Me.btnBerichtDrucken.Text = "Bericht"
-        Me.btnBerichtDesign.Name = "btnBerichtDesign"
-        Me.btnBerichtDesign.Text = "Berichtsdesign"
-        Me.bottomNewButton.Name = "bottomNewButton"
-        Me.bottomNewButton.Text = "Neu"
-        Me.bottomDeleteButton.Name = "bottomDeleteButton"
-        Me.bottomDeleteButton.Text = "Löschen"
-        Me.btnAddPruef.Name = "btnAddPruef"
-        Me.btnAddPruef.Text = "Prüfung zuordnen"
-        Me.btnDelPruef.Name = "btnDelPruef"
-        Me.btnDelPruef.Text = "Zuordnung löschen"
-        Me.clearLeftButton.Name = "clearLeftButton"
-        Me.clearLeftButton.Text = "Liste"
-        Me.applyButton.Name = "applyButton"
-        Me.applyButton.Text = "Übersicht"
-        Me.backButton.Name = "backButton"
-        Me.browseButton.Name = "browseButton"
-        Me.removeButton.Name = "removeButton"
+        Me.btnPruefTermin = JoinedControls.Knopf("btnPruefTermin", "Prüftermin")
+        Me.btnPruefungNeu = JoinedControls.Knopf("btnPruefungNeu", "Prüfung neu")
+        Me.btnPruefungBpBearb = JoinedControls.Knopf("btnPruefungBpBearb", "Prüfung bearbeiten")
+        Me.btnPruefungNuBearb = JoinedControls.Knopf("btnPruefungNuBearb", "Nutzung bearbeiten")
+        Me.btnPruefungLoeschen = JoinedControls.Knopf("btnPruefungLoeschen", "Prüfung löschen")
+        Me.btnBerichtDrucken = JoinedControls.Knopf("btnBerichtDrucken", "Bericht")
+        Me.btnBerichtDesign = JoinedControls.Knopf("btnBerichtDesign", "Berichtsdesign")
+        Me.bottomNewButton = JoinedControls.Knopf("bottomNewButton", "Neu")
+        Me.bottomDeleteButton = JoinedControls.Knopf("bottomDeleteButton", "Löschen")
+        Me.btnAddPruef = JoinedControls.Knopf("btnAddPruef", "Prüfung zuordnen")
+        Me.btnDelPruef = JoinedControls.Knopf("btnDelPruef", "Zuordnung löschen")
+        Me.clearLeftButton = JoinedControls.Knopf("clearLeftButton", "Liste")
+        Me.applyButton = JoinedControls.Knopf("applyButton", "Übersicht")
+        Me.backButton = JoinedControls.Knopf("backButton")
+        Me.browseButton = JoinedControls.Knopf("browseButton")
+        Me.removeButton = JoinedControls.Knopf("removeButton")
         Me.removeButton.Tag = ""
-        For Each btn As System.Windows.Forms.Button In New System.Windows.Forms.Button() {Me.btnPruefTermin, Me.btnPruefungNeu, Me.btnPruefungBpBearb, Me.btnPruefungNuBearb, Me.btnPruefungLoeschen, Me.btnBerichtDrucken, Me.btnBerichtDesign, Me.bottomNewButton, Me.bottomDeleteButton, Me.btnAddPruef, Me.btnDelPruef, Me.clearLeftButton, Me.applyButton, Me.backButton, Me.browseButton, Me.removeButton}
-            btn.AutoSize = True
-        Next
-        Me.lowerGrid.Name = "lowerGrid"
-        Me.lowerGrid.Size = New System.Drawing.Size(720, 110)
-        Me.lowerGrid.AllowUserToAddRows = False
-        Me.lowerGrid.ReadOnly = True
-        Me.lowerGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
-        Me.readOnlyTextBox.Name = "readOnlyTextBox"
-        Me.readOnlyTextBox.ReadOnly = True
-        Me.readOnlyTextBox.Size = New System.Drawing.Size(200, 22)
-        Me.notesTextBox.Name = "notesTextBox"
-        Me.notesTextBox.Multiline = True
-        Me.notesTextBox.Size = New System.Drawing.Size(300, 64)
-        Me.previewPictureBox.Name = "previewPictureBox"
-        Me.previewPictureBox.Size = New System.Drawing.Size(64, 64)
-        Me.previewPictureBox.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
-        Me.picVorschau.Name = "picVorschau"
-        Me.picVorschau.Size = New System.Drawing.Size(64, 64)
-        Me.dropHintLabel.Name = "dropHintLabel"
-        Me.dropHintLabel.AutoSize = True
-        Me.JoinedPanel.Name = "JoinedPanel"
-        Me.JoinedPanel.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.JoinedPanel.AutoSize = True
-        Me.JoinedPanel.Controls.AddRange(New System.Windows.Forms.Control() {Me.btnPruefTermin, Me.btnPruefungNeu, Me.btnPruefungBpBearb, Me.btnPruefungNuBearb, Me.btnPruefungLoeschen, Me.btnBerichtDrucken, Me.btnBerichtDesign, Me.bottomNewButton, Me.bottomDeleteButton, Me.btnAddPruef, Me.btnDelPruef, Me.clearLeftButton, Me.applyButton, Me.backButton, Me.browseButton, Me.removeButton, Me.lowerGrid, Me.readOnlyTextBox, Me.notesTextBox, Me.previewPictureBox, Me.picVorschau, Me.dropHintLabel})
-        Me.Controls.Add(Me.JoinedPanel)
-        Me.JoinedPanel.ResumeLayout(False)
-        Me.JoinedPanel.PerformLayout()
-        Me.ResumeLayout(False)
-        ' The row takes room below the designed layout instead of covering it.
-        Me.MaximumSize = New System.Drawing.Size(Me.MaximumSize.Width, Math.Max(Me.MaximumSize.Height, Me.Height + Me.JoinedPanel.Height))
-        Me.ClientSize = New System.Drawing.Size(Me.ClientSize.Width, Me.ClientSize.Height + Me.JoinedPanel.Height)
+        Me.lowerGrid = JoinedControls.Liste("lowerGrid")
+        Me.readOnlyTextBox = New System.Windows.Forms.TextBox With {.Name = "readOnlyTextBox", .ReadOnly = True, .Size = New System.Drawing.Size(200, 22)}
+        Me.notesTextBox = New System.Windows.Forms.TextBox With {.Name = "notesTextBox", .Multiline = True, .Size = New System.Drawing.Size(300, 64)}
+        Me.previewPictureBox = New System.Windows.Forms.PictureBox With {.Name = "previewPictureBox", .Size = New System.Drawing.Size(64, 64), .SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom}
+        Me.picVorschau = New System.Windows.Forms.PictureBox With {.Name = "picVorschau", .Size = New System.Drawing.Size(64, 64)}
+        Me.dropHintLabel = New System.Windows.Forms.Label With {.Name = "dropHintLabel", .AutoSize = True}
+        Me.JoinedPanel = JoinedControls.Zeile(Me, Me.btnPruefTermin, Me.btnPruefungNeu, Me.btnPruefungBpBearb, Me.btnPruefungNuBearb, Me.btnPruefungLoeschen, Me.btnBerichtDrucken, Me.btnBerichtDesign, Me.bottomNewButton, Me.bottomDeleteButton, Me.btnAddPruef, Me.btnDelPruef, Me.clearLeftButton, Me.applyButton, Me.backButton, Me.browseButton, Me.removeButton, Me.lowerGrid, Me.readOnlyTextBox, Me.notesTextBox, Me.previewPictureBox, Me.picVorschau, Me.dropHintLabel)
         ' The list of the equipment's inspection obligations opens the inspection dialog
         ' (frmArbPruefZwng) on double-click or Enter, gets new ones from the selection dialog and
         ' loses selected ones; nothing wired these handlers.

@@ -96,29 +96,6 @@ Public Class frmDokuVerwaltung
         Return pfad & dateiName
     End Function
 
-    Private Function Abfrage(ByVal sql As String, ByVal werte() As Object) As DataTable
-        Dim tab As New DataTable
-        Using cmd As Common.DbCommand = Kommando(sql, werte)
-            Using leser As Common.DbDataReader = cmd.ExecuteReader()
-                tab.Load(leser)
-            End Using
-        End Using
-        Return tab
-    End Function
-
-    Private Function Kommando(ByVal sql As String, ByVal werte() As Object) As Common.DbCommand
-        Dim cmd As Common.DbCommand = AppGlobals.FDB.Verbindung.CreateCommand()
-        cmd.CommandText = sql
-        For i As Integer = 0 To werte.Length - 1
-            Dim p As Common.DbParameter = cmd.CreateParameter()
-            p.ParameterName = "@p" & i
-            p.Value = werte(i)
-            cmd.Parameters.Add(p)
-        Next
-        If cmd.Connection.State <> ConnectionState.Open Then cmd.Connection.Open()
-        Return cmd
-    End Function
-
     Private Function AktuelleZeile() As DataRowView
         If Gridview.CurrentRow Is Nothing Then Return Nothing
         Return TryCast(Gridview.CurrentRow.DataBoundItem, DataRowView)

@@ -222,35 +222,6 @@ Public Class frmDokumente
         End Try
     End Sub
 
-    Private Function Abfrage(ByVal sql As String, ByVal ParamArray werte() As Object) As DataTable
-        Dim tab As New DataTable
-        Using cmd As Common.DbCommand = Kommando(sql, werte)
-            Using leser As Common.DbDataReader = cmd.ExecuteReader()
-                tab.Load(leser)
-            End Using
-        End Using
-        Return tab
-    End Function
-
-    Private Sub Befehl(ByVal sql As String, ByVal ParamArray werte() As Object)
-        Using cmd As Common.DbCommand = Kommando(sql, werte)
-            cmd.ExecuteNonQuery()
-        End Using
-    End Sub
-
-    Private Function Kommando(ByVal sql As String, ByVal werte() As Object) As Common.DbCommand
-        Dim cmd As Common.DbCommand = AppGlobals.FDB.Verbindung.CreateCommand()
-        cmd.CommandText = sql
-        For i As Integer = 0 To werte.Length - 1
-            Dim p As Common.DbParameter = cmd.CreateParameter()
-            p.ParameterName = "@p" & i
-            p.Value = werte(i)
-            cmd.Parameters.Add(p)
-        Next
-        If cmd.Connection.State <> ConnectionState.Open Then cmd.Connection.Open()
-        Return cmd
-    End Function
-
     Public Sub Schliessen()
         If ctlDreiButtons.HasChanged AndAlso _recht >= 2 Then
             Speichern()

@@ -38,19 +38,6 @@ Public Class frmUnterlageTitel
         End Try
     End Sub
 
-    Private Function Kommando(ByVal sql As String, ByVal ParamArray werte() As Object) As Common.DbCommand
-        Dim cmd As Common.DbCommand = AppGlobals.FDB.Verbindung.CreateCommand()
-        cmd.CommandText = sql
-        For i As Integer = 0 To werte.Length - 1
-            Dim p As Common.DbParameter = cmd.CreateParameter()
-            p.ParameterName = "@p" & i
-            p.Value = werte(i)
-            cmd.Parameters.Add(p)
-        Next
-        If cmd.Connection.State <> ConnectionState.Open Then cmd.Connection.Open()
-        Return cmd
-    End Function
-
     Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
         Try
             Dim b As TextBox() = Boxen()

@@ -1,64 +1,18 @@
-Imports lorreVel
-
-''' <summary>
-''' Gives an instruction proof (UnterwNachweis) to the participants of a training or instruction: the caller hands in the
-''' participants (LiTeilnehmer), the dates and the item; the checked participants become
-''' selectedIds. With frmType 1 the caller only wants that selection back; otherwise OK writes one
-''' PersUnterwNachweis row per checked participant.
-''' </summary>
+''' <summary>Gives an instruction proof (UnterwNachwNr) to the checked participants: one PersUnterwNachweis row each.</summary>
 Public Class frmUnterwNachweisVergabe
+    Inherits Vergabefenster
 
-    Public frmType As Integer
     Public intUNachweisId As Integer
     Public strUNachweis As String = ""
-    Public LiTeilnehmer As New List(Of Integer)
-    Friend liTUe2 As List(Of DocumentTools.DocumentEntry)
-    Public vId As String
-    Public vonDat As Date
-    Public bisDat As Date
-    Public Startdatum As Date = Today
-    Public Ablaufdatum As Date = Today
-    Public tabPersVals As DataTable
-    Public selectedIds As New List(Of Integer)
 
-    Private Sub frmUnterwNachweisVergabe_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Try
-            ItemLabel.Text = strUNachweis
-            StartPicker.Value = If(Startdatum = Date.MinValue, Today, Startdatum)
-            EndPicker.Value = If(Ablaufdatum = Date.MinValue, Today, Ablaufdatum)
-            ParticipantList.Items.Clear()
-            For Each persId As Integer In LiTeilnehmer
-                ParticipantList.Items.Add(persId, True)
-            Next
-        Catch ex As Exception
-            clsJvErr.jvErr(ex, True, "", "", False, Me.Name)
-        End Try
-    End Sub
+    Protected Overrides ReadOnly Property Bezeichnung As String
+        Get
+            Return strUNachweis
+        End Get
+    End Property
 
-    Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
-        selectedIds.Clear()
-        For Each persId As Integer In ParticipantList.CheckedItems
-            selectedIds.Add(persId)
-        Next
-        Startdatum = StartPicker.Value.Date
-        Ablaufdatum = EndPicker.Value.Date
-        If frmType <> 1 Then
-            Try
-                For Each persId As Integer In selectedIds
-                    StammdatenZugriff.Befehl("INSERT INTO PersUnterwNachweis (PersId, UnterwNachwNr, UnterwDat, GiltBis) VALUES (@p0, @p1, @p2, @p3)", persId, intUNachweisId, Startdatum, Ablaufdatum)
-                Next
-            Catch ex As Exception
-                clsJvErr.jvErr(ex, True, "", "", False, Me.Name)
-                Exit Sub
-            End Try
-        End If
-        DialogResult = DialogResult.OK
-        Me.Close()
-    End Sub
-
-    Private Sub CancelDialogButton_Click(sender As Object, e As EventArgs) Handles CancelDialogButton.Click
-        DialogResult = DialogResult.Cancel
-        Me.Close()
+    Protected Overrides Sub Vergeben(persId As Integer)
+        StammdatenZugriff.Befehl("INSERT INTO PersUnterwNachweis (PersId, UnterwNachwNr, UnterwDat, GiltBis) VALUES (@p0, @p1, @p2, @p3)", persId, intUNachweisId, Startdatum, Ablaufdatum)
     End Sub
 
 End Class
