@@ -69,6 +69,7 @@ Partial Public Class AmsConstructionForm
         Me.SecondLabel = New Label With {.Location = New Point(10, 90), .Size = New Size(150, 20), .Name = "SecondLabel"}
         Me.InputBox = New TextBox With {.Location = New Point(165, 87), .Size = New Size(500, 20), .Name = "InputBox"}
         Me.PrintButton = New Button With {.Location = New Point(670, 85), .Size = New Size(100, 25), .Text = "Ordner", .Name = "PrintButton"}
+        Me._openAmsButton = New Button With {.Location = New Point(775, 85), .Size = New Size(100, 25), .Text = "Öffnen", .Name = "_openAmsButton"}
         Me.ThirdLabel = New Label With {.Location = New Point(10, 120), .Size = New Size(1000, 40), .Name = "ThirdLabel"}
         Me.FirstLinkLabel = New LinkLabel With {.Location = New Point(10, 170), .Size = New Size(300, 20), .Name = "FirstLinkLabel"}
         Me.SecondLinkLabel = New LinkLabel With {.Location = New Point(10, 195), .Size = New Size(300, 20), .Name = "SecondLinkLabel"}
@@ -86,7 +87,7 @@ Partial Public Class AmsConstructionForm
         Me.wrw = New Button With {.Location = New Point(850, 280), .Size = New Size(120, 27), .Text = "CSV", .Name = "wrw"}
         Me.ContentPanel = New Panel With {.Location = New Point(10, 320), .Size = New Size(1010, 240), .AutoScroll = True, .Name = "ContentPanel"}
         Dim overviewPage As New TabPage With {.Text = "Übersicht", .Name = "tpUebersicht"}
-        overviewPage.Controls.AddRange(New Control() {CaptionLabel, InfoLabel, SecondLabel, InputBox, PrintButton, ThirdLabel, FirstLinkLabel, SecondLinkLabel, ThirdLinkLabel, FourthLinkLabel, VqmbLinkLabel, AmsLinkLabel, HelpLinkLabel, CopyDocumentsButton, ThirdButton, FourthButton, FifthButton, SixthButton, HoverButton, wrw, ContentPanel})
+        overviewPage.Controls.AddRange(New Control() {CaptionLabel, InfoLabel, SecondLabel, InputBox, PrintButton, _openAmsButton, ThirdLabel, FirstLinkLabel, SecondLinkLabel, ThirdLinkLabel, FourthLinkLabel, VqmbLinkLabel, AmsLinkLabel, HelpLinkLabel, CopyDocumentsButton, ThirdButton, FourthButton, FifthButton, SixthButton, HoverButton, wrw, ContentPanel})
         Me.wnc.TabPages.Add(overviewPage)
 
         ' Page 1: step 1 (ArrangeStepControls places remark and grid under the panel)
@@ -189,10 +190,11 @@ Partial Public Class AmsConstructionForm
         Me.wnc.TabPages.Add(stepPage11)
 
         Me.OkButton = New Button With {.Location = New Point(948, 658), .Size = New Size(100, 27), .Text = "OK", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right, .Name = "OkButton"}
+        Me._closeButton = New Button With {.Location = New Point(728, 658), .Size = New Size(100, 27), .Text = "Schließen", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right, .Name = "_closeButton"}
         Me.SettingsButton = New Button With {.Location = New Point(838, 658), .Size = New Size(100, 27), .Text = "Einstellungen", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right, .Name = "SettingsButton"}
         Me.SuspendLayout()
         Me.ClientSize = New Size(1056, 694)
-        Me.Controls.AddRange(New Control() {wnc, SettingsButton, OkButton})
+        Me.Controls.AddRange(New Control() {wnc, _closeButton, SettingsButton, OkButton})
         Me.Name = "AmsConstructionForm"
         Me.Text = "AMS Bau"
         Me.ResumeLayout(False)

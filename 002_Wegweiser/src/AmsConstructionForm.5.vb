@@ -444,19 +444,19 @@ Partial Public Class AmsConstructionForm
         End If
     End Sub
 
-    Private Sub Grid_KeyUp(e As Object, g As KeyEventArgs)
+    Private Sub Grid_KeyUp(e As Object, g As KeyEventArgs) Handles StepGrid1.KeyUp, StepGrid2.KeyUp, StepGrid3.KeyUp, StepGrid4.KeyUp, StepGrid5.KeyUp, FifthGrid.KeyUp, StepGrid7.KeyUp, MainGrid.KeyUp, SecondGrid.KeyUp, ThirdGrid.KeyUp, FourthGrid.KeyUp
         If g.KeyCode = Keys.Escape Then
             Return
         End If
     End Sub
 
-    Private Sub CloseButton_Click(e As Object, g As EventArgs)
+    Private Sub CloseButton_Click(e As Object, g As EventArgs) Handles _closeButton.Click
         ' Saving comes first so pending changes are stored before the form closes.
         SaveAll()
         Me.Close()
     End Sub
 
-    Private Sub StartButton_Click(sender As Object, e As EventArgs)
+    Private Sub StartButton_Click(sender As Object, e As EventArgs) Handles _openAmsButton.Click
         Try
             ' The project folder text is passed as the argument to the external program.
             System.Diagnostics.Process.Start(ResourceStrings.LookupString(115772), InputBox.Text)

@@ -4,7 +4,7 @@ Imports lorreVel
 Partial Public Class AmsConstructionForm
     Inherits frmParGrand
 
-    Private Sub ShowSelectionAndExport(sender As Object, e As EventArgs)
+    Private Sub ShowSelectionAndExport(sender As Object, e As EventArgs) Handles SixthButton.Click
 
         Dim f2 As New lorreVel.frmAuswahl
         With f2

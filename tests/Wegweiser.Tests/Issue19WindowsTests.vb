@@ -51,6 +51,24 @@ Public Class Issue19WindowsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The window's close button saves (nothing to save without the database) and closes it; closing keeps the
+    ''' window's size. The test host's VB application object answers the Load's error (hidden texts' stand-in) by
+    ''' ending the application; the test declines that exit, so the window stays open as after OK in the program's
+    ''' own error message (My.Application.OnThreadException).
+    ''' </summary>
+    <Fact>
+    Public Sub AmsConstruction_closes_with_its_close_button()
+        Dim frm As New AmsConstructionForm
+        AddHandler frm.FormClosing, Sub(sender, e) e.Cancel = (e.CloseReason = CloseReason.ApplicationExitCall)
+        Using closer As New ModalCloser, shownForm = Shown(frm)
+            Assert.True(frm.Visible)
+            frm._closeButton.PerformClick()
+            Assert.False(frm.Visible)
+            Assert.Equal(frm.Size, Wegweiser.My.Settings.frmAmsSize)
+        End Using
+    End Sub
+
     ''' <summary>The main window's help menu opens the program information.</summary>
     <Fact>
     Public Sub Info_opens_with_the_program_version()
