@@ -214,7 +214,7 @@ Public Class Issue18Tests
     <InlineData(True, True, 1, 1)>
     Public Sub Link_question_answers_and_remembers(takeOver As Boolean, remember As Boolean, answer As Integer, kept As Integer)
         AppGlobals.TableNames.ReportColumnCount = 0
-        Using dlg As New frmSigeAltVerknuepfung
+        Using closer As New ModalCloser, dlg As New frmSigeAltVerknuepfung
             ShowAndSettle(dlg)
             dlg.NichtMehrFragenBox.Checked = remember
             If takeOver Then dlg.UebernehmenButton.PerformClick() Else dlg.AnpassenButton.PerformClick()
