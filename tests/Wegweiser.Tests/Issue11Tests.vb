@@ -193,13 +193,10 @@ Public Class Issue11Tests
     Public Sub Cancelling_the_delete_question_keeps_the_rows_and_clears_the_selection(reiter As Integer)
         Dim savedTab = PrintHelpers.CurrentTab
         PrintHelpers.CurrentTab = CType(reiter, AppGlobals.SelectedTabNames)
-        DatabaseUpdater.BaseIconSize = 32
-        DatabaseUpdater.ApplyUiScale(400)
+        SetStartScale()
         Try
             Using answerer As New CancelAnswerer, host As New Form, grid As New DataGridView
-                host.ShowInTaskbar = False
-                host.StartPosition = FormStartPosition.Manual
-                host.Location = Cursor.Position + New Size(5, 5)
+                PlaceBesidePointer(host)
                 grid.SelectionMode = DataGridViewSelectionMode.FullRowSelect
                 grid.AllowUserToAddRows = False
                 host.Controls.Add(grid)

@@ -14,41 +14,8 @@ Public Class Issue14Tests
     ''' it resolved without one, which gives no rights and the rights check closes the window.
     ''' </summary>
     Public Sub New()
-        DatabaseUpdater.ApplyUiScale(400)
+        SetStartScale()
         DatabaseUpdater.AlreadyResolved = False
-    End Sub
-
-    ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
-    Private NotInheritable Class ModalCloser
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
-        Public ReadOnly Seen As New List(Of String)
-        Public Sub New()
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.Modal Then
-                    Seen.Add(frm.GetType().Name & ": " & frm.Text)
-                    frm.Close()
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-    End Class
-
-    Private Shared Sub ShowAndSettle(frm As Form)
-        ' Beside the pointer: an empty grid row under it would raise a hover message again and again.
-        frm.StartPosition = FormStartPosition.Manual
-        frm.Location = Cursor.Position + New Size(5, 5)
-        frm.Show()
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
     End Sub
 
     ''' <summary>Creates the window as its caller does and names a control it must show.</summary>

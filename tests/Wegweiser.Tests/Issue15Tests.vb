@@ -11,44 +11,7 @@ Public Class Issue15Tests
 
     ''' <summary>The program sets its screen scale at start (the splash), before any window opens.</summary>
     Public Sub New()
-        DatabaseUpdater.ApplyUiScale(400)
-    End Sub
-
-    ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
-    Private NotInheritable Class ModalCloser
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
-        Public ReadOnly Seen As New List(Of String)
-        Public Sub New()
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.Modal Then
-                    Seen.Add(frm.GetType().Name & ": " & frm.Text)
-                    frm.Close()
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-    End Class
-
-    Private Shared Function FindControl(parent As Control, name As String) As Control
-        Return parent.Controls.Find(name, True).FirstOrDefault()
-    End Function
-
-    Private Shared Sub ShowAndSettle(frm As Form)
-        ' Away from the pointer: an empty grid row under it would raise the hover error again and again.
-        frm.StartPosition = FormStartPosition.Manual
-        frm.Location = Cursor.Position + New Size(5, 5)
-        frm.Show()
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
+        SetStartScale()
     End Sub
 
     <Fact>

@@ -38,13 +38,6 @@ Public Class Issue16Tests
         End Sub
     End Class
 
-    Private Shared Sub Settle()
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
-    End Sub
-
     ' --- windows -------------------------------------------------------------------------------
 
     <Fact>
@@ -131,8 +124,7 @@ Public Class Issue16Tests
                 frm.Text = "Mail abgeschickt ..."
                 frm.Dateipfad = path
                 frm.zbe.Text = "Ihre Mail an uns wurde abgeschickt."
-                frm.Show()
-                Settle()
+                ShowAndSettle(frm)
                 Assert.True(frm.Visible)
                 frm.SaveButton.PerformClick()
                 Settle()
@@ -149,8 +141,7 @@ Public Class Issue16Tests
     Public Sub UserInfo_shows_the_theme_the_main_window_passes()
         Using frm As New frmUserInfo
             frm.infoTheme = "Organisation"
-            frm.Show()
-            Settle()
+            ShowAndSettle(frm)
             Assert.True(frm.Visible)
             Assert.Equal("Organisation", frm.ThemeLabel.Text)
             Assert.False(frm.DontShowCheck.Checked)

@@ -12,7 +12,7 @@ Public Class Issue16WindowsTests
 
     ''' <summary>The program sets its screen scale at start (the splash); the windows size their pictures by it.</summary>
     Public Sub New()
-        DatabaseUpdater.ApplyUiScale(400)
+        SetStartScale()
     End Sub
 
     ''' <summary>
@@ -77,8 +77,7 @@ Public Class Issue16WindowsTests
 
     ''' <summary>Shows frm modally as its caller does and checks that it shows with the named controls.</summary>
     Private Shared Sub OpensWith(Of T As Form)(frm As T, ParamArray controls() As String)
-        frm.StartPosition = FormStartPosition.Manual
-        frm.Location = Cursor.Position + New Size(5, 5)
+        PlaceBesidePointer(frm)
         Dim missing As New List(Of String)
         Dim visible As Boolean
         Using driver As New WindowDriver16(Of T)(Sub(f)

@@ -14,45 +14,11 @@ Public Class Issue17WindowsTests
     ''' <summary>The program runs in German and sets its screen scale at start.</summary>
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        DatabaseUpdater.ApplyUiScale(400)
+        SetStartScale()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Threading.Thread.CurrentThread.CurrentCulture = _culture
-    End Sub
-
-    ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
-    Private NotInheritable Class ModalCloser
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
-        Public ReadOnly Seen As New List(Of String)
-        Public Sub New()
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.Modal Then
-                    Seen.Add(frm.GetType().Name & ": " & frm.Text)
-                    frm.Close()
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-    End Class
-
-    Private Shared Sub ShowAndSettle(frm As Form)
-        frm.ShowInTaskbar = False
-        ' Away from the pointer: a grid row under it that the failed load left empty would raise the hover error again and again.
-        frm.StartPosition = FormStartPosition.Manual
-        frm.Location = Cursor.Position + New Size(5, 5)
-        frm.Show()
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
     End Sub
 
     ''' <summary>The plan window as the main window opens it for a new plan of a site.</summary>

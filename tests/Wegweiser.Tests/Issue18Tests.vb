@@ -7,53 +7,12 @@ Imports Wegweiser
 ''' </summary>
 Public Class Issue18Tests
 
-    ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
-    Private NotInheritable Class ModalCloser
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
-        Public ReadOnly Seen As New List(Of String)
-        Public Sub New()
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.Modal Then
-                    Seen.Add(frm.GetType().Name & ": " & frm.Text)
-                    frm.Close()
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-    End Class
-
     ''' <summary>
     ''' The sizes the start sets (icon size 32 as ApplyUiScale describes it, picture offsets) and the
     ''' scale from the screen (400 = 1.0); the windows size their buttons and pictures by them.
     ''' </summary>
     Public Sub New()
-        DatabaseUpdater.BaseIconSize = 32
-        DatabaseUpdater.BaseOffsetX = 48
-        DatabaseUpdater.BaseOffsetY = 48
-        DatabaseUpdater.ApplyUiScale(400)
-    End Sub
-
-    Private Shared Function FindControl(parent As Control, name As String) As Control
-        Return parent.Controls.Find(name, True).FirstOrDefault()
-    End Function
-
-    Private Shared Sub ShowAndSettle(frm As Form)
-        frm.Show()
-        Settle()
-    End Sub
-
-    Private Shared Sub Settle()
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
+        SetStartScale()
     End Sub
 
     <Fact>

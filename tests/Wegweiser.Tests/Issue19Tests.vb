@@ -4,16 +4,9 @@
 ''' </summary>
 Public Class Issue19Tests
 
-    Private Shared Function Opened(Of T As Form)(frm As T) As T
-        frm.ShowInTaskbar = False
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
     <Fact>
     Public Sub GbAuswahl_opens_and_a_lasting_choice_is_stored_with_OK()
-        Using frm = Opened(New Wegweiser.frmGbAuswahl)
+        Using frm = Shown(New Wegweiser.frmGbAuswahl)
             Assert.True(frm.Visible)
             Assert.True(frm.btnSeldario.Visible And frm.btnDienst.Visible And frm.chkDontShowGbSelect.Visible)
             frm.chkDontShowGbSelect.Checked = True
@@ -25,7 +18,7 @@ Public Class Issue19Tests
 
     <Fact>
     Public Sub PWWieder_opens_and_its_bar_confirms_with_OK()
-        Using frm = Opened(New Wegweiser.frmPWWieder)
+        Using frm = Shown(New Wegweiser.frmPWWieder)
             Assert.True(frm.txtPW.Visible And frm.ctlDreiButtons.Visible)
             frm.Schliessen()
             Assert.Equal(DialogResult.OK, frm.DialogResult)
@@ -35,7 +28,7 @@ Public Class Issue19Tests
     <Fact>
     Public Sub ShowNews_at_start_offers_to_switch_the_news_off()
         Wegweiser.My.Settings.showNews = "1"
-        Using frm = Opened(New Wegweiser.frmShowNews)
+        Using frm = Shown(New Wegweiser.frmShowNews)
             Assert.True(frm.rtbNews.Visible And frm.chkNichtMehr.Visible)
             Assert.NotEqual("", frm.rtbNews.Text)
             frm.chkNichtMehr.Checked = True
@@ -49,7 +42,7 @@ Public Class Issue19Tests
         Wegweiser.My.Settings.showNews = "1"
         Using frm As New Wegweiser.frmShowNews
             frm.bAutostarted = False
-            Opened(frm)
+            Shown(frm)
             Assert.False(frm.chkNichtMehr.Visible)
             frm.chkNichtMehr.Checked = True
             frm.btn1.PerformClick()
@@ -62,7 +55,7 @@ Public Class Issue19Tests
         Wegweiser.My.Settings.gUsrSqlStart = False
         Using frm As New Wegweiser.frmWwEinstellungen
             frm.bOnlygUsrSqlStart = True
-            Opened(frm)
+            Shown(frm)
             Assert.False(frm.MainTabs.TabPages.Contains(frm.ReportTab))
             frm.chkSqlStart.Checked = True
             frm.btnOK.PerformClick()

@@ -14,53 +14,11 @@ Public Class Issue20MenuTests
     ''' <summary>The program runs in German, and its splash sets the screen scale (icon sizes) at start.</summary>
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        DatabaseUpdater.ApplyUiScale(400)
+        SetStartScale()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Threading.Thread.CurrentThread.CurrentCulture = _culture
-    End Sub
-
-    ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
-    Private NotInheritable Class ModalCloser
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
-        Public ReadOnly Seen As New List(Of String)
-        Public Sub New()
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.Modal Then
-                    Seen.Add(frm.GetType().Name & ": " & frm.Text)
-                    frm.Close()
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-    End Class
-
-    ''' <summary>frmMain shown and loaded (settings, checks, no database), beside the pointer.</summary>
-    Private Shared Function OpenMain() As frmMain
-        Dim main As New frmMain
-        main.ShowInTaskbar = False
-        main.StartPosition = FormStartPosition.Manual
-        main.Location = Cursor.Position + New Size(5, 5)
-        Using closer As New ModalCloser
-            main.Show()
-            Settle()
-        End Using
-        Return main
-    End Function
-
-    Private Shared Sub Settle()
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
     End Sub
 
     ''' <summary>Clicks the item and returns the modal windows the click opened (one closer at a time, so none is missed).</summary>

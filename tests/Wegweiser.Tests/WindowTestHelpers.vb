@@ -1,0 +1,85 @@
+''' <summary>
+''' What the window tests share: the scale the start sets, showing a window beside the pointer and
+''' letting it settle, finding a control by name, and frmMain opened as the start opens it.
+''' </summary>
+Friend Module WindowTestHelpers
+
+    ''' <summary>
+    ''' The sizes the start sets (icon size 32 as ApplyUiScale describes it, picture offsets) and the
+    ''' scale from the screen (400 = 1.0), as the splash does before any window opens; the windows
+    ''' size their buttons and pictures by them.
+    ''' </summary>
+    Friend Sub SetStartScale()
+        DatabaseUpdater.BaseIconSize = 32
+        DatabaseUpdater.BaseOffsetX = 48
+        DatabaseUpdater.BaseOffsetY = 48
+        DatabaseUpdater.ApplyUiScale(400)
+    End Sub
+
+    ''' <summary>
+    ''' Beside the pointer and out of the taskbar: an empty grid row under the pointer, left so by a
+    ''' failed load, would raise the hover message again and again.
+    ''' </summary>
+    Friend Sub PlaceBesidePointer(frm As Form)
+        frm.ShowInTaskbar = False
+        frm.StartPosition = FormStartPosition.Manual
+        frm.Location = Cursor.Position + New Size(5, 5)
+    End Sub
+
+    ''' <summary>Shows the window beside the pointer and lets it load and paint.</summary>
+    Friend Sub ShowAndSettle(frm As Form)
+        PlaceBesidePointer(frm)
+        frm.Show()
+        Settle()
+    End Sub
+
+    ''' <summary>Shows the window as ShowAndSettle does and gives it back.</summary>
+    Friend Function Shown(Of T As Form)(frm As T) As T
+        ShowAndSettle(frm)
+        Return frm
+    End Function
+
+    ''' <summary>Lets the message loop run for about 200 ms.</summary>
+    Friend Sub Settle()
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Next
+    End Sub
+
+    Friend Function FindControl(parent As Control, name As String) As Control
+        Return parent.Controls.Find(name, True).FirstOrDefault()
+    End Function
+
+    ''' <summary>frmMain shown and loaded (settings, checks, no database), beside the pointer.</summary>
+    Friend Function OpenMain() As frmMain
+        Dim main As New frmMain
+        Using closer As New ModalCloser
+            ShowAndSettle(main)
+        End Using
+        Return main
+    End Function
+
+End Module
+
+''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
+Friend NotInheritable Class ModalCloser
+    Implements IDisposable
+    Private WithEvents _timer As New Timer With {.Interval = 30}
+    Public ReadOnly Seen As New List(Of String)
+    Public Sub New()
+        _timer.Start()
+    End Sub
+    Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If frm.Modal Then
+                Seen.Add(frm.GetType().Name & ": " & frm.Text)
+                frm.Close()
+            End If
+        Next
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _timer.Stop()
+        _timer.Dispose()
+    End Sub
+End Class
