@@ -160,13 +160,9 @@ Public Class Issue11Tests
     ''' modal window that comes up meanwhile.
     ''' </summary>
     Private NotInheritable Class CancelAnswerer
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
+        Inherits ModalTimer
         Public Answered As Integer
-        Public Sub New()
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+        Protected Overrides Sub Tick()
             For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If TypeOf frm Is frmLoeschAbfrage AndAlso frm.Visible Then
                     Answered += 1
@@ -175,10 +171,6 @@ Public Class Issue11Tests
                     frm.Close()
                 End If
             Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
         End Sub
     End Class
 

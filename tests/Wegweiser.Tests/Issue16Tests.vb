@@ -10,16 +10,14 @@ Public Class Issue16Tests
 
     ''' <summary>Runs a step on the first modal window that comes up, then closes every modal window.</summary>
     Private NotInheritable Class ModalDriver16
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
+        Inherits ModalTimer
         Private ReadOnly _step As Action(Of Form)
         Private _done As Boolean
         Public ReadOnly Seen As New List(Of String)
         Public Sub New(Optional stepOnFirst As Action(Of Form) = Nothing)
             _step = stepOnFirst
-            _timer.Start()
         End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+        Protected Overrides Sub Tick()
             For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If Not frm.Modal Then Continue For
                 Seen.Add(frm.GetType().Name & ": " & frm.Text)
@@ -31,10 +29,6 @@ Public Class Issue16Tests
                 ' the next one.
                 If Not frm.IsDisposed AndAlso frm.Visible Then frm.BeginInvoke(New MethodInvoker(AddressOf frm.Close))
             Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
         End Sub
     End Class
 

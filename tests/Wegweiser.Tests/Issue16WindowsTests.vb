@@ -20,16 +20,15 @@ Public Class Issue16WindowsTests
     ''' closes every other modal window (message boxes) and then T itself.
     ''' </summary>
     Private NotInheritable Class WindowDriver16(Of T As Form)
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 40}
+        Inherits ModalTimer
         Private ReadOnly _check As Action(Of T)
         Public Checked As Boolean
         Public ReadOnly Seen As New List(Of String)
         Public Sub New(check As Action(Of T))
+            MyBase.New(40)
             _check = check
-            _timer.Start()
         End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+        Protected Overrides Sub Tick()
             For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If Not frm.Modal OrElse frm.IsDisposed Then Continue For
                 Dim name As String = frm.GetType().Name & ": " & frm.Text
@@ -53,10 +52,6 @@ Public Class Issue16WindowsTests
         ''' </summary>
         Private Shared Sub CloseLater(frm As Form)
             frm.BeginInvoke(New MethodInvoker(AddressOf frm.Close))
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
         End Sub
     End Class
 

@@ -6,25 +6,19 @@ Public Class Issue17Tests
 
     ''' <summary>Answers each modal window the test code opens with the given button.</summary>
     Private NotInheritable Class DialogAnswer
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
+        Inherits ModalTimer
         Private ReadOnly _answer As Action(Of Form)
         Public Seen As Form
         Public Sub New(answer As Action(Of Form))
             _answer = answer
-            _timer.Start()
         End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+        Protected Overrides Sub Tick()
             For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If frm.Modal And frm IsNot Seen Then
                     Seen = frm
                     _answer(frm)
                 End If
             Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
         End Sub
     End Class
 

@@ -62,24 +62,34 @@ Friend Module WindowTestHelpers
 
 End Module
 
-''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
-Friend NotInheritable Class ModalCloser
+''' <summary>A timer that looks at the open windows every few milliseconds while a test runs (until disposed).</summary>
+Friend MustInherit Class ModalTimer
     Implements IDisposable
-    Private WithEvents _timer As New Timer With {.Interval = 30}
-    Public ReadOnly Seen As New List(Of String)
-    Public Sub New()
+    Private WithEvents _timer As New Timer
+    Protected Sub New(Optional interval As Integer = 30)
+        _timer.Interval = interval
         _timer.Start()
     End Sub
-    Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
+    Protected MustOverride Sub Tick()
+    Private Sub TimerTick(sender As Object, e As EventArgs) Handles _timer.Tick
+        Tick()
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _timer.Stop()
+        _timer.Dispose()
+    End Sub
+End Class
+
+''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
+Friend NotInheritable Class ModalCloser
+    Inherits ModalTimer
+    Public ReadOnly Seen As New List(Of String)
+    Protected Overrides Sub Tick()
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If frm.Modal Then
                 Seen.Add(frm.GetType().Name & ": " & frm.Text)
                 frm.Close()
             End If
         Next
-    End Sub
-    Public Sub Dispose() Implements IDisposable.Dispose
-        _timer.Stop()
-        _timer.Dispose()
     End Sub
 End Class
