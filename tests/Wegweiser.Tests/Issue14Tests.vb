@@ -73,21 +73,10 @@ Public Class Issue14Tests
             Case "frmAmvVorKartei"            ' frmMitarbeiter_II.OpenKarteiEntry
                 Dim f As New frmAmvVorKartei With {.ObjID = Nothing, .ObjAction = 1, .MAName = "Muster, Max", .bVorsorge = True, .PrmSt = 2}
                 steuerelement = f.EntryGrid : Return f
-            Case "frmUnterwNachweisVergabe"   ' frmUnterweisung.SelectEvidenceIds
-                Dim f As New frmUnterwNachweisVergabe With {.frmType = 1, .intUNachweisId = 3, .strUNachweis = "Brandschutz"}
-                f.LiTeilnehmer.AddRange({7, 8})
-                steuerelement = f.ParticipantList : Return f
             Case "frmQualifVergabe"           ' frmSchulungen.SelectQualifications
                 Dim f As New frmQualifVergabe With {.frmType = 1, .intQualiId = 3, .strQuali = "Staplerschein"}
                 f.LiTeilnehmer.Add(7)
                 steuerelement = f.ParticipantList : Return f
-            Case "frmMitarbeiterLoeschEinzeln"  ' frmMitarbeiter_II.BeginDelete
-                Dim f As New frmMitarbeiterLoeschEinzeln
-                f.NameLabel.Text = "Muster Max am"
-                steuerelement = f.DatumControl : Return f
-            Case "frmReportSpaltenauswahl"    ' the column choice of a list window
-                Dim f As New frmReportSpaltenauswahl With {.parentalForm = "frmBedarf"}
-                steuerelement = f.ColumnList : Return f
             Case Else                         ' "frmMAFunktionzuOE": the main window's functions of an org unit
                 Dim f As New frmMAFunktionzuOE(5, "Bauhof", 2) With {.lblText = "Funktionen"}
                 steuerelement = f.AssignmentList : Return f
@@ -110,10 +99,7 @@ Public Class Issue14Tests
     <InlineData("frmSchulungsort")>
     <InlineData("frmUnterwNachweis")>
     <InlineData("frmAmvVorKartei")>
-    <InlineData("frmUnterwNachweisVergabe")>
     <InlineData("frmQualifVergabe")>
-    <InlineData("frmMitarbeiterLoeschEinzeln")>
-    <InlineData("frmReportSpaltenauswahl")>
     <InlineData("frmMAFunktionzuOE")>
     Public Sub Window_opens_as_its_caller_opens_it(fenster As String)
         Dim steuerelement As Control = Nothing

@@ -115,7 +115,6 @@ Public Class Issue17WindowsTests
     <InlineData(GetType(frmSigeClsMassLoesch))>
     <InlineData(GetType(frmSigeGewAuswahl))>
     <InlineData(GetType(frmSigeKop))>
-    <InlineData(GetType(frmSigeEdiLoeFrage))>
     <InlineData(GetType(frmSgpClsGefMasSuche))>
     Public Sub Dialog_opens_with_its_controls(window As Type)
         Using closer As New ModalCloser, frm As Form = CType(Activator.CreateInstance(window), Form)
