@@ -7,7 +7,11 @@ Partial Class frmMain
     ''' </summary>
     Private Sub edit()
         If dgvMain.CurrentRow Is Nothing Then Exit Sub
-        PrintHelpers.OpenTabForm(AppGlobals.ActiveTab, Me, CInt(Val(dgvMain.CurrentRow.Cells(0).Value)))
+        ' The tab's editor on this record: OpenEditorForTab reads the action from objAction and the
+        ' org units from the selected nodes' tags, joined as OpenSelectedItem joins them.
+        Dim knStr As String = String.Join(ResourceStrings.LookupString(22790), LISelKnoten.Select(Function(x) x.Tag.ToString))
+        objAction = objActionEnum.Edit
+        PrintHelpers.OpenEditorForTab(knStr, dgvMain.CurrentRow.Cells(ResourceStrings.LookupString(14053)).Value.ToString, False, Me)
         BuildTable()
     End Sub
 
