@@ -452,7 +452,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Runs the deferred click action once the delay has passed.
     ''' </summary>
-    Private Sub OnDelayTimerTick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDelayTimerTick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrDoubleClick.Tick
         ' The timer is stopped first so one click causes one action.
         tmrDoubleClick.Stop()
         Call HandleCellAction(_objectOne, _cellEventArgs)
@@ -465,7 +465,7 @@ Partial Public Class frmMain
     ''' A click only stores its arguments and starts tmrDoubleClick. The action runs later from
     ''' OnDelayTimerTick.
     ''' </summary>
-    Private Sub OnGridCellClickDelayed(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub OnGridCellClickDelayed(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvMain.CellClick
         If _clickPending Then
             tmrDoubleClick.Stop()
             ' This path passes the stored arguments of the earlier click, not this call's sender

@@ -445,7 +445,7 @@ schluss:
     ''' Rights level 1 only allows opening the node dialog with Enter. Level 2 or more also enables
     ''' the clipboard keys, delete, rename and the expand flags.
     ''' </summary>
-    Private Sub HandleTreeKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub HandleTreeKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NavigationTree.KeyDown
 
         If Baumrecht > 0 Then
             If e.KeyCode = Keys.Enter Then
@@ -500,7 +500,7 @@ schluss:
     ''' <summary>
     ''' Clears both modifier flags at once, whichever key caused the event.
     ''' </summary>
-    Private Sub ResetKeyFlags(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ResetKeyFlags(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NavigationTree.KeyUp
         ShiftKeyDown = False
         CtrlKeyDown = False
     End Sub
@@ -510,7 +510,7 @@ schluss:
     ''' IncludeSubNodesCheckBox is checked, LiselohneKinder leaves out nodes whose ancestor is
     ''' already listed.
     ''' </summary>
-    Private Sub HandleTreeNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub HandleTreeNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles NavigationTree.AfterSelect
         Try
             StopClickTimer()
             ' This check comes after StopClickTimer, so the timer is stopped even when the rest is

@@ -397,7 +397,7 @@ Partial Public Class frmMain
         End Select
     End Function
 
-    Private Sub MoveNodeUp(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MoveNodeUp(ByVal sender As Object, ByVal e As System.EventArgs) Handles bthHoeher.Click
 
         Dim oSelectedNode As TreeNode = NavigationTree.SelectedNode
         If Nothing Is oSelectedNode Then Exit Sub
@@ -430,7 +430,7 @@ Partial Public Class frmMain
         Call sbReihenfolgeSetzen()
     End Sub
 
-    Private Sub MoveNodeDown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MoveNodeDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles bthTiefer.Click
         Dim oSelectedNode As TreeNode = NavigationTree.SelectedNode
         If Nothing Is oSelectedNode Then Exit Sub
         If oSelectedNode.Level = 0 Then Exit Sub
@@ -459,7 +459,7 @@ Partial Public Class frmMain
         Call sbReihenfolgeSetzen()
     End Sub
 
-    Private Sub AddCategoryNode(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub AddCategoryNode(ByVal sender As System.Object, ByVal e As EventArgs) Handles treecontextNewOrganisationseinheit.Click
         Dim lBefehlID As Integer
 
         ' CheckNodeLimit True stops before the user is even asked for a title.
@@ -508,7 +508,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub AddItemNode(ByVal sender As System.Object, ByVal e As EventArgs)
+    Private Sub AddItemNode(ByVal sender As System.Object, ByVal e As EventArgs) Handles treecontextNewNiederlassung.Click
         Dim lBefehlID As Integer
 
         If CheckNodeLimit(NavigationTree.SelectedNode) Then Exit Sub

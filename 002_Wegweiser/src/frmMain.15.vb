@@ -4,7 +4,7 @@ Partial Public Class frmMain
 #Region "Formularroutinen"
 
 
-    Private Sub AddNamedNode(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AddNamedNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextNewBetrieb.Click
         'Methode 1 - Prüfung der Rechte für die Knotenart
 
         Dim bolOK As Boolean = CheckNodeLimit(NavigationTree.SelectedNode)
@@ -76,7 +76,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Same flow as AddNamedNode, differing only in prompt texts and the history entry kind.
     ''' </summary>
-    Private Sub AddCodedNode(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AddCodedNode(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextNewAbteilung.Click
         'Methode 1 - Prüfung der Rechte für die Knotenart
 
         Dim bolOK As Boolean = CheckNodeLimit(NavigationTree.SelectedNode)
@@ -167,7 +167,7 @@ Partial Public Class frmMain
         sbReihenfolgeSetzen()
 
     End Sub
-    Private Sub PasteNodesExpanded(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PasteNodesExpanded(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextNewBaustelle.Click
         Dim bolOK As Boolean = CheckNodeLimit(NavigationTree.SelectedNode)
         If bolOK = True Then Exit Sub
 
@@ -248,7 +248,7 @@ Partial Public Class frmMain
     ''' Unlike PasteNodesExpanded, LISelKnoten is not cleared up front. If no node is added, it
     ''' keeps its previous contents.
     ''' </summary>
-    Private Sub PasteNodesSelected(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PasteNodesSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextNewObjekt.Click
         Dim bolOK As Boolean = CheckNodeLimit(NavigationTree.SelectedNode)
         If bolOK = True Then Exit Sub
 
@@ -391,7 +391,7 @@ Partial Public Class frmMain
         Return result
     End Function
 
-    Private Sub OpenNodeDialogAndRefresh(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenNodeDialogAndRefresh(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEigenschaften.Click
         sbTreeOpenNodeDialog(objTyp)
         ' The table is rebuilt only when ActiveTab is DokumenteFirma.
         If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.DokumenteFirma Then
@@ -399,7 +399,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ChangeNodeIcon(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ChangeNodeIcon(ByVal sender As Object, ByVal e As System.EventArgs) Handles IconÄndernToolStripMenuItem.Click
         FadeEffect.BeginFadeIn(Me, False)
         Try
 
@@ -423,19 +423,19 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnAddClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAddClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextCut.Click
         AssignObject()
     End Sub
 
-    Private Sub OnEditClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnEditClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextCopy.Click
         RelocateObject()
     End Sub
 
-    Private Sub OnMoveClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnMoveClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextInsert.Click
         ProcessTreeAction()
     End Sub
 
-    Private Sub OnDeleteClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDeleteClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextDelete.Click
         DeleteSelectedNodes()
     End Sub
 
@@ -448,7 +448,7 @@ Partial Public Class frmMain
         Next
     End Sub
 
-    Private Sub OnExpandAllClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnExpandAllClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExpandButton.Click, mnuKnotenErweitern.Click, AlleKnotenAufklappenToolStripMenuItem.Click
         Try
             If NavigationTree.SelectedNode Is Nothing Then Exit Sub
             NavigationTree.SelectedNode.Expand()
@@ -461,7 +461,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub OnCollapseClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnCollapseClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CollapseButton.Click, mnuKnotenreduzieren.Click
         If NavigationTree.SelectedNode Is Nothing Then Exit Sub
         If NavigationTree.SelectedNode.IsExpanded Then
             NavigationTree.SelectedNode.Collapse()

@@ -288,15 +288,15 @@ Partial Public Class frmMain
         End With
     End Sub
 
-    Private Sub OnAssignClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnAssignClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsTable_Ausschneiden.Click
         AssignObject()
     End Sub
 
-    Private Sub OnDeleteClick2(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnDeleteClick2(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsTable_Zuordnungloeschen.Click
         deleteZuordnung()
     End Sub
 
-    Private Sub OnRelocateClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRelocateClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmsTable_Copy.Click
         RelocateObject()
     End Sub
 

@@ -116,7 +116,7 @@ Partial Public Class frmMain
         Me.FormUpdate(True, False)
     End Sub
 
-    Private Sub AddChildEntry(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AddChildEntry(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextNewBauabschnittToolStripMenuItem.Click
         Dim newId As Integer
         Dim position As Integer
         Dim limitReached As Boolean = Me.CheckNodeLimit(Me.NavigationTree.SelectedNode)
@@ -142,7 +142,7 @@ Partial Public Class frmMain
         Me.sbReihenfolgeSetzen()
     End Sub
 
-    Private Sub AddSiblingEntry(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AddSiblingEntry(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextNewBereichBToolStripMenuItem.Click
         Dim newId As Integer
         Dim limitReached As Boolean = Me.CheckNodeLimit(Me.NavigationTree.SelectedNode)
         If limitReached Then Exit Sub
@@ -167,7 +167,7 @@ Partial Public Class frmMain
         Me.sbReihenfolgeSetzen()
     End Sub
 
-    Private Sub AddEntryAndExpand(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AddEntryAndExpand(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextNewObjektabschnittToolStripMenuItem.Click
         Dim newId As Integer
         Dim limitReached As Boolean = Me.CheckNodeLimit(Me.NavigationTree.SelectedNode)
         If limitReached Then Exit Sub
@@ -192,7 +192,7 @@ Partial Public Class frmMain
         Me.NavigationTree.SelectedNode.Expand()
     End Sub
 
-    Private Sub AddEntryBelow(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AddEntryBelow(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextNewBereichOToolStripMenuItem.Click
         Dim newId As Integer
         Dim limitReached As Boolean = Me.CheckNodeLimit(Me.NavigationTree.SelectedNode)
         If limitReached Then Exit Sub
@@ -216,7 +216,7 @@ Partial Public Class frmMain
         Me.NavigationTree.SelectedNode.Expand()
     End Sub
 
-    Private Sub EditDocuments(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub EditDocuments(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbaDokumente.Click
         Dim ownerName As String = DatabaseMaintenance.GetOwnerName(AppGlobals.CurrentUserLevel)
         Call FadeEffect.BeginFadeIn(Me, False)
         Dim docForm As New frmDokuVerwaltung
@@ -337,7 +337,7 @@ Partial Public Class frmMain
         Next
     End Sub
 
-    Private Sub LoadProjectTree(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub LoadProjectTree(ByVal sender As Object, ByVal e As EventArgs) Handles tsmiDatenbankÖffnen.Click
         Try
             ' Nothing is loaded while the completion notice is shown.
             If DocumentTools.ShowCompletionNotice() Then Exit Sub
@@ -366,7 +366,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ReloginSql(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ReloginSql(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiSqlBenutzerWechseln.Click
         ' A login is asked for only when there is no SQL user id. Cancelling the login leaves
         ' before the timer is touched.
         If lorreVel.JVDB.gSQLAktUserID < 0 Then

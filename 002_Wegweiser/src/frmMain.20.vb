@@ -76,7 +76,7 @@ Partial Public Class frmMain
     Private Sub miAkteSichern_Click(sender As Object, e As EventArgs) Handles miAkteSichern.Click
         BackupMe()
     End Sub
-    Private Sub miAkteSichernDialog_Click(sender As Object, e As EventArgs)
+    Private Sub miAkteSichernDialog_Click(sender As Object, e As EventArgs) Handles tsmiNeueFirmendatenbank.Click
         ' In resolved mode the separate resolved backup is used instead of the dialog below.
         If DatabaseUpdater.AlreadyResolved Then
             BackupResolved()
@@ -316,7 +316,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub miAkteKopie_Click(sender As Object, e As EventArgs)
+    Private Sub miAkteKopie_Click(sender As Object, e As EventArgs) Handles tsmiFirmendatenbankSpeichernUnter.Click
 
         If DatabaseUpdater.AlreadyResolved Then
             ' In resolved mode a copy needs full rights. Otherwise BackupAs runs only once
@@ -386,7 +386,7 @@ Partial Public Class frmMain
         BuildTable()
     End Sub
 
-    Private Sub miArbeitsmittel_Click(sender As Object, e As EventArgs)
+    Private Sub miArbeitsmittel_Click(sender As Object, e As EventArgs) Handles TsmiArbeitsmittel.Click
         Const colArbeitsmittel = CInt(AppGlobals.SelectedTabNames.Arbeitsmittel)
         PrintHelpers.OpenTabForm(colArbeitsmittel, Me, 0)
         BuildTable()
@@ -430,7 +430,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub miMitarbeiter_Click(sender As Object, e As EventArgs)
+    Private Sub miMitarbeiter_Click(sender As Object, e As EventArgs) Handles tsmiMitarbeiter_II.Click
         Const colMitarbeiter = CInt(AppGlobals.SelectedTabNames.Mitarbeiter)
         PrintHelpers.OpenTabForm(colMitarbeiter, Me, 0)
         BuildTable()
@@ -448,7 +448,7 @@ Partial Public Class frmMain
         BuildTable()
     End Sub
 
-    Private Sub miGefahrstoff_Click(sender As Object, e As EventArgs)
+    Private Sub miGefahrstoff_Click(sender As Object, e As EventArgs) Handles TsmiGefahrstoff.Click
         Const colGefahrstoff = CInt(AppGlobals.SelectedTabNames.Gefahrstoff)
         PrintHelpers.OpenTabForm(colGefahrstoff, Me, 0)
         BuildTable()

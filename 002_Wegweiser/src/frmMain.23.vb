@@ -19,7 +19,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Forwards the click to edit().
     ''' </summary>
-    Private Sub OnEditClick2(sender As Object, e As EventArgs)
+    Private Sub OnEditClick2(sender As Object, e As EventArgs) Handles btnEdit.Click
         edit()
     End Sub
     ''' <summary>
@@ -455,7 +455,7 @@ Partial Public Class frmMain
     ''' Despite its name, on the Gefahrstoff tab this runs a file import instead of deleting an
     ''' assignment. Every other tab removes the assignment.
     ''' </summary>
-    Public Sub btnDelete_Click(sender As Object, e As EventArgs)
+    Public Sub btnDelete_Click(sender As Object, e As EventArgs) Handles btnDelete.Click
         If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Gefahrstoff Then
             Dim openFileDialog1 As New OpenFileDialog()
             Dim datei As String
@@ -494,7 +494,7 @@ Partial Public Class frmMain
     ''' stops when a selected row shows the marker text in the first matching column. Otherwise it
     ''' always ends in setzbrief().
     ''' </summary>
-    Private Sub CheckSelectionAndProceed(sender As Object, e As EventArgs)
+    Private Sub CheckSelectionAndProceed(sender As Object, e As EventArgs) Handles PrintButton.Click
         If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Betriebsanweisung Then
             MsgBox(ResourceStrings.LookupString(302812))
             Exit Sub

@@ -438,7 +438,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub OnTreeMouseUp(sender As Object, e As MouseEventArgs)
+    Private Sub OnTreeMouseUp(sender As Object, e As MouseEventArgs) Handles NavigationTree.MouseUp
         Try
             Dim hitInfo As TreeViewHitTestInfo = NavigationTree.HitTest(e.Location)
             ' A click on an empty tree area leaves the selection and context menu unchanged.

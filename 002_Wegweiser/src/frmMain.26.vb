@@ -280,7 +280,7 @@ Partial Public Class frmMain
         Public bTableCut As Boolean
     End Class
 
-    Private Sub HandleFileDrop(sender As Object, e As DragEventArgs)
+    Private Sub HandleFileDrop(sender As Object, e As DragEventArgs) Handles Me.DragDrop
 
         Dim z As Boolean = True
         'Daten holen
@@ -326,7 +326,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub HandleFileDragEnter(sender As Object, e As DragEventArgs)
+    Private Sub HandleFileDragEnter(sender As Object, e As DragEventArgs) Handles Me.DragEnter
 
         ' Effect defaults to None; without setting it the drop is refused and HandleFileDrop never
         ' runs.
