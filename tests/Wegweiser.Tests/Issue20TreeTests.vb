@@ -15,7 +15,10 @@ Public Class Issue20TreeTests
     ''' <summary>The program runs in German, and its splash sets the screen scale (icon sizes) at start.</summary>
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        DatabaseUpdater.ApplyUiScale(400)
+        ' A failure of the scale is reported in a message box, which is closed.
+        Using New ModalCloser
+            DatabaseUpdater.ApplyUiScale(400)
+        End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
