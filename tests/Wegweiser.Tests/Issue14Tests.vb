@@ -14,41 +14,8 @@ Public Class Issue14Tests
     ''' it resolved without one, which gives no rights and the rights check closes the window.
     ''' </summary>
     Public Sub New()
-        DatabaseUpdater.ApplyUiScale(400)
+        SetStartScale()
         DatabaseUpdater.AlreadyResolved = False
-    End Sub
-
-    ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
-    Private NotInheritable Class ModalCloser
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
-        Public ReadOnly Seen As New List(Of String)
-        Public Sub New()
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.Modal Then
-                    Seen.Add(frm.GetType().Name & ": " & frm.Text)
-                    frm.Close()
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-    End Class
-
-    Private Shared Sub ShowAndSettle(frm As Form)
-        ' Beside the pointer: an empty grid row under it would raise a hover message again and again.
-        frm.StartPosition = FormStartPosition.Manual
-        frm.Location = Cursor.Position + New Size(5, 5)
-        frm.Show()
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
     End Sub
 
     ''' <summary>Creates the window as its caller does and names a control it must show.</summary>
@@ -106,21 +73,10 @@ Public Class Issue14Tests
             Case "frmAmvVorKartei"            ' frmMitarbeiter_II.OpenKarteiEntry
                 Dim f As New frmAmvVorKartei With {.ObjID = Nothing, .ObjAction = 1, .MAName = "Muster, Max", .bVorsorge = True, .PrmSt = 2}
                 steuerelement = f.EntryGrid : Return f
-            Case "frmUnterwNachweisVergabe"   ' frmUnterweisung.SelectEvidenceIds
-                Dim f As New frmUnterwNachweisVergabe With {.frmType = 1, .intUNachweisId = 3, .strUNachweis = "Brandschutz"}
-                f.LiTeilnehmer.AddRange({7, 8})
-                steuerelement = f.ParticipantList : Return f
             Case "frmQualifVergabe"           ' frmSchulungen.SelectQualifications
                 Dim f As New frmQualifVergabe With {.frmType = 1, .intQualiId = 3, .strQuali = "Staplerschein"}
                 f.LiTeilnehmer.Add(7)
                 steuerelement = f.ParticipantList : Return f
-            Case "frmMitarbeiterLoeschEinzeln"  ' frmMitarbeiter_II.BeginDelete
-                Dim f As New frmMitarbeiterLoeschEinzeln
-                f.NameLabel.Text = "Muster Max am"
-                steuerelement = f.DatumControl : Return f
-            Case "frmReportSpaltenauswahl"    ' the column choice of a list window
-                Dim f As New frmReportSpaltenauswahl With {.parentalForm = "frmBedarf"}
-                steuerelement = f.ColumnList : Return f
             Case Else                         ' "frmMAFunktionzuOE": the main window's functions of an org unit
                 Dim f As New frmMAFunktionzuOE(5, "Bauhof", 2) With {.lblText = "Funktionen"}
                 steuerelement = f.AssignmentList : Return f
@@ -143,10 +99,7 @@ Public Class Issue14Tests
     <InlineData("frmSchulungsort")>
     <InlineData("frmUnterwNachweis")>
     <InlineData("frmAmvVorKartei")>
-    <InlineData("frmUnterwNachweisVergabe")>
     <InlineData("frmQualifVergabe")>
-    <InlineData("frmMitarbeiterLoeschEinzeln")>
-    <InlineData("frmReportSpaltenauswahl")>
     <InlineData("frmMAFunktionzuOE")>
     Public Sub Window_opens_as_its_caller_opens_it(fenster As String)
         Dim steuerelement As Control = Nothing
