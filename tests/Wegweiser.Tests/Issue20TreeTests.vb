@@ -17,55 +17,12 @@ Public Class Issue20TreeTests
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         ' A failure of the scale is reported in a message box, which is closed.
         Using New ModalCloser
-            DatabaseUpdater.ApplyUiScale(400)
+            SetStartScale()
         End Using
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Threading.Thread.CurrentThread.CurrentCulture = _culture
-    End Sub
-
-    ''' <summary>Closes each modal window (message boxes, dialogs) and notes its type and caption.</summary>
-    Private NotInheritable Class ModalCloser
-        Implements IDisposable
-        Private WithEvents _timer As New Timer With {.Interval = 30}
-        Public ReadOnly Seen As New List(Of String)
-        Public Sub New()
-            _timer.Start()
-        End Sub
-        Private Sub Tick(sender As Object, e As EventArgs) Handles _timer.Tick
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.Modal Then
-                    Seen.Add(frm.GetType().Name & ": " & frm.Text)
-                    frm.Close()
-                End If
-            Next
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            _timer.Stop()
-            _timer.Dispose()
-        End Sub
-    End Class
-
-    ''' <summary>
-    ''' frmMain shown and loaded (settings, checks, no database), beside the pointer so that no
-    ''' grid lies under it.
-    ''' </summary>
-    Private Shared Function OpenMain() As frmMain
-        Dim main As New frmMain
-        main.ShowInTaskbar = False
-        main.StartPosition = FormStartPosition.Manual
-        main.Location = Cursor.Position + New Size(5, 5)
-        main.Show()
-        Settle()
-        Return main
-    End Function
-
-    Private Shared Sub Settle()
-        For i As Integer = 1 To 20
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Next
     End Sub
 
     ''' <summary>A company root with a unit below it and one below that; tags are the record ids.</summary>
@@ -141,7 +98,8 @@ Public Class Issue20TreeTests
 
     <Fact>
     Public Sub Closing_the_window_stores_its_size()
-        Dim saved As Size = Global.Wegweiser.My.MySettings.Default.frmMainSize
+        Dim settings = Global.Wegweiser.My.MySettings.Default
+        Dim saved As Size = settings.frmMainSize
         Try
             Using closer As New ModalCloser
                 Dim main As frmMain = OpenMain()
@@ -152,10 +110,10 @@ Public Class Issue20TreeTests
                 main.Close()
                 Settle()
                 Assert.True(main.IsDisposed)
-                Assert.Equal(size, Global.Wegweiser.My.MySettings.Default.frmMainSize)
+                Assert.Equal(size, settings.frmMainSize)
             End Using
         Finally
-            Global.Wegweiser.My.MySettings.Default.frmMainSize = saved
+            settings.frmMainSize = saved
         End Try
     End Sub
 
