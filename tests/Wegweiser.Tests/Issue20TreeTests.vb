@@ -64,6 +64,8 @@ Public Class Issue20TreeTests
             main.NavigationTree.SelectedNode = AddNodes(main.NavigationTree)
             closer.Seen.Clear()
 
+            ' As the user does: the tree's menu opens over the tree, then its item is clicked.
+            main.cmsTree.Show(main.NavigationTree, Point.Empty)
             main.IconÄndernToolStripMenuItem.PerformClick()
             Assert.Contains(closer.Seen, Function(s) s.StartsWith("frmIconWahl"))
         End Using
