@@ -7,6 +7,13 @@ Partial Public Class frmMain
 
 #Region "Datei"
 
+    ''' <summary>A window of the menu as the main window shows its dialogs: faded in, modal, faded out.</summary>
+    Private Sub ShowDialogFaded(ByVal frm As Form)
+        FadeEffect.BeginFadeIn(Me, False)
+        frm.ShowDialog()
+        FadeEffect.BeginFadeOut(Me)
+    End Sub
+
     Private Sub tsmiDatenbankKomprimieren_Click(sender As Object, e As EventArgs) Handles tsmiDatenbankKomprimieren.Click
         Me.Cursor = Cursors.WaitCursor
         DatabaseMaintenance.CompactDatabase(AppGlobals.FDB, False)
@@ -215,9 +222,7 @@ Partial Public Class frmMain
 
     Private Sub tsmiSigeKop_Click(sender As Object, e As EventArgs) Handles tsmiSigeKop.Click
         Dim cSigeKop As New frmSigeKop
-        FadeEffect.BeginFadeIn(Me, False)
-        cSigeKop.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(cSigeKop)
         BuildTable()
     End Sub
 
@@ -243,17 +248,11 @@ Partial Public Class frmMain
 
     ''' <summary>The appointments window; the day-view button shows the count of today's entries.</summary>
     Private Sub tsmiTermine_Click(sender As Object, e As EventArgs) Handles tsmiTermine.Click, btnTagesanzeige.Click
-        Dim frm As New frmTermine
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(New frmTermine)
     End Sub
 
     Private Sub tsmiTermineHeuteKonfig_Click(sender As Object, e As EventArgs) Handles tsmiTermineHeuteKonfig.Click
-        Dim frm As New frmTermineHeuteKonfig
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(New frmTermineHeuteKonfig)
     End Sub
 
     Private Sub TsmiAMS_Click(sender As Object, e As EventArgs) Handles TsmiAMS.Click
@@ -280,24 +279,15 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub tsmiSpeicherpfade_Click(sender As Object, e As EventArgs) Handles tsmiSpeicherpfade.Click
-        Dim frm As New frmSpeicherpfade
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(New frmSpeicherpfade)
     End Sub
 
     Private Sub tsmiDatenaustausch_Click(sender As Object, e As EventArgs) Handles tsmiDatenaustausch.Click
-        Dim frm As New frmDatenAustausch
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(New frmDatenAustausch)
     End Sub
 
     Private Sub tsmiWwEinstellungen_Click(sender As Object, e As EventArgs) Handles tsmiWwEinstellungen.Click
-        Dim frm As New frmWwEinstellungen
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(New frmWwEinstellungen)
     End Sub
 
 #End Region
@@ -344,30 +334,19 @@ Partial Public Class frmMain
     Private Sub tsmiErrSenden_Click(sender As Object, e As EventArgs) Handles tsmiErrSenden.Click, tsm2ErrSenden.Click
         Dim frm As New frmErrSenden
         If sender Is tsm2ErrSenden Then frm.frmState = 2
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(frm)
     End Sub
 
     Private Sub tsmiInternetLinks_Click(sender As Object, e As EventArgs) Handles tsmiInternetLinks.Click
-        Dim frm As New frmInternetlinks
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(New frmInternetlinks)
     End Sub
 
     Private Sub tsmiInfo_Click(sender As Object, e As EventArgs) Handles tsmiInfo.Click
-        Dim frm As New frmInfo
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(New frmInfo)
     End Sub
 
     Private Sub tsmiServicePacks_Click(sender As Object, e As EventArgs) Handles tsmiServicePacks.Click
-        Dim frm As New frmServicePacks
-        FadeEffect.BeginFadeIn(Me, False)
-        frm.ShowDialog()
-        FadeEffect.BeginFadeOut(Me)
+        ShowDialogFaded(New frmServicePacks)
     End Sub
 
 #End Region
