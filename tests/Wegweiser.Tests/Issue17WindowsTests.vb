@@ -7,19 +7,7 @@ Imports Wegweiser
 ''' show their own messages; the tests close every modal window that comes up.
 ''' </summary>
 Public Class Issue17WindowsTests
-    Implements IDisposable
-
-    Private ReadOnly _culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-
-    ''' <summary>The program runs in German and sets its screen scale at start.</summary>
-    Public Sub New()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        SetStartScale()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Threading.Thread.CurrentThread.CurrentCulture = _culture
-    End Sub
+    Inherits GermanStartTests
 
     ''' <summary>The plan window as the main window opens it for a new plan of a site.</summary>
     Private Shared Function NewPlanOfSite() As frmSgpClsStart

@@ -7,19 +7,7 @@ Imports Wegweiser
 ''' which the timer closes again.
 ''' </summary>
 Public Class Issue20MenuTests
-    Implements IDisposable
-
-    Private ReadOnly _culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-
-    ''' <summary>The program runs in German, and its splash sets the screen scale (icon sizes) at start.</summary>
-    Public Sub New()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        SetStartScale()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Threading.Thread.CurrentThread.CurrentCulture = _culture
-    End Sub
+    Inherits GermanStartTests
 
     ''' <summary>Clicks the item and returns the modal windows the click opened (one closer at a time, so none is missed).</summary>
     Private Shared Function Click(ByVal item As ToolStripItem) As List(Of String)

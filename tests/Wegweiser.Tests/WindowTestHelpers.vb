@@ -62,6 +62,25 @@ Friend Module WindowTestHelpers
 
 End Module
 
+''' <summary>
+''' Tests of windows that run as the program does: in German, with the screen scale the splash sets
+''' at start; the culture is given back afterwards.
+''' </summary>
+Public MustInherit Class GermanStartTests
+    Implements IDisposable
+
+    Private ReadOnly _culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+
+    Protected Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        SetStartScale()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Threading.Thread.CurrentThread.CurrentCulture = _culture
+    End Sub
+End Class
+
 ''' <summary>A timer that looks at the open windows every few milliseconds while a test runs (until disposed).</summary>
 Friend MustInherit Class ModalTimer
     Implements IDisposable
