@@ -8,22 +8,7 @@ Imports Wegweiser
 ''' database end at that host with their own messages, which the tests close.
 ''' </summary>
 Public Class Issue20TreeTests
-    Implements IDisposable
-
-    Private ReadOnly _culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-
-    ''' <summary>The program runs in German, and its splash sets the screen scale (icon sizes) at start.</summary>
-    Public Sub New()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        ' A failure of the scale is reported in a message box, which is closed.
-        Using New ModalCloser
-            SetStartScale()
-        End Using
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Threading.Thread.CurrentThread.CurrentCulture = _culture
-    End Sub
+    Inherits GermanStartTests
 
     ''' <summary>A company root with a unit below it and one below that; tags are the record ids.</summary>
     Private Shared Function AddNodes(ByVal tree As TreeView) As TreeNode
@@ -64,8 +49,6 @@ Public Class Issue20TreeTests
             main.NavigationTree.SelectedNode = AddNodes(main.NavigationTree)
             closer.Seen.Clear()
 
-            ' As the user does: the tree's menu opens over the tree, then its item is clicked.
-            main.cmsTree.Show(main.NavigationTree, Point.Empty)
             main.IconÄndernToolStripMenuItem.PerformClick()
             Assert.Contains(closer.Seen, Function(s) s.StartsWith("frmIconWahl"))
         End Using

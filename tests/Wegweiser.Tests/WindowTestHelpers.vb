@@ -81,14 +81,26 @@ Public MustInherit Class GermanStartTests
     End Sub
 End Class
 
-''' <summary>A timer that looks at the open windows every few milliseconds while a test runs (until disposed).</summary>
+''' <summary>
+''' A timer that looks at the open windows every few milliseconds while a test runs (until disposed).
+''' Disposed, it gives the thread back the application context it found and takes closed windows off
+''' the open ones: Mono's dialog loop does both only when the dialog ends normally, and a dialog whose
+''' Load fails (the icon choice finds no folder ico beside the test host) stays behind, so the next
+''' drop-down menu would take the closed dialog as its owner and end the test host.
+''' </summary>
 Friend MustInherit Class ModalTimer
     Implements IDisposable
+    Private Shared ReadOnly MonoThread As Type = GetType(Application).GetNestedType("MWFThread", Reflection.BindingFlags.NonPublic)
     Private WithEvents _timer As New Timer
+    Private ReadOnly _context As Object = ThreadContext()
     Protected Sub New(Optional interval As Integer = 30)
         _timer.Interval = interval
         _timer.Start()
     End Sub
+    Private Shared Function ThreadContext() As Object
+        If MonoThread Is Nothing Then Return Nothing
+        Return MonoThread.GetProperty("Context").GetValue(MonoThread.GetProperty("Current").GetValue(Nothing))
+    End Function
     Protected MustOverride Sub Tick()
     Private Sub TimerTick(sender As Object, e As EventArgs) Handles _timer.Tick
         Tick()
@@ -96,6 +108,11 @@ Friend MustInherit Class ModalTimer
     Public Sub Dispose() Implements IDisposable.Dispose
         _timer.Stop()
         _timer.Dispose()
+        If MonoThread Is Nothing Then Return
+        MonoThread.GetProperty("Context").SetValue(MonoThread.GetProperty("Current").GetValue(Nothing), _context)
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.IsDisposed).ToList()
+            GetType(Application).GetMethod("RemoveForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {frm})
+        Next
     End Sub
 End Class
 
