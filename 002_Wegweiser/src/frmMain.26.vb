@@ -170,7 +170,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ChooseFont(e As Object, g As EventArgs) Handles FontMenuItem.Click
+    Private Sub ChooseFont(e As Object, g As EventArgs) Handles FontMenuItem.Click, FirstButton2.Click
 
         Dim frm As New FontDialog With {
 .Font = gFntStd

@@ -99,6 +99,53 @@ Partial Public Class frmMain
         BuildTable()
     End Sub
 
+    ''' <summary>
+    ''' The menu items that open the overview of their tab (Übersichten, Extras' Begehungsprotokoll, SQL's
+    ''' rights of users and groups); the classic plans (frmSigePlanStart) and classic 2.0 (frmSgpClsStart)
+    ''' as OpenSelectedItem pairs them with their tabs.
+    ''' </summary>
+    Private Sub WireOverviewItems(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim tabs As New Dictionary(Of ToolStripItem, AppGlobals.SelectedTabNames) From {
+            {TsmiPersonaleinsatz, AppGlobals.SelectedTabNames.Personaleinsatz},
+            {TsmiNachunternehmer, AppGlobals.SelectedTabNames.Nachunternehmer},
+            {TsmiBaustelle, AppGlobals.SelectedTabNames.Baustellen},
+            {TsmiObjekt, AppGlobals.SelectedTabNames.Objekte},
+            {TsmiArbeitsmittelpruefung, AppGlobals.SelectedTabNames.Arbeitsmittelpruefung},
+            {TsmiPSA, AppGlobals.SelectedTabNames.PSA},
+            {tsmiPSAPruefung, AppGlobals.SelectedTabNames.PSAPruefung},
+            {TsmiDokumente, AppGlobals.SelectedTabNames.DokumenteFirma},
+            {TsmiQualifikation, AppGlobals.SelectedTabNames.Qualifikationen},
+            {TsmiSchulungen, AppGlobals.SelectedTabNames.Schulungen},
+            {TsmiSchulungsort, AppGlobals.SelectedTabNames.Schulungsorte},
+            {TsmiUnterweisung, AppGlobals.SelectedTabNames.Unterweisungen},
+            {tsmiUnterwnachweis, AppGlobals.SelectedTabNames.UnterwNachweis},
+            {tsmiAmvUntersuchung, AppGlobals.SelectedTabNames.AMVUntersuchung},
+            {tsmiAMVUngGrp, AppGlobals.SelectedTabNames.Untersuchgruppe},
+            {tsmiEignungsUntersuchung, AppGlobals.SelectedTabNames.Eignungsuntersuchung},
+            {tsmiEignungsUnterGrp, AppGlobals.SelectedTabNames.Eiguntersgruppe},
+            {tsmiUnfallstatistik, AppGlobals.SelectedTabNames.Unfaelle},
+            {tsmiGefBuWk, AppGlobals.SelectedTabNames.GefBuWk},
+            {tsmiGefBuBa, AppGlobals.SelectedTabNames.Betriebsanweisung},
+            {tsmiSiGePlan, AppGlobals.SelectedTabNames.SiGePlan},
+            {tsmiSigePlanStart, AppGlobals.SelectedTabNames.SiGePlanClassic},
+            {tsmiSgpClsStart, AppGlobals.SelectedTabNames.SiGePlanNeu},
+            {tsmiSiGeAlternativeStart, AppGlobals.SelectedTabNames.SiGePlanAlternative},
+            {tsmiSigeDirektStart, AppGlobals.SelectedTabNames.SiGePlanDirekt},
+            {tsmiUnterlage, AppGlobals.SelectedTabNames.Unterlagen},
+            {tsmiVorank, AppGlobals.SelectedTabNames.Vorank},
+            {tsmiAushang, AppGlobals.SelectedTabNames.Aushang},
+            {tsmiMblCst, AppGlobals.SelectedTabNames.MobileGeraete},
+            {tsmiMblVorgang, AppGlobals.SelectedTabNames.MobileVorgaenge},
+            {tsmibegpro, AppGlobals.SelectedTabNames.Begehungsprotokoll},
+            {tsmiSqlRechteBenutzer, AppGlobals.SelectedTabNames.Benutzer},
+            {tsmiSqlRechteGruppen, AppGlobals.SelectedTabNames.Benutzergruppe}
+        }
+        For Each item As KeyValuePair(Of ToolStripItem, AppGlobals.SelectedTabNames) In tabs
+            Dim tab As AppGlobals.SelectedTabNames = item.Value
+            AddHandler item.Key.Click, Sub() OpenOverview(tab)
+        Next
+    End Sub
+
     Private Sub tsmiStammdaten_Click(sender As Object, e As EventArgs) Handles tsmiStammdaten.Click
         MainTabControl.SelectedTab = Stammdaten
     End Sub
@@ -107,143 +154,22 @@ Partial Public Class frmMain
         EditSelectedCompany()
     End Sub
 
-    Private Sub TsmiPersonaleinsatz_Click(sender As Object, e As EventArgs) Handles TsmiPersonaleinsatz.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Personaleinsatz)
-    End Sub
-
-    Private Sub TsmiNachunternehmer_Click(sender As Object, e As EventArgs) Handles TsmiNachunternehmer.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Nachunternehmer)
-    End Sub
-
-    Private Sub TsmiBaustelle_Click(sender As Object, e As EventArgs) Handles TsmiBaustelle.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Baustellen)
-    End Sub
-
-    Private Sub TsmiObjekt_Click(sender As Object, e As EventArgs) Handles TsmiObjekt.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Objekte)
-    End Sub
-
-    Private Sub TsmiArbeitsmittelpruefung_Click(sender As Object, e As EventArgs) Handles TsmiArbeitsmittelpruefung.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Arbeitsmittelpruefung)
-    End Sub
-
-    Private Sub TsmiPSA_Click(sender As Object, e As EventArgs) Handles TsmiPSA.Click
-        OpenOverview(AppGlobals.SelectedTabNames.PSA)
-    End Sub
-
-    Private Sub tsmiPSAPruefung_Click(sender As Object, e As EventArgs) Handles tsmiPSAPruefung.Click
-        OpenOverview(AppGlobals.SelectedTabNames.PSAPruefung)
-    End Sub
-
-    Private Sub TsmiDokumente_Click(sender As Object, e As EventArgs) Handles TsmiDokumente.Click
-        OpenOverview(AppGlobals.SelectedTabNames.DokumenteFirma)
-    End Sub
-
-    Private Sub TsmiQualifikation_Click(sender As Object, e As EventArgs) Handles TsmiQualifikation.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Qualifikationen)
-    End Sub
-
-    Private Sub TsmiSchulungen_Click(sender As Object, e As EventArgs) Handles TsmiSchulungen.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Schulungen)
-    End Sub
-
-    Private Sub TsmiSchulungsort_Click(sender As Object, e As EventArgs) Handles TsmiSchulungsort.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Schulungsorte)
-    End Sub
-
-    Private Sub TsmiUnterweisung_Click(sender As Object, e As EventArgs) Handles TsmiUnterweisung.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Unterweisungen)
-    End Sub
-
-    Private Sub tsmiUnterwnachweis_Click(sender As Object, e As EventArgs) Handles tsmiUnterwnachweis.Click
-        OpenOverview(AppGlobals.SelectedTabNames.UnterwNachweis)
-    End Sub
-
-    Private Sub tsmiAmvUntersuchung_Click(sender As Object, e As EventArgs) Handles tsmiAmvUntersuchung.Click
-        OpenOverview(AppGlobals.SelectedTabNames.AMVUntersuchung)
-    End Sub
-
-    Private Sub tsmiAMVUngGrp_Click(sender As Object, e As EventArgs) Handles tsmiAMVUngGrp.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Untersuchgruppe)
-    End Sub
-
     Private Sub tsmiAmvMaZuordng_Click(sender As Object, e As EventArgs) Handles tsmiAmvMaZuordng.Click
         bezdlg()
-    End Sub
-
-    Private Sub tsmiEignungsUntersuchung_Click(sender As Object, e As EventArgs) Handles tsmiEignungsUntersuchung.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Eignungsuntersuchung)
-    End Sub
-
-    Private Sub tsmiEignungsUnterGrp_Click(sender As Object, e As EventArgs) Handles tsmiEignungsUnterGrp.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Eiguntersgruppe)
     End Sub
 
     Private Sub tsmiEigMAZuordnung_Click(sender As Object, e As EventArgs) Handles tsmiEigMAZuordnung.Click
         bezdlgfb()
     End Sub
 
-    Private Sub tsmiUnfallstatistik_Click(sender As Object, e As EventArgs) Handles tsmiUnfallstatistik.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Unfaelle)
-    End Sub
-
     Private Sub tsmiGefBu_Click(sender As Object, e As EventArgs) Handles tsmiGefBu.Click
         ShowTabAndRebuildTable(sender, e)
-    End Sub
-
-    Private Sub tsmiGefBuWk_Click(sender As Object, e As EventArgs) Handles tsmiGefBuWk.Click
-        OpenOverview(AppGlobals.SelectedTabNames.GefBuWk)
-    End Sub
-
-    Private Sub tsmiGefBuBa_Click(sender As Object, e As EventArgs) Handles tsmiGefBuBa.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Betriebsanweisung)
-    End Sub
-
-    Private Sub tsmiSiGePlan_Click(sender As Object, e As EventArgs) Handles tsmiSiGePlan.Click
-        OpenOverview(AppGlobals.SelectedTabNames.SiGePlan)
-    End Sub
-
-    ' The classic plans (frmSigePlanStart) and classic 2.0 (frmSgpClsStart), as OpenSelectedItem pairs them with their tabs.
-    Private Sub tsmiSigePlanStart_Click(sender As Object, e As EventArgs) Handles tsmiSigePlanStart.Click
-        OpenOverview(AppGlobals.SelectedTabNames.SiGePlanClassic)
-    End Sub
-
-    Private Sub tsmiSgpClsStart_Click(sender As Object, e As EventArgs) Handles tsmiSgpClsStart.Click
-        OpenOverview(AppGlobals.SelectedTabNames.SiGePlanNeu)
-    End Sub
-
-    Private Sub tsmiSiGeAlternativeStart_Click(sender As Object, e As EventArgs) Handles tsmiSiGeAlternativeStart.Click
-        OpenOverview(AppGlobals.SelectedTabNames.SiGePlanAlternative)
-    End Sub
-
-    Private Sub tsmiSigeDirektStart_Click(sender As Object, e As EventArgs) Handles tsmiSigeDirektStart.Click
-        OpenOverview(AppGlobals.SelectedTabNames.SiGePlanDirekt)
     End Sub
 
     Private Sub tsmiSigeKop_Click(sender As Object, e As EventArgs) Handles tsmiSigeKop.Click
         Dim cSigeKop As New frmSigeKop
         ShowDialogFaded(cSigeKop)
         BuildTable()
-    End Sub
-
-    Private Sub tsmiUnterlage_Click(sender As Object, e As EventArgs) Handles tsmiUnterlage.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Unterlagen)
-    End Sub
-
-    Private Sub tsmiVorank_Click(sender As Object, e As EventArgs) Handles tsmiVorank.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Vorank)
-    End Sub
-
-    Private Sub tsmiAushang_Click(sender As Object, e As EventArgs) Handles tsmiAushang.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Aushang)
-    End Sub
-
-    Private Sub tsmiMblCst_Click(sender As Object, e As EventArgs) Handles tsmiMblCst.Click
-        OpenOverview(AppGlobals.SelectedTabNames.MobileGeraete)
-    End Sub
-
-    Private Sub tsmiMblVorgang_Click(sender As Object, e As EventArgs) Handles tsmiMblVorgang.Click
-        OpenOverview(AppGlobals.SelectedTabNames.MobileVorgaenge)
     End Sub
 
     ''' <summary>The appointments window; the day-view button shows the count of today's entries.</summary>
@@ -272,10 +198,6 @@ Partial Public Class frmMain
     Private Sub tsmiArbeitshilfen_Click(sender As Object, e As EventArgs) Handles tsmiArbeitshilfen.Click
         Dim frm As New frmArbeitshilfen
         frm.Show()
-    End Sub
-
-    Private Sub tsmibegpro_Click(sender As Object, e As EventArgs) Handles tsmibegpro.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Begehungsprotokoll)
     End Sub
 
     Private Sub tsmiSpeicherpfade_Click(sender As Object, e As EventArgs) Handles tsmiSpeicherpfade.Click
@@ -308,14 +230,6 @@ Partial Public Class frmMain
         sqlAuswahl.DetailsTabPage.Visible = True
         sqlAuswahl.OptionsTabs.SelectedTab = sqlAuswahl.DetailsTabPage
         sqlAuswahl.ShowDialog()
-    End Sub
-
-    Private Sub tsmiSqlRechteBenutzer_Click(sender As Object, e As EventArgs) Handles tsmiSqlRechteBenutzer.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Benutzer)
-    End Sub
-
-    Private Sub tsmiSqlRechteGruppen_Click(sender As Object, e As EventArgs) Handles tsmiSqlRechteGruppen.Click
-        OpenOverview(AppGlobals.SelectedTabNames.Benutzergruppe)
     End Sub
 
 #End Region

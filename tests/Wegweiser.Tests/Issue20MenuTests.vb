@@ -45,6 +45,15 @@ Public Class Issue20MenuTests
     End Sub
 
     <Fact>
+    Public Sub Font_button_beside_the_centering_option_opens_the_font_choice()
+        Using main As frmMain = OpenMain(), closer As New ModalCloser
+            main.FirstButton2.PerformClick()
+            Settle()
+            Assert.Contains(closer.Seen, Function(s) s.Contains("Font"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Hilfe_items_open_the_error_report_in_its_state_the_info_and_the_links()
         Using main As frmMain = OpenMain()
             Assert.Contains(Click(main.tsmiErrSenden), Function(s) s.StartsWith("frmErrSenden") AndAlso Not s.EndsWith("Bedienung kurz erläutern..."))
