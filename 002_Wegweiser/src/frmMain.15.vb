@@ -423,11 +423,11 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub OnAddClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextCut.Click
+    Private Sub OnAddClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextCut.Click, tsAuMain.Click
         AssignObject()
     End Sub
 
-    Private Sub OnEditClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextCopy.Click
+    Private Sub OnEditClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextCopy.Click, tsKoMain.Click
         RelocateObject()
     End Sub
 

@@ -7,7 +7,7 @@ Partial Public Class frmMain
     ''' Handles the copy command. It validates the source and target levels, then either copies tree
     ''' structure or duplicates list records onto the selected node.
     ''' </summary>
-    Private Sub ProcessTreeAction() Handles mnuKopieren.Click, cmsTable_Einfuegen.Click
+    Private Sub ProcessTreeAction() Handles mnuKopieren.Click, cmsTable_Einfuegen.Click, tsEiMain.Click
         ' Declared outside Try and shared by all branches, ObjektCountU holds the id of the most
         ' recent copy.
         Dim ObjektCountU As Integer

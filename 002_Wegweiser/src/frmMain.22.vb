@@ -10,7 +10,7 @@ Imports lorreVel.uiEnhancements
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub ProcessSelectedTabAction(ByVal e As System.Object, ByVal g As System.EventArgs) Handles dgvMain.DoubleClick
+    Private Sub ProcessSelectedTabAction(ByVal e As System.Object, ByVal g As System.EventArgs) Handles dgvMain.DoubleClick, btnNew.Click
         Dim hdc As Integer
 
         ' This tab only shows a message. FinishCopyAction is not called on this path.

@@ -260,7 +260,7 @@ Partial Public Class frmMain
         MsgBox(ResourceStrings.LookupString(349131), MsgBoxStyle.Information, ResourceStrings.LookupString(356134))
     End Sub
 
-    Private Sub ShowTabAndRebuildTable(sender As Object, e As EventArgs)
+    Private Sub ShowTabAndRebuildTable(sender As Object, e As EventArgs) Handles tsmiGefBu.Click
         PrintHelpers.OpenTabForm(AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung, Me, 0)
         BuildTable()
     End Sub

@@ -61,25 +61,6 @@ Partial Public Class frmMain
 
 #Region "Bearbeiten and the command buttons"
 
-    ' Cut, copy and paste of the tree or the table, as their context menus do it: the routines
-    ' work on the tree when it has the focus and on the selected rows otherwise.
-    Private Sub tsAuMain_Click(sender As Object, e As EventArgs) Handles tsAuMain.Click
-        AssignObject()
-    End Sub
-
-    Private Sub tsKoMain_Click(sender As Object, e As EventArgs) Handles tsKoMain.Click
-        RelocateObject()
-    End Sub
-
-    Private Sub tsEiMain_Click(sender As Object, e As EventArgs) Handles tsEiMain.Click
-        ProcessTreeAction()
-    End Sub
-
-    ''' <summary>A new record on the active tab: a copy of existing ones or the editor of a new one.</summary>
-    Private Sub btnNew_Click(sender As Object, e As EventArgs) Handles btnNew.Click
-        ProcessSelectedTabAction(sender, e)
-    End Sub
-
     ''' <summary>
     ''' Existing records of the active tab assigned to the selected unit: the overview in its
     ''' assigning mode (PrintHelpers.OpenObject), then the table shows them.
@@ -160,10 +141,6 @@ Partial Public Class frmMain
 
     Private Sub tsmiEigMAZuordnung_Click(sender As Object, e As EventArgs) Handles tsmiEigMAZuordnung.Click
         bezdlgfb()
-    End Sub
-
-    Private Sub tsmiGefBu_Click(sender As Object, e As EventArgs) Handles tsmiGefBu.Click
-        ShowTabAndRebuildTable(sender, e)
     End Sub
 
     Private Sub tsmiSigeKop_Click(sender As Object, e As EventArgs) Handles tsmiSigeKop.Click
