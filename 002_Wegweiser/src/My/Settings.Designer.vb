@@ -2664,5 +2664,53 @@ Namespace My
                 Me("usrLstPrgVersion") = value
             End Set
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("758, 603")> _
+        Public Property frmAmvUntersuchung() As System.Drawing.Size
+            Get
+                Return CType(Me("frmAmvUntersuchung"), System.Drawing.Size)
+            End Get
+            Set(value As System.Drawing.Size)
+                Me("frmAmvUntersuchung") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("Arial, 9pt")> _
+        Public Property lblFont() As System.Drawing.Font
+            Get
+                Return CType(Me("lblFont"), System.Drawing.Font)
+            End Get
+            Set(value As System.Drawing.Font)
+                Me("lblFont") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("0, 0")> _
+        Public Property frmSigeKop() As System.Drawing.Point
+            Get
+                Return CType(Me("frmSigeKop"), System.Drawing.Point)
+            End Get
+            Set(value As System.Drawing.Point)
+                Me("frmSigeKop") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("0, 0")> _
+        Public Property frmSigeModulEin() As System.Drawing.Point
+            Get
+                Return CType(Me("frmSigeModulEin"), System.Drawing.Point)
+            End Get
+            Set(value As System.Drawing.Point)
+                Me("frmSigeModulEin") = value
+            End Set
+        End Property
     End Class
 End Namespace
