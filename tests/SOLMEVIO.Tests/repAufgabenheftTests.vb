@@ -46,11 +46,16 @@ Public Class repAufgabenheftTests
         Return False
     End Function
 
+    ''' <summary>
+    ''' How many rows a sheet page holds depends on the header heights, which repAufgabenheft measures with
+    ''' MeasureString (font and libgdiplus of the machine), and on the default paper, so the test fixes no
+    ''' page count. A few questions fit on one page per sheet; 100 rows of 6.4 mm in two columns never do.
+    ''' </summary>
     <Theory>
-    <InlineData(0, 1)>
-    <InlineData(3, 1)>
-    <InlineData(100, 2)>
-    Public Sub PrintDoc_PrintsQuestionsThenAnswerSheetThenSolutionMatrix(anzahlFragen As Integer, seitenJeBogen As Integer)
+    <InlineData(0, False)>
+    <InlineData(3, False)>
+    <InlineData(100, True)>
+    Public Sub PrintDoc_PrintsQuestionsThenAnswerSheetThenSolutionMatrix(anzahlFragen As Integer, mehrereSeitenJeBogen As Boolean)
         Dim lstMittellinie As List(Of Boolean) = Seiten(anzahlFragen).Select(Function(p) HatMittellinie(p.Image)).ToList()
 
         Dim intFrageseiten As Integer = lstMittellinie.IndexOf(True)
@@ -58,7 +63,9 @@ Public Class repAufgabenheftTests
         ' After the question pages come only sheet pages: the answer sheet, then as many for the
         ' solution matrix.
         Assert.All(lstMittellinie.Skip(intFrageseiten), Sub(b) Assert.True(b))
-        Assert.Equal(2 * seitenJeBogen, lstMittellinie.Count - intFrageseiten)
+        Dim intBogenseiten As Integer = lstMittellinie.Count - intFrageseiten
+        Assert.Equal(0, intBogenseiten Mod 2)
+        Assert.Equal(mehrereSeitenJeBogen, intBogenseiten > 2)
     End Sub
 
 End Class
