@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Main window. Its labels Exp_MC, Exp_OC, Exp_RC, Exp_Po and Exp_BA turn blue for each module
 ''' IsTrialValid finds run out. On load it reads the registry state, checks the modules, shows
-''' SppCheckForm and, once that closes, starts what RequestedAction asks for.
+''' SppCheckForm when the check is due (Activated) and, once that closes, starts what
+''' RequestedAction asks for: the first start argument, unless SppCheckForm changed it.
 ''' </summary>
 Public Class FEchazoBG
 
@@ -13,7 +14,8 @@ Public Class FEchazoBG
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
-        Call TrialTracker.IsTrialValid()
+        TrialTracker.Activated = TrialTracker.IsTrialValid()
+        If My.Application.CommandLineArgs.Count > 0 Then TrialTracker.RequestedAction = My.Application.CommandLineArgs(0)
 
         Dim sppCheck As New braveRioZen.SppCheckForm
         sppCheck.ShowDialog()

@@ -129,7 +129,7 @@ Public Class TrialTrackerTests
     <InlineData("SixMonthRadio", "6M")>
     <InlineData("NeverRadio", "9")>
     Public Sub SppCheckForm_Schliessen_WritesTheChosenInterval(radioName As String, expected As String)
-        ' The test begins behind the activation check.
+        ' The test begins behind the check that opens the window only when due (Activated).
         TrialTracker.Activated = True
         Using form As New braveRioZen.SppCheckForm
             form.Show()
@@ -145,13 +145,15 @@ Public Class TrialTrackerTests
     End Sub
 
     ''' <summary>
-    ''' Closes the modal message boxes the code under test shows, and counts them.
+    ''' Closes the modal windows the code under test shows (message boxes, dialogs), counts them and
+    ''' notes their types.
     ''' </summary>
-    Private NotInheritable Class MessageBoxCloser
+    Friend NotInheritable Class MessageBoxCloser
         Implements IDisposable
 
         Private WithEvents ticker As New Timer With {.Interval = 100}
         Public Closed As Integer
+        Public ReadOnly Seen As New List(Of String)
 
         Public Sub New()
             ticker.Start()
@@ -159,6 +161,7 @@ Public Class TrialTrackerTests
 
         Private Sub ticker_Tick(sender As Object, e As EventArgs) Handles ticker.Tick
             For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                Seen.Add(box.GetType().Name)
                 box.Close()
                 Closed += 1
             Next
