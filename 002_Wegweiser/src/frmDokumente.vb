@@ -206,13 +206,13 @@ Public Class frmDokumente
         Try
             Dim typ As String = If(docTypeComboBox.Visible, docTypeComboBox.Text, If(DokTyp = "", docTypeComboBox.Text, DokTyp))
             If ObjID = Nothing Then
-                Befehl("INSERT INTO Dok (DokBez, DokPfad, DokDateiName, DokRechnerName, DokTyp, Tabelle, ExtNr, ModID) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)",
-                       titleTextBox.Text.Trim, FolderTextBox.Text.Trim, FileNameTextBox.Text.Trim, HostBox.Text, typ, Tabelle, ExtNr, ModID)
+                Befehl("INSERT INTO Dok (DokBez, DokPfad, DokDateiName, DokRechnerName, DokTyp, Tabelle, ExtNr, ModID, DokBemerkung) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)",
+                       titleTextBox.Text.Trim, FolderTextBox.Text.Trim, FileNameTextBox.Text.Trim, HostBox.Text, typ, Tabelle, ExtNr, ModID, commentTextBox.Text.Trim)
                 ObjID = Abfrage("SELECT @@IDENTITY").Rows(0)(0).ToString
                 ObjAction = 2
             Else
-                Befehl("UPDATE Dok SET DokBez = @p0, DokPfad = @p1, DokDateiName = @p2, DokRechnerName = @p3, DokTyp = @p4 WHERE DokNr = @p5",
-                       titleTextBox.Text.Trim, FolderTextBox.Text.Trim, FileNameTextBox.Text.Trim, HostBox.Text, typ, CInt(ObjID))
+                Befehl("UPDATE Dok SET DokBez = @p0, DokPfad = @p1, DokDateiName = @p2, DokRechnerName = @p3, DokTyp = @p4, DokBemerkung = @p5 WHERE DokNr = @p6",
+                       titleTextBox.Text.Trim, FolderTextBox.Text.Trim, FileNameTextBox.Text.Trim, HostBox.Text, typ, commentTextBox.Text.Trim, CInt(ObjID))
                 If JvCboNavII1.Visible Then JvCboNavII1.UpdateItem(CInt(ObjID), FileNameTextBox.Text.Trim)
             End If
             ctlDreiButtons.HasChanged = False
