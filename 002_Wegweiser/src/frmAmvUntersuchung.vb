@@ -1419,6 +1419,7 @@ Public Class frmAmvUntersuchung
     Private Sub Design_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ReportConfigButton.Click
         Try
             Dim frm As New frmReportSpaltenauswahl
+            frm.parentalForm = Me.Name
             FadeEffect.BeginFadeIn(Me, False)
             frm.ShowDialog()
             FadeEffect.BeginFadeOut(Me)

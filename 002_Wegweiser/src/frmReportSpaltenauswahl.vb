@@ -1,24 +1,30 @@
 ''' <summary>
 ''' "Spaltenauswahl für Listenansicht ändern": lists the columns of the calling window's list
 ''' (its first grid) with a check for the visible ones; OK shows and hides the columns as checked.
-''' parentalForm is the key the caller names its list by.
+''' parentalForm is the key the caller names its list by: its Name, to which frmBedarf adds "_"
+''' and its tab section.
 ''' </summary>
 Public Class frmReportSpaltenauswahl
 
     Public parentalForm As String = ""
 
-    ' The caller: the window that was active when the dialog was made, else the last one opened.
-    Private ReadOnly _aufrufer As Form = If(Form.ActiveForm, Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Visible))
     Private _liste As DataGridView
 
     Private Sub frmReportSpaltenauswahl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        If _aufrufer IsNot Nothing Then _liste = ErsteListe(_aufrufer.Controls)
+        Dim fenster As Form = Aufrufer()
+        If fenster IsNot Nothing Then _liste = ErsteListe(fenster.Controls)
         ColumnList.Items.Clear()
         If _liste Is Nothing Then Exit Sub
         For Each col As DataGridViewColumn In _liste.Columns
             ColumnList.Items.Add(New AppGlobals.ComboItem(col.Name, If(col.HeaderText <> "", col.HeaderText, col.Name)), col.Visible)
         Next
     End Sub
+
+    ''' <summary>The caller: of the open windows whose Name parentalForm gives, the one opened last.</summary>
+    Private Function Aufrufer() As Form
+        Return Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Name <> "" AndAlso
+            (parentalForm = f.Name OrElse parentalForm.StartsWith(f.Name & "_")))
+    End Function
 
     Private Shared Function ErsteListe(ByVal controls As Control.ControlCollection) As DataGridView
         For Each c As Control In controls

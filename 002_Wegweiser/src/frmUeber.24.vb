@@ -132,6 +132,7 @@ Partial Public Class frmUeber
     Private Sub ShowReportColumnDialog()
 
         Dim frmx As New frmReportSpaltenauswahl
+        frmx.parentalForm = Me.Name
         FadeEffect.BeginFadeIn(Me, False)
         frmx.ShowDialog()
         FadeEffect.BeginFadeOut(Me)

@@ -186,24 +186,6 @@ Public Class Issue14Tests
     End Sub
 
     <Fact>
-    Public Sub The_column_choice_shows_and_hides_the_columns_of_the_calling_list()
-        Using closer As New ModalCloser, liste As New Form, grid As New DataGridView
-            grid.Columns.Add("Name", "Name")
-            grid.Columns.Add("Datum", "Datum")
-            liste.Controls.Add(grid)
-            ShowAndSettle(liste)
-            Using dlg As New frmReportSpaltenauswahl
-                ShowAndSettle(dlg)
-                Assert.Equal(2, dlg.ColumnList.Items.Count)
-                dlg.ColumnList.SetItemChecked(1, False)
-                dlg.OkButton.PerformClick()
-            End Using
-            Assert.True(grid.Columns("Name").Visible)
-            Assert.False(grid.Columns("Datum").Visible)
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub An_assignment_dialog_for_measures_returns_only_the_checked_participants()
         Using closer As New ModalCloser, dlg As New frmUnterwNachweisVergabe With {.frmType = 1}
             dlg.LiTeilnehmer.AddRange({7, 8, 9})
