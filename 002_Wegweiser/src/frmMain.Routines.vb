@@ -607,10 +607,10 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Opens the record of the tree unit in its editor.
+    ''' Opens the record of the tree unit in its editor, frmOrgaEinheit, with the tree's right.
     ''' </summary>
     Private Sub sbTreeOpenNodeDialog(ByVal id As Integer)
-        PrintHelpers.OpenObject(id, Me)
+        ShowDialogFaded(New frmOrgaEinheit With {.ObjID = id.ToString, .ObjAction = 2, .OERecht = Baumrecht})
     End Sub
 
     ''' <summary>
