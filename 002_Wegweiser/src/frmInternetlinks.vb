@@ -72,7 +72,7 @@ Public Class frmInternetlinks
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As EventArgs) Handles picF1.Click
-        Hilfe.pdfNamedDest(Me.Name)
+        ShowF1Info(Me.Name)
     End Sub
 
     Private Sub LinkLabel22_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel22.LinkClicked

@@ -242,4 +242,64 @@ Partial Public Class frmMain
 
 #End Region
 
+#Region "Datenbank übertragen und löschen, AMS BAU, Demovideo"
+
+    ''' <summary>
+    ''' Datenbank exportieren: the open company database written into a new data file
+    ''' (DatabaseMaintenance.RestoreDatabase fills the transfer template from the connection and
+    ''' builds the chosen file from the database template).
+    ''' </summary>
+    Private Sub tsmiDatenbankExp_Click(sender As Object, e As EventArgs) Handles tsmiDatenbankExp.Click
+        With sfdBackupCopy
+            .InitialDirectory = DatabaseUpdater.DataFolderPath
+            .FileName = ""
+            .Filter = ResourceStrings.LookupString(312983)
+            If .ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            DatabaseMaintenance.RestoreDatabase(AppGlobals.FDB, .FileName)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Datenbank importieren: a company data file (chosen and checked by PickDatabaseFile, connected
+    ''' as frmDatenAustausch connects a file) taken into the server as a company database named
+    ''' after the file; MigrateDatabase asks first when that name exists (ConfirmAndDeleteEntry).
+    ''' </summary>
+    Private Sub tsmiDatenbankImp_Click(sender As Object, e As EventArgs) Handles tsmiDatenbankImp.Click
+        Dim datei As String = DatabaseMaintenance.PickDatabaseFile(Me)
+        If datei = "" Then Exit Sub
+        Dim quelle As New lorreVel.DatenbankVerbindung(ResourceStrings.LookupString(36317))
+        quelle.Verbinden(datei, ResourceStrings.LookupString(177854), False, True, True)
+        DatabaseMaintenance.MigrateDatabase(quelle, IO.Path.GetFileNameWithoutExtension(datei))
+        quelle.Trennen()
+    End Sub
+
+    ''' <summary>
+    ''' Firmendatenbank löschen: one of the registered company databases other than the open one
+    ''' (ShowDatabaseSelector), dropped after the rights check and the question of
+    ''' ConfirmAndDeleteEntry.
+    ''' </summary>
+    Private Sub tsmiSqlFdbLoeschen_Click(sender As Object, e As EventArgs) Handles tsmiSqlFdbLoeschen.Click
+        Dim bezeichnung As String = DatabaseMaintenance.ShowDatabaseSelector()
+        If bezeichnung <> "" Then DatabaseMaintenance.ConfirmAndDeleteEntry(bezeichnung)
+    End Sub
+
+    ''' <summary>Werkzeuge › Von 13 nach 17: the server's Datbau and templates rebuilt for version 17.</summary>
+    Private Sub Von13nach17ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Von13nach17ToolStripMenuItem.Click
+        Me.Cursor = Cursors.WaitCursor
+        ModGlobal.DatbauundTemplatenach17()
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>AMS BAU: the construction AMS window, as frmAMS's document button opens it.</summary>
+    Private Sub tsmiAms1_Click(sender As Object, e As EventArgs) Handles tsmiAms1.Click
+        ShowDialogFaded(New AmsConstructionForm)
+    End Sub
+
+    ''' <summary>Hilfe › Demovideo: the window's film, as the other windows start theirs.</summary>
+    Private Sub tsmiDemovideo_Click(sender As Object, e As EventArgs) Handles tsmiDemovideo.Click
+        lorreVel.Hilfe.showFilm(Me.Name.ToString)
+    End Sub
+
+#End Region
+
 End Class

@@ -1379,7 +1379,7 @@ Partial Public Class frmMain
         Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
         Me.tsLoMain.Name = "tsLoMain"
         Me.tsLoMain.Text = "Löschen"
-        Me.tsmiUebersichten.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiStammdaten, Me.tsmiFirma, Me.tsmiMitarbeiter_II, Me.TsmiPersonaleinsatz, Me.TsmiNachunternehmer, Me.tssrBaustelle, Me.TsmiBaustelle, Me.TsmiObjekt, Me.ToolStripSeparator4, Me.TsmiArbeitsmittel, Me.TsmiArbeitsmittelpruefung, Me.TsmiPSA, Me.tsmiPSAPruefung, Me.TsmiGefahrstoff, Me.TsmiDokumente, Me.tssrSchulung, Me.TsmiQualifikation, Me.TsmiSchulungen, Me.TsmiSchulungsort, Me.tssrUnterweisung, Me.TsmiUnterweisung, Me.tsmiUnterwnachweis, Me.tssrVorsorge, Me.tsmiAmvUntersuchung, Me.tsmiAMVUngGrp, Me.tsmiAmvMaZuordng, Me.tssrEignungsUntersuchung, Me.tsmiEignungsUntersuchung, Me.tsmiEignungsUnterGrp, Me.tsmiEigMAZuordnung, Me.ToolStripSeparator5, Me.tsmiUnfallstatistik, Me.GefährdungsbeurteilungenToolStripMenuItem, Me.SiGePläneToolStripMenuItem, Me.tsmiUnterlage, Me.tsmiVorank, Me.tsmiVorankEinzel, Me.tsmiAushang, Me.tsmiAushang2, Me.ToolStripMenuItem4, Me.tsmiTermine, Me.tsmiTermineHeuteKonfig, Me.tssrMbl, Me.tsmiMblCld, Me.tsmiMblCst, Me.tsmiMblVorgang, Me.ToolStripSeparator9, Me.TsmiAMS, Me.tsmiAms1, Me.tsmiASManagement, Me.tsmiArbeitsschutzManagement, Me.ArbeitsschutzManagementSystemeToolStripMenuItem})
+        Me.tsmiUebersichten.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiStammdaten, Me.tsmiFirma, Me.tsmiMitarbeiter_II, Me.TsmiPersonaleinsatz, Me.TsmiNachunternehmer, Me.tssrBaustelle, Me.TsmiBaustelle, Me.TsmiObjekt, Me.ToolStripSeparator4, Me.TsmiArbeitsmittel, Me.TsmiArbeitsmittelpruefung, Me.TsmiPSA, Me.tsmiPSAPruefung, Me.TsmiGefahrstoff, Me.TsmiDokumente, Me.tssrSchulung, Me.TsmiQualifikation, Me.TsmiSchulungen, Me.TsmiSchulungsort, Me.tssrUnterweisung, Me.TsmiUnterweisung, Me.tsmiUnterwnachweis, Me.tssrVorsorge, Me.tsmiAmvUntersuchung, Me.tsmiAMVUngGrp, Me.tsmiAmvMaZuordng, Me.tssrEignungsUntersuchung, Me.tsmiEignungsUntersuchung, Me.tsmiEignungsUnterGrp, Me.tsmiEigMAZuordnung, Me.ToolStripSeparator5, Me.tsmiUnfallstatistik, Me.GefährdungsbeurteilungenToolStripMenuItem, Me.SiGePläneToolStripMenuItem, Me.tsmiUnterlage, Me.tsmiVorank, Me.tsmiVorankEinzel, Me.tsmiAushang, Me.ToolStripMenuItem4, Me.tsmiTermine, Me.tsmiTermineHeuteKonfig, Me.tssrMbl, Me.tsmiMblCld, Me.tsmiMblCst, Me.tsmiMblVorgang, Me.ToolStripSeparator9, Me.TsmiAMS, Me.tsmiAms1})
         Me.tsmiUebersichten.Name = "tsmiUebersichten"
         Me.tsmiUebersichten.Text = "&Übersichten"
         Me.tsmiStammdaten.Name = "tsmiStammdaten"
@@ -1474,6 +1474,7 @@ Partial Public Class frmMain
         Me.tsmiVorankEinzel.Text = "Vorankündigung einzeln"
         Me.tsmiAushang.Name = "tsmiAushang"
         Me.tsmiAushang.Text = "Aushang"
+        'Aushang 2 and Werkzeuge' Aushang (item Aushang) are the Aushang tab's overview that tsmiAushang opens: created, not placed
         Me.tsmiAushang2.Name = "tsmiAushang2"
         Me.tsmiAushang2.Text = "Aushang 2"
         Me.ToolStripMenuItem4.Name = "ToolStripMenuItem4"
@@ -1493,16 +1494,17 @@ Partial Public Class frmMain
         Me.TsmiAMS.Text = "AMS"
         Me.tsmiAms1.Name = "tsmiAms1"
         Me.tsmiAms1.Text = "AMS BAU"
+        'the three Arbeitsschutz-Management items are the AMS window (TsmiAMS): created, not placed
         Me.tsmiASManagement.Name = "tsmiASManagement"
         Me.tsmiASManagement.Text = "Arbeitsschutzmanagement"
         Me.tsmiArbeitsschutzManagement.Name = "tsmiArbeitsschutzManagement"
         Me.tsmiArbeitsschutzManagement.Text = "Arbeitsschutz-Management"
         Me.ArbeitsschutzManagementSystemeToolStripMenuItem.Name = "ArbeitsschutzManagementSystemeToolStripMenuItem"
         Me.ArbeitsschutzManagementSystemeToolStripMenuItem.Text = "Arbeitsschutz-Managementsysteme"
-        Me.tsmiExtras.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiWerkzeug, Me.ToolStripSeparator10, Me.tsmiSpeicherpfade, Me.tsmiDatenaustausch, Me.tsmiWwEinstellungen, Me.tsmiBearbeiterFestlegen, Me.tsmiUsrGui, Me.FontMenuItem, Me.tsmiFreigeben, Me.ToolStripMenuItem6, Me.tsmiBraveRio, Me.tsmiInfoManager, Me.tsmiAUL, Me.MenuItemProgramA, Me.MenuItemProgramB, Me.MenuItemProgramC})
+        Me.tsmiExtras.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiWerkzeug, Me.ToolStripSeparator10, Me.tsmiSpeicherpfade, Me.tsmiDatenaustausch, Me.tsmiWwEinstellungen, Me.tsmiBearbeiterFestlegen, Me.tsmiUsrGui, Me.FontMenuItem, Me.tsmiFreigeben, Me.ToolStripMenuItem6, Me.MenuItemProgramA, Me.MenuItemProgramB, Me.MenuItemProgramC})
         Me.tsmiExtras.Name = "tsmiExtras"
         Me.tsmiExtras.Text = "E&xtras"
-        Me.tsmiWerkzeug.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiBaustellenverordnung, Me.BaustellenordnungToolStripMenuItem, Me.tsmiFormulareBaum, Me.tsmiSOLMEVIOPruefungssoftware, Me.tsmiBetriebsanweisungen, Me.BetriebsanweisungToolStripMenuItem, Me.TsmiEntscheidungshilfe, Me.EntscheidungshilfeToolStripMenuItem, Me.Aushang, Me.tsmiMitnahmeordnerII, Me.DokumenteToolStripMenuItem, Me.DokumentedruckenToolStripMenuItem, Me.tsmiArbeitshilfen, Me.tsmiNr4430, Me.tsmibegpro, Me.Von13nach17ToolStripMenuItem})
+        Me.tsmiWerkzeug.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsmiBaustellenverordnung, Me.BaustellenordnungToolStripMenuItem, Me.tsmiFormulareBaum, Me.tsmiSOLMEVIOPruefungssoftware, Me.tsmiBetriebsanweisungen, Me.BetriebsanweisungToolStripMenuItem, Me.TsmiEntscheidungshilfe, Me.EntscheidungshilfeToolStripMenuItem, Me.tsmiMitnahmeordnerII, Me.DokumenteToolStripMenuItem, Me.DokumentedruckenToolStripMenuItem, Me.tsmiArbeitshilfen, Me.tsmiNr4430, Me.tsmibegpro, Me.Von13nach17ToolStripMenuItem})
         Me.tsmiWerkzeug.Name = "tsmiWerkzeug"
         Me.tsmiWerkzeug.Text = "Werkzeuge"
         Me.tsmiBaustellenverordnung.Name = "tsmiBaustellenverordnung"
@@ -1553,6 +1555,7 @@ Partial Public Class frmMain
         Me.tsmiFreigeben.Name = "tsmiFreigeben"
         Me.tsmiFreigeben.Text = "Freigeben"
         Me.ToolStripMenuItem6.Name = "ToolStripMenuItem6"
+        'braveRio, InfoManager, AUL are the programs of the braveRio ini that MenuItemProgramA-C start: created, not placed
         Me.tsmiBraveRio.Name = "tsmiBraveRio"
         Me.tsmiBraveRio.Text = "braveRio"
         Me.tsmiInfoManager.Name = "tsmiInfoManager"

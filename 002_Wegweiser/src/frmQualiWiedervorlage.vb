@@ -26,6 +26,6 @@ Public Class frmQualiWiedervorlage
     End Sub
 
     Private Sub picF1_Click(sender As Object, e As System.EventArgs) Handles picF1.Click
-        lorreVel.Hilfe.pdfNamedDest(Me.Name)
+        ShowF1Info(Me.Name)
     End Sub
 End Class

@@ -82,6 +82,24 @@ Public Class frmSGPModule
 
     End Sub
 
+    ''' <summary>
+    ''' SGP erstellen: the rows of the list, each with its Bezeichnung and its Info field, written
+    ''' into a new Word document, which is then shown.
+    ''' </summary>
+    Private Sub BtnWord_Click(sender As Object, e As EventArgs)
+        Try
+            Dim wordApp As New Microsoft.Office.Interop.Word.Application
+            wordApp.Documents.Add()
+            For Each row As DataGridViewRow In DgvStandard.Rows
+                If row.IsNewRow Then Continue For
+                wordApp.Selection.TypeText(Convert.ToString(row.Cells("Bezeichnung").Value) & vbTab & Convert.ToString(row.Cells("Info").Value) & vbCr)
+            Next
+            wordApp.Visible = True
+        Catch ex As Exception
+            jvErr(ex, True, "", "", False, Me.Name)
+        End Try
+    End Sub
+
     Private Sub picF1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles picF1.Click
         lorreVel.Hilfe.pdfNamedDest(Me.Name)
 

@@ -49,6 +49,19 @@ Partial Module ModGlobal
         End Try
     End Function
 
+    ''' <summary>
+    ''' A window's F1 picture: the notice that the help is on its way (frmF1Hinweis), unless its
+    ''' "don't show again" box was ticked (gDontShowF1Hint), then the window's page of the help.
+    ''' </summary>
+    Public Sub ShowF1Info(ByVal formName As String)
+        If Not My.Settings.gDontShowF1Hint Then
+            Using hinweis As New frmF1Hinweis
+                hinweis.ShowDialog()
+            End Using
+        End If
+        lorreVel.Hilfe.pdfNamedDest(formName)
+    End Sub
+
     Partial Public Class clsLicense
 
         ''' <summary>The customer number is set and agrees with the licence ini.</summary>
