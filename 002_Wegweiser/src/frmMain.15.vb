@@ -435,7 +435,7 @@ Partial Public Class frmMain
         ProcessTreeAction()
     End Sub
 
-    Private Sub OnDeleteClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextDelete.Click
+    Private Sub OnDeleteClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles treecontextDelete.Click, tsLoMain.Click
         DeleteSelectedNodes()
     End Sub
 

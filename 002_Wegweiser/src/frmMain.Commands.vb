@@ -72,6 +72,78 @@ Partial Public Class frmMain
 
 #End Region
 
+#Region "Module editors, inspection dates, logout, the SQL database and the take-along folder"
+
+    ''' <summary>
+    ''' The module editor of the active tab, the one frmMain.25 takes the tab's rights from: on the
+    ''' hazard assessments the kept dlgGefEditor, set up as 003's frmGefModAuswahl sets up its
+    ''' editor, with the rights GetAccessLevel gives it as its own (Prmst); on the classic and
+    ''' alternative plans frmSigeModuleditor, on the classic 2.0 plans frmSigeCL2Moduleditor.
+    ''' </summary>
+    Private Sub btnModulEditor_Click(sender As Object, e As EventArgs) Handles btnModulEditor.Click
+        Select Case AppGlobals.ActiveTab
+            Case AppGlobals.SelectedTabNames.Gefaehrdungsbeurteilung
+                If dlgGefEditor Is Nothing Then dlgGefEditor = New Gefährdungsbeurteilungen.GefBUAnwenderEditor(AppGlobals.FDB, AppGlobals.SecondaryConnection)
+                dlgGefEditor.gUserDocPath = DatabaseUpdater.ReportFolderPath
+                dlgGefEditor.gRepDef = DatabaseUpdater.UserReportName
+                dlgGefEditor.strMisc = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6)
+                dlgGefEditor.strLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
+                dlgGefEditor.gSQL = ModGlobal.gSQL
+                dlgGefEditor.LiAlleDBs = AppGlobals.MenuAccessLevels
+                dlgGefEditor.gEditorMasloeAbfrage = AppGlobals.TableNames.IsImportEnabled
+                dlgGefEditor.Prmst = AppGlobals.GetAccessLevel(dlgGefEditor.Controls, dlgGefEditor)
+                ShowDialogFaded(dlgGefEditor)
+            Case AppGlobals.SelectedTabNames.SiGePlanClassic, AppGlobals.SelectedTabNames.SiGePlanAlternative
+                ShowDialogFaded(New frmSigeModuleditor)
+            Case AppGlobals.SelectedTabNames.SiGePlanNeu
+                ShowDialogFaded(New frmSigeCL2Moduleditor)
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' The inspection dates of the equipment or the PPE on the main grid, as the overview opens
+    ''' them on its rows (frmUeber.22): no single item (-1), every row of the grid.
+    ''' </summary>
+    Private Sub btnPrueftermine_Click(sender As Object, e As EventArgs) Handles btnPrueftermine.Click
+        If AppGlobals.ActiveTab <> AppGlobals.SelectedTabNames.Arbeitsmittel AndAlso AppGlobals.ActiveTab <> AppGlobals.SelectedTabNames.PSA Then Exit Sub
+        Dim istArbeitsmittel As Boolean = AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.Arbeitsmittel
+        Dim terminAuswahl As New frmPruefTerminAuswahl
+        terminAuswahl.ArbMittel2 = False
+        terminAuswahl.strIdent = ""
+        terminAuswahl.dgv = dgvMain
+        terminAuswahl.ArbMittel = -1
+        terminAuswahl.PersMittel = -1
+        terminAuswahl.bIstArbmittel = istArbeitsmittel
+        terminAuswahl.strBez = If(istArbeitsmittel, ResourceStrings.LookupString(354229), ResourceStrings.LookupString(588031))
+        ShowDialogFaded(terminAuswahl)
+    End Sub
+
+    ''' <summary>Abmelden: ends the SQL session as the server dialog does (ResetDatabaseSession).</summary>
+    Private Sub btnLogout_Click(sender As Object, e As EventArgs) Handles btnLogout.Click
+        frmSqlServerAuswahl.ResetDatabaseSession()
+    End Sub
+
+    ''' <summary>
+    ''' Debug › SQL: the company database, by the name it was opened under (BackupSourcePath),
+    ''' attached to the server, or disconnected and detached from it.
+    ''' </summary>
+    Private Sub tsmiDebugSQLDbAttach_Click(sender As Object, e As EventArgs) Handles tsmiDebugSQLDbAttach.Click
+        lorreVel.SQLManagZugriffe.DBAttach(AppGlobals.BackupSourcePath)
+    End Sub
+
+    Private Sub tsmiDebugSQLDbDetach_Click(sender As Object, e As EventArgs) Handles tsmiDebugSQLDbDetach.Click
+        AppGlobals.FDB.Trennen()
+        lorreVel.SQLManagZugriffe.DBDettach(AppGlobals.BackupSourcePath)
+        dbVerbundenAnsicht()
+    End Sub
+
+    ''' <summary>Werkzeuge › Mitnahmeordner: the documents copied into the take-along folder.</summary>
+    Private Sub tsmiMitnahmeordnerII_Click(sender As Object, e As EventArgs) Handles tsmiMitnahmeordnerII.Click
+        ModGlobal.refreshMtnOrd()
+    End Sub
+
+#End Region
+
 #Region "Übersichten"
 
     ''' <summary>The overview of a tab, as the menu handlers of frmMain.20/.25 open it.</summary>

@@ -517,9 +517,9 @@ Partial Public Class frmSqlServerAuswahl
     ''' <summary>
     ''' Disconnects FDB when it has the matching type and clears the login flag of the current user.
     ''' It then blanks all session values and refreshes the main form. A missing FDB throws and is
-    ''' reported by the Catch.
+    ''' reported by the Catch. The main window's Abmelden button ends the session through it too.
     ''' </summary>
-    Private Sub ResetDatabaseSession()
+    Friend Shared Sub ResetDatabaseSession()
         Try
             If AppGlobals.FDB.DBType.ToUpper() = ResourceStrings.LookupString(33196) Then
                 AppGlobals.FDB.Trennen()
