@@ -897,13 +897,15 @@ Partial Class frmUnfallstatistik
         Me.Controls.Add(Me.ConfirmButton)
         Me.Controls.Add(Me.ButtonPanel)
         Me.Controls.Add(Me.DescriptionLabel)
-        Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", My.MySettings.Default, "frmUnfallstatistik", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        ' The binding's property and setting names are hidden strings (empty here, which Binding refuses); the window
+        ' reads its position plainly below and stores it on closing, so the binding is skipped.
+        'Me.DataBindings.Add(New System.Windows.Forms.Binding(ResourceStrings.LookupString(15080), My.MySettings.Default, ResourceStrings.LookupString(25197), True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.Font = New System.Drawing.Font(ResourceStrings.LookupString(19988), 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.KeyPreview = True
         Me.Location = My.MySettings.Default.frmUnfallstatistik
         Me.MinimizeBox = False
-        Me.Name = "frmUnfallstatistik"
+        Me.Name = ResourceStrings.LookupString(25197)
         Me.ShowInTaskbar = False
         Me.Text = ResourceStrings.LookupString(80167)
         Me.ItemMenu.ResumeLayout(False)
