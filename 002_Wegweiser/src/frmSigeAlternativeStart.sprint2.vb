@@ -2,13 +2,19 @@
 Partial Public Class frmSigeAlternativeStart
 
     ''' <summary>
-    ''' Hinweistext des Lösch-Dialogs für die Planart sArt ("ALT" = Alternative). The project keeps
-    ''' this text only as the dialog's own notice, so that text is returned for every kind.
+    ''' Hinweistext des Lösch-Dialogs für die Planart sArt: for "ALT" (Alternative) that deleting in
+    ''' the schedule can take the linked SiGe-Plan entries with it (frmSigeSeldarioAlternative asks
+    ''' about them); any other kind gets the dialog's own notice (the classic plan's).
     ''' </summary>
     Private Function Fibu(sArt As String) As String
-        Using fHinweis As New frmSigeClsMassLoesch
-            Return fHinweis.NoticeLabel.Text
-        End Using
+        Select Case sArt
+            Case "ALT"
+                Return "Beim Löschen von Datensätzen im alternativen Bauplan können auch die mit ihnen verknüpften Einträge des Sigeplans gelöscht werden."
+            Case Else
+                Using fHinweis As New frmSigeClsMassLoesch
+                    Return fHinweis.NoticeLabel.Text
+                End Using
+        End Select
     End Function
 
 End Class
