@@ -5,12 +5,6 @@
 Partial Module DatabaseUpdater
 
     ''' <summary>
-    ''' Where the employee window's deployment grid takes its status from: the value the grid's
-    ''' loader compares with (status tables) or empty (the assignments themselves).
-    ''' </summary>
-    Public UseStatusTablesForDeployment As String = ""
-
-    ''' <summary>
     ''' The text of a list field must be empty or one of its entries (the entry is then selected),
     ''' because the record stores the entry's id. Otherwise the user gets the given message (or the
     ''' field's prompt from its Tag), the field gets the focus and the result is False.

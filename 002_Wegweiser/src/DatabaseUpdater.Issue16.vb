@@ -10,15 +10,6 @@ Partial Module DatabaseUpdater
     ''' <summary>The user agreed to the restart: the main window restarts the program as it closes.</summary>
     Public RestartPending As Boolean
 
-    ''' <summary>The modules text a new hazard assessment starts with.</summary>
-    Public GbModuleText As String = ""
-
-    ''' <summary>Where the overview of processes takes its state from, and the product variant its reports are for.</summary>
-    Public ProcessMode As String = ""
-    Public ProductVariant As String = ""
-    ''' <summary>Which list the overview of the norms shows: the exclusion list or the overview grid.</summary>
-    Public ViewMode As String = ""
-
     ''' <summary>Milliseconds the overview waits after a key in its search before it searches.</summary>
     Public ActionInterval As Integer = 500
 

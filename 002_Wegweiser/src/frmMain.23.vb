@@ -165,8 +165,8 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
                 Dim GBZuordn As New frmGbAuswahl
-                ' Only Cancel aborts. Any other result continues, and the dialog's choice is not
-                ' read here.
+                ' Only Cancel aborts. The dialog stores its choice (1 site, 2 office) in
+                ' showGbAuswahl; it is the modules text the new assessment starts with.
                 GBZuordn.ShowDialog()
                 If GBZuordn.DialogResult = Windows.Forms.DialogResult.Cancel Then
                     Exit Sub
@@ -174,7 +174,7 @@ Partial Public Class frmMain
                 ' The form is kept in HazardAssessmentActions.ActiveAssessmentForm because its
                 ' ObjId and OrgUnit are read again after the dialog closes.
                 HazardAssessmentActions.ActiveAssessmentForm = New Gefährdungsbeurteilungen.frmGefährdungsfenster(AppGlobals.FDB, AppGlobals.SecondaryConnection)
-                HazardAssessmentActions.ActiveAssessmentForm.txtGbModule = DatabaseUpdater.GbModuleText
+                HazardAssessmentActions.ActiveAssessmentForm.txtGbModule = CStr(My.Settings.showGbAuswahl)
 
                 HazardAssessmentActions.ActiveAssessmentForm.OrgUnit = AppGlobals.CurrentUserLevel
                 HazardAssessmentActions.ActiveAssessmentForm.MassLoe = AppGlobals.TableNames.IsGridEditable

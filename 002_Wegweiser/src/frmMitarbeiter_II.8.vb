@@ -218,7 +218,7 @@ Partial Public Class frmMitarbeiter_II
 
                 r(ResourceStrings.LookupString(152219)) = DatabaseMaintenance.ReportSection.White
 
-                If DatabaseUpdater.UseStatusTablesForDeployment = ResourceStrings.LookupString(23764) Then
+                If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
 
                     Dim letzterDurchgangKn As Date = Nothing
                     Dim last As String = ""
@@ -376,7 +376,7 @@ Partial Public Class frmMitarbeiter_II
             End If
             DeploymentStatusGrid.Columns.Item(ResourceStrings.LookupString(102165)).Width = 20
             ' The header names the date column according to which status mode filled it.
-            If DatabaseUpdater.UseStatusTablesForDeployment = ResourceStrings.LookupString(23764) Then
+            If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
                 DeploymentStatusGrid.Columns.Item(ResourceStrings.LookupString(15960)).HeaderText = ResourceStrings.LookupString(337395)
             Else
                 DeploymentStatusGrid.Columns.Item(ResourceStrings.LookupString(15960)).HeaderText = ResourceStrings.LookupString(337383)

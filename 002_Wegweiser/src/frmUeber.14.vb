@@ -180,7 +180,7 @@ Partial Public Class frmUeber
                         If GbGewAuswahl.DialogResult = Windows.Forms.DialogResult.Cancel Then Exit Sub
                         frmNew = New Gefährdungsbeurteilungen.frmGefährdungsfenster(AppGlobals.FDB, AppGlobals.SecondaryConnection)
                         HazardAssessmentActions.ActiveAssessmentForm = frmNew
-                        HazardAssessmentActions.ActiveAssessmentForm.txtGbModule = DatabaseUpdater.GbModuleText
+                        HazardAssessmentActions.ActiveAssessmentForm.txtGbModule = CStr(My.Settings.showGbAuswahl)
                         HazardAssessmentActions.ActiveAssessmentForm.MassLoe = AppGlobals.TableNames.IsGridEditable
                         HazardAssessmentActions.ActiveAssessmentForm.GefBerechtigung = AppGlobals.GetAccessRight(ResourceStrings.LookupString(81815))
                         HazardAssessmentActions.ActiveAssessmentForm.MassSpeichern = AppGlobals.TableNames.IsSortEnabled

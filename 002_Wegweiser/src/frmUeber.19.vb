@@ -465,9 +465,9 @@ Partial Public Class frmUeber
                     addMitarbeiterQualifiaktionen = False
 
                 Case AppGlobals.SelectedTabNames.PSA
-                    ' Only these two product variants are handled. For any other, no table is
-                    ' filled and the print fails at ds.Tables.Add.
-                    If DatabaseUpdater.ProductVariant = ResourceStrings.LookupString(29313) Then
+                    ' Only these two PPE modes are handled. For any other, no table is filled
+                    ' and the print fails at ds.Tables.Add.
+                    If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(29313) Then
 
                         hashVarWerte.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(254297))
                         hashVarWerte.Add(ResourceStrings.LookupString(586252), ResourceStrings.LookupString(586353))
@@ -485,7 +485,7 @@ Partial Public Class frmUeber
 
                     Else
 
-                        If DatabaseUpdater.ProductVariant = ResourceStrings.LookupString(23764) Then
+                        If DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
 
                             hashVarWerte.Add(ResourceStrings.LookupString(15947), ResourceStrings.LookupString(254297))
                             hashVarWerte.Add(ResourceStrings.LookupString(586252), ResourceStrings.LookupString(586353))

@@ -182,14 +182,14 @@ Partial Public Class frmUeber
             processData.Tabelle.Columns.Add(ResourceStrings.LookupString(135918))
             ' The loop below writes one of these two columns depending on mode. The column added
             ' here must be the one written for the same mode.
-            If DatabaseUpdater.ProcessMode = ResourceStrings.LookupString(29313) Then
+            If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(29313) Then
                 processData.Tabelle.Columns.Add(ResourceStrings.LookupString(551362))
             Else
                 processData.Tabelle.Columns.Add(ResourceStrings.LookupString(75740))
             End If
             For Each dataRow As DataRow In processData.Tabelle.Rows
                 If dataRow.RowState = DataRowState.Deleted Then Continue For
-                If DatabaseUpdater.ProcessMode = ResourceStrings.LookupString(23764) Then
+                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Then
                     Dim lastDate As Date = Nothing
                     Dim statusText As String = ""
                     Dim detailText As String = ""
@@ -306,7 +306,7 @@ Partial Public Class frmUeber
                 .Columns(ResourceStrings.LookupString(77981)).Visible = True
                 .Columns(ResourceStrings.LookupString(77981)).HeaderText = ResourceStrings.LookupString(13887)
                 .Columns(ResourceStrings.LookupString(77981)).FillWeight = 25
-                If DatabaseUpdater.ProcessMode = ResourceStrings.LookupString(29313) Then
+                If DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(29313) Then
                     .Columns(ResourceStrings.LookupString(154698)).Visible = True
                     .Columns(ResourceStrings.LookupString(154698)).HeaderText = ResourceStrings.LookupString(268247)
                     .Columns(ResourceStrings.LookupString(154698)).FillWeight = 18
@@ -420,11 +420,11 @@ Partial Public Class frmUeber
         End Try
     End Sub
     ''' <summary>
-    ''' DatabaseUpdater.ViewMode alone decides between the exclusion list and the overview grid.
+    ''' DatabaseUpdater.CaseModePsa alone decides between the exclusion list and the overview grid.
     ''' </summary>
     Private Sub RefreshGrid()
         With Me
-            Select Case DatabaseUpdater.ViewMode
+            Select Case DatabaseUpdater.CaseModePsa
                 Case ResourceStrings.LookupString(29313)
                     BuildExclusionGrid()
                 Case Else
