@@ -110,7 +110,7 @@ Module HazardAssessmentActions
             AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.MAundFunktion
 
             Dim dlg As New frmMAFunktionzuOE(0, hauptname, 2)
-            dlg.LiBestehendeModule = bestehendeModule.Select(Function(m) CInt(m)).ToList()
+            dlg.LiBestehendeModule = bestehendeModule
             dlg.DicNeu = dic_Mod_Oe
             dlg.ShowDialog()
             dic_Mod_Oe = dlg.DicNeu

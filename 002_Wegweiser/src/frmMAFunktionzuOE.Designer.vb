@@ -6,7 +6,7 @@ Partial Class frmMAFunktionzuOE
     Private Sub InitializeComponent()
         Me.UnitLabel = New System.Windows.Forms.Label()
         Me.InfoLabel = New System.Windows.Forms.Label()
-        Me.AssignmentList = New System.Windows.Forms.ListBox()
+        Me.AssignmentList = New System.Windows.Forms.CheckedListBox()
         Me.OkButton = New System.Windows.Forms.Button()
         Me.CancelDialogButton = New System.Windows.Forms.Button()
         Me.SuspendLayout()
@@ -16,6 +16,7 @@ Partial Class frmMAFunktionzuOE
         Me.InfoLabel.Location = New System.Drawing.Point(12, 34)
         Me.InfoLabel.Name = "InfoLabel"
         Me.InfoLabel.Size = New System.Drawing.Size(360, 20)
+        Me.AssignmentList.CheckOnClick = True
         Me.AssignmentList.Location = New System.Drawing.Point(12, 58)
         Me.AssignmentList.Name = "AssignmentList"
         Me.AssignmentList.Size = New System.Drawing.Size(360, 212)
@@ -45,7 +46,7 @@ Partial Class frmMAFunktionzuOE
 
     Friend WithEvents UnitLabel As System.Windows.Forms.Label
     Friend WithEvents InfoLabel As System.Windows.Forms.Label
-    Friend WithEvents AssignmentList As System.Windows.Forms.ListBox
+    Friend WithEvents AssignmentList As System.Windows.Forms.CheckedListBox
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend WithEvents CancelDialogButton As System.Windows.Forms.Button
 
