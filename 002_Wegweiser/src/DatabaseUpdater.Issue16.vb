@@ -7,8 +7,6 @@ Partial Module DatabaseUpdater
 
     ''' <summary>Changed settings of the program parts need a restart of the program.</summary>
     Public RestartRequired As Boolean
-    ''' <summary>The user agreed to the restart: the main window restarts the program as it closes.</summary>
-    Public RestartPending As Boolean
 
     ''' <summary>The modules text a new hazard assessment starts with.</summary>
     Public GbModuleText As String = ""

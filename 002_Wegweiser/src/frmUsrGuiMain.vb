@@ -307,7 +307,7 @@ Public Class frmUsrGuiMain
                 If Debugger.IsAttached Then
                     MsgBox(ResourceStrings.LookupString(516384), MsgBoxStyle.OkOnly)
                 Else
-                    DatabaseUpdater.RestartPending = True
+                    DatabaseUpdater.RestartConfirmed = True
                     ' This dialog is closed before the main form.
                     Me.Close()
                     My.Forms.frmMain.Close()
