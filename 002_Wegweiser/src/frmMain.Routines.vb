@@ -649,11 +649,13 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' In server mode a company-database file the user chose or dropped is the database that
-    ''' fdbVerbinden opens next.
+    ''' Opens the company-database file the user chose or dropped as the start opens its database:
+    ''' the current one is closed and fdbVerbinden connects to the file.
     ''' </summary>
     Private Sub OpenDatabaseFile(ByVal fileName As String)
         AppGlobals.RestoredDatabasePath = fileName
+        AppGlobals.FDB.Trennen()
+        fdbVerbinden(False)
     End Sub
 
     ''' <summary>
