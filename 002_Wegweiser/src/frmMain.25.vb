@@ -474,7 +474,7 @@ Partial Public Class frmMain
                         ' Only object types 5 and 8 load details; the menu is adapted for every
                         ' type.
                         Case 5, 8
-                            LoadObjectDetails(objID)
+                            ShowSelectedNodeDetails()
                     End Select
                     UpdateMenuForMode(objTyp)
                 Catch ex As Exception

@@ -642,13 +642,6 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' The site or object behind the node becomes the selected record of the main window.
-    ''' </summary>
-    Private Sub LoadObjectDetails(ByVal id As String)
-        selectedObjID = id
-    End Sub
-
-    ''' <summary>
     ''' Opens the company-database file the user chose or dropped as the start opens its database:
     ''' the current one is closed and fdbVerbinden connects to the file.
     ''' </summary>
