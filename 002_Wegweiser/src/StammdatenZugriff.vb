@@ -2,8 +2,9 @@
 ''' Parameterised reads and writes on the company database (AppGlobals.FDB) for the small record
 ''' windows of the staff area that exist only through their callers (frmAmvUngGrp, frmQualifikation,
 ''' frmSchulungsort, frmUnterwNachweis, frmAmvVorKartei and the assignment dialogs) and the document
-''' windows (frmDokumente, frmDokuVerwaltung, frmUnterlageTitel); frmUsrGrpMngr hands in the rights
-''' database's connection. Without a database the first call ends at the connection and the caller reports it.
+''' windows (frmDokumente, frmDokuVerwaltung, frmUnterlageTitel), and frmMain's list of a unit's
+''' hazard assessments; frmUsrGrpMngr hands in the rights database's connection. Without a database
+''' the first call ends at the connection and the caller reports it.
 ''' </summary>
 Friend Module StammdatenZugriff
 

@@ -391,13 +391,19 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Shows the hazard assessments of the unit nodeId (and its sub-units when all objects are
-    ''' shown) in the grid. No piece names the query that lists a unit's assessments, so the grid is
-    ''' emptied and stays without assessment rows.
+    ''' Shows the hazard assessments of the unit nodeId (and of its sub-units when all objects are
+    ''' shown) in the grid: their own columns, the number first (the grid's id column), and the
+    ''' unit's name in the column buildTableGefBu shows for all objects.
     ''' </summary>
     Private Sub FillGridGefBu(ByVal grid As DataGridView, ByVal viewType As enumGridViewType, ByVal nodeId As String)
         grid.DataSource = Nothing
         grid.Columns.Clear()
+        Dim einheiten As New List(Of String)
+        If viewType = enumGridViewType.allObjects Then TreeView_GetAllChildIDs(nodeId, einheiten) Else einheiten.Add(nodeId)
+        Dim platzhalter As String = String.Join(", ", einheiten.Select(Function(e, i) "@p" & i))
+        grid.DataSource = StammdatenZugriff.Abfrage("SELECT [Gefährdungsbeurteilung].*, UOrg.UName AS [" & ResourceStrings.LookupString(53167) &
+            "] FROM [Gefährdungsbeurteilung] INNER JOIN UOrg ON [Gefährdungsbeurteilung].UOrgNr = UOrg.UOrgNr WHERE [Gefährdungsbeurteilung].UOrgNr IN (" & platzhalter & ")",
+            einheiten.Select(Function(e) CObj(CInt(e))).ToArray())
     End Sub
 
 #End Region
