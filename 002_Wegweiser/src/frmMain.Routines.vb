@@ -349,12 +349,12 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Before the proof table: the grid is emptied; no instruction type is preselected, so the
-    ''' table takes all types.
+    ''' Before the proof table: the grid is emptied and the instruction proofs become its columns,
+    ''' as frmUeber's overview of all persons lists them for this tab.
     ''' </summary>
     Private Sub PrepareTableNachweis()
         ResetGridColumns()
-        _intListThree.Clear()
+        LoadTypeIds(_intListThree, ResourceStrings.LookupString(582548), ResourceStrings.LookupString(54418))
     End Sub
 
     ''' <summary>
@@ -366,28 +366,39 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Before the equipment table: the grid is emptied; no equipment type is preselected, so the
-    ''' table takes all types.
+    ''' Before the equipment table: the grid is emptied and the equipment types become its
+    ''' columns, as frmUeber's overview lists them for the equipment inspection.
     ''' </summary>
     Private Sub PrepareArbeitsmittelSelection()
         ResetGridColumns()
-        SelectedObjectIds.Clear()
+        LoadTypeIds(SelectedObjectIds, ResourceStrings.LookupString(582354), ResourceStrings.LookupString(582227))
     End Sub
 
     ''' <summary>
-    ''' Before the PPE table: the grid is emptied; no PPE type is preselected.
+    ''' Before the PPE table: the grid is emptied and the PPE types become its columns, as
+    ''' frmUeber's overview lists them for this tab.
     ''' </summary>
     Private Sub PreparePsaSelection()
         ResetGridColumns()
-        SelectedPsaIds.Clear()
+        LoadTypeIds(SelectedPsaIds, ResourceStrings.LookupString(583075), ResourceStrings.LookupString(2835))
     End Sub
 
     ''' <summary>
-    ''' The examination types shown as columns (check-ups when bVorsorge, suitability otherwise):
-    ''' none preselected, so buildTableAmvEUntersuchung takes all types.
+    ''' The examination types shown as columns: the check-ups when bVorsorge, the suitability
+    ''' examinations otherwise, as frmUeber's overview lists them for those two tabs.
     ''' </summary>
     Private Sub LoadAssignmentTypes(ByVal typen As List(Of Integer), ByVal bVorsorge As Boolean)
-        typen.Clear()
+        LoadTypeIds(typen, ResourceStrings.LookupString(If(bVorsorge, 581843, 581928)), ResourceStrings.LookupString(54413))
+    End Sub
+
+    ''' <summary>The ids (column idSpalte) of the rows the query sql returns, in place of the list's entries.</summary>
+    Private Shared Sub LoadTypeIds(ByVal ids As List(Of Integer), ByVal sql As String, ByVal idSpalte As String)
+        ids.Clear()
+        Dim data As New DBDaten(AppGlobals.FDB)
+        data.HoleDaten(sql, True, False)
+        For Each row As DataRow In data.Tabelle.Rows
+            ids.Add(CInt(row(idSpalte).ToString))
+        Next
     End Sub
 
     ''' <summary>
