@@ -41,6 +41,8 @@ Public Class frmUsrGuiMainTests
             ' frmMain's closing sets the licence flag for the restarted program.
             AppGlobals.IsLicensed = licensed
             main.Dispose()
+            ' The close that Restart broke off leaves a message that would end the next dialog at once.
+            Settle()
         End Try
     End Sub
 
