@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports lorreVel
-Imports Microsoft.Data.Sqlite
-
 ''' <summary>
 ''' frmDokumente opened to edit a document row, as the document overview opens it (ObjAction 2,
 ''' ObjID), on a SQLite table in memory that stands in for the company database's table Dok: OK
@@ -13,15 +9,10 @@ Public Class frmDokumenteTests
     <Fact>
     Public Sub OK_writes_the_comment_of_the_document()
         Dim savedFdb = AppGlobals.FDB
-        Using closer As New ModalCloser, db As New SqliteConnection("Data Source=:memory:")
-            db.Open()
-            Using cmd = db.CreateCommand()
-                cmd.CommandText = "CREATE TABLE Dok (DokNr INTEGER PRIMARY KEY, DokBez, DokBemerkung, DokPfad, DokDateiName, DokRechnerName, DokTyp, Tabelle, ExtNr, ModID);" &
-                    "INSERT INTO Dok VALUES (1, 'Plan', '', 'C:\Doku\', 'plan.pdf', 'pc', 'normal', 'tblBaustelle', 7, 0)"
-                cmd.ExecuteNonQuery()
-            End Using
-            AppGlobals.FDB = New DatenbankVerbindung("SqlClient")
-            GetType(DatenbankVerbindung).GetField("ConnDB", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(AppGlobals.FDB, db)
+        Using closer As New ModalCloser, db As New RecordingDatabase(
+                "CREATE TABLE Dok (DokNr INTEGER PRIMARY KEY, DokBez, DokBemerkung, DokPfad, DokDateiName, DokRechnerName, DokTyp, Tabelle, ExtNr, ModID)",
+                "INSERT INTO Dok VALUES (1, 'Plan', '', 'C:\Doku\', 'plan.pdf', 'pc', 'normal', 'tblBaustelle', 7, 0)")
+            AppGlobals.FDB = db.Verbindung()
             Try
                 Using dlg As New frmDokumente With {.ObjAction = 2, .ObjID = "1"}
                     ShowAndSettle(dlg)
