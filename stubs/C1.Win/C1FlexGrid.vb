@@ -1,7 +1,8 @@
+Imports System.ComponentModel
+
 ' Stand-in for ComponentOne's FlexGrid (namespace C1.Win.C1FlexGrid), which can't be had here.
 ' A plain stand-in: a control that keeps its rows, columns, cell values, styles and merged ranges
 ' in memory as the callers use them, draws them as a plain grid and raises the grid's events.
-Imports System.ComponentModel
 
 Namespace C1.Win.C1FlexGrid
 
@@ -1149,6 +1150,62 @@ Namespace C1.Win.C1FlexGrid
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
 
+    End Class
+
+End Namespace
+
+' Stand-in for ComponentOne's FlexGrid (namespace C1.Win.C1FlexGrid): the members the site
+' inspection log (InspectionLogForm) uses besides those in C1FlexGrid.vb.
+Namespace C1.Win.C1FlexGrid
+
+    ''' <summary>What rows and columns share: the caller's UserData.</summary>
+    Public MustInherit Class RowCol
+        Public Property UserData As Object
+    End Class
+
+    Partial Public Class Row
+        Inherits RowCol
+    End Class
+
+    Partial Public Class Column
+        Inherits RowCol
+    End Class
+
+    ''' <summary>The list editor the grid opens on a cell with a ComboList.</summary>
+    Public Class ComboBoxEditor
+        Inherits ComboBox
+    End Class
+
+    Partial Public Class CellStyle
+        ''' <summary>How text too long for the cell is cut.</summary>
+        Public Property Trimming As StringTrimming = StringTrimming.None
+    End Class
+
+End Namespace
+
+' Stand-in for ComponentOne's FlexGrid (namespace C1.Win.C1FlexGrid): the members the inspection
+' window (BeginProcessForm) uses besides those above.
+Namespace C1.Win.C1FlexGrid
+
+    Partial Public Class C1FlexGrid
+        ''' <summary>Selects the given range (cursor at its first cell).</summary>
+        Public Overloads Sub [Select](range As CellRange)
+            [Select](range.r1, range.c1, range.r2, range.c2)
+        End Sub
+    End Class
+
+End Namespace
+
+' Stand-in for ComponentOne's FlexGrid (namespace C1.Win.C1FlexGrid): the cell-style members the
+' inspection window (BeginProcessForm) sets besides those in C1FlexGrid.vb.
+Namespace C1.Win.C1FlexGrid
+
+    Partial Public Class CellStyle
+        ''' <summary>The picture drawn behind the cell's content, and where.</summary>
+        Public Property BackgroundImage As Image
+        Public Property BackgroundImageLayout As ImageAlignEnum = ImageAlignEnum.LeftCenter
+        ''' <summary>The caller's own value.</summary>
+        Public Property UserData As Object
     End Class
 
 End Namespace
