@@ -39,7 +39,7 @@ Public Class frmSgpClsGefMasSuche
         End If
 
         Me.CancelButton = CloseButton
-        DatabaseUpdater.ControlHighlighter.InitGrid(Me.ValueGrid)
+        DatabaseUpdater.ControlHighlighter.InitializeGrid(Me.ValueGrid)
         ' The grid is bound through mobs, so TabInit can rebuild the table and the sort can be
         ' cleared without rebinding the grid itself.
         mobs.DataSource = Me.mobjDTtbl
