@@ -4,6 +4,7 @@ using System.Reflection;
 using System.Runtime.Serialization;
 using System.Text;
 using CYRENO.DB.Connector;
+using Microsoft.Win32;
 using Xunit;
 
 namespace CYRENO.Tests
@@ -118,6 +119,47 @@ namespace CYRENO.Tests
 			c.Filename = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".dat");
 
 			Assert.Throws<FileNotFoundException>(() => c.GetConnectionString());
+		}
+
+		// The constructor's scan of HKCR\CLSID: a key with OLEDB_SERVICES but no default value names no
+		// provider and the scan goes on; the newest version of each provider is kept. The registry is
+		// the test's own folder (MONO_REGISTRY_PATH, which Mono's registry reads at its first use).
+		[Fact]
+		public void ProviderScan_KeyWithoutNameIsPassedOver()
+		{
+			string store = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+			string[] providers = { "", "Microsoft.ACE.OLEDB.12.0", "Microsoft.ACE.OLEDB.16.0", "Microsoft.Jet.OLEDB.4.0" };
+			Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", store);
+			try
+			{
+				using (RegistryKey clsid = Registry.ClassesRoot.CreateSubKey("CLSID"))
+				{
+					foreach (string provider in providers)
+					{
+						RegistryKey key = clsid.CreateSubKey("{" + provider + "}");
+						if (provider != "")
+							key.SetValue("", provider);
+						key.SetValue("OLEDB_SERVICES", -1);
+					}
+				}
+				Assert.True(Directory.Exists(Path.Combine(store, "ClassesRoot")), "the registry is not the test's own");
+
+				var c = NewConnector();
+				SetField(c, "m_OLEDBProvJetVersIndep", "Microsoft.Jet.OLEDB");
+				SetField(c, "m_OLEDBProvAccessVersIndep", "Microsoft.ACE.OLEDB");
+				typeof(DBConnector).GetMethod("GetOLEDBProviders", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(c, null);
+
+				Assert.Equal("Microsoft.ACE.OLEDB.16.0", typeof(DBConnector).GetField("m_OLEDBProvAccess", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(c));
+				Assert.Equal("Microsoft.Jet.OLEDB.4.0", typeof(DBConnector).GetField("m_OLEDBProvJet", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(c));
+			}
+			finally
+			{
+				using (RegistryKey clsid = Registry.ClassesRoot.OpenSubKey("CLSID", true))
+					foreach (string provider in providers)
+						clsid.DeleteSubKey("{" + provider + "}", false);
+				if (Directory.Exists(store))
+					Directory.Delete(store, true);
+			}
 		}
 
 		[Theory]

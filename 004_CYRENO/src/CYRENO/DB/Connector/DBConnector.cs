@@ -400,7 +400,7 @@ namespace CYRENO.DB.Connector
 					{
 						// A subkey with several matching value names would only be added once. The
 						// exact-match comparison stops a duplicate within the same key.
-						this.m_arrProviders[this.m_AnzOLEDBProviders] = Key1.GetValue("").ToString();
+						this.m_arrProviders[this.m_AnzOLEDBProviders] = Key1.GetValue("", "").ToString();
 						this.m_AnzOLEDBProviders = checked(this.m_AnzOLEDBProviders + 1);
 						Array.Resize(ref m_arrProviders, this.m_AnzOLEDBProviders + 1);
 					}
