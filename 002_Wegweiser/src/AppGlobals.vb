@@ -69,7 +69,7 @@ Module AppGlobals
     ''' <summary>
     ''' These names are read from resources once, when the module is first used.
     ''' </summary>
-    Public HelpFileName As String = ResourceStrings.LookupString(105037)
+    Public PictureFolder As String = ResourceStrings.LookupString(105037)
     Public SettingsFileName As String = ResourceStrings.LookupString(280188)
     Public LicenseFileName As String = ResourceStrings.LookupString(280160)
     Public LogFileName As String = ResourceStrings.LookupString(280148)

@@ -347,7 +347,7 @@ Partial Module DatabaseMaintenance
                 End If
                 Dim satz = dbZeile(ResourceStrings.LookupString(239653)).ToString
                 Dim siz As String() = Split(satz, ResourceStrings.LookupString(19217))
-                Dim theFile = Application.StartupPath & AppGlobals.HelpFileName
+                Dim theFile = Application.StartupPath & AppGlobals.PictureFolder
                 Dim l1 As New List(Of String)
                 Dim cou As Integer = 0
                 ' Each element equal to the flag value yields a picture path carrying its 1-based

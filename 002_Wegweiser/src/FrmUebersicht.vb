@@ -191,41 +191,41 @@ Partial Public Class frmUeber
 
 
                     If dgv.Value.Spaltenname = ResourceStrings.LookupString(135918) Then
-                        Dim geändert As String = Application.StartupPath & AppGlobals.HelpFileName
+                        Dim basePath As String = Application.StartupPath & AppGlobals.PictureFolder
                         Dim markdduhott As String = ResourceStrings.LookupString(153130)
                         Dim [try] As String = ResourceStrings.LookupString(153299)
                         Dim markKone As String = ResourceStrings.LookupString(153280)
                         Dim ratschka As String = ResourceStrings.LookupString(374521)
                         Dim rotz As String = ResourceStrings.LookupString(153510)
                         Dim toDo As String = ResourceStrings.LookupString(154717)
-                        Dim nonsense As String = geändert
+                        Dim picturePath As String = basePath
                         ' VB's And binds tighter than Or, so this reads (Arbeitsmittel And uof) Or
                         ' (PSA And uog). Both sides are always evaluated.
                         If PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Arbeitsmittel And DatabaseUpdater.CaseModeAm = ResourceStrings.LookupString(23764) Or
                             PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.PSA And DatabaseUpdater.CaseModePsa = ResourceStrings.LookupString(23764) Then
                             Select Case aktuRow.Cells(dgv.Value.Spaltenname).Value.ToString
                                 Case ResourceStrings.LookupString(23882)
-                                    nonsense &= markKone
+                                    picturePath &= markKone
                                 Case ResourceStrings.LookupString(24384)
-                                    nonsense &= rotz
+                                    picturePath &= rotz
                                 Case ResourceStrings.LookupString(23764)
-                                    nonsense &= markdduhott
+                                    picturePath &= markdduhott
                                 Case ResourceStrings.LookupString(29313)
-                                    nonsense &= toDo
+                                    picturePath &= toDo
                             End Select
                         Else
                             Select Case aktuRow.Cells(dgv.Value.Spaltenname).Value.ToString
                                 Case ResourceStrings.LookupString(29313), ResourceStrings.LookupString(23882)
-                                    nonsense &= ratschka
+                                    picturePath &= ratschka
                                 Case ResourceStrings.LookupString(23764)
-                                    nonsense &= markdduhott
+                                    picturePath &= markdduhott
                                 Case ResourceStrings.LookupString(24384)
-                                    nonsense &= [try]
+                                    picturePath &= [try]
                                 Case Else
-                                    nonsense &= toDo
+                                    picturePath &= toDo
                             End Select
                         End If
-                        dr(intColToFill) = nonsense
+                        dr(intColToFill) = picturePath
                     End If
 
                     If dgv.Value.Spaltenname = ResourceStrings.LookupString(264464) Then

@@ -276,7 +276,7 @@ Partial Public Class PsaForm
             Dim remark As String = FifthInputBox.Text.Replace(ResourceStrings.LookupString(29612), ResourceStrings.LookupString(15598))
             Dim reportCreator As New clsBerichteKreieren
             Dim psaTable As New DataTable
-            Dim basePath As String = Application.StartupPath & AppGlobals.HelpFileName
+            Dim basePath As String = Application.StartupPath & AppGlobals.PictureFolder
             Dim thirdFile As String = ResourceStrings.LookupString(153280)
             Dim secondFile As String = ResourceStrings.LookupString(153510)
             Dim firstFile As String = ResourceStrings.LookupString(153130)

@@ -285,7 +285,7 @@ Partial Public Class PsaForm
             ' written below.
             If tbl Is Nothing Then CreateReportTable(tbl)
 
-            Dim Startup As String = Application.StartupPath & AppGlobals.HelpFileName
+            Dim Startup As String = Application.StartupPath & AppGlobals.PictureFolder
             Dim FunktFertig As String = ResourceStrings.LookupString(153299)
             Dim FunktAbwes As String = ResourceStrings.LookupString(153130)
             Dim FunktUrlaub As String = ResourceStrings.LookupString(153280)

@@ -49,7 +49,7 @@ Partial Class frmArbeitsmittel
             Dim UWspalteReferenztabellenIdx As List(Of Integer) = New List(Of Integer)
             Dim myTableautomatischeUnterweisungen As DataTable = Nothing
             Dim myTableAPsachkundige As DataTable = Nothing
-            Dim startupPath As String = Application.StartupPath & AppGlobals.HelpFileName
+            Dim startupPath As String = Application.StartupPath & AppGlobals.PictureFolder
             Dim dstImage_voll As String = ResourceStrings.LookupString(153299)
             Dim dstImage_freigeplant As String = ResourceStrings.LookupString(153280)
             Dim dstImage_freigegeben As String = ResourceStrings.LookupString(153148)

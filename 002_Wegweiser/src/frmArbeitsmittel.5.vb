@@ -190,7 +190,7 @@ Partial Public Class frmArbeitsmittel
             Dim dt As System.Data.DataTable = Nothing
             If dt Is Nothing Then CreateReportTable(dt)
 
-            Dim baum As String = Application.StartupPath & AppGlobals.HelpFileName
+            Dim baum As String = Application.StartupPath & AppGlobals.PictureFolder
             Dim GfB As String = ResourceStrings.LookupString(153299)
             Dim AsB As String = ResourceStrings.LookupString(153130)
             Dim UAsB As String = ResourceStrings.LookupString(153280)

@@ -426,9 +426,9 @@ Partial Public Class frmArbeitsmittel
             SecondaryData.HoleDaten(strSQL, True, False)
             ListData.HoleDaten(ResourceStrings.LookupString(151799) & SqlObjID(), True, False)
 
-            ' Icon files are addressed by path: the start folder, HelpFileName and the image name
+            ' Icon files are addressed by path: the start folder, PictureFolder and the image name
             ' are joined as they stand.
-            Dim PruefaufTsRef As String = Application.StartupPath & AppGlobals.HelpFileName
+            Dim PruefaufTsRef As String = Application.StartupPath & AppGlobals.PictureFolder
             Dim rotAlt As String = ResourceStrings.LookupString(153299)
             Dim rotNeu As String = ResourceStrings.LookupString(153280)
             Dim gelb As String = ResourceStrings.LookupString(153148)

@@ -248,7 +248,7 @@ Partial Public Class frmMitarbeiter_II
                 'Table Qualifikationen hat unterschiedl Struktur
                 CreateBasicTable(HilfQualifikationentable)
 
-                Dim Pfad As String = Application.StartupPath & AppGlobals.HelpFileName
+                Dim Pfad As String = Application.StartupPath & AppGlobals.PictureFolder
 
                 '******************************
                 'Tabellen mit Inhalt füllen

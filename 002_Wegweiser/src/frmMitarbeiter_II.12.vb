@@ -88,7 +88,7 @@ Partial Public Class frmMitarbeiter_II
             Dim qudb2 As New lorreVel.DBDaten(AppGlobals.FDB)
 
             'Vorlage
-            Dim BerichtsVorlage As String = Application.StartupPath & AppGlobals.HelpFileName
+            Dim BerichtsVorlage As String = Application.StartupPath & AppGlobals.PictureFolder
 
             ' Hashtable.Add throws ArgumentException on a duplicate key, so every looked-up key in
             ' this method must resolve to a distinct name. The same setting value is passed again

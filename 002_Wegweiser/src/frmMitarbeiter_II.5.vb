@@ -51,7 +51,7 @@ Partial Public Class frmMitarbeiter_II
 
             ' Base folder for pictures. It is overwritten in the area loop and reset before the
             ' list tables are filled.
-            Dim imagePath As String = System.Windows.Forms.Application.StartupPath & AppGlobals.HelpFileName
+            Dim imagePath As String = System.Windows.Forms.Application.StartupPath & AppGlobals.PictureFolder
 
             ' The seven question slots are shared. Active question entries take slots from 1
             ' upward and inactive ones take slots from 7 downward. Example: with three active and
@@ -493,7 +493,7 @@ Partial Public Class frmMitarbeiter_II
                     secondRow(ResourceStrings.LookupString(342831)) = displayName ' Bezeichnung
 
                     If imagePath = "" Then
-                        imagePath = System.Windows.Forms.Application.StartupPath & AppGlobals.HelpFileName
+                        imagePath = System.Windows.Forms.Application.StartupPath & AppGlobals.PictureFolder
                         ' A levelIndex outside 0 to 10 leaves only the base folder path.
                         Select Case levelIndex
                             Case 0 : imagePath = imagePath & AppGlobals.SettingsFileName
@@ -571,20 +571,20 @@ Partial Public Class frmMitarbeiter_II
                         ' A result of 1 shows the attest picture and 2 the letter picture; 0 keeps
                         ' the default text.
                         If columnResults(resultIndex) = 1 Then
-                            mainRow(ResourceStrings.LookupString(7952) & (resultIndex + 1).ToString) = System.Windows.Forms.Application.StartupPath & AppGlobals.HelpFileName & _attestPath
+                            mainRow(ResourceStrings.LookupString(7952) & (resultIndex + 1).ToString) = System.Windows.Forms.Application.StartupPath & AppGlobals.PictureFolder & _attestPath
 
                         ElseIf columnResults(resultIndex) = 2 Then
-                            mainRow(ResourceStrings.LookupString(7952) & (resultIndex + 1).ToString) = System.Windows.Forms.Application.StartupPath & AppGlobals.HelpFileName & _letterPath
+                            mainRow(ResourceStrings.LookupString(7952) & (resultIndex + 1).ToString) = System.Windows.Forms.Application.StartupPath & AppGlobals.PictureFolder & _letterPath
 
                         End If
                     Next
                     ' Results 16 to 31 go into cells 17 to 32 of secondTable.
                     For resultIndex = 16 To 31
                         If columnResults(resultIndex) = 1 Then
-                            secondRow(ResourceStrings.LookupString(7952) & (resultIndex + 1).ToString) = System.Windows.Forms.Application.StartupPath & AppGlobals.HelpFileName & _attestPath
+                            secondRow(ResourceStrings.LookupString(7952) & (resultIndex + 1).ToString) = System.Windows.Forms.Application.StartupPath & AppGlobals.PictureFolder & _attestPath
 
                         ElseIf columnResults(resultIndex) = 2 Then
-                            secondRow(ResourceStrings.LookupString(7952) & (resultIndex + 1).ToString) = System.Windows.Forms.Application.StartupPath & AppGlobals.HelpFileName & _letterPath
+                            secondRow(ResourceStrings.LookupString(7952) & (resultIndex + 1).ToString) = System.Windows.Forms.Application.StartupPath & AppGlobals.PictureFolder & _letterPath
                         End If
 
                     Next
@@ -603,7 +603,7 @@ Partial Public Class frmMitarbeiter_II
 
             ' Reset to the base folder, since the area loop left the last row's picture path in
             ' it.
-            imagePath = System.Windows.Forms.Application.StartupPath & AppGlobals.HelpFileName
+            imagePath = System.Windows.Forms.Application.StartupPath & AppGlobals.PictureFolder
 
             ' Qualifikationen
             If qualificationTable Is Nothing = False Then

@@ -139,9 +139,9 @@ Public Class frmPruefTerminAuswahl
             Dim berichte As New clsBerichteKreieren
 
             Dim ds As DataSet = New DataSet
-            ' Joined directly to the file names below, so HelpFileName must end with a path
+            ' Joined directly to the file names below, so PictureFolder must end with a path
             ' separator.
-            Dim ordnerReportPfad As String = Application.StartupPath & AppGlobals.HelpFileName
+            Dim ordnerReportPfad As String = Application.StartupPath & AppGlobals.PictureFolder
             Dim Dateiname1 As String = "Gefaehrdungsbeurteilung.lsr"
             Dim Dateiname2 As String = "Gefaehrdungsbeurteilung_landscape.lsr"
             Dim Dateiname3 As String = "Gefaehrdungsbeurteilung_active.lsr"
