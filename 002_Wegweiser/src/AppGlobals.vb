@@ -292,7 +292,7 @@ Module AppGlobals
         Public Shared IsGridEditable As Boolean = True
         Public Shared IsFilterEnabled As Boolean = True
         Public Shared IsSortEnabled As Boolean = True
-        Public Shared IsPrintEnabled As Boolean = True
+        Public Shared ShowOldMeasures As Boolean = True
 
         Public Shared IsExportEnabled As Boolean = True
         Public Shared IsImportEnabled As Boolean = True

@@ -95,7 +95,7 @@ Module HazardAssessmentActions
         AppGlobals.TableNames.IsGridEditable = ActiveAssessmentForm.MassLoe
         AppGlobals.TableNames.IsSortEnabled = ActiveAssessmentForm.MassSpeichern
         AppGlobals.TableNames.IsFilterEnabled = ActiveAssessmentForm.MassBearbeiten
-        AppGlobals.TableNames.IsPrintEnabled = ActiveAssessmentForm.showOldMass
+        AppGlobals.TableNames.ShowOldMeasures = ActiveAssessmentForm.showOldMass
         DatabaseMaintenance.ReleaseLock(sperrNr)
         My.Forms.frmMain.FormUpdate(True, False)
     End Sub

@@ -955,7 +955,7 @@ Friend Module PrintHelpers
                     HazardAssessmentActions.ActiveAssessmentForm.LiDatenbanken = AppGlobals.MenuAccessLevels
                     HazardAssessmentActions.ActiveAssessmentForm.MassSpeichern = AppGlobals.TableNames.IsSortEnabled
                     HazardAssessmentActions.ActiveAssessmentForm.MassBearbeiten = AppGlobals.TableNames.IsFilterEnabled
-                    HazardAssessmentActions.ActiveAssessmentForm.showOldMass = AppGlobals.TableNames.IsPrintEnabled
+                    HazardAssessmentActions.ActiveAssessmentForm.showOldMass = AppGlobals.TableNames.ShowOldMeasures
                     HazardAssessmentActions.ActiveAssessmentForm.ReportDef = DatabaseUpdater.UserReportName
                     HazardAssessmentActions.ActiveAssessmentForm.UserDocPath = DatabaseUpdater.ReportFolderPath
                     HazardAssessmentActions.ActiveAssessmentForm.PathFixed = DatabaseUpdater.FixedDataPath

@@ -341,7 +341,7 @@ Partial Public Class frmUeber
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).StrLLPfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(1)
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).Rechtschreib = My.Settings.Rechtschreib
                     CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).OrgUnit = CInt(OrgUnit)
-                    CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).showOldMass = AppGlobals.TableNames.IsPrintEnabled
+                    CType(Editor, Gefährdungsbeurteilungen.frmGefährdungsfenster).showOldMass = AppGlobals.TableNames.ShowOldMeasures
 
                     ' The AMS flag and logo are passed only when the number check succeeds.
                     ' Otherwise the form keeps its own defaults for both.
