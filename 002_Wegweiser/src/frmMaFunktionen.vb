@@ -311,14 +311,14 @@ Public Class frmMaFunktionen
             Case 4
                 ' A cell whose value is True opens nothing. Only a missing entry opens the record
                 ' dialog.
-                Dim blooo As Boolean = CBool(Me.dgvQua.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                If blooo Then Exit Sub
+                Dim isChecked As Boolean = CBool(Me.dgvQua.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                If isChecked Then Exit Sub
                 ' Cells are read by position: Cells(2) holds the id and Cells(3) the display text,
                 ' so reordering the columns of the status table breaks these calls.
                 QualiZuordnenQuali(CInt(Me.dgvQua.Rows(e.RowIndex).Cells(2).Value), Me.persId, Me.dgvQua.Rows(e.RowIndex).Cells(3).Value.ToString)
             Case 5
-                Dim blooo As Boolean = CBool(Me.dgvQua.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                If blooo Then Exit Sub
+                Dim isChecked As Boolean = CBool(Me.dgvQua.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                If isChecked Then Exit Sub
                 QualiZuordnenQuali(CInt(Me.dgvQua.Rows(e.RowIndex).Cells(2).Value), Me.persId, Me.dgvQua.Rows(e.RowIndex).Cells(3).Value.ToString)
         End Select
 
@@ -331,12 +331,12 @@ Public Class frmMaFunktionen
             Case 3
                 Exit Sub
             Case 5
-                Dim blooo As Boolean = CBool(Me.dgvUnt.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                If blooo Then Exit Sub
+                Dim isChecked As Boolean = CBool(Me.dgvUnt.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                If isChecked Then Exit Sub
                 UnterwZuordnenUnterw(CInt(Me.dgvUnt.Rows(e.RowIndex).Cells(2).Value), Me.persId, Me.dgvUnt.Rows(e.RowIndex).Cells(3).Value.ToString)
             Case 6
-                Dim blooo As Boolean = CBool(Me.dgvUnt.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                If blooo Then Exit Sub
+                Dim isChecked As Boolean = CBool(Me.dgvUnt.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                If isChecked Then Exit Sub
                 UnterwZuordnenUnterw(CInt(Me.dgvUnt.Rows(e.RowIndex).Cells(2).Value), Me.persId, Me.dgvUnt.Rows(e.RowIndex).Cells(3).Value.ToString)
                 ' Only this column also reloads all four tables and the navigation selection
                 ' afterwards.
@@ -353,15 +353,15 @@ Public Class frmMaFunktionen
             Case 3
                 Exit Sub
             Case 5
-                Dim blooo As Boolean = CBool(Me.dgvVor.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                If blooo Then Exit Sub
+                Dim isChecked As Boolean = CBool(Me.dgvVor.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                If isChecked Then Exit Sub
                 ' Column 5 first looks up or creates the assignment row and passes its id. Column
                 ' 6 takes the id directly from Cells(7).
                 Dim Vorv As Integer = setVorsorgeForEignung(Me.persId, CInt(Me.dgvVor.Rows(e.RowIndex).Cells(2).Value))
                 equMitArbVorsEign(True, Vorv, Me.persId)
             Case 6
-                Dim blooo As Boolean = CBool(Me.dgvVor.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                If blooo Then Exit Sub
+                Dim isChecked As Boolean = CBool(Me.dgvVor.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                If isChecked Then Exit Sub
                 equMitArbVorsEign(True, CInt(Me.dgvVor.Rows(e.RowIndex).Cells(7).Value), Me.persId)
             Case Else
                 Exit Sub
@@ -376,13 +376,13 @@ Public Class frmMaFunktionen
             Case 3
                 Exit Sub
             Case 5
-                Dim blooo As Boolean = CBool(Me.dgvEig.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                If blooo Then Exit Sub
+                Dim isChecked As Boolean = CBool(Me.dgvEig.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                If isChecked Then Exit Sub
                 Dim Vorv As Integer = setVorsorgeForEignung(Me.persId, CInt(Me.dgvEig.Rows(e.RowIndex).Cells(2).Value))
                 equMitArbVorsEign(False, Vorv, Me.persId)
             Case 6
-                Dim blooo As Boolean = CBool(Me.dgvEig.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
-                If blooo Then Exit Sub
+                Dim isChecked As Boolean = CBool(Me.dgvEig.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+                If isChecked Then Exit Sub
                 Dim Vorv As Integer = setVorsorgeForEignung(Me.persId, CInt(Me.dgvEig.Rows(e.RowIndex).Cells(2).Value))
                 equMitArbVorsEign(False, Vorv, Me.persId)
             Case Else
