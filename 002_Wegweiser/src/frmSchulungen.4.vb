@@ -230,18 +230,18 @@ Partial Public Class frmSchulungen
                                 dbD.HoleDaten(ResourceStrings.LookupString(372202) & pfad(i), True, False)
 
 
-                                Dim bla As String = ""
+                                Dim werteListe As String = ""
                                 Dim zyklen As String
                                 ' Non-null values are joined with the separator; nulls are skipped
                                 ' without leaving an empty entry.
                                 For Each dRowA As DataRow In dbD.Tabelle.Rows
-                                    If bla = "" Then
+                                    If werteListe = "" Then
                                         If dRowA(ResourceStrings.LookupString(1783)) IsNot DBNull.Value Then
-                                            bla = dRowA(ResourceStrings.LookupString(1783)).ToString
+                                            werteListe = dRowA(ResourceStrings.LookupString(1783)).ToString
                                         End If
                                     Else
                                         If dRowA(ResourceStrings.LookupString(1783)) IsNot DBNull.Value Then
-                                            bla = bla & ResourceStrings.LookupString(365220) & dRowA(ResourceStrings.LookupString(1783)).ToString
+                                            werteListe = werteListe & ResourceStrings.LookupString(365220) & dRowA(ResourceStrings.LookupString(1783)).ToString
                                         End If
                                     End If
                                 Next
@@ -251,7 +251,7 @@ Partial Public Class frmSchulungen
                                 ' and 2 once attendance is toggled on a row whose flag is not 0.
                                 ' Column 3 holds the participant ID, which the rest of the form
                                 ' reads back by index.
-                                SessionGrid.Rows.Add(MitarbeiterName, 0, 0, pfad(i), -1, bla, dbADaten.Tabelle.Rows(0)(ResourceStrings.LookupString(49628)), funk)
+                                SessionGrid.Rows.Add(MitarbeiterName, 0, 0, pfad(i), -1, werteListe, dbADaten.Tabelle.Rows(0)(ResourceStrings.LookupString(49628)), funk)
 
                                 zyklen = ""
                                 ' The clash check runs only when bookings were loaded. A non-empty
