@@ -132,16 +132,16 @@ Partial Public Class frmGefährdungsfenster
                         Dim ausführer As String = ""
                         ' A new DBDaten is created for every row, so each lookup result is
                         ' separate from the shared DatenB, DatenRep and DatenAK.
-                        Dim lansf As New DBDaten(GefGlobales.GefVerbindung)
+                        Dim personDaten As New DBDaten(GefGlobales.GefVerbindung)
                         ' When a person reference is set, the name comes only from that lookup. If
                         ' the lookup does not return exactly one row, the result stays empty and
                         ' the free-text column is not used as a fallback.
                         If DatZeile(StringTable.aya(27098)) IsNot DBNull.Value Then
-                            lansf.HoleDaten(StringTable.aya(6638) & DatZeile(StringTable.aya(27098)).ToString, True, False)
-                            If lansf.AnzahlZeilen = 1 Then
+                            personDaten.HoleDaten(StringTable.aya(6638) & DatZeile(StringTable.aya(27098)).ToString, True, False)
+                            If personDaten.AnzahlZeilen = 1 Then
                                 ' Two columns of the person row are joined with a fixed separator
                                 ' between them.
-                                ausführer = lansf.Tabelle.Rows(0)(StringTable.aya(6145)).ToString & StringTable.aya(6206) & lansf.Tabelle.Rows(0)(StringTable.aya(6205)).ToString
+                                ausführer = personDaten.Tabelle.Rows(0)(StringTable.aya(6145)).ToString & StringTable.aya(6206) & personDaten.Tabelle.Rows(0)(StringTable.aya(6205)).ToString
                             End If
 
 
@@ -228,11 +228,11 @@ Partial Public Class frmGefährdungsfenster
                             Listeistüberschrift.Add(Eintrag.Text & StringTable.aya(6003) & AktAbteilung)
 
                             Dim ausführer As String = ""
-                            Dim lansf As New DBDaten(GefGlobales.GefVerbindung)
+                            Dim personDaten As New DBDaten(GefGlobales.GefVerbindung)
                             If DatZeile(StringTable.aya(27098)) IsNot DBNull.Value Then
-                                lansf.HoleDaten(StringTable.aya(6638) & DatZeile(StringTable.aya(27098)).ToString, True, False)
-                                If lansf.AnzahlZeilen = 1 Then
-                                    ausführer = lansf.Tabelle.Rows(0)(StringTable.aya(6145)).ToString & StringTable.aya(6206) & lansf.Tabelle.Rows(0)(StringTable.aya(6205)).ToString
+                                personDaten.HoleDaten(StringTable.aya(6638) & DatZeile(StringTable.aya(27098)).ToString, True, False)
+                                If personDaten.AnzahlZeilen = 1 Then
+                                    ausführer = personDaten.Tabelle.Rows(0)(StringTable.aya(6145)).ToString & StringTable.aya(6206) & personDaten.Tabelle.Rows(0)(StringTable.aya(6205)).ToString
                                 End If
                             ElseIf DatZeile(StringTable.aya(6655)) IsNot DBNull.Value Then
                                 ausführer = DatZeile(StringTable.aya(6655)).ToString()
@@ -455,11 +455,11 @@ Partial Public Class frmGefährdungsfenster
                         End If
 
                         Dim ausführer As String = ""
-                        Dim lansf As New DBDaten(GefGlobales.GefVerbindung)
+                        Dim personDaten As New DBDaten(GefGlobales.GefVerbindung)
                         If DatZeile(StringTable.aya(27098)) IsNot DBNull.Value Then
-                            lansf.HoleDaten(StringTable.aya(6638) & DatZeile(StringTable.aya(27098)).ToString, True, False)
-                            If lansf.AnzahlZeilen = 1 Then
-                                ausführer = lansf.Tabelle.Rows(0)(StringTable.aya(6145)).ToString & StringTable.aya(6206) & lansf.Tabelle.Rows(0)(StringTable.aya(6205)).ToString
+                            personDaten.HoleDaten(StringTable.aya(6638) & DatZeile(StringTable.aya(27098)).ToString, True, False)
+                            If personDaten.AnzahlZeilen = 1 Then
+                                ausführer = personDaten.Tabelle.Rows(0)(StringTable.aya(6145)).ToString & StringTable.aya(6206) & personDaten.Tabelle.Rows(0)(StringTable.aya(6205)).ToString
                             End If
                         ElseIf DatZeile(StringTable.aya(6655)) IsNot DBNull.Value Then
                             ausführer = DatZeile(StringTable.aya(6655)).ToString()
@@ -524,11 +524,11 @@ Partial Public Class frmGefährdungsfenster
                         dr(StringTable.aya(55996)) = tempär2
 
                         Dim ausführer As String = ""
-                        Dim lansf As New DBDaten(GefGlobales.GefVerbindung)
+                        Dim personDaten As New DBDaten(GefGlobales.GefVerbindung)
                         If DatZeile(StringTable.aya(27098)) IsNot DBNull.Value Then
-                            lansf.HoleDaten(StringTable.aya(6638) & DatZeile(StringTable.aya(27098)).ToString, True, False)
-                            If lansf.AnzahlZeilen = 1 Then
-                                ausführer = lansf.Tabelle.Rows(0)(StringTable.aya(6145)).ToString & StringTable.aya(6206) & lansf.Tabelle.Rows(0)(StringTable.aya(6205)).ToString
+                            personDaten.HoleDaten(StringTable.aya(6638) & DatZeile(StringTable.aya(27098)).ToString, True, False)
+                            If personDaten.AnzahlZeilen = 1 Then
+                                ausführer = personDaten.Tabelle.Rows(0)(StringTable.aya(6145)).ToString & StringTable.aya(6206) & personDaten.Tabelle.Rows(0)(StringTable.aya(6205)).ToString
                             End If
                         ElseIf DatZeile(StringTable.aya(6655)) IsNot DBNull.Value Then
                             ausführer = DatZeile(StringTable.aya(6655)).ToString()
