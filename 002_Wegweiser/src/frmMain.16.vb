@@ -306,7 +306,7 @@ Partial Public Class frmMain
         If AppGlobals.IsConnectionDirty Then Exit Sub
 
         ' A selection code of 2 means the item may be marked. A tree node coloured green gives 1
-        ' and red gives 0, and both are rejected below. When the grid has focus, _intFour supplies
+        ' and red gives 0, and both are rejected below. When the grid has focus, _gridAccessLevel supplies
         ' the code for the selected row.
         Dim iEvent As Integer
         If NavigationTree.Focused Then
@@ -318,7 +318,7 @@ Partial Public Class frmMain
                 iEvent = 0
             End If
         Else
-            iEvent = _intFour
+            iEvent = _gridAccessLevel
         End If
 
         If iEvent < 2 Then
@@ -418,7 +418,7 @@ Partial Public Class frmMain
                 iEvent = 0
             End If
         Else
-            iEvent = _intFour
+            iEvent = _gridAccessLevel
         End If
 
         If iEvent < 2 Then

@@ -306,7 +306,7 @@ Partial Public Class frmMain
                 If S.ObjektID Is Nothing Then Exit Sub
                 ' Values below 2 block every list copy with the read-only message before any
                 ' record is touched.
-                If _intFour < 2 Then
+                If _gridAccessLevel < 2 Then
                     MsgBox(ResourceStrings.LookupString(316885), MsgBoxStyle.Information, ResourceStrings.LookupString(29299)) 'Schreibschutz
                     Exit Sub
                 End If

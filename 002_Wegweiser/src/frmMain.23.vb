@@ -31,9 +31,9 @@ Partial Public Class frmMain
         'Editrecord
         Dim Editor As Object = Nothing
         Dim checkFile As Boolean = True
-        ' The editor opens only when _intFour is at least 2; below that the method returns without
+        ' The editor opens only when _gridAccessLevel is at least 2; below that the method returns without
         ' any message.
-        Dim isLocked As Boolean = _intFour < 2
+        Dim isLocked As Boolean = _gridAccessLevel < 2
         Dim isNumeric As Boolean
         Dim FirmaId As Integer
 

@@ -610,7 +610,7 @@ Partial Public Class frmMain
     Private _intThree As Integer
     Private _filterText As String
 
-    Private _intFour As Integer
+    Private _gridAccessLevel As Integer
     Private _intFive As Integer
     ''' <summary>
     ''' Public and unvalidated. Any caller may store any Integer here, including negative values.
