@@ -21,13 +21,15 @@ namespace CYRENO.Tests
 			return (DBConnector)FormatterServices.GetUninitializedObject(typeof(DBConnector));
 		}
 
-		// The two provider names the constructor starts with (on Windows the registry scan then puts
+		// The provider names the constructor starts with (on Windows the registry scan then puts
 		// in the newest installed version of each).
 		private static DBConnector NewConnectorWithAccessProviders()
 		{
 			var c = NewConnector();
 			SetField(c, "m_OLEDBProvJet", "Microsoft.Jet.OLEDB.4.0");
 			SetField(c, "m_OLEDBProvAccess", "Microsoft.ACE.OLEDB.12.0");
+			SetField(c, "m_OLEDBProvJetVersIndep", "Microsoft.Jet.OLEDB");
+			SetField(c, "m_OLEDBProvAccessVersIndep", "Microsoft.ACE.OLEDB");
 			return c;
 		}
 
@@ -144,9 +146,7 @@ namespace CYRENO.Tests
 				}
 				Assert.True(Directory.Exists(Path.Combine(store, "ClassesRoot")), "the registry is not the test's own");
 
-				var c = NewConnector();
-				SetField(c, "m_OLEDBProvJetVersIndep", "Microsoft.Jet.OLEDB");
-				SetField(c, "m_OLEDBProvAccessVersIndep", "Microsoft.ACE.OLEDB");
+				var c = NewConnectorWithAccessProviders();
 				typeof(DBConnector).GetMethod("GetOLEDBProviders", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(c, null);
 
 				Assert.Equal("Microsoft.ACE.OLEDB.16.0", typeof(DBConnector).GetField("m_OLEDBProvAccess", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(c));
