@@ -65,6 +65,7 @@ Public Class ASBasisFenster
             rechteck.Width -= 1
             rechteck.Height -= 1
             e.Graphics.DrawRectangle(stift, rechteck)
+            stift.Dispose()
         Catch ex As Exception
             Fehlermeldung(ex, "ASBasisFenster", "FußLeiste_Paint")
         End Try
