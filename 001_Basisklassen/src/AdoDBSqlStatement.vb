@@ -42,6 +42,12 @@ Public Class AdoDBSqlStatement
             Return True
 
         Catch ex As Exception
+            If _typ <> SQLStatementTyp.CreateTable And _typ <> SQLStatementTyp.AlterTable Then
+                Try
+                    _Connection.RollbackTrans()
+                Catch
+                End Try
+            End If
             If _FehlerMeldungFallsNichtErfolgreich Then
                 Fehlermeldung(ex, "DBVerbindung", "Ausführen", "Statement", _Statement)
             End If

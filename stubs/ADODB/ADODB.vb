@@ -47,6 +47,12 @@ Namespace ADODB
             _TransaktionsEbene -= 1
         End Sub
 
+        Public Sub RollbackTrans()
+            OffenPrüfen()
+            If _TransaktionsEbene = 0 Then Throw New InvalidOperationException("No transaction is active.")
+            _TransaktionsEbene -= 1
+        End Sub
+
         ''' <summary>Runs a statement on the data source; RecordsAffected gets the number of rows it touched.</summary>
         Public Function Execute(CommandText As String, Optional ByRef RecordsAffected As Integer = 0) As Object
             OffenPrüfen()
