@@ -170,6 +170,9 @@ Public Class Altdaten
     Try
 
       ' The source connection is opened again here, regardless of QuellDatenbankVerbinden.
+      If _QuellDatenbank IsNot Nothing AndAlso _QuellDatenbank.IstVerbunden Then
+        _QuellDatenbank.Trennen()
+      End If
       _QuellDatenbank = New DBVerbindung(DatenbankTyp.OleDb, _QuellDatenbankName, True)
       If SpaltenPrüfen() Then
         _TabellenDefinieren.WarErfolgreich()
@@ -230,7 +233,7 @@ QuelleTrennen:
       End If
       ' When additional tasks were requested, the window is left open so
       ' ZusätzlicheArbeitenAbschließen can show the final result.
-      If Not _ZusätzlicheAufgabenVorhanden Or _Ergebnis = "Die Daten konnten nicht erfolgreich importiert werden." Then
+      If Not _ZusätzlicheAufgabenVorhanden Or _Ergebnis = "Die Daten wurden nicht erfolgreich importiert." Then
         _Ablauf.Abschließen(_Ergebnis, SpaltenPrüfenUndImportDurchführen, True, _Warnungen.Wert)
       End If
     Catch ex As Exception
@@ -448,7 +451,7 @@ QuelleTrennen:
                 Catch ex As Exception
                   ' A source value of 0 means no reference. The target field is left unset and no
                   ' warning is recorded.
-                  If AlteZeile.Item(Spalte.QuellenSpalteName) = 0 Then
+                  If IsDBNull(AlteZeile.Item(Spalte.QuellenSpalteName)) OrElse AlteZeile.Item(Spalte.QuellenSpalteName) = 0 Then
                     'Zeile enthält keinen Verweis, nur einen Dummy-Wert. 
                   Else
                     Warnung("Datenfehler in der Quelldatenbank: Der Wert " & AlteZeile.Item(Spalte.QuellenSpalteName) & " für die Spalte " & _
