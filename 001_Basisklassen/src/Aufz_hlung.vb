@@ -44,16 +44,14 @@ Public Class Aufzählung
 
  Public Sub Entfernen(ByVal Text As String)
    Try
-     ' CChar keeps only the first character of the separator, so ", " splits on the comma alone.
-     For Each Element In Text.Split(CChar(_Trennzeichen))
+     ' The whole separator string is used for splitting, and only entries that match exactly are removed.
+     Dim Liste As New List(Of String)(_Wert.Split(New String() {_Trennzeichen}, StringSplitOptions.None))
+     For Each Element In Text.Split(New String() {_Trennzeichen}, StringSplitOptions.None)
        If Element <> "" Then
-         If _Wert.Contains(Element & _Trennzeichen) Then
-           _Wert = _Wert.Replace(Element & _Trennzeichen, "")
-         Else
-           _Wert = _Wert.Replace(Element, "")
-         End If
+         Liste.RemoveAll(Function(Eintrag) Eintrag = Element)
        End If
      Next
+     _Wert = String.Join(_Trennzeichen, Liste)
    Catch ex As Exception
      Fehlermeldung(ex, "Aufzählung", "Entfernen")
    End Try
