@@ -49,11 +49,11 @@ Public Class Auswahlfenster
 
       ' Check: Bei einzeiligen Texten RadioButton-Höhe frisieren 
       If Not ZweizeiligeOptionstexte Then
-        ' Order matters: rbOption1 shrinks first and the others derive from its new height, e.g.
-        ' 33 becomes 23, then 23 times 0.7 gives 16.
+        ' Order matters: rbOption1 shrinks first and the others take its new height, e.g.
+        ' 33 becomes 23 for all three.
         rbOption1.Height *= 0.7
-        rbOption2.Height = rbOption1.Height * 0.7
-        rbOption3.Height = rbOption1.Height * 0.7
+        rbOption2.Height = rbOption1.Height
+        rbOption3.Height = rbOption1.Height
         ' Moves the lower buttons up into the space freed by the shorter buttons above.
         rbOption2.Top -= 10
         rbOption3.Top -= 20
