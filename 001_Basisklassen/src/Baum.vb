@@ -180,9 +180,9 @@ Public Class Baum
     Dim ok As Boolean
     Dim neueingefügterKnoten As TreeNode
     Try
-      ' The source row gets the new parent's key as its reference and is inserted as a new record.
-      ' LetzteEingefügteId then locates the new row in the view.
-      dr = _BaumDaten.DatenZeile(ZuKopierenderKnoten.Tag.ToString)
+      ' A copy of the source row gets the new parent's key as its reference and is inserted as a
+      ' new record. LetzteEingefügteId then locates the new row in the view.
+      dr = ZeileKopieren(_BaumDaten.DatenZeile(ZuKopierenderKnoten.Tag.ToString))
       dr(_BaumDaten.VerweisSpaltenName) = VaterDesHinzuzufügendenKnoten.Tag.ToString
       ok = _BaumDaten.DatensatzEinfügen(dr)
 
@@ -203,6 +203,12 @@ Public Class Baum
     Catch ex As Exception
       Fehlermeldung(ex, "Baum", "BaumknotenKopieren")
     End Try
+  End Function
+  '=================================================================================
+  Private Function ZeileKopieren(Zeile As DataRow) As DataRow
+    Dim Kopie As DataRow = Zeile.Table.NewRow()
+    Kopie.ItemArray = Zeile.ItemArray
+    Return Kopie
   End Function
   '=================================================================================
   Protected Overridable Function KnotenHinzufügen(Vater As TreeNode, TabZeile As DataRow) As TreeNode
@@ -392,6 +398,7 @@ Public Class Baum
       _ZuVerschiebenderKnoten = Nothing
       _ZuKopierenderKnoten = GewählterKnoten
       _btnEinfügen.Enabled = True
+      btnAusschneiden.Enabled = True
     Catch ex As Exception
       Fehlermeldung(ex, "Baum", "btnKopieren_Click")
     End Try
@@ -406,11 +413,20 @@ Public Class Baum
       If IsNothing(_ZuKopierenderKnoten) Then
         tabRow = _BaumDaten.DatenZeile(_ZuVerschiebenderKnoten.Tag.ToString)
       Else
-        tabRow = _BaumDaten.DatenZeile(_ZuKopierenderKnoten.Tag.ToString)
+        tabRow = ZeileKopieren(_BaumDaten.DatenZeile(_ZuKopierenderKnoten.Tag.ToString))
       End If
       ' Level 0 is the root node; pasting there sets the reference to DBNull, so the record
       ' becomes a top record.
       If GewählterKnoten.Level <> 0 Then
+        ' Pasting onto the source node itself or one of its descendants is refused.
+        Dim Vorfahr As TreeNode = GewählterKnoten
+        Do While Not IsNothing(Vorfahr)
+          If Vorfahr Is _ZuVerschiebenderKnoten OrElse Vorfahr Is _ZuKopierenderKnoten Then
+            Fehlermeldung("Element kann an dieser Stelle nicht eingügt werden. Einfügen abgebrochen.")
+            Exit Sub
+          End If
+          Vorfahr = Vorfahr.Parent
+        Loop
         tabVaterZeile = _BaumDaten.DatenZeile(GewählterKnoten.Tag.ToString)
 
         ' A paste is refused when the source row and the target row have the same reference value,
@@ -458,9 +474,10 @@ Public Class Baum
     Catch ex As Exception
       Fehlermeldung(ex, "Baum", "Einfügen")
     End Try
-    ' Paste is disabled after every attempt, except a refusal at the sibling check, which leaves
-    ' through Exit Sub and keeps paste enabled.
+    ' Paste is disabled after every attempt, except a refusal at the descendant or sibling check,
+    ' which leaves through Exit Sub and keeps paste enabled.
     _btnEinfügen.Enabled = False
+    btnAusschneiden.Enabled = True
   End Sub
   '=================================================================================
   Private Sub btnAktualisieren_Click(sender As Object, e As System.EventArgs) Handles btnAktualisieren.VisibleChanged
@@ -496,8 +513,9 @@ Public Class Baum
       ' Each database update is mirrored into the cached row only if it succeeded.
       Dim ok As Boolean = _BaumDaten.DatensatzAktualisieren(PosKnoten, _BaumDaten.Primärschlüssel(0) & " = " & EbeneGewählt)
       If ok Then _BaumDaten.DatenZeile(EbeneGewählt).Item("PositionInEbene") = PosKnoten.Wert
-      ok = _BaumDaten.DatensatzAktualisieren(PosGewählterKnoten, _BaumDaten.Primärschlüssel(0) & " = " & EbeneTop)
-      If ok Then _BaumDaten.DatenZeile(EbeneTop).Item("PositionInEbene") = PosGewählterKnoten.Wert
+      Dim ok2 As Boolean = _BaumDaten.DatensatzAktualisieren(PosGewählterKnoten, _BaumDaten.Primärschlüssel(0) & " = " & EbeneTop)
+      If ok2 Then _BaumDaten.DatenZeile(EbeneTop).Item("PositionInEbene") = PosGewählterKnoten.Wert
+      If Not (ok And ok2) Then Exit Sub
 
       ' Clone copies the node with its subtree. The clone goes one index higher and the original
       ' is removed. For example, with the selection at index 2, the clone is inserted at 1, the
