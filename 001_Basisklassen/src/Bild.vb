@@ -16,7 +16,9 @@ Public Class Bild
                 ' Load or draw errors are dropped here without a message, unlike the outer
                 ' handler.
                 Try
-                    Grafik.DrawImage(System.Drawing.Image.FromFile(Datei), X, y)
+                    Using geladenesBild As System.Drawing.Image = System.Drawing.Image.FromFile(Datei)
+                        Grafik.DrawImage(geladenesBild, X, y)
+                    End Using
                 Catch ex As Exception
                 End Try
             End If
@@ -62,7 +64,11 @@ Public Class Bild
                     imageTemp = System.Drawing.Image.FromFile(Datei)
                     ' CInt rounds to the nearest integer. A 200x100 picture at factor 0.5 gives
                     ' 100x50.
-                    Image = imageTemp.GetThumbnailImage(CInt(imageTemp.Width * ZoomFaktor), CInt(imageTemp.Height * ZoomFaktor), callBack, IntPtr.Zero)
+                    Try
+                        Image = imageTemp.GetThumbnailImage(CInt(imageTemp.Width * ZoomFaktor), CInt(imageTemp.Height * ZoomFaktor), callBack, IntPtr.Zero)
+                    Finally
+                        imageTemp.Dispose()
+                    End Try
                 Else
                     Image = System.Drawing.Image.FromFile(Datei)
                 End If
