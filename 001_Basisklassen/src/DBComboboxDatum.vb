@@ -21,16 +21,17 @@ Public Class DBComboboxDatum
     ''' </summary>
     Private Sub ComboBox_DropDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox.DropDown
         Try
-            Dim _DatumsFenster As New DatumsFenster
+            Using _DatumsFenster As New DatumsFenster
             If Me.Wert.Trim <> "" Then _DatumsFenster.Datum = Me.Wert
             _DatumsFenster.Location = Cursor.Position
-            ' If the window would pass the parent's right width, it opens left of the cursor
-            ' instead. Example: Left 500, width 200, parent 600 gives Left 300.
-            If _DatumsFenster.Left + _DatumsFenster.Width > Parent.Width Then _DatumsFenster.Left = _DatumsFenster.Left - _DatumsFenster.Width
+            ' If the window would pass the parent's right edge on screen, it opens left of the cursor
+            ' instead. Example: Left 500, width 200, parent right edge 600 gives Left 300.
+            If _DatumsFenster.Left + _DatumsFenster.Width > Parent.RectangleToScreen(Parent.ClientRectangle).Right Then _DatumsFenster.Left = _DatumsFenster.Left - _DatumsFenster.Width
             If _DatumsFenster.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ComboBox.Text = _DatumsFenster.DatumLang
                 RaiseEvent DatumWurdeGeändert(Me, EventArgs.Empty)
             End If
+            End Using
 
             ' Errors from refreshing or moving focus are swallowed, so they never reach
             ' Fehlermeldung.
