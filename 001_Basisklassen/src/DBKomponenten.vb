@@ -55,7 +55,7 @@ Partial Public Class DBTextboxFileName
             Dim evScan As System.Windows.Forms.KeyPressEventArgs = Nothing
 
             If _VerzeichnisWählen Then
-                Dim fbdDir As New FolderBrowserDialog
+                Using fbdDir As New FolderBrowserDialog
                 If fbdDir.ShowDialog = DialogResult.OK Then
                     With fbdDir
                         TextBox.Text = .SelectedPath
@@ -65,9 +65,10 @@ Partial Public Class DBTextboxFileName
                         _DateiNameWurdeGeändert = False
                     End With
                 End If
+                End Using
             Else
 
-                Dim ofdFile As New OpenFileDialog
+                Using ofdFile As New OpenFileDialog
                 ofdFile.Multiselect = True
                 ofdFile.Filter = _DateiTypen
                 ' A stored directory takes precedence over the folder of the current value.
@@ -93,6 +94,10 @@ Partial Public Class DBTextboxFileName
                     ' bytes reopens the dialog until a smaller file is picked or the user cancels.
                     If ofdFile.Filter.Contains("jpg") Then
                         Dim fi As New System.IO.FileInfo(ofdFile.FileName)
+                        For Each strDatei As String In ofdFile.FileNames
+                            Dim fiNext As New System.IO.FileInfo(strDatei)
+                            If fiNext.Length > fi.Length Then fi = fiNext
+                        Next
                         If fi.Length > 500000 Then
                             Globales.Fehlermeldung("Es können nur Bilder mit maximal 500 KB zugeordnet werden.")
                         Else
@@ -117,6 +122,7 @@ Partial Public Class DBTextboxFileName
                 RaiseEvent FileWurdeAusgewählt(TextBox, evScan)
 
                 btnZuordnungLöschen.Visible = True
+                End Using
 
             End If
         Catch ex As Exception
@@ -183,6 +189,7 @@ Partial Public Class DBTextboxUhrzeit
             ' A one-digit hour is padded, so "9.30" becomes "09.30" and then "09:30".
             If Wert.Length = 4 Then Wert = "0" & Wert
             If Wert.Substring(2, 1) = "." Then Wert = Wert.Substring(0, 2) & ":" & Wert.Substring(3, 2)
+            If Wert.Substring(2, 1) <> ":" Then GoTo Falsch
             Dim h, m
             h = Wert.Substring(0, 2)
             m = Wert.Substring(3, 2)
@@ -193,8 +200,8 @@ Partial Public Class DBTextboxUhrzeit
             Catch ex As Exception
                 GoTo Falsch
             End Try
-            ' Hours 00 to 24 and minutes 00 to 59 are accepted.
-            If h > 24 OrElse m > 59 Then GoTo Falsch
+            ' Times from 00:00 to 24:00 are accepted.
+            If h > 24 OrElse m > 59 OrElse (h = 24 AndAlso m > 0) Then GoTo Falsch
 
             TextBox.Text = Wert
             Exit Sub
