@@ -4,8 +4,8 @@ Public Class DBRichTextbox
 	Public Event WertWurdeGeändert As WertWurdeGeändertEventHandler
 	Private _FeldWirdVerlassen As Boolean = False
 	''' <summary>
-	''' After Leave, the next text change reloads Wert into the box instead of storing the box into
-	''' Wert.
+	''' After Leave, the next text change before the box is entered again reloads Wert into the box
+	''' instead of storing the box into Wert.
 	''' </summary>
 	Private Sub RichTextBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox.TextChanged
 		Try
@@ -41,6 +41,10 @@ Public Class DBRichTextbox
 
 	Private Sub RichTextBox_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox.Leave
 		_FeldWirdVerlassen = True
+	End Sub
+
+	Private Sub RichTextBox_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox.Enter
+		_FeldWirdVerlassen = False
 	End Sub
 
 	Private Sub KontextMenü_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles KontextMenü.ItemClicked
