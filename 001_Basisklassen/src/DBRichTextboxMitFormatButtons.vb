@@ -5,7 +5,7 @@
 Public Class DBRichTextboxMitFormatButtons
     Inherits DBSteuerelement
     ''' <summary>
-    ''' Set on Leave; the next TextChanged reloads the box from Wert instead of storing into it.
+    ''' Set on Leave and cleared on Enter; a TextChanged in between reloads the box from Wert instead of storing into it.
     ''' </summary>
     Private _FeldWirdVerlassen As Boolean = False
 
@@ -34,6 +34,10 @@ Public Class DBRichTextboxMitFormatButtons
         _FeldWirdVerlassen = True
     End Sub
 
+    Private Sub RichTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox.Enter
+        _FeldWirdVerlassen = False
+    End Sub
+
     Private Sub KontextMenü_ItemClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles CutCopynPaste.ItemClicked
         ' Matched by the items' Text, so renaming a menu item silently disables it.
         Select Case e.ClickedItem.Text
@@ -49,7 +53,7 @@ Public Class DBRichTextboxMitFormatButtons
 
     Private Sub ZeichenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZeichen.Click
         Try
-            Dim dlg As New FontDialog()
+            Using dlg As New FontDialog()
 
             dlg.ShowColor = True
             ' SelectionFont is Nothing when the selection mixes fonts; the exception that follows
@@ -61,6 +65,7 @@ Public Class DBRichTextboxMitFormatButtons
                 RichTextBox.SelectionFont = dlg.Font
                 RichTextBox.SelectionColor = dlg.Color
             End If
+            End Using
             WerteWurdenGeändert()
         Catch ex As Exception
             Fehlermeldung(ex, "DBRichTextboxMitFormatButtons", "ZeichenToolStripMenuItem_Click")
@@ -74,7 +79,7 @@ Public Class DBRichTextboxMitFormatButtons
                 ' nothing to the Or.
                 RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, FontStyle.Regular Or If(RichTextBox.SelectionFont.Underline, FontStyle.Underline, FontStyle.Regular) Or If(RichTextBox.SelectionFont.Italic, FontStyle.Italic, FontStyle.Regular))
             Else
-                RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, FontStyle.Bold)
+                RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, RichTextBox.SelectionFont.Style Or FontStyle.Bold)
             End If
             WerteWurdenGeändert()
         Catch ex As Exception
@@ -87,7 +92,7 @@ Public Class DBRichTextboxMitFormatButtons
             If RichTextBox.SelectionFont.Italic Then
                 RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, FontStyle.Regular Or If(RichTextBox.SelectionFont.Bold, FontStyle.Bold, FontStyle.Regular) Or If(RichTextBox.SelectionFont.Underline, FontStyle.Underline, FontStyle.Regular))
             Else
-                RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, FontStyle.Italic)
+                RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, RichTextBox.SelectionFont.Style Or FontStyle.Italic)
             End If
             WerteWurdenGeändert()
         Catch ex As Exception
@@ -98,9 +103,9 @@ Public Class DBRichTextboxMitFormatButtons
     Private Sub Unterstrichen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUnterstrichen.Click
         Try
             If RichTextBox.SelectionFont.Underline Then
-                RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, FontStyle.Regular)
+                RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, FontStyle.Regular Or If(RichTextBox.SelectionFont.Bold, FontStyle.Bold, FontStyle.Regular) Or If(RichTextBox.SelectionFont.Italic, FontStyle.Italic, FontStyle.Regular))
             Else
-                RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, FontStyle.Underline)
+                RichTextBox.SelectionFont = New Font(RichTextBox.SelectionFont, RichTextBox.SelectionFont.Style Or FontStyle.Underline)
             End If
             WerteWurdenGeändert()
         Catch ex As Exception
@@ -135,10 +140,10 @@ Public Class DBRichTextboxMitFormatButtons
                     Exit Sub
                 End If
 
-                Dim nStartLine As Integer = .GetLineFromCharIndex(.SelectionStart)
+                Dim nStartLine As Integer = .Text.Substring(0, .SelectionStart).Split(ControlChars.Lf).Length - 1
                 ' Uses the last selected character, so a selection ending just after a line break
                 ' does not take in the next line.
-                Dim nEndLine As Integer = .GetLineFromCharIndex(.SelectionStart + .SelectionLength - 1)
+                Dim nEndLine As Integer = .Text.Substring(0, .SelectionStart + .SelectionLength - 1).Split(ControlChars.Lf).Length - 1
 
                 'Derzeit kein Einzug vorhanden
                 nCount = 0
