@@ -5,8 +5,8 @@ Public Class DBRichTextboxMitFormatierung
     Inherits DBSteuerelement
 
     ''' <summary>
-    ''' Set on Leave; the next TextChanged then restores the box from Wert instead of overwriting
-    ''' Wert.
+    ''' Set on Leave and cleared on Enter; a TextChanged in between restores the box from Wert
+    ''' instead of overwriting Wert.
     ''' </summary>
     Private _FeldWirdVerlassen As Boolean = False
 
@@ -50,6 +50,10 @@ Public Class DBRichTextboxMitFormatierung
         _FeldWirdVerlassen = True
     End Sub
 
+    Private Sub RichTextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox.Enter
+        _FeldWirdVerlassen = False
+    End Sub
+
     Private Sub KontextMenü_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles CutCopynPaste.ItemClicked
         Dim bez As String = e.ClickedItem.Text
         ' Dispatch goes by the caption, so changing a menu item's Text silently disables its
@@ -66,9 +70,10 @@ Public Class DBRichTextboxMitFormatierung
 
     Private Sub ZeichenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZeichenToolStripMenuItem.Click
         Try
-            Dim fdZeichen As FontDialog = New FontDialog()
-            ' Cancel leaves the selection font unchanged.
-            If fdZeichen.ShowDialog() = DialogResult.OK Then Me.RichTextBox.SelectionFont = fdZeichen.Font
+            Using fdZeichen As FontDialog = New FontDialog()
+                ' Cancel leaves the selection font unchanged.
+                If fdZeichen.ShowDialog() = DialogResult.OK Then Me.RichTextBox.SelectionFont = fdZeichen.Font
+            End Using
         Catch ex As Exception
             Globales.Fehlermeldung(ex, "TsFormatButton", "ZeichenToolStripMenuItem_Click")
         End Try
@@ -84,7 +89,7 @@ Public Class DBRichTextboxMitFormatierung
                 ' italic becomes italic.
                 Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, If(Me.RichTextBox.SelectionFont.Underline, FontStyle.Underline, FontStyle.Regular) Or If(Me.RichTextBox.SelectionFont.Italic, FontStyle.Italic, FontStyle.Regular))
             Else
-                Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, FontStyle.Bold)
+                Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, Me.RichTextBox.SelectionFont.Style Or FontStyle.Bold)
             End If
         Catch ex As Exception
             Globales.Fehlermeldung(ex, "TsFormatButton", "FettToolStripMenuItem_Click")
@@ -96,7 +101,7 @@ Public Class DBRichTextboxMitFormatierung
             If Me.RichTextBox.SelectionFont.Italic Then
                 Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, If(Me.RichTextBox.SelectionFont.Bold, FontStyle.Bold, FontStyle.Regular) Or If(Me.RichTextBox.SelectionFont.Underline, FontStyle.Underline, FontStyle.Regular))
             Else
-                Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, FontStyle.Italic)
+                Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, Me.RichTextBox.SelectionFont.Style Or FontStyle.Italic)
             End If
         Catch ex As Exception
             Globales.Fehlermeldung(ex, "TsFormatButton", "KursivToolStripMenuItem_Click")
@@ -106,9 +111,9 @@ Public Class DBRichTextboxMitFormatierung
     Private Sub UnterstrichenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnterstrichenToolStripMenuItem.Click
         Try
             If Me.RichTextBox.SelectionFont.Underline Then
-                Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, FontStyle.Regular)
+                Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, If(Me.RichTextBox.SelectionFont.Bold, FontStyle.Bold, FontStyle.Regular) Or If(Me.RichTextBox.SelectionFont.Italic, FontStyle.Italic, FontStyle.Regular))
             Else
-                Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, FontStyle.Underline)
+                Me.RichTextBox.SelectionFont = New Font(Me.RichTextBox.SelectionFont, Me.RichTextBox.SelectionFont.Style Or FontStyle.Underline)
             End If
 
 
@@ -127,6 +132,7 @@ Public Class DBRichTextboxMitFormatierung
                 Me.RichTextBox.SelectionHangingIndent = 12
 
             End If
+            Me.Wert = RichTextBox.Rtf
         Catch ex As Exception
             Globales.Fehlermeldung(ex, "TsFormatButton", "Aufzählung")
         End Try
