@@ -90,9 +90,10 @@ Public MustInherit Class DBSymbol
 				Return
 
 			End If
+			Me.pbSymbol.Image = Nothing
 			' Datei zur Bezeichnung aus Lookup-Tabelle anfügen
             If Me._LookupTabelle.DatenZeileVorhanden(DatenSpalte) Then
-                ' Reached only when a row matches. Otherwise the previous image stays shown.
+                ' Reached only when a row matches. Otherwise no image is shown.
                 Dim DateiName As String = _
                   Me.LookupTabelle.DatenWert2(DatenSpalte, "Datei")
 
