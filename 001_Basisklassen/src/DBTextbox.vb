@@ -6,6 +6,8 @@ Public Class DBTextbox
 
 	Private _Text As String
 
+	Private _TextVorTastendruck As String
+
 
 #Region "TextBox.KeyDown"
 
@@ -17,11 +19,11 @@ Public Class DBTextbox
 
 
 			' This fires on key down, before the cut or paste is applied. TextChanged raises the
-			' event again once the text changes.
+			' event once the text changes; the buttons are adjusted afterwards if the text changed.
 			If e.Control AndAlso (e.KeyCode = Keys.X Or e.KeyCode = Keys.V) Then
                 '  Strg+X, Strg+V
-                RaiseEvent WertWurdeGeändert(Me, e)
-                ButtonsAnpassen()
+                _TextVorTastendruck = TextBox.Text
+                Me.BeginInvoke(New MethodInvoker(AddressOf ButtonsNachTastendruck))
             End If
 
 			If e.KeyCode = Keys.Delete Then
@@ -38,6 +40,12 @@ Public Class DBTextbox
 #End Region
 
 #Region "ButtonsAnpassen"
+
+	Private Sub ButtonsNachTastendruck()
+		If TextBox.Text <> _TextVorTastendruck Then
+			ButtonsAnpassen()
+		End If
+	End Sub
 
 	Private Sub ButtonsAnpassen()
 
