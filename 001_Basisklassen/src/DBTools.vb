@@ -317,6 +317,8 @@ Public Class DBTools
             ' If an exception is caught, the function falls through and returns False.
             Return True
         Catch ex As Exception
+            'Die Reihenfolge der Liste wiederherstellen
+            If TabellenListe IsNot Nothing Then TabellenListe.Reverse()
             Globales.Fehlermeldung(ex, "DBTools", "TabellenLöschen")
         End Try
     End Function
