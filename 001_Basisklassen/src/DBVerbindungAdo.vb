@@ -59,6 +59,7 @@ Public Class DBVerbindungAdo
             _Katalog.ActiveConnection = _ADODbConnection
 
             _Verbunden = True
+            Verbinden = True
 
         Catch ex As Exception
 
@@ -135,7 +136,7 @@ Public Class DBVerbindungAdo
                 End Try
 
                 JetEngine.CompactDatabase(Datenbank.DBName, DateinameNeu)
-                My.Computer.FileSystem.RenameFile(Datenbank.DBNameOhnePassword, "integrAS_Alt.mdb")
+                My.Computer.FileSystem.RenameFile(Datenbank.DBNameOhnePassword, Path.GetFileName(DateinameAlt))
                 My.Computer.FileSystem.RenameFile(DateinameNeu, Datenbank.DBNameOhnePassword)
             End If
 
