@@ -140,6 +140,7 @@ Public Class DBVerbindungSqlServer
             _Connection.ConnectionString = _ConnectionString
             _Connection.Open()
             _Verbunden = True
+            Return True
 
         Catch ex As Exception
             Fehlermeldung(ex, "DBVerbindungSqlServer", "Verbinden")
