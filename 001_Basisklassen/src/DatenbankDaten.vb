@@ -730,7 +730,7 @@ Public Class DatenbankDaten
             If LookUpTabelle.SpaltenAngabe = "*" Then
                 For Each LSp As String In LookUpTabelle.NichtSchlüsselAttribute
                     If LSp.Contains(" ") Then
-                        SelectSpalten &= ", [" & LookUpTabelle.TabellennameInJoins & "." & LSp & "] " & _
+                        SelectSpalten &= ", " & LookUpTabelle.TabellennameInJoins & ".[" & LSp & "] " & _
                                      "AS " & LookUpTabelle.TabellennameInJoins & "_" & LSp.Replace(" ", "")
                     Else
                         SelectSpalten &= ", " & LookUpTabelle.TabellennameInJoins & "." & LSp & " " & _
@@ -1325,7 +1325,7 @@ Public Class DatenbankDaten
                 End If
                 If _dtDaten.Columns.Contains("BenutzerName") And _
                                            (Not SpaltenOhnePrimärschlüssel.Wert.Contains("BenutzerName")) Then
-                    SpaltenOhnePrimärschlüssel.Hinzufügen("GeändertDurch")
+                    SpaltenOhnePrimärschlüssel.Hinzufügen("BenutzerName")
                 End If
             Else
                 For Each Spalte As DataColumn In _dtDaten.Columns
@@ -1351,6 +1351,7 @@ Public Class DatenbankDaten
                             _EingefügteId = CInt(_DB.ZuletztEingefügteId)
                             Datensatz(Primärschlüssel(0)) = _EingefügteId
                         Catch ex As Exception
+                            _EingefügteId = 0
                         End Try
                     End If
                     DatenLesen()
@@ -1562,13 +1563,17 @@ Public Class DatenbankDaten
                     ListeValueWerte.Hinzufügen(Spaltenwert(Datensatz, _dtDaten.Columns(StrSpaltenName)))
                 Next
                 If _dtDaten.Columns.Contains("Erstellt") And _
-                                            (Not GültigeSpalten.Contains("erstellt")) Then
+                                            (Not String.Join(", ", GültigeSpalten.ToArray()).ToLower.Contains("erstellt")) Then
                     ListeValueWerte.Hinzufügen("'" & Now & "'")
                 End If
                 If _dtDaten.Columns.Contains("Geändert") And _
-                                             (Not GültigeSpalten.Contains("geändert")) Then
+                                             (Not String.Join(", ", GültigeSpalten.ToArray()).ToLower.Contains("geändert")) Then
 
                     ListeValueWerte.Hinzufügen("'" & Now & "'")
+                End If
+                If _dtDaten.Columns.Contains("BenutzerName") And _
+                                           (Not String.Join(", ", GültigeSpalten.ToArray()).Contains("BenutzerName")) Then
+                    ListeValueWerte.Hinzufügen("'" & My.Application.GetEnvironmentVariable("UserName") & "'")
                 End If
             Else
                 For Each Spalte As DataColumn In _dtDaten.Columns
@@ -1739,7 +1744,7 @@ Public Class DatenbankDaten
                 Case "System.Windows.Forms.DataGridViewRow"
                     Dim dgvr As Windows.Forms.DataGridViewRow = CType(Datensatz, Windows.Forms.DataGridViewRow)
                     Try
-                        If IsDBNull(dgvr.Cells(Spalte.ColumnName)) Then Return "NULL"
+                        If IsDBNull(dgvr.Cells(Spalte.ColumnName).Value) OrElse IsNothing(dgvr.Cells(Spalte.ColumnName).Value) Then Return "NULL"
                     Catch
                     End Try
                     Wert = dgvr.Cells(Spalte.ColumnName).Value.ToString
@@ -1793,7 +1798,7 @@ Public Class DatenbankDaten
                         If Wert = "" Then Wert = CStr(False)
                         Return Wert
                     End If
-                Case "Double"
+                Case "Double", "Decimal", "Single"
                     If Wert <> "" Then
                         Return Wert.Replace(",", ".")
                     Else
@@ -3001,15 +3006,13 @@ Public Class DatenbankDaten
             Dim ix As Short
 
             Dim Duplikate As String = WerteListe(Spalte) & ","
-            For Each Zeile As DataRow In _dtDaten.Rows
+            For Each Zeile As DataRow In _dtDaten.Select()
                 Dim Suchwert As String = Zeile(Spalte) & ","
                 ix = Duplikate.IndexOf(Suchwert)
                 Duplikate = Duplikate.Remove(ix, Suchwert.Length)
-                While Duplikate.Contains(Suchwert)
+                If Duplikate.Contains(Suchwert) Then
                     _dtDaten.Rows.Remove(Zeile)
-                    ix = Duplikate.IndexOf(Suchwert)
-                    Duplikate = Duplikate.Remove(ix, Suchwert.Length)
-                End While
+                End If
             Next
         Catch ex As Exception
             Fehlermeldung(ex, "DatenbankDaten", "MehrfacheZeilenEliminieren")
