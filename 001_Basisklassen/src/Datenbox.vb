@@ -141,8 +141,8 @@ Public Class Datenbox
             _KeyWerte.KeyCollection.Clear()
             For Each kw In _DBDaten.Primärschlüssel
                 Select Case _DBDaten.DataTable.Columns.Item(kw).DataType.ToString
-                    Case "Guid" : _KeyWerte.Add(kw, "", DbType.Guid, _DBDaten.TabellenName)
-                    Case "String" : _KeyWerte.Add(kw, "", _DBDaten.TabellenName)
+                    Case "System.Guid" : _KeyWerte.Add(kw, "", DbType.Guid, _DBDaten.TabellenName)
+                    Case "System.String" : _KeyWerte.Add(kw, "", _DBDaten.TabellenName)
                     Case Else : _KeyWerte.Add(kw, "", DbType.VarNumeric, _DBDaten.TabellenName)
                 End Select
             Next
@@ -179,6 +179,7 @@ Public Class Datenbox
             Catch
                 'keine Fehlermeldung, z.B. wenn bds.Current = Nothing
             End Try
+            Aktualisieren = True
         Catch ex As Exception
             Fehlermeldung(ex, "Datenbox", "Aktualisieren")
         End Try
