@@ -156,11 +156,15 @@ Public Class DatenboxMitTabButtons
             If Datenblatt.Berechtigung = Globales.Berechtigung.Alles Then
 
                 btnTabNeu.Enabled = True
+            Else
+                btnTabNeu.Enabled = False
             End If
             If Datenbox.DBDaten.AnzahlDatensätze > 0 Then
                 btnTabEdit.Enabled = True
                 If Datenblatt.Berechtigung = Globales.Berechtigung.Alles Then
                     btnTabLöschen.Enabled = True
+                Else
+                    btnTabLöschen.Enabled = False
                 End If
             Else
                 btnTabEdit.Enabled = False
