@@ -296,6 +296,7 @@ Public MustInherit Class Datenfenster
             ' bds is read from the grid after binding, so the navigator follows the binding source
             ' the grid now uses.
             bnNavigationsleiste.BindingSource = bds
+            Return True
         Catch ex As Exception
             Fehlermeldung(ex, "Datenfenster", "DatenBinden")
         End Try
