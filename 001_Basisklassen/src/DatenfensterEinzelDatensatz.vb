@@ -197,12 +197,14 @@ Public Class DatenfensterEinzelDatensatz
         ' Bei NeuÄndern bleiben, bei Ändern nicht und bei Neu nicht erreichbar
         If DiasStatus Then
             ' In NeuÄndern a successful save keeps the window open for the next entry. In the
-            ' other modes this handler never sets OK, so it does not close the window itself.
+            ' other modes a successful save sets OK, which closes the window.
             If _EditModus = Globales.EditModus.NeuÄndern Then
                 ' Fenster offen lassen!
                 Me.DialogResult = System.Windows.Forms.DialogResult.None
                 ' Makes Enter trigger another save after the first one succeeded.
                 Me.AcceptButton = Me.btnSpeichern
+            Else
+                Me.DialogResult = System.Windows.Forms.DialogResult.OK
             End If
         Else
             Me.DialogResult = System.Windows.Forms.DialogResult.None
