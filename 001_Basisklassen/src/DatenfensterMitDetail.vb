@@ -573,14 +573,24 @@ Public MustInherit Class DatenfensterMitDetail
         If _NeuerDatensatz Then
             If _PrimärschlüsselEnthältLfdNrSpalte Then
 
-                If LfdNrSpalteSetzen() = False Then Return False
+                If LfdNrSpalteSetzen() = False Then
+                    Me.Cursor = Cursors.Default
+                    Return False
+                End If
             End If
         End If
 
         ' The flag is True only while EndEdit runs. Code that reacts to the end of the edit can
         ' use it to tell a save apart from other edits.
         _WirdGespeichert = True  'Ohne die Zuweisung kommt es zu einem neuen Locking
-        bds.EndEdit()
+        Try
+            bds.EndEdit()
+        Catch ex As Exception
+            _WirdGespeichert = False
+            Me.Cursor = Cursors.Default
+            Globales.Fehlermeldung(ex, "DatenfensterMitDetail", "Speichern")
+            Return False
+        End Try
         _WirdGespeichert = False
 
         'Wenn es beim Validieren der Daten zu einem Fehler kommt, wird _DatensatzKannGespeichertWerden auf FALSE gesetzt
@@ -849,6 +859,9 @@ Public MustInherit Class DatenfensterMitDetail
 
 
             ' The search values are typed into the record that clicking btnNeu opens.
+            If _Berechtigung = Berechtigung.Lesen Then
+                btnNeu.Enabled = True
+            End If
             btnNeu.PerformClick()
 
             ' Users with read-only rights get the detail area enabled only for entering search
@@ -953,7 +966,7 @@ Public MustInherit Class DatenfensterMitDetail
                     ' Combobox columns are filtered by the column name prefixed with the lookup
                     ' table name and an underscore. Single quotes are doubled, so O'Neil becomes
                     ' like '*O''Neil*'.
-                    If ctrl.GetType.ToString = "Basisklassen.DBComboboxLookup" Or ctrl.GetType.ToString = "Basisklassen.DBCombobox" Then
+                    If ctrl.GetType.ToString = "Basisklassen.DBComboboxLookup" Then
                         Dim cb As DBComboboxLookup
                         cb = CType(ctrl, DBComboboxLookup)
                         FilterText.Text = FilterText.Text & cb.LookupTabelle.TabellenName & "_" & ctrl.DBSpaltenName & " like '*" & Replace(ctrl.Wert, "'", "''") & "*'"
