@@ -165,7 +165,7 @@ Public Class DatenfensterZumAnkreuzen
             ' Header clicks carry index -1 and are ignored.
             If e.RowIndex = -1 Or e.ColumnIndex = -1 Then Exit Sub
             ' The exact type name is compared, so only cells of exactly this type are toggled.
-            If Me.dgvDaten.CurrentCell.GetType.ToString = "System.Windows.Forms.DataGridViewCheckBoxCell" Then
+            If Me.dgvDaten.CurrentCell.GetType.ToString = "System.Windows.Forms.DataGridViewCheckBoxCell" AndAlso Not Me.dgvDaten.CurrentCell.ReadOnly Then
                 ct = CType(Me.dgvDaten.CurrentCell, DataGridViewCheckBoxCell)
                 ' Any value other than the text "True", including DBNull, switches the box on.
                 If ct.Value.ToString = "True" Then
@@ -237,9 +237,9 @@ Public Class DatenfensterZumAnkreuzen
                                 spNeuAngekreuzt.Wert = CType(dataZeile.Item(sListeFehlerfrei(0)), String)
                                 listeNeuAngekreuzt.Add(spNeuAngekreuzt)
                             Else
-                                ' The row is reported only if its reference value converts to
-                                ' Boolean True, e.g. a number 0 is skipped and 5 is kept.
-                                bIstLeer = CType(dataZeile.Item(_ReferenzSpalte), Boolean)
+                                ' The row is reported only if its reference value is not
+                                ' empty.
+                                bIstLeer = Not dataZeile.Item(_ReferenzSpalte).ToString = ""
                                 If bIstLeer Then
                                     spNeuAngekreuzt.Wert = CType(dataZeile.Item(_ReferenzSpalte), String)
                                     listeNeuAngekreuzt.Add(spNeuAngekreuzt)
@@ -260,7 +260,7 @@ Public Class DatenfensterZumAnkreuzen
                                     spNeuAngekreuzt.Wert = CType(dataZeile.Item(sListeFehlerfrei(0)), String)
                                     listeNeuAngekreuzt.Add(spNeuAngekreuzt)
                                 Else
-                                    bIstLeer = CType(dataZeile.Item(_ReferenzSpalte), Boolean)
+                                    bIstLeer = Not dataZeile.Item(_ReferenzSpalte).ToString = ""
                                     If bIstLeer Then
                                         spNeuAngekreuzt.Wert = CType(dataZeile.Item(_ReferenzSpalte), String)
                                         listeNeuAngekreuzt.Add(spNeuAngekreuzt)
