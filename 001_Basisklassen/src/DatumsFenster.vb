@@ -71,9 +71,9 @@ Public Class DatumsFenster
             ' DatumLang keeps all four year digits.
             Me._Datum = Me.MonthCalendar.SelectionStart.Day & "." & Me.MonthCalendar.SelectionStart.Month & "." & Me.MonthCalendar.SelectionStart.Year.ToString.Substring(2)
             Me._DatumLang = Me.MonthCalendar.SelectionStart.Day & "." & Me.MonthCalendar.SelectionStart.Month & "." & Me.MonthCalendar.SelectionStart.Year
-            ' Only the time part of the selection, in the current culture's format.
-            Me._DatumUhrzeit = Me.MonthCalendar.SelectionStart.ToShortTimeString
-            Me._DatumUhrzeitLang = Me.MonthCalendar.SelectionStart.ToLongTimeString
+            ' The date as above, followed by the time part of the selection in the current culture's format.
+            Me._DatumUhrzeit = Me._Datum & " " & Me.MonthCalendar.SelectionStart.ToShortTimeString
+            Me._DatumUhrzeitLang = Me._DatumLang & " " & Me.MonthCalendar.SelectionStart.ToLongTimeString
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Catch ex As Exception
