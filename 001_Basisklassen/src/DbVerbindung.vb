@@ -183,6 +183,7 @@ Public Class DBVerbindung
 
         Catch ex As Exception
             If ex.Message.StartsWith("Kein zulässiges Kennwort") Or ex.Message.StartsWith("Not a valid passw") Then
+                Dim DBNameVorher As String = _DBName
                 Try
                     _DBName &= ";Persist Security Info=False;Jet OLEDB:Database Password=<DB-PASSWORT>"
                     _ConnectionString = _ConnectionString.Replace(_DBNameOhnePassword, _DBName)
@@ -191,7 +192,9 @@ Public Class DBVerbindung
                     _Verbunden = True
                     Verbinden = True
                 Catch exp As Exception
-                    Fehlermeldung(ex, "DBVerbindung", "Verbinden", "Versuch", "2")
+                    _DBName = DBNameVorher
+                    _DatenbankStatus = DatenbankStatus.NichtGeöffnet
+                    Fehlermeldung(exp, "DBVerbindung", "Verbinden", "Versuch", "2")
                 End Try
                 Exit Function
             Else
@@ -375,7 +378,7 @@ Public Class DBVerbindung
             If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Statement)
             Return False
         Finally
-            If Not _TransaktionsOrientierteVerarbeitung Then
+            If Not _TransaktionsOrientierteVerarbeitung AndAlso SqlStatement IsNot Nothing Then
                 Protokoll.ZeileHinzufügen(Format(Now, "HH:mm") & " AnzSätze:" & Format(SqlStatement.Anzahl, "###") & " - " & Replace(Statement, "<DB-PASSWORT>", "xxxxxx"))
             End If
         End Try
@@ -424,6 +427,7 @@ Public Class DBVerbindung
                     Catch ex As Exception
                         Fehlermeldung(ex, ToString, "ExecuteStatements")
                         MsgBox("Der Vorgang konnte nicht vollständig abgeschlossen werden.", MsgBoxStyle.Exclamation)
+                        Return False
                     End Try
                 Case DatenbankTyp.SQLServer
                     Try
@@ -446,10 +450,12 @@ Public Class DBVerbindung
                                     Try
                                         trans.Rollback()
                                         MsgBox("Der Vorgang wurde zurückgesetzt, da die Transaktion nicht korrekt durchgeführt werden konnte.", MsgBoxStyle.Exclamation)
+                                        IdentityInsertAusschalten()
                                         Exit Function
                                     Catch exp As Exception
                                         Fehlermeldung(exp, ToString, "ExecuteStatements")
                                         MsgBox("Der Versuch, den Vorgang zurück zu setzen, war nicht erfolgreich. Ihre Datenbank ist möglichweise inkosistent.", MsgBoxStyle.Exclamation)
+                                        IdentityInsertAusschalten()
                                         Exit Function
                                     End Try
                                 End If
@@ -462,6 +468,7 @@ Public Class DBVerbindung
                                     Fehlermeldung(exp, ToString, "ExecuteStatements")
                                     MsgBox("Der Versuch, den Vorgang zurück zu setzen, war nicht erfolgreich. Ihre Datenbank ist möglichweise inkosistent.", MsgBoxStyle.Exclamation)
                                 End Try
+                                IdentityInsertAusschalten()
                                 Exit Function
                             End Try
                         End With
@@ -469,16 +476,11 @@ Public Class DBVerbindung
                     Try
                         trans.Commit()
                         ExecuteStatements = True
-                        Try
-                            If (_SQLStatements.Item(0).Typ = SQLStatementTyp.Insert Or _SQLStatements.Item(0).Typ = SQLStatementTyp.InsertEinzeldatensatz Or _SQLStatements.Item(0).Typ = SQLStatementTyp.UpdateEinzeldatensatz) And _SQLStatements.Item(0).Autoinkrement Then
-                                Dim SqlStatement2 As New SqlServerSqlStatement("SET IDENTITY_INSERT " & _SQLStatements.Item(0).Statement.Split(New Char() {" "c})(2) & " OFF", SQLStatementTyp.AlterTableResetIdSpalte, _Connection, True)
-                                SqlStatement2.Ausführen()
-                            End If
-                        Catch Exception As Exception
-                        End Try
+                        IdentityInsertAusschalten()
                     Catch ex As Exception
                         Fehlermeldung(ex, ToString, "ExecuteStatements")
                         MsgBox("Der Vorgang konnte nicht vollständig abgeschlossen werden.", MsgBoxStyle.Exclamation)
+                        Return False
                     End Try
             End Select
             Return True
@@ -488,6 +490,17 @@ Public Class DBVerbindung
 
         End Try
     End Function
+
+    ''' <summary>Schaltet IDENTITY_INSERT für die Transaktionsverarbeitung wieder aus</summary>
+    Private Sub IdentityInsertAusschalten()
+        Try
+            If (_SQLStatements.Item(0).Typ = SQLStatementTyp.Insert Or _SQLStatements.Item(0).Typ = SQLStatementTyp.InsertEinzeldatensatz Or _SQLStatements.Item(0).Typ = SQLStatementTyp.UpdateEinzeldatensatz) And _SQLStatements.Item(0).Autoinkrement Then
+                Dim SqlStatement2 As New SqlServerSqlStatement("SET IDENTITY_INSERT " & _SQLStatements.Item(0).Statement.Split(New Char() {" "c})(2) & " OFF", SQLStatementTyp.AlterTableResetIdSpalte, _Connection, True)
+                SqlStatement2.Ausführen()
+            End If
+        Catch Exception As Exception
+        End Try
+    End Sub
 
     Public Sub BeginTransaction()
         _TransaktionsOrientierteVerarbeitung = True
@@ -579,6 +592,8 @@ Public Class DBVerbindung
                         Return False
                     End If
                 Next
+            Else
+                Return False
             End If
             Return True
         Catch ex As Exception
@@ -598,6 +613,8 @@ Public Class DBVerbindung
                         Return False
                     End If
                 Next
+            Else
+                Return False
             End If
             Return True
         Catch ex As Exception
@@ -814,6 +831,8 @@ Public Class DBVerbindung
                                 SpaltenTyp = " BIT "
                             Case DBSpaltenTyp.DateTime
                                 SpaltenTyp = " DateTime "
+                            Case DBSpaltenTyp.Counter
+                                SpaltenTyp = " COUNTER "
                         End Select
                         If DefaultWert = "" Then Exit Function
                         SpaltenTyp &= " DEFAULT " & DefaultWert
