@@ -512,7 +512,7 @@ Public Class Detailbereich
                 Dim CtrlTyp As String = ctrl.GetType.ToString
                 ' Only textbox and combobox types are re-enabled. Rich text boxes, pictures,
                 ' colours, buttons and checkboxes stay as Disablen left them.
-                If CtrlTyp.Contains("DBTextbox") Or CtrlTyp.Contains("DBCombobox") Then ctrl.Enabled = True
+                If CtrlTyp.Contains("DBTextbox") Or CtrlTyp.Contains("DBCombobox") Then ctrl.Enabled = Not (TypeOf ctrl Is DBSteuerelement AndAlso CType(ctrl, DBSteuerelement).NurLesend)
             Next
         Catch ex As Exception
             Fehlermeldung(ex, "Detailbereich", "Enablen")
