@@ -32,7 +32,8 @@ Public Class Drucken
                 chkDruckmenü.Visible = False
                 _Bericht.AlsPdf = True
             Else
-                btnDrucken.Text = "Drucken"
+                btnDrucken.Text = If(chkDruckmenü.Checked, "Drucken...", "Drucken")
+                btnDrucken.ToolTipText = If(chkDruckmenü.Checked, "", "Auf Standard-Drucker ausdrucken")
                 btnVorschau.Visible = True
                 chkDruckmenü.Visible = True
                 _Bericht.AlsPdf = False
