@@ -124,6 +124,8 @@ Public Class DruckenListe
                 Else
                     _Bericht.Sortierung = ""
                 End If
+            Else
+                _Bericht.Sortierung = ""
             End If
         Catch ex As Exception
             Globales.Fehlermeldung(ex, "DruckenListe", "cbSortierung_SelectedIndexChanged")
