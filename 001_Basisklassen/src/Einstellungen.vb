@@ -226,7 +226,7 @@ Public Class Einstellungen
                 ' Programm.Name; Production uses the help folder beside the executable.
                 Return Registrierung.LocalMachine.TorreVo.WertLesen("integrAS", Programm.Version.Registry, "Verzeichnisse", "Anwendung") + "/Hilfe/"
             ElseIf Programm.Konfiguration = Programm.KonfigurationsTyp.Test Then
-                Return My.Application.Info.DirectoryPath & "/Reports/"
+                Return My.Application.Info.DirectoryPath & "/Hilfe/"
             Else
                 Return My.Application.Info.DirectoryPath & "\Hilfe\"
             End If
