@@ -50,7 +50,7 @@ Public Class ErweitertePictureBox
         MyBase.OnPaint(e)
         Try
             ' BorderSize is the pen width, and the line is centred on the edge coordinate.
-            Dim p As New Pen(m_BorderColor, m_BorderSize)
+            Using p As New Pen(m_BorderColor, m_BorderSize)
             Dim r As Rectangle
 
             r = Me.ClientRectangle
@@ -63,8 +63,8 @@ Public Class ErweitertePictureBox
                 e.Graphics.DrawRectangle(p, r)
                 Exit Sub
             Else
-                ' The single-side cases use the full, unshrunk rectangle again.
-                r = Me.ClientRectangle
+                ' The single-side cases use the same shrunk rectangle, so right and bottom lines stay inside.
+                r = New Rectangle(Me.ClientRectangle.X, Me.ClientRectangle.Y, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height - 1)
                 ' None, and any value without a case, draws nothing.
                 Select Case _BorderLineType
                     Case Basisklassen.BorderLineType.Top
@@ -124,6 +124,7 @@ Public Class ErweitertePictureBox
                 End Select
 
             End If
+            End Using
 
         Catch ex As Exception
 
