@@ -44,6 +44,7 @@ Public Class ErweiterterSplitContainer : Inherits System.Windows.Forms.SplitCont
         r.Width -= 1
         r.Height -= 1
         e.Graphics.DrawRectangle(p, r)
+        p.Dispose()
     End Sub
 
     Protected Overrides Sub OnResize(ByVal eventargs As System.EventArgs)
