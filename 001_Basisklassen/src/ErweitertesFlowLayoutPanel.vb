@@ -41,6 +41,7 @@ Public Class ErweitertesFlowLayoutPanel : Inherits System.Windows.Forms.FlowLayo
         r.Width -= 1
         r.Height -= 1
         e.Graphics.DrawRectangle(p, r)
+        p.Dispose()
     End Sub
 
     ''' <summary>
