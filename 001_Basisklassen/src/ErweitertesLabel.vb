@@ -59,7 +59,7 @@ Public Class ErweitertesLabel
         ' Rahmen zeichnen
         Try
             'Bestimmtes Pen-Objekt mit aktuellem Bordersize und Bordercolor erzeugen
-            Dim borderPen As New Pen(m_BorderColor, m_BorderSize)
+            Using borderPen As New Pen(m_BorderColor, m_BorderSize)
 
             'Rechteck erzeugen
             Dim rectangle As Rectangle
@@ -81,9 +81,9 @@ Public Class ErweitertesLabel
 
             Else
                 ' ClientRectangle abrufen
-                rectangle = Me.ClientRectangle
+                rectangle = New Rectangle(Me.ClientRectangle.X, Me.ClientRectangle.Y, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height - 1)
 
-                ' Single sides use the unshrunk ClientRectangle. Values with no Case draw nothing.
+                ' Single sides use the ClientRectangle shrunk by one. Values with no Case draw nothing.
                 Select Case _BorderLineType
                     Case BorderLineType.Top
                         e.Graphics.DrawLine(borderPen, rectangle.Left, rectangle.Top,
@@ -170,6 +170,7 @@ Public Class ErweitertesLabel
                                             rectangle.Right, rectangle.Bottom)
                 End Select
             End If
+            End Using
 
         Catch ex As Exception
         End Try
