@@ -60,7 +60,7 @@ Public Class ErweitertesPanel
         ' Rahmen zeichnen
         Try
             'Bestimmtes Pen-Objekt mit aktuellem Bordersize und Bordercolor erzeugen
-            Dim borderPen As New Pen(m_BorderColor, m_BorderSize)
+            Using borderPen As New Pen(m_BorderColor, m_BorderSize)
 
             'Rechteck erzeugen
             Dim rectangle As Rectangle
@@ -83,8 +83,10 @@ Public Class ErweitertesPanel
 
                 ' ClientRectangle abrufen
                 rectangle = Me.ClientRectangle
+                rectangle.Width -= 1
+                rectangle.Height -= 1
 
-                ' Single sides use the full ClientRectangle again. Values without a Case,
+                ' Single sides use the ClientRectangle reduced by one pixel as well. Values without a Case,
                 ' including None, draw nothing.
                 Select Case _BorderLineType
                     Case BorderLineType.Top
@@ -172,6 +174,7 @@ Public Class ErweitertesPanel
 
                 End Select
             End If
+            End Using
 
         Catch ex As Exception
         End Try
