@@ -94,7 +94,7 @@ Public Module Globales
                "Methode: " & Methode & vbCrLf &
                WeitereAngabe1Typ & ": " & WeitereAngabe1Text & vbCrLf,
             MsgBoxStyle.Critical, "Fehler")
-        If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Klasse & """, """ & Methode)
+        If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Klasse.ToString & """, """ & Methode)
     End Sub
 
     Public Sub FehlermeldungVoreinstellungen(ByVal Klasse As Object, ByVal Methode As String)
@@ -103,7 +103,7 @@ Public Module Globales
                "Klasse:  " & Klasse.ToString & vbCrLf &
                "Methode: " & Methode,
             MsgBoxStyle.Critical, "Fehler")
-        If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Klasse & """, """ & Methode)
+        If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Klasse.ToString & """, """ & Methode)
     End Sub
 
     Public Sub FehlermeldungFalscheÜbergabeParameter(ByVal Klasse As Object, ByVal Methode As String)
@@ -113,7 +113,7 @@ Public Module Globales
                "Klasse:  " & Klasse.ToString & vbCrLf &
                "Methode: " & Methode,
             MsgBoxStyle.Critical, "Fehler")
-        If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Klasse & """, """ & Methode)
+        If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Klasse.ToString & """, """ & Methode)
     End Sub
 
     Public Sub FehlermeldungFalscheÜbergabeParameter(ByVal Klasse As Object, ByVal Methode As String, ByVal WeitereAngabe1Typ As String, ByVal WeitereAngabe1Text As String)
@@ -124,7 +124,7 @@ Public Module Globales
                "Methode: " & Methode & vbCrLf &
                WeitereAngabe1Typ & ": " & WeitereAngabe1Text & vbCrLf,
             MsgBoxStyle.Critical, "Fehler")
-        If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Klasse & """, """ & Methode)
+        If My.Computer.Name = "WS21" Then My.Computer.Clipboard.SetText(Klasse.ToString & """, """ & Methode)
     End Sub
 
     Public Sub FehlermeldungNochNichtImpelementiert(ByVal Klasse As String, Optional Methode As String = "")
@@ -157,7 +157,7 @@ Public Module Globales
                                                         ByVal Grafik As Drawing.Graphics)
         ' Rahmen zeichnen
         Try
-            Dim Stift As Pen = New Pen(Farbe, 1)
+            Using Stift As Pen = New Pen(Farbe, 1)
             Dim ZeichenBereich As Rectangle = Kasten.ClientRectangle
             ' DrawRectangle with a one-pixel pen puts the right and bottom edges at X + Width and
             ' Y + Height, so shrinking by one keeps them inside the panel; a 100 x 50 panel gets a
@@ -165,6 +165,7 @@ Public Module Globales
             ZeichenBereich.Width -= 1
             ZeichenBereich.Height -= 1
             Grafik.DrawRectangle(Stift, ZeichenBereich)
+            End Using
         Catch
             MsgBox("Fehler beim Zeichnen des Rahmens.", MsgBoxStyle.Critical)
         End Try
@@ -175,8 +176,9 @@ Public Module Globales
         Dim BildPfad As String = Bildermitteln(DateiName, DateiAngabeIstMitPfad)
 
         If BildPfad <> "" Then
-            Dim Bild As Image = Bitmap.FromFile(BildPfad)
-            Grafik.DrawImage(Bild, X, y)
+            Using Bild As Image = Bitmap.FromFile(BildPfad)
+                Grafik.DrawImage(Bild, X, y)
+            End Using
         End If
 
     End Sub
@@ -184,7 +186,9 @@ Public Module Globales
         Dim BildPfad As String = Bildermitteln(DateiName, DateiAngabeIstMitPfad)
         ' Cleared first so a missing file leaves the box empty instead of showing the previous
         ' picture; Visible is only ever set to True here.
+        Dim AltesBild As Image = PicBox.Image
         PicBox.Image = Nothing
+        If AltesBild IsNot Nothing Then AltesBild.Dispose()
         If BildPfad <> "" Then
             PicBox.Image = Bitmap.FromFile(BildPfad)
             PicBox.Visible = True
@@ -330,6 +334,8 @@ Public Module Globales
             Else
                 Fehlermeldung(exAs, "Globales", "DokumentDrucken")
             End If
+        Finally
+            myProcess.Dispose()
         End Try
     End Sub
 
