@@ -47,6 +47,7 @@ Public Class GridSpalten
     Private _DbDaten As DatenbankDaten
 
     Private _ErsterAufruf As Boolean = True
+    Private _ErsterAufrufCombobox As Boolean = True
     Private _DBSpaltenNamen As List(Of String)
 
     ''' <summary>
@@ -82,8 +83,8 @@ Public Class GridSpalten
                 Try
                     If Gs.SpaltenTyp = "Image" Then
 
-                        ' One flag serves both the image and the combobox branch, so at most one
-                        ' extra column is created, on the first call. Later calls find it by name.
+                        ' Each extra column has its own flag and is created once, on the first
+                        ' call. Later calls find it by name.
                         If _ErsterAufruf = True Then
                             ' add image column.
                             Dim imageColumn As New DataGridViewImageColumn
@@ -106,7 +107,7 @@ Public Class GridSpalten
                         i += 1
                     ElseIf Gs.SpaltenTyp = "Combobox" Then
 
-                        If _ErsterAufruf = True Then
+                        If _ErsterAufrufCombobox = True Then
                             Dim Combobox As New DataGridViewComboBoxColumn
                             Combobox.Name = "ComboboXX"
                             Combobox.DataSource = Gs.DataSource
@@ -115,7 +116,7 @@ Public Class GridSpalten
                             Combobox.ValueMember = Gs.ValueMember
                             Combobox.DataPropertyName = Gs.DataPropertyName
                             _dgvdaten.Columns.Add(Combobox)
-                            _ErsterAufruf = False
+                            _ErsterAufrufCombobox = False
                         End If
 
                         _dgvdaten.Columns("ComboboXX").Visible = True
@@ -158,10 +159,8 @@ Public Class GridSpalten
             For Each Sp As SichtbareGridSpalte In _SichtbareSpalten
                 If Sp.Format = GridSpaltenFormat.RotWennÜberschritten Then
                     For Each dgvrow As DataGridViewRow In _dgvdaten.Rows
-                        ' Empty and DBNull cells are skipped. A cell whose Value is Nothing
-                        ' throws, and the outer catch then ends formatting for all remaining
-                        ' columns.
-                        If dgvrow.Cells(Sp.DBSpaltenName).Value.ToString <> "" Then
+                        ' Empty, DBNull and Nothing cells are skipped.
+                        If Convert.ToString(dgvrow.Cells(Sp.DBSpaltenName).Value) <> "" Then
                             ' Red only when today is after the date. A date due today keeps its
                             ' colour.
                             If Today.CompareTo(CDate(dgvrow.Cells(Sp.DBSpaltenName).Value)) > 0 Then
@@ -172,8 +171,10 @@ Public Class GridSpalten
                 ElseIf Sp.Format = GridSpaltenFormat.BetriebsanweisungsStatus Then
                     For Each dgvrow As DataGridViewRow In _dgvdaten.Rows
                         ' The text is converted to a number for each Case, so "3" matches Case 3.
-                        ' Text that is not a number throws and ends formatting.
-                        Select Case dgvrow.Cells(Sp.DBSpaltenName).Value.ToString
+                        ' An empty cell is left as it is; other text that is not a number throws
+                        ' and ends formatting.
+                        Select Case Convert.ToString(dgvrow.Cells(Sp.DBSpaltenName).Value)
+                            Case ""
                             Case 0
                                 dgvrow.Cells(Sp.DBSpaltenName).Style.ForeColor = Color.Lavender
                             Case 1
