@@ -516,15 +516,21 @@ Public Class ListUndLabelBericht
                 ' the report painted it. The file name is appended to BitmapsAndIconsVerzeichnis
                 ' without a separator, so that setting must end with one.
                 If OutlineBild = "SenkrechteLinie.bmp" Then
-                    e.Graphics.DrawImage(System.Drawing.Image.FromFile(Einstellungen.BitmapsAndIconsVerzeichnis & "SenkrechteLinie.bmp"), e.ClipRectangle)
+                    Using Bild As System.Drawing.Image = System.Drawing.Image.FromFile(Einstellungen.BitmapsAndIconsVerzeichnis & "SenkrechteLinie.bmp")
+                        e.Graphics.DrawImage(Bild, e.ClipRectangle)
+                    End Using
                 End If
 
                 If OutlineBild = "Verzweigung.bmp" Then
-                    e.Graphics.DrawImage(System.Drawing.Image.FromFile(Einstellungen.BitmapsAndIconsVerzeichnis & "Verzweigung.bmp"), e.ClipRectangle)
+                    Using Bild As System.Drawing.Image = System.Drawing.Image.FromFile(Einstellungen.BitmapsAndIconsVerzeichnis & "Verzweigung.bmp")
+                        e.Graphics.DrawImage(Bild, e.ClipRectangle)
+                    End Using
                 End If
 
                 If OutlineBild = "Endstück.bmp" Then
-                    e.Graphics.DrawImage(System.Drawing.Image.FromFile(Einstellungen.BitmapsAndIconsVerzeichnis & "Endstück.bmp"), e.ClipRectangle)
+                    Using Bild As System.Drawing.Image = System.Drawing.Image.FromFile(Einstellungen.BitmapsAndIconsVerzeichnis & "Endstück.bmp")
+                        e.Graphics.DrawImage(Bild, e.ClipRectangle)
+                    End Using
                 End If
 
             End If
