@@ -79,7 +79,8 @@ Public Class OleDBSqlStatement
                         If _Typ = SQLStatementTyp.CreateTable And exc.Message.Contains("ist bereits vorha") Then
                             _Transaction.Rollback()
                             Return True
-                        ElseIf exc.Message.Contains("darf keine Zeichenfolge der Länge Null sein") Then
+                        ElseIf exc.Message.Contains("darf keine Zeichenfolge der Länge Null sein") AndAlso _
+                                _OleDbSQLStatement.CommandText <> _Statement.Replace("""""", """ """) Then
                             ' Retries with every "" replaced by " ", so a literal "" becomes " ".
                             ' The retry runs on the same transaction.
                             _OleDbSQLStatement.CommandText = _Statement.Replace("""""", """ """)
@@ -120,6 +121,10 @@ Public Class OleDBSqlStatement
             Else
                 Globales.Fehlermeldung(exc2, "OleDBSqlStatement", "GeändertErmitteln")
             End If
+            Try
+                _Transaction.Rollback()
+            Catch
+            End Try
             GeändertErmitteln = DateTime.MinValue
         End Try
     End Function
