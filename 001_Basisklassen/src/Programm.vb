@@ -189,7 +189,7 @@ Public Class Programm
         ''' </summary>
         Public Shared ReadOnly Property Einstellig() As String
             Get
-                If _Zweistellig.Length > 0 Then
+                If Not String.IsNullOrEmpty(_Zweistellig) Then
                     Return _Zweistellig.Substring(0, 1)
                 Else
                     Return -1
