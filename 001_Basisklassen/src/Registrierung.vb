@@ -107,7 +107,11 @@ Public Class Registrierung
 						Fehlermeldung(MyReg.Name & ": Schlüssel " & RegKey & " kann nicht geöffnet werden.", "Registrierung", "Werteintragen")
 						Return False
 					End If
-					ZielKey.SetValue(Eintrag, Wert, RegistryValueKind.String)
+					Try
+						ZielKey.SetValue(Eintrag, Wert, RegistryValueKind.String)
+					Finally
+						ZielKey.Close()
+					End Try
 					Return True
 				Catch ex As UnauthorizedAccessException
 					Fehlermeldung(ex, "Registrierung", "WertEintragen", "UnerlaubterZugriff", Schlüssel)
@@ -136,7 +140,7 @@ Public Class Registrierung
 					Dim RegKey As String
 					Dim MyReg, SubReg As RegistryKey
 					MyReg = GruppeZuordnen()
-					If IsNothing(MyReg) Then Return False
+					If IsNothing(MyReg) Then Return ""
 
 					If Schlüssel = "" Then
 						RegKey = "SOFTWARE\TorreVo\" & ProduktName & "\" & Version
@@ -151,12 +155,13 @@ Public Class Registrierung
 					End If
 
 					Dim obj As Object = SubReg.GetValue(Eintrag)
-					If IsNothing(SubReg.GetValue(Eintrag)) Then
+					SubReg.Close()
+					If IsNothing(obj) Then
 						Fehlermeldung("Registry: Der Wert " & Eintrag & " kann in " & _
 						              Gruppe & " - " & RegKey & " nicht gefunden werden.")
 						Return ""
 					End If
-					Return SubReg.GetValue(Eintrag).ToString
+					Return obj.ToString
 
 				Catch ex As Exception
 					Fehlermeldung(ex, "Registrierung", "WertLesen")
@@ -196,6 +201,7 @@ Public Class Registrierung
 					' Passing False means a missing value is not an error, so True is returned
 					' whether or not the value existed.
 					SubReg.DeleteValue(Eintrag, False)
+					SubReg.Close()
 
 					Return True
 
@@ -300,7 +306,7 @@ Public Class Registrierung
 					Dim MyReg As RegistryKey
 
 					MyReg = GruppeZuordnen()
-					If IsNothing(MyReg) Then Return False
+					If IsNothing(MyReg) Then Return String.Empty
 
 					' Calls KeyVorhanden on this same instance, so it checks the hive just
 					' resolved above.
@@ -315,7 +321,9 @@ Public Class Registrierung
 						End If
 
 						' Höchste Versionsnummer laden:
-						Dim sa() As String = MyReg.OpenSubKey(RegKey).GetSubKeyNames
+						Dim VersionKey As RegistryKey = MyReg.OpenSubKey(RegKey)
+						Dim sa() As String = VersionKey.GetSubKeyNames
+						VersionKey.Close()
 
 						' Starts at 0, so only names greater than 0 can win. With no subkeys,
 						' or only "0" or negative names, the result is String.Empty.
@@ -402,7 +410,8 @@ Public Class Registrierung
 						RegKey = "SOFTWARE\TorreVo\" & ProgrammName & "\" & Version & "\" & Schlüssel
 					End If
 
-					MeinReg.CreateSubKey(RegKey)
+					Dim NeuerSubKey As RegistryKey = MeinReg.CreateSubKey(RegKey)
+					If Not IsNothing(NeuerSubKey) Then NeuerSubKey.Close()
 					Return True
 
 				Catch ex As Exception
@@ -507,7 +516,11 @@ Public Class Registrierung
 						Fehlermeldung(MyReg.Name & ": Schlüssel " & RegKey & "kann nicht geöffnet werden.", "Registrierung", "Werteintragen")
 						Return False
 					End If
-					ZielKey.SetValue(Eintrag, Wert, RegistryValueKind.String)
+					Try
+						ZielKey.SetValue(Eintrag, Wert, RegistryValueKind.String)
+					Finally
+						ZielKey.Close()
+					End Try
 					Return True
 				Catch ex As UnauthorizedAccessException
 					Fehlermeldung(ex, "Registrierung", "WertEintragen", "UnerlaubterZugriff", Schlüssel)
@@ -535,7 +548,7 @@ Public Class Registrierung
 					Dim RegKey As String
 					Dim MyReg, SubReg As RegistryKey
 					MyReg = GruppeZuordnen()
-					If IsNothing(MyReg) Then Return False
+					If IsNothing(MyReg) Then Return ""
 
 					If Schlüssel = "" Then
 						RegKey = "SOFTWARE\Microsoft\" & ProduktName & "\" & Version
