@@ -109,7 +109,7 @@ Public Class Relation
         If PrimärschlüsselDerReferenziertenTabelle <> "" Then
             _PrimärschlüsselDerReferenziertenTabelle(0) = PrimärschlüsselDerReferenziertenTabelle
         Else
-            _PrimärschlüsselDerReferenziertenTabelle(0) = PrimärschlüsselDerReferenziertenTabelle
+            _PrimärschlüsselDerReferenziertenTabelle(0) = Fremdschlüssel
         End If
 
         _LöschRegel = LöschRegel
