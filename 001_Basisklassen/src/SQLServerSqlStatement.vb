@@ -75,7 +75,7 @@ Public Class SqlServerSqlStatement
                         'Die Tabelle bereits vorhanden. Das Ausführen damit "erfolgreich". Betrifft die Konvertierung nicht versionierter Versionen.
                         _Transaction.Rollback()
                         Return True
-                    ElseIf ex.Message.Contains("darf keine Zeichenfolge der Länge Null sein") Then
+                    ElseIf ex.Message.Contains("darf keine Zeichenfolge der Länge Null sein") AndAlso _SQlServerStatement.CommandText <> _Statement.Replace("""""", """ """) Then
                         ' Each "" in the statement becomes " " and the statement runs again,
                         ' on the same transaction.
                         _SQlServerStatement.CommandText = _Statement.Replace("""""", """ """)
