@@ -97,7 +97,10 @@ Public Class TsButton : Inherits Windows.Forms.ToolStripButton
             Else
                 s = Einstellungen.BitmapsAndIconsVerzeichnis & DateiNameBild
             End If
-            _Bild = System.Drawing.Image.FromFile(s)
+            If _Bild IsNot Nothing Then _Bild.Dispose()
+            Using dateiBild As Image = System.Drawing.Image.FromFile(s)
+                _Bild = New Bitmap(dateiBild)
+            End Using
             ' The thumbnail is always square, whatever the aspect ratio of the file. _Bild keeps
             ' the full-size original.
             Me.Image = _Bild.GetThumbnailImage(CInt(Me.Height * _ZoomFaktor), CInt(Me.Height * _ZoomFaktor), _abortDelegat, IntPtr.Zero)
@@ -196,13 +199,14 @@ Public Class TsButton : Inherits Windows.Forms.ToolStripButton
         Try
             If _IstDefaultButton Then
                 'Stift mit 1px Breite.
-                Dim myPen As System.Drawing.Pen = New System.Drawing.Pen(System.Drawing.Color.BlueViolet, 1)
+                Using myPen As System.Drawing.Pen = New System.Drawing.Pen(System.Drawing.Color.BlueViolet, 1)
                 Dim formGraphics As System.Drawing.Graphics
                 formGraphics = e.Graphics
                 ' This is an inset frame. For a 120 x 36 button, the rectangle starts at (1,3) and
                 ' is 114 x 30.
                 Dim r As Rectangle = New Rectangle(1, 3, Me.Width - 6, Me.Height - 6)
                 formGraphics.DrawRectangle(myPen, r)
+                End Using
             End If
         Catch ex As Exception
             Fehlermeldung(ex, "TsButton", "TsButton_Paint")
