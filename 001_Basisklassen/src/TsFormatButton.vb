@@ -31,11 +31,12 @@ Public Class TsFormatButton
 
     Private Sub ZeichenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ZeichenToolStripMenuItem.Click
         Try
-            Dim Dlg As New FontDialog
+            Using Dlg As New FontDialog
             ' Cancel leaves the selection unchanged.
             If Dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
                 _RichTextBox.SelectionFont = Dlg.Font
             End If
+            End Using
         Catch ex As Exception
             Fehlermeldung(ex, "TsFormatButton", "ZeichenToolStripMenuItem_Click")
         End Try
@@ -43,13 +44,13 @@ Public Class TsFormatButton
 
     Private Sub FettToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FettToolStripMenuItem.Click
         Try
-            ' Each toggle sets a single style and drops the others. Bolding italic text leaves it
-            ' bold only, and unbolding returns it to Regular. SelectionFont is Nothing when the
-            ' selection mixes fonts, and the resulting exception ends in the Catch.
+            ' Each toggle switches its own style and keeps the others, so bolding italic text
+            ' makes it bold italic. SelectionFont is Nothing when the selection mixes fonts, and
+            ' the resulting exception ends in the Catch.
             If _RichTextBox.SelectionFont.Bold = True Then
-                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, FontStyle.Regular)
+                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, _RichTextBox.SelectionFont.Style And Not FontStyle.Bold)
             Else
-                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, FontStyle.Bold)
+                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, _RichTextBox.SelectionFont.Style Or FontStyle.Bold)
             End If
         Catch ex As Exception
             Fehlermeldung(ex, "TsFormatButton", "FettToolStripMenuItem_Click")
@@ -59,9 +60,9 @@ Public Class TsFormatButton
     Private Sub KursivToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles KursivToolStripMenuItem.Click
         Try
             If _RichTextBox.SelectionFont.Italic = True Then
-                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, FontStyle.Regular)
+                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, _RichTextBox.SelectionFont.Style And Not FontStyle.Italic)
             Else
-                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, FontStyle.Italic)
+                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, _RichTextBox.SelectionFont.Style Or FontStyle.Italic)
             End If
         Catch ex As Exception
             Fehlermeldung(ex, "TsFormatButton", "KursivToolStripMenuItem_Click")
@@ -71,9 +72,9 @@ Public Class TsFormatButton
     Private Sub UnterstrichenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles UnterstrichenToolStripMenuItem.Click
         Try
             If _RichTextBox.SelectionFont.Underline = True Then
-                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, FontStyle.Regular)
+                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, _RichTextBox.SelectionFont.Style And Not FontStyle.Underline)
             Else
-                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, FontStyle.Underline)
+                _RichTextBox.SelectionFont = New Font(_RichTextBox.SelectionFont, _RichTextBox.SelectionFont.Style Or FontStyle.Underline)
             End If
         Catch ex As Exception
             Fehlermeldung(ex, "TsFormatButton", "FettToolStripMenuItem_Click")
