@@ -344,6 +344,10 @@ Public Class Voreinstellungen
             Dim NeueDaten As New DatenbankDaten(Tabelle)
             ' Leeren ist noch problematisch wenn neue Felder hinzugekommen sind (vorher: xxx_Archiv und xxx_Loeschdat in den Standarddaten)
             Erfolg = NeueDaten.Leeren(True)
+            If Erfolg = False Then
+                _FortschrittsFenster.Fehlgeschlagen("fehlgeschlagen")
+                Return False
+            End If
             ' Datensätze einzeln übertragen um Feldverschiebungen zu vermeiden
             Globales.Datenbank.BeginTransaction()
             ' All inserts for this table run inside one transaction on Globales.Datenbank,
