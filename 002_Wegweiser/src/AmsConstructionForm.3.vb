@@ -37,9 +37,8 @@ Partial Public Class AmsConstructionForm
       ' One jvAMSOben per step, added to _amsHeaders in step order, so entry k-1 belongs to step
       ' k.
       Dim header As New jvAMSOben()
-      ' Only this first header uses fixed pixels. All later headers are placed at (15, 35)
-      ' multiplied by UiScale.
-      header.Location = New Point(10, 30)
+      ' Every header, this first one included, is placed at (15, 35) multiplied by UiScale.
+      header.Location = New Point(CInt(15 * DatabaseUpdater.UiScale), CInt(35 * DatabaseUpdater.UiScale))
       _amsHeaders.Add(header)
       StepPanel1.Controls.Add(header)
 
@@ -469,7 +468,7 @@ Partial Public Class AmsConstructionForm
       ' In this step the grid is numbered before the step control, the reverse of every other
       ' step.
       _pendingCount += 1 : MainGrid.TabIndex = _pendingCount
-      _pendingCount += 1 : StepControlA8.TabIndex = _pendingCount + 1
+      _pendingCount += 1 : StepControlA8.TabIndex = _pendingCount
 
       header = New jvAMSOben()
       header.Location = New Point(CInt(15 * DatabaseUpdater.UiScale), CInt(35 * DatabaseUpdater.UiScale))
