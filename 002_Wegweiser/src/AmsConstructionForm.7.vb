@@ -421,7 +421,7 @@ Partial Public Class AmsConstructionForm
         End Try
     End Function
     Private Function FindControlByName(ByVal docCtlName As String) As AmsControl
-        Dim imp As New AmsControl
+        Dim imp As AmsControl = Nothing
         For i0 As Integer = 0 To AmsControls.Count - 1
             ' The comparison is ordinal and case-sensitive, and the first match wins.
             If String.Equals(AmsControls(i0).Name, docCtlName) Then
