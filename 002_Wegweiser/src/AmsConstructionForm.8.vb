@@ -145,7 +145,7 @@ Partial Public Class AmsConstructionForm
             End If
             Exit Sub
         Catch ex As Exception
-
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
 
