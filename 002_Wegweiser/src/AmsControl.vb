@@ -28,6 +28,7 @@ Public Class AmsControl
     ''' </summary>
     Public Event eigDokDragEnter()
     Private Sub EigDokButton_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles EigDokButton.DragEnter
+        e.Effect = System.Windows.Forms.DragDropEffects.Copy
         RaiseEvent eigDokDragEnter()
     End Sub
 
