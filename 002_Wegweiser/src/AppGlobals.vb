@@ -721,7 +721,7 @@ Module AppGlobals
                 dtbnew = DatabaseGateway.RohZugriffmitDBName(FDB.Verbindung.DataSource, "Select * from Benutzer WHERE Passwort = '" + Replace(strPasswort, "'", "''") + "';", False)
             End If
 
-            If dtbnew IsNot Nothing Then blnOK = True
+            If dtbnew IsNot Nothing AndAlso dtbnew.Rows.Count > 0 Then blnOK = True
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, "nein")
         End Try
@@ -1415,7 +1415,7 @@ Module AppGlobals
                         .ExportButton.Enabled = True
                         .ImportButton.Enabled = False
                         .CopyButton.Enabled = False
-                        .PasswordButton.Enabled = True
+                        .PasswordButton.Enabled = False
                         .SettingsButton.Enabled = False
                     Case 0
                         .SettingsButton.Enabled = False
@@ -1984,6 +1984,7 @@ Module AppGlobals
                                     End If
                                 Else
                                     value = GetAccessRight(msgName)
+                                    CType(msg, ToolStripMenuItem).Enabled = value > 0
                                 End If
                             Else
                                 value = 0
@@ -2248,7 +2249,9 @@ Module AppGlobals
 
             ' A missing value makes GetValue return Nothing, and ToString then throws. The bare
             ' Catch turns this, like any other error, into "" without logging.
-            strResult = key.GetValue(strKey).ToString
+            Using key
+                strResult = key.GetValue(strKey).ToString
+            End Using
 
         Catch
             strResult = ""
@@ -2270,7 +2273,9 @@ Module AppGlobals
             ' A missing key gives "" without logging; other errors are logged and also give "".
             If key1 Is Nothing Then Return ""
 
-            Return CStr(key1.GetValue(strKey))
+            Using key1
+                Return CStr(key1.GetValue(strKey))
+            End Using
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, "nein")
@@ -2361,6 +2366,7 @@ Module AppGlobals
                 strEintrag = strBaseKey + subKeys(intOVersion)
                 subKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strEintrag)
                 If subKey IsNot Nothing Then
+                    Using subKey
                     strVersion = CStr(subKey.GetValue(ResourceStrings.LookupString(21859)))
                     If strVersion <> "" Then
                         ' CByte throws for values above 255 or non-numeric data, and the outer
@@ -2371,6 +2377,7 @@ Module AppGlobals
                             Exit For
                         End If
                     End If
+                    End Using
                 End If
             Next intOVersion
 
@@ -2690,7 +2697,7 @@ Module AppGlobals
                     ' copy is reported as failed. Values that start with the resource prefix are
                     ' left as they are.
                     If Not drDummi(ResourceStrings.LookupString(80282)).ToString.StartsWith(ResourceStrings.LookupString(234812)) Then
-                        drDummi(ResourceStrings.LookupString(80282)) = ScrambleText(drDummi(ResourceStrings.LookupString(80282)).ToString.Substring(0, drDummi(ResourceStrings.LookupString(80282)).ToString.Length - 4) + drDummi(ResourceStrings.LookupString(80282)).ToString.Substring(drDummi(ResourceStrings.LookupString(80282)).ToString.Length - 4, 4))
+                        drDummi(ResourceStrings.LookupString(80282)) = ScrambleText(drDummi(ResourceStrings.LookupString(80282)).ToString.Substring(0, drDummi(ResourceStrings.LookupString(80282)).ToString.Length - 4)) + drDummi(ResourceStrings.LookupString(80282)).ToString.Substring(drDummi(ResourceStrings.LookupString(80282)).ToString.Length - 4, 4)
                     End If
                     If Not IsDBNull(drDummi(ResourceStrings.LookupString(59683))) Then drDummi(ResourceStrings.LookupString(59683)) = ScrambleText(drDummi(ResourceStrings.LookupString(59683)).ToString)
                     If Not IsDBNull(drDummi(ResourceStrings.LookupString(166185))) Then drDummi(ResourceStrings.LookupString(166185)) = ScrambleText(drDummi(ResourceStrings.LookupString(166185)).ToString)
@@ -2718,6 +2725,8 @@ Module AppGlobals
 
     End Function
 
+    Private ReadOnly ScrambleRandom As New Random
+
     ''' <summary>
     ''' Builds a string of the same length from random picks of the input's own characters, drawn
     ''' with repetition. It then applies the original's upper/lower pattern position by position.
@@ -2728,7 +2737,7 @@ Module AppGlobals
         Dim strResult As String
         Dim newerg As String = ""
         Dim strCased As String = ""
-        Dim rengen As Random = New Random
+        Dim rengen As Random = ScrambleRandom
         Dim ivar As Integer = 0
 
         Try
