@@ -53,11 +53,11 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 
             MainPanel.SuspendLayout()
             ListPanel.SuspendLayout()
-            For llSCH As Integer = 0 To _gridLineCount
+            For llSCH As Integer = 0 To _gridLineCount - 1
                 _dividerLines(llSCH).Visible = False
             Next
             _gridLineCount = 0
-            For llMCH As Integer = 0 To _headerLabelCount
+            For llMCH As Integer = 0 To _headerLabelCount - 1
                 _headerLabels(llMCH).Visible = False
             Next
             _headerLabelCount = 0
@@ -129,6 +129,10 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                     _dividerLines(_gridLineCount).BackColor = Color.Black
                     _dividerLines(_gridLineCount).ForeColor = Color.Black
                     _dividerLines(_gridLineCount).Wertegeben(llP1, llRasterY, llP2 - llP1 + 1, llMonatY - llRasterY)
+                    _dividerLines(_gridLineCount).Visible = True
+                    If Not MainPanel.Controls.Contains(_dividerLines(_gridLineCount)) Then
+                        MainPanel.Controls.Add(_dividerLines(_gridLineCount))
+                    End If
                     _gridLineCount += 1
                     If _headerLabelCount >= _headerLabels.Count Then
                         CreateDayLabels()
@@ -162,6 +166,10 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                     _dividerLines(_gridLineCount).BackColor = Color.Black
                     _dividerLines(_gridLineCount).ForeColor = Color.Black
                     _dividerLines(_gridLineCount).Wertegeben(llP1, llRasterY, llP2 - llP1 + 1, llMonatH - llRasterY)
+                    _dividerLines(_gridLineCount).Visible = True
+                    If Not MainPanel.Controls.Contains(_dividerLines(_gridLineCount)) Then
+                        MainPanel.Controls.Add(_dividerLines(_gridLineCount))
+                    End If
                     _gridLineCount += 1
                     If _headerLabelCount >= _headerLabels.Count Then
                         CreateDayLabels()
@@ -176,6 +184,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                     _headerLabels(_headerLabelCount).Height = ErrorLabel.Height
                     _headerLabels(_headerLabelCount).Text = laDATUM.Year.ToString()
                     _headerLabels(_headerLabelCount).AutoSize = True
+                    _headerLabels(_headerLabelCount).Visible = True
                     If _columnCount < _headerLabels(_headerLabelCount).Left + _headerLabels(_headerLabelCount).Width Then
                         _columnCount = _headerLabels(_headerLabelCount).Left + _headerLabels(_headerLabelCount).Width
                     End If
@@ -289,6 +298,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
             For llICH As Integer = _gridLinesVertical.Count - 1 To 0 Step -1
                 Dim oLinie As LinieGR = _gridLinesVertical(_gridLinesVertical.Count - 1)
                 _gridLinesVertical.Remove(_gridLinesVertical(_gridLinesVertical.Count - 1))
+                oLinie.Dispose()
                 oLinie = Nothing
             Next
             ' One line is drawn under each row except the last, so nothing is drawn for zero or
@@ -588,7 +598,9 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
             ' Simple.
             RemoveHandler _scheduleRows(liZeile - 1).cboGewerk.DropDown, AddressOf OnTradeDropDown
             AddHandler _scheduleRows(liZeile - 1).cboGewerk.Enter, AddressOf OnTradeEnter
+            RemoveHandler _scheduleRows(liZeile - 1).cboGewerk.TextChanged, AddressOf OnTradeTextChanged
             AddHandler _scheduleRows(liZeile - 1).cboGewerk.TextChanged, AddressOf OnTradeTextChanged
+            RemoveHandler _scheduleRows(liZeile - 1).cboGewerk.Leave, AddressOf OnTradeLeave
             AddHandler _scheduleRows(liZeile - 1).cboGewerk.Leave, AddressOf OnTradeLeave
             _scheduleRows(liZeile - 1).btnX.Enabled = True
             _scheduleRows(liZeile - 1).cboGewerk.DropDownStyle = ComboBoxStyle.Simple
