@@ -256,6 +256,11 @@ Partial Public Class BeginProcessForm
                         If DataGrid.GetCellStyle(flg.Index, 2).Name = ResourceStrings.LookupString(226409) Then
                             nr.Item(ResourceStrings.LookupString(229078)) = 0
                         End If
+                        If IsDBNull(nr.Item(ResourceStrings.LookupString(229078))) Then
+                            idStufe = -1
+                        Else
+                            idStufe = CInt(nr.Item(ResourceStrings.LookupString(229078)))
+                        End If
 
                         nr.Item(ResourceStrings.LookupString(229083)) = nrDat(0)
                         idunter = CInt(nrDat(0))
