@@ -193,8 +193,8 @@ Partial Public Class BeginProcessForm
                                 mainTable.Rows.Add(rowsofmain)
 
                                 ' In M3 mode the detail row is started at the level-2 node. It is
-                                ' filled and added by the leaf rows below it, which take the Else
-                                ' path further down.
+                                ' filled and added by the first leaf row below it; later leaves
+                                ' start their own detail row further down.
                                 If _mode = DatabaseUpdater.HighlightKind.M3 Then
                                     rowVer = detailTable.NewRow
                                     rowVer.Item(ResourceStrings.LookupString(11740)) = thirdText
@@ -218,7 +218,7 @@ Partial Public Class BeginProcessForm
                                 End If
                                 rowVer.Item(ResourceStrings.LookupString(11740)) = itemText
                                 rowVer.Item(ResourceStrings.LookupString(228963)) = lastThirdNumber
-                            Else
+                            End If
                                 If _mode = DatabaseUpdater.HighlightKind.M3 Then
                                     If Not gridRow.Item(3) Is Nothing Then
                                         Dim cellStyle As CellStyle = DataGrid.GetCellStyle(gridRow.Index, 3) 'Markierungen auf Mandatory Fields beachten
@@ -245,6 +245,11 @@ Partial Public Class BeginProcessForm
                                             Continue For
                                         End If
 
+                                    End If
+                                    If rowVer.RowState <> DataRowState.Detached Then
+                                        rowVer = detailTable.NewRow
+                                        rowVer.Item(ResourceStrings.LookupString(11740)) = thirdText
+                                        rowVer.Item(ResourceStrings.LookupString(228963)) = lastThirdNumber
                                     End If
                                 End If
                                 ' CType of an empty cell to Boolean yields False, so an empty
@@ -370,7 +375,6 @@ Partial Public Class BeginProcessForm
 
                                 End If
                                 detailTable.Rows.Add(rowVer)
-                            End If
                         End If
                     End If
                 End If
