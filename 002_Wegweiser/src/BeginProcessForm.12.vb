@@ -71,11 +71,13 @@ Partial Public Class BeginProcessForm
             Dim tmp1 As String
             For Each dry As DataRow In tmpDB2.Tabelle.Rows
                 tmpDB3.HoleDaten(ResourceStrings.LookupString(221939) + dry.Item(ResourceStrings.LookupString(33315)).ToString, True, False)
-                tmp1 = tmpDB3.Tabelle.Rows(0).Item(ResourceStrings.LookupString(174649)).ToString
-                If CBool(tmpDB3.Tabelle.Rows(0).Item(ResourceStrings.LookupString(40220))) Then
-                    retWert = retWert + ResourceStrings.LookupString(40274) + tmp1 + ResourceStrings.LookupString(10201)
-                Else
-                    retWert = retWert + tmp1 + ResourceStrings.LookupString(10201)
+                If tmpDB3.AnzahlZeilen > 0 Then
+                    tmp1 = tmpDB3.Tabelle.Rows(0).Item(ResourceStrings.LookupString(174649)).ToString
+                    If CBool(tmpDB3.Tabelle.Rows(0).Item(ResourceStrings.LookupString(40220))) Then
+                        retWert = retWert + ResourceStrings.LookupString(40274) + tmp1 + ResourceStrings.LookupString(10201)
+                    Else
+                        retWert = retWert + tmp1 + ResourceStrings.LookupString(10201)
+                    End If
                 End If
             Next
             ' Cutting two characters drops the separator appended after the last A-area entry,
@@ -86,8 +88,7 @@ Partial Public Class BeginProcessForm
             End If
 
             ' The same B-area rooms are read again, so the pBpr-dependent text below is
-            ' appended once for every room that has a match in the secondary lookup. Two such
-            ' rooms add it twice.
+            ' appended once, for the first room that has a match in the secondary lookup.
             tmpDB.HoleDaten(ResourceStrings.LookupString(39973) + pV_Id.ToString, True, False)
             For Each drTmp2 As DataRow In tmpDB.Tabelle.Rows
                 crmTmp.HoleDaten(ResourceStrings.LookupString(40388) + drTmp2.Item(ResourceStrings.LookupString(40063)).ToString, True, False)
@@ -153,6 +154,7 @@ Partial Public Class BeginProcessForm
                             retWert = retWert.Substring(0, retWert.Length - 2)
                         End If
                     End If
+                    Exit For
 
                 End If
             Next
@@ -486,7 +488,7 @@ Partial Public Class BeginProcessForm
                     End If
                 Else
                     ' In VsEx and VsExI, Delete clears column 9 whatever cell is current, with
-                    ' no row check. It sets HasChanged but not _hasPendingChanges. Vs and any
+                    ' no row check. It sets HasChanged and _hasPendingChanges. Vs and any
                     ' other mode ignore Delete.
                     If _mode = DatabaseUpdater.HighlightKind.VsEx Or _mode = DatabaseUpdater.HighlightKind.VsExI Then
                         Dim ip As Integer
@@ -494,6 +496,7 @@ Partial Public Class BeginProcessForm
                         rw.Item(9) = Nothing
                         AssignmentData.Tabelle.Rows.Find(ip).Item(ResourceStrings.LookupString(36853)) = DBNull.Value
                         PairButtons.HasChanged = True
+                        _hasPendingChanges = True
                     End If
                 End If
             End If
