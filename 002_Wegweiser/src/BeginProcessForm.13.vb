@@ -245,6 +245,7 @@ Partial Public Class BeginProcessForm
                         FeldwertSetzen(Spalte, Zeile, genFw)
                         Me._employeeResponsible = genFw.mitarbZustaendigChecked
                         Me._isFilterActive = genFw.nachuntZustaendigChecked
+                        genFw.Dispose()
                         Exit Sub
                     Case 9
                         genFw.Text = "Kontrolle"
@@ -254,6 +255,7 @@ Partial Public Class BeginProcessForm
                         FeldwertSetzen(Spalte, Zeile, genFw)
                         Me._employeeResponsible = genFw.mitarbZustaendigChecked
                         Me._isFilterActive = genFw.nachuntZustaendigChecked
+                        genFw.Dispose()
                         Exit Sub
                     Case 11
                         genFw.Text = "Unterlage"
@@ -304,6 +306,7 @@ Partial Public Class BeginProcessForm
                 Else
                     Zeile = -1
                 End If
+                genFw.Dispose()
 
             End If
         Catch ex As Exception
