@@ -312,6 +312,7 @@ Partial Public Class BeginProcessForm
                             Dim backupName As String = ResourceStrings.LookupString(223908) & CStr(My.Application.Info.Version.Major) & _
                                 ResourceStrings.LookupString(34798) & CStr(My.Application.Info.Version.Minor) & ResourceStrings.LookupString(223124)
                             dbFile = dbFile.Replace(backupName, dbName)
+                            If File.Exists(dbFile) Then File.Delete(dbFile)
                         Else
                             RsltCloudConnection = ResourceStrings.LookupString(223905)
                         End If
@@ -497,7 +498,11 @@ Partial Public Class BeginProcessForm
             End Select
             .ShowDialog()
         End With
-        Return frm.iAuswahl
+        Dim choice As Integer = frm.iAuswahl
+        frm.btn2.Image.Dispose()
+        frm.btn3.Image.Dispose()
+        frm.Dispose()
+        Return choice
     End Function
 
     Private Function DownloadCustomerFile(ByVal localFile As String) As String
@@ -637,15 +642,28 @@ Partial Public Class BeginProcessForm
     Private Sub ShowProgressIndicator()
         With ProcessLabel
             .Visible = True
+            SyncLock _progressLock
+                _progressHideRequested = False
+            End SyncLock
             Dim myThreadDelegate As New Threading.ThreadStart(AddressOf RunProgressThread)
             _printThread = New Threading.Thread(myThreadDelegate)
             _printThread.Start()
         End With
     End Sub
 
+    Private _progressHideRequested As Boolean
+    Private ReadOnly _progressLock As New Object
+
+    Private Sub OnProgressFormShown(ByVal sender As Object, ByVal e As EventArgs)
+        SyncLock _progressLock
+            If _progressHideRequested Then CType(sender, Form).Close()
+        End SyncLock
+    End Sub
+
     Private Sub RunProgressThread()
         Dim progressPos As Point
         _progressForm = New frmProgbar1
+        AddHandler _progressForm.Shown, AddressOf OnProgressFormShown
 
         With _progressForm
             ' The bar is 20 pixels narrower than the form and shifted 10 pixels right, leaving a
@@ -667,10 +685,16 @@ Partial Public Class BeginProcessForm
     ''' Nothing happens to the progress form if none was created or it is already closed.
     ''' </summary>
     Private Sub HideProgressIndicator()
-        If _progressForm IsNot Nothing Then
-            If _progressForm.Visible Then
-                _progressForm.Close()
-            End If
+        Dim frm As Form
+        SyncLock _progressLock
+            _progressHideRequested = True
+            frm = _progressForm
+        End SyncLock
+        If frm IsNot Nothing AndAlso frm.IsHandleCreated Then
+            Try
+                frm.BeginInvoke(New MethodInvoker(AddressOf frm.Close))
+            Catch ex As InvalidOperationException
+            End Try
         End If
         ProcessLabel.Visible = False
     End Sub
