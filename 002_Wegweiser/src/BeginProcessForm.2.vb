@@ -6,6 +6,8 @@ Partial Public Class BeginProcessForm
 
     Private Sub BuildPlanGrid()
 
+        Dim updating As Boolean = False
+
         Try
 
 
@@ -18,6 +20,7 @@ Partial Public Class BeginProcessForm
                 ' Repainting stays suspended until EndUpdate. Hundreds of added and merged rows
                 ' would otherwise redraw one by one.
                 .BeginUpdate()
+                updating = True
                 ' This keeps only the header row (row 0). The merged ranges are cleared with it,
                 ' because they would otherwise point at rows that no longer exist.
                 .Rows.Count = 1
@@ -258,12 +261,15 @@ Partial Public Class BeginProcessForm
 
         Catch ex As Exception
             ' Any failure while building ends here. Rows added up to that point stay in the grid.
+            If updating Then DataGrid.EndUpdate()
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
 
     Private Sub BuildPlanGridCompact()
+
+        Dim updating As Boolean = False
 
         Try
 
@@ -273,6 +279,7 @@ Partial Public Class BeginProcessForm
             With DataGrid
                 .Cols.Count = 13
                 .BeginUpdate()
+                updating = True
                 .Rows.Count = 1
                 .MergedRanges.Clear()
 
@@ -517,6 +524,7 @@ Partial Public Class BeginProcessForm
 
 
         Catch ex As Exception
+            If updating Then DataGrid.EndUpdate()
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
