@@ -278,6 +278,8 @@ Partial Public Class BeginProcessForm
             .UrlTextBox.Text = acURL
         End With
         lobjQrCode.ShowDialog()
+        lobjQrCode.Dispose()
+        lobjBm.Dispose()
     End Sub
 
     ''' <summary>
@@ -348,7 +350,7 @@ Partial Public Class BeginProcessForm
                         If IO.Directory.Exists(acEx) Then
                             IO.Directory.Delete(acEx, True)
                         End If
-                        If IO.Directory.GetFiles(_basePath).Count = 0 Then
+                        If IO.Directory.GetFileSystemEntries(_basePath).Count = 0 Then
                             IO.Directory.Delete(_basePath)
                         End If
                     End If
@@ -387,7 +389,7 @@ Partial Public Class BeginProcessForm
                 Exit Try
             End If
             Dim lcSel As String
-            lcSel = ResourceStrings.LookupString(165927) & acBst & ResourceStrings.LookupString(175216) & acSB & ResourceStrings.LookupString(166003) & acTitel & ResourceStrings.LookupString(144001)
+            lcSel = ResourceStrings.LookupString(165927) & acBst.Replace("'", "''") & ResourceStrings.LookupString(175216) & acSB.Replace("'", "''") & ResourceStrings.LookupString(166003) & acTitel & ResourceStrings.LookupString(144001)
 
             lobjDa.HoleDaten(lcSel, True, False)
 
@@ -431,7 +433,9 @@ Partial Public Class BeginProcessForm
                 If dbDbDbVersion.Tabelle.Rows.Count > 0 Then
                     For Each drVersion As DataRow In ldtVersion.Rows
                         Dim drNewVersion() As DataRow = dbDbDbVersion.Tabelle.Select(ResourceStrings.LookupString(166309) & drVersion(ResourceStrings.LookupString(166312)).ToString & ResourceStrings.LookupString(166302) & CStr(CInt(drVersion(ResourceStrings.LookupString(166286)))))
-                        drNewVersion(0)(ResourceStrings.LookupString(166390)) = drVersion(ResourceStrings.LookupString(166390))
+                        If drNewVersion.Length > 0 Then
+                            drNewVersion(0)(ResourceStrings.LookupString(166390)) = drVersion(ResourceStrings.LookupString(166390))
+                        End If
 
                     Next
                 End If
@@ -508,7 +512,7 @@ Partial Public Class BeginProcessForm
                                     drNewD(0)(ResourceStrings.LookupString(36761)) = drSaB(ResourceStrings.LookupString(36761))
 
                                 Else
-                                    drNewD(0)(ResourceStrings.LookupString(36761)) = Nothing
+                                    drNewD(0)(ResourceStrings.LookupString(36761)) = DBNull.Value
 
 
                                 End If
@@ -516,7 +520,7 @@ Partial Public Class BeginProcessForm
                                     drNewD(0)(ResourceStrings.LookupString(36749)) = drSaB(ResourceStrings.LookupString(36749))
 
                                 Else
-                                    drNewD(0)(ResourceStrings.LookupString(36749)) = Nothing
+                                    drNewD(0)(ResourceStrings.LookupString(36749)) = DBNull.Value
 
 
                                 End If
@@ -530,7 +534,7 @@ Partial Public Class BeginProcessForm
                                     drNewD(0)(ResourceStrings.LookupString(153059)) = drSaB(ResourceStrings.LookupString(153059))
 
                                 Else
-                                    drNewD(0)(ResourceStrings.LookupString(153059)) = Nothing
+                                    drNewD(0)(ResourceStrings.LookupString(153059)) = DBNull.Value
                                 End If
                                 If CInt(drSaB(ResourceStrings.LookupString(166214))) <> 0 Then
                                     drNewD(0)(ResourceStrings.LookupString(166214)) = drSaB(ResourceStrings.LookupString(166214))
@@ -540,7 +544,7 @@ Partial Public Class BeginProcessForm
                                 If drSaB(ResourceStrings.LookupString(167591)).ToString <> "" Then
                                     drNewD(0)(ResourceStrings.LookupString(167591)) = drSaB(ResourceStrings.LookupString(167591))
                                 Else
-                                    drNewD(0)(ResourceStrings.LookupString(167591)) = Nothing
+                                    drNewD(0)(ResourceStrings.LookupString(167591)) = DBNull.Value
                                 End If
                                 If drSaB(ResourceStrings.LookupString(36853)).ToString <> "" Then
                                     drNewD(0)(ResourceStrings.LookupString(36853)) = drSaB(ResourceStrings.LookupString(36853))
@@ -550,12 +554,12 @@ Partial Public Class BeginProcessForm
                                 If drSaB(ResourceStrings.LookupString(167578)).ToString <> "" Then
                                     drNewD(0)(ResourceStrings.LookupString(167561)) = drSaB(ResourceStrings.LookupString(167578))
                                 Else
-                                    drNewD(0)(ResourceStrings.LookupString(167561)) = Nothing
+                                    drNewD(0)(ResourceStrings.LookupString(167561)) = DBNull.Value
                                 End If
                                 If drSaB(ResourceStrings.LookupString(2688)).ToString <> "" Then
                                     drNewD(0)(ResourceStrings.LookupString(2688)) = drSaB(ResourceStrings.LookupString(2688))
                                 Else
-                                    drNewD(0)(ResourceStrings.LookupString(2688)) = Nothing
+                                    drNewD(0)(ResourceStrings.LookupString(2688)) = DBNull.Value
                                 End If
                             End If
                         Next
