@@ -86,7 +86,7 @@ Partial Public Class BeginProcessForm
 
             lstStrings.Add(ResourceStrings.LookupString(167706) & My.Application.Info.Version.Major & ResourceStrings.LookupString(167876))
             lstStrings.Add(ResourceStrings.LookupString(167774) & My.Application.Info.Version.Minor & ResourceStrings.LookupString(167876))
-            lstStrings.Add(ResourceStrings.LookupString(167057) & DocumentTools.GetFileNamePart(AppGlobals.BackupSourcePath, False) & ResourceStrings.LookupString(167876))
+            lstStrings.Add(ResourceStrings.LookupString(167057) & DocumentTools.GetFileNamePart(AppGlobals.BackupSourcePath, False).Replace("'", "''") & ResourceStrings.LookupString(167876))
             lstStrings.Add(ResourceStrings.LookupString(167123) & stMand.Replace("'", "''") & ResourceStrings.LookupString(167876))
             lstStrings.Add(ResourceStrings.LookupString(166933) & HauptNr & ResourceStrings.LookupString(167876))
             lstStrings.Add(ResourceStrings.LookupString(166997))
@@ -184,6 +184,7 @@ Partial Public Class BeginProcessForm
                 Dim converter = New ImageConverter
                 Dim byteImage = CType(converter.ConvertTo(bitBild, GetType(Byte())), Byte())
                 converter = Nothing
+                If bitBild IsNot Nothing Then bitBild.Dispose()
 
                 stLogo = DocumentTools.EncodeBase64(byteImage)
 
@@ -207,6 +208,7 @@ Partial Public Class BeginProcessForm
             If File.Exists(ext) Then
 
                 Dim dimsReduction As System.Drawing.Bitmap = CType(System.Drawing.Image.FromFile(ext), System.Drawing.Bitmap)
+                Dim bmpSource As System.Drawing.Bitmap = dimsReduction
                 dimsReduction = lorreVel.clsPics.bmpScaleByPercent(dimsReduction, fPercent)
 
                 Dim imgImage As Image = dimsReduction
@@ -217,6 +219,9 @@ Partial Public Class BeginProcessForm
                 Dim converter = New ImageConverter
                 Dim byteImage = CType(converter.ConvertTo(imgImage, GetType(Byte())), Byte())
                 converter = Nothing
+                imgImage.Dispose()
+                dimsReduction.Dispose()
+                bmpSource.Dispose()
 
                 stLogo = DocumentTools.EncodeBase64(byteImage)
 
