@@ -370,6 +370,7 @@ Partial Public Class BeginProcessForm
                                     FadeEffect.BeginFadeIn(Me, False)
                                     bild.ShowDialog()
                                     clickedRow(docCol) = bild.anzahlDokumente
+                                    bild.Dispose()
                                     FadeEffect.BeginFadeOut(Me)
                                 End If
                                 ' A click on column 4 or 5 flags a change even when the value does
@@ -410,6 +411,7 @@ Partial Public Class BeginProcessForm
                                     If oldCount <> bild.anzahlDokumente Then
                                         PairButtons.HasChanged = True
                                     End If
+                                    bild.Dispose()
                                     FadeEffect.BeginFadeOut(Me)
                                 End If
                                 ' A click on column 6 or 7 always flags a change.
