@@ -119,9 +119,8 @@ Partial Public Class BeginProcessForm
                     Dim fDBDatenBt As New DBDaten(AppGlobals.FDB)
                     fDBDatenBt.HoleDaten(ResourceStrings.LookupString(196535) & 1 & ResourceStrings.LookupString(196504), True, False)
                     For Each fDBZeile As DataRow In fDBDatenBt.Tabelle.Rows
-                        ' The same substring test as the frame list keeps duplicate names out of
-                        ' _column11Ids.
-                        If Not _categoryNames.Contains(fDBZeile.Item(ResourceStrings.LookupString(13887)).ToString) Then
+                        ' The key test keeps duplicate names out of _column11Ids.
+                        If Not _column11Ids.ContainsKey(fDBZeile.Item(ResourceStrings.LookupString(13887)).ToString) Then
                             _categoryNames = _categoryNames & ResourceStrings.LookupString(58150) & fDBZeile.Item(ResourceStrings.LookupString(13887)).ToString
                             _column11Ids.Add(fDBZeile.Item(ResourceStrings.LookupString(13887)).ToString, CInt(fDBZeile.Item(ResourceStrings.LookupString(85257))))
                         End If
@@ -152,11 +151,10 @@ Partial Public Class BeginProcessForm
                             ssRahmenVTS = ssRahmenVTS.Substring(0, 254)
                         End If
 
-                        ' The check runs against the whole joined string, so any text already
-                        ' contained in it, even inside a longer entry, is skipped. Exact repeats
-                        ' therefore never reach Dictionary.Add, which would throw on a duplicate
-                        ' key.
-                        If Not _selectedFileName.Contains(ssRahmenVTS) Then
+                        ' The check runs against the dictionary keys, so only exact repeats are
+                        ' skipped. Exact repeats therefore never reach Dictionary.Add, which would
+                        ' throw on a duplicate key.
+                        If Not _column10Ids.ContainsKey(ssRahmenVTS) Then
                             _selectedFileName = _selectedFileName & ResourceStrings.LookupString(58150) & ssRahmenVTS
                             _column10Ids.Add(ssRahmenVTS, CInt(dDBZeile.Item(ResourceStrings.LookupString(14053))))
                         End If
@@ -392,6 +390,7 @@ Partial Public Class BeginProcessForm
 
         If Me.PairButtons.HasChanged Then
             SaveChanges()
+            If Me.PairButtons.HasChanged Then Return
         End If
 
         ' OK is returned only if a save in this form instance succeeded. Closing without changes

@@ -131,6 +131,28 @@ Public Class SiGePlanAlternativeDirectTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' OK saves the changes first. Here the save cannot reach the company database: the error is reported and the
+    ''' window stays open with its changes, rather than closing and dropping them.
+    ''' </summary>
+    <Fact>
+    Public Sub Inspection_stays_open_with_its_changes_when_the_save_fails()
+        Using closer As New ModalCloser, frm As New BeginProcessForm
+            frm.HauptNr = 7
+            frm.BegartPara = 1
+            frm.Hauptname = "frmUeber"
+            frm.PermissionLevel = 2
+            frm.meShow = False
+            ShowAndSettle(frm)
+            frm.PairButtons.HasChanged = True
+
+            frm.PairButtons.btnOK.PerformClick()
+
+            Assert.True(frm.Visible, String.Join(" | ", closer.Seen))
+            Assert.True(frm.PairButtons.HasChanged)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Alternative_plan_opens_from_the_overview_and_answers_for_a_plan_it_cannot_find()
         Using closer As New ModalCloser, frm As New frmSigeAlternativeStart
