@@ -236,6 +236,8 @@ Partial Module DatabaseMaintenance
 
                 userDb.HoleDaten(ResourceStrings.LookupString(568006) & Row.Item(ResourceStrings.LookupString(210059)).ToString, False, False)
 
+                If userDb.AnzahlZeilen = 0 Then Continue For
+
                 Dim userRow As DataRow = userDb.Tabelle.Rows(0)
 
                 Dim rowdest As DataRow = tblMn.NewRow
