@@ -24,10 +24,9 @@ Partial Module DatabaseMaintenance
             meSQL.HoleDaten(ResourceStrings.LookupString(53439), False, False)
             Dim dr As DataRow
             For Each dr In meSQL.Tabelle.Rows
-                ' Substring(0, 3) throws when the stored text is shorter than three characters, or
-                ' when the value is DBNull and becomes an empty string. That exception aborts the
-                ' whole update.
-                dr(ResourceStrings.LookupString(14417)) = dr(ResourceStrings.LookupString(12567)).ToString.Substring(0, 3)
+                ' Strings.Left takes at most three characters, so a shorter text is kept whole and
+                ' a DBNull value, which becomes an empty string, stays empty.
+                dr(ResourceStrings.LookupString(14417)) = Strings.Left(dr(ResourceStrings.LookupString(12567)).ToString, 3)
             Next
             meSQL.Speichern()
             ' Runs only after Speichern, so it sees the derived three-character values already
@@ -36,7 +35,7 @@ Partial Module DatabaseMaintenance
 
             meSQL.HoleDaten(ResourceStrings.LookupString(53260), False, False)
             For Each dr In meSQL.Tabelle.Rows
-                dr(ResourceStrings.LookupString(14417)) = dr(ResourceStrings.LookupString(12669)).ToString.Substring(0, 3)
+                dr(ResourceStrings.LookupString(14417)) = Strings.Left(dr(ResourceStrings.LookupString(12669)).ToString, 3)
             Next
             meSQL.Speichern()
             meSQL.pfcSqlCmd(ResourceStrings.LookupString(612174), False)
@@ -208,10 +207,10 @@ Partial Module DatabaseMaintenance
                     Else
                         drStd(ResourceStrings.LookupString(374412)) = DBNull.Value
                     End If
+                    ' Keeps only the date part, so the time now lives only in the separate text.
+                    zeit = zeit.Date
+                    drStd(ResourceStrings.LookupString(262604)) = zeit
                 End If
-                ' Keeps only the date part, so the time now lives only in the separate text.
-                zeit = zeit.Date
-                drStd(ResourceStrings.LookupString(262604)) = zeit
             Next
             ' Nothing is written for this table before this single save, so all converted rows are
             ' stored together.
