@@ -972,7 +972,7 @@ Partial Module DatabaseMaintenance
                             RN(ResourceStrings.LookupString(511442)) = DBNull.Value
                         Else
                             RN(ResourceStrings.LookupString(511442)) = drc(ResourceStrings.LookupString(511442))
-                            RN(ResourceStrings.LookupString(244163)) = DBNull.Value
+                            RN(ResourceStrings.LookupString(241915)) = DBNull.Value
                         End If
 
                         RN(ResourceStrings.LookupString(420800)) = dra(ResourceStrings.LookupString(81310))
