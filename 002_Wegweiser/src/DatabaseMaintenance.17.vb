@@ -13,9 +13,8 @@ Partial Module DatabaseMaintenance
             ' case included.
             If Not Object.Equals(beist, pStrDBPath) Then
 
-                ' Only a connection opened on the backup file is closed before copying.
-                ' UpgradeSchema closes any open connection instead.
-                If FDB.Verbindung.DataSource = beist Then
+                ' Any open connection is closed before the copy, not only one on the backup file.
+                If FDB.IstVerbunden Then
                     FDB.Trennen()
                 End If
                 ' FileCopy overwrites the working file. If it throws, the Catch below reports it
