@@ -50,6 +50,7 @@ Partial Module DatabaseMaintenance
         Dim rs As DBDaten
         Dim fso As IO.FileStream = Nothing
         Dim streamwrit As IO.StreamWriter = Nothing
+        Dim dbr As DatenbankVerbindung = Nothing
         Try
             rs = New DBDaten(db)
             Dim sPfad As String = ""
@@ -63,7 +64,7 @@ Partial Module DatabaseMaintenance
             If sPfad.Length > 0 Then
                 Dim rs_ORName As DBDaten = New DBDaten(db)
                 Dim pfadZiel As String = DatabaseUpdater.AppDirectory & ResourceStrings.LookupString(112192) & zielPfad
-                Dim dbr As DatenbankVerbindung = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
+                dbr = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
                 dbr.Verbinden(zielPfad, "", False, True, True)
                 Dim rs_Ziel As DBDaten = New DBDaten(dbr)
                 Dim rs_ziel_cc As DBDaten = New DBDaten(dbr)
@@ -105,11 +106,10 @@ Partial Module DatabaseMaintenance
                         rs_ziel_cc.HoleDaten(ResourceStrings.LookupString(639525), True, False)
                         For Each row As DataRow In rs_ORName.Tabelle.Rows
                             Dim arrZiel() As DataRow
-                            ' The filter assumes the target table holds a row for this name. An
-                            ' empty result makes arrZiel(0) throw, and the outer Catch ends the
-                            ' whole export: no further files are copied and rs_ziel_cc is not
-                            ' saved.
-                            arrZiel = rs_ziel_cc.Tabelle.Select(ResourceStrings.LookupString(639610) & row(ResourceStrings.LookupString(59691)).ToString & ResourceStrings.LookupString(22239))
+                            ' A name without a matching target row is skipped, so the remaining
+                            ' files are still copied and rs_ziel_cc is still saved.
+                            arrZiel = rs_ziel_cc.Tabelle.Select(ResourceStrings.LookupString(639610) & row(ResourceStrings.LookupString(59691)).ToString.Replace("'", "''") & ResourceStrings.LookupString(22239))
+                            If arrZiel.Length = 0 Then Continue For
                             Dim idx As Integer
                             idx = rs_ziel_cc.Tabelle.Rows.IndexOf(arrZiel(0))
                             ' The target row's path is set to the new folder before copying, and
@@ -150,7 +150,8 @@ Partial Module DatabaseMaintenance
                         rs_ziel_cc.HoleDaten(ResourceStrings.LookupString(639972), True, False)
                         For Each row As DataRow In rs_ORName.Tabelle.Rows
                             Dim arrZiel() As DataRow
-                            arrZiel = rs_ziel_cc.Tabelle.Select(ResourceStrings.LookupString(639610) & row(ResourceStrings.LookupString(59691)).ToString & ResourceStrings.LookupString(22239))
+                            arrZiel = rs_ziel_cc.Tabelle.Select(ResourceStrings.LookupString(639610) & row(ResourceStrings.LookupString(59691)).ToString.Replace("'", "''") & ResourceStrings.LookupString(22239))
+                            If arrZiel.Length = 0 Then Continue For
                             Dim idx As Integer
                             idx = rs_ziel_cc.Tabelle.Rows.IndexOf(arrZiel(0))
                             rs_ziel_cc.Tabelle.Rows(idx)(ResourceStrings.LookupString(59683)) = pfadZiel & _
@@ -183,6 +184,7 @@ Partial Module DatabaseMaintenance
                 streamwrit = Nothing
                 fso.Dispose()
             End If
+            If dbr IsNot Nothing Then dbr.Trennen()
         End Try
     End Sub
 
@@ -272,6 +274,8 @@ Partial Module DatabaseMaintenance
             ProgressForm.Show()
             ProgressForm.Update()
             If Not CopyTableData(rsQuelle, rsTemp, spalten, ProgressForm) Then
+                dbTemp.Trennen()
+                File.Delete(tempDatei)
                 Return False
             End If
             ' The target file is only created after the data copy has succeeded.
@@ -298,6 +302,7 @@ Partial Module DatabaseMaintenance
             If Not ApplySchemaUpdates(rsZiel, rsZielCmd, tempDatei, spalten, ProgressForm) Then
                 RestoreDatabase = False
                 ' On failure, both the temporary file and the new target file are removed.
+                dbZiel.Trennen()
                 File.Delete(tempDatei)
                 File.Delete(zielDatei)
                 ProgressForm.Close()
@@ -348,6 +353,8 @@ Partial Module DatabaseMaintenance
     ''' </summary>
     Public Function MigrateDatabase(db As DatenbankVerbindung, Bezeichng As String) As Boolean
         Dim erfolg As Boolean = True
+        Dim dbTemp As DatenbankVerbindung = Nothing
+        Dim dbZiel As DatenbankVerbindung = Nothing
         Try
             ' A negative user id stops before any database is touched.
             If JVDB.gSQLAktUserID < 0 Then
@@ -363,7 +370,7 @@ Partial Module DatabaseMaintenance
             If Not SQLManagZugriffe.DBEinfuegenOhne(tempName) Then
                 Return False
             End If
-            Dim dbTemp As DatenbankVerbindung = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
+            dbTemp = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
             dbTemp.Verbinden(tempName, "", False, True, True)
             startZeit = Now
             Dim rsCmd As DBDaten = New DBDaten(AppGlobals.DataConnection)
@@ -390,7 +397,7 @@ Partial Module DatabaseMaintenance
                 rsCmd.pfcSqlCmd(ResourceStrings.LookupString(639196) & tempName & ResourceStrings.LookupString(14645), False)
                 Exit Function
             End If
-            Dim dbZiel As DatenbankVerbindung = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
+            dbZiel = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
             dbZiel.Verbinden(Bezeichng, "", False, True, True)
             Dim rsZiel As DBDaten = New DBDaten(dbZiel)
             Dim rsZielCmd As DBDaten = New DBDaten(dbZiel)
@@ -407,6 +414,7 @@ Partial Module DatabaseMaintenance
                 Exit Function
             End If
             dbTemp.Trennen()
+            dbZiel.Trennen()
             ' A failure here only clears erfolg. The temporary database is still dropped,
             ' attachments are still exported and the completion message is still shown.
             If Not InsertAndRegister(Bezeichng) Then erfolg = False
@@ -418,6 +426,12 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
             jvErr(ex, True, "", "", False, Environment.StackTrace)
             erfolg = False
+            If dbZiel IsNot Nothing AndAlso dbZiel.Verbindung.State <> ConnectionState.Closed Then dbZiel.Trennen()
+            If dbTemp IsNot Nothing AndAlso dbTemp.Verbindung.State <> ConnectionState.Closed Then
+                dbTemp.Trennen()
+                Dim rsDrop As DBDaten = New DBDaten(AppGlobals.DataConnection)
+                rsDrop.pfcSqlCmd(ResourceStrings.LookupString(639196) & Bezeichng & ResourceStrings.LookupString(639016) & ResourceStrings.LookupString(14645), False)
+            End If
         Finally
             If ProgressForm IsNot Nothing Then ProgressForm.Close()
         End Try
