@@ -389,6 +389,10 @@ Partial Module DatabaseMaintenance
                         Else
                             TryAcquireLock = 1
                         End If
+                        If TryAcquireLock = 1 Then
+                            PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)) = JVDB.gSQLAktUserID
+                            PDaten.Speichern("", Nothing)
+                        End If
 
                     Else
                         PDaten.Tabelle.Rows(0).Item(ResourceStrings.LookupString(84338)) = JVDB.gSQLAktUserID 'immer überschreiben, damit der aktuelle Zeitstempel vorhanden ist
@@ -484,7 +488,7 @@ Partial Module DatabaseMaintenance
             End If
 
             ProjektDB.Speichern("", Nothing)
-            If Silent Then MsgBox(ShowStr)
+            If Not Silent Then MsgBox(ShowStr)
             Try
                 Error 1
             Catch ex As Exception
