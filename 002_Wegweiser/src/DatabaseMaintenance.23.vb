@@ -317,6 +317,7 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
 
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            success = False
         End Try
 
         Return ret
@@ -391,6 +392,7 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
 
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            success = False
         End Try
 
         Return ret
@@ -478,6 +480,7 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
 
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            success = False
         End Try
 
         Return ret
@@ -560,6 +563,7 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
 
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+            success = False
         End Try
 
         Return ret
