@@ -72,13 +72,13 @@ Partial Module DatabaseMaintenance
             With New DBDaten(FDB)
                 Dim anzahl As Integer = 0
 
-                ' The early exit compares only counts. If the selected rows and existingIds have
-                ' the same number of entries, nothing happens, even when the keys differ.
+                ' The early exit applies when the selected rows and existingIds have the same
+                ' number of entries and every selected key is already in existingIds.
                 Select Case existingIds Is Nothing
 
                     '--- Datenliste und Fremddatenliste sind identisch ? Dann gibt es nichts zu tun
                     Case False
-                        Select Case grid.SelectedRows.Count = existingIds.Count
+                        Select Case grid.SelectedRows.Count = existingIds.Count AndAlso AllSelectedKeysExist(grid, keyColumn, existingIds)
                             Case True : Exit Sub
                         End Select
                 End Select
@@ -119,8 +119,10 @@ Partial Module DatabaseMaintenance
                                 anzahl += 1
                             End If
                         Next
-                        sCmd += LookupString(54824)
-                        .pfcSqlCmd(sCmd, False)
+                        If anzahl > 0 Then
+                            sCmd += LookupString(54824)
+                            .pfcSqlCmd(sCmd, False)
+                        End If
 
                     Case Else
 
@@ -197,5 +199,12 @@ Partial Module DatabaseMaintenance
             End Select
         End With
     End Sub
+
+    Private Function AllSelectedKeysExist(grid As DataGridView, keyColumn As String, existingIds As Dictionary(Of Integer, String)) As Boolean
+        For Each r As DataGridViewRow In grid.SelectedRows
+            If Not existingIds.ContainsKey(CInt(r.Cells(keyColumn).Value)) Then Return False
+        Next
+        Return True
+    End Function
 
 End Module
