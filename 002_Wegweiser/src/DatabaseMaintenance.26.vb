@@ -463,6 +463,7 @@ Partial Module DatabaseMaintenance
                                 ' dbStatus is reused for each query, and each result is used
                                 ' straight after its own HoleDaten call.
                                 If intAntwort = Wegweiser.enumLöschAuswahl.LoMitAbfrage Then
+                                    strZus = ""
                                     Dim strQuery As String = LookupString(627698)
                                     strQuery = strQuery + LookupString(624261) + lngID.ToString
                                     dbStatus.HoleDaten(strQuery, True, False)
@@ -578,6 +579,11 @@ Partial Module DatabaseMaintenance
                                         ' method. The remaining selected employees are neither
                                         ' deleted nor reported.
                                         If Not fma.ShowDialog() = DialogResult.OK Then
+                                            If bolUeber = True Then
+                                                My.Forms.frmUeber.Cursor = Cursors.Default
+                                            Else
+                                                My.Forms.frmMain.Cursor = Cursors.Default
+                                            End If
                                             Return
                                         End If
                                         If fma.PrintCheckBox.Checked = True Then
@@ -608,6 +614,7 @@ Partial Module DatabaseMaintenance
                             If intAntwort = Wegweiser.enumLöschAuswahl.LoOhneAbfrage Then
                                 ValidateAndUpdate(LookupString(80182), lngID, LookupString(143231))
                             Else
+                                strZus = ""
                                 Dim strQuery As String = LookupString(625314)
                                 strQuery = strQuery + LookupString(625167) + lngID.ToString
                                 dbStatus.HoleDaten(strQuery, True, False)
@@ -1153,6 +1160,7 @@ Partial Module DatabaseMaintenance
                                     ValidateAndUpdate(LookupString(81594), lngID, LookupString(80154))
                                 End If
                             Else
+                                dbStatus.pfcSqlCmd(LookupString(687815) + lngID.ToString, False)
                                 ValidateAndUpdate(LookupString(81594), lngID, LookupString(80154))
                             End If
                         Next
@@ -1773,6 +1781,11 @@ Partial Module DatabaseMaintenance
                         Next
                     ' Tabs without a case here end the method without deleting anything.
                     Case Else
+                        If bolUeber = True Then
+                            My.Forms.frmUeber.Cursor = Cursors.Default
+                        Else
+                            My.Forms.frmMain.Cursor = Cursors.Default
+                        End If
                         Exit Sub
                 End Select
             Catch e1 As Exception
