@@ -284,7 +284,12 @@ Partial Module DatabaseMaintenance
                         Else
                             If blPos <> ResourceStrings.LookupString(29313) Then
                                 Dim kpa As Integer = CInt(blPos)
-                                mdta.Rows.Find(MxID)(ResourceStrings.LookupString(683272)) = CInt(mdta.Rows.Find(MxID)(ResourceStrings.LookupString(683272)).ToString) + CInt(blPos)
+                                Dim bisher As String = mdta.Rows.Find(MxID)(ResourceStrings.LookupString(683272)).ToString
+                                If bisher = ResourceStrings.LookupString(29313) Then
+                                    mdta.Rows.Find(MxID)(ResourceStrings.LookupString(683272)) = kpa
+                                Else
+                                    mdta.Rows.Find(MxID)(ResourceStrings.LookupString(683272)) = CInt(bisher) + kpa
+                                End If
                             End If
                         End If
                         ' Texts of merged rows are appended with a separator. Continue skips
