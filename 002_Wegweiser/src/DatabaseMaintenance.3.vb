@@ -270,7 +270,7 @@ Partial Module DatabaseMaintenance
             Dim adr2 As String = adr & strNachname & ResourceStrings.LookupString(223920)
 
             If IO.Directory.Exists(adr) Then
-                If IO.File.Exists(adr2) Then
+                If IO.Directory.Exists(adr2) Then
                     IO.Directory.Delete(adr2, True)
                 End If
                 If IO.Directory.GetFiles(adr).Count = 0 Then
@@ -317,7 +317,7 @@ Partial Module DatabaseMaintenance
                 Next
                 KZU = KZU.Substring(0, KZU.Length - 1)
                 DeleteRowsByIds = dbd2.pfcSqlCmd(ResourceStrings.LookupString(574724) & KZU & ResourceStrings.LookupString(54824), False)
-                DeleteRowsByIds = dbd2.pfcSqlCmd(ResourceStrings.LookupString(574807) & KZU & ResourceStrings.LookupString(54824), False)
+                DeleteRowsByIds = dbd2.pfcSqlCmd(ResourceStrings.LookupString(574807) & KZU & ResourceStrings.LookupString(54824), False) And DeleteRowsByIds
             Else
                 DeleteRowsByIds = dbd2.pfcSqlCmd(ResourceStrings.LookupString(576184), False)
             End If
