@@ -963,6 +963,12 @@ Partial Module DatabaseMaintenance
             ' Runs on success, failure and exception alike. CurrentDataset is only assigned once
             ' the source has connected, so clearing it when it was never set does nothing.
             CurrentDataset = Nothing
+            ' A source that is still connected here (after an exception) is disconnected and its
+            ' pooled provider resources are released.
+            If LegacyData IsNot Nothing AndAlso LegacyData.QuellDatenbank IsNot Nothing AndAlso LegacyData.QuellDatenbank.IstVerbunden = True Then
+                LegacyData.QuellDatenbank.Trennen()
+                OleDbConnection.ReleaseObjectPool()
+            End If
         End Try
 
         ' True only when the import and the whole follow-up chain succeeded without an exception.
