@@ -48,10 +48,9 @@ Partial Module DatabaseMaintenance
                     DBMitarbeiterw.DatensätzeAktualisieren(WertSetzeinheit_laufende_Nummer, ResourceStrings.LookupString(575837) & rbjm)
                 End If
 
-                ' When exactly one family row matches, both this block and the one above run. The
-                ' name and number written here then replace the combined name and cleared number
-                ' written above.
-                If DBFamilie.DatenZeilen().Count <= 1 Then
+                ' Runs only when no family row matches, so the combined name and cleared number
+                ' written above are kept.
+                If DBFamilie.DatenZeilen().Count = 0 Then
                     rbsm = rbla
                     DBFamilieg.SetWhereBedingung(ResourceStrings.LookupString(574046) & tmp, "")
 
@@ -237,6 +236,7 @@ Partial Module DatabaseMaintenance
                             If Not bitmapIMAGE.PixelFormat.ToString.StartsWith(ResourceStrings.LookupString(33167)) Then ' neu / 28_07_2023
                                 DatabaseUpdater.HelpImageFormatInvalid = True
                             End If
+                            bitmapIMAGE.Dispose()
                             OleDbParameter1.Value = (DocumentTools.EncodeBase64(HLP))
                         End If
 
