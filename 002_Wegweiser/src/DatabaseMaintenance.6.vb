@@ -227,7 +227,7 @@ Partial Module DatabaseMaintenance
     ''' Wdhl is set only when the record exists. A null minutes column throws before Wdhl is
     ''' assigned, and the name is still returned.
     ''' </summary>
-    Public Function GetNameWithOutputs(ByVal ID As Integer, Optional ByRef Wdhl As String = "", Optional ByVal hMinuten As Integer = 0) As String
+    Public Function GetNameWithOutputs(ByVal ID As Integer, Optional ByRef Wdhl As String = "", Optional ByRef hMinuten As Integer = 0) As String
 
         GetNameWithOutputs = ""
 
