@@ -181,16 +181,17 @@ Partial Module DatabaseMaintenance
                 iNewTeksize = GMDDaten.Tabelle.Columns(ResourceStrings.LookupString(13887)).MaxLength
 
                 'Wir muessen sicher stellen, dass der Kopierte Eintarg noch Platz zum Aendern hat.
-                If MDRowt(ResourceStrings.LookupString(13887)).ToString.Length > iNewTeksize - 8 Then
+                Dim sNewText As String = MDRowt(ResourceStrings.LookupString(13887)).ToString
+                If sNewText.Length > iNewTeksize - 8 Then
                     ' Leaves 8 characters of room for what BuildUniqueVersionName adds to the
                     ' text; with a MaxLength of 50 the text is cut to 42 characters. The cut needs
                     ' a MaxLength of at least 8; DataColumn reports -1 when no limit is set, and
                     ' Substring then throws into the Catch, so nothing is copied and 0 is
                     ' returned.
-                    MDRowt(ResourceStrings.LookupString(13887)) = MDRowt(ResourceStrings.LookupString(13887)).ToString.Substring(0, iNewTeksize - 8)
+                    sNewText = sNewText.Substring(0, iNewTeksize - 8)
                 End If
 
-                MDRown(ResourceStrings.LookupString(13887)) = BuildUniqueVersionName(GMDDaten, ResourceStrings.LookupString(13887), MDRowt(ResourceStrings.LookupString(13887)).ToString, False, 0, True)
+                MDRown(ResourceStrings.LookupString(13887)) = BuildUniqueVersionName(GMDDaten, ResourceStrings.LookupString(13887), sNewText, False, 0, True)
 
                 ' Columns 0 and 1 are skipped and keep their NewRow defaults.
                 For z As Integer = 2 To GMDDaten.Tabelle.Columns.Count - 1
@@ -421,8 +422,9 @@ Partial Module DatabaseMaintenance
             ' The dialog is modal and its result is not checked, so the copy goes ahead however
             ' the dialog is closed.
             If AppGlobals.TableNames.ShowWelcomeScreen Then
-                Dim formarbkophinweis = New Wegweiser.frmArbKophinweis()
-                formarbkophinweis.ShowDialog()
+                Using formarbkophinweis = New Wegweiser.frmArbKophinweis()
+                    formarbkophinweis.ShowDialog()
+                End Using
             End If
 
             Dim MDDaten As New lorreVel.DBDaten(AppGlobals.FDB)
