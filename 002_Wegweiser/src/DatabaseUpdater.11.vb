@@ -140,6 +140,7 @@ nochmal:
                 Threading.Thread.Sleep(1000)
                 pbinfo.txtText = ResourceStrings.LookupString(726512)
                 frmSqlServerAuswahl.TemplateOhneInstall(sqlVerbindung, pbinfo, path)
+                If sqlVerbindung.IstVerbunden Then sqlVerbindung.Trennen()
 
                 'DatenSchließen, Letzte Neue DAtenbank, alle schließen
                 pbinfo.txtText = ResourceStrings.LookupString(726512)
@@ -174,9 +175,9 @@ nochmal:
                     Dim meldung As String = ResourceStrings.LookupString(726487) & fehlendeDb & ResourceStrings.LookupString(726326)
                     meldung &= ResourceStrings.LookupString(726308)
                     Call MsgBox(meldung, MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
-                    ' Exit Try carries on after End Try, so this path still reaches the assignment
-                    ' that returns True. Only an exception makes the function return False.
-                    Exit Try
+                    ' This path returns False, as does an exception.
+                    InstallSqlServerDatabases = False
+                    Exit Function
 
                 Else
                     AppGlobals.FDB.Trennen()
@@ -350,7 +351,7 @@ nochmal:
         Dim neueZeile As DataRow
         Dim gefunden As Boolean
         Dim zusammenfuehren As Boolean
-        Dim schreiber As IO.StreamWriter
+        Dim schreiber As IO.StreamWriter = Nothing
         Dim i As Integer
         Dim tabelle As DataTable
 
@@ -415,6 +416,7 @@ nochmal:
                 Catch ex As Exception
 
                     MsgBox(ex.Message)
+                    Exit Sub
                 Finally
                     stream.Close()
                     stream = Nothing
@@ -430,7 +432,7 @@ nochmal:
 
                 For Each dbZeile In daten.Tabelle.Rows
 
-                    treffer = tabelle.Select(ResourceStrings.LookupString(727255) & dbZeile(ResourceStrings.LookupString(74759)).ToString & ResourceStrings.LookupString(22239))
+                    treffer = tabelle.Select(ResourceStrings.LookupString(727255) & Replace(dbZeile(ResourceStrings.LookupString(74759)).ToString, "'", "''") & ResourceStrings.LookupString(22239))
                     ' With exactly one match, the database count is added to the file count. With
                     ' no match, the database row is appended. If the file held the same name on
                     ' several lines, Select returns more than one row, and the database row is
@@ -466,6 +468,8 @@ nochmal:
 
         Catch ex As Exception
             Call clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            If schreiber IsNot Nothing Then schreiber.Close()
         End Try
         Exit Sub
     End Sub
@@ -521,6 +525,7 @@ nochmal:
                     UseCustomPath = CType(daten.Tabelle.Rows(0)(ResourceStrings.LookupString(419160)), Boolean)
                 End If
             End If
+            LoadSettings = True
         Catch ex As Exception
             Call clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -541,6 +546,7 @@ nochmal:
             daten.Speichern("", Nothing)
             ' The fetched table is disposed only after it has been saved.
             daten.Tabelle.Dispose()
+            SaveSettings = True
         Catch ex As Exception
             Call clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
