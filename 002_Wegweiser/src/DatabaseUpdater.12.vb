@@ -325,7 +325,7 @@ Partial Module DatabaseUpdater
                                 ' selected item's Value is stored, and 0 means no selection,
                                 ' written as DBNull. Other columns take the text as typed.
                                 If row.Table.Columns(Mid(combo.Name, 4)).DataType.Name.StartsWith(ResourceStrings.LookupString(641695)) Then
-                                    If CInt(CType(combo.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
+                                    If combo.SelectedItem Is Nothing OrElse CInt(CType(combo.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                                         row(Mid(combo.Name, 4)) = DBNull.Value
                                     Else
                                         row(Mid(combo.Name, 4)) = CType(combo.SelectedItem, AppGlobals.ComboItem).Value
