@@ -114,10 +114,14 @@ Partial Module DatabaseUpdater
 
                         ' HANDLE BACKCOLOR EFFECT ----------------------------
                         If CType(sender, ListBox).Focused Then
-                            gr.FillRectangle(New SolidBrush(dgvColHlgt), e.Bounds)
+                            Using backBrush As New SolidBrush(dgvColHlgt)
+                                gr.FillRectangle(backBrush, e.Bounds)
+                            End Using
                             textColor = Color.White
                         Else
-                            gr.FillRectangle(New SolidBrush(dgvCol2ndHlgt), e.Bounds)
+                            Using backBrush As New SolidBrush(dgvCol2ndHlgt)
+                                gr.FillRectangle(backBrush, e.Bounds)
+                            End Using
                             textColor = Color.Black
 
                         End If
@@ -127,7 +131,9 @@ Partial Module DatabaseUpdater
 
                 ' HANDLE SELECTED LINE FOCUS EFFECT -------------------------
                 Dim itemText As String = CType(sender, ListBox).Items.Item(MyRow).ToString
-                gr.DrawString(itemText, itemFont, New SolidBrush(textColor), e.Bounds.X, e.Bounds.Y)
+                Using textBrush As New SolidBrush(textColor)
+                    gr.DrawString(itemText, itemFont, textBrush, e.Bounds.X, e.Bounds.Y)
+                End Using
             Catch ex As Exception
                 Debug.Print("Error in dw colors:" & MyRow & ":" & CType(sender, ListBox).Items.Item(MyRow).ToString)
                 clsJvErr.jvErr(ex, True, , , False, "dHighlightListBoxInFocus")
