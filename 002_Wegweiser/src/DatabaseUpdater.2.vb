@@ -234,8 +234,8 @@ Partial Module DatabaseUpdater
                 Dim IhKey As Integer = CInt(entries(i).Substring(PosLen + 1))
 
                 dr = Daten.Tabelle.Select(ResourceStrings.LookupString(516226) & CStr(gKey))
-                ' An unknown gKey leaves dr empty, so dr(0) throws and ends the loop through the
-                ' catch.
+                ' An unknown gKey leaves dr empty, so that entry is skipped.
+                If dr.Length = 0 Then Continue For
                 Dim iHgModul As Integer = CInt(dr(0)(ResourceStrings.LookupString(523936)))
                 drNew = dt.Rows.Add
 
@@ -411,7 +411,7 @@ Partial Module DatabaseUpdater
 
             For i3 As Integer = 0 To iHgModulCount
 
-                Dim iStatus As Integer
+                Dim iStatus As Integer = 2
 
                 If iVorhandenZaehler(i3) = 0 Then
                     ' alle ausblenden
