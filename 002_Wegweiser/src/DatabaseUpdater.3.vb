@@ -91,9 +91,8 @@ Partial Friend Module DatabaseUpdater
                     If pfcChkMsOffice("Outlook", True) <> 0 Then
                         Rückgabe = 0
                     End If
-                    ' The mail path prepares the files for template type 1, whatever vorlagenTyp
-                    ' was passed.
-                    If CopyTemplateFile(1, 2) = True Then Rückgabe = 2
+                    ' The mail path prepares the files for the template type that was passed.
+                    If CopyTemplateFile(vorlagenTyp, 2) = True Then Rückgabe = 2
                 Case 2, 3 'Abbrechen
                     Rückgabe = 0
             End Select
@@ -165,6 +164,10 @@ Partial Friend Module DatabaseUpdater
                    "Bitte wenden Sie sich an den Administrator.", vbOKOnly + MsgBoxStyle.Information,
                    "Datei nicht gefunden")
             ' Any error from Open lands here, not only a missing file.
+            Try
+                objApp.Quit(False)
+            Catch
+            End Try
             Exit Sub
         End Try
 
@@ -265,9 +268,9 @@ Partial Friend Module DatabaseUpdater
                     Case 2 'Beenden
                         Exit Sub
                 End Select
-                ' iDruck stays True only for choice 0, which runs the e-mail merge in this block.
-                ' Choice 1 clears it and goes on to the document path below.
-                If iDruck = True Then
+                ' iDruck is cleared only for choice 1, which runs the e-mail merge in this block.
+                ' Choice 0 keeps it True and goes on to the document path below.
+                If iDruck = False Then
                     'Dokument öffnen (Mail-Versand)
                     Dim objDoc As Microsoft.Office.Interop.Word.Document
                     Try
@@ -345,8 +348,12 @@ Partial Friend Module DatabaseUpdater
                     ' SaveAs is what OpenDoc shows.
                     .Close(SaveChanges:=True)
                 End With
-                ' With the reference cleared, the Finally block skips Quit, so this Word instance
-                ' is not closed there.
+                ' The hidden Word instance is quit here; with the reference cleared, the Finally
+                ' block skips Quit.
+                Try
+                    objApp.Quit(False)
+                Catch
+                End Try
                 objApp = Nothing
 
                 Threading.Thread.Sleep(250)
