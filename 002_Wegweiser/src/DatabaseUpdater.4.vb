@@ -42,10 +42,10 @@ Partial Module DatabaseUpdater
                     End If
                 Case Else
                     ' Opened read-only; the key is never written here.
-                    Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(LookupString(660170), False)
+                    Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(LookupString(660170), False)
                     If Not key Is Nothing Then
                         Dim o As Object = key.GetValue(LookupString(424587))
-                        InstallPath = o.ToString
+                        InstallPath = If(o Is Nothing, "", o.ToString)
                         If InstallPath <> "" Then
                             If Directory.Exists(InstallPath) Then
                                 ' The suffix is added only when the directory exists, so a
@@ -59,6 +59,7 @@ Partial Module DatabaseUpdater
                         ' SKey kann auftreten, wenn noch nie gelaufen worden ist.
                         InstallPath = ""
                     End If
+                    End Using
             End Select
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
@@ -521,8 +522,9 @@ LblUseDefault:          ' Or Use... Defauld Startup-Path AMS-Vorlagen Default
     End Sub
 
     Function EnsureRegistryValue() As Boolean
+        Dim key As Microsoft.Win32.RegistryKey = Nothing
         Try
-            Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(ExecutablePath, False)
+            key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(ExecutablePath, False)
             If key Is Nothing Then
                 ' The key is created with its default value and then reopened, so the check below
                 ' reads the new key.
@@ -542,6 +544,8 @@ LblUseDefault:          ' Or Use... Defauld Startup-Path AMS-Vorlagen Default
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, LookupString(29313))
 
+        Finally
+            If key IsNot Nothing Then key.Close()
         End Try
     End Function
 
