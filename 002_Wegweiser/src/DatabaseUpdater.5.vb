@@ -46,6 +46,7 @@ Partial Module DatabaseUpdater
                 For cnter = 1 To 3
                     Dim regApp As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(strPath3 & (checkAppVersion - cnter).ToString & strRegAppInstDir, False)
                     If Not IsNothing(regApp) Then
+                        regApp.Close()
                         ' A previous installation counts as an update. The four info flags are
                         ' cleared so that only the news is shown.
                         My.Settings.showNews = ResourceStrings.LookupString(23764)
@@ -86,6 +87,7 @@ Partial Module DatabaseUpdater
         Try
             Dim dlg As New Wegweiser.frmShowNews
             dlg.ShowDialog()
+            dlg.Dispose()
         Catch Exp As Exception
         End Try
     End Sub
