@@ -273,7 +273,9 @@ Partial Module DatabaseUpdater
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             LoadKeywordList = False
+            bOk = False
         End Try
+        LoadKeywordList = bOk
     End Function
 
 
@@ -332,8 +334,8 @@ Partial Module DatabaseUpdater
                 ' The last four characters are dropped before the suffix is appended. For a path
                 ' ending in a dot and a three-letter extension, only that extension is swapped.
                 Dim fix As New FileInfo(Left(strDest, Len(strDest) - 4) & ResourceStrings.LookupString(658402))
-                If fi.Exists Then
-                    ' The existing file is removed first, whether or not the replacement exists.
+                If fi.Exists AndAlso fix.Exists Then
+                    ' The existing file is removed first, but only when the replacement exists.
                     ' FileInfo.MoveTo on this framework throws when the target name is already
                     ' taken.
                     fi.Delete()
