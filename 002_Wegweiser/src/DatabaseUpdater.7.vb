@@ -11,6 +11,7 @@ Partial Module DatabaseUpdater
         Dim installFolder As String = Left(ExecutablePath, ExecutablePath.LastIndexOf(ResourceStrings.LookupString(22235)) + 1)
         Dim oKey As RegistryKey
         oKey = Registry.LocalMachine.OpenSubKey(ExecutablePath, False)
+        If oKey IsNot Nothing Then oKey.Close()
         Dim result As String = ""
         Dim keyName As String = ""
         Dim keyValue As String = ""
@@ -118,11 +119,11 @@ Partial Module DatabaseUpdater
                 ' The build is compared only when the minors are equal. A lower minor already set
                 ' patchLevel 2 and is walked in full below.
                 If errorLevel = 0 And patchLevel = 0 Then
-                    ' This compares against the running application's build even when a target was
-                    ' passed in, while the minor check above uses target.Column.
-                    If versionRecord.Height > appVersion.Build Then
+                    ' This compares against the target's build, just as the minor check above uses
+                    ' target.Column.
+                    If versionRecord.Height > target.Page Then
                         errorLevel = 3
-                    ElseIf versionRecord.Height < appVersion.Build Then
+                    ElseIf versionRecord.Height < target.Page Then
                         patchLevel = 3
                     End If
                 End If
@@ -353,7 +354,7 @@ Partial Module DatabaseUpdater
                         Case ResourceStrings.LookupString(24384)
                             Select Case version(2)
                                 Case ResourceStrings.LookupString(29313)
-                                    ReconcileStatusRows(databasePath, version, installPath)
+                                    RunUpdateStep = ReconcileStatusRows(databasePath, version, installPath)
                             End Select
                     End Select
                 Case ResourceStrings.LookupString(657733)
@@ -466,14 +467,14 @@ Partial Module DatabaseUpdater
             ' The scripts run on AppGlobals.FDB. databasePath is used only when recording the
             ' version.
             Dim data As New DBDaten(AppGlobals.FDB)
-            ' Each command overwrites the result, so only the last one decides whether the version
-            ' is recorded. A failing earlier command does not stop the later ones.
+            ' Every command must succeed for the version to be recorded. A failing earlier
+            ' command does not stop the later ones.
             ApplyDatabaseScripts = data.pfcSqlCmd(ResourceStrings.LookupString(658954), False)
-            ApplyDatabaseScripts = data.pfcSqlCmd(ResourceStrings.LookupString(659014), False)
-            ApplyDatabaseScripts = data.pfcSqlCmd(ResourceStrings.LookupString(659359), False)
-            ApplyDatabaseScripts = data.pfcSqlCmd(ResourceStrings.LookupString(659424), False)
-            ApplyDatabaseScripts = data.pfcSqlCmd(ResourceStrings.LookupString(659259), False)
-            ApplyDatabaseScripts = data.pfcSqlCmd(ResourceStrings.LookupString(659211), False)
+            ApplyDatabaseScripts = ApplyDatabaseScripts And data.pfcSqlCmd(ResourceStrings.LookupString(659014), False)
+            ApplyDatabaseScripts = ApplyDatabaseScripts And data.pfcSqlCmd(ResourceStrings.LookupString(659359), False)
+            ApplyDatabaseScripts = ApplyDatabaseScripts And data.pfcSqlCmd(ResourceStrings.LookupString(659424), False)
+            ApplyDatabaseScripts = ApplyDatabaseScripts And data.pfcSqlCmd(ResourceStrings.LookupString(659259), False)
+            ApplyDatabaseScripts = ApplyDatabaseScripts And data.pfcSqlCmd(ResourceStrings.LookupString(659211), False)
 
             If ApplyDatabaseScripts Then
                 ApplyDatabaseScripts = QueryVersionRecord(databasePath, version, value)
@@ -495,7 +496,7 @@ Partial Module DatabaseUpdater
             End If
             Dim data As New DBDaten(AppGlobals.FDB)
             ApplyDatabaseScriptsWithConnect = data.pfcSqlCmd(ResourceStrings.LookupString(659294), False)
-            ApplyDatabaseScriptsWithConnect = data.pfcSqlCmd(ResourceStrings.LookupString(658582), False)
+            ApplyDatabaseScriptsWithConnect = ApplyDatabaseScriptsWithConnect And data.pfcSqlCmd(ResourceStrings.LookupString(658582), False)
             If ApplyDatabaseScriptsWithConnect Then
                 ApplyDatabaseScriptsWithConnect = QueryVersionRecord(databasePath, version, value)
             End If
