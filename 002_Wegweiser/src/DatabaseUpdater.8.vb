@@ -63,8 +63,8 @@ Partial Friend Module DatabaseUpdater
         Try
             If Not AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Verbinden(database, LookupString(177854), False, True, False)
             Dim db As New DBDaten(AppGlobals.FDB)
-            RunTwoSqlStatements = db.pfcSqlCmd(LookupString(658665), False)
-            RunTwoSqlStatements = db.pfcSqlCmd(LookupString(658478), False)
+            If RunTwoSqlStatements Then RunTwoSqlStatements = db.pfcSqlCmd(LookupString(658665), False)
+            If RunTwoSqlStatements Then RunTwoSqlStatements = db.pfcSqlCmd(LookupString(658478), False)
             If RunTwoSqlStatements Then RunTwoSqlStatements = QueryVersionRecord(database, versionInfo, source)
             LogUpdateResult(versionInfo, RunTwoSqlStatements, "")
         Catch ex As Exception
@@ -101,8 +101,8 @@ Partial Friend Module DatabaseUpdater
             ' Two commands are built for each table by placing the table name between fixed text
             ' parts.
             For Each tableName As String In TableNames
-                RunSqlForEachTable = db.pfcSqlCmd(LookupString(557688) & tableName & LookupString(658529), False)
-                RunSqlForEachTable = db.pfcSqlCmd(LookupString(557688) & tableName & LookupString(658497), False)
+                If RunSqlForEachTable Then RunSqlForEachTable = db.pfcSqlCmd(LookupString(557688) & tableName & LookupString(658529), False)
+                If RunSqlForEachTable Then RunSqlForEachTable = db.pfcSqlCmd(LookupString(557688) & tableName & LookupString(658497), False)
             Next
 
             If RunSqlForEachTable Then RunSqlForEachTable = QueryVersionRecord(database, versionInfo, source)
@@ -121,8 +121,8 @@ Partial Friend Module DatabaseUpdater
         Try
             If Not AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Verbinden(database, LookupString(177854), False, True, False)
             Dim db As New DBDaten(AppGlobals.FDB)
-            RunSqlPairStep = db.pfcSqlCmd(LookupString(658863), False)
-            RunSqlPairStep = db.pfcSqlCmd(LookupString(658915), False)
+            If RunSqlPairStep Then RunSqlPairStep = db.pfcSqlCmd(LookupString(658863), False)
+            If RunSqlPairStep Then RunSqlPairStep = db.pfcSqlCmd(LookupString(658915), False)
             If RunSqlPairStep Then RunSqlPairStep = QueryVersionRecord(database, versionInfo, source)
             LogUpdateResult(versionInfo, RunSqlPairStep, "")
         Catch ex As Exception
@@ -139,9 +139,9 @@ Partial Friend Module DatabaseUpdater
         Try
             If Not AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Verbinden(database, LookupString(177854), False, True, False)
             Dim db As New DBDaten(AppGlobals.FDB)
-            RunThreeSqlStatements = db.pfcSqlCmd(LookupString(655183), False)
-            RunThreeSqlStatements = db.pfcSqlCmd(LookupString(654581), False)
-            RunThreeSqlStatements = db.pfcSqlCmd(LookupString(658747), False)
+            If RunThreeSqlStatements Then RunThreeSqlStatements = db.pfcSqlCmd(LookupString(655183), False)
+            If RunThreeSqlStatements Then RunThreeSqlStatements = db.pfcSqlCmd(LookupString(654581), False)
+            If RunThreeSqlStatements Then RunThreeSqlStatements = db.pfcSqlCmd(LookupString(658747), False)
             If RunThreeSqlStatements Then RunThreeSqlStatements = QueryVersionRecord(database, versionInfo, source)
             LogUpdateResult(versionInfo, RunThreeSqlStatements, "")
         Catch ex As Exception
@@ -218,8 +218,8 @@ Partial Friend Module DatabaseUpdater
         Try
             If Not AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Verbinden(database, LookupString(177854), False, True, False)
             Dim db As New DBDaten(AppGlobals.FDB)
-            RunSqlPairWithPath = db.pfcSqlCmd(LookupString(717499), False)
-            RunSqlPairWithPath = db.pfcSqlCmd(LookupString(717558), False)
+            If RunSqlPairWithPath Then RunSqlPairWithPath = db.pfcSqlCmd(LookupString(717499), False)
+            If RunSqlPairWithPath Then RunSqlPairWithPath = db.pfcSqlCmd(LookupString(717558), False)
             If RunSqlPairWithPath Then RunSqlPairWithPath = QueryVersionRecord(database, versionInfo, source)
             LogUpdateResult(versionInfo, RunSqlPairWithPath, database)
         Catch ex As Exception
@@ -253,8 +253,8 @@ Partial Friend Module DatabaseUpdater
         Try
             If Not AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Verbinden(database, LookupString(177854), False, True, False)
             Dim db As New DBDaten(AppGlobals.FDB)
-            RunSqlPairTwo = db.pfcSqlCmd(LookupString(717330), False)
-            RunSqlPairTwo = db.pfcSqlCmd(LookupString(717416), False)
+            If RunSqlPairTwo Then RunSqlPairTwo = db.pfcSqlCmd(LookupString(717330), False)
+            If RunSqlPairTwo Then RunSqlPairTwo = db.pfcSqlCmd(LookupString(717416), False)
             If RunSqlPairTwo Then RunSqlPairTwo = QueryVersionRecord(database, versionInfo, source)
             LogUpdateResult(versionInfo, RunSqlPairTwo, database)
         Catch ex As Exception
@@ -306,7 +306,7 @@ Partial Friend Module DatabaseUpdater
                 RunMultiSqlTransaction = db.pfcSqlCmd(SqlT, True)
             End If
             SqlT = LookupString(717098)
-            RunMultiSqlTransaction = db.pfcSqlCmd(SqlT, True)
+            If RunMultiSqlTransaction Then RunMultiSqlTransaction = db.pfcSqlCmd(SqlT, True)
             If RunMultiSqlTransaction Then RunMultiSqlTransaction = QueryVersionRecord(database, versionInfo, source)
             LogUpdateResult(versionInfo, RunMultiSqlTransaction, "")
         Catch ex As Exception
@@ -457,6 +457,7 @@ Partial Friend Module DatabaseUpdater
 
                 dbWork.HoleDaten(LookupString(647768), True, False)
                 destfp = destfv.ToString
+                Try
                 ' The file path is built from the program's startup folder. A missing file makes
                 ' File.Open throw, and the step returns False through the outer Catch.
                 fs = IO.File.Open(destfp, IO.FileMode.Open, IO.FileAccess.Read)
@@ -481,12 +482,14 @@ Partial Friend Module DatabaseUpdater
                 ' Rows are saved only after the whole file has been read, so a bad line stops the
                 ' import before anything from the file is written.
                 dbWork.Speichern("", Nothing)
+                Finally
                 If reader IsNot Nothing Then
                     reader.Close()
                 End If
                 If fs IsNot Nothing Then
                     fs.Close()
                 End If
+                End Try
             End If
 
             ' These two commands also run when the import block was skipped because the command
@@ -531,7 +534,7 @@ Partial Friend Module DatabaseUpdater
 
             Dim dbWork As New DBDaten(AppGlobals.FDB)
             RunSqlWithTransaction = dbWork.pfcSqlCmd(LookupString(718238), True)
-            RunSqlWithTransaction = QueryVersionRecord(database, versionInfo, source)
+            If RunSqlWithTransaction Then RunSqlWithTransaction = QueryVersionRecord(database, versionInfo, source)
             LogUpdateResult(versionInfo, RunSqlWithTransaction, "")
 
         Catch ex As Exception
@@ -672,6 +675,7 @@ Partial Friend Module DatabaseUpdater
 
                 dbWork.HoleDaten(LookupString(647768), True, False)
                 destfp = destfv.ToString
+                Try
                 fs = IO.File.Open(destfp, IO.FileMode.Open, IO.FileAccess.Read)
                 reader = New IO.StreamReader(fs, System.Text.Encoding.Default)
 
@@ -686,12 +690,14 @@ Partial Friend Module DatabaseUpdater
                     zeile.Item(LookupString(110491)) = fld(4)
                     zeile.Item(LookupString(122547)) = fld(5)
                 Loop
+                Finally
                 If reader IsNot Nothing Then
                     reader.Close()
                 End If
                 If fs IsNot Nothing Then
                     fs.Close()
                 End If
+                End Try
                 ' Saving happens after the reader and stream are closed, so the file is released
                 ' even if the save throws.
                 dbWork.Speichern("", Nothing)
