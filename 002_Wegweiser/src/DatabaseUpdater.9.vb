@@ -214,7 +214,7 @@ Partial Module DatabaseUpdater
 			success = db.pfcSqlCmd(sql, False)
 
 			sql = ResourceStrings.LookupString(591885)
-			success = db.pfcSqlCmd(sql, False)
+			success = db.pfcSqlCmd(sql, False) And success
 
 			If success Then
 				success = QueryVersionRecord(dbName, messages, version)
@@ -349,7 +349,7 @@ Partial Module DatabaseUpdater
 					' so Count = 0 is the "missing" test.
 					Dim foundRows() As DataRow = vorgaben.Tabelle.Select(ResourceStrings.LookupString(57544) & dr(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(175142) & dr(ResourceStrings.LookupString(40747)).ToString)
 					If foundRows.Count = 0 Then
-						success = db.pfcSqlCmd(ResourceStrings.LookupString(175124) & dr(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(175216) & dr(ResourceStrings.LookupString(40747)).ToString, False)
+						success = db.pfcSqlCmd(ResourceStrings.LookupString(175124) & dr(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(175216) & dr(ResourceStrings.LookupString(40747)).ToString, False) And success
 						anzahl += 1
 					Else
 						' The second lookup is made only when this column holds a value. An empty
@@ -357,7 +357,7 @@ Partial Module DatabaseUpdater
 						If dr.Item(ResourceStrings.LookupString(37965)).ToString <> "" Then
 							foundRows = totun.Tabelle.Select(ResourceStrings.LookupString(57544) & dr(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(175202) & dr(ResourceStrings.LookupString(37965)).ToString)
 							If foundRows.Count = 0 Then
-								success = db.pfcSqlCmd(ResourceStrings.LookupString(175124) & dr(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(59337) & dr(ResourceStrings.LookupString(37965)).ToString, False)
+								success = db.pfcSqlCmd(ResourceStrings.LookupString(175124) & dr(ResourceStrings.LookupString(57578)).ToString & ResourceStrings.LookupString(59337) & dr(ResourceStrings.LookupString(37965)).ToString, False) And success
 								anzahl += 1
 
 							End If
@@ -368,6 +368,7 @@ Partial Module DatabaseUpdater
 				Next
 			Catch ex As Exception
 				lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+				success = False
 			End Try
 
 			If success Then
@@ -484,7 +485,7 @@ Partial Module DatabaseUpdater
 			data.HoleDaten(ResourceStrings.LookupString(618498), True, False)
 
 			If data.Tabelle.Columns.Contains(ResourceStrings.LookupString(16170)) = True Then
-				success = data.pfcSqlCmd(ResourceStrings.LookupString(720456), True)
+				success = data.pfcSqlCmd(ResourceStrings.LookupString(720456), True) And success
 
 				' The table is loaded again so that it reflects the schema after the command
 				' above. The per-row copy then writes into the column that command provides.
@@ -495,7 +496,7 @@ Partial Module DatabaseUpdater
 				' All copied values are written back in one Speichern call before the follow-up
 				' command runs.
 				data.Speichern("", Nothing)
-				success = data.pfcSqlCmd(ResourceStrings.LookupString(720779), False)
+				success = data.pfcSqlCmd(ResourceStrings.LookupString(720779), False) And success
 			End If
 
 
@@ -503,10 +504,10 @@ Partial Module DatabaseUpdater
 			' This runs only while the column still reports a MaxLength of 10. After the command
 			' changes the column, a repeat of this step skips it.
 			If data.Tabelle.Columns.Item(ResourceStrings.LookupString(43855)).MaxLength = 10 Then
-				success = data.pfcSqlCmd(ResourceStrings.LookupString(720698), False)
+				success = data.pfcSqlCmd(ResourceStrings.LookupString(720698), False) And success
 			End If
 			If data.Tabelle.Columns.Item(ResourceStrings.LookupString(43162)).MaxLength = 10 Then
-				success = data.pfcSqlCmd(ResourceStrings.LookupString(720650), False)
+				success = data.pfcSqlCmd(ResourceStrings.LookupString(720650), False) And success
 			End If
 
 			' The connection is closed before the version is recorded.
@@ -557,7 +558,7 @@ Partial Module DatabaseUpdater
 
 			success = db.pfcSqlCmd(ResourceStrings.LookupString(649139), False)
 
-			success = db.pfcSqlCmd(ResourceStrings.LookupString(649088), False)
+			success = db.pfcSqlCmd(ResourceStrings.LookupString(649088), False) And success
 
 
 			If AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Trennen()
@@ -666,6 +667,7 @@ Partial Module DatabaseUpdater
 			FadeEffect.BeginFadeIn(owner, True)
 			frm.ShowDialog()
 			FadeEffect.BeginFadeOut(owner)
+			frm.Dispose()
 		Catch ex As Exception
 			lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
 		End Try
