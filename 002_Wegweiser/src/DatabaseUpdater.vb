@@ -80,9 +80,8 @@ Partial Module DatabaseUpdater
             ' throws before the page is removed.
             entry = New TabEntry(CInt(page.Tag), tabs, page)
             tabs.TabPages.Remove(page)
-            ' Dictionary.Add throws on a key already stored, and by then the page has already been
-            ' removed from the control.
-            HiddenTabs.Add(TabEntry.MakeKey(tabs, page), entry)
+            ' An entry already stored for this key is replaced.
+            HiddenTabs(TabEntry.MakeKey(tabs, page)) = entry
         End If
     End Sub
 
@@ -256,6 +255,10 @@ Partial Module DatabaseUpdater
                                 BuildSelectionList()
                             Case 1
                         End Select
+                        fStart.btn1.Image.Dispose()
+                        fStart.btn2.Image.Dispose()
+                        fStart.btn3.Image.Dispose()
+                        fStart.Dispose()
 
                         ' This runs whatever button was chosen, including when the dialog is
                         ' closed without a choice.
@@ -457,6 +460,10 @@ Partial Module DatabaseUpdater
                         SaveUserSelections(RemoveEntryByKey(LoadUserSelections(), ffound))
                         MsgBox(ResourceStrings.LookupString(665875) & at & ResourceStrings.LookupString(665968), MsgBoxStyle.Information, ResourceStrings.LookupString(665600) & at)
                 End Select
+                fStart.btn1.Image.Dispose()
+                fStart.btn2.Image.Dispose()
+                fStart.btn3.Image.Dispose()
+                fStart.Dispose()
 
             End If
         Catch ex As Exception
@@ -540,9 +547,9 @@ Partial Module DatabaseUpdater
 
             nrcut = -1
             For i = 0 To lstT.Count - 1
-                ' The match has no separator, so nr 1 also hits an entry keyed 12 if that one
-                ' comes first. Absent keys are left alone, never added.
-                If lstT(i).StartsWith(nr.ToString) Then
+                ' The separator is part of the prefix, so nr 1 does not match an entry keyed 12.
+                ' Absent keys are left alone, never added.
+                If lstT(i).StartsWith(nr.ToString & ResourceStrings.LookupString(19217)) Then
                     nrcut = i
                     Exit For
                 End If
