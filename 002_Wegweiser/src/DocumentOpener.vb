@@ -32,15 +32,18 @@ Module DocumentOpener
                 Dim arrTeile As String()
                 s = "?arch=general"
                 tstream = File.Open(dateiname, FileMode.Open, FileAccess.Read)
-                fstream = New IO.StreamReader(tstream, System.Text.Encoding.Default)
-                Do While fstream.EndOfStream = False
-                    temp = fstream.ReadLine()
-                    arrTeile = Split(temp, ResourceStrings.LookupString(29325))
-                    s = s & arrTeile(0) & ResourceStrings.LookupString(22790) & arrTeile(1) & ResourceStrings.LookupString(22790)
-                Loop
-                generalneu += s
-                tstream.Close()
-                fstream.Close()
+                Try
+                    fstream = New IO.StreamReader(tstream, System.Text.Encoding.Default)
+                    Do While fstream.EndOfStream = False
+                        temp = fstream.ReadLine()
+                        arrTeile = Split(temp, ResourceStrings.LookupString(29325))
+                        s = s & arrTeile(0) & ResourceStrings.LookupString(22790) & arrTeile(1) & ResourceStrings.LookupString(22790)
+                    Loop
+                    generalneu += s
+                Finally
+                    If fstream IsNot Nothing Then fstream.Close()
+                    tstream.Close()
+                End Try
                 Try
                     ' Deleting the file means its data is sent only once. The delete is skipped
                     ' when SkipRegistryCheck is set, and a failed delete is ignored.
@@ -81,9 +84,16 @@ Module DocumentOpener
             Dim tmpBest As String = ""
             Dim key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(tmpPfad, False)
             ' CurrentUser is used unless scope equals this resource string.
-            If scope = ResourceStrings.LookupString(724500) Then key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(tmpPfad, False)
+            If scope = ResourceStrings.LookupString(724500) Then
+                If key IsNot Nothing Then key.Close()
+                key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(tmpPfad, False)
+            End If
             If key Is Nothing Then Return ""
-            tmpBest = key.GetValue(tmpVar).ToString()
+            Try
+                tmpBest = key.GetValue(tmpVar).ToString()
+            Finally
+                key.Close()
+            End Try
             Return tmpBest
         Catch ex As Exception
             Return ""
