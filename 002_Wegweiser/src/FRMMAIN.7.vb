@@ -184,7 +184,7 @@ Partial Public Class frmMain
                 ' leaves the remaining indices valid even if a row is removed outright.
                 For izl As Integer = daten.Tabelle.Rows.Count - 1 To 0 Step -1
 
-                    tmpId = CInt(daten.Tabelle.Rows(izl).Item("LinkID").ToString) 'ID des links
+                    Integer.TryParse(daten.Tabelle.Rows(izl).Item("LinkID").ToString, tmpId) 'ID des links
 
                     ' For "Objekte" links, LinkID is matched directly against the collected IDs.
                     ' For "Object" links, it is first looked up in the object table to get its
