@@ -260,12 +260,12 @@ Partial Public Class frmUeber
                     intColToFill += 1
                 Next
 
-                ' Pads from index sortedFields.Count + 1 up to 20, so ReportTable must have a
-                ' column with index 20. With 5 fields, columns 0 to 4 are filled, 6 to 20 are set
-                ' to "", and column 5 keeps its default.
+                ' Pads from index sortedFields.Count up to 20, or up to the last column of
+                ' ReportTable if it has fewer. With 5 fields, columns 0 to 4 are filled and 5 to
+                ' 20 are set to "".
                 If sortedFields.Count < 20 Then
-                    iColCount = sortedFields.Count + 1
-                    For intColToFill = iColCount To 20
+                    iColCount = sortedFields.Count
+                    For intColToFill = iColCount To Math.Min(20, ReportTable.Columns.Count - 1)
                         dr(intColToFill) = ""
                     Next
                 End If
