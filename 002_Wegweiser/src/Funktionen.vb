@@ -186,7 +186,9 @@ Module Funktionen
             If setSize Then
                 ' getLogo takes the height first, but AutoSizeImage takes the width first. Passing
                 ' bStretch True always scales the logo to the requested box.
+                Dim imgOrig As Image = img
                 img = AutoSizeImage(img, wdt, hgt, True)
+                If imgOrig IsNot Nothing Then imgOrig.Dispose()
             End If
 
         Catch ex
@@ -387,8 +389,7 @@ Module Funktionen
         ' iGroesse is in points, and the result is 0 after an error.
         Try
             TextBreite = Nothing
-            Dim grfx As Graphics
-            grfx = frmMain.CreateGraphics
+            Using grfx As Graphics = frmMain.CreateGraphics
             Dim size As SizeF
             Dim fntStyle As FontStyle
             If bFett = True Then
@@ -396,14 +397,15 @@ Module Funktionen
             Else
                 fntStyle = FontStyle.Italic
             End If
-            Dim fntImpact As New Font(StrFontName, iGroesse, fntStyle)
+            Using fntImpact As New Font(StrFontName, iGroesse, fntStyle)
             With grfx
                 .TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 size = .MeasureString(strText, fntImpact)
             End With
             ' CInt rounds the fractional width to the nearest pixel.
             TextBreite = CInt(size.Width)
-            fntImpact.Dispose()
+            End Using
+            End Using
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "0")
         End Try
