@@ -391,8 +391,8 @@ Module HazardAssessmentActions
                     System.Threading.Thread.Sleep(1000)
                     Application.DoEvents()
                 Catch ex As Exception
-                    ' This return comes before the reconnect below, so the file database stays
-                    ' disconnected.
+                    ' The file database is reconnected before this return.
+                    If Not AppGlobals.FDB.IstVerbunden Then AppGlobals.FDB.Verbinden(dbDatei.FullName, LookupString(177854), False, True, False)
                     Dim fehler As New Exception(ex.Message & LookupString(676428))
                     clsJvErr.jvErr(fehler, True, "", "", True, LookupString(29313))
                     MsgBox(LookupString(676795) & dbDatei.Name & LookupString(676842), MsgBoxStyle.Information, LookupString(29299))
@@ -534,10 +534,19 @@ Module HazardAssessmentActions
                 modulNr = Integer.Parse(zeile(LookupString(227947)).ToString())
 
                 If Integer.Parse(zeile(LookupString(228004)).ToString()) = 0 Then
-                    ' If no row matches here, quellZeilen(0) throws. The outer Catch then ends the
-                    ' run with False before either table is saved. Only the other branch records a
-                    ' missing row.
+                    ' If no row matches here, the assignment is recorded in fehlendeZeilen, marked
+                    ' deleted and skipped, as in the other branch.
                     Dim quellZeilen As DataRow() = dbQuelle.Tabelle.Select(LookupString(676967) & zeile(LookupString(228963)).ToString())
+                    If quellZeilen.Count() = 0 Then
+                        fehlend = New RowReference
+                        fehlend.RowId = CInt(zeile(LookupString(166312)))
+                        fehlend.ModID = CInt(zeile(LookupString(227947)))
+                        fehlend.SoderA = CInt(zeile(LookupString(228004)))
+                        fehlendeZeilen.Add(fehlend)
+                        zeile.Delete()
+                        anzahlEntfernt += 1
+                        Continue For
+                    End If
                     personNr = Integer.Parse(quellZeilen(0)(LookupString(10198)).ToString())
                     zugriffNr = Integer.Parse(quellZeilen(0)(LookupString(676972)).ToString())
                 Else
@@ -866,6 +875,10 @@ Module HazardAssessmentActions
             Next
 
             zusammengefuehrt = DoppelteZeilenZusammenfuehren(dbZuordnungen, ColumnSelection.AllColumns, schluesselNamen, False, fehlende, Nothing, anzahl)
+            If zusammengefuehrt Is dbZuordnungen.Tabelle Then
+                erfolg = False
+                Return erfolg
+            End If
 
             ' The fixed command runs before the inserts. The in-memory table is refilled with the
             ' merged rows so it matches what gets written.
@@ -1319,7 +1332,7 @@ Module HazardAssessmentActions
     ''' <summary>
     ''' Adds one row to protokollTabelle; the file is written later by ProtokollSchreiben.
     ''' bestehendeZeile may be Nothing only in the repoint case, which is recognised by
-    ''' zielModul.Length &gt; 1. A one-character module number therefore takes the branch that reads
+    ''' zielModul.Length &gt; 0. An empty zielModul takes the branch that reads
     ''' bestehendeZeile. protokollTabelle must not be Nothing, or NewRow throws and the entry only
     ''' reaches jvErr.
     ''' </summary>
@@ -1349,7 +1362,7 @@ Module HazardAssessmentActions
                 neueWerte = dbNutzer.Tabelle.Rows(0).ItemArray
             End If
 
-            If zielModul.Length > 1 Then
+            If zielModul.Length > 0 Then
                 dbZuordnung.HoleDaten(LookupString(675432) & zielModul, True, False)
                 If dbZuordnung.AnzahlZeilen = 1 Then
                     If CInt(dbZuordnung.Tabelle.Rows(0)(LookupString(228004)).ToString()) = 0 Then
@@ -1374,7 +1387,7 @@ Module HazardAssessmentActions
             Dim pfad As String
             Dim elternNr As Integer
             Dim modulNr As String
-            If zielModul.Length > 1 Then
+            If zielModul.Length > 0 Then
                 modulNr = zielModul
             Else
                 modulNr = bestehendeZeile(LookupString(227947)).ToString()
@@ -1398,7 +1411,7 @@ Module HazardAssessmentActions
                 ' Repeats until the queried row's parent column is 0, putting each name in front
                 ' of the path.
                 Do While elternNr <> 0
-                    dbGruppe.HoleDaten(LookupString(675289), True, False)
+                    dbGruppe.HoleDaten(LookupString(675289) & elternNr.ToString(), True, False)
                     elternNr = Integer.Parse(dbGruppe.Tabelle.Rows(0)(LookupString(1786)).ToString())
                     pfad = dbGruppe.Tabelle.Rows(0)(LookupString(1783)).ToString() & LookupString(110292) & pfad
                 Loop
@@ -1407,7 +1420,7 @@ Module HazardAssessmentActions
 
             If Not modulListe.Contains(pfad & LookupString(110292) & modulName) Then modulListe.Add(pfad & LookupString(110292) & modulName)
 
-            If zielModul.Length > 1 Then
+            If zielModul.Length > 0 Then
                 eintragText &= LookupString(675117)
                 ' Starts at index 1, leaving out the first column. Values over 40 characters are
                 ' cut to their first 39 plus a marker, so a 50-character name shows 39 characters
@@ -1651,6 +1664,7 @@ Module HazardAssessmentActions
         Dim strom As FileStream = Nothing
         strom = File.Open(datei, FileMode.Append, FileAccess.Write)
         schreiber = New StreamWriter(strom, System.Text.Encoding.Default)
+        Try
         Dim vorhandeneWerte As Object()
         Dim doppelteWerte As Object()
         Dim dbPersonen As New DBDaten(AppGlobals.SecondaryConnection)
@@ -1688,7 +1702,7 @@ Module HazardAssessmentActions
             elternNr = Integer.Parse(dbModul.Tabelle.Rows(0)(LookupString(1786)).ToString())
             pfad = dbModul.Tabelle.Rows(0)(LookupString(1783)).ToString()
             Do While elternNr <> 0
-                dbGruppe.HoleDaten(LookupString(675289), True, False)
+                dbGruppe.HoleDaten(LookupString(675289) & elternNr.ToString(), True, False)
                 elternNr = Integer.Parse(dbGruppe.Tabelle.Rows(0)(LookupString(1786)).ToString())
                 pfad = dbGruppe.Tabelle.Rows(0)(LookupString(1783)).ToString() & LookupString(110292) & pfad
             Loop
@@ -1758,8 +1772,10 @@ Module HazardAssessmentActions
         schreiber.WriteLine(LookupString(670213))
         schreiber.WriteLine()
 
+        Finally
         If schreiber IsNot Nothing Then schreiber.Close()
         If strom IsNot Nothing Then strom.Close()
+        End Try
     End Sub
 
     ''' <summary>
