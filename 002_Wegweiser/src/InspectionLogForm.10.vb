@@ -85,6 +85,9 @@ Partial Public Class InspectionLogForm
 
             Dim ikey As Integer
 
+            ' True once a description or finding row of the current point holds ikey.
+            Dim lkeyvergeben As Boolean = False
+
             ' Row 0 is skipped as the header row.
             For iz As Integer = 1 To DataGrid.Rows.Count - 1
                 If DataGrid.Rows(iz).Item(1) IsNot Nothing Then
@@ -195,6 +198,7 @@ Partial Public Class InspectionLogForm
                     ' From here on ikey is the key of the current point, and rows from columns 2
                     ' to 7 of this grid row are linked to it.
                     ikey = CType(DataGrid.Rows(iz).UserData, Clkeys).Punktkey
+                    lkeyvergeben = False
 
 
                     If DataGrid.Rows(iz).Item(1) IsNot Nothing Then
@@ -241,7 +245,7 @@ Partial Public Class InspectionLogForm
 
                     ' Looks at columns 3 and 4 of the next grid row. If either holds text there,
                     ' this description gets its own negative key instead of the point key.
-                    If DataGrid.Rows(iz + 1).Item(3) IsNot Nothing Or DataGrid.Rows(iz + 1).Item(4) IsNot Nothing Then
+                    If iz + 1 < DataGrid.Rows.Count AndAlso (DataGrid.Rows(iz + 1).Item(3) IsNot Nothing Or DataGrid.Rows(iz + 1).Item(4) IsNot Nothing) Then
                         Dim ilen As Integer = 0
                         If DataGrid.Rows(iz + 1).Item(3) IsNot Nothing Then ilen = DataGrid.Rows(iz + 1).Item(3).ToString.Length
                         If DataGrid.Rows(iz + 1).Item(4) IsNot Nothing Then ilen = ilen + DataGrid.Rows(iz + 1).Item(4).ToString.Length
@@ -251,6 +255,7 @@ Partial Public Class InspectionLogForm
                     End If
                     If Not lbeschreibmitmassn Then
                         drBerChefPar(ResourceStrings.LookupString(59697)) = ikey
+                        lkeyvergeben = True
                     Else
                         drBerChefPar(ResourceStrings.LookupString(59697)) = ifremd
                     End If
@@ -301,7 +306,12 @@ Partial Public Class InspectionLogForm
                         drBerChefPar(ResourceStrings.LookupString(10815)) = ""
                         drBerChefPar(ResourceStrings.LookupString(58101)) = ""
                         ifremd = ifremd - 1
-                        drBerChefPar(ResourceStrings.LookupString(59697)) = ikey
+                        If lkeyvergeben Then
+                            drBerChefPar(ResourceStrings.LookupString(59697)) = ifremd
+                        Else
+                            drBerChefPar(ResourceStrings.LookupString(59697)) = ikey
+                            lkeyvergeben = True
+                        End If
                         drBerChefPar(ResourceStrings.LookupString(59732)) = 2
                         tblBerBesch.Rows.Add(drBerChefPar)
                     End If
@@ -512,7 +522,7 @@ Partial Public Class InspectionLogForm
 
                 ' Puts the current cell value at the top of the list if it is not there yet, so it
                 ' can be selected.
-                If Not combotree.Items.Contains(DataGrid.Rows(e.Row).Item(6)) Then 'and remove duplicates
+                If DataGrid.Rows(e.Row).Item(6) IsNot Nothing AndAlso Not combotree.Items.Contains(DataGrid.Rows(e.Row).Item(6)) Then 'and remove duplicates
                     combotree.Items.Insert(0, DataGrid.Rows(e.Row).Item(6))
 
                     combotree.SelectedIndex = 0
