@@ -290,9 +290,9 @@ Partial Public Class InspectionLogForm
                 End If
             Next
             Dim rowo As Integer
-            ' On the last row this index is past the end, and the resulting exception goes to the
-            ' catch block.
+            ' On the last row this index is past the end, so nothing moves.
             rowo = DataGrid.Row + 1
+            If rowo > DataGrid.Rows.Count - 1 Then Exit Sub
             ' Only the column 7 values trade places; other columns and UserData stay with their
             ' rows. Example: rows 3 and 4 hold "A" and "B". Moving down from row 3 leaves "B" in
             ' row 3 and "A" in row 4, and selects row 4, so repeated clicks keep carrying the same
@@ -327,6 +327,7 @@ Partial Public Class InspectionLogForm
             Next
             Dim rowo As Integer
             rowo = DataGrid.Row - 1
+            If rowo < 1 Then Exit Sub
             ' This mirrors MoveEntryDown: only column 7 moves, and the selection follows the entry
             ' to the row above.
             anz = DataGrid.Rows(rowo)(7).ToString
