@@ -88,10 +88,9 @@ Partial Public Class InspectionLogForm
                 newRow(ResourceStrings.LookupString(63780)) = modShared.HoleglobalenBearbeiter(AppGlobals.FDB)
                 ProtocolData.Tabelle.Rows.Add(newRow)
                 ProtocolData.Speichern("", Nothing)
-                ' PrintId is assigned only when a new record is created here. When a record
-                ' already exists it keeps whatever value it had before the call.
-                PrintId = CInt(ProtocolData.Tabelle.Rows(0)(ResourceStrings.LookupString(63784)).ToString())
             End If
+            ' PrintId is read from the new or the existing record.
+            PrintId = CInt(ProtocolData.Tabelle.Rows(0)(ResourceStrings.LookupString(63784)).ToString())
             ' Runs whether the record was just created or already existed.
             DatabaseMaintenance.MergeRecordData(Baustellenr, SigeplanID, PrintId)
         Catch ex As Exception
@@ -298,7 +297,7 @@ Partial Public Class InspectionLogForm
                         ' Resets the child order for each point, so the first child after a point
                         ' gets 1.
                         sortOrder = 1
-                        currentPunktkey = rowKey
+                        If CType(gridRow.UserData, Clkeys).Koordspalte Then currentPunktkey = rowKey
                         ' Node rows only start the point's child sequence. They hold nothing to
                         ' write to the record.
                         If CType(gridRow.UserData, Clkeys).MitGefInhalt Then
