@@ -107,8 +107,9 @@ Partial Public Class InspectionLogForm
                         gcnt = gcnt + 1
                         aktrow = aktrow + 1
                         Dim zneu As Row = Me.DataGrid.Rows.Insert(aktrow)
-                        zneu.IsNode = False
+                        zneu.IsNode = True
                         zneu.Node.Level = 1
+                        zneu.IsNode = False
                         str = checkliste(itz).ToString
 
                         zneu.Item(7) = str
@@ -397,7 +398,7 @@ letzte:
             If g.Col = 7 And DirectCast(DataGrid.Rows(g.Row).UserData, Clkeys).Punktkey < 0 Then
                 ' The message is shown once per row. While _pendingEditRow is set, an empty cell
                 ' only restarts editing without a message.
-                If DataGrid.Rows(g.Row)(g.Col).ToString = "" And _pendingEditRow = 0 Then
+                If DataGrid.Rows(g.Row)(g.Col).ToString.Trim = "" And _pendingEditRow = 0 Then
                     _pendingEditRow = DataGrid.Row
                     MsgBox(ResourceStrings.LookupString(58617), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     DataGrid.Focus()
@@ -410,13 +411,12 @@ letzte:
 
                     Exit Sub
                 End If
-                ' Text made only of blanks passes neither check. Editing ends, but _pendingEditRow
-                ' stays set.
+                ' Text made only of blanks counts as empty and restarts editing.
                 If DataGrid.Rows(g.Row)(g.Col).ToString.Trim.Length > 0 Then
                     DataGrid.Col = 7
                     _pendingEditRow = 0
                 End If
-                If DataGrid.Rows(g.Row)(g.Col).ToString = "" Then
+                If DataGrid.Rows(g.Row)(g.Col).ToString.Trim = "" Then
                     g.Cancel = True
                     DataGrid.StartEditing()
                     Exit Sub
