@@ -185,7 +185,7 @@ Partial Public Class InspectionLogForm
                 DataGrid.Col = 7
                 If AccessLevel = 2 Then
                     If CType(CType(DataGrid.Rows(_pendingEditRow), RowCol).UserData, Clkeys).Punktkey < 0 Then
-                        CodeText = DataGrid.Rows(_pendingEditRow).Item(7).ToString
+                        CodeText = Convert.ToString(DataGrid.Rows(_pendingEditRow).Item(7))
                         If CodeText = "" Then
                             ' An empty column 7 on an appointment row only shows a notice, and
                             ' editing still restarts.
@@ -438,7 +438,7 @@ Partial Public Class InspectionLogForm
             colmSelected = DataGrid.Col
 
             ' öffnen der Doku über die Spalte Doku
-            If AccessLevel < 2 And CInt(DataGrid.Rows(rowSelected).Item(5).ToString) = 0 Then
+            If AccessLevel < 2 AndAlso CInt(DataGrid.Rows(rowSelected).Item(5).ToString) = 0 Then
                 ' Below access level 2, documents open only when the count in column 5 is not
                 ' 0. Text in column 5 that is not a number makes CInt raise an error, which is
                 ' reported.
@@ -457,13 +457,13 @@ Partial Public Class InspectionLogForm
                 Dim idxButtxt As Integer = DataGrid.Rows(rowSelected).Item(6).ToString.IndexOf(ResourceStrings.LookupString(60405))
 
                 If idxButtxt = -1 Then
-                    idxButtxt = DataGrid.Rows(rowSelected).Item(6).ToString.Length
+                    idxButtxt = DataGrid.Rows(rowSelected).Item(6).ToString.Length + 1
                 End If
                 ' The call text is column 6 up to the marker, minus one more character.
                 ' Example: a marker at index 9 gives the first 8 characters, and a
-                ' 20-character text without a marker gives 19. A marker at index 0 or an empty
-                ' text makes the length negative, and the error is reported.
-                mDok.Aufruftext = DataGrid.Rows(rowSelected).Item(6).ToString.Substring(0, idxButtxt - 1)
+                ' 20-character text without a marker gives all 20. A marker at index 0 or an
+                ' empty text gives an empty call text.
+                mDok.Aufruftext = DataGrid.Rows(rowSelected).Item(6).ToString.Substring(0, Math.Max(0, idxButtxt - 1))
                 mDok.Text = ResourceStrings.LookupString(60403)
                 mDok.PrmSt = AccessLevel
 
