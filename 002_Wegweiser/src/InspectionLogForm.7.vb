@@ -224,6 +224,7 @@ Partial Public Class InspectionLogForm
 
                         ' Coming from a column 7 row, the previous row is entered at its last
                         ' column: 7, 5 or 2.
+                        If DataGrid.Row = 1 Then Exit Sub
                         DataGrid.Row = DataGrid.Row - 1
                         If DirectCast(DataGrid.Rows(DataGrid.Row).UserData, Clkeys).Punktkey < 0 Then
                             DataGrid.Col = 7
@@ -255,6 +256,7 @@ Partial Public Class InspectionLogForm
                             If DataGrid.Col >= 6 Then
                                 DataGrid.Col = 5
                             Else
+                                If DataGrid.Row = 1 Then Exit Sub
                                 DataGrid.Row = DataGrid.Row - 1
                                 DataGrid.Col = 4
                             End If
@@ -332,6 +334,7 @@ Partial Public Class InspectionLogForm
                                 Else
                                     ' From column 2 the next row is entered at column 3, and from
                                     ' column 4 at column 5.
+                                    If DataGrid.Row = DataGrid.Rows.Count - 1 Then Exit Sub
                                     DataGrid.Row = DataGrid.Row + 1
 
                                     If DataGrid.Col = 4 Then
