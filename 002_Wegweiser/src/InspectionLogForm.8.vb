@@ -154,16 +154,16 @@ SucheWeiter:
                                 DataGrid.ColSel = 4
                             End If
                         Case EditMode.raufschieben
-                            Dim i As Integer = DataGrid.Row + 1
+                            Dim i As Integer = DataGrid.Row - 1
                             Dim x As Boolean = False
-                            While i < DataGrid.Rows.Count
+                            While i > 0
                                 If CType(DataGrid.Rows(i).UserData, Clkeys).Punktkey > 0 And CType(DataGrid.Rows(i).UserData, Clkeys).MitGefInhalt = True Then
                                     x = True
 
                                     Exit While
 
                                 End If
-                                i += 1
+                                i -= 1
                             End While
                             If x = True Then
                                 DataGrid.Row = i
@@ -216,7 +216,7 @@ SucheWeiter:
                     Else
                         Dim i As Integer = DataGrid.Row - 1
                         Dim x As Boolean = False
-                        While i > 1
+                        While i > 0
                             If CType(DataGrid.Rows(i).UserData, Clkeys).Punktkey < 0 Then
                                 x = True
                                 Exit While
