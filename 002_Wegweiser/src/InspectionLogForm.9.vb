@@ -60,7 +60,7 @@ Partial Public Class InspectionLogForm
             End If
 
             If xok = True Then
-                If DataGrid.Rows(xx).Item(6).ToString = "" Then
+                If DataGrid.Rows(xx).Item(6) Is Nothing OrElse DataGrid.Rows(xx).Item(6).ToString = "" Then
                     MsgBox(ResourceStrings.LookupString(60274), vbInformation, ResourceStrings.LookupString(29299))
                     Exit Sub
                 End If
