@@ -170,6 +170,7 @@ Partial Module ModGlobal
                 End If
             Next
         Catch ex As Exception
+            bOk = False
             jvErr(ex, True, "", "", False, "0")
         Finally
             ' The file must be closed before it is deleted or opened in the next block.
@@ -178,8 +179,8 @@ Partial Module ModGlobal
         End Try
 
         Try
-            ' If the first block fails before any faulty row is written, bOk is still True and the
-            ' error file is deleted.
+            ' If the first block fails before any faulty row is written, bOk is False and the
+            ' error file is opened.
             If bOk = True Then
                 File.Delete(strFehldatei)
             Else
@@ -495,12 +496,13 @@ Partial Module ModGlobal
     Public Function setSqlConn() As Boolean
         setSqlConn = False
         Try
-            Dim iSrv As New frmSqlServerAuswahl
-            If iSrv.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                ' e.g. major version 4 gives "Test4".
-                globLastWad = "Test" & My.Application.Info.Version.Major
-                setSqlConn = True
-            End If
+            Using iSrv As New frmSqlServerAuswahl
+                If iSrv.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                    ' e.g. major version 4 gives "Test4".
+                    globLastWad = "Test" & My.Application.Info.Version.Major
+                    setSqlConn = True
+                End If
+            End Using
         Catch ex As Exception
             jvErr(ex, True, "", "", False, "0")
             Return False
