@@ -8,6 +8,8 @@ Namespace My
 
     Partial Friend Class MyApplication
 
+        Private mutex As System.Threading.Mutex
+
         Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
             jvErr(e.Exception, True, "Unhandled Exception", "", False, "0")
         End Sub
@@ -54,7 +56,7 @@ Namespace My
             ' The mutex name carries MyVersion, so one copy per version may run and different
             ' versions can run side by side. WaitOne(0) returns at once, and if another copy holds
             ' the mutex, End stops this process.
-            Dim mutex As New System.Threading.Mutex(False, "GALDETRO-Wegweiser " & MyVersion)
+            mutex = New System.Threading.Mutex(False, "GALDETRO-Wegweiser " & MyVersion)
             If mutex.WaitOne(0, False) = False Then
                 mutex.Close()
                 mutex = Nothing
@@ -68,7 +70,7 @@ Namespace My
             Dim meldung As String = t.Exception.ToString()
             meldung &= vbCrLf & vbCrLf & "Programm dennoch fortfahren?"
             ' Cancel closes the main form, which ends the program. OK carries on.
-            If MsgBox(meldung, CInt(MsgBoxStyle.OkCancel) + MsgBoxStyle.Question + MsgBoxStyle.Critical, "Fehler aufgetreten") = MsgBoxResult.Cancel Then
+            If MsgBox(meldung, CInt(MsgBoxStyle.OkCancel) + MsgBoxStyle.Critical, "Fehler aufgetreten") = MsgBoxResult.Cancel Then
                 Try
                     frmMain.Close()
                 Catch
