@@ -338,6 +338,7 @@ Partial Public Class PsaForm
             Next
             reportSet = New DataSet
             reportSet.Tables.Add(psaTable)
+            If ReportRows.DataSet IsNot Nothing Then ReportRows.DataSet.Tables.Remove(ReportRows)
             reportSet.Tables.Add(ReportRows)
             reportCreator.SchreibeBericht(reportSet, ResourceStrings.LookupString(389029), reportParams, True, True, False, "", "", False, Nothing, "", ResourceStrings.LookupString(29313), False)
             ' Clearing the set detaches ReportRows and psaTable. A DataTable can belong to only
@@ -401,6 +402,9 @@ Partial Public Class PsaForm
                 ReportRows.Rows.Add(reportRow)
             Next
             reportSet = New DataSet
+            If CaseData.Tabelle.DataSet IsNot Nothing Then CaseData.Tabelle.DataSet.Tables.Remove(CaseData.Tabelle)
+            If SecondaryCaseData.Tabelle.DataSet IsNot Nothing Then SecondaryCaseData.Tabelle.DataSet.Tables.Remove(SecondaryCaseData.Tabelle)
+            If ReportRows.DataSet IsNot Nothing Then ReportRows.DataSet.Tables.Remove(ReportRows)
             reportSet.Tables.Add(CaseData.Tabelle)
             reportSet.Tables.Add(SecondaryCaseData.Tabelle)
             reportSet.Tables.Add(ReportRows)
@@ -528,6 +532,7 @@ Partial Public Class PsaForm
             ' The grid is reloaded only when the dialog ends with OK.
             If editForm.ShowDialog() = DialogResult.OK Then LoadPsaGrid()
             FadeEffect.BeginFadeOut(Me)
+            editForm.Dispose()
         End If
     End Sub
 End Class
