@@ -64,7 +64,6 @@ Public Class ErweitertePictureBox
                 Exit Sub
             Else
                 ' The single-side cases use the same shrunk rectangle, so right and bottom lines stay inside.
-                r = New Rectangle(Me.ClientRectangle.X, Me.ClientRectangle.Y, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height - 1)
                 ' None, and any value without a case, draws nothing.
                 Select Case _BorderLineType
                     Case Basisklassen.BorderLineType.Top

@@ -80,9 +80,6 @@ Public Class ErweitertesLabel
                 e.Graphics.DrawRectangle(borderPen, rectangle)
 
             Else
-                ' ClientRectangle abrufen
-                rectangle = New Rectangle(Me.ClientRectangle.X, Me.ClientRectangle.Y, Me.ClientRectangle.Width - 1, Me.ClientRectangle.Height - 1)
-
                 ' Single sides use the ClientRectangle shrunk by one. Values with no Case draw nothing.
                 Select Case _BorderLineType
                     Case BorderLineType.Top

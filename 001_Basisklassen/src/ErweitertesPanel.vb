@@ -81,11 +81,6 @@ Public Class ErweitertesPanel
 
             Else
 
-                ' ClientRectangle abrufen
-                rectangle = Me.ClientRectangle
-                rectangle.Width -= 1
-                rectangle.Height -= 1
-
                 ' Single sides use the ClientRectangle reduced by one pixel as well. Values without a Case,
                 ' including None, draw nothing.
                 Select Case _BorderLineType
