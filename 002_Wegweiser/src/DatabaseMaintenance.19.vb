@@ -355,6 +355,7 @@ Partial Module DatabaseMaintenance
         Dim erfolg As Boolean = True
         Dim dbTemp As DatenbankVerbindung = Nothing
         Dim dbZiel As DatenbankVerbindung = Nothing
+        Dim tempName As String = ""
         Try
             ' A negative user id stops before any database is touched.
             If JVDB.gSQLAktUserID < 0 Then
@@ -366,7 +367,7 @@ Partial Module DatabaseMaintenance
                 Return False
             End If
             Dim startZeit, endZeit As DateTime
-            Dim tempName As String = Bezeichng & ResourceStrings.LookupString(639016)
+            tempName = Bezeichng & ResourceStrings.LookupString(639016)
             If Not SQLManagZugriffe.DBEinfuegenOhne(tempName) Then
                 Return False
             End If
@@ -430,7 +431,7 @@ Partial Module DatabaseMaintenance
             If dbTemp IsNot Nothing AndAlso dbTemp.Verbindung.State <> ConnectionState.Closed Then
                 dbTemp.Trennen()
                 Dim rsDrop As DBDaten = New DBDaten(AppGlobals.DataConnection)
-                rsDrop.pfcSqlCmd(ResourceStrings.LookupString(639196) & Bezeichng & ResourceStrings.LookupString(639016) & ResourceStrings.LookupString(14645), False)
+                rsDrop.pfcSqlCmd(ResourceStrings.LookupString(639196) & tempName & ResourceStrings.LookupString(14645), False)
             End If
         Finally
             If ProgressForm IsNot Nothing Then ProgressForm.Close()
