@@ -533,40 +533,27 @@ Module HazardAssessmentActions
                 ' database.
                 modulNr = Integer.Parse(zeile(LookupString(227947)).ToString())
 
+                Dim personZeilen As DataRow()
                 If Integer.Parse(zeile(LookupString(228004)).ToString()) = 0 Then
-                    ' If no row matches here, the assignment is recorded in fehlendeZeilen, marked
-                    ' deleted and skipped, as in the other branch.
-                    Dim quellZeilen As DataRow() = dbQuelle.Tabelle.Select(LookupString(676967) & zeile(LookupString(228963)).ToString())
-                    If quellZeilen.Count() = 0 Then
-                        fehlend = New RowReference
-                        fehlend.RowId = CInt(zeile(LookupString(166312)))
-                        fehlend.ModID = CInt(zeile(LookupString(227947)))
-                        fehlend.SoderA = CInt(zeile(LookupString(228004)))
-                        fehlendeZeilen.Add(fehlend)
-                        zeile.Delete()
-                        anzahlEntfernt += 1
-                        Continue For
-                    End If
-                    personNr = Integer.Parse(quellZeilen(0)(LookupString(10198)).ToString())
-                    zugriffNr = Integer.Parse(quellZeilen(0)(LookupString(676972)).ToString())
+                    personZeilen = dbQuelle.Tabelle.Select(LookupString(676967) & zeile(LookupString(228963)).ToString())
                 Else
                     Dim zeilenNr As Integer = CInt(zeile(0).ToString())
-                    Dim zielZeilen As DataRow() = dbZiel.Tabelle.Select(LookupString(676967) & zeile(LookupString(228963)).ToString())
-                    ' If no row matches, the assignment is recorded in fehlendeZeilen, marked
-                    ' deleted and skipped.
-                    If zielZeilen.Count() = 0 Then
-                        fehlend = New RowReference
-                        fehlend.RowId = CInt(zeile(LookupString(166312)))
-                        fehlend.ModID = CInt(zeile(LookupString(227947)))
-                        fehlend.SoderA = CInt(zeile(LookupString(228004)))
-                        fehlendeZeilen.Add(fehlend)
-                        zeile.Delete()
-                        anzahlEntfernt += 1
-                        Continue For
-                    End If
-                    personNr = Integer.Parse(zielZeilen(0)(LookupString(10198)).ToString())
-                    zugriffNr = Integer.Parse(zielZeilen(0)(LookupString(676972)).ToString())
+                    personZeilen = dbZiel.Tabelle.Select(LookupString(676967) & zeile(LookupString(228963)).ToString())
                 End If
+                ' If no row matches, the assignment is recorded in fehlendeZeilen, marked deleted
+                ' and skipped.
+                If personZeilen.Count() = 0 Then
+                    fehlend = New RowReference
+                    fehlend.RowId = CInt(zeile(LookupString(166312)))
+                    fehlend.ModID = CInt(zeile(LookupString(227947)))
+                    fehlend.SoderA = CInt(zeile(LookupString(228004)))
+                    fehlendeZeilen.Add(fehlend)
+                    zeile.Delete()
+                    anzahlEntfernt += 1
+                    Continue For
+                End If
+                personNr = Integer.Parse(personZeilen(0)(LookupString(10198)).ToString())
+                zugriffNr = Integer.Parse(personZeilen(0)(LookupString(676972)).ToString())
 
                 ' Any failure in these lookups, including an empty Select result indexed with (0),
                 ' treats the row as an orphan: it is recorded, marked deleted and skipped.
