@@ -1562,17 +1562,19 @@ Public Class DatenbankDaten
                 For Each StrSpaltenName In GültigeSpalten
                     ListeValueWerte.Hinzufügen(Spaltenwert(Datensatz, _dtDaten.Columns(StrSpaltenName)))
                 Next
+                ' The same test as the column list in DatensatzEinfügen, on the joined column names.
+                Dim GültigeSpaltenListe As String = String.Join(", ", GültigeSpalten.ToArray())
                 If _dtDaten.Columns.Contains("Erstellt") And _
-                                            (Not String.Join(", ", GültigeSpalten.ToArray()).ToLower.Contains("erstellt")) Then
+                                            (Not GültigeSpaltenListe.ToLower.Contains("erstellt")) Then
                     ListeValueWerte.Hinzufügen("'" & Now & "'")
                 End If
                 If _dtDaten.Columns.Contains("Geändert") And _
-                                             (Not String.Join(", ", GültigeSpalten.ToArray()).ToLower.Contains("geändert")) Then
+                                             (Not GültigeSpaltenListe.ToLower.Contains("geändert")) Then
 
                     ListeValueWerte.Hinzufügen("'" & Now & "'")
                 End If
                 If _dtDaten.Columns.Contains("BenutzerName") And _
-                                           (Not String.Join(", ", GültigeSpalten.ToArray()).Contains("BenutzerName")) Then
+                                           (Not GültigeSpaltenListe.Contains("BenutzerName")) Then
                     ListeValueWerte.Hinzufügen("'" & My.Application.GetEnvironmentVariable("UserName") & "'")
                 End If
             Else
