@@ -236,7 +236,7 @@ Partial Public Class PsaForm
                 ThirdButton.Enabled = True
                 HintToolTip.SetToolTip(FourthButton, ResourceStrings.LookupString(158870))
             End If
-            If SecondaryGrid.RowCount > 0 Then vsbl = True
+            vsbl = (SecondaryGrid.RowCount > 0)
             SeventhButton.Enabled = vsbl
             FifthButton.Enabled = vsbl
             EighthButton.Enabled = vsbl
@@ -356,8 +356,8 @@ Partial Public Class PsaForm
 
                 Dim anzrows As Integer = PsaGrid.SelectedRows.Count - 1
                 ' Each selected row asks on its own and is deleted as soon as it is confirmed.
-                ' Answering No returns at once, so rows confirmed before stay deleted and the grid
-                ' is not reloaded here.
+                ' Answering No stops the loop at once, so rows confirmed before stay deleted and the
+                ' grid is then reloaded below.
                 For lrow As Integer = 0 To anzrows
 
                     Objektname = CStr(PsaGrid.SelectedRows.Item(lrow).Cells(ResourceStrings.LookupString(13887)).Value.ToString)
@@ -367,7 +367,7 @@ Partial Public Class PsaForm
                         TmpDb1.pfcSqlCmd(ResourceStrings.LookupString(388393) & _
                                          PsaGrid.SelectedRows.Item(lrow).Cells(ResourceStrings.LookupString(227)).Value.ToString, False)
                     Else
-                        Return
+                        Exit For
                     End If
                 Next
                 ' The reload comes only after the loop, because rebinding the grid would change
@@ -458,6 +458,7 @@ Partial Public Class PsaForm
                 End If
 
             Catch ex As Exception
+                clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
             Return
         End If
