@@ -124,7 +124,8 @@ Partial Public Class PsaForm
                 End If
                 FadeEffect.BeginFadeOut(Me)
             Catch ex As Exception
-
+                FadeEffect.BeginFadeOut(Me)
+                clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             End Try
         Else
             MsgBox(ResourceStrings.LookupString(154227), MsgBoxStyle.Information, ResourceStrings.LookupString(50757))
@@ -370,7 +371,10 @@ Partial Public Class PsaForm
         My.Settings.Save()
 
         ' CloseNachricht returning False keeps the form open.
-        If Not ZweiButtonPanel.CloseNachricht Then e.Cancel = True
+        If Not ZweiButtonPanel.CloseNachricht Then
+            e.Cancel = True
+            Exit Sub
+        End If
 
         If Not ObjID = Nothing Then DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(80200), ResourceStrings.LookupString(15966), ObjID)
 
