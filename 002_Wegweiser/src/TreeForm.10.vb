@@ -166,7 +166,7 @@ Partial Public Class TreeForm
                 .nachuntZustaendigChecked = _followUpResponsibleChecked
                 Dim dat = New DBDaten(AppGlobals.FDB)
                 dat.HoleDaten(
-                    "SELECT * FROM tblSGE_Tbereich INNER JOIN AND tblGefaehrdung ON tblGefaehrdung.id = tblSGE_Tbereich.idGefaehrdung WHERE tblSGE_Tbereich.SF = " &
+                    "SELECT * FROM tblSGE_Tbereich INNER JOIN tblGefaehrdung ON tblGefaehrdung.id = tblSGE_Tbereich.idGefaehrdung WHERE tblSGE_Tbereich.SF = " &
                     SgpId, True, False)
                 Dim iMaxzeichen As Integer = dat.Tabelle.Columns("ZusatzText").MaxLength
                 ' DataColumn.MaxLength is -1 when the column has no limit, which gives -2 here.
@@ -194,6 +194,7 @@ Partial Public Class TreeForm
             ' The two check states are copied back whatever the dialog result, Cancel included.
             _employeeResponsibleChecked = Dialog.mitarbZustaendigChecked
             _followUpResponsibleChecked = Dialog.nachuntZustaendigChecked
+            Dialog.Dispose()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, "")
         End Try
@@ -393,6 +394,7 @@ Partial Public Class TreeForm
                         _isDirty = True
                 End Select
             End With
+            Pdf.Dispose()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, "")
         End Try
