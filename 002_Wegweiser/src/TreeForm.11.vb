@@ -174,6 +174,7 @@ Partial Public Class TreeForm
                     If gZeiten AndAlso bFertigstellen = False Then
                         dlgZeit = New frmSgpCl2ZeitUebernahmeHinweis
                         dlgResult = dlgZeit.ShowDialog()
+                        dlgZeit.Dispose()
 
                         If dlgResult = DialogResult.Cancel Then
                             Exit Sub
@@ -455,7 +456,7 @@ Partial Public Class TreeForm
 
     Private Sub ShowGewImportDialog(e As Object, g As System.EventArgs) Handles btnGewImp.Click
 
-        Dim cSigeKop As New frmSigeKop
+        Using cSigeKop As New frmSigeKop
 
         With cSigeKop
 
@@ -471,6 +472,7 @@ Partial Public Class TreeForm
             FadeEffect.BeginFadeOut(Me)
 
         End With
+        End Using
 
         Call PopulateTree()
 
@@ -495,7 +497,7 @@ Partial Public Class TreeForm
             End If
 
 
-            Dim dlgDokus As New frmDokuVerwaltung
+            Using dlgDokus As New frmDokuVerwaltung
             With dlgDokus
                 .Tabelle = ResourceStrings.LookupString(61237)
                 ' ObjID is read again here so that the ID assigned by Speichern above is used.
@@ -506,6 +508,7 @@ Partial Public Class TreeForm
                 .ShowDialog()
                 Call FadeEffect.BeginFadeOut(Me)
             End With
+            End Using
 
 
             Call RefreshDokumentButton()
