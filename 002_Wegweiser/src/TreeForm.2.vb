@@ -275,7 +275,7 @@ Partial Public Class TreeForm
             oeData = New lorreVel.DBDaten(AppGlobals.FDB)
 
             oeData.HoleDaten(ResourceStrings.LookupString(84433) & CStr(Me.SgpId), True, False)
-            Dim fa As frmMAFunktionzuOE = New frmMAFunktionzuOE(Me.SgpId, oeData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(58040)).ToString, Me._viewMode)
+            Using fa As frmMAFunktionzuOE = New frmMAFunktionzuOE(Me.SgpId, oeData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(58040)).ToString, Me._viewMode)
             fa.DicNeu = New Dictionary(Of String, String)
             Dim OldId As AppGlobals.SelectedTabNames = AppGlobals.ActiveTab
             ' The active tab is switched while the dialog is open and set to SiGePlanNeu
@@ -320,6 +320,7 @@ Partial Public Class TreeForm
                 Me.ClassTree.SelectedNode = newNode
                 Me.KnotenClick(Me.ClassTree.SelectedNode)
             Next
+            End Using
 
         Catch ex As System.Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
