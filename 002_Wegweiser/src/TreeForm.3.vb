@@ -545,6 +545,7 @@ Partial Public Class TreeForm
     End Sub
 
     Private Sub OnDateButtonClick(sender As Object, e As EventArgs)
+        Dim frmbtn As frmSigeEdiLoeFrage = Nothing
         Try
             If _viewMode < 2 Then
                 Exit Sub
@@ -553,7 +554,7 @@ Partial Public Class TreeForm
             Dim strText As String = CType(sender, Button).Name
             Dim iBlick As Integer = Int32.Parse(strText)
             Dim gltig As Boolean = False
-            Dim frmbtn As New frmSigeEdiLoeFrage
+            frmbtn = New frmSigeEdiLoeFrage
             ' A row whose pickers are still in Custom format is unfilled, so the button does
             ' nothing for it.
             If (DateRows(iBlick - 1).StartPicker.Format = DateTimePickerFormat.Custom Or DateRows(iBlick - 1).EndPicker.Format = DateTimePickerFormat.Custom) Then
@@ -614,6 +615,10 @@ Partial Public Class TreeForm
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            If frmbtn IsNot Nothing Then
+                frmbtn.Dispose()
+            End If
         End Try
     End Sub
 
@@ -694,8 +699,10 @@ Partial Public Class TreeForm
                     DateRows(iBlick - 1).EndPicker.Value = DateRows(iBlick - 1).StartPicker.Value
                     DateRows(iBlick - 1).StartPicker.Value = DateRows(iBlick - 1).EndPicker.Value
                     If bBlick Then
+                        RemoveHandler DateRows(iBlick - 1).StartPicker.CloseUp, AddressOf OnPeriodChanged
                         AddHandler DateRows(iBlick - 1).StartPicker.CloseUp, AddressOf OnPeriodChanged
                     Else
+                        RemoveHandler DateRows(iBlick - 1).StartPicker.Leave, AddressOf OnDatePickerChanged
                         AddHandler DateRows(iBlick - 1).StartPicker.Leave, AddressOf OnDatePickerChanged
                     End If
 
@@ -728,6 +735,7 @@ Partial Public Class TreeForm
 
             ' Nodes whose tag begins with 37564 save through the Selected variants, all others
             ' through Right/Full. A start change and an end change each save differently.
+            Try
             If ClassTree.SelectedNode.Tag.ToString.Substring(0, 3) = ResourceStrings.LookupString(37564) Then
                 If bVon Then
                     SaveSelectedPeriod(iBlick)
@@ -743,6 +751,7 @@ Partial Public Class TreeForm
                     SaveFullPeriod(iBlick)
                 End If
             End If
+            Finally
 
             If bVon Then
                 If bBlick Then
@@ -759,6 +768,7 @@ Partial Public Class TreeForm
                 End If
 
             End If
+            End Try
 
             ' This runs only when the edited row is the one just before the trailing unfilled row.
             ' With 3 rows, editing row 2 sets both dates of row 3 to row 2's end plus one day.
