@@ -70,13 +70,13 @@ Partial Public Class TreeForm
 
         Try
             Dim objDB As New DBDaten(AppGlobals.FDB)
-            objDB.HoleDaten("Select * from bsb.dbo.qSaave_konzepte", True, False)
+            objDB.HoleDaten("Select * from bsb.dbo.qSaave_konzepte order by SAapos", True, False)
             If objDB.AnzahlZeilen < 1 Then Exit Sub
             Dim neuaendstufe As Integer = 1
             Dim maxstufe As Integer = 0
             ' The count restarts at 1 only when SAapos rises above every earlier value. Otherwise
-            ' it continues, so the result depends on the order the query delivers. Example: SAapos
-            ' 1,1,2,2,1 gives mod_nummer 1,2,1,2,3.
+            ' it continues. The query delivers rows ordered by SAapos, so each group counts from 1.
+            ' Example: SAapos 1,1,2,2,2 gives mod_nummer 1,2,1,2,3.
             For Each zeileDB As DataRow In objDB.Tabelle.Rows
                 ' A SAapos that is not an integer throws here. The handler then reports it and
                 ' nothing is saved.
@@ -135,7 +135,7 @@ Partial Public Class TreeForm
                 dDB.Tabelle.Rows.Add(eZeile)
 
                 dDB.Speichern("", Nothing)
-                DateRows(e - 1).Index = CInt(dDB.Tabelle.Rows(0).Item("mod_nummer").ToString)
+                DateRows(e - 1).Index = CInt(eZeile("mod_nummer").ToString)
 
                 CType(MdiParent, frmSgpClsStart).bRechtsanders = True
                 _lastSavedRow = e
@@ -292,7 +292,7 @@ Partial Public Class TreeForm
                 dDB.Tabelle.Rows.Add(eZeile)
                 dDB.Speichern("", Nothing)
 
-                DateRows(e - 1).Index = CInt(dDB.Tabelle.Rows(0).Item("mod_nummer").ToString)
+                DateRows(e - 1).Index = CInt(eZeile("mod_nummer").ToString)
                 _lastSavedRow = e
 
             Else
@@ -416,7 +416,9 @@ Partial Public Class TreeForm
             Dim dDB As New DBDaten(AppGlobals.FDB)
             Dim neuerKnoten As TreeNode
             With ClassTree.Nodes
+                Dim altKnoten() As TreeNode = .Find("MEN" & "SELDARIO", False)
                 .Clear()
+                If altKnoten.Length > 0 AndAlso altKnoten(0).NodeFont IsNot Nothing Then altKnoten(0).NodeFont.Dispose()
                 dDB.HoleDaten("SELECT * FROM sac WHERE sac.mak_id =" & SgpId.ToString & " ORDER BY sac.lnr", False, False)
                 If dDB.AnzahlZeilen = 0 Then
                 Else
