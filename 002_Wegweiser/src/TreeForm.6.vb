@@ -273,8 +273,8 @@ Partial Public Class TreeForm
             While z = False
                 If s.Tag.ToString.StartsWith(ResourceStrings.LookupString(11629)) Then
                     ' And evaluates both sides, so s.Parent.Tag is read even when the name does
-                    ' not match. Contains also matches o inside a longer id, e.g. 4 within 14.
-                    If s.Name.StartsWith(e) And s.Parent.Tag.ToString.Contains(o) Then
+                    ' not match. The parent's id must equal o exactly.
+                    If s.Name.StartsWith(e) And Mid(s.Parent.Tag.ToString, 4) = o Then
                         If g = True Then
                             s.ImageKey = ResourceStrings.LookupString(51195)
                             s.SelectedImageKey = ResourceStrings.LookupString(51195)
@@ -345,7 +345,7 @@ Partial Public Class TreeForm
 
     ''' <summary>
     ''' Creates the database row for entry node e in group g, optionally linked to an existing
-    ''' record. Returns False only when the chooser dialog is aborted.
+    ''' record. Returns False when the chooser dialog is aborted or an error is caught.
     ''' </summary>
     Private Function AddRecordNode(ByVal e As TreeNode, ByVal g As Integer) As Boolean
         Dim w As DataRow()
@@ -356,8 +356,8 @@ Partial Public Class TreeForm
             Dim sqlCmd As String
             Dim u As Boolean = False
             ' A caught exception returns this value because the Catch block sets none, so the
-            ' caller then sees True.
-            AddRecordNode = True
+            ' caller then sees False.
+            AddRecordNode = False
             sqlCmd = ResourceStrings.LookupString(132243) + g.ToString + ResourceStrings.LookupString(195287) + SgpId.ToString
             z.HoleDaten(sqlCmd, True, False)
             Dim x As Integer
@@ -398,7 +398,6 @@ Partial Public Class TreeForm
                             If frm.DialogResult = Windows.Forms.DialogResult.Abort Then
                                 Return False
                             End If
-                            AddRecordNode = True
                             ' Uses the first cell of the first selected grid row. If no row is
                             ' selected, SelectedRows(0) throws.
                             w = z.Tabelle.Select(ResourceStrings.LookupString(194715) + frm.SelectionGrid.SelectedRows(0).Cells(0).Value.ToString())
