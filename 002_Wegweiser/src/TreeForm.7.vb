@@ -417,6 +417,7 @@ Partial Public Class TreeForm
                     row.EndPicker.Enabled = False
                 Next
             End If
+            IsReadOnly = False
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             IsReadOnly = False
