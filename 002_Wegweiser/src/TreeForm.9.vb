@@ -176,8 +176,8 @@ Partial Public Class TreeForm
 
     Private Sub HandleListKeyDown(sender As Object, e As KeyEventArgs) Handles ExtraCheckedList.KeyDown
         If e.KeyCode = Keys.Enter Then
-            If ItemsCheckedList.SelectedItems.Count <> 0 Then
-                Dim i As Integer = CInt(CType(ItemsCheckedList.SelectedItem, AppGlobals.ComboItem).Value.ToString)
+            If ExtraCheckedList.SelectedItems.Count <> 0 Then
+                Dim i As Integer = CInt(CType(ExtraCheckedList.SelectedItem, AppGlobals.ComboItem).Value.ToString)
                 clsIpv.RegelwerkAufruf(AppGlobals.SecondaryConnection, i)
             End If
             Exit Sub
@@ -217,7 +217,7 @@ Partial Public Class TreeForm
             If bInGefStrukte Then
                 ClassTree.SelectedNode = ClassTree.SelectedNode.Parent
             End If
-            If ClassTree.SelectedNode.Tag.ToString.Contains(ResourceStrings.LookupString(134058)) Or ClassTree.SelectedNode.Parent.Tag.ToString.Contains(ResourceStrings.LookupString(134058)) Then
+            If ClassTree.SelectedNode.Tag.ToString.Contains(ResourceStrings.LookupString(134058)) OrElse (ClassTree.SelectedNode.Parent IsNot Nothing AndAlso ClassTree.SelectedNode.Parent.Tag.ToString.Contains(ResourceStrings.LookupString(134058))) Then
 
                 If ClassTree.SelectedNode.Tag.ToString.Contains(ResourceStrings.LookupString(134058)) Then
                     Dim indx As Integer = ClassTree.SelectedNode.Tag.ToString.IndexOf(ResourceStrings.LookupString(29327))
@@ -250,13 +250,14 @@ Partial Public Class TreeForm
 
                     ' Several targets: the user picks one in a dialog, and an Abort result
                     ' ends the jump without changing the tree.
-                    Dim SpForm As New frmSgpClsGefSprung()
-                    SpForm.ModGeftab = adb.Tabelle
+                    Using SpForm As New frmSgpClsGefSprung()
+                        SpForm.ModGeftab = adb.Tabelle
 
-                    SpForm.ShowDialog()
-                    Dim z() As DataRow = adb.Tabelle.Select(ResourceStrings.LookupString(194715) & SpForm.SelectionGrid.SelectedRows(0).Cells(0).Value.ToString)
-                    zeile = z(0)
-                    If SpForm.DialogResult = Windows.Forms.DialogResult.Abort Then Exit Sub
+                        SpForm.ShowDialog()
+                        If SpForm.DialogResult = Windows.Forms.DialogResult.Abort Then Exit Sub
+                        Dim z() As DataRow = adb.Tabelle.Select(ResourceStrings.LookupString(194715) & SpForm.SelectionGrid.SelectedRows(0).Cells(0).Value.ToString)
+                        zeile = z(0)
+                    End Using
 
                 Else
                     zeile = adb.Tabelle.Rows(0)
@@ -527,10 +528,12 @@ Partial Public Class TreeForm
                 Aufbleiben = False
                 For Each tnodeunten In node2.Nodes
                     If tnodeunten.Tag.ToString.EndsWith(ResourceStrings.LookupString(189256)) Then
+                        Dim bHier As Boolean = False
                         For Each sNode As TreeNode In tnodeunten.Nodes
-                            If sNode.Name = tnode.Name Then Aufbleiben = True
+                            If tnode IsNot Nothing AndAlso sNode.Name = tnode.Name Then bHier = True
                         Next
-                        If (Not Aufbleiben) Then tnodeunten.Collapse()
+                        If bHier Then Aufbleiben = True
+                        If (Not bHier) Then tnodeunten.Collapse()
                         ' The suffix is removed from every marked node, whether it was
                         ' collapsed or not, so the tags are back to their previous text.
                         tnodeunten.Tag = tnodeunten.Tag.ToString.Replace(ResourceStrings.LookupString(189256), "")
