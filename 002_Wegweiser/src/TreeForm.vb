@@ -164,7 +164,7 @@ Partial Public Class TreeForm
             Dim dbOE As New DBDaten(AppGlobals.FDB)
             dbOE.HoleDaten(ResourceStrings.LookupString(84433) & CStr(SgpId), True, False)
             ' Rows(0) requires a plan record for SgpId, otherwise an exception is reported.
-            Dim frmZuordnung As New frmMAFunktionzuOE(intOeId, dbOE.Tabelle.Rows(0)(ResourceStrings.LookupString(58040)).ToString(), _viewMode)
+            Using frmZuordnung As New frmMAFunktionzuOE(intOeId, dbOE.Tabelle.Rows(0)(ResourceStrings.LookupString(58040)).ToString(), _viewMode)
             frmZuordnung.lblText = tnOE.Text.ToString()
             frmZuordnung.DicNeu = New Dictionary(Of String, String)
             ' The previous tab is restored right after ShowDialog returns. An exception from
@@ -221,6 +221,7 @@ Partial Public Class TreeForm
                     Dim intErg As Integer = CreateTreeNode(intParentId, CInt(newRow(ResourceStrings.LookupString(36576)).ToString()), CInt(newRow(ResourceStrings.LookupString(40747)).ToString()), dbGef.Tabelle.Rows(0)(ResourceStrings.LookupString(57376)).ToString(), dbGef.Tabelle.Rows(0)(ResourceStrings.LookupString(58310)).ToString(), intOeId)
                 End If
             Next
+            End Using
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
