@@ -99,8 +99,7 @@ Module WindowHelpers
     End Function
     Public Sub LaunchAndEmbed(ByVal xhWindow As String, ByVal xTForm As Form)
         Try
-            Dim xProcess As Process
-            xProcess = Process.Start(xhWindow)
+            Using xProcess As Process = Process.Start(xhWindow)
 
             ' Waits until the new program's message loop is idle so its window exists; a program
             ' without a user interface makes this throw into the Catch.
@@ -108,13 +107,14 @@ Module WindowHelpers
 
             Dim xHandle As IntPtr
 
-            ' The window docked is whichever one is in the foreground at this moment.
-            xHandle = GetForegroundWindow()
+            ' The window docked is the started process's main window.
+            xHandle = xProcess.MainWindowHandle
 
             SetParent(xHandle, xTForm.Handle)
 
             ' 3 maximizes the child so it fills the form's client area.
             ShowWindow(xHandle, 3)
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString(), ResourceStrings.LookupString(68460))
