@@ -60,7 +60,7 @@ Partial Public Class clsBauzeitenExcel
                 ' = 5 columns. An integer span divided by 7 never ends in .5, so banker's rounding
                 ' never applies.
                 _columnOffset = CInt(DateDiff(DateInterval.Day, _startDate, _endDate) / 7) + 1
-                If Weekday(_endDate, FirstDayOfWeek.Monday) < Weekday(_endDate, FirstDayOfWeek.Monday) Then _columnOffset = _columnOffset + 1
+                If Weekday(_endDate, FirstDayOfWeek.Monday) < Weekday(_startDate, FirstDayOfWeek.Monday) Then _columnOffset = _columnOffset + 1
             Else
                 ' Daily mode counts both end days. Example: the 1st to the 31st is 30 + 1 = 31
                 ' columns.
