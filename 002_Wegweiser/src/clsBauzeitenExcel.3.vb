@@ -157,7 +157,7 @@ Partial Public Class clsBauzeitenExcel
                         If _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 1) & CStr(_currentRow2)).Value Is Nothing Then
                             _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 1) & CStr(_currentRow2)).Value = eintrag.Beginn.ToShortDateString & ResourceStrings.LookupString(46737) & eintrag.Ende.ToShortDateString
                         Else
-                            _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 1) & CStr(_currentRow2)).Value = _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 1) & CStr(_currentRow2)).Value & Chr(10) & eintrag.Beginn & ResourceStrings.LookupString(46737) & eintrag.Ende
+                            _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 1) & CStr(_currentRow2)).Value = _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 1) & CStr(_currentRow2)).Value & Chr(10) & eintrag.Beginn.ToShortDateString & ResourceStrings.LookupString(46737) & eintrag.Ende.ToShortDateString
                         End If
                         ' Durations count both ends, so a range that starts and ends on the same
                         ' day gives DateDiff 0 + 1 = 1 day.
