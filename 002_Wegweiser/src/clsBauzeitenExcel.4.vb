@@ -89,9 +89,9 @@ Partial Public Class clsBauzeitenExcel
                 ' length of the period.
                 sheetCount = 1
             Else
-                ' CInt rounds to the nearest whole number (ties to even), not up. Example: 100
-                ' days at 70 per sheet gives 1.43, which rounds to 1, so 2 sheets.
-                sheetCount = 1 + CInt(DateDiff(DateInterval.Day, sheetStart, _endDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) / daysPerSheet)
+                ' Integer division drops the fraction, it does not round. Example: 100
+                ' days at 70 per sheet gives 1, so 2 sheets.
+                sheetCount = 1 + CInt(DateDiff(DateInterval.Day, sheetStart, _endDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) \ daysPerSheet)
             End If
 
             ' The count is capped at 255 sheets. The message box appears only in day mode. The
@@ -224,7 +224,7 @@ Partial Public Class clsBauzeitenExcel
                             monthMark = True
                             markDate = currentDate
                         ElseIf columnIndex = _columnOffset Then
-                            If currentDate.Day + 7 < 8 Then
+                            If currentDate.AddDays(7).Day < 8 Then
                                 monthMark = True
                                 markDate = currentDate.AddDays(7)
                             End If
@@ -345,7 +345,7 @@ Partial Public Class clsBauzeitenExcel
                             yearMark = True
                             markDate = currentDate
                         ElseIf columnIndex = _columnOffset Then
-                            If currentDate.Day + 7 < 8 And currentDate.Month + 7 = 1 Then
+                            If currentDate.AddDays(7).Day < 8 And currentDate.AddDays(7).Month = 1 Then
                                 yearMark = True
                                 markDate = currentDate.AddDays(7)
                             End If
@@ -517,7 +517,7 @@ Partial Public Class clsBauzeitenExcel
                         endOffset = CInt(daysPerSheet + endOffset)
                         ' An entry that ended before the sheet is skipped. One running past
                         ' the sheet is clamped to the right edge.
-                        If endOffset < 0 Then endOffset = -1
+                        If endOffset < 1 Then endOffset = -1
                         If endOffset > daysPerSheet Then endOffset = CInt(daysPerSheet)
                     End If
                     If startOffset <> -1 And endOffset <> -1 Then
