@@ -44,6 +44,7 @@ Public Shared Function LogoInExcel2(ByRef vTab As Excel.Worksheet, strExcelRange
    ' The picture is embedded in the workbook rather than linked, so the saved file does not depend
    ' on the image file. The scaled image's dimensions set the shape size.
    Pict1 = vTab.Shapes.AddPicture(strImageFile, MsoTriState.msoFalse, MsoTriState.msoTrue, PhysLeft, PhysTop, tlogo.Width, tlogo.Height)
+   tlogo.Dispose()
    Pict1 = Nothing
    rngLogo = Nothing
   Catch ex As Exception
@@ -257,7 +258,7 @@ Private Function FillSchedule2() As Boolean
         If _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 2) & zeile).Value = "" Then
          _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 2) & zeile).Value = iTageTotal + 1 & ResourceStrings.LookupString(44989)
         Else
-         _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 2) & zeile).Value = CInt(_worksheet.Range(ReadColumnHeader(3 + _columnOffset + 2) & zeile).Value) & ResourceStrings.LookupString(60291) & iTageTotal + 1 & ResourceStrings.LookupString(44989)
+         _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 2) & zeile).Value = CStr(_worksheet.Range(ReadColumnHeader(3 + _columnOffset + 2) & zeile).Value) & ResourceStrings.LookupString(60291) & iTageTotal + 1 & ResourceStrings.LookupString(44989)
         End If
 
         zeileGefahr += 1
@@ -285,7 +286,7 @@ Private Function FillSchedule2() As Boolean
      For Each r As DataRow In dtR.Tabelle.Rows
 
       If r(ResourceStrings.LookupString(37369)) Is System.DBNull.Value Then
-       strText = ResourceStrings.LookupString(37345)
+       strTextPunkte = ResourceStrings.LookupString(37345)
       Else
        strTextPunkte = ResourceStrings.LookupString(37345) & r(ResourceStrings.LookupString(37358)).ToString.Trim
        rng1 = _worksheet.Range(ReadColumnHeader(3 + _columnOffset + 3) & zeile)
@@ -293,14 +294,14 @@ Private Function FillSchedule2() As Boolean
        ' Removes one character at a time until the measured width is under the cell width minus 10
        ' points.
        Do While intZwischengroesse >= rng1.Width - 10
+        strTextPunkte = RTrim(strTextPunkte.Substring(0, strTextPunkte.Length - 1))
         intZwischengroesse = DocumentTools.MeasureTextWidth(strTextPunkte, CInt(rng1.Font.Size), CStr(rng1.Font.Name), CBool(rng1.Font.Bold))
         If intZwischengroesse = -1 Then
          ' This stores the first 30 characters in strText and leaves strTextPunkte as it was
          ' shortened so far.
-         strText = strTextPunkte.Substring(0, 30)   'aus irgendeinem Grund lieferte MeasureTextWidth -1 obwohl der String nicht zu lang war >> Abbruch der Verkürzung
+         strText = strTextPunkte.Substring(0, Math.Min(30, strTextPunkte.Length))   'aus irgendeinem Grund lieferte MeasureTextWidth -1 obwohl der String nicht zu lang war >> Abbruch der Verkürzung
          Exit Do
         End If
-        strTextPunkte = RTrim(strTextPunkte.Substring(0, strTextPunkte.Length - 1))
        Loop
 
 
