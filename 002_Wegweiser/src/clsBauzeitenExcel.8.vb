@@ -500,7 +500,7 @@ Partial Public Class clsBauzeitenExcel
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
-            rckwert = True
+            rckwert = False
         End Try
 
         Return rckwert
