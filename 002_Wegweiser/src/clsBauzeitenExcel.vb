@@ -256,6 +256,7 @@ Partial Public Class clsBauzeitenExcel
 
             End Select
 
+            If _workbook Is Nothing Then Exit Sub
             _workbook.Save()
 
             _excelApp.ScreenUpdating = True
@@ -291,6 +292,7 @@ Partial Public Class clsBauzeitenExcel
             _excelApp = Nothing
             _worksheet = Nothing
             _workbook = Nothing
+            _wordApp = Nothing
 
         End Try
 
