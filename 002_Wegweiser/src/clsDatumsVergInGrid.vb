@@ -19,6 +19,7 @@ Public Class clsDatumsVergInGrid
             Debug.Print(row1.Index & ResourceStrings.LookupString(34511) & row2.Index)
             Dim datag1 As Date
             Dim datag2 As Date
+            Dim bad1 As Boolean = False
             Dim typ2 As Type = row2.Cells(nSpalte).Value.GetType
             Dim typ1 As Type = row1.Cells(nSpalte).Value.GetType
             ' Text under two characters becomes Nothing, which for a Date is its minimum value, so
@@ -30,7 +31,7 @@ Public Class clsDatumsVergInGrid
                     datag1 = CDate(row1.Cells(nSpalte).Value.ToString)
                 Catch ex As Exception
                     ' A date that cannot be read ranks this row first, whatever the sort order.
-                    Return -1
+                    bad1 = True
                 End Try
             End If
             If row2.Cells(nSpalte).Value.ToString.Length < 2 Then
@@ -39,9 +40,10 @@ Public Class clsDatumsVergInGrid
                 Try
                     datag2 = CDate(row2.Cells(nSpalte).Value.ToString)
                 Catch ex As Exception
-                    Return -1
+                    Return If(bad1, 0, 1)
                 End Try
             End If
+            If bad1 Then Return -1
 
             If nSortOrder = SortOrder.Ascending Then
                 Return datag1.CompareTo(datag2)

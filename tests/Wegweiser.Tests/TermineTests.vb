@@ -30,4 +30,27 @@ Public Class TermineTests
         End Try
     End Sub
 
+    ''' <summary>A cell whose text is no date ranks first from either side of the comparison, and two
+    ''' such cells count as equal, so the grid's sort gets a consistent order.</summary>
+    <Fact>
+    Public Sub DatumsVergleich_ranks_unreadable_dates_first_from_either_side()
+        Dim saved As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("de-DE")
+        Try
+            Using grid As New DataGridView
+                grid.Columns.Add("Beginn", "Beginn")
+                grid.AllowUserToAddRows = False
+                For Each d As String In {"15.03.2024", "offen", "folgt"}
+                    grid.Rows.Add(d)
+                Next
+                Dim vergleich As New Wegweiser.clsDatumsVergInGrid(SortOrder.Ascending, 0)
+                Assert.True(vergleich.Compare(grid.Rows(1), grid.Rows(0)) < 0)
+                Assert.True(vergleich.Compare(grid.Rows(0), grid.Rows(1)) > 0)
+                Assert.Equal(0, vergleich.Compare(grid.Rows(1), grid.Rows(2)))
+            End Using
+        Finally
+            Thread.CurrentThread.CurrentCulture = saved
+        End Try
+    End Sub
+
 End Class
