@@ -356,6 +356,7 @@ Partial Public Class clsFormularausgabe
         Try
             Dim frmVor As New frmVorank
             frmVor.ShowDialog()
+            frmVor.Dispose()
         Catch ex As Exception
             JvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -655,21 +656,24 @@ Partial Public Class clsFormularausgabe
        Optional ByVal posLeft As Object = 400, Optional ByVal posTop As Object = -50, Optional ByVal wdSection As Integer = 1, Optional ByVal wdParagraph As Integer = 1 _
        , Optional ByVal maxHgt As Integer = Nothing, Optional ByVal maxWdt As Integer = Nothing, Optional ByVal zentrieren As Boolean = False) As Boolean
 
+        Dim ImageObject As Image = Nothing
+
         Try
 
             Dim VBHgt As Integer = 73
             Dim VBWdt As Integer = 250
 
-            Dim ImageObject As Image = Image.FromFile(ImageDatName)
-            Dim wdRange As Word.Paragraph = WordDat.Sections(wdSection).Range.Paragraphs(wdParagraph)
-            Dim winShape As Word.Shape = WordDat.Shapes.AddPicture(ImageDatName, False, True, posLeft, posTop, _
-                ImageObject.Width, ImageObject.Height, wdRange.Range)
+            ImageObject = Image.FromFile(ImageDatName)
 
             Dim wasProtected As Boolean = False
             If WordDat.ProtectionType <> Word.WdProtectionType.wdNoProtection Then
                 wasProtected = True
                 WordDat.Unprotect()
             End If
+
+            Dim wdRange As Word.Paragraph = WordDat.Sections(wdSection).Range.Paragraphs(wdParagraph)
+            Dim winShape As Word.Shape = WordDat.Shapes.AddPicture(ImageDatName, False, True, posLeft, posTop, _
+                ImageObject.Width, ImageObject.Height, wdRange.Range)
 
             winShape.LockAspectRatio = MsoTriState.msoTrue
 
@@ -724,6 +728,7 @@ Partial Public Class clsFormularausgabe
 
 
         Catch ex As Exception
+            If ImageObject IsNot Nothing Then ImageObject.Dispose()
             JvErr(ex, True, ResourceStrings.LookupString(34277), "", False, ResourceStrings.LookupString(29313))
             Return False
 
