@@ -272,6 +272,7 @@ Public Class clsKopAustausch
             LIGeGefQuelle.Clear()
             LIGegefZiel.Clear()
             LIGleicheBez.Clear()
+            LIUmsetzenText.Clear()
 
             ' This must run before the trade loop. The measures and hazards copied there look
             ' up their target module, hazard and measure numbers in the lists it fills, and it
@@ -736,6 +737,10 @@ Public Class clsKopAustausch
                                 ' case-sensitively.
                                 If String.Equals(drQModGef(ResourceStrings.LookupString(58316)).ToString, drZModGef(ResourceStrings.LookupString(58316)).ToString) Then
                                     gefUngleich = False
+                                    bezUngleich = False
+                                    massUngleich = False
+                                    maUngleich = False
+                                    textUngleich = False
                                     Dim dbQGefMass As New DBDaten(QuellDB)
                                     dbQGefMass.HoleDaten(ResourceStrings.LookupString(95419) & drQModGef(ResourceStrings.LookupString(95363)).ToString & ResourceStrings.LookupString(95371), True, False)
                                     Dim dbZGefMass As New DBDaten(ZielDB)
@@ -932,7 +937,7 @@ Public Class clsKopAustausch
                     For Each drZModNr As DataRow In dbZModNr.Tabelle.Rows
                         If neueNr = CInt(drZModNr(ResourceStrings.LookupString(58347)).ToString) Then
                             neueNr = neueNr + 1
-                        Else
+                        ElseIf CInt(drZModNr(ResourceStrings.LookupString(58347)).ToString) > neueNr Then
                             Exit For
                         End If
                     Next
@@ -1215,6 +1220,7 @@ Public Class clsKopAustausch
                         drZZeit(ResourceStrings.LookupString(36870)) = drQZeit(ResourceStrings.LookupString(36870))
                         drZZeit(ResourceStrings.LookupString(36876)) = drQZeit(ResourceStrings.LookupString(36876))
                         dbZZeit.Tabelle.Rows.Add(drZZeit)
+                        dbZZeit.Speichern("", Nothing)
                     Next
                     dbZZeit.Speichern("", Nothing)
 
@@ -1471,7 +1477,9 @@ Public Class clsKopAustausch
                         drZTemp = dbZTemp.Tabelle.NewRow
                         drZTemp(ResourceStrings.LookupString(34115)) = drQTemp(ResourceStrings.LookupString(93992))
                         drZTemp(ResourceStrings.LookupString(93970)) = drQTemp(ResourceStrings.LookupString(93970))
+                        dbZTemp.Tabelle.Rows.Add(drZTemp)
                     Next
+                    dbZTemp.Speichern("", Nothing)
                 End If
                 If ZielDB.DBType.ToUpper = ResourceStrings.LookupString(36317) And QuellDB.DBType.ToUpper = ResourceStrings.LookupString(36317) Then
                     Dim dbQText As New DBDaten(QuellDB)
