@@ -842,6 +842,7 @@ Public Class clsSigePlanTools
             ' This File.Open overload opens without sharing, so the file has to be closed before
             ' the File.Delete below.
             fs = System.IO.File.Open(log, FileMode.Append, FileAccess.Write)
+            Try
             sw = New StreamWriter(fs, System.Text.Encoding.Default)
 
             If bSige Then
@@ -914,8 +915,10 @@ Public Class clsSigePlanTools
 
             ' The streams are closed before the delete. If nothing changed, the whole file is
             ' deleted, including lines from earlier runs.
-            sw.Close()
+            Finally
+            If sw IsNot Nothing Then sw.Close()
             fs.Close()
+            End Try
 
             If SchreibLog = False Then
                 'Die Datei ist unnötig... weg damit!
