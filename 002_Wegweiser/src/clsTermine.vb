@@ -928,6 +928,9 @@ Public Class clsTermine
             ' Second-stage rows are merged by id column LookupString(81014), and every id seen is
             ' recorded in istzu for bMitBild.
             If dbStufhtTab.AnzahlZeilen > 0 Then
+                Dim primkey(0 To 1) As DataColumn
+                primkey.SetValue(dbZuw.Tabelle.Columns(LookupString(81014)), 0)
+                dbZuw.Tabelle.PrimaryKey = primkey
                 For Each nzza As DataRow In dbStufhtTab.Tabelle.Rows
                     If dbZuw.Tabelle.Rows.Contains(nzza(LookupString(81014))) = False Then
                         Dim drt As DataRow = dbZuw.Tabelle.NewRow
@@ -942,7 +945,11 @@ Public Class clsTermine
             For Each dRow As DataRow In dbZuw.Tabelle.Rows
                 buf = New InhaltinTermin
                 buf.Status = ""
-                buf.Startdatum = CDate(dRow(LookupString(81126))).ToShortDateString
+                If dRow(LookupString(81126)) Is DBNull.Value Then
+                    buf.Startdatum = ""
+                Else
+                    buf.Startdatum = CDate(dRow(LookupString(81126))).ToShortDateString
+                End If
                 If dRow(LookupString(81025)) Is DBNull.Value Then
                     buf.Enddatum = ""
                 Else
@@ -1073,6 +1080,9 @@ Public Class clsTermine
                 dbStufhtTab.HoleDaten(LookupString(81212) & iqa, True, False)
             End If
             If dbStufhtTab.Tabelle IsNot Nothing Then
+                Dim primkey(0 To 1) As DataColumn
+                primkey.SetValue(dbZuw.Tabelle.Columns(LookupString(81239)), 0)
+                dbZuw.Tabelle.PrimaryKey = primkey
                 For Each nzza As DataRow In dbStufhtTab.Tabelle.Rows
                     If dbZuw.Tabelle.Rows.Contains(nzza(LookupString(81239))) = False Then
                         Dim drt As DataRow = dbZuw.Tabelle.NewRow
@@ -1245,7 +1255,7 @@ Public Class clsTermine
                     End If
                     If bweitergeleitet = True Then
                         If Not dRow(LookupString(75701)) Is DBNull.Value Then
-                            If CDate(dRow(LookupString(75701)).ToString) <= Now And istbisDat = Now Then
+                            If CDate(dRow(LookupString(75701)).ToString) <= Now And istbisDat.Date = Now.Date Then
                                 Continue For
                             End If
                         End If
