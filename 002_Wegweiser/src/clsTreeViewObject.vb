@@ -41,6 +41,9 @@ Public Class clsTreeViewObject
       varY = Yvalue.GetValue(y, Nothing)
     End If
 
+    If TypeOf varX Is String Then
+      Return String.Compare(CStr(varX), CStr(varY))
+    End If
     If CInt(varX) > CInt(varY) Then
       Return 1
     End If
