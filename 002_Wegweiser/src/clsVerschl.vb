@@ -178,7 +178,7 @@ Public Class clsVerschl
       oFileWrite = System.IO.File.Open(puffer, System.IO.FileMode.CreateNew, System.IO.FileAccess.Write)
       oFileRead.Seek(blocksize, SeekOrigin.Begin)
       anz = oFileRead.Read(tbuffer, 0, inri)
-      oFileWrite.Write(tbuffer, 0, 20)
+      oFileWrite.Write(tbuffer, 0, inri)
       oFileRead.Seek(0, SeekOrigin.Begin)
       'Puffer in Datei übertragen
       anz = oFileRead.Read(tbuffer, 0, blocksize)
