@@ -156,6 +156,7 @@ Public Class frmAMS
         Dim f As New AmsConstructionForm
         Call FadeEffect.BeginFadeIn(Me, False)
         f.ShowDialog()
+        f.Dispose()
         ' ShowDialog blocks, so the fade-out runs only after the practice-aids window closes.
         Call FadeEffect.BeginFadeOut(Me)
     End Sub
