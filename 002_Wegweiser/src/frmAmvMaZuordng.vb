@@ -67,6 +67,7 @@ Public Class frmAmvMaZuordng
                     'Nicht gefunden,raus hier!
                     MsgBox("Das Formular kann hier nicht geöffnet werden.", MsgBoxStyle.OkOnly, ResourceStrings.LookupString(109981))
                     Me.Close()
+                    Exit Sub
                 End If
 
                 Dim strUeberschrift As String = ResourceStrings.LookupString(110070)
@@ -75,9 +76,13 @@ Public Class frmAmvMaZuordng
                 End If
                 ' Abbruch closes the form. Schreiben sets intTabIndex to 1, which makes
                 ' AmvAnzeigen disable the controls.
+                If JvCboNavII1.NavComboBox.SelectedItem IsNot Nothing Then
+                    varID = DirectCast(JvCboNavII1.NavComboBox.SelectedItem, clsJvGlobe.clsDtNavLst).Id.ToString
+                End If
                 larOutProp = DatabaseMaintenance.AcquireRecordLock(ResourceStrings.LookupString(81557), ResourceStrings.LookupString(110020), CInt(varID), strUeberschrift, intTab, True)
 
                 If larOutProp = DatabaseMaintenance.LockResult.Abbruch Then
+                    varID = Nothing
                     Me.Close()
                     Exit Sub
                 End If
@@ -308,7 +313,7 @@ Public Class frmAmvMaZuordng
                 lorreVel.Hilfe.pdfNamedDest(Me.Name & "_Design", "")
             End If
 
-        ElseIf e.KeyCode = Keys.Delete Then
+        ElseIf e.KeyCode = Keys.Delete AndAlso intTabIndex >= 2 Then
             ' The Delete key calls delzuordnung directly, so it does not depend on
             ' DeleteButton.Enabled.
             delzuordnung()
@@ -495,7 +500,7 @@ Public Class frmAmvMaZuordng
             'für jede MA_Verm_ID aus maverm
             For Each row As DataRow In dbMassnahme.Tabelle.Rows
                 dbMass_id = CInt(row.Item(ResourceStrings.LookupString(14062)).ToString)
-                dbMitarbeiter.HoleDaten("SELECT Zuordnung.mom_maverm_id FROM Zuordnung Where Zuordnung.vom_maverm_id = " & dbMass_id & ResourceStrings.LookupString(102615) & MaId, True, False)
+                dbMitarbeiter.HoleDaten("SELECT Zuordnung.mom_maverm_id FROM Zuordnung Where Zuordnung.vom_maverm_id = " & MaId & " AND Zuordnung." & ResourceStrings.LookupString(14062) & " = " & dbMass_id, True, False)
 
                 If dbMitarbeiter.AnzahlZeilen = 0 Then
                     dbr = dbMitarbeiter.Tabelle.NewRow
