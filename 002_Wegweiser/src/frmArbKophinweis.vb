@@ -50,8 +50,7 @@ Public Class frmArbKophinweis
         If e.KeyCode = Keys.F1 Then
             ' The help destination is the form name followed by the topic, e.g.
             ' "frmArbKophinweisSystemzeichnung".
-            txtThema = Me.Name & txtThema
-            Call Hilfe.pdfNamedDest(txtThema, "")   'Hilfe aufrufen, ohne im Inhaltsverzeichnis zu suchen
+            Call Hilfe.pdfNamedDest(Me.Name & txtThema, "")   'Hilfe aufrufen, ohne im Inhaltsverzeichnis zu suchen
             Exit Sub
         ElseIf e.KeyCode = Keys.Escape Then
             Me.Close()
