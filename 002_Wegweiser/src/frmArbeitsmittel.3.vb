@@ -197,6 +197,8 @@ Partial Public Class frmArbeitsmittel
                 End If
                 FadeEffect.BeginFadeOut(Me)
             Catch ex As Exception
+                FadeEffect.BeginFadeOut(Me)
+                wwg.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
             End Try
         Else
             MsgBox(ResourceStrings.LookupString(154227), MsgBoxStyle.Information, ResourceStrings.LookupString(50757))
@@ -545,7 +547,8 @@ idGesetzt:
             My.Settings.Save()
             ' CloseNachricht returning False keeps the form open.
             If Not SecondaryButtonGroup.CloseNachricht() Then e.Cancel = True Else e.Cancel = False
-            If Not ObjID = Nothing Then DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(158591), ResourceStrings.LookupString(61675), ObjID)
+            If Not e.Cancel AndAlso Not ObjID = Nothing Then DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(158591), ResourceStrings.LookupString(61675), ObjID)
+            If e.Cancel Then Exit Sub
             ' The first close with the flag unset only sets it; later closes show the selection
             ' dialog.
             If Not DatabaseUpdater.ReturnToSelection Then
