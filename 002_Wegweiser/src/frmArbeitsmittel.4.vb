@@ -300,11 +300,13 @@ Partial Public Class frmArbeitsmittel
 
                 'Bild der ausgewählten Dokumentdatei laden
                 If AppGlobals.FileExists(tmppath) Then
-                    ' The file is read through a stream that is closed right after the Bitmap
-                    ' is built.
-                    Dim fs As New IO.FileStream(tmppath, IO.FileMode.Open)
-                    .previewPanel.BackgroundImage = New Bitmap(fs)
-                    fs.Close()
+                    ' The file is read through a stream that is closed right after a copy of
+                    ' the Bitmap is built.
+                    Using fs As New IO.FileStream(tmppath, IO.FileMode.Open)
+                        Using bmp As New Bitmap(fs)
+                            .previewPanel.BackgroundImage = New Bitmap(bmp)
+                        End Using
+                    End Using
                     .loadImageButton.Enabled = False
 
                     .previewPanel.Visible = True
@@ -418,9 +420,16 @@ Partial Public Class frmArbeitsmittel
             End If
 
             If AppGlobals.FileExists(tmppath) Then
-                Dim fs As New IO.FileStream(tmppath, IO.FileMode.Open)
-                .previewPanel.BackgroundImage = New Bitmap(fs)
-                fs.Close()
+                Try
+                    Using fs As New IO.FileStream(tmppath, IO.FileMode.Open)
+                        Using bmp As New Bitmap(fs)
+                            .previewPanel.BackgroundImage = New Bitmap(bmp)
+                        End Using
+                    End Using
+                Catch ex As Exception
+                    jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                    Exit Sub
+                End Try
                 .loadImageButton.Enabled = False
 
                 .previewPanel.Visible = True
