@@ -42,6 +42,7 @@ Partial Public Class frmArbeitsmittel
                         Call Me.LoadToolList()
                     End If
                     Call FadeEffect.BeginFadeOut(Me)
+                    .Dispose()
                 End With
                 'hierdurch entstehen mehrere SelectionChanged-Events!!!
                 Call Me.lowerGrid.ClearSelection()
@@ -78,8 +79,8 @@ Partial Public Class frmArbeitsmittel
                         oDB.pfcSqlCmd(ResourceStrings.LookupString(154631) + CInt(Me.lowerGrid.SelectedRows(i).Cells(ResourceStrings.LookupString(227)).Value).ToString, False)
                     Else
                         ' Answering No stops the whole run. Rows confirmed before it are already
-                        ' deleted, and the list is not reloaded.
-                        Exit Sub
+                        ' deleted, and the list is reloaded below.
+                        Exit For
                     End If
 
                 Next
@@ -186,6 +187,7 @@ Partial Public Class frmArbeitsmittel
             da.Add(ResourceStrings.LookupString(16319), sToday)
             da.Add(ResourceStrings.LookupString(15608), DatabaseMaintenance.ReadSettingValue())
             Dim osWName As String = DatabaseMaintenance.JoinNodeNames(CInt(ObjID), OrgRecht)
+            da.Add(ResourceStrings.LookupString(16294), osWName)
 
             Dim dt As System.Data.DataTable = Nothing
             If dt Is Nothing Then CreateReportTable(dt)
@@ -255,8 +257,7 @@ Partial Public Class frmArbeitsmittel
         Dim kühlTruhe As New List(Of String)
 
         Dim csb As New clsBerichteKreieren
-        ' Header fields for the designer. GenerateReport2 fills all of them except the one from
-        ' key 16294.
+        ' Header fields for the designer. GenerateReport2 fills all of them.
         kühlTruhe.Add(ResourceStrings.LookupString(15947))
         kühlTruhe.Add(ResourceStrings.LookupString(16309))
         kühlTruhe.Add(ResourceStrings.LookupString(16294))
