@@ -340,7 +340,7 @@ Public Class frmArbeitsmittelpruefung
                 UserTab.Tabelle.Rows.Add(rowNewUsr)
                 UserTab.Tabelle.Rows(0)(ArbeitsmittelpruefungTab.Zustand) = DatabaseUpdater.Zustand.zstOK
 
-                UserTab.Tabelle.Rows(0)(ArbeitsmittelpruefungTab.erfuser) = Now
+                UserTab.Tabelle.Rows(0)(ArbeitsmittelpruefungTab.erfuser) = getUserName()
                 UserTab.Tabelle.Rows(0)(ArbeitsmittelpruefungTab.aenduser) = getUserName()
 
             Else
@@ -496,6 +496,7 @@ Public Class frmArbeitsmittelpruefung
         My.Settings.Save()
         If ButtonBar.CloseNachricht() = False Then
             e.Cancel = True
+            Exit Sub
         End If
 
         If Not ObjID = Nothing Then
@@ -716,6 +717,12 @@ Public Class frmArbeitsmittelpruefung
                     Dim Answer As MsgBoxResult = MsgBox(vbeMSGCo, MsgBoxStyle.YesNo, vbeMsgLoa)
                     If Answer = MsgBoxResult.Yes Then
                         Speichern()
+                        If Not bolTrue Then
+                            ButtonBar.HasChanged = False
+                            JvCboNavII1.NavComboBox.SelectedIndex = intZeile
+                            ButtonBar.HasChanged = True
+                            Exit Sub
+                        End If
 
                         JvCboNavII1.UpdateItem(Integer.Parse(ObjID), TestNameBox.Text)
                     End If
@@ -733,8 +740,10 @@ Public Class frmArbeitsmittelpruefung
             End If
             ' The new record is locked before the old lock is released further down, so an abort
             ' leaves the form still holding the lock of the record it shows.
-            Resp = DatabaseMaintenance.AcquireRecordLock(vbe_AMP, vbeTabT, CInt(ObjID), txtRow, intMin, True)
-            If Resp = DatabaseMaintenance.LockResult.vbe_none Then bolAbbruch = True
+            If Not bolAbbruch Then
+                Resp = DatabaseMaintenance.AcquireRecordLock(vbe_AMP, vbeTabT, CInt(ObjID), txtRow, intMin, True)
+                If Resp = DatabaseMaintenance.LockResult.vbe_none Then bolAbbruch = True
+            End If
             If bolAbbruch Then
                 ObjID = OldObjId.ToString
                 JvCboNavII1.NavComboBox.SelectedIndex = intZeile
@@ -897,8 +906,9 @@ Public Class frmArbeitsmittelpruefung
 
     Private Sub lvNamen_DrawColumnHeader(sender As Object, e As DrawListViewColumnHeaderEventArgs) Handles NamesListView.DrawColumnHeader
 
-        Dim brush As New SolidBrush(dgvCol1)
-        e.Graphics.FillRectangle(brush, e.Bounds)
+        Using brush As New SolidBrush(dgvCol1)
+            e.Graphics.FillRectangle(brush, e.Bounds)
+        End Using
         e.DrawText()
     End Sub
 
@@ -942,6 +952,7 @@ Public Class frmArbeitsmittelpruefung
             Dim answer = MsgBox(ResourceStrings.LookupString(61535), MsgBoxStyle.YesNo, txtSave_Dtc)
             If answer = MsgBoxResult.Yes Then
                 Speichern()
+                If Not bolTrue Then Exit Sub
             Else
                 Exit Sub
             End If
