@@ -74,8 +74,8 @@ Public Class frmAushang
 
             Me.Font = modShared.gFntStd
 
-            ' The checked right replaces whatever the caller put into PrmSt.
-            Me.PrmSt = AppGlobals.CheckAccessAndClose(Me.Controls, Me, Me.ObjID)
+            ' The checked right can only lower what the caller put into PrmSt.
+            Me.PrmSt = Math.Min(Me.PrmSt, CInt(AppGlobals.CheckAccessAndClose(Me.Controls, Me, Me.ObjID)))
 
             '========================= Ende Zuweisung des Design Settings ======================================
 
@@ -778,6 +778,7 @@ Public Class frmAushang
 
                 drv.Item("Name1") = Me.NameTextBox01.Text
                 drv.Item("Name2") = Me.PhoneTextBox01.Text
+                Dim storedAnrede As String = drv.Item("Anrede").ToString
                 drv.Item("Anrede") = Me.NameComboBox02.Text
                 drv.Item("Durchwahl") = Me.PhoneTextBox02.Text
                 drv.Item("Strasse") = Me.NameComboBox03.Text
@@ -821,9 +822,9 @@ Public Class frmAushang
                 drv.Item(ResourceStrings.LookupString(148777)) = Me.NameComboBox20.Text
                 drv.Item("AnredeSys") = Me.PhoneTextBox20.Text
                 drv.Item("Verweis8") = Me.NameTextBox21.Text
-                ' "Anrede" was already written from NameComboBox02 above. This later write wins,
-                ' so the combo's text is not what gets stored.
-                drv.Item("Anrede") = Me.PhoneTextBox21.Text
+                ' "Anrede" was already written from NameComboBox02 above. This later write only
+                ' applies when the combo's text still matches the stored value.
+                If Me.NameComboBox02.Text = storedAnrede Then drv.Item("Anrede") = Me.PhoneTextBox21.Text
                 drv.Item("Verweis10") = Me.NameTextBox22.Text
                 drv.Item("Verweis9") = Me.PhoneTextBox22.Text
                 drv.Item("Verweis17") = Me.NameTextBox23.Text
