@@ -65,6 +65,7 @@ Public Class frmBaumOERechte
                 If MsgBox("Ein andere Einheit wurde ausgewählt. Wollen Sie die Rechte der vorherigen Auswahl speichern?", MsgBoxStyle.YesNo, "Frage") = MsgBoxResult.Yes Then
                     Call Speichern()
                 End If
+                ctlZweiButtons.HasChanged = False
             End If
         End If
         OEName = Ganzerbaum.Baum.SelectedNode.Text
@@ -296,7 +297,7 @@ Public Class frmBaumOERechte
                     IDUSer = CInt(dgvr.Cells("idgrp").Value.ToString)
                     Dim RechtZeile() As DataRow = tabRechte.Tabelle.Select("idgrp = " & dgvr.Cells("idgrp").Value.ToString)
                     If RechtZeile.Length = 0 Then
-                        dgvr.Cells("Schreiben").Value = "selected"
+                        dgvr.Cells("Schreiben").Value = "Selected"
                         dgvr.Cells("Lesen").Value = ""
                         dgvr.Cells("Nix").Value = ""
                         dgvr.Cells("Alt").Value = 2
@@ -347,7 +348,16 @@ Public Class frmBaumOERechte
             If dgvOERechte.Columns(e.ColumnIndex).GetType.Name = "DataGridViewRadioButtonColumn" Then
                 Altwert = CInt(dgvOERechte.Rows(e.RowIndex).Cells("Alt").Value)
 
-                If Altwert <> e.ColumnIndex Then
+                Dim Neuwert As Int32
+                Select Case dgvOERechte.Columns(e.ColumnIndex).Name
+                    Case "Schreiben"
+                        Neuwert = 2
+                    Case "Lesen"
+                        Neuwert = 1
+                    Case Else
+                        Neuwert = 0
+                End Select
+                If Altwert <> Neuwert Then
                     Me.ctlZweiButtons.HasChanged = True
                 End If
             End If
@@ -381,7 +391,7 @@ Public Class frmBaumOERechte
                 ersatzfeld = "idUsr"
             End If
             For Each dgvr As DataGridViewRow In dgvOERechte.Rows
-                If dgvr.Cells(Suchfeld) Is Nothing Then Continue For
+                If dgvr.Cells(Suchfeld).Value Is Nothing Then Continue For
                 Dim Wert As Integer
                 Dim Altwert As Integer = CInt(dgvr.Cells("Alt").Value)
                 If dgvr.Cells("Schreiben").Value.ToString = "Selected" Then Wert = 2
