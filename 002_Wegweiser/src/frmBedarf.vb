@@ -699,7 +699,7 @@ Public Class frmBedarf
                         valu = MainGrid.Rows(k).Cells(colind).Value.ToString
                         drLoc(ResourceStrings.LookupString(15947) & t.ToString) = valu
                     Else
-                        If daLin <> "" Then
+                        If daLin <> "" AndAlso DBLoc.Tabelle.Columns.Contains(daLin) Then
                             ' Requires the record query to return at least one row.
                             If Not IsDBNull(DBLoc.Tabelle.Rows(0)(daLin)) Then valu = DBLoc.Tabelle.Rows(0)(daLin)
                         End If
@@ -879,6 +879,8 @@ Public Class frmBedarf
 
         Catch Ex As Exception
             clsJvErr.jvErr(Ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            If myStream IsNot Nothing Then myStream.Close()
         End Try
 
     End Sub
