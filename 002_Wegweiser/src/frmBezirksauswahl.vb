@@ -26,13 +26,15 @@ Public Class frmBezirksauswahl
         Dim intWidth As Short
         ' Half the image size, rounded by CShort: 301 px gives 150. A half above 32767 throws
         ' OverflowException.
-        intWidth = CShort(My.Resources.piq.Width / 2)
-        intHeigth = CShort(My.Resources.piq.Height / 2)
+        Dim imgPiq As System.Drawing.Image = My.Resources.piq
+        intWidth = CShort(imgPiq.Width / 2)
+        intHeigth = CShort(imgPiq.Height / 2)
 
         If ModGlobal.pfcCenterFrm(Me, "") = False Then Me.CenterToParent()
         If DatabaseUpdater.DebugMode Then DatabaseUpdater.IncrementEntryCount(Me.Name)
         Me.Icon = My.Resources.pkr
-        Panel2.BackgroundImage = My.Resources.piq.GetThumbnailImage(intWidth, intHeigth, Nothing, System.IntPtr.Zero)
+        Panel2.BackgroundImage = imgPiq.GetThumbnailImage(intWidth, intHeigth, Nothing, System.IntPtr.Zero)
+        imgPiq.Dispose()
 
         Dim bz As New DBDaten(AppGlobals.FDB)
         bz.HoleDaten("SELECT bez_nr, bez_bezirk FROM tbl_bezirke", True, False)
