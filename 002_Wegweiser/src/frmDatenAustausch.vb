@@ -801,15 +801,17 @@ Public Class frmDatenAustausch
             Using brushFg As New SolidBrush(SystemColors.Highlight)
                 e.Graphics.FillRectangle(brushFg, (e.Bounds.Location.X + 18), e.Bounds.Location.Y, e.Bounds.Width - 18, e.Bounds.Height)
                 Dim ImageFilePath As String = System.Windows.Forms.Application.StartupPath & ResourceStrings.LookupString(106155)
-                Dim myBitmap As New Bitmap(ImageFilePath)
-                e.Graphics.DrawImage(myBitmap, e.Bounds.Location.X, e.Bounds.Location.Y, 18, e.Bounds.Height)
+                Using myBitmap As New Bitmap(ImageFilePath)
+                    e.Graphics.DrawImage(myBitmap, e.Bounds.Location.X, e.Bounds.Location.Y, 18, e.Bounds.Height)
+                End Using
             End Using
         Else
             Using myBrush As New SolidBrush(Color.FromArgb(128, Color.White))
                 e.Graphics.FillRectangle(myBrush, (e.Bounds.Location.X + 18), e.Bounds.Location.Y, e.Bounds.Width - 18, e.Bounds.Height)
                 Dim ImageFilePath As String = System.Windows.Forms.Application.StartupPath & ResourceStrings.LookupString(106209)
-                Dim myBitmap As New Bitmap(ImageFilePath)
-                e.Graphics.DrawImage(myBitmap, e.Bounds.Location.X, e.Bounds.Location.Y, 18, e.Bounds.Height)
+                Using myBitmap As New Bitmap(ImageFilePath)
+                    e.Graphics.DrawImage(myBitmap, e.Bounds.Location.X, e.Bounds.Location.Y, 18, e.Bounds.Height)
+                End Using
             End Using
         End If
         Dim myBrushBlack As New SolidBrush(Color.Black)
@@ -826,6 +828,7 @@ Public Class frmDatenAustausch
         myBrushBlack.Dispose()
         myBrushWhite.Dispose()
         fontDunkel.Dispose()
+        font.Dispose()
 
     End Sub
     Private Sub frmDatenAustausch_KeyUp(sender As Object, e As KeyEventArgs) Handles Me.KeyUp
