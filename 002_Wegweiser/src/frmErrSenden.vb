@@ -110,7 +110,7 @@ Public Class frmErrSenden
 
     ''' <summary>
     ''' Percent-encodes only the characters that would end or split a mailto query: LF, CR, "=",
-    ''' "&amp;", "?", "%" and the double quote. For example, "a=b&amp;c" becomes "a%3Db%26c". Spaces
+    ''' "&amp;", "?", "%", "#" and the double quote. For example, "a=b&amp;c" becomes "a%3Db%26c". Spaces
     ''' and other characters pass through unchanged. On an exception the field is returned as "", so
     ''' it is dropped from the mail rather than aborting it.
     ''' </summary>
@@ -133,6 +133,8 @@ Public Class frmErrSenden
                     KonvertierterText = KonvertierterText & "%25"
                 ElseIf Asc(instr(i)) = 34 Then
                     KonvertierterText = KonvertierterText & "%22"
+                ElseIf Asc(instr(i)) = 35 Then
+                    KonvertierterText = KonvertierterText & "%23"
                 Else
                     KonvertierterText = KonvertierterText & Mid(instr, i + 1, 1)
                 End If
@@ -153,9 +155,9 @@ Public Class frmErrSenden
             Dim Stri As String = "%0A%0A"
             Dim bo As String = "<br>"
 
-            ' All of the text goes after "subject=", and every user value passes through
+            ' All of the text goes after "body=", and every user value passes through
             ' MakeStringOK so that an "&" or "?" typed by the user cannot end the parameter early.
-            Dim Mail As String = "mailto:" & Me.SupportMailBox.Text & "?subject="
+            Dim Mail As String = "mailto:" & Me.SupportMailBox.Text & "?body="
 
             Mail = Mail &
            "Alle%20Angaben%20Unterhalb%20dieser%20Zeile,%20bitte%20NICHT%20Löschen,%20sondern%20Fehlerbeschreibung%20in%20'zu%20Kontakt'%20aufnehmen.%40%40" &
