@@ -33,7 +33,7 @@ Partial Public Class frmGefahrstoff
             If setHg = False Then
                 myHG = ""
             Else
-                myHG = myHG.Substring(0, (myHG.Length - 1))
+                myHG = myHG.Substring(0, (myHG.Length - 2))
             End If
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "O")
@@ -135,6 +135,7 @@ Partial Public Class frmGefahrstoff
             Me.ActionButtons.HasChanged = False
             _changesConfirmed = True
         Catch ex As Exception
+            _changesConfirmed = False
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "O")
         End Try
     End Sub
@@ -148,7 +149,7 @@ Partial Public Class frmGefahrstoff
         My.Settings.Save()
         ' Closing is cancelled unless the action buttons allow it.
         If Me.ActionButtons.CloseNachricht = False Then e.Cancel = True
-        If Not ObjID = Nothing Then
+        If Not e.Cancel AndAlso Not ObjID = Nothing Then
             DatabaseMaintenance.ClearRecordLock("tblBGStoffe", "IDGefahrstoffe", ObjID)
         End If
         System.Windows.Forms.Application.DoEvents()
