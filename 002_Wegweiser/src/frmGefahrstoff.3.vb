@@ -340,7 +340,7 @@ Partial Public Class frmGefahrstoff
             If String.Equals(SearchTextBox.Text, "") Then
                 _datadictHeader.Add(ResourceStrings.LookupString(240557), ResourceStrings.LookupString(29325))
             Else
-                _datadictHeader.Add(ResourceStrings.LookupString(234680), SearchTextBox.Text.Replace(ResourceStrings.LookupString(29612), ResourceStrings.LookupString(15598)))
+                _datadictHeader.Add(ResourceStrings.LookupString(240557), SearchTextBox.Text.Replace(ResourceStrings.LookupString(29612), ResourceStrings.LookupString(15598)))
             End If
 
             If String.Equals(NameTextBox.Text, "") Then
@@ -511,7 +511,7 @@ Partial Public Class frmGefahrstoff
             Call _DB.HoleDaten(_sqlPersonal, True, False)
             If _DB.AnzahlZeilen > 0 Then
                 Dim _RowPersonal As DataRow = _DB.Tabelle.Rows(0)
-                _datadictHeader.Add(ResourceStrings.LookupString(234543), _RowPersonal(ResourceStrings.LookupString(114739)).ToString)
+                _datadictHeader.Add(ResourceStrings.LookupString(235201), _RowPersonal(ResourceStrings.LookupString(114739)).ToString)
                 _datadictHeader.Add(ResourceStrings.LookupString(235105), _RowPersonal(ResourceStrings.LookupString(80282)).ToString)
                 _datadictHeader.Add(ResourceStrings.LookupString(235451), _RowPersonal(ResourceStrings.LookupString(59683)).ToString)
                 _datadictHeader.Add(ResourceStrings.LookupString(235031), _RowPersonal(ResourceStrings.LookupString(166185)).ToString)
