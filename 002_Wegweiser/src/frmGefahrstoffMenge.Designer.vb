@@ -364,7 +364,7 @@ Partial Class frmGefahrstoffMenge
         Me.Controls.Add(Me.TitleLabel)
         Me.Controls.Add(Me.CancelButton)
         Me.Controls.Add(Me.SaveButton)
-        Me.DataBindings.Add(New System.Windows.Forms.Binding("Font", My.MySettings.Default, "frmGefahrstoffMenge", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", My.MySettings.Default, "frmGefahrstoffMenge", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.KeyPreview = True
