@@ -55,6 +55,7 @@ Public Class frmGefahrstoffMenge
             'Position, Icon und Kopfgrafk setzen
             If Not ModGlobal.pfcCenterFrm(Me, String.Empty) Then CenterToScreen()
             Me.Icon = My.Resources.ico
+            pnlKopfX = Me.Width / 3
 
             Me.ThumbnailPanel.BackgroundImage = My.Resources.HeaderRight.GetThumbnailImage(DatabaseUpdater.ScaledOffsetX / 2, DatabaseUpdater.ScaledOffsetY / 2, AppGlobals.ThumbnailCallback, IntPtr.Zero)
 
@@ -86,12 +87,11 @@ Public Class frmGefahrstoffMenge
     Public Sub UpdateForm()
         ' Data is loaded only when ObjAction is 2. Any other value leaves the designer texts in
         ' place, including the comment template.
-        If ObjAction <> 2 Then Exit Sub
         'ID nicht Nothing .. dann ist es ein Update
         Dim isUpdate As Boolean = ObjID <> Nothing
         Dim s As String
         Dim stmp As String
-        If isUpdate Then
+        If isUpdate AndAlso ObjAction = 2 Then
             ' DATEN LADEN
             DtDB.HoleDaten(ResourceStrings.LookupString(241270) & CInt(ObjID), True, False)
             SubstanceNameBox.Text = DtDB.Tabelle.Rows(0).Item("GefahrstoffBez").ToString
@@ -113,6 +113,7 @@ Public Class frmGefahrstoffMenge
             ' be opened.
             OpenSubstanceButton.Enabled = True
         End If
+        If ObjAction <> 2 Then Exit Sub
         s = SubstanceNameBox.Text
         ' A name over 35 characters is cut to its first 32 plus "...". For example, a 50-character
         ' name becomes 35 characters. The label variant allows up to 60 characters (57 plus
@@ -275,7 +276,7 @@ Public Class frmGefahrstoffMenge
             e.Cancel = True
         End If
 
-        If ObjID <> Nothing Then
+        If ObjID <> Nothing AndAlso Not e.Cancel Then
             ' Releases the lock taken in Load for this substance number.
             DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(241399), "GefahrstoffNummer", ObjID)
         End If
@@ -306,6 +307,8 @@ Public Class frmGefahrstoffMenge
 
             ceProt = DatabaseMaintenance.AcquireRecordLock(ResourceStrings.LookupString(241399), "GefahrstoffNummer", CInt(ObjID), "Freigabe", Schreibrecht, False)
             UpdateForm()
+            ButtonBar.HasChanged = False
+            mittelGeaendert = False
         End With
     End Sub
     Private Sub txtMenge_Leave(sender As Object, e As EventArgs) Handles QuantityBox.Leave
@@ -398,11 +401,12 @@ Public Class frmGefahrstoffMenge
 
     Private Sub txtEinheitArbeitsplatz_Leave(sender As Object, e As EventArgs) Handles WorkplaceUnitBox.Leave
         Dim blnLeer As Boolean
+        Dim dblWert As Double
         ' The unit check is skipped while the quantity is empty or zero.
         If QuantityBox.Text.ToString = "" Then
             blnLeer = True
         Else
-            blnLeer = CInt(QuantityBox.Text.ToString) = 0
+            blnLeer = Not Double.TryParse(QuantityBox.Text, dblWert) OrElse dblWert = 0
         End If
 
         If blnLeer Then
@@ -414,10 +418,11 @@ Public Class frmGefahrstoffMenge
     End Sub
     Private Sub txtEinheitJahrVerb_Leave(sender As Object, e As EventArgs) Handles YearlyUnitBox.Leave
         Dim blnLeer As Boolean
+        Dim dblWert As Double
         If YearlyQuantityBox.Text.ToString = "" Then
             blnLeer = True
         Else
-            blnLeer = CInt(YearlyQuantityBox.Text.ToString) = 0
+            blnLeer = Not Double.TryParse(YearlyQuantityBox.Text, dblWert) OrElse dblWert = 0
         End If
 
         If blnLeer Then
