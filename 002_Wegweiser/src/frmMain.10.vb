@@ -346,12 +346,14 @@ Partial Public Class frmMain
             dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(270309)) = -1
             If (Not dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(93992)) Is System.DBNull.Value) Then
                 dtr = sigeDaten.Tabelle.Select(ResourceStrings.LookupString(265396) & dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(93992)).ToString())
-                dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(270309)) = dtr(0)(ResourceStrings.LookupString(81310)).ToString
-                ' The suffix is added before the exclusion check, and both use the same 81310 id
-                ' from the first matching row.
-                If DatabaseUpdater._primaryIds.Contains(CInt(dtr(0)(ResourceStrings.LookupString(81310)).ToString())) Then dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(53167)) = dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(53167)).ToString & ResourceStrings.LookupString(78636)
+                If dtr.Length > 0 Then
+                    dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(270309)) = dtr(0)(ResourceStrings.LookupString(81310)).ToString
+                    ' The suffix is added before the exclusion check, and both use the same 81310 id
+                    ' from the first matching row.
+                    If DatabaseUpdater._primaryIds.Contains(CInt(dtr(0)(ResourceStrings.LookupString(81310)).ToString())) Then dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(53167)) = dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(53167)).ToString & ResourceStrings.LookupString(78636)
 
-                If DatabaseUpdater._excludedIds.Contains(CInt(dtr(0)(ResourceStrings.LookupString(81310)).ToString())) Then dbdaten.Tabelle.Rows(i).Delete()
+                    If DatabaseUpdater._excludedIds.Contains(CInt(dtr(0)(ResourceStrings.LookupString(81310)).ToString())) Then dbdaten.Tabelle.Rows(i).Delete()
+                End If
             End If
         Next
 
@@ -567,11 +569,13 @@ Partial Public Class frmMain
                 dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(270309)) = -1
                 If (Not dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(323715)) Is System.DBNull.Value) Then
                     dtr2 = dtv.Tabelle.Select(ResourceStrings.LookupString(265396) & dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(323715)).ToString())
-                    dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(270309)) = dtr2(0)(ResourceStrings.LookupString(81310)).ToString
+                    If dtr2.Length > 0 Then
+                        dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(270309)) = dtr2(0)(ResourceStrings.LookupString(81310)).ToString
 
-                    If DatabaseUpdater._primaryIds.Contains(CInt(dtr2(0)(ResourceStrings.LookupString(81310)).ToString())) Then dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(53167)) = dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(53167)).ToString & ResourceStrings.LookupString(78636)
+                        If DatabaseUpdater._primaryIds.Contains(CInt(dtr2(0)(ResourceStrings.LookupString(81310)).ToString())) Then dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(53167)) = dbdaten.Tabelle.Rows(i)(ResourceStrings.LookupString(53167)).ToString & ResourceStrings.LookupString(78636)
 
-                    If DatabaseUpdater._excludedIds.Contains(CInt(dtr2(0)(ResourceStrings.LookupString(81310)).ToString())) Then dbdaten.Tabelle.Rows(i).Delete()
+                        If DatabaseUpdater._excludedIds.Contains(CInt(dtr2(0)(ResourceStrings.LookupString(81310)).ToString())) Then dbdaten.Tabelle.Rows(i).Delete()
+                    End If
                 End If
             Next
         End If
