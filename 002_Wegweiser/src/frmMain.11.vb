@@ -31,7 +31,9 @@ Partial Public Class frmMain
             End With
             Exit Do
         Loop
-        Return Frm.DialogResult
+        Dim dlgResult As DialogResult = Frm.DialogResult
+        Frm.Dispose()
+        Return dlgResult
     End Function
 
     ''' <summary>
@@ -234,7 +236,7 @@ Partial Public Class frmMain
                             newrow.Item("ID_Arbeitsmittel") = strFldName
                             db.Tabelle.Rows.Add(newrow)
                             db.Speichern("", Nothing)
-                            Dim lngNewID As Integer = db.Tabelle.Rows(0).Item(0)
+                            Dim lngNewID As Integer = newrow.Item(0)
                             ' Only Yes opens frmArbPruefZwng. The assignment is already saved
                             ' either way.
                             If dlgres = Windows.Forms.DialogResult.Yes Then
@@ -287,7 +289,7 @@ Partial Public Class frmMain
                             newrow.Item("ID_PSA_Typ") = strFldName
                             db.Tabelle.Rows.Add(newrow)
                             db.Speichern("", Nothing)
-                            Dim lngNewID As Integer = db.Tabelle.Rows(0).Item(0)
+                            Dim lngNewID As Integer = newrow.Item(0)
                             If dlgres = Windows.Forms.DialogResult.Yes Then
                                 With New frmArbPruefZwng
                                     ' bAmType is set False only here. The Arbeitsmittel2 branch
@@ -358,12 +360,12 @@ Partial Public Class frmMain
                             newrow.Item("ID_AMVUnters_Kat") = strFldName
                             db.Tabelle.Rows.Add(newrow)
                             db.Speichern("", Nothing)
-                            Dim lngNewID As Integer = db.Tabelle.Rows(0).Item("ID_Personal_AMVUnters")
+                            Dim lngNewID As Integer = newrow.Item("ID_Personal_AMVUnters")
                             If dlgres = Windows.Forms.DialogResult.Yes Then
                                 With New frmAmvVorKartei
                                     .ObjID = lngNewID.ToString
                                     .ObjAction = 1
-                                    .MAName = Me.Name
+                                    .MAName = strMAName
                                     .PrmSt = ZWBerechtigung
                                     ' bVorsorge is True only for the AMVUntersuchung tab.
                                     If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.AMVUntersuchung Then
