@@ -350,10 +350,11 @@ ende:
                         ' The cell is painted normally first and the icon is drawn on top of it.
                         ' Handled keeps the grid from painting over the icon afterwards.
                         e.Paint(e.CellBounds, DataGridViewPaintParts.All)
-                        Dim black As Image = My.Resources.vxs.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+                        Using bild As Image = My.Resources.vxs, black As Image = bild.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
 
-                        Dim Farbe As Color = Level1BackColor
-                        e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
+                            Dim Farbe As Color = Level1BackColor
+                            e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
+                        End Using
                         e.Handled = True
                     ElseIf dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Level2BackColor Then
 
@@ -362,8 +363,9 @@ ende:
                         e.Paint(e.CellBounds, DataGridViewPaintParts.All)
 
                         Dim Farbe As Color = Level2BackColor
-                        Dim black As Image = My.Resources.vxz.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
-                        e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
+                        Using bild As Image = My.Resources.vxz, black As Image = bild.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+                            e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
+                        End Using
                         e.Handled = True
                     ElseIf dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).Style.BackColor = Level3BackColor Then
 
@@ -372,8 +374,9 @@ ende:
                         e.Paint(e.CellBounds, DataGridViewPaintParts.All)
 
                         Dim Farbe As Color = Level3BackColor
-                        Dim black As Image = My.Resources.vxx.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
-                        e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
+                        Using bild As Image = My.Resources.vxx, black As Image = bild.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+                            e.Graphics.DrawImage(black, e.CellBounds.Left + 7, e.CellBounds.Top + 3, durchmesser, durchmesser)
+                        End Using
                         e.Handled = True
                     Else
                         dgvMain.Rows(e.RowIndex).Cells(e.ColumnIndex).ToolTipText = ResourceStrings.LookupString(321161)
