@@ -48,9 +48,8 @@ Partial Public Class frmMain
                 rsverbindung.HoleDaten(ResourceStrings.LookupString(186556) & Verbindungstabelle & ResourceStrings.LookupString(77895) _
                                    & Spaltenname & ResourceStrings.LookupString(186541) _
                                    & ParentObjID, True, False)
-                ' A new link is only offered when this parent already has at least one row in the
-                ' table. With no rows for the parent, eintrag stays False, nothing is added, and
-                ' the function still returns True.
+                ' The question is only asked when this parent already has at least one row in the
+                ' table. With no rows for the parent, the link is added directly.
                 If rsverbindung.AnzahlZeilen > 0 Then
                     ' With showmsg True the question is skipped and the link is added directly.
                     ' With False the user must confirm with OK.
@@ -85,6 +84,8 @@ Partial Public Class frmMain
                                 End If
                         End Select
                     End If
+                Else
+                    eintrag = True
                 End If
                 If eintrag = True Then 'Benutzer hat auf "OK" geklickt
                     Dim Verbindungzeile As DataRow
@@ -119,7 +120,7 @@ Partial Public Class frmMain
                 End If
             End If
             ' True means "no error", not "row added". It is also returned after a cancelled
-            ' question, after an existing link, and when the parent had no rows.
+            ' question and after an existing link.
             SaveNewEntry = True
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", True, ResourceStrings.LookupString(29313))
