@@ -403,7 +403,7 @@ Partial Public Class frmMain
         FadeEffect.BeginFadeIn(Me, False)
         Try
 
-            Dim frm = New frmIconWahl
+            Using frm As New frmIconWahl
             With frm
                 .ObjID = objID
             End With
@@ -414,6 +414,7 @@ Partial Public Class frmMain
                 NavigationTree.SelectedNode.ImageIndex = frm.NeuIndex
                 NavigationTree.SelectedNode.SelectedImageIndex = frm.NeuIndex
             End If
+            End Using
 
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
