@@ -369,7 +369,11 @@ Partial Public Class frmMain
                     ' Otherwise, on the company documents tab, it comes from the database record
                     ' of the selected node.
                     If dgvMain.Columns.Contains(ResourceStrings.LookupString(273717)) Then
-                        clAktion.AlteEinheit = .Item(0).Cells(ResourceStrings.LookupString(273717)).Value.ToString
+                        If .Count > 0 Then
+                            clAktion.AlteEinheit = .Item(0).Cells(ResourceStrings.LookupString(273717)).Value.ToString
+                        Else
+                            clAktion.AlteEinheit = Nothing
+                        End If
                     Else
                         If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.DokumenteFirma Then
                             Dim pgdbSchaMa As New lorreVel.DBDaten(AppGlobals.FDB)
