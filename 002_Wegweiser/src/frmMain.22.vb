@@ -181,7 +181,7 @@ Partial Public Class frmMain
                     If AlreadyResolved Then ApplySelectionTooltips(objAuswahl, True)
                     objAuswahl.ShowDialog()
                     ' iAuswahl 1 runs the copy or move and 0 opens the selected item. 2 and 3
-                    ' return at once, without closing the dialog or calling FinishCopyAction. Any
+                    ' close the dialog and return at once, without calling FinishCopyAction. Any
                     ' other value falls through to Close and FinishCopyAction.
                     Select Case objAuswahl.iAuswahl
                         Case 1
@@ -238,7 +238,10 @@ Partial Public Class frmMain
                             ' string, so both a cancelled and an empty selection return here.
                             ' CopiedTargetIds and CopiedSourceIds then keep their old contents,
                             ' and FinishCopyAction is not called.
-                            If strGoTo = Nothing Then Exit Sub
+                            If strGoTo = Nothing Then
+                                ReleaseSelectionForm(objAuswahl)
+                                Exit Sub
+                            End If
 
                             ' Both lists are cleared only once targets have been chosen. From here
                             ' on they stay parallel: entry k of CopiedTargetIds belongs to entry k
@@ -369,10 +372,10 @@ Partial Public Class frmMain
 
                                                     ' Aborting here keeps all copies saved in earlier
                                                     ' passes and all ids already recorded. It also skips
-                                                    ' BuildTable, FinishCopyAction and closing the
-                                                    ' dialog.
+                                                    ' BuildTable and FinishCopyAction.
                                                     If hdc = 0 Then
                                                         Cursor = Cursors.Default
+                                                        ReleaseSelectionForm(objAuswahl)
                                                         Exit Sub
                                                     End If
 
@@ -413,6 +416,8 @@ Partial Public Class frmMain
                                                     If frm.SGPAltTeil1KopierenAbbruch(dgv, hdc, FDB, FDB, False) Then
                                                         frm.SGPAltTeil2KopierenAbbruch(dgv, hdc, FDB, FDB, False)
                                                         objDB.HoleDaten(LookupString(84433) & hdc, True, False)
+                                                    Else
+                                                        Continue For
                                                     End If
                                                 End If
 
@@ -774,10 +779,9 @@ Partial Public Class frmMain
                                                     End If
 
                                                     objDB.HoleDaten(LookupString(148615) & hdc, True, False)
-                                                    ' o is not recalculated from enu here; it is still
-                                                    ' the value set before the dialog,
-                                                    ' GetParentId(CurrentUserLevel), so every notice
-                                                    ' goes to that unit whichever tree node is selected.
+                                                    ' The notice is attached under the parent of the
+                                                    ' selected tree node.
+                                                    o = GetParentId(enu.Tag.ToString)
                                                     objDB.Tabelle.Rows(0)(LookupString(148718)) = o
                                                     objDB.Speichern("", Nothing)
 
@@ -800,12 +804,12 @@ Partial Public Class frmMain
                             OpenSelectedItem()
 
                         Case 2, 3
+                            ReleaseSelectionForm(objAuswahl)
                             Exit Sub
 
                     End Select
 
-                    objAuswahl.Close()
-                    objAuswahl.Dispose()
+                    ReleaseSelectionForm(objAuswahl)
 
                 Case Else
                     OpenSelectedItem()
@@ -815,6 +819,15 @@ Partial Public Class frmMain
             ' without the dialog.
             FinishCopyAction()
         End If
+    End Sub
+
+    Private Sub ReleaseSelectionForm(ByVal objAuswahl As frmAuswahl)
+        Dim imgs As System.Drawing.Image() = {objAuswahl.btn1.Image, objAuswahl.btn2.Image, objAuswahl.btn3.Image}
+        objAuswahl.Close()
+        objAuswahl.Dispose()
+        For Each img As System.Drawing.Image In imgs
+            If img IsNot Nothing Then img.Dispose()
+        Next
     End Sub
 
 End Class
