@@ -168,7 +168,9 @@ Partial Public Class frmMain
                 ' Only Cancel aborts. The dialog stores its choice (1 site, 2 office) in
                 ' showGbAuswahl; it is the modules text the new assessment starts with.
                 GBZuordn.ShowDialog()
-                If GBZuordn.DialogResult = Windows.Forms.DialogResult.Cancel Then
+                Dim gbResult As DialogResult = GBZuordn.DialogResult
+                GBZuordn.Dispose()
+                If gbResult = Windows.Forms.DialogResult.Cancel Then
                     Exit Sub
                 End If
                 ' The form is kept in HazardAssessmentActions.ActiveAssessmentForm because its
@@ -396,6 +398,7 @@ Partial Public Class frmMain
                             DatabaseUpdater.CopiedTargetIds.Add(CInt(CType(Editor, frmGefahrstoff).ObjID))
                             DatabaseUpdater.CopiedSourceIds.Add(AppGlobals.CurrentUserLevel)
                             Menge.ShowDialog()
+                            Menge.Dispose()
                         End If
                     Case AppGlobals.SelectedTabNames.Unfaelle
                         If CType(Editor, frmUnfallstatistik).ObjID <> Nothing Then
@@ -448,6 +451,7 @@ Partial Public Class frmMain
             ' Pairs with BeginFadeIn above the dialog, so the main form is faded back out on every
             ' path that opened an editor.
             FadeEffect.BeginFadeOut(Me)
+            CType(Editor, Form).Dispose()
         End If
     End Sub
 
@@ -503,8 +507,8 @@ Partial Public Class frmMain
         ' setzbrief() still runs afterwards.
         If DatabaseUpdater.AlreadyResolved Then
             If Not TableViewCheckBox.Checked Then
-                If NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.RedNodeColor _
-                   Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.OrangeNodeColor Then 'rot und orange
+                If Not NavigationTree.SelectedNode Is Nothing AndAlso (NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.RedNodeColor _
+                   Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.OrangeNodeColor) Then 'rot und orange
                     MsgBox(ResourceStrings.LookupString(302990), MsgBoxStyle.Information, ResourceStrings.LookupString(23800))
                 End If
             Else
