@@ -40,6 +40,7 @@ Partial Public Class frmMain
                 If e.Label.Length > 50 Then
                     MsgBox(ResourceStrings.LookupString(354180), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     e.Node.Text = e.Label.Substring(0, 50)
+                    e.CancelEdit = True
                 Else
                     e.Node.Text = e.Label
                 End If
@@ -47,6 +48,7 @@ Partial Public Class frmMain
                 If e.Label.Length > 150 Then
                     MsgBox(ResourceStrings.LookupString(354053), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     e.Node.Text = e.Label.Substring(0, 150)
+                    e.CancelEdit = True
                 Else
                     e.Node.Text = e.Label
                 End If
@@ -203,6 +205,7 @@ Partial Public Class frmMain
             If File.Exists(filePath) Then
                 proc.StartInfo.FileName = filePath
                 proc.Start()
+                proc.Dispose()
             Else
                 MsgBox(ResourceStrings.LookupString(17691) & filePath.ToString & ResourceStrings.LookupString(353755), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             End If
@@ -243,6 +246,7 @@ Partial Public Class frmMain
             If File.Exists(filePath) Then
                 proc.StartInfo.FileName = filePath
                 proc.Start()
+                proc.Dispose()
             Else
                 MsgBox(ResourceStrings.LookupString(17691) & filePath.ToString & ResourceStrings.LookupString(354931), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             End If
@@ -275,6 +279,7 @@ Partial Public Class frmMain
             If File.Exists(filePath) Then
                 proc.StartInfo.FileName = filePath
                 proc.Start()
+                proc.Dispose()
             Else
                 MsgBox(ResourceStrings.LookupString(17691) & filePath.ToString & ResourceStrings.LookupString(354931), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             End If
@@ -294,7 +299,8 @@ Partial Public Class frmMain
                 ' Missing folder and missing file show different messages. Both end without
                 ' opening anything.
                 If AppGlobals.FileExists(filePath) Then
-                    Process.Start(filePath)
+                    Using proc As Process = Process.Start(filePath)
+                    End Using
                 Else
                     MsgBox(ResourceStrings.LookupString(355112))
                     Exit Sub
@@ -317,7 +323,8 @@ Partial Public Class frmMain
             If AppGlobals.DirectoryExists(filePath) Then
                 filePath &= fileName
                 If AppGlobals.FileExists(filePath) Then
-                    Process.Start(filePath)
+                    Using proc As Process = Process.Start(filePath)
+                    End Using
                 Else
                     MsgBox(ResourceStrings.LookupString(355112))
                     Exit Sub
