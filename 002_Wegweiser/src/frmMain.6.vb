@@ -21,12 +21,16 @@ Partial Public Class frmMain
                 iDs = iDs & Knoten.Tag.ToString() & ResourceStrings.LookupString(19217)
             Next
             ' Drops the trailing separator, so the separator must be a single character. With no
-            ' selected nodes iDs stays empty and Substring(0, -1) throws
-            ' ArgumentOutOfRangeException.
-            iDs = iDs.Substring(0, iDs.Length - 1)
+            ' selected nodes iDs stays empty, no id filter is appended, and the query is limited
+            ' by the combo value alone.
+            If iDs.Length > 0 Then
+                iDs = iDs.Substring(0, iDs.Length - 1)
+            End If
 
             SQL = SQL & ResourceStrings.LookupString(267461) & CInt(CType(ComboBoxOne.SelectedItem, AppGlobals.ComboItem).Value)
-            SQL = SQL & ResourceStrings.LookupString(267653) & iDs
+            If LISelKnoten.Count > 0 Then
+                SQL = SQL & ResourceStrings.LookupString(267653) & iDs
+            End If
 
             dbmaster.HoleDaten(SQL, True, False)
         Else
