@@ -60,7 +60,7 @@ Partial Public Class frmMain
                 row(ResourceStrings.LookupString(262604)) = dateText
             End If
             ' Every row starts at 0 days, and rows without a start date keep it.
-            row(ResourceStrings.LookupString(262448)) = 0
+            row(ResourceStrings.LookupString(262616)) = 0
             If Not (row(ResourceStrings.LookupString(262604)) Is DBNull.Value) Then
                 Dim days As Integer = 0
                 ' The date text written above is parsed back with the current culture, so that
@@ -81,7 +81,7 @@ Partial Public Class frmMain
                         days = CInt(DateDiff(DateInterval.Day, CDate(startDate), CDate(endDate)))
                     End If
                 End If
-                row(ResourceStrings.LookupString(262448)) = days
+                row(ResourceStrings.LookupString(262616)) = days
             End If
         Next
 
