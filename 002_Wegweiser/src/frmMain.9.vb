@@ -156,8 +156,8 @@ Partial Public Class frmMain
             ' one third to two thirds. For a width of 1000 and 10 extra columns: (1000 - 310) / 3
             ' = 230, and CInt(230) * 2 - 1 = 459. These widths must not fall below the
             ' MinimumWidth set above, or the Width setter throws.
-            .Columns(ResourceStrings.LookupString(12600)).Width = ((dgvMain.Width - 31 * ds.AnzahlZeilen) / 3)
-            .Columns(ResourceStrings.LookupString(12576)).Width = CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 3) * 2 - 1
+            .Columns(ResourceStrings.LookupString(12600)).Width = Math.Max(.Columns(ResourceStrings.LookupString(12600)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 3))
+            .Columns(ResourceStrings.LookupString(12576)).Width = Math.Max(.Columns(ResourceStrings.LookupString(12576)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 3) * 2 - 1)
 
             If GridViewType = enumGridViewType.allObjects Then
                 .Columns(ResourceStrings.LookupString(273722)).Visible = True
@@ -167,9 +167,9 @@ Partial Public Class frmMain
                 ' The four-way split for the all-objects view overrides the widths just set. For
                 ' 690 px left over: 690 / 4 = 172.5 is stored as 172 by banker's rounding, and
                 ' CInt(345) - 1 = 344 for the wide column.
-                .Columns(ResourceStrings.LookupString(12576)).Width = ((dgvMain.Width - 31 * ds.AnzahlZeilen) / 4)
-                .Columns(ResourceStrings.LookupString(12600)).Width = ((dgvMain.Width - 31 * ds.AnzahlZeilen) / 4)
-                .Columns(ResourceStrings.LookupString(273722)).Width = CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 2) - 1
+                .Columns(ResourceStrings.LookupString(12576)).Width = Math.Max(.Columns(ResourceStrings.LookupString(12576)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 4))
+                .Columns(ResourceStrings.LookupString(12600)).Width = Math.Max(.Columns(ResourceStrings.LookupString(12600)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 4))
+                .Columns(ResourceStrings.LookupString(273722)).Width = Math.Max(.Columns(ResourceStrings.LookupString(273722)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 2) - 1)
 
             End If
 
@@ -362,13 +362,13 @@ Partial Public Class frmMain
                 .Columns(ResourceStrings.LookupString(273722)).HeaderText = ResourceStrings.LookupString(53167)
                 .Columns(ResourceStrings.LookupString(273722)).MinimumWidth = 125 * DatabaseUpdater.UiScale
 
-                .Columns(ResourceStrings.LookupString(12576)).Width = ((dgvMain.Width - 31 * ds.AnzahlZeilen) / 4)
-                .Columns(ResourceStrings.LookupString(12600)).Width = ((dgvMain.Width - 31 * ds.AnzahlZeilen) / 4)
-                .Columns(ResourceStrings.LookupString(273722)).Width = CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 2) - 1
+                .Columns(ResourceStrings.LookupString(12576)).Width = Math.Max(.Columns(ResourceStrings.LookupString(12576)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 4))
+                .Columns(ResourceStrings.LookupString(12600)).Width = Math.Max(.Columns(ResourceStrings.LookupString(12600)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 4))
+                .Columns(ResourceStrings.LookupString(273722)).Width = Math.Max(.Columns(ResourceStrings.LookupString(273722)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 2) - 1)
 
             Else
-                .Columns(ResourceStrings.LookupString(12600)).Width = ((dgvMain.Width - 31 * ds.AnzahlZeilen) / 3)
-                .Columns(ResourceStrings.LookupString(12576)).Width = CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 3) * 2 - 1
+                .Columns(ResourceStrings.LookupString(12600)).Width = Math.Max(.Columns(ResourceStrings.LookupString(12600)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 3))
+                .Columns(ResourceStrings.LookupString(12576)).Width = Math.Max(.Columns(ResourceStrings.LookupString(12576)).MinimumWidth, CInt((dgvMain.Width - 31 * ds.AnzahlZeilen) / 3) * 2 - 1)
 
             End If
 
