@@ -405,7 +405,7 @@ Partial Public Class frmMain
                 Const SB_LINEDOWN As Integer = 1
                 WindowHelpers.SendMessageA(NavigationTree.Handle, WM_VSCROLL, SB_LINEDOWN, 1)
             Else
-                If p.Y < NavigationTree.Top + 40.0F Then
+                If p.Y < 40.0F Then
                     Const WM_VSCROLL As Integer = 277
                     Const SB_LINEUP As Integer = 0
                     WindowHelpers.SendMessageA(NavigationTree.Handle, WM_VSCROLL, SB_LINEUP, 1)
@@ -516,6 +516,7 @@ Partial Public Class frmMain
                 font = CType(sender, TreeView).Font
             End If
             Dim nodeTextSize As SizeF = g.MeasureString(e.Node.Text, font)
+            g.Dispose()
             Dim nodeTextWidth As Integer = CInt(nodeTextSize.Width)
             nodeTextBounds.Size = New Size(nodeTextWidth + 1, nodeTextBounds.Height)
             ' DrawRectangle covers one pixel beyond the given height, so the outline is one
@@ -537,9 +538,10 @@ Partial Public Class frmMain
 
                     If e.Node.IsSelected Then
 
-                        Dim focusPen As New Pen(dgvColHlgt)
+                        Using focusPen As New Pen(dgvColHlgt)
 
-                        e.Graphics.DrawRectangle(focusPen, nodeTextRect)
+                            e.Graphics.DrawRectangle(focusPen, nodeTextRect)
+                        End Using
                     End If
 
                 End Using
