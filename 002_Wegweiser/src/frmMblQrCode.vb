@@ -44,8 +44,9 @@ Public Class frmMblQrCode
         Me.Close()
     End Sub
     Private Sub PrivacyLink_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles PrivacyLink.LinkClicked
-        Dim frmHinweis As New Wegweiser.frmWwDsHinweis()
-        frmHinweis.ShowDialog()
+        Using frmHinweis As New Wegweiser.frmWwDsHinweis()
+            frmHinweis.ShowDialog()
+        End Using
     End Sub
 
     Private Sub DismissButton_Click(sender As Object, e As EventArgs) Handles DismissButton.Click
