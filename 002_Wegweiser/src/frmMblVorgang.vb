@@ -128,6 +128,7 @@ Public Class frmMblVorgang
                                                                sngSchutzgrad, True)
             If _ergDBSave = DatabaseMaintenance.LockResult.Nein Then blnOK = True
             If blnOK = True Then
+                If _ergDBSave <> DatabaseMaintenance.LockResult.Nein Then DatabaseMaintenance.ClearRecordLock("dbMBl", "mblLst", ObjID)
                 ObjID = lngID.ToString
                 ' If this re-raises indexChanged, the restored ObjID equals the selected id and
                 ' the handler leaves at the equality check.
@@ -154,7 +155,6 @@ Public Class frmMblVorgang
                 DatabaseUpdater.LoadControlsFromRow(datMblLstSub.Tabelle.Rows(0), Me.Controls)
                 ' Measure code used by the setback button.
                 CD_UID = datMblLstSub.Tabelle.Rows(0)(FID_Mbl.mblLstMassnahmenCD).ToString
-            End If
 
             'Text des VorgangsStatus aus DB holen
             StatusBox.Text = getMblStatusText(AppGlobals.FDB, CInt(datMblLstSub.Tabelle.Rows(0)(FID_Mbl.mblLstVrgStatusID)), CInt(datMblLstSub.Tabelle.Rows(0)(FID_Mbl.mblLstMsdLaufzeit)), True)
@@ -166,9 +166,11 @@ Public Class frmMblVorgang
             ' DateDiff counts calendar-day boundaries, so a record created yesterday at 23:00
             ' gives 1 and one created today gives 0.
             DurationBox.Text = inttage.ToString
+            End If
 
             If JvCboNavII1.jvCboNavLst.Count > 1 And ObjID <> Nothing Then
                 JvCboNavII1.NavComboBox.SelectedValue = CInt(ObjID)
+                lngListIndex = JvCboNavII1.NavComboBox.SelectedIndex
                 JvCboNavII1.bolInit = True
                 ' In navigation mode the form is read-only if either the user right or the lock
                 ' result is below 2. Editing needs right 2 and a lock result of Ja.
@@ -234,10 +236,10 @@ Public Class frmMblVorgang
                 Dim strMbl As String = clsResourceManager.getMsg("SELECT_FROM_MBLLST_WHERE_MASSNAHMENCD_LIKE_") + strUid + clsResourceManager.getMsg("AND_GEL_NICHT_1")
                 dat.HoleDaten(clsResourceManager.getMsg("SELECT_FROM_MBLLST_WHERE_MASSNAHMENCD_LIKE_") + strUid + clsResourceManager.getMsg("AND_GEL_NICHT_1"), True, False)
                 datMbl.HoleDaten(strMbl, True, False)
-                datMblStat.HoleDaten(clsResourceManager.getMsg("SELECT_FROM_MBLSTATUS_WHERE_VRGSTATUSID__") + datMbl.Tabelle.Rows(0)(FID_Mbl.mblLstVrgStatusID).ToString, True, False)
                 If dat.Tabelle.Rows.Count = 0 Then mblStatSetback = clsResourceManager.getMsg("SORRY_MASSNAHME_KANN_NICHT_ZURueCKGESETZT_WERDEN")
                 If datMbl.Tabelle.Rows.Count = 0 Then mblStatSetback = "SORRY, MASSNAHME KANN NICHT ZURüCKGESETZT WERDEN. (2)"
-                If datMblStat.Tabelle.Rows.Count = 0 Then mblStatSetback = "SORRY, MASSNAHME KANN NICHT ZURüCKGESETZT WERDEN. (3)"
+                If mblStatSetback = "" Then datMblStat.HoleDaten(clsResourceManager.getMsg("SELECT_FROM_MBLSTATUS_WHERE_VRGSTATUSID__") + datMbl.Tabelle.Rows(0)(FID_Mbl.mblLstVrgStatusID).ToString, True, False)
+                If mblStatSetback = "" AndAlso datMblStat.Tabelle.Rows.Count = 0 Then mblStatSetback = "SORRY, MASSNAHME KANN NICHT ZURüCKGESETZT WERDEN. (3)"
                 If mblStatSetback = "" Then
                     Dim mblUrl As String = datMbl.Tabelle.Rows(0)(FID_Mbl.mblLstUrl).ToString
                     Dim mblUsr As String = datMbl.Tabelle.Rows(0)(FID_Mbl.mblLstUsr).ToString
@@ -332,7 +334,10 @@ Public Class frmMblVorgang
 
         Try
 
-            If Me.ButtonBar.CloseNachricht = False Then e.Cancel = True
+            If Me.ButtonBar.CloseNachricht = False Then
+                e.Cancel = True
+                Exit Sub
+            End If
             ' Without a record no lock was taken, so there is nothing to release.
             If ObjID = Nothing Then Exit Sub
             'Sperre freigeben.
