@@ -73,7 +73,7 @@ Public Class frmMitarbeiterQuali
                 datTab.HoleDaten("Select * from pers_Qualif Where persnr = " & intPersId.ToString & " and Qualnr = " & intQualinr.ToString, True)
             Else
                 ' Die Qualifikation ist bereits einem Mitarbeiter zugeordnet
-                datTab.HoleDaten("Select U.Name, U.Id, Quali.* From Quali, Users U Where Quali.Id = " & CStr(PersQualif), True)
+                datTab.HoleDaten("Select U.Name, U.Id, Quali.* From pers_Qualif Quali, Users U Where U.Id = Quali.PersNr And Quali.Id = " & CStr(PersQualif), True)
                 If datTab.AnzahlZeilen = 1 Then
                     strMAName = DatabaseMaintenance.GetDisplayLabel(CInt(datTab.Tabelle.Rows.Item(0)("id").ToString))
                     strQuali = DatabaseMaintenance.GetEntryName(CInt(datTab.Tabelle.Rows.Item(0)("QualiNr").ToString))
@@ -159,7 +159,7 @@ Public Class frmMitarbeiterQuali
                         Call FormClear2()
                     Else
                         Me.AcquiredCheck.Checked = True
-                        Me.AcquiredPicker.Value = CDate(.Item("erworben")).Date
+                        Me.AcquiredPicker.Value = CDate(.Item("Timestamp")).Date
                         If .Item("Timestamp_Ende") Is DBNull.Value Then
                             ' A blank custom format is how this form shows "no end date", because
                             ' a DateTimePicker cannot hold an empty value. Later code tests for
@@ -167,6 +167,8 @@ Public Class frmMitarbeiterQuali
                             Me.ValidUntilPicker.Format = DateTimePickerFormat.Custom
                             Me.ValidUntilPicker.CustomFormat = " "
                         Else
+                            Me.ValidUntilPicker.CustomFormat = DatabaseUpdater.GetShortDatePattern
+                            Me.ValidUntilPicker.Format = DateTimePickerFormat.Short
                             Me.ValidUntilPicker.Value = CDate(.Item("Timestamp_Ende")).Date
                         End If
                     End If
@@ -370,7 +372,7 @@ Public Class frmMitarbeiterQuali
                 End If
 
             End If
-            Call HandleUpdate()
+            If HandleUpdate() = False Then Exit Sub
 
             ' The daily qualification reminders are reloaded after saving, so the change shows up
             ' there.
@@ -414,10 +416,12 @@ Public Class frmMitarbeiterQuali
             End If
 
             ' True only when Speichern returns 0.
-            If dTab2.Speichern() = 0 Then bln = True
+            If dTab2.Speichern() = 0 Then
+                bln = True
 
-            Me.ButtonBar.HasChanged = False
-            Me.bFrmHasChanges = True
+                Me.ButtonBar.HasChanged = False
+                Me.bFrmHasChanges = True
+            End If
 
         Catch ex As Exception
             Call clsJvErr.jvErr(ex, True, "", "")
@@ -454,7 +458,7 @@ Public Class frmMitarbeiterQuali
             Dim dat As DBDaten = New DBDaten(AppGlobals.FDB)
 
             Dim i As Integer = 0
-            dat.HoleDaten("select T.* from Termine T, Termin_Quali TQ where TQ.QualiNr = " & CStr(intQualinr), True)
+            dat.HoleDaten("select * from Quali where Id = " & CStr(intQualinr), True)
             ' An empty result makes Rows(0) throw, which the Catch hands to jvErr.
             With dat.Tabelle.Rows(0)
                 If .Item("jahre") Is DBNull.Value = False Then
