@@ -253,7 +253,7 @@ Partial Class frmMitarbeiterUNachweis
         '
         'ExplainCheck
         '
-        Me.ExplainCheck.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.ExplainCheck.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.ExplainCheck.AutoSize = True
         Me.ExplainCheck.BackColor = System.Drawing.Color.Transparent
         Me.ExplainCheck.Location = New System.Drawing.Point(396, 66)
