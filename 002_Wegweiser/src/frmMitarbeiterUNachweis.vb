@@ -141,7 +141,7 @@ Public Class frmMitarbeiterUNachweis
                 End If
             End If
 
-            kkkWERTESPEICHERN()
+            If Not kkkWERTESPEICHERN() Then Exit Sub
             ' Refreshes the daily reminders of kind UnterwNachweis after saving so that they
             ' include this record.
             DatabaseUpdater.TagesTermine.TagesTermineholen(DatabaseUpdater.TagesTermine.DicTUWNWH, DatabaseUpdater.TagesTermine.AnzahlTUWNWH, My.Settings.TagesUNWAnfang, My.Settings.TagesUNWEnde, My.Settings.TagesUNWVoraus, TerminArt.UnterwNachweis)
@@ -336,7 +336,9 @@ WeiterMit:
                 InfoLabel.Visible = True
             End If
 
-            ToolTips.SetToolTip(NavCombo.NavComboBox, CType(NavCombo.NavComboBox.SelectedItem, clsJvGlobe.clsDtNavLst).Text)
+            If NavCombo.NavComboBox.SelectedItem IsNot Nothing Then
+                ToolTips.SetToolTip(NavCombo.NavComboBox, CType(NavCombo.NavComboBox.SelectedItem, clsJvGlobe.clsDtNavLst).Text)
+            End If
 
             PictureBox1()
 
@@ -381,6 +383,7 @@ WeiterMit:
             End If
             ' The current instruction changes only after the previous one was saved or discarded.
             intUNr = CType(NavCombo.NavComboBox.SelectedItem, clsJvGlobe.clsDtNavLst).Id
+            UWPersId = -1
 
             kkkdgvUnterweisungenLaden()
         Catch ex As Exception
@@ -476,28 +479,27 @@ WeiterMit:
                 kkkvorherNichtVorhanden = True
                 kkkDR = kkkUWA.Tabelle.NewRow
                 kkkUWA.Tabelle.Rows.Add(kkkDR)
-                kkkUWA.Tabelle.Rows(0)(LookupString(14053)) = intPersId.ToString
-                kkkUWA.Tabelle.Rows(0)(LookupString(48163)) = intUNr.ToString
+                kkkDR(LookupString(14053)) = intPersId.ToString
+                kkkDR(LookupString(48163)) = intUNr.ToString
             End If
 
             If ErworbenCheck.Checked Then
-                kkkUWA.Tabelle.Rows(0)(LookupString(81206)) = ErworbenPicker.Value
+                kkkDR(LookupString(81206)) = ErworbenPicker.Value
             Else
-                kkkUWA.Tabelle.Rows(0)(LookupString(81206)) = DBNull.Value
+                kkkDR(LookupString(81206)) = DBNull.Value
             End If
             ' Placeholder text means no end date and is stored as DBNull.
             If GiltBisPicker.Text = LookupString(29325) Then
-                kkkUWA.Tabelle.Rows(0)(LookupString(81025)) = System.DBNull.Value
+                kkkDR(LookupString(81025)) = System.DBNull.Value
             Else
-                kkkUWA.Tabelle.Rows(0)(LookupString(81025)) = GiltBisPicker.Value.Date
+                kkkDR(LookupString(81025)) = GiltBisPicker.Value.Date
             End If
 
             If kkkUWA.Speichern("", Nothing) = 0 Then
 
                 kkkWert = True
+                ButtonBar.HasChanged = False
             End If
-
-            ButtonBar.HasChanged = False
 
             bFrmHasChanges = True
 
