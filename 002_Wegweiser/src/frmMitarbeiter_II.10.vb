@@ -84,12 +84,12 @@ Partial Public Class frmMitarbeiter_II
                     End If
                     If r2(ResourceStrings.LookupString(161924)) IsNot System.DBNull.Value Then
 
-                        If minDT = DateTime.MaxValue Then
+                        If minDT = DateTime.MaxValue AndAlso r2(ResourceStrings.LookupString(74297)) IsNot System.DBNull.Value Then
                             minDT = CDate(r2(ResourceStrings.LookupString(74297)))
                         End If
 
                         If CDate(r2(ResourceStrings.LookupString(161924))) > maxdt Then
-                            maxdt = CDate(r2(ResourceStrings.LookupString(74297)))
+                            maxdt = CDate(r2(ResourceStrings.LookupString(161924)))
                             rowmaxDT = r2
                         End If
 
@@ -306,6 +306,7 @@ Partial Public Class frmMitarbeiter_II
                 End If
             End If
             Call FadeEffect.BeginFadeOut(Me)
+            frmvorsedit.Dispose()
 
         Catch ex As Exception
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -391,9 +392,9 @@ Partial Public Class frmMitarbeiter_II
                         End If
                         meldung += ResourceStrings.LookupString(332015)
 
-                        ' Answering No leaves the whole method. The remaining selected rows are
-                        ' not processed and the grid is not refreshed.
-                        If MsgBox(meldung, MsgBoxStyle.YesNo, ResourceStrings.LookupString(15481)) = MsgBoxResult.No Then Exit Sub
+                        ' Answering No skips this entry. The remaining selected rows are still
+                        ' processed and the grid is refreshed after the loop.
+                        If MsgBox(meldung, MsgBoxStyle.YesNo, ResourceStrings.LookupString(15481)) = MsgBoxResult.No Then Continue For
 
                         qdel = qdel.Substring(0, qdel.Length - 1)
                         qdel += ResourceStrings.LookupString(54824)
@@ -506,6 +507,7 @@ Partial Public Class frmMitarbeiter_II
             End If
 
             Call FadeEffect.BeginFadeOut(Me)
+            frmschu.Dispose()
             If istCSB Then
                 Call LoadGridData()
             Else
