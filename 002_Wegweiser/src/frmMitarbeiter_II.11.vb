@@ -103,7 +103,7 @@ Partial Public Class frmMitarbeiter_II
     Private Sub PrintSelectedItems(listView As System.Windows.Forms.ListView, printFlag As Boolean)
         Try
 
-            Dim f As New frmDruckAuswahl
+            Using f As New frmDruckAuswahl
 
             ' Nothing prints unless the selection dialog returns OK.
             If f.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -118,6 +118,7 @@ Partial Public Class frmMitarbeiter_II
                 Next
 
             End If
+            End Using
 
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -612,7 +613,7 @@ Partial Public Class frmMitarbeiter_II
                 MsgBox(ResourceStrings.LookupString(333467), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             Else
                 Dim gzd_Zeile = RosterGrid.SelectedRows(0)
-                Dim equipmentForm = New frmArbeitsmittel
+                Using equipmentForm As New frmArbeitsmittel
                 With equipmentForm
                     .ObjID = gzd_Zeile.Cells(ResourceStrings.LookupString(333542)).Value.ToString
                     .ObjAction = 2
@@ -641,6 +642,7 @@ Partial Public Class frmMitarbeiter_II
                     FadeEffect.BeginFadeOut(Me)
 
                 End With
+                End Using
             End If
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
