@@ -138,10 +138,10 @@ Partial Public Class frmMitarbeiter_II
                 _dbData.HoleDaten(ResourceStrings.LookupString(348021) & ObjID, True, True)
 
                 If _dbData.AnzahlZeilen = 0 Then
-                    ' With no matching row the method returns here. That is before the tabs, the
-                    ' access level and the buttons below are set, and before _isLoading is set
-                    ' back to False.
-                    Exit Sub
+                    ' With no matching row the tabs are reloaded and the field loading is left.
+                    ' The access level, the buttons and _isLoading are still set below.
+                    Call ReloadTabs()
+                    Exit Try
                 End If
 
                 Me.Text = ResourceStrings.LookupString(307313)
@@ -766,6 +766,7 @@ Partial Public Class frmMitarbeiter_II
                 ' The status is cleared first, so rows left by Continue For keep an empty status
                 ' and skip the date truncation below.
                 DtQuali.Item(ResourceStrings.LookupString(340621)) = ""
+                lRelevNotiz = ""
                 ' A future date in the second field, a missing count, or a first field other than
                 ' 1 gives text 340710. A count of 1 gives 340712, and any other count skips the
                 ' row. Integer.Parse throws on a non-numeric value, which ends the whole reload in
