@@ -47,7 +47,7 @@ Partial Public Class frmMitarbeiter_II
 
             ' Only the first returned row supplies the remark; with no rows it stays empty.
             remarkData.HoleDaten(ResourceStrings.LookupString(341962) & ObjID, True, False)
-            If remarkData.Tabelle.Rows.Count > 0 Then remark = DirectCast(remarkData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(341142)), String)
+            If remarkData.Tabelle.Rows.Count > 0 Then remark = remarkData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(341142)).ToString
 
             ' Base folder for pictures. It is overwritten in the area loop and reset before the
             ' list tables are filled.
