@@ -42,7 +42,7 @@ Partial Public Class frmMitarbeiter_II
         End If
         ' From here on, ObjID must hold an integer string, or Integer.Parse throws.
         Dim Bezeichnung As String = DatabaseMaintenance.GetDisplayLabel(Integer.Parse(ObjID))
-        Dim frmDoku As New frmDokuVerwaltung
+        Using frmDoku As New frmDokuVerwaltung
         With frmDoku
             .Tabelle = ResourceStrings.LookupString(80338)
             .ExtNr = ObjID
@@ -55,6 +55,7 @@ Partial Public Class frmMitarbeiter_II
             ApplyDocButtonText()
             FadeEffect.BeginFadeOut(Me)
         End With
+        End Using
     End Sub
 
     Public Sub Schliessen()
@@ -286,11 +287,10 @@ Partial Public Class frmMitarbeiter_II
             reportvarDict.Add(ResourceStrings.LookupString(16351))
             reportvarDict.Add(ResourceStrings.LookupString(102276))
 
-            ' Both tables take their name suffix from _intValue13, which this method does not
-            ' set. The suffix is 0 before any full report and 7 after one, and both tables get
-            ' the same name.
-            CreateIndexedTable(tableMitarbeiter)
-            CreateIndexedTable(tableMitarbeiter2)
+            ' The simple table comes first and the basic table second, each with its own fixed
+            ' name.
+            CreateSimpleTable(tableMitarbeiter)
+            CreateBasicTable(tableMitarbeiter2)
 
             TabelleX.Add(tableMitarbeiter)
             TabelleX.Add(tableMitarbeiter2)
