@@ -167,6 +167,8 @@ Partial Public Class frmMitarbeiter_II
                 For i As Integer = 0 To dgvPersEinsatz.Rows.Count - 1
                     dgvPersEinsatz.Rows.Item(i).Selected = False
                 Next
+            ElseIf sel < dgvPersEinsatz.Rows.Count Then
+                dgvPersEinsatz.Rows.Item(sel).Selected = True
             End If
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -535,7 +537,7 @@ Partial Public Class frmMitarbeiter_II
                             akt = ""
                         End If
 
-                        r(ResourceStrings.LookupString(338893)) = akt
+                        r(ResourceStrings.LookupString(15960)) = akt
                     End If
                 End If
             Next r
