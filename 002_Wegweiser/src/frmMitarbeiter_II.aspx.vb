@@ -160,6 +160,7 @@ Partial Public Class frmMitarbeiter_II
                     reload = True
                     SingleGrid.EndEdit()
                 End If
+                e.Handled = True
             ElseIf (e.KeyCode = Keys.P And e.Control) Or (e.Alt And e.KeyCode = Keys.D) Then
                 ' Drucken des aktuellen Datensatzes
                 If SingleGrid.SelectedRows.Count > 0 Then
