@@ -163,7 +163,7 @@ Public Class frmNachunternehmer
     Private Sub SetSizes()
         Me.Font = gFntStd
         If gFntStd.Size > gFntStdSmall.Size Then
-            DocumentsButton.Text = "S&tammdaten" & gsG & "Alt + T"
+            MasterDataButton.Text = "S&tammdaten" & gsG & "Alt + T"
             ReportButton.Text = "Spaltenauswahl"
         End If
     End Sub
@@ -381,6 +381,7 @@ Public Class frmNachunternehmer
             Me.ButtonBar.HasChanged = False
             _cancel = True
         Catch ex As Exception
+            _cancel = False
             jvErr(ex, True, "", "", False, sMsgBox)
         End Try
     End Sub
@@ -389,7 +390,7 @@ Public Class frmNachunternehmer
         If Not Me.HomepageBox.Text = Nothing Then
             ' The prefixed text is written back into the box. This raises TextChanged and marks
             ' the record changed.
-            If Not Me.HomepageBox.Text.StartsWith("http://") Then Me.HomepageBox.Text = "http://" & Me.HomepageBox.Text
+            If Not (Me.HomepageBox.Text.StartsWith("http://") OrElse Me.HomepageBox.Text.StartsWith("https://")) Then Me.HomepageBox.Text = "http://" & Me.HomepageBox.Text
             OpenDoc(Me.HomepageBox.Text)
         End If
     End Sub
@@ -508,7 +509,10 @@ Public Class frmNachunternehmer
         My.Settings.frmNachunternehmer = Me.Location
         My.Settings.Save()
 
-        If Me.ButtonBar.CloseNachricht = False Then e.Cancel = True
+        If Me.ButtonBar.CloseNachricht = False Then
+            e.Cancel = True
+            Exit Sub
+        End If
 
         If Not ObjID = Nothing Then
             ' Releases the lock taken in Load or on navigation.
@@ -702,7 +706,7 @@ Public Class frmNachunternehmer
             ' The list table always gets at least one row. With no organisations, a placeholder
             ' row holding the column name is added.
             If OrgNameList.Items.Count = 0 Then
-                htWerte.Add("tSubNU", sMsgBox)
+                htWerte.Add("tSubNU", "Nein")
                 row = dtListe.NewRow
                 row("tFirma") = "tFirma"
                 dtListe.Rows.Add(row)
