@@ -482,6 +482,7 @@ Partial Public Class frmObjekt
         ' If CloseNachricht returns False, the form stays open.
         If noch_unvollsdt Then
             e.Cancel = True
+            Exit Sub
         Else
             e.Cancel = False
         End If
@@ -558,7 +559,7 @@ Partial Public Class frmObjekt
             End If
             ' The new record is locked before the old lock is released further down. If the switch
             ' is refused, the form still holds the lock on the record it keeps showing.
-            DieIdIstDa = DatabaseMaintenance.AcquireRecordLock(tbl.tBaustellen, AppGlobals.cBaustelleId, CInt(ObjID), tbl.tMenu, EingabeRecht, True)
+            If Not drWechseln Then DieIdIstDa = DatabaseMaintenance.AcquireRecordLock(tbl.tBaustellen, AppGlobals.cBaustelleId, CInt(ObjID), tbl.tMenu, EingabeRecht, True)
             If DieIdIstDa = DatabaseMaintenance.LockResult.cancel Then
                 drWechseln = True
             End If
@@ -568,7 +569,9 @@ Partial Public Class frmObjekt
             If drWechseln Then
                 'gleich wieder zurück
                 ObjID = akId.ToString
+                RemoveHandler JvCboNavII1.indexChanged, AddressOf JvCboNavII1_IndexChanged
                 JvCboNavII1.NavComboBox.SelectedIndex = sngWgDgl
+                AddHandler JvCboNavII1.indexChanged, AddressOf JvCboNavII1_IndexChanged
                 Exit Sub
             End If
             ' A previous record may have been read-only, so the right is set again for each
@@ -608,6 +611,7 @@ Partial Public Class frmObjekt
                 '-----------------------------------------------------------------------------
                 Call Speichern()
                 '-----------------------------------------------------------------------------
+                If Not bolOK Then Exit Sub
             Else : Exit Sub
             End If
         End If
