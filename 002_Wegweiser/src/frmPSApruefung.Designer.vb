@@ -390,7 +390,7 @@ Partial Class frmPSApruefung
         Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", Global.Wegweiser.My.MySettings.Default, "frmPSApruefung", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.KeyPreview = True
-        Me.Location = Global.Wegweiser.My.MySettings.Default.frmQualifikation
+        Me.Location = Global.Wegweiser.My.MySettings.Default.frmPSApruefung
         Me.MaximizeBox = False
         Me.MaximumSize = New System.Drawing.Size(759, 854)
         Me.MinimizeBox = False
