@@ -358,7 +358,7 @@ Public Class frmPruefTerminAuswahl
                     If Me.RadioOpen.Checked Then sqlHauptdaten &= " AND Erledigt=0"
                     If Me.RadioCompleted.Checked Then sqlHauptdaten &= " AND Erledigt>0"
 
-                    If Me.FromDate.Datum.Format = DateTimePickerFormat.Short Then
+                    If Me.FromDate.Datum.Format = DateTimePickerFormat.Short And Me.ToDate.Datum.Format = DateTimePickerFormat.Short Then
                         Dim strMon As String = Me.FromDate.Datum.Value.Month.ToString
                         Dim strYea As String = Me.FromDate.Datum.Value.Year.ToString
                         Dim strFormatVon As String = "#" & strMon & "/" & Me.FromDate.Datum.Value.Day.ToString & "/" & strYea & "#"
@@ -366,6 +366,18 @@ Public Class frmPruefTerminAuswahl
                         strYea = Me.ToDate.Datum.Value.Year.ToString
                         Dim strFormatBis As String = "#" & strMon & "/" & Me.ToDate.Datum.Value.Day.ToString & "/" & strYea & "#"
                         sqlHauptdaten &= " AND Datum >= " & strFormatVon & " AND Datum <= " & strFormatBis
+                    End If
+                    If Me.FromDate.Datum.Format = DateTimePickerFormat.Short And Me.ToDate.Datum.Format <> DateTimePickerFormat.Short Then
+                        Dim strMon As String = Me.FromDate.Datum.Value.Month.ToString
+                        Dim strYea As String = Me.FromDate.Datum.Value.Year.ToString
+                        Dim strFormatVon As String = "#" & strMon & "/" & Me.FromDate.Datum.Value.Day.ToString & "/" & strYea & "#"
+                        sqlHauptdaten &= " AND Datum >= " & strFormatVon
+                    End If
+                    If Me.FromDate.Datum.Format <> DateTimePickerFormat.Short And Me.ToDate.Datum.Format = DateTimePickerFormat.Short Then
+                        Dim strMon As String = Me.ToDate.Datum.Value.Month.ToString
+                        Dim strYea As String = Me.ToDate.Datum.Value.Year.ToString
+                        Dim strFormatVon As String = "#" & strMon & "/" & Me.ToDate.Datum.Value.Day.ToString & "/" & strYea & "#"
+                        sqlHauptdaten &= " AND Datum <= " & strFormatVon
                     End If
 
                     Dim firstDB As New lorreVel.DBDaten(AppGlobals.FDB)
@@ -433,7 +445,7 @@ Public Class frmPruefTerminAuswahl
                         sqlHauptdaten = "ArbMittelID = " & dgv.Rows.Item(z).Cells.Item(0).Value.ToString
                         If Me.RadioOpen.Checked Then sqlHauptdaten &= " AND Erledigt=0"
                         If Me.RadioCompleted.Checked Then sqlHauptdaten &= " AND Erledigt>0"
-                        If Me.FromDate.Datum.Format = DateTimePickerFormat.Short Then
+                        If Me.FromDate.Datum.Format = DateTimePickerFormat.Short And Me.ToDate.Datum.Format = DateTimePickerFormat.Short Then
                             Dim strMon As String = Me.FromDate.Datum.Value.Month.ToString
                             Dim strYea As String = Me.FromDate.Datum.Value.Year.ToString
                             Dim strFormatVon As String = "#" & strMon & "/" & Me.FromDate.Datum.Value.Day.ToString & "/" & strYea & "#"
@@ -441,6 +453,18 @@ Public Class frmPruefTerminAuswahl
                             strYea = Me.ToDate.Datum.Value.Year.ToString
                             Dim strFormatBis As String = "#" & strMon & "/" & Me.ToDate.Datum.Value.Day.ToString & "/" & strYea & "#"
                             sqlHauptdaten &= " AND Datum >= " & strFormatVon & " AND Datum <= " & strFormatBis
+                        End If
+                        If Me.FromDate.Datum.Format = DateTimePickerFormat.Short And Me.ToDate.Datum.Format <> DateTimePickerFormat.Short Then
+                            Dim strMon As String = Me.FromDate.Datum.Value.Month.ToString
+                            Dim strYea As String = Me.FromDate.Datum.Value.Year.ToString
+                            Dim strFormatVon As String = "#" & strMon & "/" & Me.FromDate.Datum.Value.Day.ToString & "/" & strYea & "#"
+                            sqlHauptdaten &= " AND Datum >= " & strFormatVon
+                        End If
+                        If Me.FromDate.Datum.Format <> DateTimePickerFormat.Short And Me.ToDate.Datum.Format = DateTimePickerFormat.Short Then
+                            Dim strMon As String = Me.ToDate.Datum.Value.Month.ToString
+                            Dim strYea As String = Me.ToDate.Datum.Value.Year.ToString
+                            Dim strFormatVon As String = "#" & strMon & "/" & Me.ToDate.Datum.Value.Day.ToString & "/" & strYea & "#"
+                            sqlHauptdaten &= " AND Datum <= " & strFormatVon
                         End If
                         f1DB.HoleDaten("SELECT * FROM PSA_Liste_View WHERE " & sqlHauptdaten, True, False)
                         For Each dBZeile As DataRow In f1DB.Tabelle.Rows
