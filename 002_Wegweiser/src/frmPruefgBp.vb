@@ -273,6 +273,7 @@ Public Class frmPruefgBp
                 ' A new record needs either a work equipment ID or a PSA ID.
                 If Me.ArbeitsmittelID = vbNullString And Me.PersmittelID = vbNullString Then
                     MsgBox(rsc.Value(4102), MsgBoxStyle.Critical, rsc.Value(658))
+                    bolSpeichern = False
                     Exit Sub
                 End If
                 'Abrufen des Datensatzes um die Struktur zu erhalten
@@ -308,6 +309,7 @@ Public Class frmPruefgBp
 
 
         Catch ex As Exception
+            bolSpeichern = False
             clsJvErr.jvErr(ex, True, "", "", False, "0")
         End Try
     End Sub
@@ -353,7 +355,7 @@ Public Class frmPruefgBp
                         Me.ButtonPanel.HasChanged = True
                     End If
                 Catch ex As Exception
-
+                    clsJvErr.jvErr(ex, True, "", "", False, "0")
                 End Try
             End If
         Catch ex As Exception
@@ -401,7 +403,7 @@ Public Class frmPruefgBp
         Else
             e.Cancel = False
         End If
-        If bVonTermine Then
+        If bVonTermine And Not e.Cancel Then
             If bPsa Then 'true=Psa
                 ' The "1" suffix selects the PSA variant. Help, film and form info use the same
                 ' rule.
@@ -560,7 +562,7 @@ Public Class frmPruefgBp
             MsgBox("Die neue Folgeprüfung kann nur dann starten, wenn die Intervalllänge in Monaten eingetragen und ein Prüfdatum gesetzt wurde. ", MsgBoxStyle.Information, "Follow-Up")
             Exit Sub
         End If
-        If Me.IntervalTextBox.Text = "0" Then
+        If Val(Me.IntervalTextBox.Text) <= 0 Then
             MsgBox("Die neue Folgeprüfung kann nur dann starten, wenn die Intervalllänge in Monaten eine positive Zahl hat. ", MsgBoxStyle.Information, "Follow-Up")
             Exit Sub
         End If
@@ -598,6 +600,7 @@ Public Class frmPruefgBp
             If tmp.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 MsgBox("Folgeprüfung wurde angelegt", MsgBoxStyle.OkOnly, Nothing)
             End If
+            tmp.Dispose()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, "0")
         End Try
