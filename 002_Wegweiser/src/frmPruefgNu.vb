@@ -62,7 +62,7 @@ Public Class frmPruefgNu
             End If
 
             AddHandler Me.ActionButtons.SchliessenClick, AddressOf Schliessen
-            AddHandler Me.ActionButtons.AlteWerteSetzen, AddressOf FormSchliessen
+            AddHandler Me.ActionButtons.AlteWerteSetzen, AddressOf AlteWerteSetzen
             Me.AcceptButton = ActionButtons.btnOK
             Me.CancelButton = ActionButtons.btnClose
             Dim item01 As String
@@ -182,6 +182,8 @@ Public Class frmPruefgNu
             mDBDaten.Speichern(Me.Name, Nothing)
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, "")
+            ProtokollHasChanged = False
+            Exit Sub
         End Try
         ' Reading the key back makes the next save write to this row instead of adding another
         ' one.

@@ -117,6 +117,20 @@ Public Class EquipmentPpeSubstanceWindowsTests
         End Using
     End Sub
 
+    ''' <summary>The new inspection dialog as the equipment window opens it: the button that puts the
+    ''' old values back reloads them and leaves the dialog open.</summary>
+    <Fact>
+    Public Sub Inspection_dialog_stays_open_when_the_old_values_are_put_back()
+        Using closer As New ModalCloser, frm As New frmPruefgNu
+            frm.ArbeitsmittelID = "5"
+            ShowAndSettle(frm)
+            frm.ActionButtons.btnCancel.PerformClick()
+            ShowAndSettle(frm)
+            Assert.False(frm.IsDisposed)
+            Assert.True(frm.Visible)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PsaForm_assigns_inspections_from_the_selection_list()
         Using closer As New ModalCloser, frm As New PsaForm("")
