@@ -173,7 +173,7 @@ Partial Class frmQualiWiedervorlage
         Me.Controls.Add(Me.lblTtl2)
         Me.Controls.Add(Me.btnSave)
         Me.Controls.Add(Me.dgvTeilnehmer)
-        Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", My.MySettings.Default, "frmQualiWieder", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.DataBindings.Add(New System.Windows.Forms.Binding("Location", My.MySettings.Default, "frmQualiWiedervorlage", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.Font = New System.Drawing.Font("Arial", 8.25!)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.KeyPreview = True
