@@ -6,13 +6,14 @@ Public Class frmSGPModule
 
     Private GradStart As Short = 77
     ''' <summary>
-    ''' Field initializers run before InitializeComponent, so this uses the form's width before the
-    ''' designer size is applied and is never updated on resize.
+    ''' Field initializers run before InitializeComponent, so this starts from the form's width before the
+    ''' designer size is applied; it is recomputed from the current width on each paint.
     ''' </summary>
     Private GradMid As Short = CShort(Me.Width / 3)
 
     Public Sub New()
         InitializeComponent()
+        Me.ResizeRedraw = True
         AddHandler BtnWord.Click, AddressOf BtnWord_Click
     End Sub
 
@@ -77,6 +78,7 @@ Public Class frmSGPModule
     Private Sub frmSGPModule_Paint(ByVal sender As System.Object,
                                    ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
 
+        GradMid = CShort(Me.Width / 3)
         sbBckCol(Me, e, GradStart, GradMid, 0, 0)
 
 
