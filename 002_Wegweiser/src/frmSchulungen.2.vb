@@ -307,7 +307,6 @@ Partial Public Class frmSchulungen
                                 TrainerComboBox.Items.Add(New AppGlobals.ComboItem(dbVorg.Tabelle.Rows(0)(ResourceStrings.LookupString(81017)), BEDungsV & ResourceStrings.LookupString(10201) & BEDungsN))
                             Else
                                 TrainerComboBox.Items.Add(New AppGlobals.ComboItem(dbVorg.Tabelle.Rows(0)(ResourceStrings.LookupString(14053)), BEDungsN))
-                                TrainerComboBox.Items.Add(dbVorg.Tabelle.Rows(0)(ResourceStrings.LookupString(14053)))
 
                             End If
                         End If
