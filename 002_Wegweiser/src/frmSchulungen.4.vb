@@ -178,7 +178,7 @@ Partial Public Class frmSchulungen
                     For tlnGruppe = 1 To arrTeilnehmer.Count - 1
                         dbGruppeDetail.HoleDaten(ResourceStrings.LookupString(318614) & arrTeilnehmer(tlnGruppe), True, False)
                         For Each RowDet As DataRow In dbGruppeDetail.Tabelle.Rows
-                            If tln.Contains(RowDet(ResourceStrings.LookupString(1777)).ToString) = False Then
+                            If tln.Contains(RowDet(ResourceStrings.LookupString(14053)).ToString) = False Then
                                 tln.Add(RowDet(ResourceStrings.LookupString(14053)).ToString)
                             End If
                         Next
@@ -195,7 +195,7 @@ Partial Public Class frmSchulungen
                 End If
 
                 'Jetzt die Anzuzeigende Liste erstellen.
-                Dim pfad() As String = mitarbeiter.Split("|"c)
+                Dim pfad() As String = mitarbeiter.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries)
                 Dim MitarbeiterName As String
 
 
