@@ -420,7 +420,7 @@ Partial Public Class frmSchulungen
                     ' skips the dialog.
                     If mpStop_Ret < 2 Then
 
-                        Dim neuLf As New frmQualifVergabe
+                        Using neuLf As New frmQualifVergabe
 
                         Me.txtBasisDatum.Visible = False
 
@@ -463,6 +463,7 @@ Partial Public Class frmSchulungen
                         If neuLf.ShowDialog() <> DialogResult.OK Then mpStop_Ret = 3
 
                         Call FadeEffect.BeginFadeOut(Me)
+                        End Using
 
                     End If
 
