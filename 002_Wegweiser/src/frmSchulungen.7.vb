@@ -178,7 +178,7 @@ Partial Public Class frmSchulungen
             End If
 
         Catch ex As Exception
-
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
 
