@@ -64,7 +64,7 @@ Public Class frmServicePacks
             ' was read, the designer text stays.
             If mOldSppVersion IsNot Nothing Then If mOldSppVersion.ToString <> "" Then Me.SpUpdateValueLabel.Text = Mid(Convert.ToString(mOldSppVersion), 1, 10)
             If mOldDataVersion IsNot Nothing Then If mOldDataVersion.ToString <> "" Then Me.LastDownloadValueLabel.Text = Mid(Convert.ToString(mOldDataVersion), 1, 10)
-            Select Case mCheckedVal.ToString
+            Select Case Convert.ToString(mCheckedVal)
                 Case "one"
                     OneMonthRadio.Checked = True
                 Case "three"
@@ -94,6 +94,7 @@ Public Class frmServicePacks
                 mCheckedVal = 1
             Else
                 mCheckedVal = Reg.GetValue("Updates")
+                Reg.Close()
             End If
 
             ' 1. Datendateidatum (Zeitstempel) aus der Registry abrufen
@@ -107,10 +108,10 @@ Public Class frmServicePacks
                 If mOldDataVersion IsNot Nothing Then
                     If mOldDataVersion.ToString <> "" Then
                         ' The registry stores the date as digits, year in characters 1–4, month in
-                        ' 5–6 and day in 7–8. They are rearranged to day.month.year before
-                        ' Convert.ToDateTime parses them with the current culture.
+                        ' 5–6 and day in 7–8. They are rearranged to day.month.year and
+                        ' parsed in exactly that order.
                         mOldDataVersion = Mid(mOldDataVersion.ToString, 7, 2) + "." + Mid(mOldDataVersion.ToString, 5, 2) + "." + Mid(mOldDataVersion.ToString, 1, 4)
-                        mOldDataVersion = Convert.ToDateTime(mOldDataVersion)
+                        mOldDataVersion = Date.ParseExact(mOldDataVersion.ToString, "dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture)
                     Else
                         mOldDataVersion = ""
                     End If
@@ -118,17 +119,19 @@ Public Class frmServicePacks
             End If
 
             ' 2. Programmversion LocalMachine immer vergleichen
+            If RegLoc IsNot Nothing Then RegLoc.Close()
             RegLoc = Registry.LocalMachine.OpenSubKey(DatabaseUpdater.ExecutablePath, False)
             If RegLoc IsNot Nothing Then
                 mOldSppVersion = RegLoc.GetValue("versLatest")
                 If mOldSppVersion IsNot Nothing Then
                     If mOldSppVersion.ToString <> "" Then
                         mOldSppVersion = Mid(mOldSppVersion.ToString, 7, 2) + "." + Mid(mOldSppVersion.ToString, 5, 2) + "." + Mid(mOldSppVersion.ToString, 1, 4)
-                        mOldSppVersion = Convert.ToDateTime(mOldSppVersion)
+                        mOldSppVersion = Date.ParseExact(mOldSppVersion.ToString, "dd.MM.yyyy", System.Globalization.CultureInfo.InvariantCulture)
                     Else
                         mOldSppVersion = ""
                     End If
                 End If
+                RegLoc.Close()
             End If
 
         Catch ex As Exception
@@ -158,7 +161,9 @@ Public Class frmServicePacks
             Me.NeverRadio.Font = fntN
         Else
             Me.NeverRadio.ForeColor = Color.Black
+            Dim fntOld As Font = Me.NeverRadio.Font
             Me.NeverRadio.Font = gFntStd
+            If fntOld IsNot gFntStd AndAlso fntOld IsNot Me.Font Then fntOld.Dispose()
         End If
     End Sub
 
