@@ -428,6 +428,7 @@ Public Class frmSgpClsGefMasSuche
             End If
 
             If strFil.Length > 0 Then
+                strFil = strFil.Replace("'", "''")
                 strFil = strFil.Replace(ResourceStrings.LookupString(11563), ResourceStrings.LookupString(17865))
                 strFil = "(" & strFil & "%')"
                 strFil = strFilTmp & strFil
@@ -588,9 +589,9 @@ Public Class frmSgpClsGefMasSuche
                                 If TSprozess1.Text.ToUpper.Contains(FreiTextSuche0.ToUpper) Then
                                     ' Wenn er das strFilter enthält
                                     If TSprozess1.ImageKey.Contains("Massnahme") = True Then
-                                        strAbs = "Gefährdung"
-                                    Else
                                         strAbs = "Massnahme"
+                                    Else
+                                        strAbs = "Gefährdung"
                                     End If
                                     DataTableZeileEinfuegenProz(TSprozess1, strAbs)
                                 End If
@@ -641,7 +642,7 @@ Public Class frmSgpClsGefMasSuche
                         If Me.GefRadioButton.Checked = True Then
                             fndS = Me.mobjDTtbl.Select(ResourceStrings.LookupString(5478) & treff1(0).ToString &
                              ResourceStrings.LookupString(5484) & treff1(1).ToString &
-                             ResourceStrings.LookupString(5469) & treff1(3).ToString)
+                             ResourceStrings.LookupString(5469) & treff1(2).ToString)
                         Else
                             fndS = Me.mobjDTtbl.Select(ResourceStrings.LookupString(5478) & treff1(0).ToString &
                              ResourceStrings.LookupString(5455) & treff1(1).ToString &
@@ -657,11 +658,11 @@ Public Class frmSgpClsGefMasSuche
 
                     If feinfuegen Then
                         Dim zeile As DataRow = Me.mobjDTtbl.NewRow
-                        ' Values are copied by position: source column i goes into grid column i.
-                        ' The SELECT's column order therefore decides which grid column receives
-                        ' each value.
+                        ' Values are copied by position, except that ID and Bezeichnung trade
+                        ' places: the name goes into grid column Bezeichnung and the ID into
+                        ' ID_Proz. Otherwise the SELECT's column order decides the target column.
                         For i As Integer = 0 To objbstv.Tabelle.Columns.Count - 1
-                            zeile(i) = treff1.Item(i)
+                            zeile(If(i < 2, 1 - i, i)) = treff1.Item(i)
                         Next
 
                         Me.mobjDTtbl.Rows.Add(zeile)
@@ -715,7 +716,7 @@ Public Class frmSgpClsGefMasSuche
                             fndS = Me.mobjDTtbl.Select(ResourceStrings.LookupString(7989) & treff1(0).ToString &
                                                      ResourceStrings.LookupString(5455) & treff1(1).ToString &
                                                      ResourceStrings.LookupString(7994) & treff1(3).ToString &
-                                                     ResourceStrings.LookupString(6818) & treff1(5).ToString)
+                                                     ResourceStrings.LookupString(6818) & treff1(2).ToString)
 
                         End If
 
