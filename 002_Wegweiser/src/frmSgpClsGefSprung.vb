@@ -29,10 +29,10 @@ Public Class frmSgpClsGefSprung
             ' Both lookups need at least one matching row, or index 0 fails.
             aZeilen = dbUbgeftab.Tabelle.Select("A820=" & ModGeftab.Rows(iRw)(1).ToString)
 
-            sZeile(1) = aZeilen(0)("UntBereich")
+            sZeile(1) = aZeilen(0)("A825")
 
             aGefZeile = dbgeftab.Tabelle.Select("A810=" & ModGeftab.Rows(iRw)(0).ToString)
-            sZeile(2) = aGefZeile(0)("Status").ToString & "  -  " & aGefZeile(0)(2).ToString
+            sZeile(2) = aGefZeile(0)("A815").ToString & "  -  " & aGefZeile(0)(2).ToString
 
             SelectionGrid.Rows.Add(sZeile)
         Next
