@@ -210,6 +210,14 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 ScrollPanel.Controls.Remove(_scheduleRows(Nr).btnX)
                 ScrollPanel.Controls.Remove(_scheduleRows(Nr).cboGewerk)
                 ScrollPanel.Controls.Remove(_scheduleRows(Nr).lblZeileNr)
+                _scheduleRows(Nr).btnDown.Dispose()
+                _scheduleRows(Nr).btnUp.Dispose()
+                _scheduleRows(Nr).btnX.Dispose()
+                _scheduleRows(Nr).cboGewerk.Dispose()
+                _scheduleRows(Nr).lblZeileNr.Dispose()
+                For Each AlterBalken As clsBalken In _scheduleRows(Nr).LiBalken
+                    If AlterBalken.Zeitbalken IsNot Nothing Then AlterBalken.Zeitbalken.Dispose()
+                Next
             Next
             _scheduleRows.Clear()
             dbZeilen.HoleDaten(ResourceStrings.LookupString(35314) & _projectId.ToString & ResourceStrings.LookupString(137232), False, False)
