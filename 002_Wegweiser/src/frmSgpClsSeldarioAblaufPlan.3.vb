@@ -47,7 +47,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 				Dim rows() As DataRow = gw2.Tabelle.Select("Text='" & cboGewerk.Text & "'")
 				gwr("BstGewID") = clsSigePlanTools.FreieGewIdErmitteln.ToString
 				gwr("GwrTxt") = cboGewerk.Text
-				gwr("BstGewLfdNr") = iLfdNr + 1
+				gwr("BstGewLfdNr") = iLfdNr
 				gwr("BstAblaufID") = _projectId
 				gwr("Erledigt") = True
 				gw.Tabelle.Rows.Add(gwr)
@@ -156,8 +156,8 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 			ElseIf anzahl(0) > 0 Then
 				sFrage = ResourceStrings.LookupString(138824) & sFrage
 			End If
-			' Any answer other than No goes on with the deletion.
-			If clsSigePlanTools.MsgBox_JaNeinAbbrechen(sFrage) = MsgBoxResult.No Then Exit Sub
+			' Only Yes goes on with the deletion.
+			If clsSigePlanTools.MsgBox_JaNeinAbbrechen(sFrage) <> MsgBoxResult.Yes Then Exit Sub
 
 			ClearSelection()
 			objGefDBdaten.pfcSqlCmd(ResourceStrings.LookupString(139247) & lID.ToString, False)
