@@ -58,11 +58,11 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                                     ' Left takes the positive one, so the right edge stays put.
                                     ' Without snapping, Left 100 and Width 50 dragged by +20 give
                                     ' Left 120 and Width 30.
-                                    ZeitAkt.Zeitbalken.Width = MitFang(_scheduleRows(ZeitbalkenZeile).LiBalken(ZeitbalkenIndex).AnfangsWidth, -cxNeu, SnapDistance, xDifferenzNK, 0)
+                                    ZeitAkt.Zeitbalken.Width = MitFang(ZeitAkt.AnfangsWidth, -cxNeu, SnapDistance, xDifferenzNK, 0)
                                     ZeitAkt.Zeitbalken.Left = MitFang(ZeitAkt.AnfangsLeft, cxNeu, SnapDistance, xDifferenzVK, 0)
 
                                 Case DragMode2.BalkenSkalieren
-                                    ZeitAkt.Zeitbalken.Width = MitFang(ZeitAkt.AnfangsLeft, cxNeu, SnapDistance, xDifferenzVK, 0)
+                                    ZeitAkt.Zeitbalken.Width = MitFang(ZeitAkt.AnfangsWidth, cxNeu, SnapDistance, xDifferenzNK, 0)
 
                             End Select
 
