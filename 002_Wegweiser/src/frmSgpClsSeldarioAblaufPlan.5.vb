@@ -37,7 +37,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
                 End If
 
                 If innerhalbMarkierung = True Then
-                    If _dragStartY < _dragHandleLabel.Location.Y Or _dragStartY > _dragHandleLabel.Location.Y + hstart + _dragHandleLabel.Height Then
+                    If _dragStartY < _dragHandleLabel.Location.Y + hstart Or _dragStartY > _dragHandleLabel.Location.Y + hstart + _dragHandleLabel.Height Then
                         innerhalbMarkierung = False
                     End If
                 End If
@@ -187,6 +187,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         Try
             For Each db As clsBalken In _selectedBars
                 db.Zeitbalken.BorderColor = _barTextColor
+                db.Zeitbalken.BorderThickness = 1
             Next
             _selectedBars.Clear()
             BlinkTimer.Stop()
@@ -575,6 +576,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 
                     _barTemplate.Controls.Remove(db.Zeitbalken)
                     ListPanel.Controls.Remove(db.Zeitbalken)
+                    db.Zeitbalken.Dispose()
 
                     _scheduleRows(db.Zeilenr).LiBalken.Remove(db)
                 Next
