@@ -4,9 +4,9 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
     Private Sub CopySelectedBars(ByVal e As System.Object, ByVal g As System.EventArgs) Handles SaveMenuItem.Click
         Try
             For Each ddt As clsBalken In _selectedBars
-                ' Bars are appended without clearing, so copying twice queues the same bars twice
-                ' for the next paste.
-                _pendingBars.Add(ddt)
+                ' Bars are appended without clearing; a bar that is already queued is not added
+                ' again for the next paste.
+                If Not _pendingBars.Contains(ddt) Then _pendingBars.Add(ddt)
             Next
         Catch xErr As Exception
             lorreVel.clsJvErr.jvErr(xErr, True, "", "", False, ResourceStrings.LookupString(29313))
