@@ -132,6 +132,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
 
         ' Declining the save returns before Effect is set, so this handler does not enable the
         ' drop.
+        If Not g.Data.GetDataPresent(DataFormats.FileDrop) Then Exit Sub
         Dim y As Boolean = CType(Me.MdiParent, frmSgpClsStart).ObjID = 0
         If y Then
             Dim x As MsgBoxResult = MsgBox(ResourceStrings.LookupString(61209), MsgBoxStyle.YesNo, ResourceStrings.LookupString(15784))
