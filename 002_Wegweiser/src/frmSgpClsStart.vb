@@ -274,23 +274,25 @@ Public Class frmSgpClsStart
             Mtbl.HoleDaten(sql, True)
             Dim tbl As New DBDaten(AppGlobals.FDB)
             tbl.HoleDaten("Select * from BaustellenGewModule WHERE ID=-1", False)
+            Tbl2.HoleDaten("Select max(position) from BaustellenGewModule where BaustellenGewerkId=" & BstGewId, True)
+            Dim iOffset As Integer = 0
             For Each dr As DataRow In Mtbl.Tabelle.Rows
                 Dim drneu As DataRow = tbl.Tabelle.NewRow
                 drneu.Item("BaustellenGewerkid") = BstGewId
                 drneu.Item("ImportID") = dr.Item("ImportID")
                 drneu.Item("StatId") = "1"
-                Tbl2.HoleDaten("Select max(position) from BaustellenGewModule where BaustellenGewerkId=" & BstGewId, True)
                 If Tbl2.AnzahlZeilen = 0 Then
-                    drneu.Item("Position") = 1
+                    drneu.Item("Position") = 1 + iOffset
                 Else
                     ' MAX over no matching rows returns one row holding NULL, so this branch is
                     ' the usual empty case. A stored maximum of 4 gives position 5.
                     If Tbl2.Tabelle.Rows(0).Item(0) Is DBNull.Value Then
-                        drneu.Item("Position") = 1
+                        drneu.Item("Position") = 1 + iOffset
                     Else
-                        drneu.Item("Position") = CInt(Tbl2.Tabelle.Rows(0).Item(0).ToString) + 1
+                        drneu.Item("Position") = CInt(Tbl2.Tabelle.Rows(0).Item(0).ToString) + 1 + iOffset
                     End If
                 End If
+                iOffset += 1
                 tbl.Tabelle.Rows.Add(drneu)
             Next
             tbl.Speichern()
@@ -394,8 +396,8 @@ Public Class frmSgpClsStart
             clsJvErr.jvErr(ex)
         Finally
             ' Runs on every path out of this handler, including the early Exit Sub returns, so the
-            ' lock taken by Sigeplanbelegen is released whenever the handler is left.
-            clsSigePlanTools.Freigeben(Me.ObjID)
+            ' lock taken by Sigeplanbelegen is released whenever the close is not cancelled.
+            If Not e.Cancel Then clsSigePlanTools.Freigeben(Me.ObjID)
         End Try
     End Sub
     Private Sub tsmiBauablaufplan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConstructionPlanItem.Click
@@ -821,6 +823,7 @@ Public Class frmSgpClsStart
             fSgpBegpro2.Firmendatenladen()
             fSgpBegpro2.BringToFront()
         Catch ex As Exception
+            clsJvErr.jvErr(ex)
         End Try
     End Sub
 #End Region
