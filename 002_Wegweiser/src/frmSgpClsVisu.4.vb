@@ -75,6 +75,9 @@ Partial Public Class frmSgpClsVisu
             ChartArea.Height = PeriodEntries.Count * 19
             ChartArea.Visible = True
             ChartArea.BringToFront()
+            RemoveHandler ChartArea.MouseDown, AddressOf ChartMouseDown
+            RemoveHandler ChartArea.MouseUp, AddressOf SelectBarsInSelectionBox
+            RemoveHandler ChartArea.MouseMove, AddressOf ResizeSelectionBox
             AddHandler ChartArea.MouseDown, AddressOf ChartMouseDown
             AddHandler ChartArea.MouseUp, AddressOf SelectBarsInSelectionBox
             AddHandler ChartArea.MouseMove, AddressOf ResizeSelectionBox
@@ -222,14 +225,14 @@ Partial Public Class frmSgpClsVisu
             PlanPanel2.SuspendLayout()
             ' ZoomLevel is rebuilt from zero in each pass from the rightmost label edge.
             ZoomLevel = 0
-            For lineIndex As Integer = 0 To TopLineIndex
+            For lineIndex As Integer = 0 To TopLineIndex - 1
                 HiddenLines(lineIndex).Visible = False
             Next
             ' Pool counters restart at zero. Items beyond the new count stay hidden and are reused
             ' later.
             TopLineIndex = 0
             PlanPanel2.Controls.Clear()
-            For labelIndex As Integer = 0 To DummyCount
+            For labelIndex As Integer = 0 To DummyCount - 1
                 DummyLabels(labelIndex).Visible = False
             Next
             DummyCount = 0
@@ -286,6 +289,7 @@ Partial Public Class frmSgpClsVisu
                     ' The pool grows before indexing, so TopLineIndex is always a valid index
                     ' here.
                     If TopLineIndex >= HiddenLines.Count Then AddLinePool()
+                    HiddenLines(TopLineIndex).Visible = True
                     If Not TimelineHeaderPanel2.Controls.Contains(HiddenLines(TopLineIndex)) Then TimelineHeaderPanel2.Controls.Add(HiddenLines(TopLineIndex))
                     HiddenLines(TopLineIndex).Color = Color.Black
                     HiddenLines(TopLineIndex).BackColor = Color.Black
@@ -319,6 +323,7 @@ Partial Public Class frmSgpClsVisu
                     Dim lineBottom As Integer = TimelineHeaderPanel2.Height * (1 / 3)
 
                     If TopLineIndex >= HiddenLines.Count Then AddLinePool()
+                    HiddenLines(TopLineIndex).Visible = True
                     If Not TimelineHeaderPanel2.Controls.Contains(HiddenLines(TopLineIndex)) Then TimelineHeaderPanel2.Controls.Add(HiddenLines(TopLineIndex))
                     HiddenLines(TopLineIndex).Color = Color.Black
                     HiddenLines(TopLineIndex).BackColor = Color.Black
@@ -424,7 +429,7 @@ Partial Public Class frmSgpClsVisu
     Private Sub RenderActivityBars(ByVal fromDate As Date, ByVal toDate As Date)
         Try
             Dim startTime As Date = Now
-            For lineIndex As Integer = 0 To LineHeight
+            For lineIndex As Integer = 0 To LineHeight - 1
                 LinesToDraw.Item(lineIndex).Visible = False
                 PlanPanel2.Controls.Remove(LinesToDraw(lineIndex))
             Next
