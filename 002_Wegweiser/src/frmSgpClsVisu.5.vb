@@ -209,6 +209,7 @@ Partial Public Class frmSgpClsVisu
             Debug.WriteLine(txt & ThisTime.Subtract(ThisWindowsTimeStamp).Minutes & ResourceStrings.LookupString(137520) & ThisTime.Subtract(ThisWindowsTimeStamp).Seconds & ResourceStrings.LookupString(137506) & ThisTime.Subtract(ThisWindowsTimeStamp).Milliseconds & ResourceStrings.LookupString(137491))
 
         Catch ex As Exception
+            PlanPanel2.ResumeLayout()
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
@@ -219,7 +220,7 @@ Partial Public Class frmSgpClsVisu
     'bc07051
     Private Function FindTradeRowIndex(ByVal GewerkNummer As Integer) As Integer
 
-        Dim rtnZeilenNr As Integer = 1
+        Dim rtnZeilenNr As Integer = -1
         Try
             ' Only Gewerk rows match, and the first one wins.
             For i As Integer = 0 To PeriodEntries.Count - 1
@@ -241,7 +242,7 @@ Partial Public Class frmSgpClsVisu
     'bc07051
     Private Function FindSubRowIndex(ByVal Gefaehrdungsnummer As Integer) As Integer
 
-        Dim rtnZeilenNr As Integer = 1
+        Dim rtnZeilenNr As Integer = -1
         Try
             For i As Integer = 0 To PeriodEntries.Count - 1
                 ' Dependent and Mangel rows both count as hazard rows, and the first match wins.
