@@ -439,14 +439,14 @@ Partial Public Class frmSgpClsVisu
             If InteractionState < 2 Then
                 Exit Sub
             End If
+            ' IsBlinkOn is set by OnBarDoubleClick. The mouse-up that ends a double-click only
+            ' clears the flag and returns, so it does not commit a drag or change the
+            ' selection.
+            If IsBlinkOn Then
+                IsBlinkOn = False
+                Exit Sub
+            End If
             If DragPending Then
-                ' IsBlinkOn is set by OnBarDoubleClick. The mouse-up that ends a double-click only
-                ' clears the flag and returns, so it does not commit a drag or change the
-                ' selection.
-                If IsBlinkOn Then
-                    IsBlinkOn = False
-                    Exit Sub
-                End If
 
                 ' Herausfinden welcher Balken getroffen wurde '
                 clickedLabel = CType(sender, LabelMitBorderColor)
