@@ -209,8 +209,8 @@ Partial Public Class frmSgpClsVisu
             ToggleSelection(larb, lsichtbareganzeverschieben)
 
             If TitleLabel2.Text.Length < 20 Then
-                lDatBeg = Date.MaxValue
-                lDatEnd = Date.MinValue
+                lDatBeg = DateTimePicker.MinimumDateTime.AddDays(365)
+                lDatEnd = DateTimePicker.MaximumDateTime.AddDays(-365)
             Else
                 clsSigePlanTools.GesamtddauerinDatums(TitleLabel2.Text, lDatBeg, lDatEnd)
             End If
