@@ -80,6 +80,13 @@ Partial Public Class frmSgpClsVisu
                 KoordinationPanel.HorizontalScroll.Visible = True
                 KoordinationPanel.HorizontalScroll.Value = 0
                 KoordinationPanel.HorizontalScroll.Visible = False
+                For i As Integer = KoordinationPanel.Controls.Count - 1 To 0 Step -1
+                    Dim alt As Control = KoordinationPanel.Controls(i)
+                    Dim bild As Image = Nothing
+                    If TypeOf alt Is PictureBox Then bild = DirectCast(alt, PictureBox).Image
+                    alt.Dispose()
+                    If bild IsNot Nothing Then bild.Dispose()
+                Next
                 KoordinationPanel.Controls.Clear()
 
                 ' Entries that cover fewer than two rows are dropped, because a link needs two
@@ -239,9 +246,10 @@ Partial Public Class frmSgpClsVisu
                 End If
             End With
 
-            KoordinationPanel.ResumeLayout()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+        Finally
+            KoordinationPanel.ResumeLayout()
         End Try
     End Sub
 
@@ -368,6 +376,7 @@ Partial Public Class frmSgpClsVisu
         meexaAuswahl.Ende = Ende
         meexaAuswahl.bFuerSige20 = True
         meexaAuswahl.ShowDialog()
+        meexaAuswahl.Dispose()
     End Sub
 
     Private Sub OnLeftPanelMouseWheel(e As Object, g As System.Windows.Forms.MouseEventArgs) Handles ScrollablePanel.MouseWheel
@@ -429,8 +438,8 @@ Partial Public Class frmSgpClsVisu
 
             PlanPanel2.Update()
             ScrollablePanel.Update()
-            ' At value 0 KoordinationPanel is neither moved nor redrawn.
-            If MitKord And PlanPanel2.VerticalScroll.Value > 0 Then
+            ' KoordinationPanel follows at every value, including 0.
+            If MitKord Then
                 KoordinationPanel.VerticalScroll.Visible = True
                 KoordinationPanel.VerticalScroll.Value = PlanPanel2.VerticalScroll.Value
                 KoordinationPanel.VerticalScroll.Visible = False
@@ -487,6 +496,7 @@ Partial Public Class frmSgpClsVisu
                 .ShowDialog()
                 FadeEffect.BeginFadeOut(Me)
             End With
+            frmDokuVerwaltung.Dispose()
             ' Refreshes the button after the dialog closes.
             LoadDocumentationButton()
         Catch ex As Exception
@@ -495,10 +505,10 @@ Partial Public Class frmSgpClsVisu
     End Sub
 
     Private Sub OnFileDragEnter(e As Object, g As System.Windows.Forms.DragEventArgs) Handles DocumentationButton2.DragEnter
-        ' Only ObjID = 0 counts as unsaved here, while the button click tests for less than 1.
+        ' An ObjID below 1 counts as unsaved here, as in the button click.
         ' If the user declines, Effect is left unset and the drop is refused. DragEnter fires
         ' each time a drag enters the button, so the question can come again.
-        If (CBool(CType(MdiParent, frmSgpClsStart).ObjID = 0)) Then
+        If (CBool(CType(MdiParent, frmSgpClsStart).ObjID < 1)) Then
             Dim Mag = MsgBox(ResourceStrings.LookupString(61209), MsgBoxStyle.YesNo, ResourceStrings.LookupString(15784))
             If Mag = MsgBoxResult.Yes Then
                 CType(MdiParent, frmSgpClsStart).Speichern()
