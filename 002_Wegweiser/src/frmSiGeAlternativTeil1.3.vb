@@ -30,7 +30,7 @@ Partial Public Class frmSiGeAlternativTeil1
       ' Loads the table so NewRow gets its column layout. The new row is then appended and saved.
       j.HoleDaten("Select * From SiGeGefaehrdungenZuBBDetail", True, False)
       Dim rw As DataRow = j.Tabelle.NewRow
-      rw("SiGeBBID") = e
+      rw("SiGeGefaehrdungenZuBBID") = e
       rw("SiGeBBDetailID") = f
       j.Tabelle.Rows.Add(rw)
       j.Speichern("", Nothing)
@@ -109,7 +109,7 @@ Partial Public Class frmSiGeAlternativTeil1
 
         Dim e As AppGlobals.ComboItem = CType(ItemListBox.Items(f), AppGlobals.ComboItem)
         Dim r As DataRow = CType(e.Value, DataRow)
-        g = r("RegelwerkID").ToString
+        g = r("SiGeGewerkeID").ToString
         Dim s As New lorreVel.DBDaten(AppGlobals.FDB)
         s.HoleDaten("Select * From SiGeGefaehrdungenZuBBDetail Where SiGeGefaehrdungenZuBBID = " & v.ToString & " And SiGeBBDetailID = " & g.ToString, True, False)
         If s.AnzahlZeilen = 0 Then Exit Sub
@@ -171,7 +171,7 @@ Partial Public Class frmSiGeAlternativTeil1
       f = GetSelectedNodeNumber()
       If f = 0 Then Exit Sub
       SelectionComboBox.Items.Clear()
-      c.HoleDaten("Select distinct SiGeZustaendeZuBBID from SiGeGewerke where SiGeBBID=" & f.ToString, True, False)
+      c.HoleDaten("Select distinct RegelwerkID from SiGeZustaendeZuBB where SiGeBBID=" & f.ToString, True, False)
       If c.AnzahlZeilen = 0 Then
         b.HoleDaten("Select * From RGWText Where twTypText <> '' Order By twTyp", True, False)
       Else
@@ -200,8 +200,11 @@ Partial Public Class frmSiGeAlternativTeil1
         mnl = (Asc(buch(0)) - 64) * 1000
 
         If buch.Substring(1, 1) = "-" Then mnl += CInt(buch.Substring(2, 3))
-        ' SortedList.Add throws on a duplicate key. The exception is caught before the combo is
-        ' filled, so the combo then stays empty.
+        ' A key that is already taken moves on to the next free key, so SortedList.Add does not
+        ' meet a duplicate.
+        Do While l.ContainsKey(mnl)
+          mnl += 1
+        Loop
         l.Add(mnl, New AppGlobals.ComboItem(r("RegelwerkID"), buch))
       Next
       For Each kvp As KeyValuePair(Of Integer, AppGlobals.ComboItem) In l
@@ -326,7 +329,7 @@ Partial Public Class frmSiGeAlternativTeil1
       aowp = aov.Tabelle.NewRow
 
       aowp("SiGeBBID") = h
-      aowp("twTyp") = hg.Value
+      aowp("RegelwerkID") = hg.Value
       aov.Tabelle.Rows.Add(aowp)
       aov.Speichern("", Nothing)
 
