@@ -511,7 +511,7 @@ Fertig:
 Start:
             ' The body runs at most once; the loop only gives the early returns a block to leave.
             Do While 1
-                Dim frm As New frmSigeGewAuswahl
+                Using frm As New frmSigeGewAuswahl
                 Dim T As String = ""
                 If AccessLevel < 2 Then Exit Sub
                 frm.Text = ResourceStrings.LookupString(399325)
@@ -525,6 +525,7 @@ Start:
                 End If
                 CreateAlternativeLinkDirect(ResourceStrings.LookupString(407810), frm.AuswahlText, frm.AuswahlNr)
                 Exit Do
+                End Using
             Loop
 Fertig:
 
