@@ -190,10 +190,10 @@ Partial Public Class frmSiGeAlternativTeil1
 
     Private Sub ShowItemTooltip(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ItemListBox.MouseMove
         Try
-            ' Row index from the pointer position. Converting the Double rounds to nearest, with
-            ' halves going to the even number. Example: e.Y = 20, ItemHeight = 16 gives 1.25,
-            ' rounded to 1; with TopIndex = 3 the index is 4.
-            Dim index As Integer = CType(e.Y / ItemListBox.ItemHeight, Integer) + ItemListBox.TopIndex
+            ' Row index from the pointer position. Integer division drops the fraction, so any
+            ' point within a row maps to that row. Example: e.Y = 20, ItemHeight = 16 gives 1.25,
+            ' truncated to 1; with TopIndex = 3 the index is 4.
+            Dim index As Integer = (e.Y \ ItemListBox.ItemHeight) + ItemListBox.TopIndex
             Do While index < ItemListBox.Items.Count
 
                 ' The tip is replaced only when the pointer moves onto a different row, so moving
