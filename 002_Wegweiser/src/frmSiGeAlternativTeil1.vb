@@ -166,9 +166,9 @@ Partial Public Class frmSiGeAlternativTeil1
                 SuppressWarnings = False
             Else
                 HighlightStepLabel("")
-                SuppressCheckEvents = False
-                Me.EnableCheckBox.Checked = False
                 SuppressCheckEvents = True
+                Me.EnableCheckBox.Checked = False
+                SuppressCheckEvents = False
                 Me.SearchTextBox.Text = ""
                 Me.SearchTextBox.Enabled = False
                 Me.CloseButton.Enabled = False
