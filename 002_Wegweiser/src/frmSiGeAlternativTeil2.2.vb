@@ -256,7 +256,7 @@ Partial Class frmSiGeAlternativTeil2
     End Sub
     Private Sub DeletePosition(rowNumber As Integer)
         Try
-            If String.Equals(CStr(ComboBoxes(rowNumber - 1).Tag), "") Then Exit Sub
+            If String.Equals(CStr(ComboBoxes(rowNumber - 1).Tag), "") AndAlso Not String.Equals(ComboBoxes(rowNumber - 1).Text, ResourceStrings.LookupString(456714)) Then Exit Sub
             Dim recordId As Integer
             ' The placeholder row was never saved, so reloading is enough to drop it.
             If String.Equals(ComboBoxes(rowNumber - 1).Text, ResourceStrings.LookupString(456714)) Then
