@@ -145,7 +145,7 @@ Partial Public Class frmSiGeAlternativTeil2
         Dim index As Integer
         If Integer.TryParse(CType(sender, ComboBox).Name, index) Then
             ' Nothing is saved while no entry is selected.
-            If OptionBoxes.Item(index).SelectedIndex = -1 Then Exit Sub
+            If OptionBoxes.Item(index - 1).SelectedIndex = -1 Then Exit Sub
 
             SaveTarget(index)
         End If
