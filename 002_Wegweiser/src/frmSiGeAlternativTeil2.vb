@@ -154,7 +154,7 @@ Partial Public Class frmSiGeAlternativTeil2
                     ' Needs a selected entry; with SelectedIndex -1 this throws and nothing below
                     ' is saved. The list entry, the cached row and the stored row are updated
                     ' together so they show the same number.
-                    SelectionBox.Items(SelectionBox.SelectedIndex) = ThirdLabel.Text & CStr(j)
+                    SelectionBox.Items(SelectionBox.SelectedIndex) = New AppGlobals.ComboItem(_currentRow(ResourceStrings.LookupString(92355)), ThirdLabel.Text & ResourceStrings.LookupString(29325) & CStr(j))
                     _currentRow(ResourceStrings.LookupString(37827)) = j
                     Dim dbExistP As DBDaten = New DBDaten(AppGlobals.FDB)
                     dbExistP.HoleDaten(ResourceStrings.LookupString(456406) & _currentRow(ResourceStrings.LookupString(92355)).ToString, True, False)
