@@ -115,6 +115,7 @@ Partial Public Class frmSiGePlanClassic2
                 Dim iGefAct As Integer
                 ' Same-hazard rows must be next to each other for the header check below to open
                 ' one header per hazard; this relies on the sort by the SelSp columns.
+                ltGeFaDetails.Clear()
                 DatabaseMaintenance.InsertSortedRows(er.Tabelle.Rows, ltGeFaDetails, SelSp)
                 ' Reset for each trade so the first detail row always opens a header row, even if
                 ' the previous trade ended on the same hazard number.
@@ -357,6 +358,7 @@ Partial Public Class frmSiGePlanClassic2
                 SelSp.Add(ResourceStrings.LookupString(426876))
 
 
+                GefDetailDatarows.Clear()
                 DatabaseMaintenance.InsertSortedRows(gefAct.Tabelle.Rows, GefDetailDatarows, SelSp)
                 For Each drGefDetail As DataRow In GefDetailDatarows
                     ' A missing value counts as 0 here, unlike the 1 used when the chart is built.
