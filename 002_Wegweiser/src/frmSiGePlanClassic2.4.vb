@@ -20,9 +20,10 @@ Partial Public Class frmSiGePlanClassic2
             End If
 
             ' This gives _rowCount + 1 slots; the loop fills slots 0 to _rowCount - 1, and the
-            ' last slot stays Nothing.
+            ' last slot holds the top line.
             ReDim LineGroupItems(_rowCount)
             Dim topLine As New LinieGR
+            LineGroupItems(_rowCount) = topLine
             Dim lineWidth As Integer
             ' Lines are at least 100 px long, even when the panel's preferred width is
             ' smaller.
@@ -370,7 +371,7 @@ Partial Public Class frmSiGePlanClassic2
                     If entryRow(ResourceStrings.LookupString(44967)) Is DBNull.Value Then
                         entryColor = Color.Black
                     Else
-                        entryColor = clsSigePlanTools.UIntegerToColor(entryRow(ResourceStrings.LookupString(94401)).ToString)
+                        entryColor = clsSigePlanTools.UIntegerToColor(entryRow(ResourceStrings.LookupString(44967)).ToString)
                     End If
 
 
