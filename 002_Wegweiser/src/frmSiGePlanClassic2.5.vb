@@ -384,16 +384,16 @@ Partial Public Class frmSiGePlanClassic2
             PendingItems.Clear()
 
 
-            If PeriodItems.Count = 0 Then RefreshTimer.Enabled = False
-
             For Each aGruppe As BarGroup In PeriodItems
-                aGruppe.LinkLabel.BorderColor = DefaultBarBorderColor
+                aGruppe.LinkLabel.BorderColor = DefaultSegmentColor
                 aGruppe.LowerLine.BackColor = aGruppe.LowerLineColor
                 aGruppe.UpperLine.BackColor = aGruppe.UpperLineColor
                 aGruppe.LinkLabel.BorderThickness = 1
             Next
 
             PeriodItems.Clear()
+
+            If PeriodItems.Count = 0 Then RefreshTimer.Enabled = False
 
         Catch ex As Exception
         End Try
@@ -434,7 +434,7 @@ Partial Public Class frmSiGePlanClassic2
                         End If
                         ' The hovered bar is dragged here only if it is not already moved by
                         ' the loop above, so it is never shifted twice.
-                        If Not PendingItems.Contains(_planState.Entries(i)) Then
+                        If Not IsInitialized OrElse Not PendingItems.Contains(_planState.Entries(i)) Then
                             ApplyBarDrag(_planState.Entries(i), aPunktLink, aTageVersatz, aTageDauer)
                         End If
                     End If
@@ -597,7 +597,7 @@ Partial Public Class frmSiGePlanClassic2
 
                         Dim AHalbeHoehe As Integer = (AEineLeiter.LowerLine.Bottom - AEineLeiter.UpperLine.Bottom) / 2
 
-                        AEineLeiter.CaptionLabel.Left = AEineLeiter.UpperLine.Left + AEineLeiter.LinkLabel.Width + 2
+                        AEineLeiter.CaptionLabel.Left = AEineLeiter.LinkLabel.Left + AEineLeiter.LinkLabel.Width + 2
                         '---------------------------------------------
                         Exit For
                     End If
