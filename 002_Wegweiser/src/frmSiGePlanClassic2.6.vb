@@ -13,8 +13,8 @@ Partial Public Class frmSiGePlanClassic2
         Try
             ' Erst mal checken ob alles markiert ist
             For Each ebene1 As BarGroup In _planState.Groups
-                Dim startGefunden As Boolean
-                Dim endeGefunden As Boolean
+                Dim startGefunden As Boolean = False
+                Dim endeGefunden As Boolean = False
                 For Each olv As BarEntry In _planState.Entries
                     If olv.Row = ebene1.StartRow Then
                         startGefunden = True
@@ -74,6 +74,8 @@ Partial Public Class frmSiGePlanClassic2
             schrift.Dispose()
         Catch ex As Exception
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            gr.Dispose()
         End Try
     End Sub
     Private Sub TextBoxKeyDown(ByVal e As Object, ByVal a1 As KeyEventArgs)
@@ -99,6 +101,8 @@ Partial Public Class frmSiGePlanClassic2
             End If
         Catch ex As Exception
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            gr.Dispose()
         End Try
 
     End Sub
@@ -125,6 +129,9 @@ Partial Public Class frmSiGePlanClassic2
             Return breite
         Catch ex As Exception
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            schrift.Dispose()
+            gr.Dispose()
         End Try
 
     End Function
@@ -185,6 +192,7 @@ Partial Public Class frmSiGePlanClassic2
 
             If ActivePeriodIndex < 0 Or ActivePeriodIndex > _rowCount + 1 Then
                 MsgBox(ResourceStrings.LookupString(428535), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
+                Exit Sub
             End If
             Dim t1 As New DBDaten(AppGlobals.FDB)
             t1.HoleDaten(ResourceStrings.LookupString(134363) & nummer.ToString, False, False)
@@ -203,15 +211,15 @@ Partial Public Class frmSiGePlanClassic2
             If ergebnis <> System.Windows.Forms.DialogResult.OK Then
                 Exit Sub
             End If
-            If secondChecked And infoText.Length = 0 Then
-                MsgBox(ResourceStrings.LookupString(428501), MsgBoxStyle.Critical, ResourceStrings.LookupString(15202))
-                Exit Sub
-            End If
             firstChecked = bre.FirstCheckBox.Checked
             secondChecked = bre.SecondCheckBox.Checked
             firstEnabled = bre.FirstCheckBox.Enabled
             secondEnabled = bre.SecondCheckBox.Enabled
             infoText = bre.InfoTextBox.Text
+            If secondChecked And infoText.Length = 0 Then
+                MsgBox(ResourceStrings.LookupString(428501), MsgBoxStyle.Critical, ResourceStrings.LookupString(15202))
+                Exit Sub
+            End If
             If t1.AnzahlZeilen = 0 Then
                 Exit Sub
             End If
@@ -239,7 +247,7 @@ Partial Public Class frmSiGePlanClassic2
             jvErr(ex, True, "", "", False, Environment.StackTrace)
         End Try
     End Sub
-    Private Sub LoadRowState(ByVal zeile As Integer, ByRef firstChecked As Boolean, ByRef firstEnabled As Boolean, ByVal secondChecked As Boolean, _
+    Private Sub LoadRowState(ByVal zeile As Integer, ByRef firstChecked As Boolean, ByRef firstEnabled As Boolean, ByRef secondChecked As Boolean, _
                     ByRef secondEnabled As Boolean, ByRef infoText As String)
         Try
             Dim detail As New DBDaten(AppGlobals.FDB)
@@ -388,13 +396,12 @@ Partial Public Class frmSiGePlanClassic2
             Dim t1 As New DBDaten(AppGlobals.FDB)
             t1.HoleDaten(ResourceStrings.LookupString(428475) & nummer.ToString, False, False)
             Dim vorhanden As Boolean = t1.AnzahlZeilen > 0
-            ' Controls leave the panel only when the record still exists; if it is gone, the block
-            ' stays on screen.
+            ' Controls leave the panel whether or not the record still exists.
+            ScrollPanel.Controls.Remove(e.EndMarker)
+            ScrollPanel.Controls.Remove(e.TopLabel)
+            ScrollPanel.Controls.Remove(e.BarPanel)
+            ScrollPanel.Controls.Remove(e.StartMarker)
             If vorhanden Then
-                ScrollPanel.Controls.Remove(e.EndMarker)
-                ScrollPanel.Controls.Remove(e.TopLabel)
-                ScrollPanel.Controls.Remove(e.BarPanel)
-                ScrollPanel.Controls.Remove(e.StartMarker)
 
                 ' Delete marks the row, and Speichern then writes the deletion to the database.
                 t1.Tabelle.Rows(0).Delete()
@@ -456,6 +463,7 @@ Partial Public Class frmSiGePlanClassic2
         f.Ende = endDatum
 
         f.ShowDialog()
+        f.Dispose()
     End Sub
     Private Function FindIndexByNumber(ByVal nummer As Integer) As Integer
         ' If no row matches, the result is 1 rather than a "not found" value, so a miss looks like
