@@ -108,7 +108,7 @@ Partial Public Class frmSiGePlanClassic2
             End Select
 
             ' The form stays invisible while timeline, lines and grid are built, and becomes
-            ' visible again below only after all layout is done.
+            ' visible again below after all layout is done, or in the error handler.
             Me.Opacity = 0
 
 
@@ -141,7 +141,7 @@ Partial Public Class frmSiGePlanClassic2
                 Dim sngFontHeight As Single = FirstValueLabel.Font.Size
                 sngFontHeight = sngFontHeight / DatabaseUpdater.UiScale
                 FirstValueLabel.Font = New Font(ResourceStrings.LookupString(19988), sngFontHeight)
-                FirstValueLabel.Height = FirstValueLabel.Height * DatabaseUpdater.UiScale
+                FirstValueLabel.Height = FirstValueLabel.Height / DatabaseUpdater.UiScale
                 FirstValueLabel.Width = FirstValueLabel.Width / DatabaseUpdater.UiScale
                 SecondValueLabel.Height = SecondValueLabel.Height / DatabaseUpdater.UiScale
                 SecondValueLabel.Width = SecondValueLabel.Width / DatabaseUpdater.UiScale
@@ -184,6 +184,7 @@ Partial Public Class frmSiGePlanClassic2
 
         Catch ex As Exception
             ' Any error during load is reported here and not rethrown, so the form still opens.
+            Me.Opacity = 1
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
