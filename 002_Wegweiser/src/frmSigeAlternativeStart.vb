@@ -32,6 +32,7 @@ Public Class frmSigeAlternativeStart
     Public Sigename As String = ""
     Private bInspListe As Boolean = False
     Private bInLoad As Boolean = False
+    Private bGesperrt As Boolean = False
     Private nMandatoryBerecht As Integer
     Public OrgRecht As Integer = 3
 
@@ -98,7 +99,11 @@ Public Class frmSigeAlternativeStart
             ' A result of 1 from Sigeplanbelegen makes the form read-only. A result of 2 closes
             ' it.
             If nZw = 1 Then nMandatoryBerecht = 1
-            If nZw = 2 Then Me.Close()
+            If nZw = 2 Then
+                bGesperrt = True
+                Me.Close()
+                Exit Sub
+            End If
         Else
             PlanNameBox.Text = Sigename
             ' With ObjID 0 this inserts a new row and sets ObjID, so the child forms created below
@@ -183,6 +188,8 @@ Public Class frmSigeAlternativeStart
         ' reload changed parts.
         If keyData = (Keys.Tab Or Keys.Control) Then
             blnRet = True
+        Else
+            blnRet = MyBase.ProcessCmdKey(msg, keyData)
         End If
         Return blnRet
     End Function
@@ -233,7 +240,7 @@ Public Class frmSigeAlternativeStart
                 If Not BstID < 1 Then dRow("BstID") = BstID
                 tmpDBDatenSup.Tabelle.Rows.Add(dRow)
                 tmpDBDatenSup.Speichern("", Nothing)
-                ObjID = CInt(tmpDBDatenSup.Tabelle.Rows(0)("SigeplanNr").ToString)
+                ObjID = CInt(dRow("SigeplanNr").ToString)
             Else
                 tmpDBDatenSup.HoleDaten("SELECT * FROM dbSigeplan WHERE SigeplanNr = " + ObjID.ToString, True, False)
                 tmpDBDatenSup.Tabelle.Rows(0)("SigeplanName") = PlanNameBox.Text
@@ -246,6 +253,7 @@ Public Class frmSigeAlternativeStart
 
     Private Sub frmSigeAlternativeStart_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
+        If bGesperrt Then Exit Sub
         Try
 
             ' AkSigeplanNr is only set for a plan loaded at start, so an existing plan cannot be
@@ -268,6 +276,7 @@ Public Class frmSigeAlternativeStart
                         Exit Sub
                     Else
                         e.Cancel = True
+                        Exit Sub
                     End If
                 End If
             End If
@@ -297,8 +306,8 @@ Public Class frmSigeAlternativeStart
             clsJvErr.jvErr(ex, True, "", "", False)
         Finally
             ' Releases the plan taken by Sigeplanbelegen at load. Being in Finally, it runs on
-            ' every path through this handler, including the early exits.
-            clsSigePlanTools.Freigeben(ObjID)
+            ' every path through this handler that lets the form close, including the early exits.
+            If Not e.Cancel Then clsSigePlanTools.Freigeben(ObjID)
         End Try
     End Sub
 
