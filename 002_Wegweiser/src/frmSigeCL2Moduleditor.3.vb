@@ -377,7 +377,7 @@ Partial Public Class frmSigeCL2Moduleditor
             groupEnabled = FirstGroupBox.Enabled
 
 
-            If groupEnabled = False Then
+            If groupEnabled Then
 
                 FirstGroupBox.Enabled = False
             End If
