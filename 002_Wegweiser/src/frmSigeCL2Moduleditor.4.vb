@@ -391,7 +391,7 @@ Partial Public Class frmSigeCL2Moduleditor
                                     dba.Trennen()
                                     Application.DoEvents()
                                     If String.Equals(dba.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then
-                                        clsVerschl.Verschluesseln(FileOpenDialog.FileName, True)
+                                        clsVerschl.Verschluesseln(strPath, True)
                                     End If
                                     Exit Sub
                                 End If
@@ -426,7 +426,7 @@ Partial Public Class frmSigeCL2Moduleditor
 
                     .ShowDialog()
                     If .DialogResult = DialogResult.Cancel Then
-                        Exit Sub
+                        Exit Try
                     Else
                         ' An empty ProductName ends the method after the dialog without adding
                         ' anything. Only the SQL-type connection is passed to Verschluesseln
@@ -434,8 +434,11 @@ Partial Public Class frmSigeCL2Moduleditor
                         If AppGlobals.ProductName = "" Then
 
                             If Not dba Is Nothing Then
+                                Dim strDataSource As String = dba.Verbindung.DataSource
+                                dba.Trennen()
+                                Application.DoEvents()
                                 If String.Equals(dba.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then
-                                    clsVerschl.Verschluesseln(dba.Verbindung.DataSource, True)
+                                    clsVerschl.Verschluesseln(strDataSource, True)
                                 End If
                             End If
                             Exit Sub
@@ -561,7 +564,6 @@ Partial Public Class frmSigeCL2Moduleditor
                     temp_key_text = ResourceStrings.LookupString(177165)
                     temp_key_msgtyp = ResourceStrings.LookupString(177276)
                     temp_key_msgparent = ResourceStrings.LookupString(177258)
-                    temp_key_msgparent = ResourceStrings.LookupString(177220)
                 Case ResourceStrings.LookupString(7964)
                     temp_key_typ = ResourceStrings.LookupString(7964)
                     temp_key_searchtyp = ResourceStrings.LookupString(7962)
