@@ -70,14 +70,15 @@ Partial Public Class frmSigeCL2Moduleditor
             Else
                 baseName = v_name
             End If
-            Dim cmd As String = ResourceStrings.LookupString(177414) & baseName & ResourceStrings.LookupString(177473) & nr
+            Dim sqlName As String = baseName.Replace("'", "''")
+            Dim cmd As String = ResourceStrings.LookupString(177414) & sqlName & ResourceStrings.LookupString(177473) & nr
             dbt.HoleDaten(cmd, True, False)
             If dbt.Tabelle.Rows.Count > 0 Then
                 Dim zaehler As Integer = 1
-                cmd = ResourceStrings.LookupString(178878) & baseName & ResourceStrings.LookupString(178918) & nr
+                cmd = ResourceStrings.LookupString(178878) & sqlName & ResourceStrings.LookupString(178918) & nr
                 dbt.HoleDaten(cmd, True, False)
                 For zaehler = 1 To dbt.Tabelle.Rows.Count
-                    Dim suchRows() As DataRow = dbt.Tabelle.Select(ResourceStrings.LookupString(178897) & baseName & ResourceStrings.LookupString(60405) & zaehler & ResourceStrings.LookupString(178895))
+                    Dim suchRows() As DataRow = dbt.Tabelle.Select(ResourceStrings.LookupString(178897) & sqlName & ResourceStrings.LookupString(60405) & zaehler & ResourceStrings.LookupString(178895))
                     If suchRows.Count = 0 Then
                         endCount = zaehler
                         Exit For
@@ -177,7 +178,9 @@ Partial Public Class frmSigeCL2Moduleditor
                         id = -1
                     End If
                     NewObjID = SaveEntry(ResourceStrings.LookupString(7962), nrCopy_, datRow(ResourceStrings.LookupString(11752)).ToString(), id)
-                    SyncConnectionRows(CInt(datRow(ResourceStrings.LookupString(45339)).ToString()), NewObjID, db)
+                    If NewObjID <> 0 Then
+                        SyncConnectionRows(CInt(datRow(ResourceStrings.LookupString(45339)).ToString()), NewObjID, db)
+                    End If
                 Next
             Else
                 'Verbindung mit DBConnectionStr
@@ -185,10 +188,17 @@ Partial Public Class frmSigeCL2Moduleditor
                 dbT.HoleDaten(ResourceStrings.LookupString(179057) & nrOrg_.ToString(), True, False)
                 Dim datRow As DataRow
                 For Each datRow In dbT.Tabelle.Rows
-                    NewObjID = SaveEntry(ResourceStrings.LookupString(7962), nrCopy_, datRow(ResourceStrings.LookupString(58316)).ToString(), CInt(datRow(ResourceStrings.LookupString(98227)).ToString()))
-                    SyncConnectionRows(CInt(datRow(ResourceStrings.LookupString(95363)).ToString()), NewObjID, db)
-                    SyncDatabaseTables(CInt(datRow(ResourceStrings.LookupString(95363)).ToString()), NewObjID, db)
-                    CopyRecordsBetweenDatabases(CInt(datRow(ResourceStrings.LookupString(95363)).ToString()), NewObjID, db)
+                    Dim id As Integer
+                    Dim parsedOk As Boolean = Integer.TryParse(datRow(ResourceStrings.LookupString(98227)).ToString(), id)
+                    If parsedOk = False Then
+                        id = -1
+                    End If
+                    NewObjID = SaveEntry(ResourceStrings.LookupString(7962), nrCopy_, datRow(ResourceStrings.LookupString(58316)).ToString(), id)
+                    If NewObjID <> 0 Then
+                        SyncConnectionRows(CInt(datRow(ResourceStrings.LookupString(95363)).ToString()), NewObjID, db)
+                        SyncDatabaseTables(CInt(datRow(ResourceStrings.LookupString(95363)).ToString()), NewObjID, db)
+                        CopyRecordsBetweenDatabases(CInt(datRow(ResourceStrings.LookupString(95363)).ToString()), NewObjID, db)
+                    End If
                 Next
             End If
         Catch ex As Exception
@@ -343,17 +353,17 @@ Partial Public Class frmSigeCL2Moduleditor
                     If datRow.Item(1) Is DBNull.Value Then
                         outValue1 = ResourceStrings.LookupString(95157)
                     Else
-                        outValue1 = ResourceStrings.LookupString(22239) & datRow.Item(1).ToString() & ResourceStrings.LookupString(22239)
+                        outValue1 = ResourceStrings.LookupString(22239) & datRow.Item(1).ToString().Replace("'", "''") & ResourceStrings.LookupString(22239)
                     End If
                     If datRow.Item(2) Is DBNull.Value Then
                         outValue2 = ResourceStrings.LookupString(95157)
                     Else
-                        outValue2 = ResourceStrings.LookupString(22239) & datRow.Item(2).ToString() & ResourceStrings.LookupString(22239)
+                        outValue2 = ResourceStrings.LookupString(22239) & datRow.Item(2).ToString().Replace("'", "''") & ResourceStrings.LookupString(22239)
                     End If
                     If datRow.Item(3) Is DBNull.Value Then
                         outValue3 = ResourceStrings.LookupString(95157)
                     Else
-                        outValue3 = ResourceStrings.LookupString(22239) & datRow.Item(3).ToString() & ResourceStrings.LookupString(22239)
+                        outValue3 = ResourceStrings.LookupString(22239) & datRow.Item(3).ToString().Replace("'", "''") & ResourceStrings.LookupString(22239)
                     End If
                     msdb_addFix.pfcSqlCmd(ResourceStrings.LookupString(178473) & datRow.Item(0).ToString() & ResourceStrings.LookupString(19217) & outValue1 & ResourceStrings.LookupString(19217) & outValue2 & ResourceStrings.LookupString(19217) & outValue3 & ResourceStrings.LookupString(54824), False)
                 Next
