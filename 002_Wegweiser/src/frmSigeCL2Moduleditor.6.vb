@@ -35,7 +35,7 @@ Partial Public Class frmSigeCL2Moduleditor
                 ' Verknüpfung löschen 
                 Dim tabGmVerknKomponenten As New lorreVel.DBDaten(AppGlobals.FDB)
                 tabGmVerknKomponenten.HoleDaten(ResourceStrings.LookupString(196039) & gmkopf & ResourceStrings.LookupString(179244) & iWert, True, False)
-                If tabGmVerknKomponenten.AnzahlZeilen = 0 Then Exit Sub
+                If tabGmVerknKomponenten.AnzahlZeilen = 0 Then Continue For
                 tabGmVerknKomponenten.Tabelle.Rows(0).Delete()
                 tabGmVerknKomponenten.Speichern("", Nothing)
             Next
@@ -327,7 +327,7 @@ Partial Public Class frmSigeCL2Moduleditor
             SecondComboBox.Enabled = e
             ThirteenthButton.Enabled = e
             SecondListBox.Enabled = e
-            FirstButton2.Enabled = True
+            FirstButton2.Enabled = e
             SecondButton2.Enabled = e
         End If
         If e = False Then
