@@ -8,9 +8,9 @@ Partial Public Class frmSigeCL2Moduleditor
 
     Private Function CommitNodeEdit(newText As String, useNodeText As Boolean, node As TreeNode) As Boolean
         Try
-            ' The result is set to True before any check, so an exception caught below still
-            ' returns True and the label edit is not cancelled.
-            CommitNodeEdit = True
+            ' The result is set to False before any check, so an exception caught below
+            ' returns False and the label edit is cancelled.
+            CommitNodeEdit = False
             Dim prefix As String = ""
             Dim displayText As String = ""
 
