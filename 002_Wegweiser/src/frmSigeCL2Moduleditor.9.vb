@@ -65,9 +65,9 @@ Partial Public Class frmSigeCL2Moduleditor
                         Next
                         r.ItemIds = CLName
                         ' A node that is selected twice, or selected together with its own child,
-                        ' repeats the key here; Add then throws and the catch ends the load with
-                        ' _keyHistory left empty.
-                        _assignments.Add(artInd, r)
+                        ' repeats the key here; the entry is then stored once and intersects
+                        ' with itself, which changes nothing.
+                        _assignments(artInd) = r
 
                         ' The first parsed entry seeds the set without duplicates, and later
                         ' entries can only shrink it.
@@ -131,7 +131,7 @@ Partial Public Class frmSigeCL2Moduleditor
             For Each t As TreeNode In _selectedNodes
                 Dim add As Boolean
 
-                If Not Mid(ModuleTree.SelectedNode.Name, 1, 1) = ResourceStrings.LookupString(7962) Then Continue For
+                If Not Mid(t.Name, 1, 1) = ResourceStrings.LookupString(7962) Then Continue For
 
                 Integer.TryParse(Mid(t.Name, 2), iartID)
                 add = False
@@ -276,7 +276,7 @@ Partial Public Class frmSigeCL2Moduleditor
             Next
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
