@@ -7,14 +7,15 @@ Public Class frmSigeClsGefLoesch
     ''' </summary>
     Private bY1 As Int16 = CShort(35.0F * DatabaseUpdater.UiScale)
     ''' <summary>
-    ''' Computed once when the form is constructed, so later resizing does not change this paint
+    ''' Computed once when the form loads, so later resizing does not change this paint
     ''' boundary.
     ''' </summary>
-    Private bXMax As Int16 = CShort(Me.Width / 3)
+    Private bXMax As Int16
 
 
     Private Sub frmSigeClsGefLoesch_Load(sender As Object, e As EventArgs) Handles Me.Load
         Try
+            bXMax = CShort(Me.Width / 3)
             If DatabaseUpdater.DebugMode Then
                 Dim MeName As String = Me.Name
                 DatabaseUpdater.IncrementEntryCount(MeName)
