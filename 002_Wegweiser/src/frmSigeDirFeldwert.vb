@@ -316,7 +316,7 @@ Public Class frmSigeDirFeldwert
                 Hilfe.pdfNamedDest(Name & sufX, "")
             End If
             ' Escape closes with Cancel without writing back the list scope, unlike raus.
-            If e.KeyCode = Keys.Escape Then
+            If e.KeyCode = Keys.Escape AndAlso CancelButton IsNot Nothing Then
                 DialogResult = DialogResult.Cancel
                 Me.Close()
             End If
@@ -360,11 +360,12 @@ Public Class frmSigeDirFeldwert
 
                 End If
             End If
+            kuerzen = False
             CtlDreiButtons.HasChanged = True
 
             ' Any cell containing this phrase is emptied. Clearing Text raises TextChanged again
             ' with an empty cell.
-            If RtfAktuell.Rtf.Contains("Bitte auswählen") Then
+            If RtfAktuell.Text.Contains("Bitte auswählen") Then
                 MsgBox("Der Eintrag ist nicht gültig, bitte schränken Sie eine Auswahl ein.", MsgBoxStyle.Information, gJV)
                 RtfAktuell.Text = ""
                 Exit Sub
@@ -556,7 +557,7 @@ Public Class frmSigeDirFeldwert
             If e.KeyValue = Keys.Oemcomma Then
                 MsgBox("Es kann innerhalb der für die Begehung vorbereiteten Unterweisungsthemen kein weiterer Text eingegeben werden.")
                 Dim stelle As Integer = RtfAktuell.SelectionStart
-                RtfAktuell.Text = RtfAktuell.Text.Replace(vbNewLine, "")
+                RtfAktuell.Text = RtfAktuell.Text.Replace(vbLf, "")
                 RtfAktuell.SelectionStart = stelle
             End If
         End If
