@@ -54,10 +54,10 @@ Public Class frmSigeDirFldKoo
                 If Sigeneu = True And Wert = "Neue Gefahrenquelle noch nicht vorhanden" Then
                     Continue For
                 End If
-                ' FindString returns -1 when the category is not yet listed, so duplicate table
+                ' FindStringExact returns -1 when the category is not yet listed, so duplicate table
                 ' rows appear once. Categories already contained in the editor text are left out
                 ' as well.
-                If CoordCombo.FindString(Wert) <= -1 Then
+                If CoordCombo.FindStringExact(Wert) <= -1 Then
                     If Not Me.TextEditor.Text.Contains(Wert) Then
                         Me.CoordCombo.AddItem(Wert)
                     End If
@@ -216,7 +216,7 @@ Public Class frmSigeDirFldKoo
             ' skipped there do not count towards these first four rows.
             bControlVisible_HuptGew = (Me.CoordCombo.SelectedIndex <= 3)
             If bControlVisible_HuptGew Then
-                SetGewerke(CoordCombo.SelectedText)
+                SetGewerke(CoordCombo.GetItemText(CoordCombo.SelectedIndex, 0))
                 Me.HintLabel.Visible = True
                 Me.TradeCombo.Visible = True
             Else

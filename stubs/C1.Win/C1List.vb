@@ -110,6 +110,12 @@ Namespace C1.Win.C1List
             Me.Items.Clear()
         End Sub
 
+        ''' <summary>The text of one column of an entry; entries keep only their first column.</summary>
+        Public Overloads Function GetItemText(ByVal row As Integer, ByVal col As Integer) As String
+            If col <> 0 OrElse row < 0 OrElse row >= Me.Items.Count Then Return ""
+            Return Me.Items(row).ToString
+        End Function
+
         ''' <summary>The text of the chosen entry (the edit text while none is chosen).</summary>
         Public Shadows Property SelectedText As String
             Get
