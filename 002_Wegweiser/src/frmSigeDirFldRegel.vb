@@ -292,8 +292,8 @@ Public Class frmSigeDirFldRegel
 
         Dim letztElement As Boolean
 
-        ' Nothing selected shows the message; otherwise the selected link is removed.
-        If RuleList.SelectedItems.Count = 0 Then
+        ' Nothing selected or only one link left shows the message; otherwise the selected link is removed.
+        If RuleList.SelectedItems.Count = 0 Or RuleList.Items.Count <= 1 Then
             letztElement = True
         Else
             letztElement = False
@@ -542,7 +542,7 @@ Public Class frmSigeDirFldRegel
             Case Keys.Delete
                 Dim letztElement As Boolean
 
-                If RuleList.SelectedItems.Count = 0 Then
+                If RuleList.SelectedItems.Count = 0 Or RuleList.Items.Count <= 1 Then
                     letztElement = True
                 Else
                     letztElement = False
