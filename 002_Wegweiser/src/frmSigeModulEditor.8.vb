@@ -160,6 +160,7 @@ Partial Public Class frmSigeModuleditor
 
             TryRenameNode = True
         Catch ex As Exception
+            TryRenameNode = False
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 ExitHandle:
@@ -537,14 +538,16 @@ ExitHandle:
                     ' Sort key is (character code of the first letter minus 64) times 1000, so
                     ' groups starting with A get 1000 and B gets 2000. When the second character
                     ' matches the resource string, the next three characters are added. For
-                    ' example, B followed by that character and 012 gives 2012. This needs a group
-                    ' text of at least 5 characters.
+                    ' example, B followed by that character and 012 gives 2012. Group texts shorter
+                    ' than 5 characters keep the base key.
                     lGruppe = (Asc(sGruppe(0)) - 64) * 1000
-                    If sGruppe.Substring(1, 1) = ResourceStrings.LookupString(29325) Then lGruppe += CInt(sGruppe.Substring(2, 3))
+                    If sGruppe.Length >= 5 AndAlso sGruppe.Substring(1, 1) = ResourceStrings.LookupString(29325) Then lGruppe += CInt(sGruppe.Substring(2, 3))
                     If lGruppe = 1001 Then lGruppe = 1001
-                    ' SortedList.Add throws on a duplicate key. The Catch handler then reports the
-                    ' offending lGruppe value, and the combo box stays empty because items are
-                    ' added only after the loop.
+                    ' A key that is already taken is moved up to the next free one, because
+                    ' SortedList.Add throws on a duplicate key.
+                    While sorted.ContainsKey(lGruppe)
+                        lGruppe += 1
+                    End While
                     sorted.Add(lGruppe, New AppGlobals.ComboItem(rw(ResourceStrings.LookupString(40357)), sGruppe))
                 End If
             Next
@@ -676,12 +679,15 @@ ExitHandle:
 
             Dim dbte As New DBDaten(AppGlobals.SecondaryConnection)
             Dim zahl As New DBDaten(AppGlobals.FDB)
+            Dim bFallbackGeladen As Boolean = False
             ' Results are appended once per checked node with no de-duplication, so rows shared by
-            ' several nodes appear several times.
+            ' several nodes appear several times. The fallback list is added only once.
             For Each rw As Integer In x
                 zahl.HoleDaten(ResourceStrings.LookupString(441001) & rw.ToString, True, False)
 
                 If zahl.AnzahlZeilen = 0 Then
+                    If bFallbackGeladen Then Continue For
+                    bFallbackGeladen = True
                     dbte.HoleDaten(ResourceStrings.LookupString(174373), True, False)
                 Else
                     Dim abfrageWissenVer As String = ""
