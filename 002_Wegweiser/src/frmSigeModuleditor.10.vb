@@ -103,6 +103,7 @@ Partial Public Class frmSigeModuleditor
                         Next
                         isFirst = False
                     Else
+                        currentValues.Clear()
                         For Each row As DataRow In linkRows
                             currentValues.Add(row(ResourceStrings.LookupString(40357)).ToString)
                         Next
