@@ -302,10 +302,9 @@ Partial Public Class frmSigeModuleditor
                         DeleteButton.Text = ResourceStrings.LookupString(443942)
                         RefreshButton.Text = ResourceStrings.LookupString(443926)
 
-                        ' Only the text from the ninth character on is shown. EditSelectedModule
-                        ' keeps that same tail when it renames, so the part before it must be
-                        ' exactly the name plus separator built in LoadTreeData.
-                        NameTextBox.Text = Mid(trnSelectedNode_Temp.Text, 9)
+                        ' Only the text after the name plus separator built in LoadTreeData is
+                        ' shown. EditSelectedModule keeps that same tail when it renames.
+                        NameTextBox.Text = GetChapterTail(trnSelectedNode_Temp.Text)
 
                         BrowseButton.Visible = True
                         ' Stelle den Rahmen für Kapitel ein.
@@ -644,6 +643,7 @@ Partial Public Class frmSigeModuleditor
                 Else
                     blAntwort = False
                 End If
+                dlg.Dispose()
             Else
                 blAntwort = True
             End If
@@ -741,6 +741,7 @@ Partial Public Class frmSigeModuleditor
             dlgKapitelWahl.FreeModule1Label.Text = ResourceStrings.LookupString(443419)
 
             dlgKapitelWahl.ShowDialog()
+            dlgKapitelWahl.Dispose()
 
             ' Abbruch, wenn kein Text eingegeben wurde
             If AppGlobals.ProductName = "" Then
@@ -752,8 +753,8 @@ Partial Public Class frmSigeModuleditor
                 bdabwork.Tabelle.Rows(0)(ResourceStrings.LookupString(57376)) = AppGlobals.ProductName
                 bdabwork.Speichern("", Nothing)
                 ' The rename rebuilds the text in the same name-plus-separator layout as
-                ' LoadTreeData and keeps everything from the ninth character on.
-                trSelectedNodeTemp.Text = AppGlobals.ProductName & ResourceStrings.LookupString(46737) & Mid(trSelectedNodeTemp.Text, 9)
+                ' LoadTreeData and keeps everything after the old name and separator.
+                trSelectedNodeTemp.Text = AppGlobals.ProductName & ResourceStrings.LookupString(46737) & GetChapterTail(trSelectedNodeTemp.Text)
             End If
 
             ' Hinweis, wenn Anhänge vorhanden
@@ -769,6 +770,15 @@ Partial Public Class frmSigeModuleditor
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Sub
+
+    Private Function GetChapterTail(ByVal stNodeText As String) As String
+        Dim stTrenner As String = ResourceStrings.LookupString(46737)
+        Dim lgPos As Integer = If(String.IsNullOrEmpty(stTrenner), -1, stNodeText.IndexOf(stTrenner))
+        If lgPos < 0 Then
+            Return Mid(stNodeText, 9)
+        End If
+        Return stNodeText.Substring(lgPos + stTrenner.Length)
+    End Function
 
     Private Sub ApplySelectedRule()
         Dim fclAktiviert As Boolean = SourceListBox.SelectedItems.Count <> 0
