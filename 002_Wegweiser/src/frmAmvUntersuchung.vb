@@ -567,7 +567,7 @@ Public Class frmAmvUntersuchung
         If Not Me.ActionButtonPanel.CloseNachricht() Then
             e.Cancel = True
         End If
-        If ObjID <> Nothing Then DatabaseMaintenance.ClearRecordLock(AppGlobals.tbMitarbeiter, AppGlobals.clAmvUntersId, ObjID)
+        If ObjID <> Nothing AndAlso Not e.Cancel Then DatabaseMaintenance.ClearRecordLock(AppGlobals.tbMitarbeiter, AppGlobals.clAmvUntersId, ObjID)
         Dim iHoehe As Integer
         iHoehe = Me.Height
         ' The stored height is always the full Vorsorge-mode height. A non-Vorsorge form that is

@@ -396,7 +396,7 @@ Public Class frmMblCld
 
             ' This releases the lock for the current id, which after a first save is the new
             ' record's id.
-            If ObjID <> Nothing Then
+            If ObjID <> Nothing AndAlso Not e.Cancel Then
                 Call DatabaseMaintenance.ClearRecordLock("dbo.CldSpeicher", "iDB", ObjID)
             End If
         Catch ex As Exception

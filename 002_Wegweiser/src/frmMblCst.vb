@@ -657,7 +657,7 @@ Public Class frmMblCst
             End If
 
             ' A record that was never saved has no Id and therefore no lock to clear.
-            If ObjID = Nothing Then
+            If ObjID = Nothing OrElse e.Cancel Then
             Else
                 DatabaseMaintenance.ClearRecordLock("tblTempMainId", "Id", ObjID)
             End If

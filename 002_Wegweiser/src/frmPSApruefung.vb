@@ -469,7 +469,7 @@ Public Class frmPSApruefung
             e.Cancel = True
         End If
         ' Sperre freigeben
-        If ObjID <> Nothing Then
+        If ObjID <> Nothing AndAlso Not e.Cancel Then
             DatabaseMaintenance.ClearRecordLock("tblWzKontrolle", "PK_WzKontrolle", ObjID)
         End If
         Application.DoEvents()

@@ -310,7 +310,10 @@ Partial Public Class frmSchulungen
         My.Settings.frmSchulungen = Location
         My.Settings.Save()
         Dim cLcB As Boolean = Not ButtonBar.CloseNachricht()
-        If cLcB Then e.Cancel = True
+        If cLcB Then
+            e.Cancel = True
+            Exit Sub
+        End If
         ' An empty ObjID means no record was loaded, so there is no lock to clear.
         If ObjID <> Nothing Then
             DatabaseMaintenance.ClearRecordLock("qualiUndSch", "QualifikationSchulung", CStr(ObjID))

@@ -699,10 +699,9 @@ Partial Public Class frmUnfallstatistik
 
         If ButtonPanel.CloseNachricht = False Then
             e.Cancel = True
+            Exit Sub
         End If
 
-        ' This runs whether or not e.Cancel was set above, so a cancelled close still clears the
-        ' record lock.
         If ObjID <> Nothing Then
             DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(80167), ResourceStrings.LookupString(325323), ObjID)
         End If

@@ -268,6 +268,7 @@ Partial Public Class frmUnterweisung
         My.Settings.Save()
         If Not DialogButtons.CloseNachricht() Then
             e.Cancel = True
+            Exit Sub
         Else
             e.Cancel = False
         End If
