@@ -50,7 +50,7 @@ Partial Public Class frmSgpClsVisu
                     If Balkenzeile(ResourceStrings.LookupString(44967)) Is DBNull.Value Then
                         balkenfarbe = Color.Black
                     Else
-                        balkenfarbe = clsSigePlanTools.UIntegerToColor(CUInt(Balkenzeile(ResourceStrings.LookupString(94401)).ToString))
+                        balkenfarbe = clsSigePlanTools.UIntegerToColor(CUInt(Balkenzeile(ResourceStrings.LookupString(44967)).ToString))
                     End If
 
 

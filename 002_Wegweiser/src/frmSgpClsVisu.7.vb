@@ -541,14 +541,11 @@ Partial Public Class frmSgpClsVisu
             ScrollablePanel.Update()
 
             ' The coordination panel is hidden while its offset is set so it does not repaint
-            ' twice. It follows only nonzero offsets.
-            If PlanPanel2.VerticalScroll.Value > 0 Then
-                KoordinationPanel.Visible = False
-                KoordinationPanel.VerticalScroll.Value = PlanPanel2.VerticalScroll.Value
-                KoordinationPanel.Visible = True
-                RebuildChart()
-
-            End If
+            ' twice. It follows every offset, including 0.
+            KoordinationPanel.Visible = False
+            KoordinationPanel.VerticalScroll.Value = PlanPanel2.VerticalScroll.Value
+            KoordinationPanel.Visible = True
+            RebuildChart()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
