@@ -1222,7 +1222,6 @@ Public Class clsKopAustausch
                         dbZZeit.Tabelle.Rows.Add(drZZeit)
                         dbZZeit.Speichern("", Nothing)
                     Next
-                    dbZZeit.Speichern("", Nothing)
 
                     Dim dbQMod As New DBDaten(QuellDB)
                     dbQMod.HoleDaten(ResourceStrings.LookupString(91673) & drQFaGew(ResourceStrings.LookupString(36908)).ToString, True, False)

@@ -547,8 +547,8 @@ idGesetzt:
             My.Settings.Save()
             ' CloseNachricht returning False keeps the form open.
             If Not SecondaryButtonGroup.CloseNachricht() Then e.Cancel = True Else e.Cancel = False
-            If Not e.Cancel AndAlso Not ObjID = Nothing Then DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(158591), ResourceStrings.LookupString(61675), ObjID)
             If e.Cancel Then Exit Sub
+            If Not ObjID = Nothing Then DatabaseMaintenance.ClearRecordLock(ResourceStrings.LookupString(158591), ResourceStrings.LookupString(61675), ObjID)
             ' The first close with the flag unset only sets it; later closes show the selection
             ' dialog.
             If Not DatabaseUpdater.ReturnToSelection Then
