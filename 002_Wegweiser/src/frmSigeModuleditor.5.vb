@@ -102,7 +102,7 @@ Partial Public Class frmSigeModuleditor
                     ' Top-level entries may be reordered freely. Lower levels may only be
                     ' reordered among siblings with the same parent.
                     If nodeType = ResourceStrings.LookupString(7966) Then
-                        canMove = True
+                        canMove = (targetNode.Parent Is Nothing)
                     ElseIf movedNode.Parent.Name = targetNode.Parent.Name Then
                         canMove = True
                     Else
@@ -223,7 +223,7 @@ Partial Public Class frmSigeModuleditor
                         Next localRow
                         .Text = ResourceStrings.LookupString(176630)
                         .ExistingModuleComboBox.Visible = True
-                        .ExistingModuleComboBox.SelectedIndex = 0
+                        If .ExistingModuleComboBox.Items.Count > 0 Then .ExistingModuleComboBox.SelectedIndex = 0
                         .FreeModule2Label.Visible = True
                         .Selection1Label.Visible = True
                         .Selection2Label.Visible = True
@@ -282,7 +282,7 @@ Partial Public Class frmSigeModuleditor
                             If sourceConnection IsNot Nothing Then
                                 sourceConnection.Trennen()
                                 Application.DoEvents()
-                                If String.Equals(sourceConnection.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then clsVerschl.Verschluesseln(FileDialog.FileName, True)
+                                If String.Equals(sourceConnection.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then clsVerschl.Verschluesseln(sourcePath, True)
                                 Exit Sub
                             End If
                         End If
@@ -312,9 +312,13 @@ Partial Public Class frmSigeModuleditor
                 ' DialogResult.
                 .ShowDialog()
                 If AppGlobals.ProductName = "" Then 'Abbruch?
-                    ' This exit also skips the cleanup after End With, so a file-type source is
-                    ' re-encrypted here.
-                    If sourceConnection IsNot Nothing Then If String.Equals(sourceConnection.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then clsVerschl.Verschluesseln(sourceConnection.Verbindung.DataSource, True)
+                    ' This exit also skips the cleanup after End With, so the source is
+                    ' disconnected here and a file-type source is re-encrypted.
+                    If sourceConnection IsNot Nothing Then
+                        Dim openSource As String = sourceConnection.Verbindung.DataSource
+                        sourceConnection.Trennen()
+                        If String.Equals(sourceConnection.DBType.ToUpper, ResourceStrings.LookupString(36317)) Then clsVerschl.Verschluesseln(openSource, True)
+                    End If
                     Exit Sub
                 End If
                 If dialogMode <> 0 Then Cursor = Cursors.WaitCursor
@@ -393,7 +397,6 @@ Partial Public Class frmSigeModuleditor
                     defaultText = ResourceStrings.LookupString(177165)
                     typeLabel = ResourceStrings.LookupString(177276)
                     parentLabel = ResourceStrings.LookupString(177258)
-                    parentLabel = ResourceStrings.LookupString(177220)
                 Case ResourceStrings.LookupString(7964)
                     sameType = ResourceStrings.LookupString(7964)
                     parentType = ResourceStrings.LookupString(7962)
@@ -476,6 +479,7 @@ Partial Public Class frmSigeModuleditor
                 If parsed = False Then parentId = -1
             End If
             Dim newId As Integer = InsertRecord(nodeType, parentId, nodeText, 0)
+            If newId = 0 Then Exit Sub
             ' The stored text has no prefix. Only the tree caption is prefixed with ProductName,
             ' which is the prefix ApplyNodeText keeps.
             If nodeType = ResourceStrings.LookupString(7966) Then nodeText = AppGlobals.ProductName & ResourceStrings.LookupString(46737) & nodeText
@@ -487,6 +491,7 @@ Partial Public Class frmSigeModuleditor
                         ' with default texts at position 1. A new middle-level entry gets one
                         ' bottom-level child.
                         Dim buildingId As Integer = InsertRecord(ResourceStrings.LookupString(7962), newId, ResourceStrings.LookupString(177165), 1)
+                        If buildingId = 0 Then Exit Sub
                         Dim floorId As Integer = InsertRecord(ResourceStrings.LookupString(7964), buildingId, ResourceStrings.LookupString(60253), 1)
                     Case ResourceStrings.LookupString(7962)
                         Dim floorId As Integer = InsertRecord(ResourceStrings.LookupString(7964), newId, ResourceStrings.LookupString(60253), 1)
@@ -512,8 +517,8 @@ Partial Public Class frmSigeModuleditor
 
     ''' <summary>
     ''' Adds one row to the table for nodeType and returns its key. For a top-level row, ProductName
-    ''' is stored in place of a parent id. On a caught error it returns 0, which callers take as the
-    ''' id.
+    ''' is stored in place of a parent id. On a caught error it returns 0, which callers take as a
+    ''' failed insert.
     ''' </summary>
     Private Function InsertRecord(ByVal nodeType As String, ByVal parentId As Integer, ByVal text As String, ByVal position As Integer) As Integer
         Try
