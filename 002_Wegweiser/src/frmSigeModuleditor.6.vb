@@ -495,16 +495,16 @@ Partial Public Class frmSigeModuleditor
             Dim adr As New lorreVel.DBDaten(AppGlobals.FDB)
             For Each arsc As Integer In asl
                 adr.HoleDaten(ResourceStrings.LookupString(445306) & arsc.ToString, True, False)
-                If adr.AnzahlZeilen = 0 Then Return
+                If adr.AnzahlZeilen = 0 Then Continue For
                 ' Rows loaded from the database are only marked deleted, so the indexes stay valid
                 ' while the loop moves forward. Speichern then removes them in one step.
                 For j As Integer = 0 To adr.AnzahlZeilen - 1
                     adr.Tabelle.Rows(j).Delete()
                 Next
                 adr.Speichern()
-
-                ItemListBox2.Items.RemoveAt(0)
             Next
+
+            ItemListBox2.Items.RemoveAt(dieser)
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, ResourceStrings.LookupString(506), ResourceStrings.LookupString(506), False, ResourceStrings.LookupString(64))
         End Try
