@@ -401,7 +401,7 @@ Partial Public Class frmSigeModuleditor
                         Else
                             revOrtsteilName = revOrtsteilRow(1).ToString()
                         End If
-                        dbRevItemOrtsteil.pfcSqlCmd(LookupString(97535) & revOrtsteilRow(0).ToString() & LookupString(19217) & revOrtsteilName & LookupString(54824), False)
+                        dbRevItemOrtsteil.pfcSqlCmd(LookupString(97535) & revOrtsteilRow(0).ToString() & LookupString(19217) & revOrtsteilName.Replace("'", "''") & LookupString(54824), False)
                     Next
                 Else
                     ' For different DBTypes, rows are copied through a DataTable on FDB instead of
