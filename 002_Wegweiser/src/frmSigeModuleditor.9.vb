@@ -131,6 +131,7 @@ Partial Public Class frmSigeModuleditor
             End If
             ' Dropping a node on itself, or on any node with the same Name, changes nothing.
             If itemHover.Name = topItem.Name Then
+                SelectedNode.BackColor = SystemColors.Window
                 Exit Sub
             End If
             selectedLB = Mid(topItem.Name, 1, 1)
@@ -158,7 +159,7 @@ Partial Public Class frmSigeModuleditor
         End Try
 
         ' This clears the drop-target highlight left by OnTreeDragOver. It is reached only when
-        ' the Try block finishes or throws, not after an early Exit Sub.
+        ' the Try block finishes or throws; the same-name exit clears it itself.
         SelectedNode.BackColor = SystemColors.Window
 #End Region
 
@@ -254,7 +255,7 @@ Partial Public Class frmSigeModuleditor
 
     End Sub
 
-    Private Sub OnSuppressKeyPress(ByVal sender As Object, ByVal e As KeyEventArgs) Handles ReadOnlyTextBox.KeyUp
+    Private Sub OnSuppressKeyPress(ByVal sender As Object, ByVal e As KeyEventArgs) Handles ReadOnlyTextBox.KeyDown
 #Region "Declarations + Zuweisung"
 
 
@@ -331,6 +332,7 @@ Partial Public Class frmSigeModuleditor
                     e.Graphics.FillRectangle(Brushes.LightBlue, e.Bounds)
                 End If
             End If
+            tempitem.Dispose()
             Using tempbrush As New SolidBrush(e.ForeColor)
                 ' Index is -1 when an empty list is drawn, so no item text is read then.
                 If e.Index > -1 Then
@@ -356,6 +358,7 @@ Partial Public Class frmSigeModuleditor
                     e.Graphics.FillRectangle(Brushes.LightBlue, e.Bounds)
                 End If
             End If
+            tempitem.Dispose()
             Using tempbrush As New SolidBrush(e.ForeColor)
                 If e.Index > -1 Then
                     e.Graphics.DrawString(SourceListBox.GetItemText(SourceListBox.Items(e.Index)), e.Font, tempbrush, CType(e.Bounds, RectangleF))
@@ -431,6 +434,7 @@ Partial Public Class frmSigeModuleditor
                     e.Graphics.FillRectangle(Brushes.LightBlue, e.Bounds)
                 End If
             End If
+            tempitem.Dispose()
             Using tempbrush As New SolidBrush(e.ForeColor)
                 If e.Index > -1 Then
                     e.Graphics.DrawString(ItemListBox2.GetItemText(ItemListBox2.Items(e.Index)), e.Font, tempbrush, CType(e.Bounds, RectangleF))
@@ -568,6 +572,7 @@ Partial Public Class frmSigeModuleditor
                         Dim h As New SolidBrush(SystemColors.Highlight)
                         e.Graphics.FillRectangle(h, b)
                         h.Dispose()
+                        myPen.Dispose()
                         e.Graphics.DrawString(e.Node.Text, font, Brushes.White, e.Node.Bounds.Left, e.Node.Bounds.Top)
 
                     Else
@@ -577,6 +582,8 @@ Partial Public Class frmSigeModuleditor
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            gr.Dispose()
         End Try
 #End Region
 
@@ -617,9 +624,9 @@ Partial Public Class frmSigeModuleditor
                     ' Y 80 means the anchor is above, so the walk goes upward from the selection.
                     If top < bottom Then
                         Dim upNode As TreeNode = Me.ModuleTree.SelectedNode.PrevVisibleNode
-                        ' The walk stops at the first node whose Text equals the anchor's or the
-                        ' first root node's. Matching is by Text, not by reference.
-                        Do Until (String.Equals(upNode.Text, RootNode.Text) Or String.Equals(upNode.Text, Me.ModuleTree.Nodes(0).Text))
+                        ' The walk stops at the anchor node, the first root node or the start of
+                        ' the tree. Matching is by reference, not by Text.
+                        Do Until (upNode Is Nothing OrElse upNode Is RootNode OrElse upNode Is Me.ModuleTree.Nodes(0))
                             If Mid(upNode.Name, 1, 1) = "|" Then
                                 _selectedNodes.Add(upNode)
                             End If
@@ -628,9 +635,9 @@ Partial Public Class frmSigeModuleditor
 
                     Else
                         Dim downNode As TreeNode = Me.ModuleTree.SelectedNode.NextVisibleNode
-                        ' Going downward, the walk ends only at a node whose Text equals the
-                        ' anchor's.
-                        Do Until (String.Equals(downNode.Text, RootNode.Text))
+                        ' Going downward, the walk ends at the anchor node or the end of the
+                        ' tree.
+                        Do Until (downNode Is Nothing OrElse downNode Is RootNode)
                             If Mid(downNode.Name, 1, 1) = "|" Then
                                 _selectedNodes.Add(downNode)
                             End If
