@@ -528,7 +528,9 @@ Partial Public Class frmSigePlanClassic
             AddHandler SecondaryComboBox.SelectedIndexChanged, AddressOf OnSubmitClicked
 
             EntryNumber = NextSequenceNumber()
+            If EntryNumber = 0 Then Exit Sub
             Dim RecordId As Integer = InsertRecord(EntryNumber, TradeName, 0)
+            If RecordId = 0 Then Exit Sub
 
             Dim NewNode As New TreeNode()
             NewNode.Name = ResourceStrings.LookupString(7962) & EntryNumber.ToString
