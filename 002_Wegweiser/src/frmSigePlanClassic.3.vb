@@ -67,6 +67,7 @@ Partial Public Class frmSigePlanClassic
                 AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.SiGePlan
 
                 Dim showd As DialogResult = MAAuswahl.ShowDialog
+                MAAuswahl.Dispose()
                 AppGlobals.ActiveTab = svklar
 
                 If showd <> Windows.Forms.DialogResult.OK Then
