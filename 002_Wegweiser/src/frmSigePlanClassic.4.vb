@@ -280,7 +280,7 @@ Partial Public Class frmSigePlanClassic
                     data.Tabelle.Rows(0).Item("APG_APL_Replin") = 1
                 Else
                     data.Tabelle.Rows(0).Item("APG_APL_ID_Replin") = DBNull.Value
-                    data.Tabelle.Rows(0).Item("PLB_ArbeitsplatzReplin_ist") = 0
+                    data.Tabelle.Rows(0).Item("APG_APL_Replin") = 0
                     PlanActiveCheck.Checked = False
                     PlanTypeCombo.Text = ""
                 End If
@@ -326,13 +326,13 @@ Partial Public Class frmSigePlanClassic
                 If Trim(PlanTypeCombo.Text).Length = 0 Then
                     If Equals(PlanVisibleCheck.Tag, "txtOnly") Then
                         data.Tabelle.Rows(0).Item("PLB_ArbeitsplatzReplin_ist") = 1
-                        data.Tabelle.Rows(0).Item("APG_APL_ID_Replin") = DBNull.Value
+                        data.Tabelle.Rows(0).Item("PLB_APL_ID_Replin") = DBNull.Value
                     Else
                         If PlanVisibleCheck.Checked Then
                             data.Tabelle.Rows(0).Item("PLB_ArbeitsplatzReplin_ist") = 1
-                            data.Tabelle.Rows(0).Item("APG_APL_ID_Replin") = DBNull.Value
+                            data.Tabelle.Rows(0).Item("PLB_APL_ID_Replin") = DBNull.Value
                         Else
-                            data.Tabelle.Rows(0).Item("APG_APL_ID_Replin") = "Aufgabe ja/nein"
+                            data.Tabelle.Rows(0).Item("PLB_APL_ID_Replin") = "Aufgabe ja/nein"
                             data.Tabelle.Rows(0).Item("PLB_ArbeitsplatzReplin_ist") = 0
                         End If
                     End If
@@ -341,7 +341,7 @@ Partial Public Class frmSigePlanClassic
                         PlanVisibleCheck.Enabled = True
                     End If
                 Else
-                    data.Tabelle.Rows(0).Item("APG_APL_ID_Replin") = PlanTypeCombo.Text
+                    data.Tabelle.Rows(0).Item("PLB_APL_ID_Replin") = PlanTypeCombo.Text
                     data.Tabelle.Rows(0).Item("PLB_ArbeitsplatzReplin_ist") = 0
                     PlanActiveCheck.Checked = True
                     PlanVisibleCheck.Enabled = False
@@ -404,16 +404,16 @@ Partial Public Class frmSigePlanClassic
                 ' Clearing first keeps repeated calls from stacking entries.
                 items.Clear()
                 data.HoleDaten("Select PLZ_ID, PLZ_PLTTiefe, APL_ID, APL_Synonym from PLAETZE 
-                                Left Join PLAETZE_BAUGRUPPEN ON  PLB_PLZ_ID = PLB_ID  
+                                Left Join PLAETZE_BAUGRUPPEN ON  PLB_PLZ_ID = PLZ_ID  
                                 Left Join ARBEITSPLAETZE on PLB_APL_ID = APL_ID
                                 where PLZ_ID = " & PlanId & "
                                  Order by APL_Synonym ASC", True, False)
 
                 For Each row As DataRow In data.Tabelle.Rows
-                    Dim hasValue As Boolean = row.Item("APG_APL_ID_Replin") IsNot System.DBNull.Value
+                    Dim hasValue As Boolean = row.Item("APL_Synonym") IsNot System.DBNull.Value
                     If hasValue Then
-                        If Not Equals(row.Item("APG_APL_ID_Replin"), "Aufgabe ja/nein") Then
-                            PlanTypeCombo.Items.Add(row.Item("APG_APL_ID_Replin"))
+                        If Not Equals(row.Item("APL_Synonym"), "Aufgabe ja/nein") Then
+                            PlanTypeCombo.Items.Add(row.Item("APL_Synonym"))
                         End If
                     End If
                 Next
@@ -554,6 +554,7 @@ Partial Public Class frmSigePlanClassic
                     pickerRow.EndPicker.Enabled = False
                 Next
             End If
+            IsUpdating = False
 
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "txtOnly")
@@ -633,6 +634,7 @@ Partial Public Class frmSigePlanClassic
 
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "txtOnly")
+            IsUpdating = False
             Exit Sub
         End Try
     End Sub
