@@ -154,10 +154,9 @@ Partial Public Class frmSigePlanClassic
                         Return
                     End If
 
-                    ' Here the full picker values, time included, are stored, not only the date
-                    ' part.
-                    dbSuche.Tabelle.Rows(0).Item(ResourceStrings.LookupString(44623)) = DatePickerRows(ZeitraumId - 1).StartPicker.Value
-                    dbSuche.Tabelle.Rows(0).Item(ResourceStrings.LookupString(44981)) = DatePickerRows(ZeitraumId - 1).EndPicker.Value
+                    ' Here only the date part of the picker values is stored.
+                    dbSuche.Tabelle.Rows(0).Item(ResourceStrings.LookupString(44623)) = DatePickerRows(ZeitraumId - 1).StartPicker.Value.Date
+                    dbSuche.Tabelle.Rows(0).Item(ResourceStrings.LookupString(44981)) = DatePickerRows(ZeitraumId - 1).EndPicker.Value.Date
                     dbSuche.Speichern("", Nothing)
                     bRechtsAnders = True
 
@@ -172,7 +171,7 @@ Partial Public Class frmSigePlanClassic
                     End If
 
                     If s1 Then
-                        dbSuche.Tabelle.Rows(0).Item(ResourceStrings.LookupString(44981)) = DatePickerRows(ZeitraumId - 1).EndPicker.Value
+                        dbSuche.Tabelle.Rows(0).Item(ResourceStrings.LookupString(44981)) = DatePickerRows(ZeitraumId - 1).EndPicker.Value.Date
                         dbSuche.Speichern("", Nothing)
                     End If
                 End If
@@ -604,7 +603,7 @@ Partial Public Class frmSigePlanClassic
                 Exit Sub
             End If
 
-            Dim iIndex As Integer = PlanOptionChecks.SelectedIndex
+            Dim iIndex As Integer = e.Index
             Dim AkText As AppGlobals.ComboItem = DirectCast(PlanOptionChecks.Items(iIndex), AppGlobals.ComboItem)
             Dim dbSpeicher As New DBDaten(AppGlobals.FDB)
 
