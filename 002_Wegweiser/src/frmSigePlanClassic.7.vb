@@ -163,8 +163,10 @@ Partial Public Class frmSigePlanClassic
                 If blnIstStart Then
                     DatePickerRows.Item(intP - 1).EndPicker.Value = DatePickerRows.Item(intP - 1).StartPicker.Value
                     If g Then
+                        RemoveHandler DatePickerRows.Item(intP - 1).StartPicker.CloseUp, AddressOf OnDatePickerCloseUp
                         AddHandler DatePickerRows.Item(intP - 1).StartPicker.CloseUp, AddressOf OnDatePickerCloseUp
                     Else
+                        RemoveHandler DatePickerRows.Item(intP - 1).StartPicker.Leave, AddressOf OnDatePickerLeave
                         AddHandler DatePickerRows.Item(intP - 1).StartPicker.Leave, AddressOf OnDatePickerLeave
                     End If
                 End If
@@ -331,13 +333,13 @@ Partial Public Class frmSigePlanClassic
                         DatePickerRows(i).StartPicker.CustomFormat = DatabaseUpdater.GetShortDatePattern()
                     End If
                     dt = ListEntries.Item(i).Start
-                    DatePickerRows(i).StartPicker.Value = dt
+                    If dt >= DatePickerRows(i).StartPicker.MinDate Then DatePickerRows(i).StartPicker.Value = dt
                     Call UpdatePlanDatesByNode(i + 1)
                     If DatePickerRows(i).EndPicker.Format = DateTimePickerFormat.Custom Then
                         DatePickerRows(i).EndPicker.Format = DateTimePickerFormat.Short
                         DatePickerRows(i).EndPicker.CustomFormat = DatabaseUpdater.GetShortDatePattern()
                     End If
-                    DatePickerRows(i).EndPicker.Value = ListEntries.Item(i).Ende
+                    If ListEntries.Item(i).Ende >= DatePickerRows(i).EndPicker.MinDate Then DatePickerRows(i).EndPicker.Value = ListEntries.Item(i).Ende
 
                     Call UpdateStartDateByNode(i + 1)
                     If AccessLevel = 2 Then DatePickerRows(i).ClearButton.Enabled = True
@@ -357,11 +359,11 @@ Partial Public Class frmSigePlanClassic
                 While i2 <= i1
                     DatePickerRows(i2).StartPicker.Format = DateTimePickerFormat.Short
                     DatePickerRows(i2).StartPicker.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                    DatePickerRows(i2).StartPicker.Value = ListEntries.Item(i2).Start
+                    If ListEntries.Item(i2).Start >= DatePickerRows(i2).StartPicker.MinDate Then DatePickerRows(i2).StartPicker.Value = ListEntries.Item(i2).Start
                     Call UpdatePlanDatesByOrder(i2 + 1)
                     DatePickerRows(i2).EndPicker.Format = DateTimePickerFormat.Short
                     DatePickerRows(i2).EndPicker.CustomFormat = DatabaseUpdater.GetShortDatePattern()
-                    DatePickerRows(i2).EndPicker.Value = ListEntries.Item(i2).Ende
+                    If ListEntries.Item(i2).Ende >= DatePickerRows(i2).EndPicker.MinDate Then DatePickerRows(i2).EndPicker.Value = ListEntries.Item(i2).Ende
                     Call UpdateEndDateByOrder(i2 + 1)
                     If AccessLevel = 2 Then DatePickerRows(i2).ClearButton.Enabled = True
                     Call pfe()
@@ -526,7 +528,7 @@ Partial Public Class frmSigePlanClassic
             If dtl.AnzahlZeilen > 0 Then
                 If Not (dtl.Tabelle.Rows(0).Item(0) Is DBNull.Value) Then
                     dts = CDate(dtl.Tabelle.Rows(0).Item(0))
-                    dte = CDate(dtl.Tabelle.Rows(0).Item(1))
+                    If Not (dtl.Tabelle.Rows(0).Item(1) Is DBNull.Value) Then dte = CDate(dtl.Tabelle.Rows(0).Item(1))
                 End If
             End If
 
@@ -562,6 +564,7 @@ Partial Public Class frmSigePlanClassic
                 .Start = dts
                 .Ende = dte
                 .ShowDialog()
+                .Dispose()
             End With
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
