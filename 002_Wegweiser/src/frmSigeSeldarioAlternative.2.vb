@@ -332,6 +332,9 @@ Partial Public Class frmSigeSeldarioAlternative
             End If
 
             TitleLabel2.BringToFront()
+            RemoveHandler TitleLabel2.MouseDown, AddressOf OnSelectionMouseDown
+            RemoveHandler TitleLabel2.MouseMove, AddressOf OnSelectionMouseMove
+            RemoveHandler TitleLabel2.MouseUp, AddressOf OnScrollUpdateSelection
             AddHandler TitleLabel2.MouseDown, AddressOf OnSelectionMouseDown
             AddHandler TitleLabel2.MouseMove, AddressOf OnSelectionMouseMove
             AddHandler TitleLabel2.MouseUp, AddressOf OnScrollUpdateSelection
@@ -735,6 +738,12 @@ Partial Public Class frmSigeSeldarioAlternative
             ContentPanel.VerticalScroll.Value = VerticalScroll.Value
 
         Catch ex As Exception
+            If e = False Then
+                PanelTimeline.ResumeLayout()
+                PanelTimeline.Visible = True
+            End If
+            HeaderPanel.ResumeLayout()
+            HeaderPanel.Visible = True
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
