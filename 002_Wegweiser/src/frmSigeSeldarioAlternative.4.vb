@@ -68,7 +68,7 @@ Partial Class frmSigeSeldarioAlternative
                 Dim odResult As New DBDaten(AppGlobals.FDB)
                 ' If no row comes back or Verknuepfung is null, the value counts as 0. The new row
                 ' gets that value plus one, so 4 gives 5.
-                odResult.HoleDaten("SELECT TOP(1) Verknuepfung FROM GaebGewerke WHERE ProjektIndex = " & CStr(ConstructionId), True, False)
+                odResult.HoleDaten("SELECT TOP(1) Verknuepfung FROM GaebGewerke WHERE ProjektIndex = " & CStr(ConstructionId) & " ORDER BY Verknuepfung DESC", True, False)
                 Dim alVerknuepfung As Integer
                 If odResult.AnzahlZeilen = 0 Then
                     alVerknuepfung = 0
@@ -110,7 +110,7 @@ Partial Class frmSigeSeldarioAlternative
                 'button
                 ach.Name = "btnGewOhne" + oNewRow(ResourceStrings.LookupString(452951)).ToString
 
-                Groups(Groups.Count - 1).rowId = oConDat.Tabelle.Rows(0).Item("verknuepfung").ToString
+                Groups(Groups.Count - 1).rowId = oNewRow.Item("verknuepfung").ToString
                 bGanzAnders = True
 
                 'Txt
@@ -208,10 +208,12 @@ Partial Class frmSigeSeldarioAlternative
         Try
             Dim intaltindex As Integer = 0
             If IsPanning Then Exit Sub
-            ' The part after the first five characters of Name must be the integer Nummer. "xx"
+            ' The part after the first five characters of Name (after "txbBezeichnung" for trades
+            ' created in this form) must be the integer Nummer. "xx"
             ' marks an unsaved row and is skipped. A shorter Name throws, and the exception is
             ' caught below.
             Dim altname As String = e.Name.Substring(5, e.Name.Length - 5)
+            If e.Name.StartsWith("txbBezeichnung") Then altname = e.Name.Substring(14)
             If String.Equals(altname, "xx") Then Exit Sub
             Dim erfolg As Boolean = Integer.TryParse(altname, intaltindex)
             If Not erfolg Then Throw New Exception(ResourceStrings.LookupString(446562))
