@@ -173,5 +173,9 @@ Partial Class frmSigeSeldarioAlternative
     ''' message queue, or zero if none has it. Ansi has no effect here because the function takes no
     ''' string arguments.
     ''' </summary>
-    Public Declare Ansi Function GetFocus Lib "USER32.DLL" () As Long
+    Public Shared Function GetFocus() As Long
+        Return GetFocusHandle().ToInt64()
+    End Function
+
+    Private Declare Ansi Function GetFocusHandle Lib "USER32.DLL" Alias "GetFocus" () As IntPtr
 End Class
