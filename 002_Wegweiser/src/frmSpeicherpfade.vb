@@ -111,6 +111,7 @@ Public Class frmSpeicherpfade
         If DatabaseUpdater.AlreadyResolved = True Then
             Me.DbPathGroup.Text = "2Base Installationsverzeichnis auf dem SQL-Server"
             Me.DbPathBox.Text = exCfgSqlInstServername
+            TextBoxTextChanged = False
             Me.DbPathGroup.Enabled = False
 
         ElseIf DatabaseUpdater.DatabaseConnectionsCreated = True And DatabaseUpdater.AlreadyResolved = False Then
@@ -374,6 +375,7 @@ Public Class frmSpeicherpfade
             Catch ex As Exception
 
                 jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+                kRet = False
 
             End Try
 
