@@ -152,7 +152,7 @@ Public Class frmSqlPwNeu
 
         ' strError is only filled when the check fails.
         If Not pwCheck(strError) Then
-            If MsgBox(strError + vbCrLf + vbCrLf + "Wollen Sie das Fenster wirklich schließen?", vbYesNo, "Passwort") = MsgBoxResult.Yes Then
+            If MsgBox(strError + vbCrLf + vbCrLf + "Wollen Sie das Fenster wirklich schließen?", vbYesNo, "Passwort") = MsgBoxResult.No Then
                 Return
             Else
                 MsgBox("Das Passwort wurde nicht geändert.", vbInformation, "Passwort")
@@ -179,9 +179,10 @@ Public Class frmSqlPwNeu
     Private Function pwCheck(ByRef str As String) As Boolean
         Try
             pwCheck = False
-            ' This is a plain, case-sensitive string comparison. When the old row is hidden, its
-            ' box stays empty, so this test passes only if AltPW is empty as well.
-            If OldPwBox.Text <> AltPW Then
+            ' This is a plain, case-sensitive string comparison. It is skipped when setPw is True;
+            ' otherwise a hidden old row leaves its box empty, so this test passes only if AltPW
+            ' is empty as well.
+            If Not setPw AndAlso OldPwBox.Text <> AltPW Then
                 str = "Das alte Passwort ist falsch!"
                 pwCheck = False
             ElseIf NewPwBox1.Text <> NewPwBox2.Text Then

@@ -229,6 +229,34 @@ Public Class RecordWindowsTests
         OpensWith(New frmSqlPwNeu With {.AltPW = "", .Anwender = "test"}, "OldPwBox", "NewPwBox2")
     End Sub
 
+    ''' <summary>Answers every message box with its Yes button, or closes it when it has none.</summary>
+    Private NotInheritable Class YesAnswerer
+        Inherits ModalTimer
+        Public ReadOnly Seen As New List(Of Form)
+        Protected Overrides Sub Tick()
+            For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not Seen.Contains(f)).ToList()
+                Seen.Add(frm)
+                Dim ja As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.Text.Replace("&", "") = "Yes")
+                If ja IsNot Nothing Then ja.PerformClick() Else frm.Close()
+            Next
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub SqlPwNeu_closes_unchanged_when_the_user_confirms_after_a_wrong_old_password()
+        Using frm As New frmSqlPwNeu With {.AltPW = "alt", .Anwender = "test"}
+            PlaceBesidePointer(frm)
+            frm.Show()
+            frm.OldPwBox.Text = "falsch"
+            Using answerer As New YesAnswerer
+                frm.Schliessen()
+                Assert.Equal(2, answerer.Seen.Count)
+            End Using
+            Assert.Equal(DialogResult.Cancel, frm.DialogResult)
+            Assert.False(frm.Visible)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub UsrGuiMain_opens_as_the_main_menu_opens_it()
         OpensWith(New frmUsrGuiMain, "StdCheck", "AllVisibleButton")
