@@ -125,6 +125,7 @@ Partial Public Class frmSqlServerAuswahl
                 Return False
             End If
         Catch ex As Exception
+            Testallesda = False
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
     End Function
@@ -135,8 +136,9 @@ Partial Public Class frmSqlServerAuswahl
     ''' version when False, a fixed name when True.
     ''' </summary>
     Public Shared Sub Datenbankenlöschen(BMitRechte As Boolean)
+        Dim dbvl As DatenbankVerbindung = Nothing
         Try
-            Dim dbvl As New DatenbankVerbindung(ResourceStrings.LookupString(33196))
+            dbvl = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
             Dim listDB As New List(Of String)
             listDB.Add(ResourceStrings.LookupString(273275))
             listDB.Add(ResourceStrings.LookupString(421800))
@@ -177,7 +179,7 @@ Partial Public Class frmSqlServerAuswahl
                 If db.AnzahlZeilen = 1 Then
                     If dbName = ResourceStrings.LookupString(21508) Then
                         Dim comp As New DBDaten(AppGlobals.DataConnection)
-                        If Not comp.HoleDaten(ResourceStrings.LookupString(421755), True, False) Then
+                        If comp.HoleDaten(ResourceStrings.LookupString(421755), True, False) Then
                             If CInt(comp.Tabelle.Rows(0).Item(0)) = 9 Then
                                 Continue For
                             End If
@@ -203,6 +205,8 @@ Partial Public Class frmSqlServerAuswahl
             Next
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            If dbvl IsNot Nothing AndAlso dbvl.IstVerbunden Then dbvl.Trennen()
         End Try
     End Sub
 #End Region
