@@ -294,6 +294,7 @@ Partial Public Class frmTermine
                 ' ShowDialog blocks until the editor closes, so the fade-out, reload and
                 ' reselection run only afterwards.
                 xxTermin = CType(objF, Form).ShowDialog()
+                CType(objF, Form).Dispose()
                 FadeEffect.BeginFadeOut(Me)
                 ' Any result but Cancel reloads the list.
                 If xxTermin <> System.Windows.Forms.DialogResult.Cancel Then
