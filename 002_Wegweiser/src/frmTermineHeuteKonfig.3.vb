@@ -40,7 +40,7 @@ Partial Public Class frmTermineHeuteKonfig
             End While
         End If
 
-        SaveTodaySettings()
+        If SaveTodaySettings() = False Then Exit Sub
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
@@ -539,7 +539,7 @@ Partial Public Class frmTermineHeuteKonfig
     ''' shown.
     ''' </summary>
     Private Sub CheckAllItems(sender As Object, e As EventArgs) Handles FirstActionButton.Click
-        If Not (CategoryGroup.BackColor <> Color.LightGray) Then
+        If CategoryGroup.BackColor <> Color.LightGray Then
             CategoryEnabledCheck.Checked = True
         End If
         NotifyEnabledBox.Checked = True
@@ -560,7 +560,7 @@ Partial Public Class frmTermineHeuteKonfig
         ReminderEnabledCheck.Checked = True
         DocumentCheckBox.Checked = True
         HandoverCheckBox.Checked = True
-        CategoryEnabledCheck.Checked = True
+        If CategoryGroup.BackColor <> Color.LightGray Then CategoryEnabledCheck.Checked = True
         AmsCheckBox.Checked = True
     End Sub
 
