@@ -548,7 +548,9 @@ Partial Public Class frmUeber
                 If StatusComboBox.SelectedIndex <> 0 _
                       And (PagesGrid.Rows(i).Cells(ResourceStrings.LookupString(49628)).Value.ToString <> StatusComboBox.SelectedItem.ToString OrElse PagesGrid.Rows(i).Cells(16).Value Is System.DBNull.Value) Then
 
-                    ListForDel.Add(PagesGrid.Rows(i))
+                    If Not (ListForDel.Contains(PagesGrid.Rows(i))) Then
+                        ListForDel.Add(PagesGrid.Rows(i))
+                    End If
                 End If
             Next
             For Each r As DataGridViewRow In ListForDel
