@@ -113,11 +113,13 @@ Partial Public Class frmUeber
             End If
 
             If PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Aushang Then
-                ' Only the first selected row is compared.
-                If PagesGrid.SelectedRows.Item(0).Cells(ResourceStrings.LookupString(13887)).Value.ToString = ResourceStrings.LookupString(149073) Then
-                    MsgBox(ResourceStrings.LookupString(534125), MsgBoxStyle.Information, ResourceStrings.LookupString(534449)) 'Aushang kann nicht gelöscht werden
-                    Exit Sub
-                End If
+                ' Every selected row is compared.
+                For Each selRow As DataGridViewRow In PagesGrid.SelectedRows
+                    If selRow.Cells(ResourceStrings.LookupString(13887)).Value.ToString = ResourceStrings.LookupString(149073) Then
+                        MsgBox(ResourceStrings.LookupString(534125), MsgBoxStyle.Information, ResourceStrings.LookupString(534449)) 'Aushang kann nicht gelöscht werden
+                        Exit Sub
+                    End If
+                Next
             End If
 
             Me.Cursor = Cursors.WaitCursor
