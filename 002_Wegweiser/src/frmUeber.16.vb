@@ -316,6 +316,8 @@ Partial Public Class frmUeber
                     ' forces am to 1. Any other value leaves am as computed above.
                     Dim bfArr As Integer = DatabaseMaintenance.TryAcquireLock(CInt(NeueId), am, False)
                     If bfArr = 2 Then
+                        HazardAssessmentActions.ActiveAssessmentForm = Nothing
+                        CType(Editor, Form).Dispose()
                         Exit Sub
                     ElseIf bfArr = 1 Then
                         am = 1
@@ -649,6 +651,7 @@ Partial Public Class frmUeber
                 Else
                     rt = CType(Editor, Form).ShowDialog(Me)
                 End If
+                CType(Editor, Form).Dispose()
 
                 If PrintHelpers.CurrentTab = SelectedTabNames.GefBuWk Then
                     DatabaseMaintenance.ReleaseLock(CInt(NeueId))
