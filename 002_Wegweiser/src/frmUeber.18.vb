@@ -10,11 +10,12 @@ Partial Public Class frmUeber
     ''' </summary>
     Private Sub HandleShortcutKeys(sender As Object, e As KeyEventArgs) Handles PagesGrid.KeyDown
 
-        ' Ctrl+A is remembered so that releasing the same A key is not taken as a type-ahead
-        ' letter.
+        ' Ctrl+A, Ctrl+C, Ctrl+V, Ctrl+F and Ctrl+X are remembered so that releasing the same
+        ' letter key is not taken as a type-ahead letter.
         Dim isSelectAll As Boolean = e.KeyCode = Keys.A And e.Control
+        Dim isShortcut As Boolean = (e.KeyCode = Keys.C Or e.KeyCode = Keys.V Or e.KeyCode = Keys.F Or e.KeyCode = Keys.X) And e.Control
 
-        If isSelectAll Then
+        If isSelectAll Or isShortcut Then
             Me._isDirty = True
         End If
 
@@ -140,13 +141,11 @@ Partial Public Class frmUeber
             ff = ff + 32
         End If
 
-        ' Consumes the flag set by Ctrl+A in KeyDown. The A released after Ctrl+A starts no
-        ' search, while a later plain A does.
-        If e.KeyCode = Keys.A Then
-            If Me._isDirty Then
-                Me._isDirty = False
-                Exit Sub
-            End If
+        ' Consumes the flag set by a Ctrl shortcut in KeyDown. The letter released after the
+        ' shortcut, or while Ctrl is still held, starts no search, while a later plain letter does.
+        If Me._isDirty Or e.Control Then
+            Me._isDirty = False
+            Exit Sub
         End If
 
         ' After the step above, ff always lies between 65 and 122.
