@@ -49,7 +49,7 @@ Partial Public Class frmUeber
             If drv.Cells(ResourceStrings.LookupString(587374)).Value Is DBNull.Value Then
                 ' Null cells get the placeholder text from 29325 here, while the summary and date
                 ' tables use "".
-                neuDRV(ResourceStrings.LookupString(587374)) = ResourceStrings.LookupString(29325)
+                neuDRV(ResourceStrings.LookupString(528956)) = ResourceStrings.LookupString(29325)
             Else
                 neuDRV(ResourceStrings.LookupString(528956)) = drv.Cells(ResourceStrings.LookupString(587374)).Value.ToString.Replace(ResourceStrings.LookupString(29612), ResourceStrings.LookupString(15598))
             End If
@@ -638,7 +638,7 @@ Partial Public Class frmUeber
                                 neuDRV(spalte) = ""
                             Else
                                 Dim datum As Date
-                                erg = Date.TryParse(drv.Cells(ResourceStrings.LookupString(49628)).Value.ToString, datum)
+                                erg = Date.TryParse(drv.Cells(ResourceStrings.LookupString(14400)).Value.ToString, datum)
                                 If erg Then
                                     neuDRV(spalte) = datum.ToShortDateString
                                 End If
