@@ -351,6 +351,7 @@ Partial Public Class frmUeber
                     terminAuswahl.bIstArbmittel = True
                     terminAuswahl.strBez = ResourceStrings.LookupString(354229)
                     terminAuswahl.ShowDialog()
+                    terminAuswahl.Dispose()
                     ' The grid is reloaded after the equipment date dialog; the PSA branch below
                     ' does not reload.
                     RefreshTabData()
@@ -368,12 +369,14 @@ Partial Public Class frmUeber
                     terminAuswahl.bIstArbmittel = False
                     terminAuswahl.strBez = ResourceStrings.LookupString(588031)
                     terminAuswahl.ShowDialog()
+                    terminAuswahl.Dispose()
                 Else
                     OpenTabDetail()
                 End If
             Case AppGlobals.SelectedTabNames.Unfaelle
                 Dim auswahl As New lorreVel.frmAuswahl
                 Dim gewaehlt As Integer
+                Dim vugThumb As System.Drawing.Image
                 With auswahl
                     .Text = ResourceStrings.LookupString(588004)
                     .lblAuswahl.Text = ResourceStrings.LookupString(587985)
@@ -385,9 +388,12 @@ Partial Public Class frmUeber
                     .strTool3 = ResourceStrings.LookupString(587880)
                     ' All three buttons use the same square thumbnail, ThumbnailSize pixels on
                     ' each side.
-                    .btn1.Image = My.Resources.vug.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
-                    .btn2.Image = My.Resources.vug.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
-                    .btn3.Image = My.Resources.vug.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+                    Dim vugBild As System.Drawing.Image = My.Resources.vug
+                    vugThumb = vugBild.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+                    vugBild.Dispose()
+                    .btn1.Image = vugThumb
+                    .btn2.Image = vugThumb
+                    .btn3.Image = vugThumb
                     .btn3.Tag = ResourceStrings.LookupString(29313)
                     .ShowDialog()
                     ' The choice is read before Dispose below. Values 0 to 2 start statistics,
@@ -395,6 +401,7 @@ Partial Public Class frmUeber
                     gewaehlt = .iAuswahl
                 End With
                 auswahl.Dispose()
+                vugThumb.Dispose()
                 Select Case gewaehlt
                     Case 0
                         My.Forms.frmUnfallstatistik.UnfallStatistik()
