@@ -136,6 +136,7 @@ Partial Public Class frmUeber
         FadeEffect.BeginFadeIn(Me, False)
         frmx.ShowDialog()
         FadeEffect.BeginFadeOut(Me)
+        frmx.Dispose()
     End Sub
 
     ''' <summary>
@@ -193,6 +194,7 @@ Partial Public Class frmUeber
                 frmx.ShowDialog()
                 FadeEffect.BeginFadeOut(Me)
                 AppGlobals.ActiveTab = savedTab
+                frmx.Dispose()
 
             Case AppGlobals.SelectedTabNames.Arbeitsmittel
                 'Arbeitsmittel, An- und Ausziehintervalle !!
@@ -230,6 +232,7 @@ Partial Public Class frmUeber
                 frmx.ShowDialog()
                 FadeEffect.BeginFadeOut(Me)
                 AppGlobals.ActiveTab = savedTab
+                frmx.Dispose()
 
 
             Case AppGlobals.SelectedTabNames.UnterwNachweis
@@ -264,6 +267,7 @@ Partial Public Class frmUeber
                 frmx.ShowDialog()
                 FadeEffect.BeginFadeOut(Me)
                 AppGlobals.ActiveTab = savedTab
+                frmx.Dispose()
 
 
             ' Shares its empty-data message and ID column name with the Eignungsuntersuchung
@@ -300,6 +304,7 @@ Partial Public Class frmUeber
                 frmx.ShowDialog()
                 FadeEffect.BeginFadeOut(Me)
                 AppGlobals.ActiveTab = savedTab
+                frmx.Dispose()
 
             Case AppGlobals.SelectedTabNames.Eignungsuntersuchung
 
@@ -334,6 +339,7 @@ Partial Public Class frmUeber
                 frmx.ShowDialog()
                 FadeEffect.BeginFadeOut(Me)
                 AppGlobals.ActiveTab = savedTab
+                frmx.Dispose()
 
         End Select
 
