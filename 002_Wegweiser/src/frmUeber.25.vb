@@ -137,6 +137,7 @@ Partial Public Class frmUeber
                     .LiQuali = liQuali
 
                     .ShowDialog()
+                    .Dispose()
 
                     FadeEffect.BeginFadeOut(Me)
 
@@ -187,6 +188,7 @@ Partial Public Class frmUeber
                     FadeEffect.BeginFadeIn(Me, False)
 
                     .ShowDialog()
+                    .Dispose()
 
                     FadeEffect.BeginFadeOut(Me)
 
@@ -235,6 +237,7 @@ Partial Public Class frmUeber
                     FadeEffect.BeginFadeIn(Me, False)
 
                     .ShowDialog()
+                    .Dispose()
 
                     FadeEffect.BeginFadeOut(Me)
 
@@ -297,6 +300,7 @@ Partial Public Class frmUeber
                     .LiQuali = liQuali
 
                     .ShowDialog()
+                    .Dispose()
 
                     FadeEffect.BeginFadeOut(Me)
 
@@ -343,6 +347,7 @@ Partial Public Class frmUeber
                     FadeEffect.BeginFadeIn(Me, False)
 
                     .ShowDialog()
+                    .Dispose()
 
                     FadeEffect.BeginFadeOut(Me)
 
@@ -392,6 +397,7 @@ Partial Public Class frmUeber
                     FadeEffect.BeginFadeIn(Me, False)
 
                     .ShowDialog()
+                    .Dispose()
 
                     FadeEffect.BeginFadeOut(Me)
 
