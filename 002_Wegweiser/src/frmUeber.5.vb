@@ -408,11 +408,11 @@ Partial Public Class frmUeber
                     ' The fill weights add up to 100 in both layouts: 70, 15 and 15 with the
                     ' status column, or 80 and 20 without it.
                     .Columns(ResourceStrings.LookupString(78865)).FillWeight = 70
-                    .Columns(ResourceStrings.LookupString(268532)).FillWeight = 15
+                    .Columns(ResourceStrings.LookupString(386565)).FillWeight = 15
                     .Columns(ResourceStrings.LookupString(551740)).FillWeight = 15
                 Else
                     .Columns(ResourceStrings.LookupString(78865)).FillWeight = 80
-                    .Columns(ResourceStrings.LookupString(268532)).FillWeight = 20
+                    .Columns(ResourceStrings.LookupString(386565)).FillWeight = 20
                 End If
             End With
         Catch ex As Exception
