@@ -189,7 +189,7 @@ Partial Public Class frmUeber
         HideAllColumns()
 
         .Columns(ResourceStrings.LookupString(78865)).Visible = True
-        .Columns(ResourceStrings.LookupString(552444)).HeaderText = ResourceStrings.LookupString(13887)
+        .Columns(ResourceStrings.LookupString(78865)).HeaderText = ResourceStrings.LookupString(13887)
         .Columns(ResourceStrings.LookupString(78865)).FillWeight = 50
         .Columns(ResourceStrings.LookupString(78865)).DisplayIndex = &H2
         .Columns(ResourceStrings.LookupString(268532)).Visible = True
