@@ -108,7 +108,7 @@ Partial Public Class frmUeber
                 .Columns(ResourceStrings.LookupString(12576)).Visible = True
                 .Columns(ResourceStrings.LookupString(12576)).HeaderText = ResourceStrings.LookupString(12576)
                 .Columns(ResourceStrings.LookupString(12576)).FillWeight = 13
-                .Columns(ResourceStrings.LookupString(12576)).DisplayIndex = 2
+                .Columns(ResourceStrings.LookupString(12576)).DisplayIndex = 1
                 .Columns(ResourceStrings.LookupString(12600)).Visible = True
                 .Columns(ResourceStrings.LookupString(12600)).HeaderText = ResourceStrings.LookupString(12600)
                 .Columns(ResourceStrings.LookupString(12600)).FillWeight = 10
@@ -445,13 +445,13 @@ Partial Public Class frmUeber
                     If stz Then
                         .Columns(ResourceStrings.LookupString(62182)).FillWeight = 40
                         .Columns(ResourceStrings.LookupString(81372)).FillWeight = 15
-                        .Columns(ResourceStrings.LookupString(153743)).FillWeight = 40
+                        If obj.Tabelle.Columns.Contains(ResourceStrings.LookupString(153743)) Then .Columns(ResourceStrings.LookupString(153743)).FillWeight = 40
                         If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then
                             .Columns(ResourceStrings.LookupString(551740)).FillWeight = 11
                             .Columns(ResourceStrings.LookupString(551740)).DisplayIndex = 9
                         ElseIf CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 3 Then
                             .Columns(ResourceStrings.LookupString(62182)).FillWeight = 38
-                            .Columns(ResourceStrings.LookupString(153743)).FillWeight = 38
+                            If obj.Tabelle.Columns.Contains(ResourceStrings.LookupString(153743)) Then .Columns(ResourceStrings.LookupString(153743)).FillWeight = 38
                             .Columns(ResourceStrings.LookupString(14400)).FillWeight = 17
                             .Columns(ResourceStrings.LookupString(14774)).FillWeight = 13
                             .Columns(ResourceStrings.LookupString(14400)).DisplayIndex = GetNextDisplayIndex() + 1
@@ -460,7 +460,7 @@ Partial Public Class frmUeber
                     Else
                         .Columns(ResourceStrings.LookupString(62182)).FillWeight = 65
                         .Columns(ResourceStrings.LookupString(81372)).FillWeight = 15
-                        .Columns(ResourceStrings.LookupString(153743)).FillWeight = 45
+                        If obj.Tabelle.Columns.Contains(ResourceStrings.LookupString(153743)) Then .Columns(ResourceStrings.LookupString(153743)).FillWeight = 45
                     End If
                 Else
                     ' Outside the overview only the main and checkbox columns get weights; all
