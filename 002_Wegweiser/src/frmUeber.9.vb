@@ -63,8 +63,8 @@ Partial Public Class frmUeber
                 Next
             End If
 
-            CopyColumnToRowTags(0)
             PagesGrid.DataSource = x.Tabelle
+            CopyColumnToRowTags(0)
 
             ' All data columns are generated when the source is set. Hiding them all first leaves
             ' only the columns made visible below.
