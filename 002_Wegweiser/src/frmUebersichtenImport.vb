@@ -81,16 +81,15 @@ Public Class frmUebersichtenImport
                 ' read with 3 existing gives 7 to insert.
                 _iInsertDs = iAllorNewDs - UpdateRecordCount
                 ' The summary only appears when both counts are above zero. Otherwise the label
-                ' keeps its designer text. The sentence counts all records read, not only the new
-                ' ones.
+                ' keeps its designer text. The sentence counts only the records to insert.
                 If iAllorNewDs > 0 And UpdateRecordCount > 0 Then
-                    Dim msg1 As String = "Es wurden " & iAllorNewDs &
+                    Dim msg1 As String = "Es wurden " & _iInsertDs &
                                          " Datensätze ergänzt"
                     Dim msg2 = " und " & UpdateRecordCount &
                                " Datensätze überschrieben."
                     ' This branch is only reached with counts of at least 1, so "< 2" means
                     ' exactly one.
-                    If iAllorNewDs < 2 Then
+                    If _iInsertDs = 1 Then
                         msg1 = "Es wurde ein Datensatz ergänzt"
                     End If
                     If UpdateRecordCount < 2 Then
