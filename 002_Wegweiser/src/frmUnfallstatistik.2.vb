@@ -264,8 +264,8 @@ Partial Public Class frmUnfallstatistik
                 drNeu("Vorname") = MonthTextBox.Text.Trim()
                 _database.Tabelle.Rows.Add(drNeu)
             Else
-                ' An update writes to the record last loaded by InitializeRecord, not to the
-                ' current ObjID.
+                ' An update writes to the record last loaded by InitializeRecord or last saved
+                ' here, not to the current ObjID.
                 strID = _lastObjId
                 _database.HoleDaten("Select * from tbUnfGeschädigter where ID = " & CInt(strID).ToString(), True, False)
                 If _database.AnzahlZeilen <= 0 Then
@@ -373,6 +373,7 @@ Partial Public Class frmUnfallstatistik
             ' Hier ist neuer Datensatz nun so oder so vorhanden
             ' Möglichkeit für weitere Kommandos mit der ID
             ObjID = _database.Tabelle.Rows(0).Item("ID").ToString()
+            _lastObjId = ObjID
 
 
             ButtonPanel.HasChanged = False
