@@ -183,6 +183,10 @@ Private Sub OnExportClick(sender As Object, e As System.EventArgs)
 
     Catch ex As Exception
         clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+    Finally
+        If DateiObjekt IsNot Nothing Then
+            DateiObjekt.Close()
+        End If
     End Try
 
 End Sub
