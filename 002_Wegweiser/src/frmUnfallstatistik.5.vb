@@ -27,6 +27,7 @@ Partial Public Class frmUnfallstatistik
         FadeEffect.BeginFadeIn(Me, False)
         ' ShowDialog blocks, so the fade-out and refresh run only after the dialog closes.
         dokform.ShowDialog()
+        dokform.Dispose()
         FadeEffect.BeginFadeOut(Me)
         RefreshDocButton()
     End Sub
