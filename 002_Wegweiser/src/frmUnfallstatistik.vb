@@ -154,6 +154,7 @@ Partial Public Class frmUnfallstatistik
             If AppGlobals.GetAccessLevel(Controls, Me) = 0 Then
                 MsgBox(ResourceStrings.LookupString(109606), MsgBoxStyle.OkOnly, ResourceStrings.LookupString(109981))
                 Close()
+                Exit Sub
             End If
 
 
