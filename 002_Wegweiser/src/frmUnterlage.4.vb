@@ -281,6 +281,7 @@ Partial Public Class frmUnterlage
                         scale = bildskala / imgOriginal.Height
                         imgWidth = CInt(imgOriginal.Width * scale)
                     End If
+                    imgOriginal.Dispose()
                     Dim cellrange As Excel.Range = ExcelSheet(ResourceStrings.LookupString(47873) & 9 + abzl.RowCount + 1 + lastZeile)
                     ' The row grows to the tallest picture plus 4, leaving 2 above and 2 below. A
                     ' 75-high picture gives a row of 79.
