@@ -131,7 +131,7 @@ Partial Public Class frmUnterlage
                     abzl.Rows(j + 1).Cells(g(k)).Value = ""
                 Next
             Next
-            For j = i To i + e - 1
+            For j = i + e - 1 To i Step -1
                 If IsRowBlank(j + 1) Then
                     abzl.Rows.RemoveAt(j + 1)
                 End If
@@ -495,10 +495,11 @@ Partial Public Class frmUnterlage
                 CatalogComboBox.SelectedItem = DocumentStatus - 1
                 Exit While
             End While
-            AddHandler CatalogComboBox.SelectedIndexChanged, AddressOf _
-                    HandleSelectionChanged
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
+        Finally
+            AddHandler CatalogComboBox.SelectedIndexChanged, AddressOf _
+                    HandleSelectionChanged
         End Try
     End Sub
 End Class
