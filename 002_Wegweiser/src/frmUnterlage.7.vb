@@ -66,7 +66,7 @@ Partial Public Class frmUnterlage
    Private Sub EditTitle(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdjustButton.Click
       Try
 
-         Dim dlg As New frmUnterlageTitel
+         Using dlg As New frmUnterlageTitel
          ' A record with an ID below 1 has not been stored yet. It must be saved first so the
          ' dialog gets a valid RecordId. Answering No or a failed save leaves without opening the
          ' dialog. A non-numeric ObjID throws and is reported.
@@ -78,6 +78,7 @@ Partial Public Class frmUnterlage
          dlg.usaKey = RecordId
          dlg.strName = NameTextBox.Text
          dlg.ShowDialog()
+         End Using
 
          ' Headers are reloaded after the dialog closes so they show whatever it stored. If no row
          ' comes back, the current headers stay.
@@ -434,7 +435,7 @@ Partial Public Class frmUnterlage
             RemarksTextBox.Visible = True
             _editRowIndex = aktZeile
             _editColumnIndex = aktSpalte
-            RemarksTextBox.Text = abzl.Rows(_editRowIndex).Cells(_editColumnIndex).Value.ToString
+            RemarksTextBox.Text = Convert.ToString(abzl.Rows(_editRowIndex).Cells(_editColumnIndex).Value)
             ' Keeps the starting text so Escape can restore it.
             _editBoxText = RemarksTextBox.Text
             RemarksTextBox.Focus()
