@@ -79,12 +79,15 @@ Partial Public Class frmUnterlage
         Try
             If (e.Rows.Count <= 0) Then Exit Sub
             Dim values As New System.Collections.Generic.List(Of String)()
+            Dim emptyCount As Integer = 0
             For Each row As DataGridViewRow In e.Rows
-                ' Empty cells and the "<neu>" entry are left out of the sort, so "<neu>" can be
-                ' appended once at the end.
+                ' Empty cells and the "<neu>" entry are left out of the sort; empty cells are
+                ' appended after the sorted values and "<neu>" once at the end.
                 If Not String.IsNullOrEmpty(row.Cells(columnIndex).Value) _
                     AndAlso Not row.Cells(columnIndex).Value = "<neu>" Then
                     values.Add(row.Cells(columnIndex).Value)
+                ElseIf String.IsNullOrEmpty(row.Cells(columnIndex).Value) Then
+                    emptyCount += 1
                 End If
             Next
             If e.Columns(columnIndex).HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
@@ -93,6 +96,9 @@ Partial Public Class frmUnterlage
                 values.Sort()
                 values.Reverse()
             End If
+            For j As Integer = 1 To emptyCount
+                values.Add("")
+            Next
             ' The new-entry row must always stay last, whichever direction was chosen.
             values.Add("<neu>")
 
