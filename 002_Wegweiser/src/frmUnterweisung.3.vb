@@ -267,11 +267,11 @@ Partial Public Class frmUnterweisung
                     ' count. For example, 12 moves both dates one year later.
                     If doCopy = True Then
                         objID2 = ResourceStrings.LookupString(29313)
-                        ' The month offset comes from NameTextBox. Empty or non-numeric text makes
-                        ' CInt throw, which ends the whole load in the outer handler. NameTextBox
-                        ' is set to "" when its column is null.
-                        If Not IsDBNull(von) Then von = von.AddMonths(CInt(NameTextBox.Text))
-                        If Not IsDBNull(bis) Then bis = bis.AddMonths(CInt(NameTextBox.Text))
+                        ' The month offset comes from NameTextBox. Empty text leaves the dates
+                        ' unshifted; non-numeric text makes CInt throw, which ends the whole load
+                        ' in the outer handler. NameTextBox is set to "" when its column is null.
+                        If Not IsDBNull(von) And NameTextBox.Text <> "" Then von = von.AddMonths(CInt(NameTextBox.Text))
+                        If Not IsDBNull(bis) And NameTextBox.Text <> "" Then bis = bis.AddMonths(CInt(NameTextBox.Text))
                     End If
                     Schedules = DocumentTools.LoadDocumentEntries(ResourceStrings.LookupString(80151), CInt(objID2), von, bis)
                 End If
