@@ -93,8 +93,8 @@ Partial Public Class frmUnterweisung
 
             Call DatabaseUpdater.SaveControlsToRow(MainData.Tabelle.Rows(intROW), MyBase.Controls)
             MainData.Tabelle.Rows(intROW).Item(ResourceStrings.LookupString(14425)) = DatabaseUpdater.Zustand.Geaendert
-            MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14400)) = Now
-            MainData.Tabelle.Rows(0).Item(ResourceStrings.LookupString(14774)) = modShared.getUserName()
+            MainData.Tabelle.Rows(intROW).Item(ResourceStrings.LookupString(14400)) = Now
+            MainData.Tabelle.Rows(intROW).Item(ResourceStrings.LookupString(14774)) = modShared.getUserName()
             ' An OrgId of 0 leaves the row's 1777 value as loaded.
             If OrgId <> 0 Then MainData.Tabelle.Rows(intROW).Item(ResourceStrings.LookupString(1777)) = OrgId
             Dim cMA As AppGlobals.ComboItem
@@ -125,6 +125,9 @@ Partial Public Class frmUnterweisung
                     ObjID = NewRow(0).ToString
                     RecordLock = DatabaseMaintenance.AcquireRecordLock(ResourceStrings.LookupString(80151), ResourceStrings.LookupString(81071), CInt(ObjID), ResourceStrings.LookupString(467475), Mode, True)
                 End If
+            Else
+                SaveSucceeded = False
+                Exit Function
             End If
             'Speichern der Teilnehmer
             If ObjID <> vbNullString Then
