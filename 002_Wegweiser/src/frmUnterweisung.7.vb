@@ -39,6 +39,7 @@ Partial Public Class frmUnterweisung
                 MsgBox(ResourceStrings.LookupString(463594), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
 
             End If
+            Neu.Dispose()
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -144,6 +145,7 @@ Partial Public Class frmUnterweisung
             End If
 
         Catch ex As Exception
+            clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
 
     End Sub
@@ -455,8 +457,9 @@ Partial Public Class frmUnterweisung
 
                         ' The salutation depends on this field. An empty field or the 29327 value
                         ' gives the plain form, and 108893 and 347764 give the other two. Any
-                        ' other value leaves awAs and ul1 holding the previous participant's text,
-                        ' because both are declared outside the loop.
+                        ' other value leaves awAs and ul1 empty for this participant.
+                        awAs = ""
+                        ul1 = ""
                         If foundRows(0)(ResourceStrings.LookupString(347999)) Is DBNull.Value Or foundRows(0)(ResourceStrings.LookupString(347999)).ToString = ResourceStrings.LookupString(29327) Then
                             awAs = ResourceStrings.LookupString(367993) & foundRows(0)(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & foundRows(0)(ResourceStrings.LookupString(12576)).ToString
                             ul1 = foundRows(0)(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & foundRows(0)(ResourceStrings.LookupString(12576)).ToString
