@@ -19,12 +19,12 @@ Partial Public Class frmUsrGuiExpert
                 For Each aCnt As Control In aTabPage.Controls
                     If TypeOf aCnt Is GuiOptionPanel Then
                         Dim jvCtl As GuiOptionPanel = CType(aCnt, GuiOptionPanel)
+                        '*** hier erst mal alles auf 1 (Bewerten) 
+                        Dim iTag As Integer = CInt(jvCtl.Tag)
+                        ' The value is 1 unless the panel's radio with the looked-up name is
+                        ' checked, in which case it is 0.
+                        Dim iRes As Integer = 1
                         For Each aSubCnt As Control In jvCtl.Controls
-                            '*** hier erst mal alles auf 1 (Bewerten) 
-                            Dim iTag As Integer = CInt(jvCtl.Tag)
-                            ' The value is 1 unless the panel's radio with the looked-up name is
-                            ' checked, in which case it is 0.
-                            Dim iRes As Integer = 1
                             If TypeOf aSubCnt Is GroupBox Then
                                 For Each aRdCnt As Control In aSubCnt.Controls
                                     If TypeOf aRdCnt Is RadioButton Then
@@ -38,8 +38,8 @@ Partial Public Class frmUsrGuiExpert
                                     End If
                                 Next
                             End If
-                            aList.Add(iTag, iRes)
                         Next
+                        aList.Add(iTag, iRes)
                     End If
                 Next
             Next
