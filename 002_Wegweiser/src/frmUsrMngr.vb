@@ -274,26 +274,32 @@ Public Class frmUsrMngr : Inherits frmParGrand
                     meg &= "‣ JA: der bisherige Benutzer wird reaktiviert." & vbCrLf
                     meg &= "‣ NEIN: es wird ein neuer Benutzer angelegt."
 
-                    MsgBox(meg, MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
-                    bolstat = False
-                    Me.mblnFormularEntladen = False
-                    Me.UserNameBox.Focus()
-                    Exit Function
+                    If MsgBox(meg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, ResourceStrings.LookupString(29299)) = MsgBoxResult.Yes Then
+                        ObjID = ds2.Tabelle.Rows(0).Item("ID").ToString
+                    End If
                 End If
 
-                ds.HoleDaten("SELECT * " &
-                             "FROM tblUsers " &
-                             "WHERE ID = -1", True, False)
-                data = ds.Tabelle.NewRow
-                'Db-Feld, Wert
-                data(ResourceStrings.LookupString(85685)) = UserNameBox.Text
-                data("aktiv") = True
-                data("IstOder") = False
-                data("IstAdmin") = False
-                data("istTemp") = False
-                data("ImgStp") = ""
-                data("Srvam") = -1
-                ds.Tabelle.Rows.Add(data)
+                If Not ObjID = Nothing Then
+                    ds.HoleDaten("SELECT tblUsers.* " &
+                                 "FROM tblUsers " &
+                                 "WHERE ID = " & ObjID, True, False)
+                    ds.Tabelle.Rows(0).Item("aktiv") = True
+                Else
+
+                    ds.HoleDaten("SELECT * " &
+                                 "FROM tblUsers " &
+                                 "WHERE ID = -1", True, False)
+                    data = ds.Tabelle.NewRow
+                    'Db-Feld, Wert
+                    data(ResourceStrings.LookupString(85685)) = UserNameBox.Text
+                    data("aktiv") = True
+                    data("IstOder") = False
+                    data("IstAdmin") = False
+                    data("istTemp") = False
+                    data("ImgStp") = ""
+                    data("Srvam") = -1
+                    ds.Tabelle.Rows.Add(data)
+                End If
             Else
 
                 ds.HoleDaten("SELECT tblUsers.* " &
@@ -463,7 +469,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
 
                 Select Case MsgBox(ResourceStrings.LookupString(504192), MsgBoxStyle.YesNo, ResourceStrings.LookupString(15784))
                     Case MsgBoxResult.Yes
-                        Speichern()
+                        If Not Speichern() Then Exit Sub
                         If Not mblnFormularEntladen Then Exit Sub
                     Case Else
                         Exit Sub
@@ -509,7 +515,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
                 ButtonPanel.HasChanged = True
 
                 dbd.pfcSqlCmd("delete from tblnrmlusrgrps " &
-                              "where ID = " & intUsrID, False)
+                              "where grpid = " & intUsrID & " and usrid = " & ObjID, False)
 
             Next
 
@@ -684,6 +690,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
 
         If frr._navigationCombo.jvCboNavLst.Count = 0 Then
             MsgBox("Bisher gibt es keine weiteren Benutzer, die Sie bearbeiten dürfen.", MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
+            frr.Dispose()
             Exit Sub
         End If
 
@@ -695,6 +702,7 @@ Public Class frmUsrMngr : Inherits frmParGrand
         FadeEffect.BeginFadeIn(Me, False)
 
         frr.ShowDialog()
+        frr.Dispose()
 
         FadeEffect.BeginFadeOut(Me)
 
