@@ -264,7 +264,7 @@ Public Class frmVorank
                 Vorbelegung_Betriebsstätte(iT.ToString)
                 ' Selecting the first district raises DistrictList_SelectedIndexChanged, which
                 ' fills the address, phone and e-mail fields and sets HasChanged.
-                DistrictList.Items(0).Selected = True
+                If DistrictList.Items.Count > 0 Then DistrictList.Items(0).Selected = True
             End If
         End If
     End Sub
@@ -345,9 +345,8 @@ Public Class frmVorank
                             AddressList.Items.Add("Postfach " & .Item(foPF1).ToString)
                             AddressList.Items.Add(.Item(foPF2).ToString & ", " & .Item(foPLZOrt).ToString)
                         End If
-                        ' Both boxes are rewritten only when foFax is present, and each one begins
-                        ' with that value. When foFax is null, they keep the text of the
-                        ' previously shown entry.
+                        ' Each box begins with the foFax value. When foFax is null, both boxes
+                        ' are cleared.
                         If Not .Item(foFax) Is DBNull.Value Then
                             If Not .Item(foTelefon) Is DBNull.Value Then
                                 PhoneBox.Text = .Item(foFax).ToString & ", " & .Item(foTelefon).ToString
@@ -359,6 +358,9 @@ Public Class frmVorank
                             Else
                                 FaxBox.Text = ""
                             End If
+                        Else
+                            PhoneBox.Text = ""
+                            FaxBox.Text = ""
                         End If
                         If Not .Item(foEMail) Is DBNull.Value Then
                             EmailBox.Text = .Item(foEMail).ToString
@@ -382,9 +384,8 @@ Public Class frmVorank
                     End With
                 End If
 
-            ' Unlike mode 1, null fields here leave the earlier text in PhoneBox, FaxBox and
-            ' EmailBox. Mode 1 is also the only place where strKat, the link tooltip and the Stand
-            ' label are updated.
+            ' As in mode 1, null fields here clear PhoneBox, FaxBox and EmailBox. Mode 1 is the
+            ' only place where strKat, the link tooltip and the Stand label are updated.
             Case 2
                 Dim dtFirmen As New DBDaten(AppGlobals.SecondaryConnection)
                 dtFirmen.HoleDaten(" WHERE " & feID & "=" & strTeile(2), True, False)
@@ -410,14 +411,23 @@ Public Class frmVorank
                         If Not .Item(foFax) Is DBNull.Value Then
                             If Not .Item(foTelefon) Is DBNull.Value Then
                                 PhoneBox.Text = .Item(foFax).ToString & ", " & .Item(foTelefon).ToString
+                            Else
+                                PhoneBox.Text = ""
                             End If
                             If Not .Item(foMobilfunk) Is DBNull.Value Then
                                 FaxBox.Text = .Item(foFax).ToString & ", " & .Item(foMobilfunk).ToString
+                            Else
+                                FaxBox.Text = ""
                             End If
 
+                        Else
+                            PhoneBox.Text = ""
+                            FaxBox.Text = ""
                         End If
                         If Not .Item(foEMail) Is DBNull.Value Then
                             EmailBox.Text = .Item(foEMail).ToString
+                        Else
+                            EmailBox.Text = ""
                         End If
                     End With
                 End If
@@ -516,10 +526,10 @@ Public Class frmVorank
                     FirmList.Items.Add(ParticipantBox.SelectedItem)
                     ParticipantBox.Items.Remove(ParticipantBox.SelectedItem)
                     ButtonsControl.HasChanged = True
+                    Dim cbo As System.Windows.Forms.ComboBox = CType(sender, System.Windows.Forms.ComboBox)
+                    DatabaseUpdater.ShowSelectionDialog(cbo.Name)
                 End If
             End If
-            Dim cbo As System.Windows.Forms.ComboBox = CType(sender, System.Windows.Forms.ComboBox)
-            DatabaseUpdater.ShowSelectionDialog(cbo.Name)
         Catch ex As Exception
             jvErr(ex, True, "", "", False)
         End Try
@@ -534,9 +544,9 @@ Public Class frmVorank
             Dim strLink As String = ""
             If usecase = 1 Then strLink = cLINKElement
             pdfNamedDest(Me.Name & strLink, "")
-            If usecase = 0 Then
-                If e.KeyCode = Keys.Escape Then Me.Close()
-            End If
+        End If
+        If usecase = 0 Then
+            If e.KeyCode = Keys.Escape Then Me.Close()
         End If
     End Sub
 
