@@ -196,6 +196,12 @@ Public Class frmVorankuendigung
         ' field 1 and mode 2 with field 2, so a tag with fewer than three fields throws here.
         splittlandkreis = Split(landkreis, ";")
         lstAdresse.Items.Clear()
+        Me.txtTelefon.Text = ""
+        Me.txtFax.Text = ""
+        Me.txtEMail.Text = ""
+        lblStand.Text = ""
+        wwLandkreis = ""
+        ToolTip2.SetToolTip(LinkLabel1, "")
 
         Select Case AussAdr
             Case 0 ' wird nicht verwendet, nur Sicherheitscase
@@ -293,7 +299,7 @@ Public Class frmVorankuendigung
             .FileName = "Vorankündigung_AG-Aussteller"
             .DefaultExt = "rtf"
             .OverwritePrompt = True
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
         Dim vvStr As String = SFDVoran.FileName
 
@@ -329,10 +335,10 @@ Public Class frmVorankuendigung
                 ' InStr is 1-based, so loesch - 1 is the length of the text before "\par ".
                 Ausgabe = kopie.Substring(0, loesch - 1) & Ausgabe
                 Ausgabe = Now.ToShortDateString             'Bildung Ausgabe
-
-                'Zeilen in Kopie schreiben
-                objWrkTmp.WriteLine(Ausgabe)
             End If
+
+            'Zeilen in Kopie schreiben
+            objWrkTmp.WriteLine(kopie)
         End While
         strInpTmp.Close()
         objWrkTmp.Close()
