@@ -36,12 +36,13 @@ Partial Public Class frmWwDebug
     End Sub
 
     Private Sub RepeatActionCount(sender As Object, e As EventArgs) Handles NinthActionButton.Click
-        Dim jahr% = CInt(InputBox(ResourceStrings.LookupString(501055), "", ResourceStrings.LookupString(501008)))
+        Dim jahr% = 0
+        If Not Integer.TryParse(InputBox(ResourceStrings.LookupString(501055), "", ResourceStrings.LookupString(501008)), jahr) Then Exit Sub
         Dim i As Integer
-        ' The loop runs jahr + 1 times, and afterwards i is jahr + 1. An input of 3 logs four
-        ' errors and the message shows 3. Empty or non-numeric input makes CInt throw before the
+        ' The loop runs jahr times, and afterwards i is jahr + 1. An input of 3 logs three
+        ' errors and the message shows 3. Empty or non-numeric input ends the method before the
         ' loop starts.
-        For i = 0 To jahr
+        For i = 1 To jahr
             Try
                 Me.Cursor = Cursors.WaitCursor
                 Error 1
@@ -274,6 +275,7 @@ Partial Public Class frmWwDebug
                 ' ("Abcdef" gives "abc"), so a category shorter than three characters throws here.
                 dzx = File.Open(strDir.FullName & ResourceStrings.LookupString(501891) & va(i).Substring(0, 3).ToLower & ResourceStrings.LookupString(502007), FileMode.Create)
                 sw = New StreamWriter(dzx, Encoding.Default)
+                Try
 
                 Dim rg As DataRow
                 For Each rg In saxLoop
@@ -286,6 +288,7 @@ Partial Public Class frmWwDebug
                     ' was.
                     UpdateWordDocumentProperties(fNue)
                 Next
+                Finally
 
                 ' Closing the writer also closes dzx, so the extra Close calls have no further
                 ' effect.
@@ -297,6 +300,7 @@ Partial Public Class frmWwDebug
                 If dzx IsNot Nothing Then
                     dzx.Close()
                 End If
+                End Try
 
             Next
 
