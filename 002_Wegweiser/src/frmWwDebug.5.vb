@@ -44,7 +44,7 @@ Partial Public Class frmWwDebug
             strCmd &= ";info=0;stammbau=0;slide=0;statistypen=0""" + vbCrLf
             strCmd &= "-menu auto;projektneu set;viewnoshow;skiplogin; hidempshow; viewbrowser;cmdfileend"
             strCmd &= ResourceStrings.LookupString(502075)
-            strCmd &= "Netzwerkpfad:=""" & strSeldario2 & "\" & strLetter
+            strCmd &= "Netzwerkpfad:=""" & strSeldario2 & "\" & strLetter & """" + vbCrLf
             strCmd &= "FormId:=10000007" + vbCrLf
 
             strRet = strCmd
@@ -125,6 +125,7 @@ Partial Public Class frmWwDebug
         Dim MultivarString As String = ""
         Dim objSReader As New System.IO.StreamReader("d:\Wichtige Backup-Dateien\Lst\MV.txt")
         Dim sTextFile As String = objSReader.ReadToEnd()
+        objSReader.Close()
         Dim sLine As String = ""
 
 
@@ -152,10 +153,10 @@ Partial Public Class frmWwDebug
         Dim iMatches As Integer = bReg.Matches(sTextFile).Count
         For k = 0 To iMatches - 1
             For j = 0 To arrParams.Count - 1
-                Dim bReg2 As New System.Text.RegularExpressions.Regex(ResourceStrings.LookupString(52757) & arrParams(j) & ")topic:(?<gTopic>.*?)\[param1-name='\( " & arrParams(j) & "(?<gSub1>.*?)")
+                Dim bReg2 As New System.Text.RegularExpressions.Regex(ResourceStrings.LookupString(52757) & System.Text.RegularExpressions.Regex.Escape(arrParams(j)) & ")topic:(?<gTopic>.*?)\[param1-name='\( " & System.Text.RegularExpressions.Regex.Escape(arrParams(j)) & "(?<gSub1>.*?)")
                 Dim sGTopic As String = bReg2.Match(sTextFile).Groups("gTopic").ToString
 
-                If bReg2.Matches(sTextFile).Count > 0 Then
+                If bReg2.Matches(sTextFile).Count > k Then
                     Dim sAsw As String = bReg2.Matches(sTextFile)(k).ToString
                     sAsw = sAsw.Replace(ResourceStrings.LookupString(52757) & arrParams(j) & "[param1-name='( ", "")
                     sAsw = sAsw.Replace("--[param1-name='( " & arrParams(j) & "[param1-name='( ", "")
@@ -326,6 +327,8 @@ Partial Public Class frmWwDebug
                                 MsgBox("Schema successfully verified for database" & vbCrLf & AppGlobals.FDB.ToString & "!")
                                 bSchemaOk = True
                                 AppGlobals.FDB.Trennen()
+                            Else
+                                AppGlobals.FDB.Trennen()
                             End If
                         End If
                     End If
@@ -353,6 +356,8 @@ Partial Public Class frmWwDebug
                             If Not AppGlobals.FDB.IstVerbunden Then
                                 bSchemaOk = False
                             End If
+                        Else
+                            bSchemaOk = False
                         End If
                     Else
                         frmMain.fdbVerbinden(False)
