@@ -30,8 +30,8 @@ Partial Public Class frmWwDebug
             db.HoleDaten("7wXTy45s7yhds5nc67ud", True, False)
             If db.AnzahlZeilen > 0 Then
                 For Each row As DataRow In db.Tabelle.Rows
-                    row("m5") = ScrambleText(CStr(row("m5")))
-                    row("m6") = ScrambleText(CStr(row("m6")))
+                    If Not IsDBNull(row("m5")) Then row("m5") = ScrambleText(CStr(row("m5")))
+                    If Not IsDBNull(row("m6")) Then row("m6") = ScrambleText(CStr(row("m6")))
 
                     ' These fields are emptied instead of scrambled, so no trace of their length
                     ' is left.
@@ -208,8 +208,6 @@ Partial Public Class frmWwDebug
         Catch ex As Exception
             MsgBox(ex.Message)
             Return ret
-        Finally
-            Cursor = Cursors.Default
         End Try
     End Function
 
@@ -223,33 +221,40 @@ Partial Public Class frmWwDebug
 
         ' Create a message and set up the recipients.
         Dim message As New System.Net.Mail.MailMessage("absender@mail.example", "empfaenger@mail.example", "Adressdaten", "Adressdaten anbei")
-
-        ' Create the file attachment for this e-mail message.
-        Dim data As New System.Net.Mail.Attachment(file, System.Net.Mime.MediaTypeNames.Application.Rtf)
-        ' Add time stamp information for the file.
-        Dim disposition As System.Net.Mime.ContentDisposition = data.ContentDisposition
-        ' The file's own creation, modification and access times are copied into the attachment
-        ' header.
-        disposition.CreationDate = System.IO.File.GetCreationTime(file)
-        disposition.ModificationDate = System.IO.File.GetLastWriteTime(file)
-        disposition.ReadDate = System.IO.File.GetLastAccessTime(file)
-        ' Add the file attachment to this e-mail message.
-        message.Attachments.Add(data)
-
-        'Send the message.
-        Dim client As New System.Net.Mail.SmtpClient(server)
-        ' Add credentials if the SMTP server requires them.
-        client.Credentials =
-            System.Net.CredentialCache.DefaultNetworkCredentials
+        Dim data As System.Net.Mail.Attachment = Nothing
+        Dim client As System.Net.Mail.SmtpClient = Nothing
 
         Try
-            ' Send errors are written only to the console, so the user sees no message.
-            client.Send(message)
-        Catch ex As Exception
-            Console.WriteLine("Exception caught scanning RTF {0}", ex.ToString)
+            ' Create the file attachment for this e-mail message.
+            data = New System.Net.Mail.Attachment(file, System.Net.Mime.MediaTypeNames.Application.Rtf)
+            ' Add time stamp information for the file.
+            Dim disposition As System.Net.Mime.ContentDisposition = data.ContentDisposition
+            ' The file's own creation, modification and access times are copied into the attachment
+            ' header.
+            disposition.CreationDate = System.IO.File.GetCreationTime(file)
+            disposition.ModificationDate = System.IO.File.GetLastWriteTime(file)
+            disposition.ReadDate = System.IO.File.GetLastAccessTime(file)
+            ' Add the file attachment to this e-mail message.
+            message.Attachments.Add(data)
+
+            'Send the message.
+            client = New System.Net.Mail.SmtpClient(server)
+            ' Add credentials if the SMTP server requires them.
+            client.Credentials =
+                System.Net.CredentialCache.DefaultNetworkCredentials
+
+            Try
+                ' Send errors are written only to the console, so the user sees no message.
+                client.Send(message)
+            Catch ex As Exception
+                Console.WriteLine("Exception caught scanning RTF {0}", ex.ToString)
+            End Try
+        Finally
+            ' Disposing the attachment releases its handle on the file.
+            If data IsNot Nothing Then data.Dispose()
+            If client IsNot Nothing Then client.Dispose()
+            message.Dispose()
         End Try
-        ' Disposing the attachment releases its handle on the file.
-        data.Dispose()
     End Sub
 
     Private Sub OpenWebsite(sender As Object, e As EventArgs) Handles DebugButton17.Click
@@ -383,6 +388,7 @@ Partial Public Class frmWwDebug
             ' column.
             Dim image_byte() As Byte = DirectCast(converter.ConvertTo(selectedImage, GetType(Byte())), Byte())
             converter = Nothing
+            selectedImage.Dispose()
             Dim strBinary As String = DocumentTools.EncodeBase64(image_byte)
             db.HoleDaten("boda_fotodownload", True, False)
             ' Only the first row is overwritten. If the query returns no rows, the selected photo
@@ -419,11 +425,12 @@ Partial Public Class frmWwDebug
                     ' The file is written next to the executable and is overwritten on every call.
                     ' Process.Start then opens it with the program associated with .bmp files.
                     img.Save(Application.StartupPath.ToString + "\Download.bmp")
+                    img.Dispose()
                     Process.Start(Application.StartupPath.ToString + "\Download.bmp")
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
