@@ -49,7 +49,7 @@ Public Class jvCboNavII
             NavComboBox.SelectedIndex = intCurrIndex
 
         Catch ex As Exception
-
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False)
         End Try
 
     End Sub
@@ -89,6 +89,7 @@ Public Class jvCboNavII
     End Sub
 
     Public Function UpdateItem(ByVal id As Integer, ByVal NewText As String) As Boolean
+        Dim blnInit As Boolean = bolInit
         Try
             Dim ix As Integer
             ix = NavComboBox.SelectedIndex
@@ -104,6 +105,7 @@ Public Class jvCboNavII
             ' ArrayList sends no change notifications, so the source is detached and re-attached
             ' to make the combo re-read the changed Text. Rebinding resets the selection, hence ix
             ' is restored afterwards.
+            bolInit = False
             NavComboBox.DataSource = Nothing
             NavComboBox.DataSource = jvCboNavLst
             NavComboBox.DisplayMember = "Text"
@@ -112,6 +114,8 @@ Public Class jvCboNavII
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            bolInit = blnInit
         End Try
 
     End Function

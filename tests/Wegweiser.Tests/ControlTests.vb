@@ -95,6 +95,8 @@ Public Class ControlTests
             Assert.True(nav.UpdateItem(30, "Geändert"))
             Assert.Equal("Geändert", nav.NavComboBox.Text)
             Assert.Equal(2, nav.NavComboBox.SelectedIndex)
+            ' Renaming the shown record does not make the window load a record again.
+            Assert.Equal(2, changes)
         End Using
     End Sub
 
