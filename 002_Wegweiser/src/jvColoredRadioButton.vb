@@ -81,12 +81,16 @@ Public Class jvColoredRadioButton
 
             If Checked Then
                 If Me.OnColour <> Color.Empty Then
-                    .FillEllipse(New SolidBrush(Me.OnColour), innerEllipseBounds)
+                    Using onBrush As New SolidBrush(Me.OnColour)
+                        .FillEllipse(onBrush, innerEllipseBounds)
+                    End Using
                     .DrawEllipse(outlinePen, innerEllipseBounds)
                 End If
             Else
                 If Me.OffColour <> Color.Empty Then
-                    .FillEllipse(New SolidBrush(Me.OffColour), innerEllipseBounds)
+                    Using offBrush As New SolidBrush(Me.OffColour)
+                        .FillEllipse(offBrush, innerEllipseBounds)
+                    End Using
                     ' The white highlight uses the fixed, unscaled bounds and appears only when
                     ' unchecked.
                     .FillEllipse(gradentBrush, ellipseBounds)
