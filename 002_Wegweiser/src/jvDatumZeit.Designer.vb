@@ -30,7 +30,7 @@ Partial Class jvDatumZeit
         'Datum
         '
         Me.Datum.CalendarFont = New System.Drawing.Font("Arial", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Datum.CustomFormat = "DD.MM.YYYY"
+        Me.Datum.CustomFormat = "dd.MM.yyyy"
         Me.Datum.DropDownAlign = System.Windows.Forms.LeftRightAlignment.Right
         Me.Datum.Font = New System.Drawing.Font("Arial", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Datum.Format = System.Windows.Forms.DateTimePickerFormat.Custom
