@@ -97,7 +97,7 @@ Public Class jvDatumZeit
             If (e.KeyChar >= "0"c And e.KeyChar <= "9"c) Then
                 If Datum.CustomFormat = "MMMM YYYY" Then
                     Datum.CustomFormat = wJvFormat
-                    Datum.Value = DateSerial(Now.Year(), Now.Month(), e.KeyChar.ToString)
+                    Datum.Value = DateSerial(Now.Year(), Now.Month(), Math.Max(1, CInt(e.KeyChar.ToString)))
                 End If
             End If
         End If
