@@ -12,7 +12,7 @@ Public Class jvRadioDataGridView
         Try
             ' Runs before the index check, so header clicks in a listed column also return here.
             If LiNicht.Contains(e.ColumnIndex) Then
-
+                MyBase.OnCellClick(e)
                 Exit Sub
             End If
             If e.RowIndex > -1 AndAlso e.ColumnIndex > -1 Then 'Kein ColumnIndex -1 und kein RowIndex=-1
@@ -35,7 +35,7 @@ Public Class jvRadioDataGridView
                     dgCell.ToolTipText = ""
                 End If
             End If
-
+            MyBase.OnCellClick(e)
 
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False)
