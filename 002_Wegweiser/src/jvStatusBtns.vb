@@ -87,10 +87,13 @@ Public Class jvStatusBtns
             ' the grid from painting over the icon.
             e.Paint(e.CellBounds, DataGridViewPaintParts.All)
 
-            ico = My.Resources.vxs.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            Using src As Image = My.Resources.vxs
+                ico = src.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            End Using
 
             e.Graphics.DrawImage(ico, e.CellBounds.Left + 7, e.CellBounds.Top + 3,
                                  icoSize, icoSize)
+            ico.Dispose()
             e.Handled = True
         End If
 
@@ -99,9 +102,12 @@ Public Class jvStatusBtns
             StatusGrid.Rows(0).Cells(2).ToolTipText = "Bitte klicken Sie auf das Icon dieses Items. Es öffnet sich anschließend ein Dialog zur Information über aktuelle Mitarbeiter und vergangene Unterweisungen."
             'Folgende Zeile (ohne Paint Handle und Graphics) sorgt fuer einen gelb-en Button
             e.Paint(e.CellBounds, DataGridViewPaintParts.All)
-            ico = My.Resources.vxz.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            Using src As Image = My.Resources.vxz
+                ico = src.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            End Using
             e.Graphics.DrawImage(ico, e.CellBounds.Left + 7, e.CellBounds.Top + 3,
                                  icoSize, icoSize)
+            ico.Dispose()
             e.Handled = True
         End If
         'Info-Button
@@ -109,9 +115,12 @@ Public Class jvStatusBtns
             StatusGrid.Rows(0).Cells(e.ColumnIndex).Style.BackColor = colRed
             StatusGrid.Rows(0).Cells(e.ColumnIndex).ToolTipText = "Diesem Arbeitsplatz wurde keine Person zugeordnet. Bitte Sie klicken, um für eine individuelle Neuzuordnung und Unterweisung aufzurufen."
             e.Paint(e.CellBounds, DataGridViewPaintParts.All)
-            ico = My.Resources.vxx.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            Using src As Image = My.Resources.vxx
+                ico = src.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+            End Using
             e.Graphics.DrawImage(ico, e.CellBounds.Left + 7, e.CellBounds.Top + 3,
                                  icoSize, icoSize)
+            ico.Dispose()
             e.Handled = True
         End If
     End Sub
