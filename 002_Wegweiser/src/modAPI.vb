@@ -18,7 +18,7 @@ Module modAPI
     Private Const WS_MINIMIZEBOX = &H20000
 
     Public Const SW_HIDE As Integer = 0
-    Public Const SW_SHOWNORMAL As Integer = 2
+    Public Const SW_SHOWNORMAL As Integer = 1
     Private Const SW_MAXIMIZE As Integer = 3
 
     Private nOldStyle As Long
@@ -124,16 +124,16 @@ Module modAPI
     Public Sub SetApplicationAsChild(ByVal CallingApplication As String, _
                                      ByVal p As Form)
         Try
-            Dim myProcess As Process = Process.Start(CallingApplication)
+            Using myProcess As Process = Process.Start(CallingApplication)
 
-            ' Waits until the started program's message loop is idle. This throws for programs
-            ' without a window, which ends in the message box.
-            myProcess.WaitForInputIdle()
-            ' Whatever window is in front at this moment is taken as the started program's window,
-            ' embedded into p and maximised inside it.
-            Dim hw As IntPtr = GetForegroundWindow()
-            SetParent(hw, p.Handle)
-            ShowWindow(hw, SW_MAXIMIZE)
+                ' Waits until the started program's message loop is idle. This throws for programs
+                ' without a window, which ends in the message box.
+                myProcess.WaitForInputIdle()
+                ' The started program's main window is embedded into p and maximised inside it.
+                Dim hw As IntPtr = myProcess.MainWindowHandle
+                SetParent(hw, p.Handle)
+                ShowWindow(hw, SW_MAXIMIZE)
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString, "Info")
         End Try
