@@ -895,10 +895,11 @@ Restart:
 
 			' A newly created hazardous substance goes straight into its quantity editor. The
 			' result of that second dialog becomes the return value.
-			If frmMain.objAction = frmMain.objActionEnum.Neu And Modul = SelectedTabNames.Gefahrstoffe Then
+			If frmMain.objAction = frmMain.objActionEnum.Neu And Modul = SelectedTabNames.Gefahrstoffe And retVal = Windows.Forms.DialogResult.OK Then
 				Dim objID As String = CType(retFrm, frmGefahrstoffe).ObjID
 				retFrm = New frmGefahrstoffMenge
 				retFrm.ObjAction = 2
+				retFrm.UorgZugeordnet = CInt(OrgUnit)
 				retFrm.ObjID = objID
 				startFade(frmMain, False)
 				retVal = CType(retFrm, frmGefahrstoffMenge).ShowDialog
