@@ -318,6 +318,7 @@ Partial Module modDatenbankFunktionen
                                 ' start with "Format"; gLogoFailure only triggers the report
                                 ' warning.
                                 If Not imgLogo.PixelFormat.ToString.StartsWith("Format") Then gLogoFailure = True
+                                imgLogo.Dispose()
                                 parLogo.Value = Funktionen.Convert_ByteArrayToString_Base64(bytLogo)
                             End If
                         Catch exLogo As Exception
@@ -702,7 +703,7 @@ Partial Module modDatenbankFunktionen
 
             ' Löschen der identifizierten Einheiten
             For Each iUorgNr As Integer In listLöschkanditaten
-                pfcSqlCmd(Datenbank.Connection, "Delete  from UOrg where UOrgNr = " & iUorgNr)
+                If Not pfcSqlCmd(Datenbank.Connection, "Delete  from UOrg where UOrgNr = " & iUorgNr) Then BaustellenohneZuordnungimBaumlöschen = False
             Next
 
         Catch ex As Exception
