@@ -633,8 +633,9 @@ Partial Module modDatenbankFunktionen
                 ' The name is cut to MaxLength - 8 so BerechneKopierwert has 8 characters to work
                 ' with. For example, MaxLength 50 keeps 42 characters. A column without a length
                 ' limit has MaxLength -1, so Substring gets -9 and throws.
-                If drAlt("Bezeichnung").ToString.Length > maxLaenge - 8 Then drAlt("Bezeichnung") = drAlt("Bezeichnung").ToString.Substring(0, maxLaenge - 8)
-                drNeu("Bezeichnung") = BerechneKopierwert(db, "Bezeichnung", drAlt("Bezeichnung").ToString, False, False)
+                Dim strBez As String = drAlt("Bezeichnung").ToString
+                If strBez.Length > maxLaenge - 8 Then strBez = strBez.Substring(0, maxLaenge - 8)
+                drNeu("Bezeichnung") = BerechneKopierwert(db, "Bezeichnung", strBez, False, False)
                 ' Copying starts at column index 2. Columns 0 and 1 are not copied, apart from
                 ' Bezeichnung, which is set above.
                 For i As Integer = 2 To db.Tabelle.Columns.Count - 1
