@@ -432,12 +432,12 @@ Partial Module modDatenbankFunktionen
                 ' "Kran". Non-numeric or zero content such as "Kran(A)" stays part of the name. A
                 ' "(" at index 0 is ignored.
                 pos = strNewWert.LastIndexOf("(")
-                If pos > 0 Then
+                If pos > 0 AndAlso strNewWert.LastIndexOf(")") > pos Then
                     pos1 = strNewWert.LastIndexOf(")")
                     zzz = strNewWert.Substring(pos + 1, pos1 - pos - 1)
                     Integer.TryParse(zzz, nummer)
-                    If nummer <= 0 Then
-                        strNewWert = strNewWert.Substring(0, pos1 + 1)
+                    If nummer <= 0 OrElse pos1 < strNewWert.Length - 1 Then
+                        strNewWert = strWert
                     Else
                         strNewWert = strNewWert.Substring(0, pos)
                     End If
@@ -538,7 +538,7 @@ Partial Module modDatenbankFunktionen
             tab.HoleDaten("Select * from UOrg where UOrgNr = " & tn.Tag.ToString)
             ' Units of type 5 or 8 are also checked for documents on their linked site. Rows(0)
             ' requires the unit to exist.
-            If Integer.Parse(tab.Tabelle.Rows(0)("UTyp").ToString) = 5 Or Integer.Parse(tab.Tabelle.Rows(0)("UTyp").ToString) = 8 Then
+            If (Integer.Parse(tab.Tabelle.Rows(0)("UTyp").ToString) = 5 Or Integer.Parse(tab.Tabelle.Rows(0)("UTyp").ToString) = 8) AndAlso Not tab.Tabelle.Rows(0)("UBstNr") Is DBNull.Value Then
                 BstId = Integer.Parse(tab.Tabelle.Rows(0)("UBstNr").ToString)
                 tab2 = New DBDaten(NeuDatenBank)
                 tab2.HoleDaten("Select * from Dok where Tabelle = 'Baustellen' and  ExtNr = " & BstId.ToString)
