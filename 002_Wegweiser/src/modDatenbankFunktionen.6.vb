@@ -740,7 +740,7 @@ Partial Module modDatenbankFunktionen
                         nealtrgwbez = Replace(nealtrgwbez, ")", "", 1, -1, CompareMethod.Binary)
                         nealtrgwbez = nealtrgwbez.Trim
                         ' Single quotes are doubled to keep the name a valid SQL literal.
-                        linkNrDatBank.HoleDaten("SELECT linkNr FROM " & neReferenzen(nei, 2) & "  WHERE " & neReferenzen(nei, 3) & " = '" & nealtrgwbez.Replace("'", "''") & "' AND Alt = True;", True)
+                        linkNrDatBank.HoleDaten("SELECT RgwNr FROM " & neReferenzen(nei, 2) & "  WHERE " & neReferenzen(nei, 3) & " = '" & nealtrgwbez.Replace("'", "''") & "' AND Alt = True;", True)
                         ' When no match is found, the fallback number from column 5 of the same
                         ' row is used.
                         If linkNrDatBank.Tabelle.Rows.Count = 0 Then
