@@ -17,6 +17,7 @@ Partial Module modDatenbankFunktionen
     ''' </summary>
     Public Function Datentransfer_14_15_SQL() As Boolean
         Datentransfer_14_15_SQL = False
+        Dim bPbErstellt As Boolean = False
         Try
             Dim sqlStr As String = ""
             Dim sqlunout As String
@@ -38,6 +39,7 @@ Partial Module modDatenbankFunktionen
             If Not modGefährdungsbeurteilung.MassnahmenVerbessern() Then Throw New Exception()
 
             fPb = New frmProgBar("Konvertiere " & vbCrLf & NeuDatenBank.Verbindung.DataSource, "1", "1")
+            bPbErstellt = True
 
 
             fPb.Show()
@@ -94,7 +96,7 @@ Partial Module modDatenbankFunktionen
 
             'Sigeplan kriegt die Spalten Erledigt,Wirksam,Wichtigkeit,Kommentar,
 
-            sqlStr = "Update Massnahme set Sichtbar = true"
+            sqlStr = "Update Massnahme set Sichtbar = 1"
             dbAlt.pfcSqlCmd(sqlStr)
 
             ' RealisierungSoll entries shorter than 3 characters are cleared. For example, "x" or
@@ -110,7 +112,7 @@ Partial Module modDatenbankFunktionen
 
 
             ' As with Massnahme, all existing Sigeplan rows are made visible.
-            sqlStr = "Update Sigeplan set Sichtbar = true"
+            sqlStr = "Update Sigeplan set Sichtbar = 1"
             dbAlt.pfcSqlCmd(sqlStr)
 
             'TabellentblAMS Füllen
@@ -828,7 +830,7 @@ Partial Module modDatenbankFunktionen
 
             ' Every existing Personaleinsatz row starts with Anzeigen set, since the new column
             ' would otherwise be Null.
-            sqlStr = "Update Personaleinsatz Set Anzeigen = true"
+            sqlStr = "Update Personaleinsatz Set Anzeigen = 1"
             dbAlt.pfcSqlCmd(sqlStr)
 
             ' PersUOrgSpalte is only dropped now because the loop above needed it to find each
@@ -1006,7 +1008,7 @@ Partial Module modDatenbankFunktionen
             jvErr(ex, , , , False)
             Datentransfer_14_15_SQL = False
         Finally
-            fPb.Close()
+            If bPbErstellt Then fPb.Close()
         End Try
 
         Exit Function
