@@ -20,7 +20,7 @@ Partial Module modDatenbankFunktionen
         Try
             dbUOrg = New Basisklassen.DatenbankDaten("UOrg", Basisklassen.Globales.Datenbank, False)
             ' The For Each below makes one pass over all rows; a correction sets bFertig back to
-            ' True, so no further pass is started.
+            ' False, so a further pass is started.
             While Not bFertig
                 bFertig = True
                 For Each rowOrg In dbUOrg.DatenZeilen
@@ -50,7 +50,7 @@ Partial Module modDatenbankFunktionen
                             rowOrg("UEbenenNr") = Integer.Parse(rowParent("UEbenenNr").ToString) + 1
                             objZeile = rowOrg
                             dbUOrg.DatensatzAktualisieren(objZeile, Nothing)
-                            bFertig = True
+                            bFertig = False
                         End If
                     End If
                 Next
@@ -225,17 +225,18 @@ Partial Module modDatenbankFunktionen
                 dbMno.Tabelle.Rows(0).Item("RechnerName") = meinRechnername
                 dbMno.Speichern("", Nothing)
 
-                ' A failure while writing this row is swallowed and ends in Return False.
+                ' A failure while writing this row is logged and ends in Return False.
                 Return True
             Catch ex As Exception
+                lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "0")
             End Try
         Else
 
             Try ' Neu angelegt
                 Dim rowNeu As DataRow = dbMno.Tabelle.NewRow
                 rowNeu("OrdnerPfadAbs") = My.Settings.globMnoPath
-                ' A new row always starts as "nichtAktiv", whatever globMnoAktiv says.
-                rowNeu("KopieOrdner") = "nichtAktiv"
+                ' A new row starts as "aktiv" or "nichtAktiv" according to globMnoAktiv.
+                rowNeu("KopieOrdner") = If(My.Settings.globMnoAktiv, "aktiv", "nichtAktiv")
                 rowNeu("OrdnerPfadRel") = Nothing
                 rowNeu("RechnerName") = meinRechnername
                 dbMno.Tabelle.Rows.Add(rowNeu)
