@@ -37,7 +37,7 @@ Partial Public Class GefBUAnwenderEditor
                 ' Deleted rows are skipped because reading the fields of a deleted DataRow throws.
                 If Not r.RowState = DataRowState.Deleted Then
                     If Not MassEntryCombo.Items.Contains(Trim(r.Item(StringTable.aya(6286)).ToString())) Then
-                        MassEntryCombo.Items.Add(r.Item(StringTable.aya(6286)).ToString())
+                        MassEntryCombo.Items.Add(Trim(r.Item(StringTable.aya(6286)).ToString()))
                     End If
                 End If
             Next
@@ -134,9 +134,13 @@ Partial Public Class GefBUAnwenderEditor
                 If v.Key = 18 Then
                     ' A missing icon file throws, which stops loading the remaining icons and
                     ' skips assigning the ImageList to the tree.
-                    IconImageList.Images.Add(v.Value.ZName, Bitmap.FromFile(GefGlobales.SymboleVerzeichnis & StringTable.aya(21593)))
+                    Using bmp As Image = Bitmap.FromFile(GefGlobales.SymboleVerzeichnis & StringTable.aya(21593))
+                        IconImageList.Images.Add(v.Value.ZName, New Bitmap(bmp))
+                    End Using
                 Else
-                    IconImageList.Images.Add(v.Value.ZName, Bitmap.FromFile(GefGlobales.SymboleVerzeichnis & v.Value.ZDatei))
+                    Using bmp As Image = Bitmap.FromFile(GefGlobales.SymboleVerzeichnis & v.Value.ZDatei)
+                        IconImageList.Images.Add(v.Value.ZName, New Bitmap(bmp))
+                    End Using
                 End If
             Next
             Me.GefBaum.ImageList = Me.IconImageList
@@ -222,6 +226,7 @@ Partial Public Class GefBUAnwenderEditor
             Gefdb.HoleDaten(StringTable.aya(21709) & Int32.Parse(expandedNode.Tag.ToString) & StringTable.aya(22285), True, False)
 
             Me.GefBaum.BeginUpdate()
+            Try
             For Each r As DataRow In Gefdb.Tabelle.Rows
                 Dim neueFort As TreeNode
                 neueFort = New TreeNode()
@@ -254,7 +259,9 @@ Partial Public Class GefBUAnwenderEditor
                     End If
                 End With
             Next
-            Me.GefBaum.EndUpdate()
+            Finally
+                Me.GefBaum.EndUpdate()
+            End Try
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, StringTable.aya(6526))
@@ -586,7 +593,7 @@ Partial Public Class GefBUAnwenderEditor
 
             Dim LeereNamenliste As New List(Of String)
 
-            Dim mfensterfrm As New ModulFenster
+            Using mfensterfrm As New ModulFenster
 
             Dim Nummer As Integer
             Nummer = 0
@@ -627,8 +634,9 @@ Partial Public Class GefBUAnwenderEditor
                 ' it.
                 GefBaum.SelectedNode = neueFort
             End If
+            End Using
         Catch ex As Exception
-
+            clsJvErr.jvErr(ex, True, "", "", False, StringTable.aya(6526))
         End Try
 
     End Sub
