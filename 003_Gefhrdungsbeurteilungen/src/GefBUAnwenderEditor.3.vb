@@ -7,7 +7,7 @@ Partial Public Class GefBUAnwenderEditor
 
 
     Private Sub RenameSelectedModul()
-        Dim gbmoduleindruecken As frmGbModulEin
+        Dim gbmoduleindruecken As frmGbModulEin = Nothing
         Dim strKategorie As String
 
         Try
@@ -62,8 +62,8 @@ Partial Public Class GefBUAnwenderEditor
             meinDBDaten3.HoleDaten("SELECT UB_KommentarKategorien FROM tb_ub_untergruppen WHERE UB_ID=" & GefBaum.SelectedNode.Tag.ToString, True)
             ' The node text's colon index is reused on the stored value, so both must share the
             ' same prefix length. Everything from two characters after the colon is kept. Example:
-            ' "Lärm : Staub" gives hilf = 5, and the new value is "Neu:" & "Staub".
-            Dim strNeuerName As String = strKategorie & ":" & meinDBDaten3.Tabelle.Rows(0).Item("UB_KommentarKategorien").ToString.Substring(hilf + 2, meinDBDaten3.Tabelle.Rows(0).Item("UB_KommentarKategorien").ToString.Length - hilf - 2)
+            ' "Lärm : Staub" gives hilf = 5, and the new value is "Neu : " & "Staub".
+            Dim strNeuerName As String = strKategorie & " : " & meinDBDaten3.Tabelle.Rows(0).Item("UB_KommentarKategorien").ToString.Substring(hilf + 2, meinDBDaten3.Tabelle.Rows(0).Item("UB_KommentarKategorien").ToString.Length - hilf - 2)
             meinDBDaten3.Tabelle.Rows(0).Item("UB_KommentarKategorien") = strNeuerName
             ' The value is saved before the node text changes, so the tree shows a name only after
             ' it is stored.
@@ -73,6 +73,8 @@ Partial Public Class GefBUAnwenderEditor
 
         Catch ex As Exception
             jvErr(ex, True, , , , gfPhrase(6526))
+        Finally
+            If gbmoduleindruecken IsNot Nothing Then gbmoduleindruecken.Dispose()
         End Try
     End Sub
 
