@@ -69,7 +69,7 @@ Partial Public Class GefBUAnwenderEditor
             End If
             For Each tv As TreeNode In _selectedNodes
                 'Verkn. löschen
-                dtService.pfcSqlCmd("delete from gef_ausfuehrende_taetigkeiten where tkid =" & tv.Tag.ToString() & " and trb_gid=" & vdp.Value.ToString(), False)
+                dtService.pfcSqlCmd("delete from gef_ausfuehrende_taetigkeiten where tkid =" & vdp.Value.ToString() & " and trb_gid=" & tv.Tag.ToString(), False)
             Next
 
             ' Only the first selected entry moves back, even if several are selected.
@@ -224,7 +224,7 @@ Partial Public Class GefBUAnwenderEditor
             End If
 
             For Each tv In _selectedNodes
-                dtService.pfcSqlCmd("delete from gef_ausfuehrende_taetigkeiten where tkid =" & tv.Tag.ToString() & " and trb_gid=" & id, False)
+                dtService.pfcSqlCmd("delete from gef_ausfuehrende_taetigkeiten where tkid =" & id & " and trb_gid=" & tv.Tag.ToString(), False)
             Next
 
             ' Only the first selected entry moves back into the drop-down.
@@ -279,7 +279,7 @@ Partial Public Class GefBUAnwenderEditor
                 ' flags.
                 If dtBaum.AnzahlZeilen = 0 Then
                     Dim dRow As DataRow = dtBaum.Tabelle.NewRow                   'Erzeuge neue Datenzeile
-                    dRow!trb_gid = GefBaum.SelectedNode.Tag
+                    dRow!trb_gid = t.Tag
                     If InstructionCheck.Checked Then
                         dRow!sachschaden = True
                     Else
@@ -313,7 +313,7 @@ Partial Public Class GefBUAnwenderEditor
             ' the form's FlagData and overwrites its contents.
             If istGef Then
                 DBGef = New lorreVel.DBDaten(dbV)
-                sqlGef = "SELECT id,gef_text,ma_text from gef_gefaehrdung where taetigkeit =" & primID
+                sqlGef = "SELECT id,gef_text,ma_text,beschreibung,sachschaden,erstellen from gef_gefaehrdung where taetigkeit =" & primID
             Else
                 DBGef = FlagData
                 sqlGef = StringTable.aya(32361) & primID
@@ -345,7 +345,7 @@ Partial Public Class GefBUAnwenderEditor
                 dtMa.HoleDaten("select id,ma_text from gef_maßnahmen where gef_id = " & primID, False, False)
                 tabMa = dtMa.Tabelle
             Else
-                SectionData.HoleDaten("select id,ma from gef_ao_links where ti = " & primID, False, False)
+                SectionData.HoleDaten("select id,ma as ma_text from gef_ao_links where ti = " & primID, False, False)
                 tabMa = SectionData.Tabelle
             End If
 
@@ -404,7 +404,7 @@ Partial Public Class GefBUAnwenderEditor
                 If dt1.Tabelle.Rows.Count > 0 Then
                     Dim aoID As Integer = CInt(dt1.Tabelle.Rows(0)!ti)
                     dt2.HoleDaten("select * from gef_maßnahmen where id = " & aoID, True, False)
-                    If dt1.Tabelle.Rows.Count > 0 AndAlso Not (CBool(dt1.Tabelle.Rows(0)("soll_verweisen_auf"))) Then
+                    If dt2.Tabelle.Rows.Count > 0 AndAlso Not (CBool(dt2.Tabelle.Rows(0)("soll_verweisen_auf"))) Then
                         Return CInt(dt1.Tabelle.Rows(0)!ti)
                     End If
                 End If
