@@ -124,7 +124,7 @@ Partial Public Class GefBUAnwenderEditor
         Try
             Dim hoverList As ListBox
             Dim pair As GefGlobales.ValueDescriptionPair
-            If sender.ToString = "" Then
+            If sender Is RgwList Then
                 hoverList = RgwList
             Else
                 hoverList = YellowFolderList
@@ -205,13 +205,19 @@ Partial Public Class GefBUAnwenderEditor
                         textColor = Drawing.Color.Black
                     End If
                 End If
-                e.Graphics.FillRectangle(New SolidBrush(fillColor), textBounds)
+                Using fillBrush As New SolidBrush(fillColor)
+                    e.Graphics.FillRectangle(fillBrush, textBounds)
+                End Using
             Else
                 Exit Sub
             End If
-            e.Graphics.DrawString(e.Node.Text, nodeFont, New SolidBrush(textColor), e.Node.Bounds.Left, e.Node.Bounds.Top)
+            Using textBrush As New SolidBrush(textColor)
+                e.Graphics.DrawString(e.Node.Text, nodeFont, textBrush, e.Node.Bounds.Left, e.Node.Bounds.Top)
+            End Using
         Catch ex As Exception
             jvErr(ex, True, "", "", False, StringTable.aya(6526))
+        Finally
+            nodeGraphics.Dispose()
         End Try
     End Sub
 
