@@ -148,13 +148,16 @@ Public MustInherit Class GefBUZeile
             ' base column is DBNull.
             If IsDBNull(Gefährdungsbeurteilung.Hierarchy.Zeile(_ZeileNr).Item(_SpAnwenderStammZeileNr)) Then
                 _StammZeileNr = Integer.Parse(Gefährdungsbeurteilung.Hierarchy.Zeile(_ZeileNr).Item(_SpStammZeileNr).ToString)
+                _AnwenderStammZeileNr = -1
             Else
+                _StammZeileNr = -1
                 _AnwenderStammZeileNr = Integer.Parse(Gefährdungsbeurteilung.Hierarchy.Zeile(_ZeileNr).Item(_SpAnwenderStammZeileNr).ToString)
             End If
 
             _PositionInEbene = Integer.Parse(Gefährdungsbeurteilung.Hierarchy.Zeile(_ZeileNr).Item(_SpPosInEbene).ToString)
 
             _VorgängerZeileNr = Integer.Parse(Gefährdungsbeurteilung.Hierarchy.Zeile(_ZeileNr).Item(_SpVorgängerZeileNr).ToString)
+            Return True
         Catch ex As Exception
             Fehlermeldung(ex, strFehlerUnbekannt, w.DatensatzLesen)
         End Try
