@@ -152,7 +152,7 @@ Public Class GefGlobales
 #End Region
 
     Friend Shared Sub InitializeDebugPaths(Modus As Integer)
-        Dim Pfad As String = My.Application.Info.DirectoryPath & "Bilder\"
+        Dim Pfad As String = My.Application.Info.DirectoryPath & "\Bilder\"
         SymboleVerzeichnis = Pfad
         ' gJvDebug is only switched on here, never off.
         If Debugger.IsAttached Then gJvDebug = True
@@ -381,7 +381,7 @@ Public Class GefGlobales
                         ' Mapped measures take their text from the target copy written by
                         ' ImportiereMassInhalt. If the target holds no text row for that number,
                         ' Rows(0) throws and the outer handler ends the whole copy.
-                        dazumass.HoleDaten("Select Inhalt from MassnahmenTexte Where Mass_Nr  = " & drTypNeu("Massnahme").ToString, True, False)
+                        dazumass.HoleDaten("Select Massnahmentexte from MassnahmenTexte Where Mass_Nr  = " & drTypNeu("Massnahme").ToString, True, False)
                         drTypNeu("Maßnahme_Text") = dazumass.Tabelle.Rows(0)(0)
                     Else
                         drTypNeu("Massnahme") = dzeilemass("Massnahme")
@@ -605,7 +605,7 @@ Public Class GefGlobales
             ' Bez shorter than 7 characters throws, and the module is then copied.
             Dim ModulnameNeu As String = ModulnameAlt.Substring(7, ModulnameAlt.Length - 7)
             ModulnameAlt = ModulnameNeu
-            AktAlt.HoleDaten("Select * from Gbutab where Bez like '" & ModulnameAlt.Length & "' and Bez = '" & ModulnameAlt.Replace("'", "''") & "' ", True, False)
+            AktAlt.HoleDaten("Select * from Gbutab where Bez like '%" & ModulnameAlt.Replace("'", "''") & "' ", True, False)
 
             If AktAlt.AnzahlZeilen > 0 Then
 
@@ -615,7 +615,6 @@ Public Class GefGlobales
                 strTotalerSql &= "INNER JOIN GBUInhalt ON GBUTAB.GBUTab_Nr = GBUInhalt.GBUTabNr) "
                 strTotalerSql &= "INNER JOIN MassnahmenTexte ON GBUInhalt.Massnahme = MassnahmenTexte.Mass_Nr) "
                 strTotalerSql &= "INNER JOIN Massnahmen ON GBUInhalt.Massnahme = Massnahmen.Mass_Nr "
-                strTotalerSql &= "Order By GBUTAB.Bez"
 
 
                 If AltdRQuelle.Verbindung.DBType.ToUpper = "ACCESS" Then
@@ -764,23 +763,24 @@ Public Class GefGlobales
                     KurzNeu = True
                 End If
                 GefBUHoleTextGelbBest(DATBAUNEU, Integer.Parse(r("Gefrgw_Nr").ToString), strBezCode, bIstBestimmung, bower, KurzNeu, False)
-                ' Determinations are sorted by a key of letter rank times 1000 plus the three
-                ' digits after the point: "A.012" gives 1 * 1000 + 12 = 1012, and "B.003" gives
-                ' 2003. A code with ":" as its sixth character has ".5" appended to the digits
-                ' before conversion.
+                ' Determinations are sorted by a key of letter rank times 10000 plus ten times the
+                ' three digits after the point: "A.012" gives 1 * 10000 + 120 = 10120, and "B.003"
+                ' gives 20030. A code with ":" as its sixth character adds 5, so it follows the
+                ' plain code.
                 If bIstBestimmung Then
                     ' ein Schlüssel soll gefunden werden, bestehend aus Laufnummer aus buchstabe + Stellen
-                    iTabellenSchlüssel = (Asc(strBezCode(0)) - 64) * 1000
+                    iTabellenSchlüssel = (Asc(strBezCode(0)) - 64) * 10000
                     Dim sZusatz As String = ""
                     If strBezCode.Substring(1, 1) = "." Then
                         If strBezCode.Length > 5 _
                             AndAlso strBezCode.Substring(5, 1) = ":" Then
-                            sZusatz = strBezCode.Substring(2, 3) & ".5"
+                            sZusatz = strBezCode.Substring(2, 3)
+                            iTabellenSchlüssel += 5
                         Else
                             sZusatz = strBezCode.Substring(2, 3)
                         End If
 
-                        iTabellenSchlüssel += CInt(sZusatz)
+                        iTabellenSchlüssel += CInt(sZusatz) * 10
                     End If
                     ' SortedList.Add throws on a duplicate key. The handler then ends processing,
                     ' and the function returns an empty string without setting strBez.
@@ -815,7 +815,7 @@ Public Class GefGlobales
 
             Next
             If Ergebnis.EndsWith(vbCrLf) Then Ergebnis = Ergebnis.Substring(0, Ergebnis.Length - 2)
-            If Ergebnis.EndsWith(vbCrLf) Then Ergebnis = Ergebnis.Substring(0, Ergebnis.Length - 3)
+            If Ergebnis.EndsWith(", ") Then Ergebnis = Ergebnis.Substring(0, Ergebnis.Length - 2)
             If Kommentar.Length > 0 Then
                 If String.Equals(Ergebnis, "Sonst. Punkte: ") Then
                     Ergebnis = Kommentar
