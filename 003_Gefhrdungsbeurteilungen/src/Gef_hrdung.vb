@@ -192,6 +192,7 @@ Partial Public Class WordGefährdung
 		Dim zauVorlage As String = ""
 		Dim momentaberOK As Boolean
 		Dim Einfügeposition As Integer
+		Dim dokOffen As Boolean
 
 		Dim frmfortschr As New frmWordFortschritt
 
@@ -429,6 +430,7 @@ Partial Public Class WordGefährdung
 			If wordDok.Dokument Is Nothing Then
 				Exit Try
 			End If
+			dokOffen = True
 			Dim strModul2 As String = ""
 			If Not IstGef Then
 				' Without IstGef, the first tree node supplies the module name, so Modulliste
@@ -452,6 +454,8 @@ Partial Public Class WordGefährdung
 			If Not wordDok Is Nothing Then
 				If Not AusgabeAbschnittNeu(IstGef, strModul2, boolzumBearbeiten) Then
 					wordDok.Schließen()
+					abbruch = True
+					Exit Try
 				End If
 
 				For Each zeile As TreeNode In Modulliste
@@ -491,11 +495,13 @@ Partial Public Class WordGefährdung
 						wordDok.VorlageZuDoc(zauVorlage)
 					End If
 					wordDok.Anzeigen()
+					dokOffen = False
 					wordDok.Dokument.Application.ScreenUpdating = True
 					wordDok.Dokument.Paragraphs(3).Range.Select()
 					Einfügeposition = 4
 					wordDok.Dokument.Paragraphs(3).Range.Font.Size = 10
 					frmfortschr.Close()
+					Ausgeben = True
 				End If
 			End If
 			' The elapsed time is shown only under a debugger. Minutes and Seconds are the
@@ -507,6 +513,10 @@ Partial Public Class WordGefährdung
 		Catch ex As Exception
 			' Fehler werden abgefangen und für eine mögliche Auswertung zur Verfügung gestellt
 			Call clsJvErr.jvErr(ex, True, "", "", False, StringTable.aya(6526))
+			If dokOffen AndAlso Not abbruch Then
+				wordDok.Dokument.Application.ScreenUpdating = True
+				wordDok.Schließen()
+			End If
 		Finally
 			If frmfortschr.Visible Then
 				frmfortschr.Close()
