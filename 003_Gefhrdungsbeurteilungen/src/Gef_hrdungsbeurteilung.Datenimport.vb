@@ -153,8 +153,8 @@ Public Class Datenimport
     ''' <summary>
     ''' Runs before each mapped row is written. For Zeilen rows the handler copies the entry itself
     ''' and then sets DatensatzKannEingefügtWerden to False, so the generic insert never writes
-    ''' these rows. For the other targets it only adjusts the target row. Any exception is reported
-    ''' and the row is passed on as it stands.
+    ''' these rows. For the other targets it only adjusts the target row. Any exception is reported;
+    ''' a Zeilen row is then still kept from the generic insert, other rows are passed on as they stand.
     ''' </summary>
     Private Shared Sub Benutzer_DatensatzWirdEingefügt(Zeilen_Mapping As Basisklassen.TabellenMapping, Zeile_Quelle As System.Data.DataRow, ByRef Zeile_Ziel As System.Data.DataRow) Handles _AltDaten.DatensatzWirdEingefügt
 
@@ -231,6 +231,7 @@ Public Class Datenimport
             End Select
         Catch ex As Exception
             Basisklassen.Globales.Fehlermeldung(ex, StringTable.aya(5200), StringTable.aya(6033))
+            If Zeilen_Mapping.ZielTabelleName = GefBUTabelle.Zeilen Then _AltDaten.DatensatzKannEingefügtWerden = False
         End Try
 
     End Sub
