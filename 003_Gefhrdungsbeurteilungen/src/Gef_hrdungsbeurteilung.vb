@@ -192,7 +192,7 @@ Public Class Gefährdungsbeurteilung
 					FehlermeldungFalscheÜbergabeParameter("Gefährdungsbeurteilung:", "Initialisieren der Gefährdungsbeurteilungs-Daten", "GefubuNr", GefubuNr.ToString)
 					Exit Sub
 				Else
-					_orgDetail = _kopfZeile("Bezeichnung").ToString
+					_orgDetail = Org.Zeile(GefubuNr)("Bezeichnung").ToString
 				End If
 			End If
 			' If the unit row has no Bereich, OrgName becomes "".
@@ -210,6 +210,8 @@ Public Class Gefährdungsbeurteilung
 		Try
 			InitializeData()
 			_kopfZeile = _kopfDaten.NeuerDatensatz()
+			_erstellt = ""
+			_bearbeitet = ""
 
 			Select Case OrgNr
 				' -1 means the assessment has no organisational unit. The default department
@@ -570,6 +572,7 @@ Public Class Gefährdungsbeurteilung
 			_fullName = _kopfZeile("Bezeichnung").ToString
 			_erstellt = _kopfZeile("Erstellt").ToString
 			_bearbeitet = _kopfZeile("Bearbeitet").ToString
+			Return True
 		Catch ex As Exception
 			Fehlermeldung(ex, "Gefährdungsbeurteilung:", "SaveHeader")
 		End Try
@@ -733,6 +736,9 @@ Public Class Gefährdungsbeurteilung
 			CurrentRows.DatenLesen("", "")
 			CopyEntry = neueID
 		Catch ex As Exception
+			Fehlermeldung(ex, "Gefährdungsbeurteilung:", "CopyEntry")
+			If Not IsNothing(_currentRows) Then _currentRows.BulkCopy = False
+			CopyEntry = -1
 		End Try
 	End Function
 
@@ -752,6 +758,8 @@ Public Class Gefährdungsbeurteilung
 			CurrentRows.BulkCopy = False
 			CopyEntryFromSource = neueID
 		Catch ex As Exception
+			Fehlermeldung(ex, "Gefährdungsbeurteilung:", "ImportZeile")
+			CopyEntryFromSource = -1
 		End Try
 	End Function
 
