@@ -83,6 +83,9 @@ Public Class Modul : Inherits GefBUZeile
         ' The Catch does not rethrow, so the cursor is reset at the end even after an error.
         Cursor.Current = Cursors.WaitCursor
         Try
+            If mAuswahlFenster IsNot Nothing Then
+                mAuswahlFenster.Dispose()
+            End If
             mAuswahlFenster = New ModulAuswahlFenster(Neudatenbank, DATBAUNEU)
             Dim dbKat As New Basisklassen.DatenbankSpalte(CStr(11421), CStr(CStr(2) + 45377), DbType.String, "")
             Dim KategorienNEU As lorreVel.DBDaten
@@ -359,7 +362,7 @@ Public Class Modul : Inherits GefBUZeile
             AusgabeDataSet = New System.Data.DataSet
             AusgabeDataSet.Tables.Add(AusgabeTabelleNeu)
             AusgabeDataSet.Tables.Add(AusgabeTabelleEigentlich)
-            AusgabeDataSet.Relations.Add("magCool", AusgabeTabelleEigentlich.Columns(25865), AusgabeTabelleNeu.Columns(31008))
+            AusgabeDataSet.Relations.Add("magCool", AusgabeTabelleEigentlich.Columns(25865), AusgabeTabelleNeu.Columns(25903))
             Berichtmachen.SchreibeBericht(AusgabeDataSet, 30931, Daten, strMisc, StrLLPfad, GefGlobales.GefVerbindung, lorreVel.JVDB.HoleLogoAlsBild(GefGlobales.GefVerbindung), False, "", GefGlobales.AmsIstScharf, GefGlobales.amsBild)
             ' This is reached only when SchreibeBericht returns without throwing.
             AusgabeDataSet.Relations.Clear()
