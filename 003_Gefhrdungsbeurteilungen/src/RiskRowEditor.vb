@@ -131,6 +131,7 @@ Friend Class RiskRowEditor
                 Fehlermeldung("Wert nicht erwartet")
         End Select
         UpdateRowType()
+        Return True
     End Function
 
     Friend Shared Function RemoveMeasures() As Boolean
