@@ -79,6 +79,7 @@ Public Class WordDokument
                 _Word.Quit()
             Catch ex As Exception
             End Try
+            Return True
         Catch ex As Exception
             Basisklassen.Globales.Fehlermeldung(ex, "", "")
         End Try
@@ -128,15 +129,17 @@ Public Class WordDokument
 
             'passt in Höhe und Breite
             aktImage = Image.FromFile(ImageDateiName)
-            aktLogo = _WordDokument.Shapes.AddPicture(ImageDateiName, False, True, posLeft, posTop, aktImage.Width, aktImage.Height, Position.Range)
-            aktLogo.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
-            ' Only images over about 4.1 times taller than wide get width 300; all others get
-            ' height 73, e.g. 400×200 becomes 146×73.
-            If aktImage.Height / aktImage.Width > MaxImageWidth / MaxImageHeight Then 'Breite passt sich an
-                aktLogo.Width = MaxImageWidth
-            Else
-                aktLogo.Height = MaxImageHeight
-            End If
+            Using aktImage
+                aktLogo = _WordDokument.Shapes.AddPicture(ImageDateiName, False, True, posLeft, posTop, aktImage.Width, aktImage.Height, Position.Range)
+                aktLogo.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
+                ' Only images over about 4.1 times wider than tall get width 300; all others get
+                ' height 73, e.g. 400×200 becomes 146×73.
+                If aktImage.Width / aktImage.Height > MaxImageWidth / MaxImageHeight Then 'Breite passt sich an
+                    aktLogo.Width = MaxImageWidth
+                Else
+                    aktLogo.Height = MaxImageHeight
+                End If
+            End Using
             ' posLeft only places the shape initially; the right edge ends 120 pt inside the page
             ' edge, e.g. 595.3 - 146 - 120 = 329.3, rounded to Integer on return, 0 on failure.
             aktLogo.Left = Dokument.PageSetup.PageWidth - aktLogo.Width - 120.0! 'schiebt das Bild nach rechts
@@ -155,13 +158,15 @@ Public Class WordDokument
             Dim aktLogo As Word.Shape
             'passt in Höhe und Breite
             aktImage = Image.FromFile(ImageDateiName)
-            aktLogo = _WordDokument.Shapes.AddPicture(ImageDateiName, False, True, posLeft, posTop, aktImage.Width, aktImage.Height, Position.Range)
-            aktLogo.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
-            If aktImage.Height / aktImage.Width > MaxImageWidth / MaxImageHeight Then 'Breite passt sich an
-                aktLogo.Width = MaxImageWidth
-            Else
-                aktLogo.Height = MaxImageHeight
-            End If
+            Using aktImage
+                aktLogo = _WordDokument.Shapes.AddPicture(ImageDateiName, False, True, posLeft, posTop, aktImage.Width, aktImage.Height, Position.Range)
+                aktLogo.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
+                If aktImage.Height / aktImage.Width > MaxImageWidth / MaxImageHeight Then 'Breite passt sich an
+                    aktLogo.Width = MaxImageWidth
+                Else
+                    aktLogo.Height = MaxImageHeight
+                End If
+            End Using
             ' Right edge ends 20 pt left of posLeft, e.g. 742 - (146 + 20) = 576.
             aktLogo.Left = CInt(posLeft) - (aktLogo.Width + 20.0!) 'schiebt das Bild nach rechts + 20 Puffer
             Return True
