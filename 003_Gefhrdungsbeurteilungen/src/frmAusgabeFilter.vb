@@ -25,12 +25,12 @@ Public Class frmAusgabeFilter
             End With
 
             Dim strDBType As String
-            ' The column prefix depends on the connection type, so ODBC and other connections read
-            ' BU_Mitarbeiter under different qualifiers.
+            ' The column prefix names the table in the FROM clause, so ODBC and other connections
+            ' read BU_Mitarbeiter under the same qualifier.
             If GefVerbindung.DBType.ToUpper = "ODBC" Then
-                strDBType = "cFirmadasB."
+                strDBType = "cfirmadas."
             Else
-                strDBType = "dbo.Fa_VF_Liste."
+                strDBType = "cfirmadas."
             End If
 
 
@@ -192,8 +192,10 @@ Public Class frmAusgabeFilter
         DBNEU.HoleDaten("SELECT ID,Organisationsabteilungen_V FROM Fa_Kunden WHERE ID = " & Me.GefId, True, False)
         ' The handler is written back before the selection checks, so it is stored even when a
         ' check below keeps the dialog open.
-        DBNEU.Tabelle.Rows(0).Item("Organisationsabteilungen_V") = Me.HandlerComboBox.Text
-        DBNEU.Speichern("", Nothing)
+        If DBNEU.AnzahlZeilen > 0 Then
+            DBNEU.Tabelle.Rows(0).Item("Organisationsabteilungen_V") = Me.HandlerComboBox.Text
+            DBNEU.Speichern("", Nothing)
+        End If
 
         If Me.rbMitarbeiter.Checked = True And Me.EmployeeComboBox.Text = "" Then
             MsgBox("Bitte Mitarbeiter auswählen")
