@@ -89,7 +89,7 @@ Public Class frmGefModAuswahl
                 ' A non-negative number picks an existing entry and closes the form with OK.
                 ' Otherwise the editor path runs, as with btnNeu. A value that is not numeric
                 ' throws and is reported by jvErr.
-                If CInt(cBez.Substring(0, cBez.Length - 2)) > -1 Then
+                If CInt(cBez.Substring(0, cBez.Length - 1)) > -1 Then
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                     Me.Close()
                     Exit Sub
@@ -133,6 +133,7 @@ Public Class frmGefModAuswahl
                 ME2.LiAlleDBs = GefLIAlleSqlDatenbanken
                 ME2.gEditorMasloeAbfrage = GefEditorLoeFrage
                 ME2.ShowDialog()
+                ME2.Dispose()
             End If
 
 
