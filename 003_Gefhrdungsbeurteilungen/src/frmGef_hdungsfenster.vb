@@ -15,22 +15,22 @@ Partial Public Class frmGefährdungsfenster
                 ' Only ids that match exactly one row of e are listed. An id matching none or
                 ' several rows is skipped.
                 If e.Select(StringTable.aya(6535) & Zeile(StringTable.aya(33662)).ToString).Count = 1 Then
-                    ' Substring(0, 3) throws on values shorter than three characters. The
-                    ' exception discards the whole summary, because Ergebnis is only set after the
+                    ' Values shorter than three characters are taken whole. Any exception
+                    ' discards the whole summary, because Ergebnis is only set after the
                     ' loop.
-                    StoffEinstufungen &= Zeile(StringTable.aya(33648)).ToString.Substring(0, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33636) & Zeile(StringTable.aya(33682)).ToString.Substring(0, 3) & StringTable.aya(33686) & Zeile(StringTable.aya(33685)).ToString & StringTable.aya(36306)
+                    StoffEinstufungen &= Microsoft.VisualBasic.Left(Zeile(StringTable.aya(33648)).ToString, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33636) & Microsoft.VisualBasic.Left(Zeile(StringTable.aya(33682)).ToString, 3) & StringTable.aya(33686) & Zeile(StringTable.aya(33685)).ToString & StringTable.aya(36306)
                     ' These four ids get an extra segment after their normal entry.
                     If CType(Zeile(StringTable.aya(33662)), Integer) = 550058 Then
-                        StoffEinstufungen &= Zeile(StringTable.aya(33648)).ToString.Substring(0, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33673)
+                        StoffEinstufungen &= Microsoft.VisualBasic.Left(Zeile(StringTable.aya(33648)).ToString, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33673)
                     End If
                     If CType(Zeile(StringTable.aya(33662)), Integer) = 550138 Then
-                        StoffEinstufungen &= Zeile(StringTable.aya(33648)).ToString.Substring(0, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33673)
+                        StoffEinstufungen &= Microsoft.VisualBasic.Left(Zeile(StringTable.aya(33648)).ToString, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33673)
                     End If
                     If CType(Zeile(StringTable.aya(33662)), Integer) = 550276 Then
-                        StoffEinstufungen &= Zeile(StringTable.aya(33648)).ToString.Substring(0, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33753)
+                        StoffEinstufungen &= Microsoft.VisualBasic.Left(Zeile(StringTable.aya(33648)).ToString, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33753)
                     End If
                     If CType(Zeile(StringTable.aya(33662)), Integer) = 550289 Then
-                        StoffEinstufungen &= Zeile(StringTable.aya(33648)).ToString.Substring(0, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33323)
+                        StoffEinstufungen &= Microsoft.VisualBasic.Left(Zeile(StringTable.aya(33648)).ToString, 3) & StringTable.aya(33643) & Zeile(StringTable.aya(33645)).ToString & StringTable.aya(33323)
                     End If
                 End If
             Next
@@ -61,9 +61,10 @@ Partial Public Class frmGefährdungsfenster
             Dim addAbteilung As String = ""
             For Each Zeile As DataRow In db.Tabelle.Rows
                 If e.Select(StringTable.aya(49068) & Zeile(StringTable.aya(49118)).ToString).Count > 0 Then
-                    ' The first matching row is used. With no match, the indexing throws and the
-                    ' method returns an empty string.
-                    Dim Abteilung As String = dbAbteilung.Tabelle.Select(StringTable.aya(49106) & Zeile(StringTable.aya(49118)).ToString)(0)(StringTable.aya(49098)).ToString
+                    ' The first matching row is used. With no match, the department is left
+                    ' empty.
+                    Dim AbtTreffer As DataRow() = dbAbteilung.Tabelle.Select(StringTable.aya(49106) & Zeile(StringTable.aya(49118)).ToString)
+                    Dim Abteilung As String = If(AbtTreffer.Length > 0, AbtTreffer(0)(StringTable.aya(49098)).ToString, "")
                     addAbteilung &= Zeile(StringTable.aya(49103)).ToString & StringTable.aya(49088) & Zeile(StringTable.aya(49098)).ToString & StringTable.aya(49093) & Abteilung & StringTable.aya(36306)
                 End If
 
@@ -361,9 +362,8 @@ Partial Public Class frmGefährdungsfenster
                     If System.Diagnostics.Debugger.IsAttached Then
                         MsgBox(StringTable.aya(46479))
                     End If
-                    ' If Werte is empty, this index throws and the remaining rows are left
-                    ' unfilled.
-                    Zeile(StringTable.aya(47261)) = StringTable.aya(46464) & Werte(0).ToString
+                    ' If Werte is empty, only the marker text is stored.
+                    Zeile(StringTable.aya(47261)) = StringTable.aya(46464) & If(Werte.Count > 0, Werte(0).ToString, "")
                 End If
             Next
         Catch ex As Exception
