@@ -77,6 +77,14 @@ Partial Public Class frmGefährdungsfenster
                     For Each DatZeile As DataRow In DatenB.Tabelle.Rows
 
                         DatenRep.HoleDaten(StringTable.aya(6346) & DatZeile.Item(StringTable.aya(45801)).ToString, True, False)
+                        If DatenRep.Tabelle.Rows.Count = 0 Then
+                            Try
+                                Error 1
+                            Catch ex As Exception
+                                clsJvErr.jvErr(ex, True, StringTable.aya(55160) & DatZeile(StringTable.aya(45801)).ToString & StringTable.aya(55182) & DatZeile(StringTable.aya(6286)).ToString, "", True, StringTable.aya(6526))
+                                Continue For
+                            End Try
+                        End If
 
                         If Not String.Equals(AktAbteilung, DatenRep.Tabelle.Rows(0)(StringTable.aya(6286)).ToString) Then
                             AktAbteilung = DatenRep.Tabelle.Rows(0)(StringTable.aya(6286)).ToString
@@ -219,9 +227,7 @@ Partial Public Class frmGefährdungsfenster
                             ''Maßnahme hinzufügen
 
                             AktAbteilung = DatenAK.Tabelle.Rows(0)(StringTable.aya(6286)).ToString
-                            If Listeistüberschrift.Contains(Eintrag.Text & StringTable.aya(6003) & AktAbteilung) Then
-                                Continue For
-                            End If
+                            If Not Listeistüberschrift.Contains(Eintrag.Text & StringTable.aya(6003) & AktAbteilung) Then
                             dr = dtMassnahmen.NewRow
                             dr(StringTable.aya(55996)) = Eintrag.Text & StringTable.aya(6003) & AktAbteilung
 
@@ -257,6 +263,7 @@ Partial Public Class frmGefährdungsfenster
                             dr(StringTable.aya(13649)) = ""
                             dr(StringTable.aya(55990)) = True
                             dtMassnahmen.Rows.Add(dr)
+                            End If
 
                         End If
 
@@ -491,6 +498,14 @@ Partial Public Class frmGefährdungsfenster
                     For Each DatZeile As DataRow In DatenB.Tabelle.Rows
 
                         DatenAK.HoleDaten(StringTable.aya(6373) & DatZeile(StringTable.aya(45801)).ToString, True, False)
+                        If DatenAK.Tabelle.Rows.Count = 0 Then
+                            Try
+                                Error 1
+                            Catch ex As Exception
+                                clsJvErr.jvErr(ex, True, StringTable.aya(55160) & DatZeile(StringTable.aya(45801)).ToString & StringTable.aya(55182) & DatZeile(StringTable.aya(6286)).ToString, "", True, StringTable.aya(6526))
+                                Continue For
+                            End Try
+                        End If
                         If Not String.Equals(AktAbteilung, DatenAK.Tabelle.Rows(0)(StringTable.aya(6286)).ToString) Then
 
                             AktAbteilung = DatenAK.Tabelle.Rows(0)(StringTable.aya(6286)).ToString
