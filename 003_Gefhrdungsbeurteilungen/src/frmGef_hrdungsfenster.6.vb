@@ -80,7 +80,7 @@ Partial Public Class frmGefährdungsfenster
                 Else
                     platzhalter.Add("Aufgabenliste", "weiteren Schutzmaßnahmen")
                 End If
-                zusatzdatenDB.HoleDaten("SELECT TOP 1 * FROM ZusatzdatenFormular", True, False)
+                zusatzdatenDB.HoleDaten("SELECT * FROM ZusatzdatenFormular", True, False)
                 platzhalter.Add("Titel1", "Gefährdungsbeurteilung")
                 platzhalter.Add("Filterart", Unternehmensnahme)
                 platzhalter.Add("Unternehmensname", Unternehmensnahme)
@@ -128,14 +128,15 @@ Partial Public Class frmGefährdungsfenster
                 datBaudatenTabelle.Columns.Add("Bauleiter", Type.GetType("System.String"))
 
                 Dim AnblickTabelleTabelle As New DataTable("Gefährdungk")
-                AnblickTabelleTabelle.Columns.Add("ID", Type.GetType("System.Int32"))
-                AnblickTabelleTabelle.Columns.Add("Zusatzposition", Type.GetType("System.Int32"))
-                AnblickTabelleTabelle.Columns.Add("Kommentar", Type.GetType("System.Int32"))
-                AnblickTabelleTabelle.Columns.Add("KommentarneuN", Type.GetType("System.Int32"))
-                AnblickTabelleTabelle.Columns.Add("Beschreibung", Type.GetType("System.Int32"))
+                AnblickTabelleTabelle.Columns.Add("ID", Type.GetType("System.String"))
+                AnblickTabelleTabelle.Columns.Add("Zusatzposition", Type.GetType("System.String"))
+                AnblickTabelleTabelle.Columns.Add("Kommentar", Type.GetType("System.String"))
+                AnblickTabelleTabelle.Columns.Add("KommentarneuN", Type.GetType("System.String"))
+                AnblickTabelleTabelle.Columns.Add("Beschreibung", Type.GetType("System.String"))
                 AnblickTabelleTabelle.Columns.Add("Kopie_gedruckt", Type.GetType("System.String"))
-                AnblickTabelleTabelle.Columns.Add("Kopie_ausgedruckt", Type.GetType("System.Int32"))
-                AnblickTabelleTabelle.Columns.Add("Erledigt", Type.GetType("System.Int32"))
+                AnblickTabelleTabelle.Columns.Add("Kopie_ausgedruckt", Type.GetType("System.String"))
+                AnblickTabelleTabelle.Columns.Add("Erledigt", Type.GetType("System.String"))
+                AnblickTabelleTabelle.Columns.Add("Zuständige_Person_ID", Type.GetType("System.String"))
 
                 Dim sOrt As String
                 'Erstelle Tabelle alle Daten Abz = Anblick
@@ -255,7 +256,7 @@ Partial Public Class frmGefährdungsfenster
                                         Zusatzpos = True
                                     End If
                                 End If
-                                If Anblicke.StartsWith("Nachunternehmer") Then
+                                If Anblicke.StartsWith("<Nachunternehmer>") Then
                                     Anblicke = Anblicke.Replace("<Nachunternehmer>", "")
                                     Anblicke = Anblicke.Replace("Mit Allein-Matrix-Zeile", "")
                                 End If
@@ -328,7 +329,7 @@ Partial Public Class frmGefährdungsfenster
 
                                 db.HoleDaten("SELECT Vorname, Nachname from Mitarbeiter where Mitarbeiter.ID = " & ZeileG("BenutzerID").ToString, True, False)
                                 If db.AnzahlZeilen = 1 Then
-                                    NachName = db.Tabelle.Rows(0).Item("Unternehmen").ToString
+                                    NachName = db.Tabelle.Rows(0).Item("Vorname").ToString & " " & db.Tabelle.Rows(0).Item("Nachname").ToString
                                 End If
                             Else
 
@@ -382,8 +383,8 @@ Partial Public Class frmGefährdungsfenster
                                 AnblickZeile("Zusatzposition") = MitVorname
                             End If
                             Dim subi As String = ""
-                            ' zusatzdatenDB was loaded with TOP 1, so this match returns at
-                            ' most one row.
+                            ' zusatzdatenDB holds all records; the description is used only
+                            ' when exactly one row matches.
                             Dim ggg As DataRow() = zusatzdatenDB.Tabelle.Select("ID = " & CStr(Integer.Parse(ZeileG("Gefaehrdung_ID").ToString)))
                             If ggg.Count = 1 Then
                                 If ggg(0)("Beschreibung") IsNot DBNull.Value Then
@@ -419,6 +420,7 @@ Partial Public Class frmGefährdungsfenster
                             If DatbauAnblickTabelle.Rows.Count > 0 Then
 
                                 DatbauAnblickZeile = DatbauAnblickTabelle.Rows(0)
+                                AnblickZeile("Zuständige_Person_ID") = DatbauAnblickZeile("Baustelle_ID")
                                 ' Keeps one site row per Baustelle_ID for the whole report,
                                 ' across all tree nodes; the first hazard that reaches a site
                                 ' supplies its values. Because Bauleiter is filled from
