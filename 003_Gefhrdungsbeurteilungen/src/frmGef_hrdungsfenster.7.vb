@@ -181,11 +181,11 @@ Partial Public Class frmGefährdungsfenster
                         _measureValues.Kommentar_Tool = AppendToolText(bMaßnahme.Kommentar, _measureValues.Kommentar_Tool)
                     End If
 
-                    If bMaßnahme.Unterweisung <> _measureValues.Unterweisung Or _measureValues.Unterweisung_Tool <> ChrW(8722) Then
+                    If bMaßnahme.Unterweisung <> _measureValues.Unterweisung Then
                         _measureValues.Unterweisung = False
                         _measureValues.Unterweisung_Tool = AppendToolText(bMaßnahme.Unterweisung.ToString, _measureValues.Unterweisung_Tool)
                     End If
-                    If bMaßnahme.Betriebsanweisung <> _measureValues.Betriebsanweisung Or _measureValues.Betriebsanweisung_Tool <> ChrW(8722) Then
+                    If bMaßnahme.Betriebsanweisung <> _measureValues.Betriebsanweisung Then
                         _measureValues.Betriebsanweisung = False
                         _measureValues.Betriebsanweisung_Tool = AppendToolText(bMaßnahme.Betriebsanweisung.ToString, _measureValues.Betriebsanweisung_Tool)
                     End If
@@ -385,6 +385,8 @@ Partial Public Class frmGefährdungsfenster
                 If _accessLevel = 2 Then
                     If CInt(chkUnterw.Tag) = 0 Then
                         If _accessLevel = 2 Then chkUnterw.Enabled = True
+                    Else
+                        chkUnterw.Enabled = False
                     End If
                     If CInt(chkBetriebsa.Tag) = 0 Then
                         If _accessLevel = 2 Then chkBetriebsa.Enabled = True
