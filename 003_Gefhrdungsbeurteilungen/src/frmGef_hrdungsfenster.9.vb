@@ -253,6 +253,7 @@ Partial Public Class frmGefährdungsfenster
             _measureContents.Add(dieMas)
 
         Catch ex As Exception
+            lorreVel.clsJvErr.jvErr(ex, True, "", "", False, StringTable.aya(6526))
         End Try
 
     End Sub
