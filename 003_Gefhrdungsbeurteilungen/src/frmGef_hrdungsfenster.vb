@@ -225,7 +225,9 @@ Partial Public Class frmGefährdungsfenster
 
             ' The width of this symbol image is used as the hit tolerance, so it must exist in
             ' SymboleVerzeichnis or loading stops here.
-            _hitTolerance = Image.FromFile(SymboleVerzeichnis & StringTable.aya(38906)).Width
+            Using toleranceImage As Image = Image.FromFile(SymboleVerzeichnis & StringTable.aya(38906))
+                _hitTolerance = toleranceImage.Width
+            End Using
 
             ' New assessment: the root node name comes from txtName, or from the
             ' organisational unit when the name is empty and OrgUnit is greater than 0.
@@ -626,7 +628,9 @@ Partial Public Class frmGefährdungsfenster
             ' returns False.
             Do While version <> 12
                 version -= 1
-                If Registry.LocalMachine.OpenSubKey(keyPrefix & version & keySuffix, False) IsNot Nothing Then
+                Dim versionKey As RegistryKey = Registry.LocalMachine.OpenSubKey(keyPrefix & version & keySuffix, False)
+                If versionKey IsNot Nothing Then
+                    versionKey.Close()
                     If version >= 19 Then
                         result = False
                     End If
