@@ -3,8 +3,8 @@ Partial Public Class frmGefährdungsfenster
 
     Dim _symbolImages As ImageList
     ''' <summary>
-    ''' True while a delete branch reworks a node. The branches set it back only after their data
-    ''' delete has succeeded.
+    ''' True while a delete branch reworks a node. The branches set it back once their data
+    ''' delete has been attempted.
     ''' </summary>
     Dim _isUpdating As Boolean
     ''' <summary>
@@ -72,6 +72,7 @@ Partial Public Class frmGefährdungsfenster
             GefOrtTable.HoleDaten(Sql, True, False)
 
             If KnotenArt = StringTable.GetString(7898) Then                                                                 'wenn maßnahme alle gefährdungen durchlaufen und vergleichen da Id neu bei Kopie gezogen
+                templateDat.HoleDaten(GefOrtSql, True, False)
                 Dim selMasOrigGef() As DataRow = templateDat.Tabelle.Select(StringTable.GetString(42917) & DirectCast(miKnRe.Tag, ClKnotenInhalt).StammNr)
                 For index = 0 To selMasOrigGef.Length - 1
                     Dim newGefKnote As Integer = selMasOrigGef(index).Item(StringTable.GetString(42960))
@@ -464,9 +465,9 @@ Partial Public Class frmGefährdungsfenster
 
             End While
             ggefknote = ParentSelKategorieKnoten.Name
-            ' The case is chosen by the level of the tree's selected node, while the work below is
-            ' done on selNode, which may have been replaced by the single entry of liSelKnoten.
-            Dim selNodLevel As Integer = HazardTree.SelectedNode.Level
+            ' The case is chosen by the level of selNode, on which the work below is done and
+            ' which may have been replaced by the single entry of liSelKnoten.
+            Dim selNodLevel As Integer = selNode.Level
             Select Case selNodLevel
                 Case 1                                  'Beurteilungsknoten
                     ' This branch sends no SQL of its own. It removes the category from the root
@@ -533,11 +534,11 @@ Partial Public Class frmGefährdungsfenster
 
                             UpdateAncestorNodes(selNode)
                             selNode.Collapse()
-                            _isUpdating = False
-                            HazardTree.ResumeLayout()
-                            HazardTree.Visible = True
-                            HazardTree.Focus()
                         End If
+                        _isUpdating = False
+                        HazardTree.ResumeLayout()
+                        HazardTree.Visible = True
+                        HazardTree.Focus()
                     End If
 
                 Case 4
@@ -569,11 +570,11 @@ Partial Public Class frmGefährdungsfenster
                             End If
                             UpdateAncestorNodes(selNode)
                             selNode.Collapse()
-                            _isUpdating = False
-                            HazardTree.ResumeLayout()
-                            HazardTree.Visible = True
-                            HazardTree.Focus()
                         End If
+                        _isUpdating = False
+                        HazardTree.ResumeLayout()
+                        HazardTree.Visible = True
+                        HazardTree.Focus()
 
 
                     End If
