@@ -23,11 +23,7 @@ Public Class frmMassLoesch2
     End Sub
 
     Private Sub SaveChoiceBox_CheckedChanged(sender As Object, e As EventArgs) Handles SaveChoiceBox.CheckedChanged
-        If SaveChoiceBox.Checked = False Then
-            gMassLoeAbfrage = False
-            DialogResult = DialogResult.Cancel
-            Close()
-        End If
+        gMassLoeAbfrage = SaveChoiceBox.Checked
     End Sub
 
     Private Sub NoButton_Click(sender As Object, e As EventArgs) Handles NoButton.Click
