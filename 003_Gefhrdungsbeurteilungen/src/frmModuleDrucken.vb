@@ -434,7 +434,7 @@ Public Class frmModuleDrucken
                                         MyRow("Gef_Gefaehrdung") = rowVon("Gefahr_Text")
                                         MyRow("Gef_ab_AbschnittKNr") = rowVon("ab_AbschnittKNr")
                                         MyRow("Gef_ab_AbschnittID") = rowVon("NLGerfaehrdung_BNR")
-                                        tblGefVon.HoleDaten("Select BEtext, Abschnitt from Abschnitte where It = " & MyRow("Gef_Gefaehrdung").ToString & " and LinkBaustein = " & MyTN.Name, , False)
+                                        tblGefVon.HoleDaten("Select BEtext, Abschnitt from Abschnitte where It = " & MyRow("Gef_Gefaehrdung").ToString & " and LinkBaustein = " & CType(MyTN.Tag, ClKnotenInhalt).StammNr, , False)
                                         ' The default of 4 stays when the lookup returns zero rows
                                         ' or more than one.
                                         MyRow("Gef_ab_Abschnitt") = 4
@@ -477,13 +477,13 @@ Public Class frmModuleDrucken
             dsDat.Tables.Add(BerTab)
             ' BER_DAT makes OnDat the parent and BerTab the child. Relations.Add by default also
             ' adds a unique constraint on Gef_ab_AbschnittID and a foreign key on AbschnittID. It
-            ' throws if a parent value repeats or a child row has no parent. The ErlVon check
+            ' is added here without these constraints, so a child row without a parent is kept. The ErlVon check
             ' keeps the parent values unique.
             dsDat.Tables.Add(OnDat)
 
 
             '' Und die Relationen zwischen den Tabellen erstellen
-            dsDat.Relations.Add("BER_DAT", OnDat.Columns("Gef_ab_AbschnittID"), BerTab.Columns("AbschnittID"))
+            dsDat.Relations.Add("BER_DAT", OnDat.Columns("Gef_ab_AbschnittID"), BerTab.Columns("AbschnittID"), False)
 
 
             cwb.SchreibeBericht(dsDat, "BER_DAT", FreieLabels,
