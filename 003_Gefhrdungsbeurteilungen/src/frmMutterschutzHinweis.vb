@@ -10,6 +10,7 @@ Public Class frmMutterschutzHinweis
     Private Sub frmMutterschutzHinweis_Load(sender As Object, e As EventArgs) Handles Me.Load
         With Me
             .Font = gFntStd
+            .KeyPreview = True
         End With
         TitleLabel.Font = gFntTtl
         DontShowCheckBox.Font = gFntStdSmall
