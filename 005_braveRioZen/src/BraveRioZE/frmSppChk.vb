@@ -181,7 +181,7 @@ Public Class frmSppChk
         Dim tmiVb As String = CStr(9)
         Dim tmiChk As String = tmiVb
 
-        ' If none of the three intervals is checked, the value "9" is saved. Because btnClose is
+        ' If none of the four options is checked, the value "9" is saved. Because btnClose is
         ' the AcceptButton, Enter also saves.
         If Me.rbtn1Mnt.Checked = True Then
             tmiChk = "1month"
@@ -189,6 +189,8 @@ Public Class frmSppChk
             tmiChk = "3month"
         ElseIf Me.rbtn6Mnt.Checked = True Then
             tmiChk = "6month"
+        ElseIf Me.rbtnNever.Checked = True Then
+            tmiChk = "notChk"
         End If
 
         Call SaveAutomSetting("<section>", "<key>", tmiChk)
