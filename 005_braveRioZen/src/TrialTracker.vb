@@ -647,6 +647,7 @@ Module TrialTracker
         Dim rect As New Rectangle(x, y, w, h)
         Dim b As New Drawing2D.LinearGradientBrush(rect, DarkBandColor, LightBandColor, Drawing2D.LinearGradientMode.Horizontal)
         e.Graphics.FillRectangle(b, rect)
+        b.Dispose()
 
         ' Rectangle left
         Dim rectL As Rectangle = New Rectangle(0, YRectangle, BordeRec + 2, MyCon.Height - YRectangle)
@@ -663,6 +664,7 @@ Module TrialTracker
         Dim rect3 As New Rectangle(BordeRec, 0, MyCon.Width - 2 * BordeRec, YRectangle)
         Dim b3 As New Drawing2D.LinearGradientBrush(rect3, Color.White, DarkBandColor, Drawing2D.LinearGradientMode.Horizontal)
         e.Graphics.FillRectangle(b3, rect3)
+        b3.Dispose()
 
         Dim rect4 As New Rectangle(0, 0, BordeRec + 2, YRectangle)
         e.Graphics.FillRectangle(Brushes.White, rect4)
@@ -674,11 +676,13 @@ Module TrialTracker
         Dim rect2 As New Rectangle(0, YRectangle, MyCon.Width, 1)
         Dim b2 As New Drawing2D.LinearGradientBrush(rect2, Color.White, SeparatorColor, Drawing2D.LinearGradientMode.Horizontal)
         e.Graphics.FillRectangle(b2, rect2)
+        b2.Dispose()
 
         ' Set Ligne en Top
         Dim rect6 As New Rectangle(0, YRectangle + 1, MyCon.Width, 1)
         Dim b6 As New Drawing2D.LinearGradientBrush(rect6, HighlightStartColor, HighlightEndColor, Drawing2D.LinearGradientMode.Horizontal)
         e.Graphics.FillRectangle(b6, rect6)
+        b6.Dispose()
 
     End Sub
 
