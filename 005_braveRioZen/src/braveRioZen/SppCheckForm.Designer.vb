@@ -184,7 +184,7 @@ Namespace braveRioZen
     		'SixMonthRadio
     		'
     		Me.SixMonthRadio.AutoSize = True
-    		Me.SixMonthRadio.Checked = True
+    		Me.SixMonthRadio.Checked = False
     		Me.SixMonthRadio.Location = New System.Drawing.Point(289, 66)
     		Me.SixMonthRadio.Name = "SixMonthRadio"
     		Me.SixMonthRadio.Size = New System.Drawing.Size(84, 20)
