@@ -206,8 +206,9 @@ Namespace braveRioZen
     	End Sub
 
     	Private Sub DsHinweisLink_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles DsHinweisLink.LinkClicked
-    		Dim aboutBox As New frmWwDsHinweis
-    		aboutBox.ShowDialog()
+    		Using aboutBox As New frmWwDsHinweis
+    			aboutBox.ShowDialog()
+    		End Using
     	End Sub
     End Class
 End Namespace
