@@ -18,6 +18,7 @@ Public Class EditorAufgabenheft
     Private m_WidthLbl As Integer
     Private m_HeightLbl As Integer
     Private m_SelectedFrage As IFrage
+    Private m_FontSachgebiete As Font
 
     Const m_cDropDownHeight As Integer = 400
 
@@ -103,7 +104,12 @@ Public Class EditorAufgabenheft
         ' Setup default font
         Dim objFontSachgebiete As Font = New Font("Arial", 12.0, FontStyle.Bold)
 
-        pnlContent.Controls.Clear()
+        Do While pnlContent.Controls.Count > 0
+            pnlContent.Controls(0).Dispose()
+        Loop
+
+        If m_FontSachgebiete IsNot Nothing Then m_FontSachgebiete.Dispose()
+        m_FontSachgebiete = objFontSachgebiete
 
         ' Nothing to do if list of sachgebiete is not initalized
         If m_Sachgebiete Is Nothing Then Exit Sub
@@ -380,7 +386,7 @@ Public Class EditorAufgabenheft
             mcbxFrage.SelectedIndex = mIndex
         Else
             m_SelectedFrage = Nothing
-            RaiseEvent SelectedLernzielChanged(Nothing)
+            RaiseEvent SelectedFrageChanged(Nothing)
         End If
 
     End Sub

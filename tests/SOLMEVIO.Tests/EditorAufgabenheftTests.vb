@@ -39,6 +39,28 @@ Public Class EditorAufgabenheftTests
     End Sub
 
     <Fact>
+    Public Sub LeerAsQuestion_TellsTheListenersThatNoQuestionIsShown()
+        Dim objEditor = NeuerEditor(Sachgebiete(NeuesSachgebiet("A", 2, 3)))
+        Try
+            Combo(objEditor, "Lernziele", "A", 0).SelectedIndex = 1
+            Dim cbxFragen = Combo(objEditor, "Fragen", "A", 0)
+            cbxFragen.SelectedIndex = 2
+            Dim lstFragen As New List(Of IFrage)
+            Dim intLernziele As Integer = 0
+            AddHandler objEditor.SelectedFrageChanged, Sub(f) lstFragen.Add(f)
+            AddHandler objEditor.SelectedLernzielChanged, Sub(l) intLernziele += 1
+
+            cbxFragen.SelectedIndex = 0
+
+            Assert.Equal(1, lstFragen.Count)
+            Assert.Null(lstFragen(0))
+            Assert.Equal(0, intLernziele)
+        Finally
+            objEditor.FindForm().Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AuswahlAlleZufallFK_KeepsTheMultipleChoiceQuotaOfEveryArea()
         Dim lstSachgebiete As New List(Of Sachgebiet)
         For i As Integer = 0 To ZeilenFK.Length - 1
