@@ -224,7 +224,7 @@ Public Class ListAntworten : Inherits TELRIRIXDataEntity : Implements IListAntwo
 
     Public ReadOnly Property SyncRoot() As Object Implements System.Collections.ICollection.SyncRoot
         Get
-            Return Nothing
+            Return Me
         End Get
     End Property
 
@@ -235,7 +235,7 @@ Public Class ListAntworten : Inherits TELRIRIXDataEntity : Implements IListAntwo
     Public Function Add1(ByVal value As Object) As Integer Implements System.Collections.IList.Add
         ' Goes through Add, so the Kuerzel becomes the key and a duplicate throws.
         Me.Add(CType(value, IAntwort))
-        Return m_dict.Count
+        Return m_dict.Count - 1
     End Function
 
     Public Sub Clear1() Implements System.Collections.IList.Clear
@@ -268,15 +268,16 @@ Public Class ListAntworten : Inherits TELRIRIXDataEntity : Implements IListAntwo
         Dim t_ID As Integer = -1
         Dim t_Obj As IAntwort
 
-        For Each t_Obj In m_dict.Values
+        For Each t_Pair As KeyValuePair(Of String, IAntwort) In m_dict
 
+            t_Obj = t_Pair.Value
             t_ID += 1
             If t_ID = index Then
                 ' Uses the Kuerzel directly as the key. A duplicate throws here before m_dict is
                 ' replaced, so the list stays as it was.
                 t_Liste.Add(CType(value, IAntwort).Kuerzel, CType(value, IAntwort))
             End If
-            t_Liste.Add(t_Obj.Kuerzel, t_Obj)
+            t_Liste.Add(t_Pair.Key, t_Obj)
 
         Next
 
@@ -308,9 +309,16 @@ Public Class ListAntworten : Inherits TELRIRIXDataEntity : Implements IListAntwo
         End Get
         Set(ByVal value As Object)
 
-            ' Remove runs before Insert. If Insert then throws, the old item is already gone.
-            Me.Remove(Me.Item(index).Kuerzel)
-            Me.Insert(index, value)
+            ' Remove runs before Insert on a copy. If Insert then throws, the original dictionary is kept.
+            Dim t_Alt As Dictionary(Of String, IAntwort) = m_dict
+            m_dict = New Dictionary(Of String, IAntwort)(t_Alt)
+            Try
+                Me.Remove(Me.Item(index).Kuerzel)
+                Me.Insert(index, value)
+            Catch
+                m_dict = t_Alt
+                Throw
+            End Try
         End Set
     End Property
 
@@ -368,7 +376,7 @@ Public Class ListAntworten : Inherits TELRIRIXDataEntity : Implements IListAntwo
 
     Public ReadOnly Property IsSorted() As Boolean Implements System.ComponentModel.IBindingList.IsSorted
         Get
-            Return True
+            Return False
         End Get
     End Property
 
