@@ -112,7 +112,7 @@ Public Class ListFragen : Inherits TELRIRIXDataEntity : Implements IListFragen, 
             Get
                 Try
                     Return m_dicMyElements(m_Position)
-                Catch IndexOutOfRangeException As IndexOutOfRangeException
+                Catch ArgumentOutOfRangeException As ArgumentOutOfRangeException
                     ' Das Ende der Sammlung ist erreicht
                     Throw New InvalidOperationException
                 End Try
