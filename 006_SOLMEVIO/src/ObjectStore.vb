@@ -178,6 +178,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       objFrage.Lernziel = objParent
       objListe.Add(objFrage)
     End While
+    thisDataReader.Close()
     CType(objListe, TELRIRIXDataEntity).IsLoaded = True
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
@@ -216,6 +217,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       objLernziel.Thema = objParent
       objListe.Add(objLernziel)
     End While
+    thisDataReader.Close()
     CType(objListe, TELRIRIXDataEntity).IsLoaded = True
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
@@ -298,6 +300,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       objThema.Sachgebiet = objParent
       objListe.Add(objThema)
     End While
+    thisDataReader.Close()
     CType(objListe, TELRIRIXDataEntity).IsLoaded = True
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
@@ -337,6 +340,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       CType(objElement, TELRIRIXDataEntity).IsLoaded = True
       CType(objElement, TELRIRIXDataEntity).Store = Me
     End While
+    thisDataReader.Close()
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
     Return True
@@ -376,6 +380,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       CType(objElement, TELRIRIXDataEntity).IsLoaded = True
       CType(objElement, TELRIRIXDataEntity).Store = Me
     End While
+    thisDataReader.Close()
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
     Return True
@@ -409,6 +414,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       CType(objElement, TELRIRIXDataEntity).IsLoaded = True
       CType(objElement, TELRIRIXDataEntity).Store = Me
     End While
+    thisDataReader.Close()
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
     Return True
@@ -445,6 +451,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       CType(objElement, TELRIRIXDataEntity).IsLoaded = True
       CType(objElement, TELRIRIXDataEntity).Store = Me
     End While
+    thisDataReader.Close()
 
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
@@ -479,6 +486,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       CType(objElement, TELRIRIXDataEntity).IsLoaded = True
       CType(objElement, TELRIRIXDataEntity).Store = Me
     End While
+    thisDataReader.Close()
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
     Return True
@@ -515,6 +523,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       CType(objElement, TELRIRIXDataEntity).IsLoaded = True
       CType(objElement, TELRIRIXDataEntity).Store = Me
     End If
+    thisDataReader.Close()
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
     Return True
@@ -570,6 +579,7 @@ Private m_Zeit As Integer  ' für Zeitmessung
       CType(objElement, TELRIRIXDataEntity).IsLoaded = True
       CType(objElement, TELRIRIXDataEntity).Store = Me
     End While
+    thisDataReader.Close()
     m_t2 = My.Computer.Clock.TickCount  ' aktuelle Zeit
     m_Zeit = m_Zeit + m_t2 - m_t1  ' für Zeitmessung
     Return True
