@@ -91,6 +91,7 @@ Public Class TTFFileReader
             Throw objException
         End If
         m_objReader = New BinaryReaderBigEndian(System.IO.File.Open(m_Filename, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read))
+        Try
 
         ' Reset per call so codes without a mapping stay 0 and no values from an earlier file
         ' remain.
@@ -127,6 +128,9 @@ Public Class TTFFileReader
         If Me.m_idxglyfTable > -1 Then
             Me.LiesZeichenBreiteANSI()
         End If
+        Finally
+            m_objReader.BaseStream.Close()
+        End Try
     End Sub
 
     Private Function FindFontInRegistry() As Boolean
@@ -141,6 +145,7 @@ Public Class TTFFileReader
         ' The value name is the font name plus " (TrueType)", e.g. "Arial" becomes "Arial
         ' (TrueType)".
         Dim objRegKeyName As Object = objRegKey.GetValue(m_FontName & " (TrueType)")
+        objRegKey.Close()
         If Not objRegKeyName Is Nothing Then
             m_Filename = objRegKeyName.ToString()
             ' A value without a backslash is a bare file name inside the fonts folder. A value
@@ -159,6 +164,7 @@ Public Class TTFFileReader
         Dim objRegKey As Microsoft.Win32.RegistryKey
         objRegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", False)
         Dim objRegKeyName As Object = objRegKey.GetValue("Fonts")
+        objRegKey.Close()
         If Not objRegKeyName Is Nothing Then
             Return objRegKeyName.ToString()
         End If
@@ -391,8 +397,8 @@ Public Class TTFFileReader
 
         If m_objReader Is Nothing Then Exit Sub
 
-        Debug.Assert((Me.m_idxNamingTable > -1) And (Me.m_idxNamingTable < Me.m_TableDirectory.numTables))
-        If Me.m_idxNamingTable < 0 Then Exit Sub
+        Debug.Assert((Me.m_idxcmapTable > -1) And (Me.m_idxcmapTable < Me.m_TableDirectory.numTables))
+        If Me.m_idxcmapTable < 0 Then Exit Sub
 
         Me.m_cmapTable = New TTFcmapTable
         ' Version
@@ -424,6 +430,7 @@ Public Class TTFFileReader
         Dim objGlyphData As TTFGlyphData
 
         For i As Integer = 0 To 255
+            If Me.m_locaTable.offsets(Me.m_mapANSIToGlyphId(i)) = Me.m_locaTable.offsets(Me.m_mapANSIToGlyphId(i) + 1) Then Continue For
 
             Dim pos As Int64
             pos = Me.m_TableDirectory.entries(Me.m_idxglyfTable).offset
