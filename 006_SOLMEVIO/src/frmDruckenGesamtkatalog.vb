@@ -53,11 +53,17 @@ Public Class frmDruckenGesamtkatalog
         Dim rGesamtkatalogLLLoesungen As New repGesamtkatalogLLLoesungen(m_flagFK)
 
         ' Bericht Beantwortete Fragen für eine Antwort erstellen
-        If Not rGesamtkatalogLL.BerichtVorschau() Then Return False ' Bericht ist cancelled -> redisplay
+        If Not rGesamtkatalogLL.BerichtVorschau() Then ' Bericht ist cancelled -> redisplay
+            rGesamtkatalogLL.LL.Dispose()
+            Return False
+        End If
         rGesamtkatalogLL.LL.Dispose()
 
         'Bericht Lösungen erstellen
-        If Not rGesamtkatalogLLLoesungen.BerichtVorschau Then Return False
+        If Not rGesamtkatalogLLLoesungen.BerichtVorschau Then
+            rGesamtkatalogLLLoesungen.LL.Dispose()
+            Return False
+        End If
         rGesamtkatalogLLLoesungen.LL.Dispose()
 
         'Berichte zusammenfügen
