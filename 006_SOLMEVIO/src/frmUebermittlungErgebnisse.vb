@@ -79,10 +79,10 @@ Public Class frmUebermittlungErgebnisse
                 Dim strLink As String = My.Settings.strURLErgebnisUebermittlung & "?ahnr=" & System.Web.HttpUtility.UrlPathEncode(m_HeftNr.ToString) & _
                 "&ahguid=" & System.Web.HttpUtility.UrlPathEncode(m_HeftGUID) & _
                 "&ahtyp=" & System.Web.HttpUtility.UrlPathEncode(m_HeftTyp) & _
-                "&port=" & Replace(System.Web.HttpUtility.UrlPathEncode(m_PruefungsOrt), "#", "%23") & _
+                "&port=" & Replace(System.Web.HttpUtility.UrlEncode(m_PruefungsOrt), "#", "%23") & _
                 "&pdat=" & System.Web.HttpUtility.UrlPathEncode(m_PruefungsDatum) & _
-                "&ppruefer=" & System.Web.HttpUtility.UrlPathEncode(m_Pruefer) & _
-                "&fragen=" & System.Web.HttpUtility.UrlPathEncode(m_FragenSerialisiert)
+                "&ppruefer=" & System.Web.HttpUtility.UrlEncode(m_Pruefer) & _
+                "&fragen=" & System.Web.HttpUtility.UrlEncode(m_FragenSerialisiert)
                 ' The form stays disabled here. wbBrowser_Navigated enables it again once this URL
                 ' has loaded.
                 wbBrowser.Navigate(strLink)
@@ -178,7 +178,7 @@ Public Class frmUebermittlungErgebnisse
         Dim strSQL As String
         Dim myConn As System.Data.OleDb.OleDbConnection
         Dim myCmd As System.Data.OleDb.OleDbCommand
-        Dim myDr As System.Data.OleDb.OleDbDataReader
+        Dim myDr As System.Data.OleDb.OleDbDataReader = Nothing
 
         ' Heft aus der DB laden
         Dim strConnString As String = My.Settings.connStrSCCUSR & ";Jet OLEDB:Database Password=YOUR_DB_PASSWORD"
@@ -188,6 +188,7 @@ Public Class frmUebermittlungErgebnisse
         ' OleDb binds '?' placeholders by position, not by name, so the order of parameters must
         ' match the SQL.
         myCmd.Parameters.AddWithValue("HeftNr", m_HeftNr)
+        Try
         myConn.Open()
         myDr = myCmd.ExecuteReader()
         If myDr.HasRows = False Then
@@ -208,6 +209,10 @@ Public Class frmUebermittlungErgebnisse
         End While
         myConn.Close()
         Return 0
+        Finally
+            If myDr IsNot Nothing Then myDr.Close()
+            myConn.Close()
+        End Try
     End Function
 
     Private Sub wbBrowser_Navigated(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserNavigatedEventArgs) Handles wbBrowser.Navigated
