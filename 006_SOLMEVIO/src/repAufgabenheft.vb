@@ -285,6 +285,7 @@ Public Class repAufgabenheft
                 ' question fit, since flgPageFinished stays False there.
                 e.HasMorePages = flgPageFinished
             End If
+            myPenRahmen.Dispose()
         End With
     End Sub
     ''' <summary>
@@ -366,6 +367,12 @@ Public Class repAufgabenheft
         sizeLabel = g.MeasureString(sSpaltenlabel, FontKleingedruckt)
         recZelle.Width = sizeLabel.Width
         g.DrawString(sSpaltenlabel, FontKleingedruckt, Brushes.Black, recZelle)
+        FontZeile1.Dispose()
+        FontZeile1NotBold.Dispose()
+        FontKleingedrucktFett.Dispose()
+        FontKleingedruckt.Dispose()
+        myPen.Dispose()
+        sfmt.Dispose()
     End Sub
     ''' <summary>
     ''' Drawn on every booklet page at m_CurY: a framed box with two lines of text on each side. Its
@@ -430,6 +437,9 @@ Public Class repAufgabenheft
         rZeile1.X = recZeile1Zeile2.Right - Zeile1rOffsetRight_mm - sizeZeile1.Width
         rZeile1.Width = sizeZeile1.Width
         g.DrawString(sZeile1, FontZeile1, Brushes.Black, rZeile1)
+        FontZeile1.Dispose()
+        myPenRahmen.Dispose()
+        sfmt.Dispose()
     End Sub
     ''' <summary>
     ''' Always starts at the top of the printable area, regardless of m_CurY. The frame encloses
@@ -520,6 +530,11 @@ Public Class repAufgabenheft
         g.DrawRectangle(myPenRahmen, recRahmen.X, recRahmen.Y, recRahmen.Width, recRahmen.Height)
 
         m_CurY = recRahmen.Bottom          'Y-Cursor auf Startposition nach dem Header "buchen"
+        FontZeile1.Dispose()
+        FontZeile2.Dispose()
+        FontZeile3.Dispose()
+        myPenRahmen.Dispose()
+        sfmt.Dispose()
     End Sub
     ''' <summary>
     ''' Draws one question box: number on the left, question text in bold from 10 mm, then each
@@ -617,6 +632,10 @@ Public Class repAufgabenheft
 
         ' Callers that draw after this call must set PageUnit to Millimeter again.
         g.PageUnit = GraphicsUnit.Display                          'nach den mm-Ausgaben wieder auf Seiteneinheiten zurückstellen
+        Font31.Dispose()
+        Font32.Dispose()
+        myPenRahmen.Dispose()
+        sfmt.Dispose()
 
     End Sub
     ''' <summary>
@@ -667,6 +686,8 @@ Public Class repAufgabenheft
         Next
         ' Leaves PageUnit at Display, like PrintFrage.
         g.PageUnit = GraphicsUnit.Display                          'nach den mm-Ausgaben wieder auf Seiteneinheiten zurückstellen
+        Font31.Dispose()
+        Font32.Dispose()
         Return yEndHeader_mm - yStart_mm
 
     End Function
@@ -732,6 +753,8 @@ Public Class repAufgabenheft
         g.DrawString(s, FontHeadline, Brushes.Black, rec, sfmt)
 
         m_CurY += m_cHoeheZeileMultChoice_mm
+        FontHeadline.Dispose()
+        sfmt.Dispose()
 
     End Sub
     ''' <summary>
@@ -795,6 +818,8 @@ Public Class repAufgabenheft
             If iSpalte = 1 Then xIstStartSpalte_mm = m_DruckbereichSeite_mm.Left Else xIstStartSpalte_mm = m_DruckbereichSeite_mm.Left + SpaltenBreite_mm
             g.DrawLine(myPenRahmen, xIstStartSpalte_mm, m_CurY, xIstStartSpalte_mm + SpaltenBreite_mm, m_CurY)
         End If
+        FontAntwort.Dispose()
+        myPenRahmen.Dispose()
     End Sub
     ''' <summary>
     ''' Scoring footer of the answer sheet, in the 12 mm area reserved at the bottom of the page:
@@ -905,6 +930,9 @@ Public Class repAufgabenheft
         recSpalte1Zeile1.Width = g.MeasureString(s, FontText).Width
         recSpalte1Zeile1.Height = g.MeasureString(s, FontText).Height
         g.DrawString(s, FontText, Brushes.Black, recSpalte1Zeile1)
+        FontZeile1.Dispose()
+        FontText.Dispose()
+        myPenRahmen.Dispose()
 
     End Sub
     ''' <summary>
@@ -1001,6 +1029,11 @@ Public Class repAufgabenheft
         g.DrawRectangle(myPenRahmen, recRahmen.X, recRahmen.Y, recRahmen.Width, recRahmen.Height)
 
         m_CurY = recRahmen.Bottom          'Y-Cursor auf Startposition nach dem Header "buchen"
+        FontZeile1.Dispose()
+        FontZeile2.Dispose()
+        FontZeile3.Dispose()
+        myPenRahmen.Dispose()
+        sfmt.Dispose()
     End Sub
     ''' <summary>
     ''' Draws one solution row: label, the question's Kuerzel in parentheses at 23 mm, then the four
@@ -1087,6 +1120,9 @@ Public Class repAufgabenheft
             If iSpalte = 2 Then xIstStartSpalte_mm = m_DruckbereichSeite_mm.Left + SpaltenBreite_mm
             g.DrawLine(myPenRahmen, xIstStartSpalte_mm, m_CurY, xIstStartSpalte_mm + SpaltenBreite_mm, m_CurY)
         End If
+        FontAntwort.Dispose()
+        FontRichtig.Dispose()
+        myPenRahmen.Dispose()
     End Sub
     ''' <summary>
     ''' Footer of the last solution page: "Prüfung durch" above the middle of the box,
@@ -1126,6 +1162,9 @@ Public Class repAufgabenheft
         ' The rule is placed by the second label's measured width, which includes its trailing
         ' space.
         g.DrawLine(myPenRahmen, recSpalte1Zeile1.Right, rec.Top, recSpalte1Zeile1.Right, rec.Bottom)
+        FontHeadline.Dispose()
+        FontText.Dispose()
+        myPenRahmen.Dispose()
 
     End Sub
 
