@@ -136,6 +136,8 @@ Public Class repAufgabenheftFragenLL
             sizedAntwort = g.MeasureString(strText, frmAntwort, sizedLayout)
             BerechneHoeheFrage_mm = BerechneHoeheFrage_mm + sizedAntwort.Height + m_AbstandZeileAntwort
         Next
+        frmFrage.Dispose()
+        frmAntwort.Dispose()
     End Function
 
     Public Sub BerichtVorschau()
@@ -361,6 +363,7 @@ Public Class repAufgabenheftFragenLL
         Else
             e.ResultValue = False
         End If
+        g.Dispose()
     End Sub
 
 End Class
