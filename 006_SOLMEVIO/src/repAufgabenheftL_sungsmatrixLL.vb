@@ -148,6 +148,7 @@ Public Class repAufgabenheftLösungsmatrixLL
             circle_rect.X = e.ClipRectangle.X + (e.ClipRectangle.Width - circle_rect.Width) \ 2
             circle_rect.Y = e.ClipRectangle.Y + (e.ClipRectangle.Height - circle_rect.Height) \ 2
             e.Graphics.DrawEllipse(p, circle_rect)
+            p.Dispose()
             ' The comparison is case-sensitive against lowercase "a" to "d". Any other value
             ' leaves all four circles empty.
             If m_Aufgabenheft.Fragen(m_idxDS).RichtigeAntwort = "a" AndAlso e.FieldIndex = 3 Then e.Graphics.FillEllipse(Brushes.Black, circle_rect)
@@ -165,13 +166,18 @@ Public Class repAufgabenheftLösungsmatrixLL
             circle_rect.X = e.ClipRectangle.X + (538 - circle_rect.Width) \ 2
             circle_rect.Y = e.ClipRectangle.Y + (e.ClipRectangle.Height - circle_rect.Height) \ 2
             e.Graphics.DrawRectangle(p, circle_rect)
+            p.Dispose()
         End If
     End Sub
 
     Public Sub BerichtVorschau()
         InitReport()
-        m_LL.Print(LlProject.List, m_PfadDateiReport, False, LlPrintMode.Preview Or CType(1, LlPrintMode), LlBoxType.NormalMeter, "Aufgabenheft wird erstellt ...", False, Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + My.Settings.DataDirectoryReports)
-        m_LL.Dispose()
+        Try
+            m_LL.Print(LlProject.List, m_PfadDateiReport, False, LlPrintMode.Preview Or CType(1, LlPrintMode), LlBoxType.NormalMeter, "Aufgabenheft wird erstellt ...", False, Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + My.Settings.DataDirectoryReports)
+        Finally
+            m_LL.Dispose()
+            m_LL = Nothing
+        End Try
     End Sub
 
     Public Sub BerichtVorschauDatei()
@@ -184,12 +190,14 @@ Public Class repAufgabenheftLösungsmatrixLL
         m_LL.ExportOptions.Add(LlExportOption.ExportQuiet, "1")
         m_LL.Print(LlProject.List, m_PfadDateiReport, False, LlPrintMode.Export, LlBoxType.None, "", False, Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + My.Settings.DataDirectoryReports)
         m_LL.Dispose()
+        m_LL = Nothing
     End Sub
 
     Public Sub BerichtDesigner()
         InitReport()
         m_LL.Design(LlProject.List, m_PfadDateiReport)
         m_LL.Dispose()
+        m_LL = Nothing
     End Sub
 
 End Class
