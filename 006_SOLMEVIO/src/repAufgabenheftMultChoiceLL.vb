@@ -128,6 +128,7 @@ Public Class repAufgabenheftMultChoiceLL
                 ellipse.X = .ClipRectangle.X + (.ClipRectangle.Width - ellipse.Width) \ 2
                 ellipse.Y = .ClipRectangle.Y + (.ClipRectangle.Height - ellipse.Height) \ 2
                 .Graphics.DrawEllipse(antwortPen, ellipse)
+                antwortPen.Dispose()
             End With
         End If
         ' From field 5 onward, a box is drawn. It is centered in a fixed 538-unit span from the
@@ -141,15 +142,20 @@ Public Class repAufgabenheftMultChoiceLL
                 viereck.X = .ClipRectangle.X + (538 - viereck.Width) \ 2
                 viereck.Y = .ClipRectangle.Y + (.ClipRectangle.Height - viereck.Height) \ 2
                 .Graphics.DrawRectangle(antwortPen, viereck)
+                antwortPen.Dispose()
             End With
         End If
     End Sub
 
     Public Sub BerichtVorschau()
         InitReport() ' Variablen belegen
-        m_LL.Print(LlProject.List, m_PfadDateiReport, False, LlPrintMode.DisplayModal, LlBoxType.NormalMeter, "Aufgabenheft wird erstellt ...", False, System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + My.Settings.DataDirectoryReports)
-        ' Each output method disposes the ListLabel after use.
-        m_LL.Dispose()
+        Try
+            m_LL.Print(LlProject.List, m_PfadDateiReport, False, LlPrintMode.DisplayModal, LlBoxType.NormalMeter, "Aufgabenheft wird erstellt ...", False, System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + My.Settings.DataDirectoryReports)
+        Finally
+            ' Each output method disposes the ListLabel after use.
+            m_LL.Dispose()
+            m_LL = Nothing
+        End Try
     End Sub
     Public Sub BerichtVorschauDatei()
         InitReport() ' Variablen belegen
@@ -163,12 +169,14 @@ Public Class repAufgabenheftMultChoiceLL
         m_LL.ExportOptions.Add(LlExportOption.ExportQuiet, "1")
         m_LL.Print(LlProject.List, m_PfadDateiReport, False, LlPrintMode.Export, LlBoxType.None, "", False, System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) + My.Settings.DataDirectoryReports)
         m_LL.Dispose()
+        m_LL = Nothing
     End Sub
     Public Sub BerichtDesigner()
         ' Initialisierungen für nur EINMALIGE Ausführung!
         InitReport()
         m_LL.Design(LlProject.List, m_PfadDateiReport)
         m_LL.Dispose()
+        m_LL = Nothing
     End Sub
 
 End Class
