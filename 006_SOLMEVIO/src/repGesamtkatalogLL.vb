@@ -154,6 +154,7 @@ Public Class repGesamtkatalogLL
         ' FileMode.Open throws if the layout file does not exist. The layout is read here only to
         ' take widths, fonts and spacings from it.
         Dim flsProjekt As New System.IO.FileStream(m_PfadDateiReport, IO.FileMode.Open)
+        Try
         oProjekt.Open(flsProjekt)
         Dim oReg As Dom.Region = oProjekt.Regions.Item(0)
         ' The layout DOM gives lengths in thousandths of a millimetre, so dividing by 1000 yields
@@ -318,8 +319,10 @@ Public Class repGesamtkatalogLL
 
         ' Both the project and the stream are closed, so the layout file is free again when Print
         ' or Design opens it.
-        oProjekt.Close()
-        flsProjekt.Close()
+        Finally
+            oProjekt.Close()
+            flsProjekt.Close()
+        End Try
 
         m_idxDS = 1 ' Übeschriften und weitere Tabellen überspringen
     End Sub
@@ -336,6 +339,10 @@ Public Class repGesamtkatalogLL
         Dim FrageText As String = CStr(e.Parameter2)
         Dim g As Graphics
         Dim lngPruefHoeheFrage As Single
+        If String.IsNullOrEmpty(CStr(e.Parameter3)) Then
+            e.ResultValue = False
+            Exit Sub
+        End If
         Dim Hoehe As Integer = CInt(e.Parameter3)
         Dim listAnt As List(Of String)
 
@@ -346,6 +353,7 @@ Public Class repGesamtkatalogLL
         ' The measured height comes back in mm and is multiplied by 1000 to match the units of
         ' Hoehe. For example, 42.5 mm becomes 42500.
         lngPruefHoeheFrage = BerechneHoeheFrage_mm(g, FrageText, listAnt) * 1000
+        g.Dispose()
 
         If lngPruefHoeheFrage > Hoehe Then
             e.ResultValue = True
@@ -400,6 +408,8 @@ Public Class repGesamtkatalogLL
             SizeF = g.MeasureString(s, fontAntwort, SizeFMax)
             lngHoehe = lngHoehe + SizeF.Height + m_AbstandZeileAntwort
         Next
+        fontFrage.Dispose()
+        fontAntwort.Dispose()
         BerechneHoeheFrage_mm = lngHoehe
     End Function
 
@@ -435,6 +445,7 @@ Public Class repGesamtkatalogLL
                        System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & My.Settings.DataDirectoryReports)
             ' The ListLabel is disposed here, including one handed in through LL.
             m_LL.Dispose()
+            m_LL = Nothing
             Return True
         Catch ex As LL_User_Aborted_Exception
             Return False
@@ -453,6 +464,7 @@ Public Class repGesamtkatalogLL
                        False,
                        System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & My.Settings.DataDirectoryReports)
             m_LL.Dispose()
+            m_LL = Nothing
             Return True
         Catch ex As LL_User_Aborted_Exception
             Return False
@@ -469,6 +481,7 @@ Public Class repGesamtkatalogLL
             m_LL.Design(LlProject.List,
                     m_PfadDateiReport)
             m_LL.Dispose()
+            m_LL = Nothing
             Return True
         Catch ex As LL_User_Aborted_Exception
             Return False
