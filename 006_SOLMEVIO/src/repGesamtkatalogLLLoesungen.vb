@@ -124,6 +124,7 @@ Public Class repGesamtkatalogLLLoesungen
                        Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & My.Settings.DataDirectoryReports)
 
             m_LL.Dispose()
+            m_LL = Nothing
             Return True
 
         Catch ex As combit.ListLabel18.LL_User_Aborted_Exception
@@ -150,6 +151,7 @@ Public Class repGesamtkatalogLLLoesungen
                        Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) & My.Settings.DataDirectoryReports)
 
             m_LL.Dispose()
+            m_LL = Nothing
             Return True
 
         Catch ex As combit.ListLabel18.LL_User_Aborted_Exception
@@ -166,6 +168,7 @@ Public Class repGesamtkatalogLLLoesungen
             Call InitReport()
             Call m_LL.Design(LlProject.List, m_PfadDateiReport)
             m_LL.Dispose()
+            m_LL = Nothing
             Return True
 
         Catch ex As combit.ListLabel18.LL_User_Aborted_Exception
@@ -230,6 +233,7 @@ Public Class repGesamtkatalogLLLoesungen
         objProj = New Dom.ProjectList(m_LL)
         ' FileMode.Open requires the report file to exist already.
         fsProj = New FileStream(m_PfadDateiReport, FileMode.Open)
+        Try
 
         objProj.Open(fsProj)
         ' Only the first region supplies the printable area.
@@ -295,9 +299,9 @@ Public Class repGesamtkatalogLLLoesungen
             ' 1.5 mm after the division below.
             m_AbstandZeileFrage = CType(subItemFragen.Lines.Data(0), Dom.TableLineBase).ReservedSpace.Top
             m_AbstandZeileFrage += CType(subItemFragen.Lines.Data(0), Dom.TableLineBase).ReservedSpace.Bottom
-            m_AbstandZeileAntwort += _
+            m_AbstandZeileFrage += _
                 CType(subItemFragen, Dom.SubItemTable).DefaultFrame.Top.Space
-            m_AbstandZeileAntwort += _
+            m_AbstandZeileFrage += _
                 CType(subItemFragen, Dom.SubItemTable).DefaultFrame.Bottom.Space
             m_AbstandZeileFrage /= 1000
         End If
@@ -339,7 +343,9 @@ Public Class repGesamtkatalogLLLoesungen
 
         ' The project is only read for measures here; the stream is closed after it.
         objProj.Close()
-        fsProj.Close()
+        Finally
+            fsProj.Close()
+        End Try
 
         ' m_idxDS restarts at 1 for each prepared report.
         m_idxDS = 1
