@@ -312,10 +312,11 @@ Public Class DBDaten
             End If
             daten.HoleDaten(My.u.me(23508), True)
 
-            ' The check uses the table loaded before this command, so the row returned in this
-            ' call lacks the column.
+            ' When the column is missing it is added and the table is loaded again, so the row
+            ' returned in this call has the column.
             If daten.Tabelle.Columns.Contains(My.u.me(25525)) = False Then
                 daten.pfcSqlCmd(My.u.me(23173), False)
+                daten.HoleDaten(My.u.me(23508), True)
             End If
 
 
@@ -341,7 +342,9 @@ Public Class DBDaten
             db.Verbinden(My.u.me(23503), "", False, True, True)
             Dim daten As New DBDaten(db)
             daten.HoleDaten(My.u.me(23508), True)
-            daten.Tabelle.Clear()
+            For Each alteZeile As DataRow In daten.Tabelle.Select()
+                alteZeile.Delete()
+            Next
             daten.Speichern()
             Dim rowwwServerInfo As DataRow = daten.Tabelle.Rows.Add
 
@@ -366,8 +369,8 @@ Public Class DBDaten
             Dim sqlBCPPath As String = SQLWerte.getSqlBcpDir()
 
             rowwwServerInfo(My.u.me(25525)) = sqlBCPPath
-            ' Speichern returns 0 after calling the adapter and -1 otherwise, and that value is
-            ' passed on.
+            ' Speichern returns 0 when the adapter update succeeded and -1 otherwise, and that
+            ' value is passed on.
             AnzahlSave = daten.Speichern()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, My.u.me(14835))
@@ -655,7 +658,7 @@ Public Class DBDaten
     ''' </summary>
     ''' <param name="Formname">Not used.</param>
     ''' <param name="TransAkt">Not used.</param>
-    ''' <returns>0 if the data adapter was used, -1 otherwise.</returns>
+    ''' <returns>0 if the data adapter update succeeded, -1 otherwise.</returns>
     Public Function Speichern(Optional ByVal Formname As String = "",
         Optional ByVal TransAkt As DbTransaction = Nothing) As Integer
 
@@ -674,13 +677,11 @@ Public Class DBDaten
                     End While
                     Try
                         datenAdapter.Update(datenTabelle)
+                        ' Set only when Update did not throw.
+                        Speichern = 0
                     Catch ex As Exception
                         MsgBox(My.u.me(21771))
                     End Try
-
-                    ' Set even when Update threw and only a message box was shown. So 0 means the
-                    ' adapter was called, not that rows were written.
-                    Speichern = 0
 
                 End If
 
