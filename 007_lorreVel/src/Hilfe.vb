@@ -352,7 +352,7 @@ HilfeEnde:
             Dim ifnd As Integer = lvName.LastIndexOf(u.me(16085))
 
             Dim efnd As Integer = lvName.LastIndexOf(u.me(24923))
-            procName = Mid(lvName, ifnd + 2, efnd)
+            procName = Mid(lvName, ifnd + 2, efnd - ifnd - 1)
             ' A failed kill is not caught here. It reaches the outer handler, which logs it and
             ' skips the start.
             For Each p2kill In Process.GetProcessesByName(procName)
