@@ -293,12 +293,12 @@ Partial Public Class frmUnfallstatistik
 
     Private Sub SaveAndShowStatistik(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        ' HasChanged is cleared whatever TrySaveRecord returns. The statistic is then built from
+        ' HasChanged is cleared only when TrySaveRecord succeeds. The statistic is then built from
         ' the stored data, not from the fields.
         If ButtonPanel.HasChanged = True Then
             If TrySaveRecord() = True Then
+                ButtonPanel.HasChanged = False
             End If
-            ButtonPanel.HasChanged = False
         End If
 
         UnfallStatistik()
@@ -420,8 +420,8 @@ Partial Public Class frmUnfallstatistik
         ' Same save-then-clear order as before the statistic. The chart reads only stored data.
         If ButtonPanel.HasChanged = True Then
             If TrySaveRecord() = True Then
+                ButtonPanel.HasChanged = False
             End If
-            ButtonPanel.HasChanged = False
         End If
 
         UnfallGrafik()
@@ -533,7 +533,7 @@ Partial Public Class frmUnfallstatistik
                 ' year table already built.
                 Dim Monat As Integer = CInt(Zeile(1).ToString)
 
-                AnzahlInMonat(Monat) = CInt(Zeile(0).ToString)
+                AnzahlInMonat(Monat) += 1
 
             Next
 
@@ -569,11 +569,11 @@ Partial Public Class frmUnfallstatistik
 
     Private Sub SaveAndShowTmq(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        ' The changed flag is cleared before the modal dialog opens, whatever the save returned.
+        ' The changed flag is cleared before the modal dialog opens, if the save succeeded.
         If ButtonPanel.HasChanged = True Then
             If TrySaveRecord() = True Then
+                ButtonPanel.HasChanged = False
             End If
-            ButtonPanel.HasChanged = False
         End If
 
         ShowTmqDialog()
@@ -641,8 +641,9 @@ Partial Public Class frmUnfallstatistik
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         Finally
-            ' Only the brush is released here. The brush must outlive all drawing calls above.
+            ' The brush and the font are released here. Both must outlive all drawing calls above.
             backBrush.Dispose()
+            headerFont.Dispose()
         End Try
 
     End Sub
