@@ -665,7 +665,7 @@ Partial Public Class frmUnterweisung
         Try
             Dim previousIndex As Integer = ModeComboBox.SelectedIndex
 
-            Dim evidenceForm As New frmUnterwNachweis
+            Using evidenceForm As New frmUnterwNachweis
             With evidenceForm
                 .ObjAction = 1
                 .ObjID = Nothing
@@ -684,6 +684,7 @@ Partial Public Class frmUnterweisung
                 ModeComboBox.SelectedIndex = ModeComboBox.Items.Count - 1
 
             End With
+            End Using
 
             ModeComboBox.Update()
 
