@@ -399,7 +399,7 @@ Partial Public Class frmUeber
                     If CInt(CType(StatusComboBox.SelectedItem, AppGlobals.ComboItem).Value) = 0 Then Statusst = True
                 End If
                 .Columns(ResourceStrings.LookupString(78865)).Visible = True
-                .Columns(ResourceStrings.LookupString(552444)).HeaderText = ResourceStrings.LookupString(13887)
+                .Columns(ResourceStrings.LookupString(78865)).HeaderText = ResourceStrings.LookupString(13887)
                 .Columns(ResourceStrings.LookupString(386565)).Visible = True
                 .Columns(ResourceStrings.LookupString(386565)).HeaderText = ResourceStrings.LookupString(157265)
                 If Statusst Then

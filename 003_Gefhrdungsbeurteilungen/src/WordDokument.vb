@@ -161,7 +161,7 @@ Public Class WordDokument
             Using aktImage
                 aktLogo = _WordDokument.Shapes.AddPicture(ImageDateiName, False, True, posLeft, posTop, aktImage.Width, aktImage.Height, Position.Range)
                 aktLogo.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
-                If aktImage.Height / aktImage.Width > MaxImageWidth / MaxImageHeight Then 'Breite passt sich an
+                If aktImage.Width / aktImage.Height > MaxImageWidth / MaxImageHeight Then 'Breite passt sich an
                     aktLogo.Width = MaxImageWidth
                 Else
                     aktLogo.Height = MaxImageHeight
