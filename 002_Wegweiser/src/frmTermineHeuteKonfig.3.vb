@@ -539,9 +539,6 @@ Partial Public Class frmTermineHeuteKonfig
     ''' shown.
     ''' </summary>
     Private Sub CheckAllItems(sender As Object, e As EventArgs) Handles FirstActionButton.Click
-        If CategoryGroup.BackColor <> Color.LightGray Then
-            CategoryEnabledCheck.Checked = True
-        End If
         NotifyEnabledBox.Checked = True
         FilterEnabledBox.Checked = True
         If My.Settings.showSiGeCl Then

@@ -283,7 +283,6 @@ Public Class frmVorankuendigung
         Dim strInpTmp As StreamReader
         Dim objWrkTmp As StreamWriter
 
-        Dim Ausgabe As String
         Dim loesch As Integer
         Dim f1 As Integer       'SeldarioUnternehmen
         Dim d1 As Integer
@@ -315,7 +314,6 @@ Public Class frmVorankuendigung
         'Lesen der Vorlage im Arbeitsverzeichnis
         filInpTmp = File.Open(Application.StartupPath & "\Vorankündigung.rtf", FileMode.Open)      'Vorlage in Arbeitsverzeichnis
         strInpTmp = New StreamReader(filInpTmp, Encoding.Default)
-        Ausgabe = ""
         While strInpTmp.EndOfStream <> True             'Zeilen aufnehmen bis zum Ende der Quelldatei
             kopie = strInpTmp.ReadLine
             'suchen nach "\par "
@@ -330,12 +328,6 @@ Public Class frmVorankuendigung
             f2 = InStr(kopie, "_Ap", CompareMethod.Binary)
             '_Ko suchen
             g1 = InStr(kopie, "_Ko", CompareMethod.Binary)
-
-            If loesch > 0 Then
-                ' InStr is 1-based, so loesch - 1 is the length of the text before "\par ".
-                Ausgabe = kopie.Substring(0, loesch - 1) & Ausgabe
-                Ausgabe = Now.ToShortDateString             'Bildung Ausgabe
-            End If
 
             'Zeilen in Kopie schreiben
             objWrkTmp.WriteLine(kopie)

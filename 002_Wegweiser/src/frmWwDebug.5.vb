@@ -326,10 +326,8 @@ Partial Public Class frmWwDebug
                             If AnonymizeDatabase() Then
                                 MsgBox("Schema successfully verified for database" & vbCrLf & AppGlobals.FDB.ToString & "!")
                                 bSchemaOk = True
-                                AppGlobals.FDB.Trennen()
-                            Else
-                                AppGlobals.FDB.Trennen()
                             End If
+                            AppGlobals.FDB.Trennen()
                         End If
                     End If
                 End If

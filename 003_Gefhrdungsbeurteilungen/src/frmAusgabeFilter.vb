@@ -24,14 +24,9 @@ Public Class frmAusgabeFilter
                 End If
             End With
 
-            Dim strDBType As String
             ' The column prefix names the table in the FROM clause, so ODBC and other connections
             ' read BU_Mitarbeiter under the same qualifier.
-            If GefVerbindung.DBType.ToUpper = "ODBC" Then
-                strDBType = "cfirmadas."
-            Else
-                strDBType = "cfirmadas."
-            End If
+            Dim strDBType As String = "cfirmadas."
 
 
             Dim DBFaB As New lorreVel.DBDaten(GefVerbindung)
