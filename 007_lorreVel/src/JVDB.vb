@@ -21,6 +21,7 @@ Public Class JVDB
         Dim AktuelleCommand As OleDbCommand = Nothing
         Dim rdr As OleDbDataReader = Nothing
         Dim tbl As DataTable = Nothing
+        Dim da As OleDbDataAdapter = Nothing
         Try
 
             ' Schreibt den Namen der Tabelle in die Datatable
@@ -42,9 +43,10 @@ Public Class JVDB
             Dim tblNeu As New DataTable(TabellenName)
 
             ' Erstellt den DataAdapter
-            Dim da As New OleDbDataAdapter()
+            da = New OleDbDataAdapter()
             ' Erstellt den DataAdapter
-            da.SelectCommand = New OleDbCommand()
+            AktuelleCommand = New OleDbCommand()
+            da.SelectCommand = AktuelleCommand
             da.SelectCommand.CommandText = strSelect
             da.FillLoadOption = LoadOption.OverwriteChanges
             da.ContinueUpdateOnError = True
@@ -81,6 +83,10 @@ Public Class JVDB
             If Not AktuelleCommand Is Nothing Then
                 AktuelleCommand.Dispose()
                 AktuelleCommand = Nothing
+            End If
+            If Not da Is Nothing Then
+                da.Dispose()
+                da = Nothing
             End If
 
             If Not tbl Is Nothing Then
@@ -205,7 +211,7 @@ Public Class JVDB
 
             Dim mydbdaten As DBDaten
             mydbdaten = New DBDaten(DATVerb)
-            mydbdaten.HoleDaten("SELECT Linkkenn from Benutzervorgaben where userid= AND VorId='BearbeiterId' ", True, False)
+            mydbdaten.HoleDaten("SELECT Linkkenn from Benutzervorgaben where userid=" & CStr(gSQLAktUserID) & " AND VorId='BearbeiterId' ", True, False)
             ' The result stays -1 unless exactly one row matches and linkkenn parses as an
             ' integer.
             If mydbdaten.AnzahlZeilen = 1 Then
