@@ -30,11 +30,11 @@ Public Class JVDatenbankklasse
         Try
             _connDB = DBFactory.CreateConnection()
             If FactoryArt = "SQLCLIENT" Then
-                Dim Start = sConndbString.IndexOf("Data Source")
-                Dim Ende = sConndbString.IndexOf(";")
-                If Ende = -1 Then Ende = sConndbString.IndexOf(" ")
-                Dim toReplace As String = sConndbString.Substring(Start + 2, (Ende - 1) - (Start + 1))
-                sConndbString = sConndbString.Replace(toReplace, dbname)
+                Dim Start = sConndbString.IndexOf("initial catalog=", StringComparison.OrdinalIgnoreCase) + "initial catalog=".Length
+                Dim Ende = sConndbString.IndexOf(";", Start)
+                If Ende = -1 Then Ende = sConndbString.Length
+                Dim toReplace As String = sConndbString.Substring(Start, Ende - Start)
+                sConndbString = sConndbString.Remove(Start, toReplace.Length).Insert(Start, dbname)
 
                 usedString = sConndbString
                 _connDB.ConnectionString = (sConndbString)
@@ -127,7 +127,7 @@ Public Class JVDatenbankklasse
         If SQLWerte.exCfgSqlInstAnmeldename = "" Then
             sConndbString = "data source=" & SQLWerte.exCfgSqlInstServername & ";integrated security=SSPI;initial catalog="
         Else
-            sConndbString = "data source=" & SQLWerte.exCfgSqlInstServername & ";initial catalog=" & SQLWerte.exCfgSqlInstAnmeldename & "; user id=" & SQLWerte.exCfgSqlInstKennwort & ";"
+            sConndbString = "data source=" & SQLWerte.exCfgSqlInstServername & ";user id=" & SQLWerte.exCfgSqlInstAnmeldename & ";password=" & SQLWerte.exCfgSqlInstKennwort & ";initial catalog="
         End If
     End Sub
     Public Sub New(ByVal dbtype As String)
@@ -361,12 +361,11 @@ Public Class DatenbankVerbindung
                     'Anwenderdatenbankname nötig um Zugriff und script auszuführen
                     'Der niemals vorcompiliert wird
                     If sqlFac.mereadstringList.Count = 0 And Pfad.ToUpper.StartsWith("NORDANWENDER") Then
-                        Dim dt As New DBDaten(Me)
-                        dt.HoleDaten("Select  name from sys.tables", True, False)
+                        Dim dt As DataTable = ConnDB.GetSchema("Tables", New String() {Nothing, Nothing, Nothing, "TABLE"})
 
 
-                        For Each Zeile As DataRow In dt.Tabelle.Rows
-                            sqlFac.mereadstringList.Add(Zeile(0).ToString)
+                        For Each Zeile As DataRow In dt.Rows
+                            sqlFac.mereadstringList.Add(Zeile("TABLE_NAME").ToString)
                         Next
 
 
