@@ -36,13 +36,13 @@ Partial Public Class SQLWerte
                     End If
                 End If
             End If
-            ' While this setting stays True, the exe.config values are cleared on every call.
+            ' A one-time erase: the flag is reset and saved, so the exe.config values are cleared only once.
             If My.Settings.gSqlExeConfigEraseValues Then
                 exCfgSqlInstServername = ""
                 exCfgSqlInstDataPath = ""
                 exCfgSqlInstAnmeldename = ""
                 exCfgSqlInstKennwort = ""
-                If Not My.Settings.gSqlExeConfigEraseValues Then
+                If My.Settings.gSqlExeConfigEraseValues Then
                     My.Settings.gSqlExeConfigEraseValues = False
                     My.Settings.Save()
                 End If
