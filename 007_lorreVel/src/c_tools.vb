@@ -57,8 +57,8 @@ Public Class clsMbl
                 li.Add("keinZugriffsdaten")
             End If
 
-            Select Case li(0).Substring(li(0).Length - 1)
-                Case ": 0"
+            Select Case li(0)
+                Case "keinZugriffsdaten"
                     If silent = False Then MsgBox("Kein Cloud-Zugriff eingegeben: " & vbCrLf & vbCrLf &
                                                         "Diese Wartungsfunktion benötigt die Files für die Mobil App," & vbCrLf &
                                                         "welche aktuell nicht mehr auf dem Server, sondern in einem kostenlosen Dienst" & vbCrLf &
@@ -67,7 +67,7 @@ Public Class clsMbl
                                                         "Daten eintragen: [Einstellungen / F2] --> Cloud", vbInformation, gecnMbl)
 
 
-                Case ": 1"
+                Case "False"
                     If silent = False Then MsgBox("Login not OK: ", vbInformation, gecnMbl)
 
             End Select
@@ -229,9 +229,9 @@ Public Class clsMbl
                     _il.Add("gewicht")
                     _il.Add(db.Tabelle.Rows(i)(1652).ToString)
                     _il.Add("datum")
-                    ' A DBNull in this column cannot convert to Date, so it throws and the Catch
-                    ' leaves erg as "".
-                    _il.Add(wandleDatInStrFuerJson(db.Tabelle.Rows(i)(1656)))
+                    ' A DBNull in this column cannot convert to Date, so an empty value is
+                    ' written for it.
+                    _il.Add(If(IsDBNull(db.Tabelle.Rows(i)(1656)), "", wandleDatInStrFuerJson(db.Tabelle.Rows(i)(1656))))
                     li.Add(_il)
                 Next
             End If
@@ -454,7 +454,7 @@ Public Class clsRegistry
 
                 If Not RegUntersch Is Nothing Then
                     Dim RegWert As Microsoft.Win32.RegistryKey =
-                        .OpenSubKey(SchluesselPfad, False)
+                        RegUntersch
                     Dim Ergebnis As Object =
                        RegWert.GetValue(Schluessel)
                     RegWert.Close()
@@ -485,7 +485,7 @@ Public Class clsRegistry
         Try
             ' OpenSubKey returns Nothing for a missing key, so SetValue then throws and the error
             ' is reported.
-            Dim RegWert As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(SchluesselPfad, True)
+            Dim RegWert As Microsoft.Win32.RegistryKey = _regRootKey.OpenSubKey(SchluesselPfad, True)
             RegWert.SetValue(Schluessel, Wert)
             RegWert.Close()
         Catch ex As Exception
@@ -536,7 +536,7 @@ Public Class clsRegistry
             If strDat = Nothing Then Exit Function
             ' Mid is 1-based. Characters 7-8, 5-6 and 1-4 of "yyyyMMdd" are rearranged into
             ' "dd.MM.yyyy".
-            myDate = Date.Parse(Mid(strDat, 7, 2) & "." & Mid(strDat, 5, 2) & "." & Mid(strDat, 1, 4), cultureEn)
+            myDate = Date.ParseExact(Mid(strDat, 7, 2) & "." & Mid(strDat, 5, 2) & "." & Mid(strDat, 1, 4), "dd.MM.yyyy", cultureEn)
 
             Return myDate
 
