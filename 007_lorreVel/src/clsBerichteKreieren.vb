@@ -74,11 +74,13 @@ Public Class clsBerichteKreieren
 
             Report.Design()
             Report.Dispose()
-            ' The tables are released so they can join another DataSet. This is skipped if
-            ' designing throws.
+            ' The tables are released so they can join another DataSet, also if designing
+            ' throws.
             Menge.Tables.Clear()
         Catch ex As Exception
             MsgBox(u.me(16083) & ex.Message)
+            Report.Dispose()
+            If Menge IsNot Nothing Then Menge.Tables.Clear()
         End Try
     End Sub
     Public Sub DesignMitDataset(ByVal Menge As DataSet,
@@ -111,6 +113,7 @@ Public Class clsBerichteKreieren
             Menge.Tables.Clear()
         Catch ex As Exception
             MsgBox(u.me(16083) & ex.Message)
+            Report.Dispose()
         End Try
     End Sub
     Public Sub DesignOhneTable(ByVal strVariablen As List(Of String),
@@ -139,6 +142,7 @@ Public Class clsBerichteKreieren
             Report.Dispose()
         Catch ex As Exception
             MsgBox(u.me(16083) & ex.Message)
+            Report.Dispose()
         End Try
     End Sub
     Private Function vergleiche(ByVal d1 As Double, d2 As Double) As Double
@@ -149,23 +153,23 @@ Public Class clsBerichteKreieren
     Private Sub Bildberechnen(ByRef Breite As Double, ByRef Höhe As Double, ByVal maxBreite As Double, ByVal maxHöhe As Double)
         ' Breite and Höhe are changed in place. If both are under their limits, the side nearer
         ' its limit is set to that limit. Otherwise the side further from its limit is. Example:
-        ' 10 x 5 in a 20 x 30 box: width is nearer, so Breite = 20 and Höhe = 5 / 20 * 30 = 7.5.
+        ' 10 x 5 in a 20 x 30 box: width is nearer, so Breite = 20 and Höhe = 5 / 10 * 20 = 10.
         If Breite < maxBreite AndAlso Höhe < maxHöhe Then
             'Skalierung höchste Übereinstimmung zur Box
             If vergleiche(Breite, maxBreite) < vergleiche(Höhe, maxHöhe) Then
+                Höhe = Höhe / Breite * maxBreite
                 Breite = maxBreite
-                Höhe = Höhe / Breite * maxHöhe
             Else
-                Breite = Breite / Höhe * maxBreite
+                Breite = Breite / Höhe * maxHöhe
                 Höhe = maxHöhe
             End If
         Else
             'Skalierung höchste Übereinstimmung zur Box
             If vergleiche(Breite, maxBreite) > vergleiche(Höhe, maxHöhe) Then
+                Höhe = Höhe / Breite * maxBreite
                 Breite = maxBreite
-                Höhe = Höhe / Breite * maxHöhe
             Else
-                Breite = Breite / Höhe * maxBreite
+                Breite = Breite / Höhe * maxHöhe
                 Höhe = maxHöhe
             End If
 
@@ -192,6 +196,7 @@ Public Class clsBerichteKreieren
         Dim isDebugMode As Boolean = LLDebugModeOn
         isDebug = isDebugMode
         Dim strLetzterBearbeiter As String = ""
+        didHPages = 0
         Ll1 = New ListLabel
         Ll1.LicensingInfo = u.me(15915)
 
@@ -267,11 +272,13 @@ Public Class clsBerichteKreieren
 
             End If
             If BildVorhanden Then
-                Dim ImageToDisplay As FileStream = New FileStream(strPic, FileMode.Open)
-                Dim InputImage As Bitmap = New Bitmap(ImageToDisplay)
-                Dim BildBreite As Double = Convert.ToDouble(InputImage.Width, CultureInfo.InvariantCulture)
-                Dim BildHöhe As Double = Convert.ToDouble(InputImage.Height, CultureInfo.InvariantCulture)
-                Bildberechnen(BildBreite, BildHöhe, MaxHoeheCM, MaxBreiteCM)
+                Dim BildBreite As Double
+                Dim BildHöhe As Double
+                Using ImageToDisplay As FileStream = New FileStream(strPic, FileMode.Open), InputImage As Bitmap = New Bitmap(ImageToDisplay)
+                    BildBreite = Convert.ToDouble(InputImage.Width, CultureInfo.InvariantCulture)
+                    BildHöhe = Convert.ToDouble(InputImage.Height, CultureInfo.InvariantCulture)
+                End Using
+                Bildberechnen(BildBreite, BildHöhe, MaxBreiteCM, MaxHoeheCM)
 
                 ' Example: a fitted width of 5.5 plus the gap of 2 gives 7.5, the offset after the
                 ' first logo.
@@ -279,38 +286,36 @@ Public Class clsBerichteKreieren
                 Ll1.Variables(u.me(16198)) = Math.Round(MaxHoeheCM, 2)
                 Ll1.Variables(u.me(16057)) = 0
                 Ll1.Variables(u.me(16101)) = ""
-                ImageToDisplay.Close()
                 If AMSIstscharf Then
                     Dim ImageXOffset As Double = 0
                     ' The offset after the first logo is kept here because the next lines
                     ' overwrite that variable.
                     ImageXOffset = Convert.ToDouble(Ll1.Variables(u.me(16146)), CultureInfo.InvariantCulture)
                     Ll1.Variables(u.me(16101)) = AMSLogo
-                    Dim AMSImageToDisplay As FileStream = New FileStream(AMSLogo, FileMode.Open)
-                    Dim AMSInputImage As Bitmap = New Bitmap(AMSImageToDisplay)
-                    BildBreite = Convert.ToDouble(AMSInputImage.Width, CultureInfo.InvariantCulture)
-                    BildHöhe = Convert.ToDouble(AMSInputImage.Height, CultureInfo.InvariantCulture)
-                    Bildberechnen(BildBreite, BildHöhe, AMSMaxHoeheCM, AMSMaxBreiteCM)
+                    Using AMSImageToDisplay As FileStream = New FileStream(AMSLogo, FileMode.Open), AMSInputImage As Bitmap = New Bitmap(AMSImageToDisplay)
+                        BildBreite = Convert.ToDouble(AMSInputImage.Width, CultureInfo.InvariantCulture)
+                        BildHöhe = Convert.ToDouble(AMSInputImage.Height, CultureInfo.InvariantCulture)
+                    End Using
+                    Bildberechnen(BildBreite, BildHöhe, AMSMaxBreiteCM, AMSMaxHoeheCM)
 
                     ' Example: offset 7.5, gap 2 and a second logo 4 wide give 13.5.
                     Ll1.Variables(u.me(16146)) = Math.Round(Convert.ToDouble(Ll1.Variables(u.me(16146)), CultureInfo.InvariantCulture) + LogoAbstandX + BildBreite, 2)
-                    Ll1.Variables(u.me(16057)) = Math.Round(ImageXOffset + LogoAbstandX + AMSMaxHoeheCM, 2)
-
-                    AMSImageToDisplay.Close()
+                    Ll1.Variables(u.me(16057)) = Math.Round(ImageXOffset + LogoAbstandX, 2)
                 End If
             Else
                 Ll1.Variables(u.me(16057)) = 0
                 Ll1.Variables(u.me(16101)) = ""
                 If AMSIstscharf Then
-                    Dim AMSImageToDisplay As FileStream = New FileStream(Ll1.Variables(u.me(16028)).ToString, FileMode.Open)
-                    Dim AMSInputImage As Bitmap = New Bitmap(AMSImageToDisplay)
-                    Dim BildBreite As Double = Convert.ToDouble(AMSInputImage.Width, CultureInfo.InvariantCulture)
-                    Dim BildHöhe As Double = Convert.ToDouble(AMSInputImage.Height, CultureInfo.InvariantCulture)
-                    Bildberechnen(BildBreite, BildHöhe, AMSMaxHoeheCM, AMSMaxBreiteCM)
+                    Dim BildBreite As Double
+                    Dim BildHöhe As Double
+                    Using AMSImageToDisplay As FileStream = New FileStream(Ll1.Variables(u.me(16028)).ToString, FileMode.Open), AMSInputImage As Bitmap = New Bitmap(AMSImageToDisplay)
+                        BildBreite = Convert.ToDouble(AMSInputImage.Width, CultureInfo.InvariantCulture)
+                        BildHöhe = Convert.ToDouble(AMSInputImage.Height, CultureInfo.InvariantCulture)
+                    End Using
+                    Bildberechnen(BildBreite, BildHöhe, AMSMaxBreiteCM, AMSMaxHoeheCM)
                     Ll1.Variables(u.me(16198)) = Math.Round(AMSMaxHoeheCM, 2)
                     Ll1.Variables(u.me(16146)) = Math.Round(BildBreite + LogoAbstandX, 2)
                     Ll1.Variables(u.me(16057)) = 0
-                    AMSImageToDisplay.Close()
                 Else
                     Ll1.Variables(u.me(16198)) = 0
                     Ll1.Variables(u.me(16057)) = 0
@@ -329,9 +334,6 @@ Public Class clsBerichteKreieren
             Ll1.AutoProjectFile = Vorlage
             Ll1.AutoShowSelectFile = False
             Ll1.AutoShowPrintOptions = True
-            ' This local hides the field of the same name. report_DefinePrintOptions reads the
-            ' field, which keeps the value passed to New.
-            Dim strRepDef As String
             If bHoch Then
                 strRepDef = u.me(14740)
             Else
@@ -347,8 +349,8 @@ Public Class clsBerichteKreieren
                 Ll1.Print()
             End If
             RemoveHandler Ll1.DefinePrintOptions, AddressOf report_DefinePrintOptions
-            ' didHPages is only set by the DrawPage handler and is never reset. If no page is
-            ' drawn, Seitenzahl gets the count from an earlier run on this instance, or 0.
+            ' didHPages is set by the DrawPage handler and reset at the start of each run. If no
+            ' page is drawn, Seitenzahl gets 0.
             Seitenzahl = didHPages
 
         Catch ex As Exception
