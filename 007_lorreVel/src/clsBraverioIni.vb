@@ -140,9 +140,9 @@ Public Class clsBraverioIni
                     strRet = csCHKERX & ex.Message
                 End Try
 
-                If strRet = gsChckd Then
-                    ' If rootPath has no subfolders, liPfade(0) throws. The outer handler then
-                    ' shows the message and the result stays gsChckd.
+                If strRet = gsChckd AndAlso cnt > 0 Then
+                    ' If rootPath has no subfolders, nothing is probed and the result stays
+                    ' gsChckd.
                     Dim first As Integer
                     If Diagnostics.Debugger.IsAttached Then
                         first = liPfade(0).IndexOf(gsComDev)
@@ -216,7 +216,7 @@ Public Class clsBraverioIni
                         strRet = csCHKERP & ex.Message
                     End Try
 
-                    If strRet = csWRTOK Then
+                    If strRet = csWRTOK AndAlso cnt > 0 Then
                         Dim first As Integer
                         If Diagnostics.Debugger.IsAttached Then
                             first = liPfade(0).IndexOf(gsComDev)
