@@ -25,6 +25,7 @@ Public Class clsExeConfig
                 For Each xmlNod As XmlNode In mainxml.FirstChild.ChildNodes
                     ' Matches on the value of the first attribute, whatever that attribute is
                     ' called.
+                    If xmlNod.NodeType <> XmlNodeType.Element Then Continue For
                     strCurNam = xmlNod.Attributes(0).Value
                     If stgNam = strCurNam Then
                         liRet.Add(xmlNod.FirstChild.InnerText)
