@@ -235,9 +235,9 @@ Public Class clsImpEx
         Dim iUpd As Integer = 0
         Dim iDel As Integer = 0
         Try
-            Dim db As New DBDaten(impDb)
             Dim iType As Integer = 0
             impDb = _FDB
+            Dim db As New DBDaten(impDb)
             impSelTab = selTab
             impExSetParams(selTab)
             If selTab = SelectedTabNamesImp.Objekte Or selTab = SelectedTabNamesImp.Eignungsuntersuchung Or selTab = SelectedTabNamesImp.Eiguntersgruppe Then
@@ -308,10 +308,10 @@ Public Class clsImpEx
                 bResult = ImportRollbackNew()
             End If
             If _upd Then
-                bResult = ImportRollbackUpd()
+                bResult = ImportRollbackUpd() And bResult
             End If
             If _del Then
-                bResult = ImportRollbackDel()
+                bResult = ImportRollbackDel() And bResult
             End If
         Catch ex As Exception
             bResult = False
@@ -616,14 +616,17 @@ Public Class clsImpEx
                                     If impFldNames(i) = meErrTxt(14366) Then
                                         If arr(i) = Nothing Then
                                             msg = msg & meErrTxt(11057) & lineNo.ToString & meErrTxt(10933) & (i + 1).ToString & meErrTxt(10939)
+                                            bResult = False
                                             Exit For
                                         End If
                                         Dim iAktiv As Integer
                                         If Not Integer.TryParse(arr(i), iAktiv) Then
                                             msg = msg & meErrTxt(11057) & lineNo.ToString & meErrTxt(10933) & (i + 1).ToString & meErrTxt(10939)
+                                            bResult = False
                                         End If
                                         If iAktiv > 3 Then
                                             msg = msg & meErrTxt(11057) & lineNo.ToString & meErrTxt(10933) & (i + 1).ToString & meErrTxt(10939)
+                                            bResult = False
                                         End If
                                         Exit For
                                     End If
@@ -638,6 +641,7 @@ Public Class clsImpEx
                                         Dim iTest As Integer
                                         If arr(i) <> Nothing AndAlso Not Integer.TryParse(arr(i), iTest) Then
                                             msg = msg & meErrTxt(11057) & lineNo.ToString & meErrTxt(10933) & (i + 1).ToString & meErrTxt(11001)
+                                            bResult = False
                                         End If
                                     Case meErrTxt(12171)
                                         If arr(i).Length > impFldLen(i) Then
@@ -815,6 +819,7 @@ Public Class clsImpEx
             While Not sr.EndOfStream
                 line = sr.ReadLine
                 arr = importRowToArray(fldLen, line)
+                iAktion = 0
                 If arr IsNot Nothing Then
                     With dbLookup
                         If aktivFld = "" Then
@@ -833,7 +838,7 @@ Public Class clsImpEx
                         ElseIf bImpSncOvrwrght Then
                             iAktion = 2
                         End If
-                        If bImpSncDel Then
+                        If bImpSncDel AndAlso .AnzahlZeilen > 0 Then
                             sql = meErrTxt(11369) & tblName & meErrTxt(10211) & keyFld & meErrTxt(10216) & dbLookup.Tabelle.Rows(0)(keyFld).ToString & meErrTxt(11401)
                             .HoleDaten(sql, True, False)
                             If .AnzahlZeilen = 0 Then
@@ -855,15 +860,16 @@ Public Class clsImpEx
                     End With
                 End If
             End While
+        Catch ex As Exception
+            jvErr(ex, True, "", "", False, meErrTxt(14835, 0))
+            bResult = False
+        Finally
             If sr IsNot Nothing Then
                 sr.Close()
             End If
             If fs IsNot Nothing Then
                 fs.Close()
             End If
-        Catch ex As Exception
-            jvErr(ex, True, "", "", False, meErrTxt(14835, 0))
-            bResult = False
         End Try
         Return bResult
     End Function
@@ -1021,7 +1027,7 @@ Public Class clsImpEx
                     End Try
                 End If
             End While
-            If bImpSncDel Then
+            If bImpSncDel AndAlso keyList IsNot Nothing Then
                 keyList = keyList.Substring(0, keyList.Length - 1)
                 sql = meErrTxt(10637) & keyFld & meErrTxt(10645) & tblName & meErrTxt(10211) & keyFld & meErrTxt(10076) & keyList & meErrTxt(9991)
                 If aktivFld <> "" Then
@@ -1039,15 +1045,16 @@ Public Class clsImpEx
                 End If
             End If
             ImportFinalMsg(iUpd, iAdd, iDel)
+        Catch ex As Exception
+            jvErr(ex, True, "", "", False, meErrTxt(14835, 0))
+            bResult = False
+        Finally
             If sr IsNot Nothing Then
                 sr.Close()
             End If
             If fs IsNot Nothing Then
                 fs.Close()
             End If
-        Catch ex As Exception
-            jvErr(ex, True, "", "", False, meErrTxt(14835, 0))
-            bResult = False
         End Try
         Return bResult
     End Function
@@ -1201,12 +1208,12 @@ Public Class clsImpEx
 
     Public Shared Function ImportSpaltenAnhaengen(ByVal dateiname As String, ByVal AnzSpalten As Integer) As Boolean
         Dim bResult As Boolean = True
+        Dim fileNum As Integer
         Dim sr As StreamReader = Nothing
         Dim fs As FileStream = Nothing
         Try
             Dim arr() As String
             Dim tmpFile As String = ""
-            Dim fileNum As Integer
             Dim line As String = Nothing
             Dim sep As String = meErrTxt(12277)
             Dim bChanged As Boolean = False
@@ -1260,6 +1267,9 @@ Public Class clsImpEx
             If fs IsNot Nothing Then
                 fs.Close()
             End If
+            If fileNum > 0 Then
+                FileClose(fileNum)
+            End If
         End Try
         Return bResult
     End Function
@@ -1280,6 +1290,8 @@ Public Class clsImpEx
                 MsgBox(impKey(5) & meErrTxt(8648), MsgBoxStyle.Information, meErrTxt(8549))
             End If
         Catch ex As Exception
+            jvErr(ex, True, "", "", False, meErrTxt(14835, 0))
+            bResult = False
         End Try
         Return bResult
     End Function
