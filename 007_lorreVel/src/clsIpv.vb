@@ -279,17 +279,17 @@ Public Class clsIpv
         Try
             Dim ipvPath As String = ""
 
-            Dim hlKey As Microsoft.Win32.RegistryKey
-            hlKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cLhkRgaPth, False)
             Dim intMaxVers As Integer = 0
-            ' Picks the numerically highest subkey, e.g. subkeys 15, 16 and 17 give 17. A
-            ' non-numeric subkey name, a missing key or a missing value ends in "", which the
-            ' caller treats as not found.
-            Dim subkeys() As String = hlKey.GetSubKeyNames
-            For Each subkey As String In subkeys
-                If CInt(subkey) > intMaxVers Then intMaxVers = CInt(subkey)
+            Using hlKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(cLhkRgaPth, False)
+                ' Picks the numerically highest subkey, e.g. subkeys 15, 16 and 17 give 17. A
+                ' non-numeric subkey name, a missing key or a missing value ends in "", which the
+                ' caller treats as not found.
+                Dim subkeys() As String = hlKey.GetSubKeyNames
+                For Each subkey As String In subkeys
+                    If CInt(subkey) > intMaxVers Then intMaxVers = CInt(subkey)
 
-            Next
+                Next
+            End Using
 
             Return clsRegistry.GetValue _
             (Microsoft.Win32.RegistryHive.LocalMachine, cLhkRgaPth & intMaxVers, cKeyIpViewPfad, True).ToString
@@ -321,15 +321,15 @@ Public Class clsIpv
             istGelb = False
             istAlt = False
 
-            ' The fallback runs only when the heft table has no row for the number. snAlt is used
-            ' without a DBNull check here.
+            ' The fallback runs only when the heft table has no row for the number; otherwise the
+            ' heft text is the text.
             If Not (HoleTextAusHeft(DATVerb, LinkNr, strt1, strt2, istGelb, istAlt)) Then
                 DB1.HoleDaten(cSqlAbr & LinkNr, 1, 0)
                 If DB1.AnzahlZeilen > 0 Then
                     strText = DB1.Tabelle.Rows(0)(snText).ToString()
                     If DB1.Tabelle.Rows(0)(snKat).ToString = cKapgel Then istGelb = True
 
-                    If DB1.Tabelle.Rows(0)(snAlt) Then istAlt = True
+                    If Not (DB1.Tabelle.Rows(0)(snAlt) Is DBNull.Value) AndAlso CBool(DB1.Tabelle.Rows(0)(snAlt)) Then istAlt = True
 
                     If Not (istGelb) Then
                         ' This call resets istGelb and istAlt from the linked row, so it overrides
@@ -340,6 +340,8 @@ Public Class clsIpv
                     End If
                 End If
 
+            Else
+                strText = strt1
             End If
 
             ' The short form of yellow texts keeps 5 characters, or 7 when the sixth is ">". For
@@ -389,14 +391,15 @@ Public Class clsIpv
 
     Public Shared Function pfcGetDbl(ByVal DATVerb As DatenbankVerbindung, ByVal rgwLink As Integer) As Integer
         Dim DBLink As New DBDaten(DATVerb)
+        pfcGetDbl = rgwLink
         Try
             Dim check As Boolean = DBLink.HoleDaten(cSqlAa & rgwLink, 1, 0)
             If DBLink.Tabelle.Rows.Count > 0 Then
                 rgwLink = Integer.Parse(DBLink.Tabelle.Rows(0)(snNewNr).ToString)
 
             End If
-            ' Only reached without an error. On an exception the function returns 0, the default
-            ' of an unassigned Integer result.
+            ' Only reached without an error. On an exception the function returns the number
+            ' that was passed in.
             pfcGetDbl = rgwLink
         Catch ex As Exception
             clsJvErr.jvErr(ex, True)
