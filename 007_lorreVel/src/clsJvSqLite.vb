@@ -9,7 +9,7 @@ Public Class clsJvSqLite
     Private dBaseFolder As String = System.Windows.Forms.Application.StartupPath & Chr(92) & Chr(77) & Chr(65) & Chr(88) & Chr(84) & Chr(82) & Chr(65) & Chr(68) & Chr(69)
 
     Public Sub New(_sqLitePw As String)
-        sqlLitePragmaPw = "PRAGMA key = " & _sqLitePw & ";"
+        sqlLitePragmaPw = _sqLitePw
     End Sub
 
     Public Sub New()
@@ -32,7 +32,7 @@ Public Class clsJvSqLite
             Using objZip As Ionic.Zip.ZipFile = New Ionic.Zip.ZipFile()
 
                 'add a item
-                objZip.AddItem(dirInfo.FullName & strDirName & Chr(46) & Chr(115) & Chr(113) & Chr(108) & Chr(105) & Chr(116) & Chr(101), "")
+                objZip.AddItem(dirInfo.FullName & Chr(92) & strDirName & Chr(46) & Chr(115) & Chr(113) & Chr(108) & Chr(105) & Chr(116) & Chr(101), "")
 
                 'save zip 
                 Dim strZipFile = dirInfo.FullName & Chr(92) & My.Application.Info.Version.Major & Chr(45) & My.Application.Info.Version.Minor & Chr(46) & Chr(122) & Chr(105) & Chr(112)
@@ -415,9 +415,9 @@ Public Class clsJvSqLite
                 If dbReader.HasRows Then
 
                     While dbReader.Read()
-                        ' Only the last row's value at ordinal 2 is kept. It is converted
+                        ' Only the last row's value at ordinal 3 is kept. It is converted
                         ' implicitly to Integer.
-                        retVal = dbReader(2)
+                        retVal = dbReader(3)
                     End While
                 End If
                 dbReader.Close()
