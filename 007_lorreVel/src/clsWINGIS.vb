@@ -10,7 +10,7 @@ Public Class clsWINGIS
         Dim strTrennzeichen As Integer
         Dim _iNames As Integer
 
-        Dim _mfull As String = New StreamReader(_impFile.ToString).ReadToEnd
+        Dim _mfull As String = File.ReadAllText(_impFile.ToString)
 
         If Not chkWxomwSyntax(_mfull) Then WGisDoImport = "zu Datei"
 
@@ -45,7 +45,7 @@ Public Class clsWINGIS
                 If Not wGisGsImport(DATVerb, strFiles(i), liAlreadyInDB, bWithDbl) Then WGisDoImport = "fehler-" & i
             Next
 
-            WGisDoImport = "Import abgeschlossen"
+            If WGisDoImport = "0" Then WGisDoImport = "Import abgeschlossen"
         End If
     End Function
     ''' <summary>
@@ -101,9 +101,8 @@ Public Class clsWINGIS
         End Try
     End Function
     ''' <summary>
-    ''' Returns each name from liIdents that matches at least one stored U_BEZ under a DataTable
-    ''' LIKE filter. Single quotes are doubled for the filter, and an empty table gives an empty
-    ''' list.
+    ''' Returns each name from liIdents that equals at least one stored U_BEZ under a DataTable
+    ''' filter. Single quotes are doubled for the filter, and an empty table gives an empty list.
     ''' </summary>
     Private Shared Function fv(ByVal liIdents As List(Of String), ByVal DATVerb As DatenbankVerbindung) As List(Of String)
         fv = New List(Of String)
@@ -116,7 +115,7 @@ Public Class clsWINGIS
             Dim AnzahlZ As Integer = objDbDaten.Tabelle.Rows.Count
             If AnzahlZ <> 0 Then
                 For i = 0 To liIdents.Count - 1
-                    Dim liGsFound() As DataRow = objDbDaten.Tabelle.Select("U_BEZ LIKE '" & liIdents(i).Replace("'", "''") & "'")
+                    Dim liGsFound() As DataRow = objDbDaten.Tabelle.Select("U_BEZ = '" & liIdents(i).Replace("'", "''") & "'")
                     If liGsFound.Count > 0 Then
                         fv.Add(liIdents(i))
                     End If
@@ -143,7 +142,7 @@ Public Class clsWINGIS
             If AnzahlZ <> 0 Then
 
                 For i = 0 To objGsToffDifferent.Count - 1
-                    Dim liGsFound() As DataRow = objDbDaten.Tabelle.Select("U_BEZ LIKE '" & objGsToffDifferent.Item(i).Name.Replace("'", "''") & "'")
+                    Dim liGsFound() As DataRow = objDbDaten.Tabelle.Select("U_BEZ = '" & objGsToffDifferent.Item(i).Name.Replace("'", "''") & "'")
                     If liGsFound.Count > 0 Then
                         objGsToffDifferent.Item(i).ext = True
                         objGsToffDifferent.Item(i).cnt = liGsFound.Count
@@ -200,10 +199,11 @@ Public Class clsWINGIS
             Dim liAttribut As List(Of String) = New List(Of String)
             Dim astrP() As String = Split(wxomwAttListe, vbTab)
             Dim bDouble As Boolean = False
-            ' A record counts as already stored when its whole text contains any stored name
-            ' anywhere, not only in the name field.
+            ' A record counts as already stored when its name, taken as ft takes it, equals a
+            ' stored name.
+            Dim liOwnName As List(Of String) = ft(New String() {_gStoff})
             For Each strExt In _liGsNamesExt
-                If _gStoff.Contains(strExt) Then bDouble = True : Exit For
+                If liOwnName.Contains(strExt) Then bDouble = True : Exit For
             Next
             ' Skipped records still return True.
             If Not bWithDbl And bDouble Then Exit Function
