@@ -113,7 +113,7 @@ Public Class frmAuswahl
     End Sub
 
     Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
-        MsgBox(i2Text(1), MsgBoxStyle.Information, MsgBoxResult.Ok)
+        MsgBox(i2Text(1), MsgBoxStyle.Information, rv.gMsgBoxCaption)
     End Sub
 
     Private Sub lblShop_Click(sender As Object, e As EventArgs) Handles lblShop.Click
