@@ -153,9 +153,10 @@ Public Class jvTxBoxSpellCheck
     End Sub
 
     Public Overloads Sub Dispose()
-        ' This clears the list shared by every instance. It does not call the base
-        ' Dispose(Boolean).
+        ' This clears the list shared by every instance and then calls the base
+        ' Dispose.
         AlleWorte.Clear()
+        MyBase.Dispose()
     End Sub
 
     Public Event TextAnders()
