@@ -364,10 +364,11 @@ Partial Module DatabaseUpdater
 
             xmlDoc.Load(strAppConfigPath)
             ' The target is the child list of the first child of the first element with this tag
-            ' name. Each child must carry an attribute, since its first attribute is compared with
-            ' the key. A missing element or an attribute-less node raises, and the error is
-            ' logged.
+            ' name. Nodes that are no elements, such as comments, are passed over; the first
+            ' attribute of each element is compared with the key. A missing element or an
+            ' attribute-less element raises, and the error is logged.
             For Each node In xmlDoc.GetElementsByTagName(ResourceStrings.LookupString(658408))(0).FirstChild.ChildNodes
+                If node.NodeType <> XmlNodeType.Element Then Continue For
                 Dim attribValue As String = node.Attributes(0).Value
                 ' Only the first matching entry is changed. If no entry matches, the document is
                 ' still saved unchanged.
@@ -398,6 +399,7 @@ Partial Module DatabaseUpdater
             Dim node As XmlNode
             xmlDoc.Load(derModConfig)
             For Each node In xmlDoc.GetElementsByTagName(ResourceStrings.LookupString(658408))(0).FirstChild.ChildNodes
+                If node.NodeType <> XmlNodeType.Element Then Continue For
                 Dim attribValue As String = node.Attributes(0).Value
                 ' A missing key and a read error both give an empty string, so callers cannot tell
                 ' them apart from an empty stored value.
@@ -421,6 +423,7 @@ Partial Module DatabaseUpdater
             Dim node As XmlNode
             xmlDoc.Load(derModConfig)
             For Each node In xmlDoc.GetElementsByTagName(ResourceStrings.LookupString(658408))(0).FirstChild.ChildNodes
+                If node.NodeType <> XmlNodeType.Element Then Continue For
                 Dim attribValue As String = node.Attributes(0).Value
                 ' Only the first attribute of each entry is checked. A read error gives False, the
                 ' same as a missing key.

@@ -626,6 +626,7 @@ Partial Module ModGlobal
             Dim sPath As String
             Dim testKey As XmlNode
             For Each testKey In h.FirstChild.ChildNodes
+                If testKey.NodeType <> XmlNodeType.Element Then Continue For
                 sPath = testKey.Attributes(0).Value
                 If testKey.Attributes(0).Value = name Then
                     ' The value text is the first child of the setting entry.
