@@ -2,7 +2,7 @@ Imports lorreVel
 
 ''' <summary>
 ''' The jobs other parts rely on: encryption of stored passwords, error reporting, ini reading, the QR
-''' code of the mobile app, and reading the SQL values from the exe.config.
+''' code of the mobile app, reading the SQL values from the exe.config, and the SQL Server connect.
 ''' </summary>
 Public Class JobTests
 
@@ -79,13 +79,35 @@ Public Class JobTests
         IO.File.WriteAllText(datei,
             "<configuration><applicationSettings><setting><App.Settings>" &
             "<setting name=""SqlInstDataPath""><value>C:\Data\</value></setting>" &
+            "<!-- a comment among the entries is passed over -->" &
             "<setting name=""SqlInstServername""><value>SRV\SQL</value></setting>" &
             "</App.Settings></setting></applicationSettings></configuration>")
         Try
-            Dim werte = clsExeConfig.getExCfgVal(New List(Of String) From {"SqlInstServername", "SqlInstDataPath"}, datei)
-            Assert.Equal({"SRV\SQL", "C:\Data\"}, werte.ToArray)
+            Using m As New Meldungen
+                Dim werte = clsExeConfig.getExCfgVal(New List(Of String) From {"SqlInstServername", "SqlInstDataPath"}, datei)
+                Assert.Equal({"SRV\SQL", "C:\Data\"}, werte.ToArray)
+            End Using
         Finally
             IO.File.Delete(datei)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SqlServerConnectNamesTheLoginAndTheDatabase()
+        SQLWerte.exCfgSqlInstServername = "localhost,1"
+        SQLWerte.exCfgSqlInstAnmeldename = "wwNutzer"
+        SQLWerte.exCfgSqlInstKennwort = "wwKennwort"
+        Try
+            Using log As New Fehlerprotokoll, m As New Meldungen
+                Dim verbindung As New DatenbankVerbindung("SQLCLIENT")
+                ' Nothing listens on port 1, so the connect fails and is logged; the string it used stays.
+                Assert.False(verbindung.Verbinden("Firma", "", False, False))
+                Assert.Equal("data source=localhost,1;user id=wwNutzer;password=wwKennwort;initial catalog=Firma", verbindung.Verbindungsname)
+            End Using
+        Finally
+            SQLWerte.exCfgSqlInstServername = ""
+            SQLWerte.exCfgSqlInstAnmeldename = ""
+            SQLWerte.exCfgSqlInstKennwort = ""
         End Try
     End Sub
 
