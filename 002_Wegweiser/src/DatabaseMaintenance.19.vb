@@ -427,8 +427,8 @@ Partial Module DatabaseMaintenance
         Catch ex As Exception
             jvErr(ex, True, "", "", False, Environment.StackTrace)
             erfolg = False
-            If dbZiel IsNot Nothing AndAlso dbZiel.Verbindung.State <> ConnectionState.Closed Then dbZiel.Trennen()
-            If dbTemp IsNot Nothing AndAlso dbTemp.Verbindung.State <> ConnectionState.Closed Then
+            If dbZiel IsNot Nothing AndAlso dbZiel.IstVerbunden Then dbZiel.Trennen()
+            If dbTemp IsNot Nothing AndAlso dbTemp.IstVerbunden Then
                 dbTemp.Trennen()
                 Dim rsDrop As DBDaten = New DBDaten(AppGlobals.DataConnection)
                 rsDrop.pfcSqlCmd(ResourceStrings.LookupString(639196) & tempName & ResourceStrings.LookupString(14645), False)
