@@ -499,8 +499,6 @@ Partial Public Class BeginProcessForm
             .ShowDialog()
         End With
         Dim choice As Integer = frm.iAuswahl
-        frm.btn2.Image.Dispose()
-        frm.btn3.Image.Dispose()
         frm.Dispose()
         Return choice
     End Function

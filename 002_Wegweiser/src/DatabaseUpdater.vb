@@ -255,9 +255,6 @@ Partial Module DatabaseUpdater
                                 BuildSelectionList()
                             Case 1
                         End Select
-                        fStart.btn1.Image.Dispose()
-                        fStart.btn2.Image.Dispose()
-                        fStart.btn3.Image.Dispose()
                         fStart.Dispose()
 
                         ' This runs whatever button was chosen, including when the dialog is
@@ -460,9 +457,6 @@ Partial Module DatabaseUpdater
                         SaveUserSelections(RemoveEntryByKey(LoadUserSelections(), ffound))
                         MsgBox(ResourceStrings.LookupString(665875) & at & ResourceStrings.LookupString(665968), MsgBoxStyle.Information, ResourceStrings.LookupString(665600) & at)
                 End Select
-                fStart.btn1.Image.Dispose()
-                fStart.btn2.Image.Dispose()
-                fStart.btn3.Image.Dispose()
                 fStart.Dispose()
 
             End If

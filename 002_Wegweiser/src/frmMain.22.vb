@@ -822,12 +822,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ReleaseSelectionForm(ByVal objAuswahl As frmAuswahl)
-        Dim imgs As System.Drawing.Image() = {objAuswahl.btn1.Image, objAuswahl.btn2.Image, objAuswahl.btn3.Image}
         objAuswahl.Close()
         objAuswahl.Dispose()
-        For Each img As System.Drawing.Image In imgs
-            If img IsNot Nothing Then img.Dispose()
-        Next
     End Sub
 
 End Class

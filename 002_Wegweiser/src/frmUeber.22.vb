@@ -376,7 +376,6 @@ Partial Public Class frmUeber
             Case AppGlobals.SelectedTabNames.Unfaelle
                 Dim auswahl As New lorreVel.frmAuswahl
                 Dim gewaehlt As Integer
-                Dim vugThumb As System.Drawing.Image
                 With auswahl
                     .Text = ResourceStrings.LookupString(588004)
                     .lblAuswahl.Text = ResourceStrings.LookupString(587985)
@@ -389,7 +388,7 @@ Partial Public Class frmUeber
                     ' All three buttons use the same square thumbnail, ThumbnailSize pixels on
                     ' each side.
                     Dim vugBild As System.Drawing.Image = My.Resources.vug
-                    vugThumb = vugBild.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
+                    Dim vugThumb As System.Drawing.Image = vugBild.GetThumbnailImage(CInt(DatabaseUpdater.ThumbnailSize), CInt(DatabaseUpdater.ThumbnailSize), AppGlobals.ThumbnailCallback, IntPtr.Zero)
                     vugBild.Dispose()
                     .btn1.Image = vugThumb
                     .btn2.Image = vugThumb
@@ -401,7 +400,6 @@ Partial Public Class frmUeber
                     gewaehlt = .iAuswahl
                 End With
                 auswahl.Dispose()
-                vugThumb.Dispose()
                 Select Case gewaehlt
                     Case 0
                         My.Forms.frmUnfallstatistik.UnfallStatistik()

@@ -45,6 +45,15 @@ Public Class frmAuswahl
             clsJvErr.jvErr(ex, True, "", "", False)
         End Try
     End Sub
+    ''' <summary>
+    ''' The button images are made for each dialog, and swapped on hover, so the dialog releases
+    ''' them with itself.
+    ''' </summary>
+    Private Sub frmAuswahl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        For Each btn As Button In {btn1, btn2, btn3}
+            If btn.Image IsNot Nothing Then btn.Image.Dispose()
+        Next
+    End Sub
     Private Sub frmAuswahl_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         sbBckCol(Me, e, iBtnStart, iBtnBreite, 0, 0.0)
     End Sub
