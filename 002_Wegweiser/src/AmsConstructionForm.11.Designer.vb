@@ -1,7 +1,7 @@
 Partial Public Class AmsConstructionForm
 
     ' Controls the code pieces name (Handles clauses and bodies) that no other piece declares.
-    Friend WithEvents wrw As Button
+    Friend WithEvents btnCsvExport As Button
     Friend WithEvents VqmbLinkLabel As LinkLabel
     Friend WithEvents AmsLinkLabel As LinkLabel
     Friend WithEvents HelpLinkLabel As LinkLabel
@@ -10,10 +10,8 @@ Partial Public Class AmsConstructionForm
     Friend WithEvents SettingsButton As Button
 
     ' The step pages: page 0 the overview, pages 1 to 11 one AMS step each (AmsConstructionForm.3 fills StepPanelN
-    ' with the step's items; ConfigureGrid finds the step's grid on page N by its name). wnc and MainTabControl are
-    ' the two names the pieces use for the one tab control.
+    ' with the step's items; ConfigureGrid finds the step's grid on page N by its name).
     Friend WithEvents MainTabControl As TabControl
-    Friend WithEvents wnc As TabControl
     Friend WithEvents StepPanel1 As Panel
     Friend WithEvents StepPanel2 As Panel
     Friend WithEvents StepPanel3 As Panel
@@ -60,8 +58,7 @@ Partial Public Class AmsConstructionForm
         Me.HintProvider = New ToolTip(Me._components)
         Me.RefreshTimer = New Timer(Me._components)
         Me.FolderDialog = New FolderBrowserDialog()
-        Me.wnc = New TabControl With {.Location = New Point(8, 50), .Size = New Size(1040, 600), .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right, .Name = "wnc"}
-        Me.MainTabControl = Me.wnc
+        Me.MainTabControl = New TabControl With {.Location = New Point(8, 50), .Size = New Size(1040, 600), .Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right, .Name = "MainTabControl"}
 
         ' Page 0: overview
         Me.CaptionLabel = New Label With {.Location = New Point(10, 10), .Size = New Size(600, 24), .Name = "CaptionLabel"}
@@ -84,11 +81,11 @@ Partial Public Class AmsConstructionForm
         Me.FifthButton = New Button With {.Location = New Point(460, 280), .Size = New Size(120, 27), .Text = "Hilfe", .Name = "FifthButton"}
         Me.SixthButton = New Button With {.Location = New Point(590, 280), .Size = New Size(120, 27), .Name = "SixthButton"}
         Me.HoverButton = New Button With {.Location = New Point(720, 280), .Size = New Size(120, 27), .Name = "HoverButton"}
-        Me.wrw = New Button With {.Location = New Point(850, 280), .Size = New Size(120, 27), .Text = "CSV", .Name = "wrw"}
+        Me.btnCsvExport = New Button With {.Location = New Point(850, 280), .Size = New Size(120, 27), .Text = "CSV", .Name = "btnCsvExport"}
         Me.ContentPanel = New Panel With {.Location = New Point(10, 320), .Size = New Size(1010, 240), .AutoScroll = True, .Name = "ContentPanel"}
         Dim overviewPage As New TabPage With {.Text = "Übersicht", .Name = "tpUebersicht"}
-        overviewPage.Controls.AddRange(New Control() {CaptionLabel, InfoLabel, SecondLabel, InputBox, PrintButton, _openAmsButton, ThirdLabel, FirstLinkLabel, SecondLinkLabel, ThirdLinkLabel, FourthLinkLabel, VqmbLinkLabel, AmsLinkLabel, HelpLinkLabel, CopyDocumentsButton, ThirdButton, FourthButton, FifthButton, SixthButton, HoverButton, wrw, ContentPanel})
-        Me.wnc.TabPages.Add(overviewPage)
+        overviewPage.Controls.AddRange(New Control() {CaptionLabel, InfoLabel, SecondLabel, InputBox, PrintButton, _openAmsButton, ThirdLabel, FirstLinkLabel, SecondLinkLabel, ThirdLinkLabel, FourthLinkLabel, VqmbLinkLabel, AmsLinkLabel, HelpLinkLabel, CopyDocumentsButton, ThirdButton, FourthButton, FifthButton, SixthButton, HoverButton, btnCsvExport, ContentPanel})
+        Me.MainTabControl.TabPages.Add(overviewPage)
 
         ' Page 1: step 1 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel1 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel1"}
@@ -97,7 +94,7 @@ Partial Public Class AmsConstructionForm
         Me.StepGrid1 = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "1"}
         Dim stepPage1 As New TabPage With {.Text = "1", .Name = "tpSchritt1"}
         stepPage1.Controls.AddRange(New Control() {StepPanel1, StepControlB1, StepControlA1, StepGrid1})
-        Me.wnc.TabPages.Add(stepPage1)
+        Me.MainTabControl.TabPages.Add(stepPage1)
 
         ' Page 2: step 2 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel2 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel2"}
@@ -106,7 +103,7 @@ Partial Public Class AmsConstructionForm
         Me.StepGrid2 = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "2"}
         Dim stepPage2 As New TabPage With {.Text = "2", .Name = "tpSchritt2"}
         stepPage2.Controls.AddRange(New Control() {StepPanel2, StepControlB2, StepControlA2, StepGrid2})
-        Me.wnc.TabPages.Add(stepPage2)
+        Me.MainTabControl.TabPages.Add(stepPage2)
 
         ' Page 3: step 3 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel3 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel3"}
@@ -115,7 +112,7 @@ Partial Public Class AmsConstructionForm
         Me.StepGrid3 = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "3"}
         Dim stepPage3 As New TabPage With {.Text = "3", .Name = "tpSchritt3"}
         stepPage3.Controls.AddRange(New Control() {StepPanel3, StepControlB3, StepControlA3, StepGrid3})
-        Me.wnc.TabPages.Add(stepPage3)
+        Me.MainTabControl.TabPages.Add(stepPage3)
 
         ' Page 4: step 4 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel4 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel4"}
@@ -124,7 +121,7 @@ Partial Public Class AmsConstructionForm
         Me.StepGrid4 = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "4"}
         Dim stepPage4 As New TabPage With {.Text = "4", .Name = "tpSchritt4"}
         stepPage4.Controls.AddRange(New Control() {StepPanel4, StepControlB4, StepControlA4, StepGrid4})
-        Me.wnc.TabPages.Add(stepPage4)
+        Me.MainTabControl.TabPages.Add(stepPage4)
 
         ' Page 5: step 5 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel5 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel5"}
@@ -133,7 +130,7 @@ Partial Public Class AmsConstructionForm
         Me.StepGrid5 = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "5"}
         Dim stepPage5 As New TabPage With {.Text = "5", .Name = "tpSchritt5"}
         stepPage5.Controls.AddRange(New Control() {StepPanel5, StepControlB5, StepControlA5, StepGrid5})
-        Me.wnc.TabPages.Add(stepPage5)
+        Me.MainTabControl.TabPages.Add(stepPage5)
 
         ' Page 6: step 6 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel6 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel6"}
@@ -142,7 +139,7 @@ Partial Public Class AmsConstructionForm
         Me.FifthGrid = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "6"}
         Dim stepPage6 As New TabPage With {.Text = "6", .Name = "tpSchritt6"}
         stepPage6.Controls.AddRange(New Control() {StepPanel6, StepControlB6, StepControlA6, FifthGrid})
-        Me.wnc.TabPages.Add(stepPage6)
+        Me.MainTabControl.TabPages.Add(stepPage6)
 
         ' Page 7: step 7 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel7 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel7"}
@@ -151,7 +148,7 @@ Partial Public Class AmsConstructionForm
         Me.StepGrid7 = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "7"}
         Dim stepPage7 As New TabPage With {.Text = "7", .Name = "tpSchritt7"}
         stepPage7.Controls.AddRange(New Control() {StepPanel7, StepControlB7, StepControlA7, StepGrid7})
-        Me.wnc.TabPages.Add(stepPage7)
+        Me.MainTabControl.TabPages.Add(stepPage7)
 
         ' Page 8: step 8 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel8 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel8"}
@@ -160,7 +157,7 @@ Partial Public Class AmsConstructionForm
         Me.MainGrid = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "8"}
         Dim stepPage8 As New TabPage With {.Text = "8", .Name = "tpSchritt8"}
         stepPage8.Controls.AddRange(New Control() {StepPanel8, StepControlB8, StepControlA8, MainGrid})
-        Me.wnc.TabPages.Add(stepPage8)
+        Me.MainTabControl.TabPages.Add(stepPage8)
 
         ' Page 9: step 9 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel9 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel9"}
@@ -169,7 +166,7 @@ Partial Public Class AmsConstructionForm
         Me.SecondGrid = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "9"}
         Dim stepPage9 As New TabPage With {.Text = "9", .Name = "tpSchritt9"}
         stepPage9.Controls.AddRange(New Control() {StepPanel9, StepControlB9, StepControlA9, SecondGrid})
-        Me.wnc.TabPages.Add(stepPage9)
+        Me.MainTabControl.TabPages.Add(stepPage9)
 
         ' Page 10: step 10 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel10 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel10"}
@@ -178,7 +175,7 @@ Partial Public Class AmsConstructionForm
         Me.ThirdGrid = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "10"}
         Dim stepPage10 As New TabPage With {.Text = "10", .Name = "tpSchritt10"}
         stepPage10.Controls.AddRange(New Control() {StepPanel10, StepControlB10, StepControlA10, ThirdGrid})
-        Me.wnc.TabPages.Add(stepPage10)
+        Me.MainTabControl.TabPages.Add(stepPage10)
 
         ' Page 11: step 11 (ArrangeStepControls places remark and grid under the panel)
         Me.StepPanel11 = New Panel With {.Location = New Point(0, 0), .Size = New Size(1030, 330), .AutoScroll = True, .Name = "StepPanel11"}
@@ -187,14 +184,14 @@ Partial Public Class AmsConstructionForm
         Me.FourthGrid = New DataGridView With {.AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Name = ResourceStrings.LookupString(122522) & "11"}
         Dim stepPage11 As New TabPage With {.Text = "11", .Name = "tpSchritt11"}
         stepPage11.Controls.AddRange(New Control() {StepPanel11, StepControlB11, StepControlA11, FourthGrid})
-        Me.wnc.TabPages.Add(stepPage11)
+        Me.MainTabControl.TabPages.Add(stepPage11)
 
         Me.OkButton = New Button With {.Location = New Point(948, 658), .Size = New Size(100, 27), .Text = "OK", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right, .Name = "OkButton"}
         Me._closeButton = New Button With {.Location = New Point(728, 658), .Size = New Size(100, 27), .Text = "Schließen", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right, .Name = "_closeButton"}
         Me.SettingsButton = New Button With {.Location = New Point(838, 658), .Size = New Size(100, 27), .Text = "Einstellungen", .Anchor = AnchorStyles.Bottom Or AnchorStyles.Right, .Name = "SettingsButton"}
         Me.SuspendLayout()
         Me.ClientSize = New Size(1056, 694)
-        Me.Controls.AddRange(New Control() {wnc, _closeButton, SettingsButton, OkButton})
+        Me.Controls.AddRange(New Control() {MainTabControl, _closeButton, SettingsButton, OkButton})
         Me.Name = "AmsConstructionForm"
         Me.Text = "AMS Bau"
         Me.ResumeLayout(False)
@@ -226,11 +223,11 @@ Partial Public Class AmsConstructionForm
     ''' _remarkBoxes in step order (LoadForm/SaveAll read them by row position).
     ''' </summary>
     Private Sub ArrangeStepControls(remarkBox As TextBox, remarkLabel As Label, grid As DataGridView)
-        Dim width As Integer = wnc.Width - 20
+        Dim width As Integer = MainTabControl.Width - 20
         Dim top As Integer = grid.Parent.Controls(0).Bottom + 5
         remarkLabel.SetBounds(5, top, 120, 20)
         remarkBox.SetBounds(130, top, width - 130, 40)
-        grid.SetBounds(5, top + 45, width - 5, Math.Max(100, wnc.Height - 30 - top - 45))
+        grid.SetBounds(5, top + 45, width - 5, Math.Max(100, MainTabControl.Height - 30 - top - 45))
         grid.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
         _remarkBoxes.Add(remarkBox)
         _remarkLabels.Add(remarkLabel)

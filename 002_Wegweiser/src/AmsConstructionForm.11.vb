@@ -31,7 +31,7 @@ Partial Public Class AmsConstructionForm
     ''' Page button n (1 to 11) shows the page of AMS step n.
     ''' </summary>
     Private Sub amsProcCmdDok(ByVal n As Integer)
-        wnc.SelectedIndex = n
+        MainTabControl.SelectedIndex = n
     End Sub
 
     ''' <summary>

@@ -86,7 +86,7 @@ Partial Public Class AmsConstructionForm
     End Sub
     Private Sub ConfigureGrid(e As Integer)
         Try
-            Dim C1G As TabPage = wnc.TabPages(e)
+            Dim C1G As TabPage = MainTabControl.TabPages(e)
             Dim aG As DataGridView = CType(C1G.Controls(ResourceStrings.LookupString(122522) & CStr(e)), DataGridView)
             ' Each grid catches its own errors, so one failing tab does not stop the other tabs
             ' from loading.

@@ -294,7 +294,7 @@ Partial Public Class AmsConstructionForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles wnc.SelectedIndexChanged
+    Private Sub OnTabChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MainTabControl.SelectedIndexChanged
         ' Button visibility is only adjusted for version 2015; for other versions it stays as it
         ' was.
         If DatabaseUpdater.AmsVersion = 2015 Then

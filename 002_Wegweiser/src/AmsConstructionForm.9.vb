@@ -69,7 +69,7 @@ Partial Public Class AmsConstructionForm
         RefreshTimer.Stop()
     End Sub
 
-    Private Sub ExportSelectionToCsv(sender As System.Object, e As System.EventArgs) Handles wrw.Click
+    Private Sub ExportSelectionToCsv(sender As System.Object, e As System.EventArgs) Handles btnCsvExport.Click
         Try
             Dim vfrm As New frmAuswahl
             With vfrm
@@ -114,16 +114,16 @@ Partial Public Class AmsConstructionForm
 
                     Try
 
-                        frmMain.zdo.DefaultExt = ResourceStrings.LookupString(50907)
-                        frmMain.zdo.AddExtension = True
-                        frmMain.zdo.DefaultExt = ResourceStrings.LookupString(50887)
-                        frmMain.zdo.FileName = Date.Today.ToShortDateString & ResourceStrings.LookupString(108521)
-                        frmMain.zdo.Filter = ResourceStrings.LookupString(50882)
-                        frmMain.zdo.Title = ResourceStrings.LookupString(108509)
-                        frmMain.zdo.InitialDirectory = DatabaseUpdater.BackupFolderPath
-                        If frmMain.zdo.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                        frmMain.SharedSaveFileDialog.DefaultExt = ResourceStrings.LookupString(50907)
+                        frmMain.SharedSaveFileDialog.AddExtension = True
+                        frmMain.SharedSaveFileDialog.DefaultExt = ResourceStrings.LookupString(50887)
+                        frmMain.SharedSaveFileDialog.FileName = Date.Today.ToShortDateString & ResourceStrings.LookupString(108521)
+                        frmMain.SharedSaveFileDialog.Filter = ResourceStrings.LookupString(50882)
+                        frmMain.SharedSaveFileDialog.Title = ResourceStrings.LookupString(108509)
+                        frmMain.SharedSaveFileDialog.InitialDirectory = DatabaseUpdater.BackupFolderPath
+                        If frmMain.SharedSaveFileDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                             Dim strFile As String
-                            strFile = frmMain.zdo.FileName
+                            strFile = frmMain.SharedSaveFileDialog.FileName
                             ' An existing file is deleted first. The writer below opens in append
                             ' mode, so without this an old export with the same name would be
                             ' extended.
@@ -176,7 +176,7 @@ Partial Public Class AmsConstructionForm
         Try
             ' The grid is found by a name prefix plus the selected tab index, so every tab page
             ' must hold a grid named with its own index.
-            Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
+            Dim vgTab As DataGridView = CType(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(MainTabControl.SelectedIndex)), DataGridView)
             Dim vgR As Rectangle = vgTab.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, True)
             With vgR
                 DateField.Size = New Size(.Width, .Height)
@@ -219,7 +219,7 @@ Partial Public Class AmsConstructionForm
 
     Private Sub PositionComboBox(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs, Optional bloeff As Boolean = False)
         Try
-            Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
+            Dim vgTab As DataGridView = CType(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(MainTabControl.SelectedIndex)), DataGridView)
             Dim vgR As Rectangle = vgTab.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, True)
 
             With vgR
@@ -264,7 +264,7 @@ Partial Public Class AmsConstructionForm
 
     Private Sub HandleCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid1.CellClick, StepGrid2.CellClick, StepGrid3.CellClick, StepGrid4.CellClick, StepGrid5.CellClick, FifthGrid.CellClick, StepGrid7.CellClick, MainGrid.CellClick, SecondGrid.CellClick, ThirdGrid.CellClick, FourthGrid.CellClick
         Try
-            Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
+            Dim vgTab As DataGridView = CType(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(MainTabControl.SelectedIndex)), DataGridView)
             Dim Rows As Boolean = False
             ' Row -1 is the column header, and the last row (index Rows.Count - 1) is left out, so
             ' the pickers only open on rows before the final one.
@@ -295,7 +295,7 @@ Partial Public Class AmsConstructionForm
     End Sub
 
     Private Sub CommitCellEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles StepGrid1.CellLeave, StepGrid2.CellLeave, StepGrid3.CellLeave, StepGrid4.CellLeave, StepGrid5.CellLeave, FifthGrid.CellLeave, StepGrid7.CellLeave, MainGrid.CellLeave, SecondGrid.CellLeave, ThirdGrid.CellLeave, FourthGrid.CellLeave
-        Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
+        Dim vgTab As DataGridView = CType(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(MainTabControl.SelectedIndex)), DataGridView)
         If vgTab Is Nothing Then Exit Sub
         Try
             Dim Rows As Boolean = False
@@ -355,7 +355,7 @@ Partial Public Class AmsConstructionForm
         Try
             If Not (e.KeyCode = Keys.Delete) Then Exit Sub
 
-            Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
+            Dim vgTab As DataGridView = CType(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(MainTabControl.SelectedIndex)), DataGridView)
             If vgTab Is Nothing Then Exit Sub
 
             ' While the picker is open, Delete works in two steps. On a cell with a date it only
@@ -415,7 +415,7 @@ Partial Public Class AmsConstructionForm
     End Sub
 
     Private Sub HandleRowHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid1.RowHeaderMouseClick, StepGrid2.RowHeaderMouseClick, StepGrid3.RowHeaderMouseClick, StepGrid4.RowHeaderMouseClick, StepGrid5.RowHeaderMouseClick, FifthGrid.RowHeaderMouseClick, StepGrid7.RowHeaderMouseClick, MainGrid.RowHeaderMouseClick, SecondGrid.RowHeaderMouseClick, ThirdGrid.RowHeaderMouseClick, FourthGrid.RowHeaderMouseClick
-        Dim vgTab As DataGridView = CType(wnc.TabPages(wnc.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(wnc.SelectedIndex)), DataGridView)
+        Dim vgTab As DataGridView = CType(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(MainTabControl.SelectedIndex)), DataGridView)
         If vgTab Is Nothing Then Exit Sub
         Dim m1 As Boolean = (e.RowIndex < (vgTab.Rows.Count - 1))
         If Not m1 Then Exit Sub

@@ -8,7 +8,7 @@ Partial Public Class BeginProcessForm
     ''' Opens document management. The table and caption depend on _mode, and a mode not listed
     ''' leaves Tabelle unset. Each caption reads Rows(0), so _recordData must hold at least one row.
     ''' </summary>
-    Private Sub xxd_Click(sender As Object, e As EventArgs) Handles xxd.Click
+    Private Sub xxd_Click(sender As Object, e As EventArgs) Handles btnDokumente.Click
 
         Try
             Dim idx As New frmDokuVerwaltung
@@ -26,7 +26,7 @@ Partial Public Class BeginProcessForm
                 End Select
                 .PrmSt = PermissionLevel
                 .Text = "Dokumentenverwaltung"
-                .yaj.Enabled = False
+                .btnAusVorlage.Enabled = False
                 .ExtNr = HauptNr.ToString
                 ' The fade calls bracket the modal ShowDialog, so the fade-out runs only after the
                 ' dialog has closed.
@@ -52,7 +52,7 @@ Partial Public Class BeginProcessForm
         End If
     End Sub
 
-    Private Sub xxi_Click(sender As Object, e As EventArgs) Handles xxi.Click
+    Private Sub xxi_Click(sender As Object, e As EventArgs) Handles picFilm.Click
         If _mode = DatabaseUpdater.HighlightKind.Neu Then
             Hilfe.showFilm(Me.Name + ResourceStrings.LookupString(222070))
         Else

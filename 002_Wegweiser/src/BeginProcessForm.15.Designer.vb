@@ -3,15 +3,15 @@
 Partial Class BeginProcessForm
 
     Friend WithEvents ExtraMenuStrip As System.Windows.Forms.MenuStrip
-    Friend WithEvents xxi As System.Windows.Forms.PictureBox
-    Friend WithEvents xxd As System.Windows.Forms.Button
+    Friend WithEvents picFilm As System.Windows.Forms.PictureBox
+    Friend WithEvents btnDokumente As System.Windows.Forms.Button
     Friend WithEvents ReportButton As System.Windows.Forms.Button
     Friend WithEvents ResetButton As System.Windows.Forms.Button
     Friend WithEvents ShowProgressButton As System.Windows.Forms.Button
     Friend WithEvents HideProgressButton As System.Windows.Forms.Button
     Friend WithEvents DataInputA As System.Windows.Forms.TextBox
     Friend WithEvents DataInputB As System.Windows.Forms.TextBox
-    Friend WithEvents btpf As System.Windows.Forms.Panel
+    Friend WithEvents pnlBegehungsbereiche As System.Windows.Forms.Panel
     Friend WithEvents lblBereichHeader As System.Windows.Forms.Label
     Friend WithEvents cbofSgpAuswahlVorbereitung As System.Windows.Forms.ComboBox
     Friend WithEvents pnlBereiche As System.Windows.Forms.Panel
@@ -43,8 +43,8 @@ Partial Class BeginProcessForm
         Me.ProcessLabel = New System.Windows.Forms.Label()
         Me.ProgressBar = New System.Windows.Forms.ProgressBar()
         Me.PreviewPictureBox = New System.Windows.Forms.PictureBox()
-        Me.xxi = New System.Windows.Forms.PictureBox()
-        Me.xxd = New System.Windows.Forms.Button()
+        Me.picFilm = New System.Windows.Forms.PictureBox()
+        Me.btnDokumente = New System.Windows.Forms.Button()
         Me.OptionsGroup = New System.Windows.Forms.GroupBox()
         Me.FirstButton = New System.Windows.Forms.Button()
         Me.SecondButton = New System.Windows.Forms.Button()
@@ -73,7 +73,7 @@ Partial Class BeginProcessForm
         Me.DataInputB = New System.Windows.Forms.TextBox()
         Me.ContentPanel = New System.Windows.Forms.Panel()
         Me.DataGrid = New C1.Win.C1FlexGrid.C1FlexGrid()
-        Me.btpf = New System.Windows.Forms.Panel()
+        Me.pnlBegehungsbereiche = New System.Windows.Forms.Panel()
         Me.lblBereichHeader = New System.Windows.Forms.Label()
         Me.cbofSgpAuswahlVorbereitung = New System.Windows.Forms.ComboBox()
         Me.pnlBereiche = New System.Windows.Forms.Panel()
@@ -147,13 +147,13 @@ Partial Class BeginProcessForm
         Me.PreviewPictureBox.Name = "PreviewPictureBox"
         Me.PreviewPictureBox.Location = New System.Drawing.Point(10, 456)
         Me.PreviewPictureBox.Size = New System.Drawing.Size(32, 32)
-        Me.xxi.Name = "xxi"
-        Me.xxi.Location = New System.Drawing.Point(10, 494)
-        Me.xxi.Size = New System.Drawing.Size(32, 32)
-        Me.xxd.Name = "xxd"
-        Me.xxd.Text = "xxd"
-        Me.xxd.Location = New System.Drawing.Point(10, 532)
-        Me.xxd.Size = New System.Drawing.Size(100, 26)
+        Me.picFilm.Name = "picFilm"
+        Me.picFilm.Location = New System.Drawing.Point(10, 494)
+        Me.picFilm.Size = New System.Drawing.Size(32, 32)
+        Me.btnDokumente.Name = "btnDokumente"
+        Me.btnDokumente.Text = "xxd"
+        Me.btnDokumente.Location = New System.Drawing.Point(10, 532)
+        Me.btnDokumente.Size = New System.Drawing.Size(100, 26)
         Me.OptionsGroup.Name = "OptionsGroup"
         Me.OptionsGroup.Text = "OptionsGroup"
         Me.OptionsGroup.Location = New System.Drawing.Point(350, 40)
@@ -262,9 +262,9 @@ Partial Class BeginProcessForm
         Me.DataGrid.Name = "DataGrid"
         Me.DataGrid.Location = New System.Drawing.Point(10, 20)
         Me.DataGrid.Size = New System.Drawing.Size(740, 540)
-        Me.btpf.Name = "btpf"
-        Me.btpf.Location = New System.Drawing.Point(1740, 40)
-        Me.btpf.Size = New System.Drawing.Size(300, 160)
+        Me.pnlBegehungsbereiche.Name = "pnlBegehungsbereiche"
+        Me.pnlBegehungsbereiche.Location = New System.Drawing.Point(1740, 40)
+        Me.pnlBegehungsbereiche.Size = New System.Drawing.Size(300, 160)
         Me.lblBereichHeader.Name = "lblBereichHeader"
         Me.lblBereichHeader.Text = "lblBereichHeader"
         Me.lblBereichHeader.Location = New System.Drawing.Point(10, 20)
@@ -307,15 +307,15 @@ Partial Class BeginProcessForm
         Me.Controls.Add(Me.ProcessLabel)
         Me.Controls.Add(Me.ProgressBar)
         Me.Controls.Add(Me.PreviewPictureBox)
-        Me.Controls.Add(Me.xxi)
-        Me.Controls.Add(Me.xxd)
+        Me.Controls.Add(Me.picFilm)
+        Me.Controls.Add(Me.btnDokumente)
         Me.Controls.Add(Me.OptionsGroup)
         Me.Controls.Add(Me.SecondaryOptionsGroup)
         Me.Controls.Add(Me.PrintOptionsGroup)
         Me.Controls.Add(Me.FooterGroup)
         Me.Controls.Add(Me.MobileExpGroup)
         Me.Controls.Add(Me.ContentPanel)
-        Me.Controls.Add(Me.btpf)
+        Me.Controls.Add(Me.pnlBegehungsbereiche)
         Me.Controls.Add(Me.objBO_s)
         Me.Controls.Add(Me.ExtraMenuStrip)
         Me.OptionsGroup.Controls.Add(Me.FirstButton)
@@ -340,9 +340,9 @@ Partial Class BeginProcessForm
         Me.MobileExpGroup.Controls.Add(Me.DataInputA)
         Me.MobileExpGroup.Controls.Add(Me.DataInputB)
         Me.ContentPanel.Controls.Add(Me.DataGrid)
-        Me.btpf.Controls.Add(Me.lblBereichHeader)
-        Me.btpf.Controls.Add(Me.cbofSgpAuswahlVorbereitung)
-        Me.btpf.Controls.Add(Me.pnlBereiche)
+        Me.pnlBegehungsbereiche.Controls.Add(Me.lblBereichHeader)
+        Me.pnlBegehungsbereiche.Controls.Add(Me.cbofSgpAuswahlVorbereitung)
+        Me.pnlBegehungsbereiche.Controls.Add(Me.pnlBereiche)
         Me.pnlBereiche.Controls.Add(Me.BereicheList)
         Me.ExtraMenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CreateReportItem, Me.MarkSelectedItem, Me.MarkTextItem, Me.ConfirmSaveItem})
         Me.ClientSize = New System.Drawing.Size(1200, 720)

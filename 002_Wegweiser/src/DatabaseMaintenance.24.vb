@@ -283,18 +283,18 @@ Partial Module DatabaseMaintenance
                             ' daten5 holds the employee row that is shown in the dialog and later
                             ' saved. Rows(0) is read without a count check.
                             daten5.HoleDaten(ResourceStrings.LookupString(627561) & lRowsIndex, True, False)
-                            frmLoesch.zag.Text = daten5.Tabelle.Rows(0)(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & daten5.Tabelle.Rows(0)(ResourceStrings.LookupString(12576)).ToString
+                            frmLoesch.lblLoeschText.Text = daten5.Tabelle.Rows(0)(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & daten5.Tabelle.Rows(0)(ResourceStrings.LookupString(12576)).ToString
                             ' A null in this column leaves the displayed name without a prefix.
                             ' Values matching neither string also add none.
                             If Not daten5.Tabelle.Rows(0)(ResourceStrings.LookupString(626867)) Is DBNull.Value Then
                                 Select Case daten5.Tabelle.Rows(0)(ResourceStrings.LookupString(626867)).ToString
                                     Case ResourceStrings.LookupString(347764)
-                                        frmLoesch.zag.Text = ResourceStrings.LookupString(370123) & frmLoesch.zag.Text
+                                        frmLoesch.lblLoeschText.Text = ResourceStrings.LookupString(370123) & frmLoesch.lblLoeschText.Text
                                     Case ResourceStrings.LookupString(108893)
-                                        frmLoesch.zag.Text = ResourceStrings.LookupString(370113) & frmLoesch.zag.Text
+                                        frmLoesch.lblLoeschText.Text = ResourceStrings.LookupString(370113) & frmLoesch.lblLoeschText.Text
                                 End Select
                             End If
-                            frmLoesch.zag.Text = frmLoesch.zag.Text & ResourceStrings.LookupString(626854)
+                            frmLoesch.lblLoeschText.Text = frmLoesch.lblLoeschText.Text & ResourceStrings.LookupString(626854)
                             Dim l_Param As New DBDaten(AppGlobals.FDB)
                             ' The parameter row with key 1 and the employee's address row each
                             ' supply a flag. Both are read as Integer, so a null in either column
@@ -313,9 +313,9 @@ Partial Module DatabaseMaintenance
                             End If
 
 
-                            ' zaj is hidden so the dialog shows only the name text in zag.
-                            frmLoesch.zaj.Visible = False
-                            frmLoesch.zag.Visible = True
+                            ' NameLabel is hidden so the dialog shows only the name text in lblLoeschText.
+                            frmLoesch.NameLabel.Visible = False
+                            frmLoesch.lblLoeschText.Visible = True
                             Dim erg1 = frmLoesch.ShowDialog()
                             ' Only Yes marks the employee. Any other result of the dialog leaves
                             ' this employee unchanged and goes to the next.
@@ -356,7 +356,7 @@ Partial Module DatabaseMaintenance
                                 End If
                                 ' The exit date comes from the single-employee dialog and replaces
                                 ' whatever date1 held from the bulk dialog.
-                                date1 = frmLoesch.zai.Datum.Value.Date.ToShortDateString
+                                date1 = frmLoesch.DatumControl.Datum.Value.Date.ToShortDateString
                                 ' Hier wird der mitarbeiter als ausgetreten markiert
                                 daten5.Tabelle.Rows(0)(ResourceStrings.LookupString(14425)) = DatabaseUpdater.Zustand.Ausgetreten
                                 ' The employee row is updated rather than deleted. Together with

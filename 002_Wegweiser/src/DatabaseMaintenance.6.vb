@@ -464,7 +464,7 @@ Partial Module DatabaseMaintenance
                 ' (searched at all levels) match. Any other count leaves the value at 2.
                 If dbArbeitsmittelTyp.AnzahlZeilen = 1 Then
 
-                    Dim nds() As TreeNode = My.Forms.frmMain.zcz.Nodes.Find(dbArbeitsmittelTyp.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
+                    Dim nds() As TreeNode = My.Forms.frmMain.NavigationTree.Nodes.Find(dbArbeitsmittelTyp.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
 
                     If nds.Length = 1 Then
 

@@ -201,7 +201,7 @@ Partial Friend Module DatabaseMaintenance
             If dbs.AnzahlZeilen > 0 Then
                 ' Searches the whole tree including children. More than one match is treated like
                 ' no match.
-                nodes = My.Forms.frmMain.zcz.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(273717)).ToString, True)
+                nodes = My.Forms.frmMain.NavigationTree.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(273717)).ToString, True)
                 If nodes.Length = 1 Then
                     If nodes(0).ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then state = 1
                     If nodes(0).ForeColor = DatabaseUpdater.LockedNodeColor Then state = 0
@@ -250,7 +250,7 @@ Partial Friend Module DatabaseMaintenance
             Dim dbs As New DBDaten(AppGlobals.FDB)
             dbs.HoleDaten(ResourceStrings.LookupString(353152) & id.ToString, False, False)
             If dbs.AnzahlZeilen > 0 Then
-                Dim nodes As TreeNode() = My.Forms.frmMain.zcz.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
+                Dim nodes As TreeNode() = My.Forms.frmMain.NavigationTree.Nodes.Find(dbs.Tabelle.Rows(0)(ResourceStrings.LookupString(1777)).ToString, True)
                 If nodes.Length = 1 Then
                     If nodes(0).ForeColor = DatabaseUpdater.ReadOnlyNodeColor Then state = 1
                     If nodes(0).ForeColor = DatabaseUpdater.LockedNodeColor Then state = 0

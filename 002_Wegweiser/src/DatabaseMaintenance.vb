@@ -283,7 +283,7 @@ Partial Module DatabaseMaintenance
     Private Function ShowSaveDialog(ByVal fileName As String, ByRef folderPath As String) As Integer
         ShowSaveDialog = 0
         Try
-            Dim saveDialog As System.Windows.Forms.SaveFileDialog = My.Forms.frmMain.zdo
+            Dim saveDialog As System.Windows.Forms.SaveFileDialog = My.Forms.frmMain.SharedSaveFileDialog
             Dim connection As OleDbConnection = Nothing
             Dim connectionString As String
 
@@ -314,7 +314,7 @@ Partial Module DatabaseMaintenance
             End If
             ' Choosing the source file itself is refused, because the upgrade must not write over
             ' its own input.
-            If String.Equals(My.Forms.frmMain.zdo.FileName, fileName) Then
+            If String.Equals(My.Forms.frmMain.SharedSaveFileDialog.FileName, fileName) Then
                 Dim message As String = ResourceStrings.LookupString(579599)
                 message = message & ResourceStrings.LookupString(580012)
                 MsgBox(message, MsgBoxStyle.Exclamation, ResourceStrings.LookupString(29299))
@@ -344,7 +344,7 @@ Partial Module DatabaseMaintenance
             saveDialog = Nothing
             If answer = DialogResult.OK Then
                 ShowSaveDialog = 0
-                folderPath = My.Forms.frmMain.zdo.FileName
+                folderPath = My.Forms.frmMain.SharedSaveFileDialog.FileName
             End If
         Catch ex As Exception
             jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))

@@ -27,7 +27,7 @@ Partial Module DatabaseUpdater
     ''' </summary>
     Private Sub RebuildTabs()
         Try
-            With frmMain.zew
+            With frmMain.MainTabControl
 
                 ' Set before the tabs are cleared and reset only after all hidden tabs are
                 ' restored, so the whole rebuild runs under this flag.
@@ -45,7 +45,7 @@ Partial Module DatabaseUpdater
 
                 ' dann alles, was nicht in der DB steht
                 For Each entry As KeyValuePair(Of String, TabEntry) In HiddenTabs
-                    RestoreTab(HiddenTabs(entry.Key).Page, frmMain.zew)
+                    RestoreTab(HiddenTabs(entry.Key).Page, frmMain.MainTabControl)
                 Next
 
                 frmMain.dontHandle = False
@@ -91,7 +91,7 @@ Partial Module DatabaseUpdater
         frmMain.MenuEntryThree.Visible = bVisible
 
         ' Reiter: Auswertung instandhaltung
-        frmMain.zmh.Visible = bVisible
+        frmMain.mnuAuswertungInstandhaltung.Visible = bVisible
     End Sub
 
 #End Region
@@ -107,7 +107,7 @@ Partial Module DatabaseUpdater
         ' startdefaults
 
         Dim usr As String = My.Settings.usrGui
-        With frmMain.zew
+        With frmMain.MainTabControl
             ' The full tab and menu set is restored first, so hiding starts from a complete layout
             ' on every call.
             RebuildTabs()
@@ -519,7 +519,7 @@ Partial Module DatabaseUpdater
 
     Public Sub RemoveTabPageByName(ByVal punkt As String, Optional ByVal bEnable As Boolean = False)
         Try
-            With frmMain.zew
+            With frmMain.MainTabControl
 
 
                 ' Nested tab controls on a page are searched before the page itself. Names are
@@ -553,7 +553,7 @@ Partial Module DatabaseUpdater
                     ' TabPage welches gelöscht werden soll.
                     If UCase(tp.Name.ToString) = UCase(punkt) Then
                         ' löschen eines TabPage
-                        frmMain.zew.TabPages.Remove(tp)
+                        frmMain.MainTabControl.TabPages.Remove(tp)
                         Exit Sub
                     Else
                         ' Debugausgabe um Reiternamen zu erfahren 
@@ -569,7 +569,7 @@ Partial Module DatabaseUpdater
 
     Public Sub SetMenuItemVisibleByName(ByVal punkt As String, Optional ByVal bEnable As Boolean = False)
         Try
-            With frmMain.zcl
+            With frmMain.MenuStrip1
 
                 For Each obj As ToolStripItem In .Items
                     If TypeOf obj Is ToolStripSeparator Then

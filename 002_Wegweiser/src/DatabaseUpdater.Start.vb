@@ -77,7 +77,7 @@ Partial Module DatabaseUpdater
     ''' Takes the window's position into pt while the window is in its normal state; minimised or
     ''' maximised windows leave pt as stored.
     ''' </summary>
-    Sub vak(ByVal frm As Form, ByRef pt As Point)
+    Sub StoreNormalLocation(ByVal frm As Form, ByRef pt As Point)
         If frm.WindowState = FormWindowState.Normal Then pt = frm.Location
     End Sub
 

@@ -29,7 +29,7 @@ Partial Public Class InspectionLogForm
     ''' Shows on the documentation button how many documents the plan has, as the other children
     ''' of the plan window do at the end of loading: index 0 is the caption, index 1 the tooltip.
     ''' </summary>
-    Private Sub bap()
+    Private Sub ShowDocumentCount()
         Dim texts As String() = lorreVel.modShared.getDokBtnText(AppGlobals.FDB, ResourceStrings.LookupString(61237), SigeplanID)
         DokuButton.Text = texts(0)
         HintToolTip.SetToolTip(DokuButton, texts(1))

@@ -285,7 +285,7 @@ Partial Public Class InspectionLogForm
                 ReportButton.Enabled = False
             End If
 
-            bap()
+            ShowDocumentCount()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try

@@ -385,10 +385,10 @@ Partial Public Class clsBauzeitenExcel
                             parentGroup = groupId
                         End If
                         If Not _columnGroups.Keys.Contains(groupId) Then _columnGroups.Add(groupId, New List(Of Integer))
-                        ' The row is recorded before bmc runs. It is the row after any heading
+                        ' The row is recorded before WriteStepRow runs. It is the row after any heading
                         ' written just above.
                         _columnGroups(groupId).Add(_currentRow2)
-                        If Not bmc(CInt(ordered(j)(ResourceStrings.LookupString(60524)).ToString()), CInt(ordered(j)(ResourceStrings.LookupString(40922)).ToString()), ordered(j)(ResourceStrings.LookupString(11752)).ToString(), title, startInfo, endInfo, remark, subTitle, parentGroup) Then
+                        If Not WriteStepRow(CInt(ordered(j)(ResourceStrings.LookupString(60524)).ToString()), CInt(ordered(j)(ResourceStrings.LookupString(40922)).ToString()), ordered(j)(ResourceStrings.LookupString(11752)).ToString(), title, startInfo, endInfo, remark, subTitle, parentGroup) Then
                             result = False
                             ' Exit Try ends all remaining sections. No error is logged here, only
                             ' False is returned.
@@ -511,7 +511,7 @@ Partial Public Class clsBauzeitenExcel
                         End If
                         If Not _columnGroups.Keys.Contains(groupId) Then _columnGroups.Add(groupId, New List(Of Integer))
                         _columnGroups(groupId).Add(_currentRow2)
-                        If Not bmc(CInt(ordered(j)(ResourceStrings.LookupString(60524)).ToString()), CInt(ordered(j)(ResourceStrings.LookupString(40922)).ToString()), ordered(j)(ResourceStrings.LookupString(58316)).ToString(), title, startInfo, endInfo, remark, subTitle, parentGroup) Then
+                        If Not WriteStepRow(CInt(ordered(j)(ResourceStrings.LookupString(60524)).ToString()), CInt(ordered(j)(ResourceStrings.LookupString(40922)).ToString()), ordered(j)(ResourceStrings.LookupString(58316)).ToString(), title, startInfo, endInfo, remark, subTitle, parentGroup) Then
                             result = False
                             Exit Try
                         End If

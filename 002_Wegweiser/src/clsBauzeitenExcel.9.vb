@@ -50,7 +50,7 @@ Partial Public Class clsBauzeitenExcel
     ''' its title with the sub-title, start and end information and the remark in the text
     ''' columns after the time columns. Returns False when writing fails; the error is logged.
     ''' </summary>
-    Private Function bmc(ByVal schrittId As Integer, ByVal artId As Integer, ByVal bezeichnung As String, ByVal titel As String,
+    Private Function WriteStepRow(ByVal schrittId As Integer, ByVal artId As Integer, ByVal bezeichnung As String, ByVal titel As String,
                          ByVal anfangInfo As String, ByVal endeInfo As String, ByVal bemerkung As String, ByVal untertitel As String,
                          ByVal gruppe As Integer) As Boolean
         Try
@@ -80,7 +80,7 @@ Partial Public Class clsBauzeitenExcel
     ''' BuildSchedule) in the name column, so the steps of one group read as one block. A group of
     ''' one row gets no frame.
     ''' </summary>
-    Private Sub bmh()
+    Private Sub FrameStepGroups()
         Try
             For Each gruppe As KeyValuePair(Of Integer, List(Of Integer)) In _columnGroups
                 If gruppe.Value.Count < 2 Then Continue For

@@ -415,7 +415,7 @@ Partial Public Class clsBauzeitenExcel
         End If
         SetProgress(5)
 
-        bmh()
+        FrameStepGroups()
         SetProgress(6)
 
         If ExportScheduleToExcel(BausteinKatalogTyp) = False Then

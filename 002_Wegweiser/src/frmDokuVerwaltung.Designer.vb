@@ -26,7 +26,7 @@ Partial Class frmDokuVerwaltung
         Me.grpBoxBA = New System.Windows.Forms.GroupBox()
         Me.lblHinweis = New System.Windows.Forms.Label()
         Me.cboVorlage = New System.Windows.Forms.ComboBox()
-        Me.yaj = New System.Windows.Forms.Button()
+        Me.btnAusVorlage = New System.Windows.Forms.Button()
         Me.btnNeu = New System.Windows.Forms.Button()
         Me.btnOeffnen = New System.Windows.Forms.Button()
         Me.btnLoeschen = New System.Windows.Forms.Button()
@@ -100,16 +100,16 @@ Partial Class frmDokuVerwaltung
         Me.cboVorlage.TabIndex = 4
         Me.cboVorlage.Visible = False
         '
-        'yaj
+        'btnAusVorlage
         '
-        Me.yaj.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.yaj.Location = New System.Drawing.Point(318, 389)
-        Me.yaj.Name = "yaj"
-        Me.yaj.Size = New System.Drawing.Size(140, 26)
-        Me.yaj.TabIndex = 5
-        Me.yaj.Text = "Aus &Vorlage"
-        Me.yaj.UseVisualStyleBackColor = True
-        Me.yaj.Visible = False
+        Me.btnAusVorlage.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnAusVorlage.Location = New System.Drawing.Point(318, 389)
+        Me.btnAusVorlage.Name = "btnAusVorlage"
+        Me.btnAusVorlage.Size = New System.Drawing.Size(140, 26)
+        Me.btnAusVorlage.TabIndex = 5
+        Me.btnAusVorlage.Text = "Aus &Vorlage"
+        Me.btnAusVorlage.UseVisualStyleBackColor = True
+        Me.btnAusVorlage.Visible = False
         '
         'btnNeu
         '
@@ -163,7 +163,7 @@ Partial Class frmDokuVerwaltung
         Me.Controls.Add(Me.Gridview)
         Me.Controls.Add(Me.grpBoxBA)
         Me.Controls.Add(Me.cboVorlage)
-        Me.Controls.Add(Me.yaj)
+        Me.Controls.Add(Me.btnAusVorlage)
         Me.Controls.Add(Me.btnNeu)
         Me.Controls.Add(Me.btnOeffnen)
         Me.Controls.Add(Me.btnLoeschen)
@@ -188,7 +188,7 @@ Partial Class frmDokuVerwaltung
     Friend WithEvents grpBoxBA As System.Windows.Forms.GroupBox
     Friend WithEvents lblHinweis As System.Windows.Forms.Label
     Friend WithEvents cboVorlage As System.Windows.Forms.ComboBox
-    Friend WithEvents yaj As System.Windows.Forms.Button
+    Friend WithEvents btnAusVorlage As System.Windows.Forms.Button
     Friend WithEvents btnNeu As System.Windows.Forms.Button
     Friend WithEvents btnOeffnen As System.Windows.Forms.Button
     Friend WithEvents btnLoeschen As System.Windows.Forms.Button

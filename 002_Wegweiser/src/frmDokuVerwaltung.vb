@@ -33,7 +33,7 @@ Public Class frmDokuVerwaltung
             ' Templates are offered only when the caller gave some.
             Dim mitVorlagen As Boolean = LiVorhanden IsNot Nothing AndAlso LiVorhanden.Count > 0
             cboVorlage.Visible = mitVorlagen
-            yaj.Visible = mitVorlagen
+            btnAusVorlage.Visible = mitVorlagen
             If mitVorlagen Then
                 cboVorlage.DataSource = LiVorhanden.Select(Function(v) New VorlageEintrag(v)).ToList()
                 cboVorlage.DisplayMember = "Name"
@@ -42,7 +42,7 @@ Public Class frmDokuVerwaltung
             If PrmSt < 2 Then
                 btnNeu.Enabled = False
                 btnLoeschen.Enabled = False
-                yaj.Enabled = False
+                btnAusVorlage.Enabled = False
             End If
             LadeDokumente()
         Catch ex As Exception
@@ -175,7 +175,7 @@ Public Class frmDokuVerwaltung
         LadeDokumente()
     End Sub
 
-    Private Sub yaj_Click(sender As Object, e As EventArgs) Handles yaj.Click
+    Private Sub yaj_Click(sender As Object, e As EventArgs) Handles btnAusVorlage.Click
         ' A template is copied into the step's folder and that copy becomes the document.
         Dim vorlage As VorlageEintrag = TryCast(cboVorlage.SelectedItem, VorlageEintrag)
         If vorlage Is Nothing Then Exit Sub

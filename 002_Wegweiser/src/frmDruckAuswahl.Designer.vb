@@ -21,7 +21,7 @@ Partial Class frmDruckAuswahl
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Me.InfoLabel = New System.Windows.Forms.Label()
-        Me.xeq = New System.Windows.Forms.TextBox()
+        Me.txtVerz = New System.Windows.Forms.TextBox()
         Me.BrowseButton = New System.Windows.Forms.Button()
         Me.OkButton = New System.Windows.Forms.Button()
         Me.AbortButton = New System.Windows.Forms.Button()
@@ -36,12 +36,12 @@ Partial Class frmDruckAuswahl
         Me.InfoLabel.Name = "InfoLabel"
         Me.InfoLabel.TabIndex = 0
         '
-        'xeq
+        'txtVerz
         '
-        Me.xeq.Location = New System.Drawing.Point(12, 34)
-        Me.xeq.Size = New System.Drawing.Size(360, 23)
-        Me.xeq.Name = "txtVerz"
-        Me.xeq.TabIndex = 1
+        Me.txtVerz.Location = New System.Drawing.Point(12, 34)
+        Me.txtVerz.Size = New System.Drawing.Size(360, 23)
+        Me.txtVerz.Name = "txtVerz"
+        Me.txtVerz.TabIndex = 1
         '
         'BrowseButton
         '
@@ -79,7 +79,7 @@ Partial Class frmDruckAuswahl
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(424, 110)
         Me.Controls.Add(Me.InfoLabel)
-        Me.Controls.Add(Me.xeq)
+        Me.Controls.Add(Me.txtVerz)
         Me.Controls.Add(Me.BrowseButton)
         Me.Controls.Add(Me.OkButton)
         Me.Controls.Add(Me.AbortButton)
@@ -99,7 +99,7 @@ Partial Class frmDruckAuswahl
     End Sub
 
     Friend WithEvents InfoLabel As System.Windows.Forms.Label
-    Friend WithEvents xeq As System.Windows.Forms.TextBox
+    Friend WithEvents txtVerz As System.Windows.Forms.TextBox
     Friend WithEvents BrowseButton As System.Windows.Forms.Button
     Friend WithEvents OkButton As System.Windows.Forms.Button
     Friend WithEvents AbortButton As System.Windows.Forms.Button

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Asks where the printed check-up cards go: the folder in xeq. OK only with a folder that exists;
+''' Asks where the printed check-up cards go: the folder in txtVerz. OK only with a folder that exists;
 ''' the caller then prints each selected card into it.
 ''' </summary>
 Public Class frmDruckAuswahl
@@ -12,12 +12,12 @@ Public Class frmDruckAuswahl
     End Function
 
     Private Sub BrowseButton_Click(sender As Object, e As EventArgs) Handles BrowseButton.Click
-        If xeq.Text <> "" AndAlso IO.Directory.Exists(xeq.Text) Then FolderDialog.SelectedPath = xeq.Text
-        If FolderDialog.ShowDialog(Me) = DialogResult.OK Then xeq.Text = FolderDialog.SelectedPath
+        If txtVerz.Text <> "" AndAlso IO.Directory.Exists(txtVerz.Text) Then FolderDialog.SelectedPath = txtVerz.Text
+        If FolderDialog.ShowDialog(Me) = DialogResult.OK Then txtVerz.Text = FolderDialog.SelectedPath
     End Sub
 
     Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
-        Dim fehler As String = VerzeichnisPruefen(xeq.Text)
+        Dim fehler As String = VerzeichnisPruefen(txtVerz.Text)
         If fehler <> "" Then
             MsgBox(fehler, MsgBoxStyle.Information, Me.Text)
             Exit Sub

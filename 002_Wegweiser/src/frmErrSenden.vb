@@ -185,18 +185,18 @@ Public Class frmErrSenden
                     With MailDatei
                         .Text = "Mail abgeschickt ..."
                         .Dateipfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6) & "Mail_Versand.txt"
-                        .zbe.Text = "Ihre Mail an uns wurde abgeschickt."
-                        .zbd.Text = "Bitte klicken Sie zum Abschluß auf 'speichern'."
-                        .zbg.Text = "WICHTIG: Speichern der Lohnabrechnung ist erforderlich."
+                        .lblErgebnis.Text = "Ihre Mail an uns wurde abgeschickt."
+                        .lblHinweis.Text = "Bitte klicken Sie zum Abschluß auf 'speichern'."
+                        .lblWichtig.Text = "WICHTIG: Speichern der Lohnabrechnung ist erforderlich."
                         .Show()
                     End With
                 Case 2
                     With MailDatei
                         .Text = "Meldung senden"
                         .Dateipfad = DatabaseUpdater.AppDirectory & DatabaseUpdater.DataFolderNames(6) & "Meldung_Mitarb_Versand.txt"
-                        .zbe.Text = "Ihre Meldung wurde als txt-Datei abgespeichert."
-                        .zbd.Text = "Bitte klicken Sie zum Abschluß auf 'speichern'."
-                        .zbg.Text = "WICHTIG: Speichern vor Weiterleitung erforderlich."
+                        .lblErgebnis.Text = "Ihre Meldung wurde als txt-Datei abgespeichert."
+                        .lblHinweis.Text = "Bitte klicken Sie zum Abschluß auf 'speichern'."
+                        .lblWichtig.Text = "WICHTIG: Speichern vor Weiterleitung erforderlich."
                         .Show()
                     End With
             End Select

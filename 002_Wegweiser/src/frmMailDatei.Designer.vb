@@ -20,35 +20,35 @@ Partial Class frmMailDatei
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Me.zbe = New System.Windows.Forms.Label()
-        Me.zbd = New System.Windows.Forms.Label()
-        Me.zbg = New System.Windows.Forms.Label()
+        Me.lblErgebnis = New System.Windows.Forms.Label()
+        Me.lblHinweis = New System.Windows.Forms.Label()
+        Me.lblWichtig = New System.Windows.Forms.Label()
         Me.SaveButton = New System.Windows.Forms.Button()
         Me.CloseButton = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
-        'zbe
+        'lblErgebnis
         '
-        Me.zbe.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Bold)
-        Me.zbe.Location = New System.Drawing.Point(12, 12)
-        Me.zbe.Size = New System.Drawing.Size(400, 24)
-        Me.zbe.Name = "zbe"
-        Me.zbe.TabIndex = 0
+        Me.lblErgebnis.Font = New System.Drawing.Font("Segoe UI", 10.0!, System.Drawing.FontStyle.Bold)
+        Me.lblErgebnis.Location = New System.Drawing.Point(12, 12)
+        Me.lblErgebnis.Size = New System.Drawing.Size(400, 24)
+        Me.lblErgebnis.Name = "lblErgebnis"
+        Me.lblErgebnis.TabIndex = 0
         '
-        'zbd
+        'lblHinweis
         '
-        Me.zbd.Location = New System.Drawing.Point(12, 42)
-        Me.zbd.Size = New System.Drawing.Size(400, 22)
-        Me.zbd.Name = "zbd"
-        Me.zbd.TabIndex = 1
+        Me.lblHinweis.Location = New System.Drawing.Point(12, 42)
+        Me.lblHinweis.Size = New System.Drawing.Size(400, 22)
+        Me.lblHinweis.Name = "lblHinweis"
+        Me.lblHinweis.TabIndex = 1
         '
-        'zbg
+        'lblWichtig
         '
-        Me.zbg.ForeColor = System.Drawing.Color.DarkRed
-        Me.zbg.Location = New System.Drawing.Point(12, 68)
-        Me.zbg.Size = New System.Drawing.Size(400, 22)
-        Me.zbg.Name = "zbg"
-        Me.zbg.TabIndex = 2
+        Me.lblWichtig.ForeColor = System.Drawing.Color.DarkRed
+        Me.lblWichtig.Location = New System.Drawing.Point(12, 68)
+        Me.lblWichtig.Size = New System.Drawing.Size(400, 22)
+        Me.lblWichtig.Name = "lblWichtig"
+        Me.lblWichtig.TabIndex = 2
         '
         'SaveButton
         '
@@ -73,9 +73,9 @@ Partial Class frmMailDatei
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 15.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(424, 138)
-        Me.Controls.Add(Me.zbe)
-        Me.Controls.Add(Me.zbd)
-        Me.Controls.Add(Me.zbg)
+        Me.Controls.Add(Me.lblErgebnis)
+        Me.Controls.Add(Me.lblHinweis)
+        Me.Controls.Add(Me.lblWichtig)
         Me.Controls.Add(Me.SaveButton)
         Me.Controls.Add(Me.CloseButton)
         Me.Font = New System.Drawing.Font("Segoe UI", 9.0!)
@@ -91,9 +91,9 @@ Partial Class frmMailDatei
 
     End Sub
 
-    Friend WithEvents zbe As System.Windows.Forms.Label
-    Friend WithEvents zbd As System.Windows.Forms.Label
-    Friend WithEvents zbg As System.Windows.Forms.Label
+    Friend WithEvents lblErgebnis As System.Windows.Forms.Label
+    Friend WithEvents lblHinweis As System.Windows.Forms.Label
+    Friend WithEvents lblWichtig As System.Windows.Forms.Label
     Friend WithEvents SaveButton As System.Windows.Forms.Button
     Friend WithEvents CloseButton As System.Windows.Forms.Button
 

@@ -1,7 +1,7 @@
 Imports lorreVel
 
 ''' <summary>
-''' Follow-up of a message sent to the maker: zbe tells what happened, zbd and zbg what to do now.
+''' Follow-up of a message sent to the maker: lblErgebnis tells what happened, lblHinweis and lblWichtig what to do now.
 ''' "Speichern" writes a note with date and time of the message into Dateipfad, the record the user
 ''' keeps of it; then the window closes.
 ''' </summary>
@@ -18,7 +18,7 @@ Public Class frmMailDatei
         Try
             Dim ordner As String = IO.Path.GetDirectoryName(Dateipfad)
             If ordner <> "" AndAlso Not IO.Directory.Exists(ordner) Then IO.Directory.CreateDirectory(ordner)
-            IO.File.AppendAllText(Dateipfad, Vermerk(Now, Me.Text, zbe.Text) & vbCrLf)
+            IO.File.AppendAllText(Dateipfad, Vermerk(Now, Me.Text, lblErgebnis.Text) & vbCrLf)
             MsgBox("Gespeichert in '" & Dateipfad & "'.", MsgBoxStyle.Information, Me.Text)
             Me.Close()
         Catch ex As Exception

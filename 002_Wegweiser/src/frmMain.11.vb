@@ -67,7 +67,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Reacts to a grid cell click for the active tab. If no record exists yet, it inserts an
-    ''' assignment row and may open a detail form; if one exists, it calls edit(). Every exception
+    ''' assignment row and may open a detail form; if one exists, it calls EditCurrentRow(). Every exception
     ''' ends in the Catch below.
     ''' </summary>
     Private Sub HandleCellAction(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
@@ -97,7 +97,7 @@ Partial Public Class frmMain
                         ' A click is refused when CheckAccessAndClose returns 1, when the tree
                         ' node has the deputy colour, or when the company cell contains "(VV)".
                         If lngUsage = 1 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
-                            MsgBox("Keine (auch offizielle) Zugeh" & ChrW(246) & "rigkeitsdefinitionen durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
+                            MsgBox("Keine (auch offizielle) Zugeh" & ChrW(246) & "rigkeitsdefinitionen durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, MeldungsTitel)
                             Exit Sub
                         End If
                         Dim lngPers As String = dgvMain.Rows(e.RowIndex).Cells("ID_Personal").Value.ToString
@@ -145,7 +145,7 @@ Partial Public Class frmMain
                         ' Assignment needs a right of at least 2. It is also refused for
                         ' deputy-coloured tree nodes and for companies containing "(VV)".
                         If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
-                            MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
+                            MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, MeldungsTitel)
                             Exit Sub
                         End If
                         Dim db As New lorreVel.DBDaten(AppGlobals.FDB)
@@ -195,14 +195,14 @@ Partial Public Class frmMain
                             ApplyRowColors(True)
                         Else
                             'Edit
-                            edit()
+                            EditCurrentRow()
                         End If
                     End If
                 Case AppGlobals.SelectedTabNames.Arbeitsmittel2
                     If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Arbeitsmittel")
                         If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
-                            MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
+                            MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, MeldungsTitel)
                             Exit Sub
                         End If
                         Dim dgv As DataGridViewButtonColumn = dgvMain.Columns(e.ColumnIndex)
@@ -251,14 +251,14 @@ Partial Public Class frmMain
                             ApplyRowColors(True)
                         Else
                             'Edit
-                            edit()
+                            EditCurrentRow()
                         End If
                     End If
                 Case AppGlobals.SelectedTabNames.PSA
                     If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("PSA")
                         If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Then
-                            MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
+                            MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, MeldungsTitel)
                             Exit Sub
                         End If
                         Dim dgv As DataGridViewButtonColumn = dgvMain.Columns(e.ColumnIndex)
@@ -305,7 +305,7 @@ Partial Public Class frmMain
                             ApplyRowColors(True)
                         Else
                             'Edit
-                            edit()
+                            EditCurrentRow()
                         End If
                     End If
                 ' Both examination tabs share this branch. Only the refusal message, the
@@ -320,9 +320,9 @@ Partial Public Class frmMain
                         ' differs.
                         If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
                             If AppGlobals.ActiveTab = AppGlobals.SelectedTabNames.AMVUntersuchung Then
-                                MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
+                                MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, MeldungsTitel)
                             Else
-                                MsgBox("Keine Zuweisung als Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
+                                MsgBox("Keine Zuweisung als Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, MeldungsTitel)
                             End If
                             Exit Sub
                         End If
@@ -384,7 +384,7 @@ Partial Public Class frmMain
                             ApplyRowColors(True)
                         Else
                             'Edit
-                            edit()
+                            EditCurrentRow()
                         End If
                     End If
                 Case AppGlobals.SelectedTabNames.UnterwNachweis
@@ -394,7 +394,7 @@ Partial Public Class frmMain
                     If dgvMain.Columns(e.ColumnIndex).CellType.FullName = "System.Windows.Forms.DataGridViewButtonColumn" Then
                         Dim ZWBerechtigung As Integer = AppGlobals.GetAccessRight("Qualifikation")
                         If ZWBerechtigung < 2 Or NavigationTree.SelectedNode.ForeColor = DatabaseUpdater.InheritedNodeColor Or dgvMain.Rows(e.RowIndex).Cells("ID_Firma").Value.ToString.Contains("(VV)") Then
-                            MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, gws)
+                            MsgBox("Keine Zuweisung durch Vertreter m" & ChrW(246) & "glich.", MsgBoxStyle.Information, MeldungsTitel)
                             Exit Sub
                         End If
                         Dim dgv As DataGridViewButtonColumn = dgvMain.Columns(e.ColumnIndex)
@@ -438,7 +438,7 @@ Partial Public Class frmMain
                             ApplyRowColors(True)
                         Else
                             'Edit
-                            edit()
+                            EditCurrentRow()
                         End If
                     End If
             End Select

@@ -17,10 +17,10 @@ Partial Public Class frmMain
     Public WithEvents dlgGefEditor As Gefährdungsbeurteilungen.GefBUAnwenderEditor
 
     ''' <summary>
-    ''' Forwards the click to edit().
+    ''' Forwards the click to EditCurrentRow().
     ''' </summary>
     Private Sub OnEditClick2(sender As Object, e As EventArgs) Handles btnEdit.Click
-        edit()
+        EditCurrentRow()
     End Sub
     ''' <summary>
     ''' Opens an editor for a new record on the active tab, using the nodes selected in the tree.

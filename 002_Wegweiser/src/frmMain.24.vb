@@ -54,7 +54,7 @@ Partial Public Class frmMain
     ''' Opens the role assignment dialog for the node selected in NavigationTree and rebuilds the table only
     ''' when the dialog returns OK.
     ''' </summary>
-    Private Sub EditFunctionForUnit(ByVal sender As Object, ByVal e As System.EventArgs) Handles zpt.Click, zqj.Click, zqv.Click, zrh.Click, zro.Click, zta.Click
+    Private Sub EditFunctionForUnit(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFunktionenMitarbeiterEinsatz.Click, btnFunktionenQuali.Click, btnFunktionenUWNachweise.Click, btnFunktionenVorsorgen.Click, btnFunktionenEignu.Click, btnFunktionenArbeitsmittelPg.Click
 
         ' Mode 2 is the default. The node colour checks below can only lower it to 1 or cancel the
         ' action, and they run only after DatabaseUpdater.AlreadyResolved and only when the tree
@@ -582,7 +582,7 @@ Partial Public Class frmMain
                 My.Settings.frmMainMax = False
             End If
             Dim PunktFormAufPositionA As Point = My.Settings(ResourceStrings.LookupString(31771))
-            DatabaseUpdater.vak(Me, PunktFormAufPositionA)
+            DatabaseUpdater.StoreNormalLocation(Me, PunktFormAufPositionA)
             My.Settings.frmMain = PunktFormAufPositionA
 
             ' The tree width is taken from the splitter distance of MainSplitContainer and restored from

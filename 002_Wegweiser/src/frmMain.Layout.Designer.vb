@@ -136,12 +136,12 @@ Partial Public Class frmMain
     Friend WithEvents ExpandButton As Button
     Friend WithEvents CollapseButton As Button
     Friend WithEvents HoverButton As Button
-    Friend WithEvents zpt As Button
-    Friend WithEvents zqj As Button
-    Friend WithEvents zqv As Button
-    Friend WithEvents zrh As Button
-    Friend WithEvents zro As Button
-    Friend WithEvents zta As Button
+    Friend WithEvents btnFunktionenMitarbeiterEinsatz As Button
+    Friend WithEvents btnFunktionenQuali As Button
+    Friend WithEvents btnFunktionenUWNachweise As Button
+    Friend WithEvents btnFunktionenVorsorgen As Button
+    Friend WithEvents btnFunktionenEignu As Button
+    Friend WithEvents btnFunktionenArbeitsmittelPg As Button
     Friend WithEvents SearchButton As Button
     Friend WithEvents SidSearchButton As Button
     Friend WithEvents SidSearchButton2 As Button
@@ -197,7 +197,7 @@ Partial Public Class frmMain
     Friend WithEvents pro5 As Label
     Friend WithEvents plewProz As Label
     Friend WithEvents btnTagesanzeige As Button
-    Friend WithEvents zdo As SaveFileDialog
+    Friend WithEvents SharedSaveFileDialog As SaveFileDialog
     Friend WithEvents SaveDialog As SaveFileDialog
     Friend WithEvents ExportSaveDialog As SaveFileDialog
     Friend WithEvents FileOpenDialog As OpenFileDialog
@@ -212,9 +212,9 @@ Partial Public Class frmMain
     Friend WithEvents zkq As ToolStripMenuItem
     Friend WithEvents zkr As ToolStripMenuItem
     Friend WithEvents zks As ToolStripMenuItem
-    Friend WithEvents zmh As ToolStripMenuItem
-    Friend WithEvents zkt As ToolStripMenuItem
-    Friend WithEvents zse As ToolStripMenuItem
+    Friend WithEvents mnuAuswertungInstandhaltung As ToolStripMenuItem
+    Friend WithEvents mnuSigeClassic As ToolStripMenuItem
+    Friend WithEvents mnuSigeAlternativ As ToolStripMenuItem
     Friend WithEvents OpenButton As Button
     Friend WithEvents PrintButton As Button
     Friend WithEvents ExportButton As Button
@@ -524,12 +524,12 @@ Partial Public Class frmMain
         Me.TabUnterweisungen = New System.Windows.Forms.TabPage()
         Me.TabVorsorgen = New System.Windows.Forms.TabPage()
         Me.TabEignu = New System.Windows.Forms.TabPage()
-        Me.zpt = New System.Windows.Forms.Button()
-        Me.zqj = New System.Windows.Forms.Button()
-        Me.zqv = New System.Windows.Forms.Button()
-        Me.zrh = New System.Windows.Forms.Button()
-        Me.zro = New System.Windows.Forms.Button()
-        Me.zta = New System.Windows.Forms.Button()
+        Me.btnFunktionenMitarbeiterEinsatz = New System.Windows.Forms.Button()
+        Me.btnFunktionenQuali = New System.Windows.Forms.Button()
+        Me.btnFunktionenUWNachweise = New System.Windows.Forms.Button()
+        Me.btnFunktionenVorsorgen = New System.Windows.Forms.Button()
+        Me.btnFunktionenEignu = New System.Windows.Forms.Button()
+        Me.btnFunktionenArbeitsmittelPg = New System.Windows.Forms.Button()
         Me.SecondLabel2 = New System.Windows.Forms.Label()
         Me.FourthLabel = New System.Windows.Forms.Label()
         Me.TabControlGefBu = New System.Windows.Forms.TabControl()
@@ -581,7 +581,7 @@ Partial Public Class frmMain
         Me.DatabaseFileDialog = New System.Windows.Forms.OpenFileDialog()
         Me.sfdBackup = New System.Windows.Forms.SaveFileDialog()
         Me.sfdBackupCopy = New System.Windows.Forms.SaveFileDialog()
-        Me.zdo = New System.Windows.Forms.SaveFileDialog()
+        Me.SharedSaveFileDialog = New System.Windows.Forms.SaveFileDialog()
         Me.SaveDialog = New System.Windows.Forms.SaveFileDialog()
         Me.ExportSaveDialog = New System.Windows.Forms.SaveFileDialog()
         Me.FileOpenDialog = New System.Windows.Forms.OpenFileDialog()
@@ -794,9 +794,9 @@ Partial Public Class frmMain
         Me.zkq = New System.Windows.Forms.ToolStripMenuItem()
         Me.zkr = New System.Windows.Forms.ToolStripMenuItem()
         Me.zks = New System.Windows.Forms.ToolStripMenuItem()
-        Me.zmh = New System.Windows.Forms.ToolStripMenuItem()
-        Me.zkt = New System.Windows.Forms.ToolStripMenuItem()
-        Me.zse = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAuswertungInstandhaltung = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSigeClassic = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSigeAlternativ = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpenButton = New System.Windows.Forms.Button()
         Me.PrintButton = New System.Windows.Forms.Button()
         Me.ExportButton = New System.Windows.Forms.Button()
@@ -1020,7 +1020,7 @@ Partial Public Class frmMain
         Me.TabArbeitsmittel.Controls.Add(Me.LabelTwo)
         Me.TabArbeitsmittel.Name = "TabArbeitsmittel"
         Me.TabArbeitsmittel.Text = "Arbeitsmittel"
-        Me.TabArbeitsmittelPg.Controls.Add(Me.zta)
+        Me.TabArbeitsmittelPg.Controls.Add(Me.btnFunktionenArbeitsmittelPg)
         Me.TabArbeitsmittelPg.Name = "TabArbeitsmittelPg"
         Me.TabArbeitsmittelPg.Text = "Arbeitsmittelprüfung"
         Me.TabPSA.Name = "TabPSA"
@@ -1046,25 +1046,25 @@ Partial Public Class frmMain
         Me.TabControlOne.Controls.Add(Me.TabEignu)
         Me.TabControlOne.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TabControlOne.Name = "TabControlOne"
-        Me.TabMitarbeiterEinsatz.Controls.Add(Me.zpt)
+        Me.TabMitarbeiterEinsatz.Controls.Add(Me.btnFunktionenMitarbeiterEinsatz)
         Me.TabMitarbeiterEinsatz.Name = "TabMitarbeiterEinsatz"
         Me.TabMitarbeiterEinsatz.Text = "Mitarbeitereinsatz"
-        Me.TabQuali.Controls.Add(Me.zqj)
+        Me.TabQuali.Controls.Add(Me.btnFunktionenQuali)
         Me.TabQuali.Name = "TabQuali"
         Me.TabQuali.Text = "Qualifikationen"
         Me.TabSchulung.Controls.Add(Me.SecondLabel2)
         Me.TabSchulung.Name = "TabSchulung"
         Me.TabSchulung.Text = "Schulungen"
-        Me.TabUWNachweise.Controls.Add(Me.zqv)
+        Me.TabUWNachweise.Controls.Add(Me.btnFunktionenUWNachweise)
         Me.TabUWNachweise.Name = "TabUWNachweise"
         Me.TabUWNachweise.Text = "Unterweisungsnachweise"
         Me.TabUnterweisungen.Controls.Add(Me.FourthLabel)
         Me.TabUnterweisungen.Name = "TabUnterweisungen"
         Me.TabUnterweisungen.Text = "Unterweisungen"
-        Me.TabVorsorgen.Controls.Add(Me.zrh)
+        Me.TabVorsorgen.Controls.Add(Me.btnFunktionenVorsorgen)
         Me.TabVorsorgen.Name = "TabVorsorgen"
         Me.TabVorsorgen.Text = "Vorsorge"
-        Me.TabEignu.Controls.Add(Me.zro)
+        Me.TabEignu.Controls.Add(Me.btnFunktionenEignu)
         Me.TabEignu.Name = "TabEignu"
         Me.TabEignu.Text = "Eignung"
         '
@@ -1153,30 +1153,30 @@ Partial Public Class frmMain
         '
         'the buttons that assign the functions of an organisational unit (EditFunctionForUnit)
         '
-        Me.zpt.AutoSize = True
-        Me.zpt.Location = New System.Drawing.Point(6, 6)
-        Me.zpt.Name = "zpt"
-        Me.zpt.Text = "Funktionen zuordnen..."
-        Me.zqj.AutoSize = True
-        Me.zqj.Location = New System.Drawing.Point(6, 6)
-        Me.zqj.Name = "zqj"
-        Me.zqj.Text = "Funktionen zuordnen..."
-        Me.zqv.AutoSize = True
-        Me.zqv.Location = New System.Drawing.Point(6, 6)
-        Me.zqv.Name = "zqv"
-        Me.zqv.Text = "Funktionen zuordnen..."
-        Me.zrh.AutoSize = True
-        Me.zrh.Location = New System.Drawing.Point(6, 6)
-        Me.zrh.Name = "zrh"
-        Me.zrh.Text = "Funktionen zuordnen..."
-        Me.zro.AutoSize = True
-        Me.zro.Location = New System.Drawing.Point(6, 6)
-        Me.zro.Name = "zro"
-        Me.zro.Text = "Funktionen zuordnen..."
-        Me.zta.AutoSize = True
-        Me.zta.Location = New System.Drawing.Point(6, 6)
-        Me.zta.Name = "zta"
-        Me.zta.Text = "Funktionen zuordnen..."
+        Me.btnFunktionenMitarbeiterEinsatz.AutoSize = True
+        Me.btnFunktionenMitarbeiterEinsatz.Location = New System.Drawing.Point(6, 6)
+        Me.btnFunktionenMitarbeiterEinsatz.Name = "btnFunktionenMitarbeiterEinsatz"
+        Me.btnFunktionenMitarbeiterEinsatz.Text = "Funktionen zuordnen..."
+        Me.btnFunktionenQuali.AutoSize = True
+        Me.btnFunktionenQuali.Location = New System.Drawing.Point(6, 6)
+        Me.btnFunktionenQuali.Name = "btnFunktionenQuali"
+        Me.btnFunktionenQuali.Text = "Funktionen zuordnen..."
+        Me.btnFunktionenUWNachweise.AutoSize = True
+        Me.btnFunktionenUWNachweise.Location = New System.Drawing.Point(6, 6)
+        Me.btnFunktionenUWNachweise.Name = "btnFunktionenUWNachweise"
+        Me.btnFunktionenUWNachweise.Text = "Funktionen zuordnen..."
+        Me.btnFunktionenVorsorgen.AutoSize = True
+        Me.btnFunktionenVorsorgen.Location = New System.Drawing.Point(6, 6)
+        Me.btnFunktionenVorsorgen.Name = "btnFunktionenVorsorgen"
+        Me.btnFunktionenVorsorgen.Text = "Funktionen zuordnen..."
+        Me.btnFunktionenEignu.AutoSize = True
+        Me.btnFunktionenEignu.Location = New System.Drawing.Point(6, 6)
+        Me.btnFunktionenEignu.Name = "btnFunktionenEignu"
+        Me.btnFunktionenEignu.Text = "Funktionen zuordnen..."
+        Me.btnFunktionenArbeitsmittelPg.AutoSize = True
+        Me.btnFunktionenArbeitsmittelPg.Location = New System.Drawing.Point(6, 6)
+        Me.btnFunktionenArbeitsmittelPg.Name = "btnFunktionenArbeitsmittelPg"
+        Me.btnFunktionenArbeitsmittelPg.Text = "Funktionen zuordnen..."
         '
         'CommandBox: the commands on the selected rows
         '
@@ -1978,9 +1978,9 @@ Partial Public Class frmMain
         Me.zkq.Name = "zkq"
         Me.zkr.Name = "zkr"
         Me.zks.Name = "zks"
-        Me.zmh.Name = "zmh"
-        Me.zkt.Name = "zkt"
-        Me.zse.Name = "zse"
+        Me.mnuAuswertungInstandhaltung.Name = "mnuAuswertungInstandhaltung"
+        Me.mnuSigeClassic.Name = "mnuSigeClassic"
+        Me.mnuSigeAlternativ.Name = "mnuSigeAlternativ"
         Me.OpenButton.Name = "OpenButton"
         Me.PrintButton.Name = "PrintButton"
         Me.ExportButton.Name = "ExportButton"

@@ -423,12 +423,6 @@ Partial Public Class frmMain
 #Region "Names other windows use for frmMain's members"
 
     ''' <summary>The tree under the names other windows use for it.</summary>
-    Friend ReadOnly Property zcz As TreeView
-        Get
-            Return NavigationTree
-        End Get
-    End Property
-
     Friend ReadOnly Property OrgTreeView As TreeView
         Get
             Return NavigationTree
@@ -448,34 +442,15 @@ Partial Public Class frmMain
         End Get
     End Property
 
-    ''' <summary>The main tab control under the names DatabaseUpdater uses.</summary>
-    Friend ReadOnly Property zew As TabControl
-        Get
-            Return MainTabControl
-        End Get
-    End Property
-
+    ''' <summary>The main tab control under the name other windows use for it.</summary>
     Friend ReadOnly Property FunctionTabControl As TabControl
         Get
             Return MainTabControl
         End Get
     End Property
 
-    ''' <summary>The SiGe-Plan tab control under the name frmUeber and frmUsrGuiExpert use.</summary>
-    Friend ReadOnly Property zgw As TabControl
-        Get
-            Return SafetyTabControl
-        End Get
-    End Property
-
-    ''' <summary>The menu bar under the names other modules use.</summary>
+    ''' <summary>The menu bar under the name other modules use.</summary>
     Friend ReadOnly Property MenuBar As MenuStrip
-        Get
-            Return MenuStrip1
-        End Get
-    End Property
-
-    Friend ReadOnly Property zcl As MenuStrip
         Get
             Return MenuStrip1
         End Get
@@ -648,7 +623,7 @@ Partial Public Class frmMain
 #Region "Tree and file helpers the pieces call"
 
     ''' <summary>The caption of the main window's own message boxes: the program's title.</summary>
-    Private ReadOnly Property gws As String
+    Private ReadOnly Property MeldungsTitel As String
         Get
             Return My.Application.Info.Title
         End Get
@@ -718,7 +693,7 @@ Partial Class frmMain
     ''' Opens the active tab's window on the record of the current grid row (OnEditClick2, and
     ''' HandleCellAction when the record exists), then rebuilds the table.
     ''' </summary>
-    Private Sub edit()
+    Private Sub EditCurrentRow()
         If dgvMain.CurrentRow Is Nothing Then Exit Sub
         ' The tab's editor on this record: OpenEditorForTab reads the action from objAction and the
         ' org units from the selected nodes' tags, joined as OpenSelectedItem joins them.

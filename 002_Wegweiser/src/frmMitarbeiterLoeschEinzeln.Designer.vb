@@ -5,7 +5,7 @@ Partial Class frmMitarbeiterLoeschEinzeln
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         Me.NameLabel = New System.Windows.Forms.Label()
-        Me.zag = New System.Windows.Forms.Label()
+        Me.lblLoeschText = New System.Windows.Forms.Label()
         Me.DatumControl = New lorreVel.jvDatum()
         Me.YesButton = New System.Windows.Forms.Button()
         Me.NoButton = New System.Windows.Forms.Button()
@@ -13,10 +13,10 @@ Partial Class frmMitarbeiterLoeschEinzeln
         Me.NameLabel.Location = New System.Drawing.Point(12, 12)
         Me.NameLabel.Name = "NameLabel"
         Me.NameLabel.Size = New System.Drawing.Size(360, 40)
-        Me.zag.Location = New System.Drawing.Point(12, 12)
-        Me.zag.Name = "zag"
-        Me.zag.Size = New System.Drawing.Size(360, 40)
-        Me.zag.Visible = False
+        Me.lblLoeschText.Location = New System.Drawing.Point(12, 12)
+        Me.lblLoeschText.Name = "lblLoeschText"
+        Me.lblLoeschText.Size = New System.Drawing.Size(360, 40)
+        Me.lblLoeschText.Visible = False
         Me.DatumControl.Location = New System.Drawing.Point(12, 58)
         Me.DatumControl.Name = "DatumControl"
         Me.DatumControl.Size = New System.Drawing.Size(150, 25)
@@ -32,7 +32,7 @@ Partial Class frmMitarbeiterLoeschEinzeln
         Me.CancelButton = Me.NoButton
         Me.ClientSize = New System.Drawing.Size(384, 134)
         Me.Controls.Add(Me.NameLabel)
-        Me.Controls.Add(Me.zag)
+        Me.Controls.Add(Me.lblLoeschText)
         Me.Controls.Add(Me.DatumControl)
         Me.Controls.Add(Me.YesButton)
         Me.Controls.Add(Me.NoButton)
@@ -45,7 +45,7 @@ Partial Class frmMitarbeiterLoeschEinzeln
     End Sub
 
     Friend WithEvents NameLabel As System.Windows.Forms.Label
-    Friend WithEvents zag As System.Windows.Forms.Label
+    Friend WithEvents lblLoeschText As System.Windows.Forms.Label
     Friend WithEvents DatumControl As lorreVel.jvDatum
     Friend WithEvents YesButton As System.Windows.Forms.Button
     Friend WithEvents NoButton As System.Windows.Forms.Button

@@ -113,7 +113,7 @@ Partial Public Class frmMitarbeiter_II
                 ' printed.
                 For Each Eintrag As ListViewItem In listView.SelectedItems
 
-                    frmAmvVorKartei.AmvVorKarteidrucken(CInt(Eintrag.Tag), printFlag, f.xeq.Text.ToString)
+                    frmAmvVorKartei.AmvVorKarteidrucken(CInt(Eintrag.Tag), printFlag, f.txtVerz.Text.ToString)
 
                 Next
 

@@ -43,8 +43,8 @@ Partial Class frmSchulungen
     ' creates them and sets them in a row above the tabs.
     Friend WithEvents AddButton As System.Windows.Forms.Button
     Friend WithEvents RemoveButton As System.Windows.Forms.Button
-    Friend WithEvents aaqk As System.Windows.Forms.Button
-    Friend WithEvents aaqj As System.Windows.Forms.Button
+    Friend WithEvents btnBericht As System.Windows.Forms.Button
+    Friend WithEvents btnAktualisieren As System.Windows.Forms.Button
     Friend WithEvents ShowParticipantsButton As System.Windows.Forms.Button
 
     ' The designer leaves the constructor to the compiler; the code's own buttons are added after it.
@@ -56,11 +56,11 @@ Partial Class frmSchulungen
     Private Sub InitializeCodeControls()
         Me.AddButton = New System.Windows.Forms.Button()
         Me.RemoveButton = New System.Windows.Forms.Button()
-        Me.aaqk = New System.Windows.Forms.Button()
-        Me.aaqj = New System.Windows.Forms.Button()
+        Me.btnBericht = New System.Windows.Forms.Button()
+        Me.btnAktualisieren = New System.Windows.Forms.Button()
         Me.ShowParticipantsButton = New System.Windows.Forms.Button()
         Dim x As Integer = 140
-        For Each b As System.Windows.Forms.Button In New System.Windows.Forms.Button() {AddButton, RemoveButton, aaqk, aaqj, ShowParticipantsButton}
+        For Each b As System.Windows.Forms.Button In New System.Windows.Forms.Button() {AddButton, RemoveButton, btnBericht, btnAktualisieren, ShowParticipantsButton}
             b.Location = New System.Drawing.Point(x, 44)
             b.Size = New System.Drawing.Size(72, 24)
             b.UseVisualStyleBackColor = True
@@ -69,8 +69,8 @@ Partial Class frmSchulungen
         Next
         Me.AddButton.Name = "AddButton"
         Me.RemoveButton.Name = "RemoveButton"
-        Me.aaqk.Name = "aaqk"
-        Me.aaqj.Name = "aaqj"
+        Me.btnBericht.Name = "btnBericht"
+        Me.btnAktualisieren.Name = "btnAktualisieren"
         Me.ShowParticipantsButton.Name = "ShowParticipantsButton"
     End Sub
 

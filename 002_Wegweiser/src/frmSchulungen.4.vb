@@ -104,7 +104,7 @@ Partial Public Class frmSchulungen
                     Dim strLg As New List(Of String)
                     ' Needs ParentObjectId to exist as a node in the tree; if it is missing,
                     ' masch(0) throws and the Catch below reports it.
-                    masch = My.Forms.frmMain.zcz.Nodes.Find(ParentObjectId, True)
+                    masch = My.Forms.frmMain.NavigationTree.Nodes.Find(ParentObjectId, True)
                     frmMain.TreeView_GetChildIDs(masch(0), strLg)
 
                     strSQL = ResourceStrings.LookupString(371783) & ParentObjectId

@@ -565,7 +565,7 @@ Partial Public Class frmSchulungen
     ''' <summary>
     ''' This builds only a column layout with no rows, for designing the report.
     ''' </summary>
-    Private Sub OnCreateReportClick(sender As Object, e As EventArgs) Handles aaqk.Click
+    Private Sub OnCreateReportClick(sender As Object, e As EventArgs) Handles btnBericht.Click
 
         Dim myTB As DataTable = Nothing
         Dim myLi As New List(Of String)
@@ -616,7 +616,7 @@ Partial Public Class frmSchulungen
 
     End Sub
 
-    Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles aaqj.Click
+    Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles btnAktualisieren.Click
 
         BuildReport(True, False)
 

@@ -303,7 +303,7 @@ Partial Public Class frmSgpClsSeldarioAblaufPlan
         End Try
     End Sub
 
-    Private Sub ShowInfoMessage(ByVal e As Object, ByVal g As EventArgs) Handles xjc.Click
+    Private Sub ShowInfoMessage(ByVal e As Object, ByVal g As EventArgs) Handles btnInfo.Click
         Try
             MsgBox(ResourceStrings.LookupString(70290), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
         Catch xErr As Exception

@@ -7,7 +7,7 @@ Partial Class frmSgpClsSeldarioAblaufPlan
     ' colours) and the info button has no control: declared only.
     Friend WithEvents DeleteBarMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ChangeColorMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents xjc As System.Windows.Forms.Button
+    Friend WithEvents btnInfo As System.Windows.Forms.Button
 
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()

@@ -195,23 +195,23 @@ Partial Public Class frmSiGeAlternativTeil1
       ' The labels follow level order: title, 'Gefahren', 'Rechsgrundlagen', 'Schutzmaßnahmen'.
       ' All are cleared first so at most one stays yellow; an unknown level leaves none
       ' highlighted.
-      vnl = {abar, abas, abat, abav}
+      vnl = {lblTitel, lblGefahren, lblRechtsgrundlagen, lblSchutzmassnahmen}
       For Each nl As Label In vnl
          nl.BackColor = Color.Transparent
       Next
       Select Case r
       Case ResourceStrings.LookupString(21530)      'Titel
          n = 0
-         abar.BackColor = Color.Yellow
+         lblTitel.BackColor = Color.Yellow
       Case ResourceStrings.LookupString(108897)     'Gefahren
          n = 1
-         abas.BackColor = Color.Yellow
+         lblGefahren.BackColor = Color.Yellow
       Case ResourceStrings.LookupString(108911)     'Rechsgrundlagen
          n = 2
-         abat.BackColor = Color.Yellow
+         lblRechtsgrundlagen.BackColor = Color.Yellow
       Case ResourceStrings.LookupString(108909)     'Schutzmaßnahmen
          n = 3
-         abav.BackColor = Color.Yellow
+         lblSchutzmassnahmen.BackColor = Color.Yellow
       Case Else
             n = -1
             For Each nl As Label In vnl

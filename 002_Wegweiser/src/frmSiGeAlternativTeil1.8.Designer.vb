@@ -27,10 +27,10 @@ Partial Class frmSiGeAlternativTeil1
         Me.RemoveAlternativeButton = New System.Windows.Forms.Button()
         Me.RemoveButton = New System.Windows.Forms.Button()
         Me.SearchGroupBox = New System.Windows.Forms.GroupBox()
-        Me.abar = New System.Windows.Forms.Label()
-        Me.abas = New System.Windows.Forms.Label()
-        Me.abat = New System.Windows.Forms.Label()
-        Me.abav = New System.Windows.Forms.Label()
+        Me.lblTitel = New System.Windows.Forms.Label()
+        Me.lblGefahren = New System.Windows.Forms.Label()
+        Me.lblRechtsgrundlagen = New System.Windows.Forms.Label()
+        Me.lblSchutzmassnahmen = New System.Windows.Forms.Label()
         Me.RuleListBox = New System.Windows.Forms.ListBox()
         Me.QualificationListBox = New System.Windows.Forms.ListBox()
         Me.CatalogListBox = New System.Windows.Forms.ListBox()
@@ -107,22 +107,22 @@ Partial Class frmSiGeAlternativTeil1
         Me.SearchGroupBox.Text = "SearchGroupBox"
         Me.SearchGroupBox.Location = New System.Drawing.Point(10, 356)
         Me.SearchGroupBox.Size = New System.Drawing.Size(300, 120)
-        Me.abar.Name = "abar"
-        Me.abar.Text = "abar"
-        Me.abar.Location = New System.Drawing.Point(10, 482)
-        Me.abar.Size = New System.Drawing.Size(120, 20)
-        Me.abas.Name = "abas"
-        Me.abas.Text = "abas"
-        Me.abas.Location = New System.Drawing.Point(10, 508)
-        Me.abas.Size = New System.Drawing.Size(120, 20)
-        Me.abat.Name = "abat"
-        Me.abat.Text = "abat"
-        Me.abat.Location = New System.Drawing.Point(10, 534)
-        Me.abat.Size = New System.Drawing.Size(120, 20)
-        Me.abav.Name = "abav"
-        Me.abav.Text = "abav"
-        Me.abav.Location = New System.Drawing.Point(320, 40)
-        Me.abav.Size = New System.Drawing.Size(120, 20)
+        Me.lblTitel.Name = "lblTitel"
+        Me.lblTitel.Text = "abar"
+        Me.lblTitel.Location = New System.Drawing.Point(10, 482)
+        Me.lblTitel.Size = New System.Drawing.Size(120, 20)
+        Me.lblGefahren.Name = "lblGefahren"
+        Me.lblGefahren.Text = "abas"
+        Me.lblGefahren.Location = New System.Drawing.Point(10, 508)
+        Me.lblGefahren.Size = New System.Drawing.Size(120, 20)
+        Me.lblRechtsgrundlagen.Name = "lblRechtsgrundlagen"
+        Me.lblRechtsgrundlagen.Text = "abat"
+        Me.lblRechtsgrundlagen.Location = New System.Drawing.Point(10, 534)
+        Me.lblRechtsgrundlagen.Size = New System.Drawing.Size(120, 20)
+        Me.lblSchutzmassnahmen.Name = "lblSchutzmassnahmen"
+        Me.lblSchutzmassnahmen.Text = "abav"
+        Me.lblSchutzmassnahmen.Location = New System.Drawing.Point(320, 40)
+        Me.lblSchutzmassnahmen.Size = New System.Drawing.Size(120, 20)
         Me.RuleListBox.Name = "RuleListBox"
         Me.RuleListBox.Location = New System.Drawing.Point(320, 66)
         Me.RuleListBox.Size = New System.Drawing.Size(200, 100)
@@ -269,10 +269,10 @@ Partial Class frmSiGeAlternativTeil1
         Me.Controls.Add(Me.RemoveAlternativeButton)
         Me.Controls.Add(Me.RemoveButton)
         Me.Controls.Add(Me.SearchGroupBox)
-        Me.Controls.Add(Me.abar)
-        Me.Controls.Add(Me.abas)
-        Me.Controls.Add(Me.abat)
-        Me.Controls.Add(Me.abav)
+        Me.Controls.Add(Me.lblTitel)
+        Me.Controls.Add(Me.lblGefahren)
+        Me.Controls.Add(Me.lblRechtsgrundlagen)
+        Me.Controls.Add(Me.lblSchutzmassnahmen)
         Me.Controls.Add(Me.RuleListBox)
         Me.Controls.Add(Me.QualificationListBox)
         Me.Controls.Add(Me.CatalogListBox)

@@ -1,10 +1,10 @@
 ' Controls the window's code uses that neither of its designer files declares; their layout comes with the form's resources.
 Partial Public Class frmSiGeAlternativTeil1
 
-    Friend WithEvents abar As System.Windows.Forms.Label
-    Friend WithEvents abas As System.Windows.Forms.Label
-    Friend WithEvents abat As System.Windows.Forms.Label
-    Friend WithEvents abav As System.Windows.Forms.Label
+    Friend WithEvents lblTitel As System.Windows.Forms.Label
+    Friend WithEvents lblGefahren As System.Windows.Forms.Label
+    Friend WithEvents lblRechtsgrundlagen As System.Windows.Forms.Label
+    Friend WithEvents lblSchutzmassnahmen As System.Windows.Forms.Label
     Friend WithEvents RuleListBox As System.Windows.Forms.ListBox
     Friend WithEvents QualificationListBox As System.Windows.Forms.ListBox
     Friend WithEvents CatalogListBox As System.Windows.Forms.ListBox

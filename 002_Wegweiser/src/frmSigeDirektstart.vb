@@ -157,15 +157,15 @@ Public Class frmSigeDirektstart
                 fSgpBegProWahl.Begartpara = 2
                 fSgpBegProWahl.MdiParent = CType(Me, Form)
                 fSgpBegProWahl.PermissionLevel = berechtigung
-                fSgpBegProWahl.btpf.Visible = True
+                fSgpBegProWahl.pnlBegehungsbereiche.Visible = True
 
                 ' Begehungsbereiche in Extrapanel 
-                Dim bp_loc As Point = fSgpBegProWahl.btpf.Location
-                ' Moves btpf 4 to the right and 6 down from its own position inside the selection
+                Dim bp_loc As Point = fSgpBegProWahl.pnlBegehungsbereiche.Location
+                ' Moves pnlBegehungsbereiche 4 to the right and 6 down from its own position inside the selection
                 ' form.
                 bp_loc.X = bp_loc.X + 4
                 bp_loc.Y = bp_loc.Y + 6
-                fSgpBegProWahl.btpf.Location = bp_loc
+                fSgpBegProWahl.pnlBegehungsbereiche.Location = bp_loc
 
                 fSgpBegProWahl.Show()
 

@@ -28,7 +28,7 @@ Partial Class frmSigeModuleditor
     Friend WithEvents rbtnSicht As System.Windows.Forms.RadioButton
     Friend WithEvents rbtnEdit As System.Windows.Forms.RadioButton
     Friend WithEvents rbtnAdmin As System.Windows.Forms.RadioButton
-    Friend WithEvents abkj As System.Windows.Forms.Button
+    Friend WithEvents btnZuordnen As System.Windows.Forms.Button
     Friend WithEvents VideoHelpButton As System.Windows.Forms.PictureBox
     Friend WithEvents ReadOnlyTextBox As System.Windows.Forms.TextBox
     Friend WithEvents HelpButton As System.Windows.Forms.PictureBox
@@ -63,7 +63,7 @@ Partial Class frmSigeModuleditor
         Me.rbtnSicht = New System.Windows.Forms.RadioButton()
         Me.rbtnEdit = New System.Windows.Forms.RadioButton()
         Me.rbtnAdmin = New System.Windows.Forms.RadioButton()
-        Me.abkj = New System.Windows.Forms.Button()
+        Me.btnZuordnen = New System.Windows.Forms.Button()
         Me.VideoHelpButton = New System.Windows.Forms.PictureBox()
         Me.ReadOnlyTextBox = New System.Windows.Forms.TextBox()
         Me.HelpButton = New System.Windows.Forms.PictureBox()
@@ -126,10 +126,10 @@ Partial Class frmSigeModuleditor
         Me.rbtnAdmin.Text = "rbtnAdmin"
         Me.rbtnAdmin.Location = New System.Drawing.Point(10, 132)
         Me.rbtnAdmin.Size = New System.Drawing.Size(140, 22)
-        Me.abkj.Name = "abkj"
-        Me.abkj.Text = "abkj"
-        Me.abkj.Location = New System.Drawing.Point(10, 160)
-        Me.abkj.Size = New System.Drawing.Size(100, 26)
+        Me.btnZuordnen.Name = "btnZuordnen"
+        Me.btnZuordnen.Text = "abkj"
+        Me.btnZuordnen.Location = New System.Drawing.Point(10, 160)
+        Me.btnZuordnen.Size = New System.Drawing.Size(100, 26)
         Me.VideoHelpButton.Name = "VideoHelpButton"
         Me.VideoHelpButton.Location = New System.Drawing.Point(10, 192)
         Me.VideoHelpButton.Size = New System.Drawing.Size(32, 32)
@@ -148,7 +148,7 @@ Partial Class frmSigeModuleditor
         Me.ExtraPanel.Controls.Add(Me.rbtnSicht)
         Me.ExtraPanel.Controls.Add(Me.rbtnEdit)
         Me.ExtraPanel.Controls.Add(Me.rbtnAdmin)
-        Me.ExtraPanel.Controls.Add(Me.abkj)
+        Me.ExtraPanel.Controls.Add(Me.btnZuordnen)
         Me.ExtraPanel.Controls.Add(Me.VideoHelpButton)
         Me.ExtraPanel.Controls.Add(Me.ReadOnlyTextBox)
         Me.ExtraPanel.Controls.Add(Me.HelpButton)

@@ -120,7 +120,7 @@ Partial Public Class frmSigeModuleditor
     '''<summary>
     ''' Bei nur einem gnn. Code
     '''</summary>
-    Private Sub AddAssignedEntries(sender As Object, e As EventArgs) Handles abkj.Click
+    Private Sub AddAssignedEntries(sender As Object, e As EventArgs) Handles btnZuordnen.Click
         Try
             ' Entries are added only while ItemListBox2 is empty, so a second click does nothing.
             If ItemListBox2.Items.Count > 0 Then

@@ -156,16 +156,16 @@ Partial Public Class frmUeber
                                 End If
                             End If
                         Else
-                            ' Outside overview mode, the index of zgw picks the start form. Any
+                            ' Outside overview mode, the index of SafetyTabControl picks the start form. Any
                             ' index other than 0 or 1 leaves frmNew as Nothing.
-                            If My.Forms.frmMain.zgw.SelectedIndex = 0 Then
+                            If My.Forms.frmMain.SafetyTabControl.SelectedIndex = 0 Then
                                 frmNew = New frmSigePlanStart
                                 CType(frmNew, frmSigePlanStart).ObjID = Nothing
                                 CType(frmNew, frmSigePlanStart).ObjAction = EditMode.eNew
                                 PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.SiGePlanAlternative
                             End If
 
-                            If My.Forms.frmMain.zgw.SelectedIndex = 1 Then
+                            If My.Forms.frmMain.SafetyTabControl.SelectedIndex = 1 Then
                                 frmNew = New frmSigeAlternativeStart
                                 CType(frmNew, frmSigeAlternativeStart).ObjID = Nothing
                                 CType(frmNew, frmSigeAlternativeStart).ObjAction = EditMode.eNew
@@ -232,7 +232,7 @@ Partial Public Class frmUeber
                 Dim AktTab As AppGlobals.SelectedTabNames
                 Dim OldbCurrentUserHasRight As Integer
                 ' frmNew is Nothing for tabs without a case, after a Cancel in the hazard
-                ' assessment selection, or when zgw is neither 0 nor 1. In those cases no dialog
+                ' assessment selection, or when SafetyTabControl is neither 0 nor 1. In those cases no dialog
                 ' opens and only the reselection below runs.
                 If Not frmNew Is Nothing Then
 

@@ -133,19 +133,19 @@ Private Sub OnExportClick(sender As Object, e As System.EventArgs)
 
     Try
 
-        frmMain.zdo.DefaultExt = ResourceStrings.LookupString(50907)
+        frmMain.SharedSaveFileDialog.DefaultExt = ResourceStrings.LookupString(50907)
 
-        frmMain.zdo.AddExtension = True
-        frmMain.zdo.DefaultExt = ResourceStrings.LookupString(50887)
+        frmMain.SharedSaveFileDialog.AddExtension = True
+        frmMain.SharedSaveFileDialog.DefaultExt = ResourceStrings.LookupString(50887)
 
-        frmMain.zdo.FileName = ResourceStrings.LookupString(476551) & System.DateTime.Today.ToShortDateString
+        frmMain.SharedSaveFileDialog.FileName = ResourceStrings.LookupString(476551) & System.DateTime.Today.ToShortDateString
 
-        frmMain.zdo.Filter = ResourceStrings.LookupString(50882)
-        frmMain.zdo.Title = ResourceStrings.LookupString(476557)
-        frmMain.zdo.InitialDirectory = DatabaseUpdater.BackupFolderPath
+        frmMain.SharedSaveFileDialog.Filter = ResourceStrings.LookupString(50882)
+        frmMain.SharedSaveFileDialog.Title = ResourceStrings.LookupString(476557)
+        frmMain.SharedSaveFileDialog.InitialDirectory = DatabaseUpdater.BackupFolderPath
 
-        If frmMain.zdo.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-            pdfTextDateiname = frmMain.zdo.FileName
+        If frmMain.SharedSaveFileDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            pdfTextDateiname = frmMain.SharedSaveFileDialog.FileName
 
             ' The old file is deleted first because the writer below opens in append mode, so the
             ' export always starts from an empty file.

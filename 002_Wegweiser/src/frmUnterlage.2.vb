@@ -80,27 +80,27 @@ Partial Public Class frmUnterlage
 
 			Dim StrSQL As String
 			StrSQL = ResourceStrings.LookupString(478459)
-			abzl.DataSource = Nothing
-			abzl.Update()
+			dgvUnterlagen.DataSource = Nothing
+			dgvUnterlagen.Update()
 			MainData.HoleDaten(StrSQL, True, False)
 
 			DataBindingSource.DataSource = MainData.Tabelle
 			' A separate BindingContext gives the grid its own currency manager, independent of
 			' the form's other bound controls.
-			abzl.BindingContext = New BindingContext
-			abzl.DataSource = DataBindingSource
+			dgvUnterlagen.BindingContext = New BindingContext
+			dgvUnterlagen.DataSource = DataBindingSource
 			If Not String.IsNullOrEmpty(ObjID) Then
 				DataBindingSource.Filter = ResourceStrings.LookupString(478689) & ObjID & ResourceStrings.LookupString(22239)
 			Else
 				DataBindingSource.Filter = ResourceStrings.LookupString(478678)
 			End If
 
-			abzl.Columns(ResourceStrings.LookupString(478680)).Visible = False
-			abzl.Columns(ResourceStrings.LookupString(478661)).Visible = False
+			dgvUnterlagen.Columns(ResourceStrings.LookupString(478680)).Visible = False
+			dgvUnterlagen.Columns(ResourceStrings.LookupString(478661)).Visible = False
 			' The grid is sorted by the order column before it is hidden, so rows appear in the
 			' saved order.
-			abzl.Sort(abzl.Columns(ResourceStrings.LookupString(1733)), ListSortDirection.Ascending)
-			abzl.Columns(ResourceStrings.LookupString(1733)).Visible = False
+			dgvUnterlagen.Sort(dgvUnterlagen.Columns(ResourceStrings.LookupString(1733)), ListSortDirection.Ascending)
+			dgvUnterlagen.Columns(ResourceStrings.LookupString(1733)).Visible = False
 
 			'Einfügen einer leeren Spalte
 			Dim DGVsBx As New DataGridViewColumn
@@ -110,7 +110,7 @@ Partial Public Class frmUnterlage
 			DGVsBx.CellTemplate = dgvCell
 			DGVsBx.Name = ResourceStrings.LookupString(65165)
 			DGVsBx.HeaderText = ResourceStrings.LookupString(65165)
-			abzl.Columns.Add(DGVsBx)
+			dgvUnterlagen.Columns.Add(DGVsBx)
 
 			ColumnHeaders(0) = ResourceStrings.LookupString(478519)
 			ColumnHeaders(1) = ResourceStrings.LookupString(478520)
@@ -124,20 +124,20 @@ Partial Public Class frmUnterlage
 			' These are default headers only. LoadSelectedRow later calls ApplyColumnHeaders,
 			' which overrides columns 0 to 6 with the record's own values.
 			For headerIndex As Integer = 0 To 7
-				abzl.Columns(headerIndex).HeaderText = ColumnHeaders(headerIndex)
+				dgvUnterlagen.Columns(headerIndex).HeaderText = ColumnHeaders(headerIndex)
 			Next
-			abzl.Columns(ResourceStrings.LookupString(65165)).HeaderText = ColumnHeaders(8)
+			dgvUnterlagen.Columns(ResourceStrings.LookupString(65165)).HeaderText = ColumnHeaders(8)
 
-			abzl.Columns(0).FillWeight = 100
-			abzl.Columns(1).FillWeight = 100
-			abzl.Columns(2).Width = 55
-			abzl.Columns(3).FillWeight = 100
-			abzl.Columns(4).FillWeight = 100
-			abzl.Columns(5).FillWeight = 100
-			abzl.Columns(6).FillWeight = 100
-			abzl.Columns(7).FillWeight = 100
+			dgvUnterlagen.Columns(0).FillWeight = 100
+			dgvUnterlagen.Columns(1).FillWeight = 100
+			dgvUnterlagen.Columns(2).Width = 55
+			dgvUnterlagen.Columns(3).FillWeight = 100
+			dgvUnterlagen.Columns(4).FillWeight = 100
+			dgvUnterlagen.Columns(5).FillWeight = 100
+			dgvUnterlagen.Columns(6).FillWeight = 100
+			dgvUnterlagen.Columns(7).FillWeight = 100
 			' Column 11 receives the linked counts from FillLinkedCounts.
-			abzl.Columns(11).Width = 35
+			dgvUnterlagen.Columns(11).Width = 35
 
 			FillLinkedCounts()
 
@@ -145,13 +145,13 @@ Partial Public Class frmUnterlage
 			' is switched off so the user cannot reorder rows by clicking headers, which would
 			' change the saved order.
 			For ColCounter As Integer = 0 To 6
-				abzl.Columns(ColCounter).DisplayIndex += 1
-				abzl.Columns(ColCounter).SortMode = DataGridViewColumnSortMode.NotSortable
+				dgvUnterlagen.Columns(ColCounter).DisplayIndex += 1
+				dgvUnterlagen.Columns(ColCounter).SortMode = DataGridViewColumnSortMode.NotSortable
 			Next
-			abzl.Columns(7).DisplayIndex = 0
-			If abzl.Rows.Count > 0 Then abzl.FirstDisplayedCell = abzl.Rows(0).Cells(0)
+			dgvUnterlagen.Columns(7).DisplayIndex = 0
+			If dgvUnterlagen.Rows.Count > 0 Then dgvUnterlagen.FirstDisplayedCell = dgvUnterlagen.Rows(0).Cells(0)
 
-			CType(abzl.Columns(8), DataGridViewTextBoxColumn).MaxInputLength = 255
+			CType(dgvUnterlagen.Columns(8), DataGridViewTextBoxColumn).MaxInputLength = 255
 
 			Dim structureData As New DBDaten(AppGlobals.FDB)
 			structureData.HoleDaten(ResourceStrings.LookupString(478557), True, False)
@@ -171,9 +171,9 @@ Partial Public Class frmUnterlage
 			' hides that column.
 			If DocumentStatus = 4 Then
 				CatalogComboBox.Enabled = False
-				abzl.Columns(ResourceStrings.LookupString(323739)).Visible = True
+				dgvUnterlagen.Columns(ResourceStrings.LookupString(323739)).Visible = True
 			Else
-				abzl.Columns(ResourceStrings.LookupString(323739)).Visible = False
+				dgvUnterlagen.Columns(ResourceStrings.LookupString(323739)).Visible = False
 			End If
 
 			RebindLookup()
@@ -205,7 +205,7 @@ Partial Public Class frmUnterlage
 			End If
 
 			IsLoaded = True
-			ControlHighlighter.InitializeGrid(abzl)
+			ControlHighlighter.InitializeGrid(dgvUnterlagen)
 			DisableColumnSorting(CurrentColumnGrid)
 			DisableColumnSorting(NextColumnGrid)
 			BuildColumnKeys()
@@ -234,7 +234,7 @@ Partial Public Class frmUnterlage
 		If AccessLevel < 2 Then Return
 		Try
 			If CatalogComboBox.SelectedIndex > -1 Then
-				If abzl.Rows.Count > 0 Then
+				If dgvUnterlagen.Rows.Count > 0 Then
 					CatalogComboBox.Enabled = False
 				Else
 					CatalogComboBox.Enabled = True
@@ -269,14 +269,14 @@ Partial Public Class frmUnterlage
 
 			' The text of the first cell is looked up to find SelectedItemId. It is escaped
 			' because it goes into a quoted SQL literal.
-			If abzl.Rows.Count > 0 Then
-				abzl.CurrentCell = abzl.Rows(0).Cells(0)
-				If Not String.IsNullOrEmpty(abzl.CurrentCell.Value.ToString) Then
+			If dgvUnterlagen.Rows.Count > 0 Then
+				dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(0).Cells(0)
+				If Not String.IsNullOrEmpty(dgvUnterlagen.CurrentCell.Value.ToString) Then
 					Dim vtable As New DBDaten(AppGlobals.SecondaryConnection)
-					vtable.HoleDaten(ResourceStrings.LookupString(471796) & EscapeSqlLiteral(abzl.Rows(abzl.CurrentCell.RowIndex).Cells(abzl.CurrentCell.ColumnIndex).Value.ToString) & ResourceStrings.LookupString(22239), True, False)
+					vtable.HoleDaten(ResourceStrings.LookupString(471796) & EscapeSqlLiteral(dgvUnterlagen.Rows(dgvUnterlagen.CurrentCell.RowIndex).Cells(dgvUnterlagen.CurrentCell.ColumnIndex).Value.ToString) & ResourceStrings.LookupString(22239), True, False)
 					If vtable.AnzahlZeilen > 0 Then SelectedItemId = CInt(vtable.Tabelle.Rows(0)(ResourceStrings.LookupString(471769)).ToString)
 				End If
-				ConfigureGridColumns(abzl.CurrentCell.ColumnIndex)
+				ConfigureGridColumns(dgvUnterlagen.CurrentCell.ColumnIndex)
 			End If
 
 			ButtonPanel.HasChanged = False
@@ -316,11 +316,11 @@ Partial Public Class frmUnterlage
 	''' </summary>
 	Private Sub FillLinkedCounts()
 		Try
-			For rowIndex As Integer = 0 To abzl.Rows.Count - 1
-				If Not String.IsNullOrEmpty(CStr(abzl.Rows(rowIndex).Cells(1).Value)) Then
-					abzl.Rows(rowIndex).Cells(11).Value = LookupCountByProject(CInt(abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(478680)).Value))
+			For rowIndex As Integer = 0 To dgvUnterlagen.Rows.Count - 1
+				If Not String.IsNullOrEmpty(CStr(dgvUnterlagen.Rows(rowIndex).Cells(1).Value)) Then
+					dgvUnterlagen.Rows(rowIndex).Cells(11).Value = LookupCountByProject(CInt(dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(478680)).Value))
 				Else
-					abzl.Rows(rowIndex).Cells(11).Value = ""
+					dgvUnterlagen.Rows(rowIndex).Cells(11).Value = ""
 				End If
 			Next
 		Catch ex As Exception
@@ -346,13 +346,13 @@ Partial Public Class frmUnterlage
 	''' </summary>
 	Private Sub ApplyColumnHeaders(ByVal row As DataRow)
 		Try
-			If row(ResourceStrings.LookupString(471636)) IsNot DBNull.Value Then abzl.Columns(0).HeaderText = row(ResourceStrings.LookupString(471636)).ToString
-			If row(ResourceStrings.LookupString(471642)) IsNot DBNull.Value Then abzl.Columns(1).HeaderText = row(ResourceStrings.LookupString(471642)).ToString
-			If row(ResourceStrings.LookupString(471628)) IsNot DBNull.Value Then abzl.Columns(2).HeaderText = row(ResourceStrings.LookupString(471628)).ToString
-			If row(ResourceStrings.LookupString(138503)) IsNot DBNull.Value Then abzl.Columns(3).HeaderText = row(ResourceStrings.LookupString(138503)).ToString
-			If row(ResourceStrings.LookupString(471997)) IsNot DBNull.Value Then abzl.Columns(4).HeaderText = row(ResourceStrings.LookupString(471997)).ToString
-			If row(ResourceStrings.LookupString(471968)) IsNot DBNull.Value Then abzl.Columns(5).HeaderText = row(ResourceStrings.LookupString(471968)).ToString
-			If row(ResourceStrings.LookupString(471958)) IsNot DBNull.Value Then abzl.Columns(6).HeaderText = row(ResourceStrings.LookupString(471958)).ToString
+			If row(ResourceStrings.LookupString(471636)) IsNot DBNull.Value Then dgvUnterlagen.Columns(0).HeaderText = row(ResourceStrings.LookupString(471636)).ToString
+			If row(ResourceStrings.LookupString(471642)) IsNot DBNull.Value Then dgvUnterlagen.Columns(1).HeaderText = row(ResourceStrings.LookupString(471642)).ToString
+			If row(ResourceStrings.LookupString(471628)) IsNot DBNull.Value Then dgvUnterlagen.Columns(2).HeaderText = row(ResourceStrings.LookupString(471628)).ToString
+			If row(ResourceStrings.LookupString(138503)) IsNot DBNull.Value Then dgvUnterlagen.Columns(3).HeaderText = row(ResourceStrings.LookupString(138503)).ToString
+			If row(ResourceStrings.LookupString(471997)) IsNot DBNull.Value Then dgvUnterlagen.Columns(4).HeaderText = row(ResourceStrings.LookupString(471997)).ToString
+			If row(ResourceStrings.LookupString(471968)) IsNot DBNull.Value Then dgvUnterlagen.Columns(5).HeaderText = row(ResourceStrings.LookupString(471968)).ToString
+			If row(ResourceStrings.LookupString(471958)) IsNot DBNull.Value Then dgvUnterlagen.Columns(6).HeaderText = row(ResourceStrings.LookupString(471958)).ToString
 			If row(ResourceStrings.LookupString(479016)) IsNot DBNull.Value Then AboutLabel1.Text = row(ResourceStrings.LookupString(479016)).ToString
 			If row(ResourceStrings.LookupString(479201)) IsNot DBNull.Value Then FreeTextGroup.Text = row(ResourceStrings.LookupString(479201)).ToString
 			If row(ResourceStrings.LookupString(477496)) IsNot DBNull.Value Then AboutLabel2.Text = row(ResourceStrings.LookupString(477496)).ToString
@@ -478,8 +478,8 @@ Partial Public Class frmUnterlage
 			' Each row's order value becomes its current position, 0 to n-1. For example, three
 			' rows rearranged by the user are stored as 0, 1 and 2, and the load step sorts by
 			' this column.
-			For rowIndex As Integer = 0 To abzl.RowCount - 1
-				abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(1733)).Value = rowIndex
+			For rowIndex As Integer = 0 To dgvUnterlagen.RowCount - 1
+				dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(1733)).Value = rowIndex
 			Next
 			MainData.Speichern("", Nothing)
 			IsSaved = True

@@ -81,7 +81,7 @@ Partial Public Class frmUnterlage
             End If
 
             ' wenn in einem akkordeon keine daten sind, muss dem bereich das merge anders sein, als wenn nur eine zeile markiert wurde.
-            If rows.Contains(abzl.RowCount - 1 + 9) = False Then ExcelSheet.Range(column & rows(index) & ResourceStrings.LookupString(44738) & column & abzl.RowCount - 1 + 9).Merge()
+            If rows.Contains(dgvUnterlagen.RowCount - 1 + 9) = False Then ExcelSheet.Range(column & rows(index) & ResourceStrings.LookupString(44738) & column & dgvUnterlagen.RowCount - 1 + 9).Merge()
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))

@@ -198,7 +198,7 @@ Partial Public Class frmUnterlage
             'Überschrift TEP-Teilnehmer
             For i As Integer = 0 To 6
                 ' Chr(65 + i) gives A to G for the first seven grid columns.
-                ExcelSheet(Chr(65 + i) & ResourceStrings.LookupString(59699)).Value = abzl.Columns(i).HeaderText
+                ExcelSheet(Chr(65 + i) & ResourceStrings.LookupString(59699)).Value = dgvUnterlagen.Columns(i).HeaderText
             Next
             rng = ExcelSheet(ResourceStrings.LookupString(471303))
             rng.WrapText = True
@@ -215,24 +215,24 @@ Partial Public Class frmUnterlage
             Dim ColJpaths As New List(Of List(Of String))
             ' Grid row i goes to sheet row 9 + i, so row 0 lands on row 9 and row 4 on row 13.
             ' Cells 0 to 6 must hold a value. Nothing there throws and ends in the Catch.
-            For i As Integer = 0 To abzl.RowCount - 1
+            For i As Integer = 0 To dgvUnterlagen.RowCount - 1
                 'Zeilennummer anzeigen
-                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + i).Value = abzl.Rows(i).Cells(0).Value.ToString.Trim
-                ExcelSheet(ResourceStrings.LookupString(44661) & 9 + i).Value = abzl.Rows(i).Cells(1).Value.ToString.Trim
-                ExcelSheet(ResourceStrings.LookupString(44740) & 9 + i).Value = abzl.Rows(i).Cells(2).Value.ToString.Trim
-                ExcelSheet(ResourceStrings.LookupString(54188) & 9 + i).Value = abzl.Rows(i).Cells(3).Value.ToString.Trim
-                ExcelSheet(ResourceStrings.LookupString(44736) & 9 + i).Value = abzl.Rows(i).Cells(4).Value.ToString.Trim
-                ExcelSheet(ResourceStrings.LookupString(7952) & 9 + i).Value = abzl.Rows(i).Cells(5).Value.ToString.Trim
-                ExcelSheet(ResourceStrings.LookupString(7962) & 9 + i).Value = abzl.Rows(i).Cells(6).Value.ToString.Trim
+                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + i).Value = dgvUnterlagen.Rows(i).Cells(0).Value.ToString.Trim
+                ExcelSheet(ResourceStrings.LookupString(44661) & 9 + i).Value = dgvUnterlagen.Rows(i).Cells(1).Value.ToString.Trim
+                ExcelSheet(ResourceStrings.LookupString(44740) & 9 + i).Value = dgvUnterlagen.Rows(i).Cells(2).Value.ToString.Trim
+                ExcelSheet(ResourceStrings.LookupString(54188) & 9 + i).Value = dgvUnterlagen.Rows(i).Cells(3).Value.ToString.Trim
+                ExcelSheet(ResourceStrings.LookupString(44736) & 9 + i).Value = dgvUnterlagen.Rows(i).Cells(4).Value.ToString.Trim
+                ExcelSheet(ResourceStrings.LookupString(7952) & 9 + i).Value = dgvUnterlagen.Rows(i).Cells(5).Value.ToString.Trim
+                ExcelSheet(ResourceStrings.LookupString(7962) & 9 + i).Value = dgvUnterlagen.Rows(i).Cells(6).Value.ToString.Trim
 
                 Dim listJPaths As New List(Of String)
                 ' Cell 8 must hold a whole-number id. It selects the photo paths for this row.
-                LoadDatabaseRows(CInt(abzl.Rows(i).Cells(8).Value), listJPaths)
+                LoadDatabaseRows(CInt(dgvUnterlagen.Rows(i).Cells(8).Value), listJPaths)
 
                 ' Only rows with photos get an entry. ColTep and ColJpaths are added together, so
                 ' index j matches in both.
                 If listJPaths.Count > 0 Then
-                    ColTep.Add(abzl.Rows(i).Cells(ResourceStrings.LookupString(471297)).Value.ToString.Trim)
+                    ColTep.Add(dgvUnterlagen.Rows(i).Cells(ResourceStrings.LookupString(471297)).Value.ToString.Trim)
                     ColJpaths.Add(listJPaths)
                 End If
             Next
@@ -244,10 +244,10 @@ Partial Public Class frmUnterlage
             For j = 0 To ColTep.Count - 1
                 Dim height As Integer = 0
 
-                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + abzl.RowCount + 1 + lastZeile).RowHeight = 20
-                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + abzl.RowCount + 1 + lastZeile).VerticalAlignment = Excel.XlVAlign.xlVAlignCenter
-                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + abzl.RowCount + 1 + lastZeile).Font.Bold = True
-                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + abzl.RowCount + 1 + lastZeile).Value = ColTep(j).ToString
+                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + dgvUnterlagen.RowCount + 1 + lastZeile).RowHeight = 20
+                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + dgvUnterlagen.RowCount + 1 + lastZeile).VerticalAlignment = Excel.XlVAlign.xlVAlignCenter
+                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + dgvUnterlagen.RowCount + 1 + lastZeile).Font.Bold = True
+                ExcelSheet(ResourceStrings.LookupString(47873) & 9 + dgvUnterlagen.RowCount + 1 + lastZeile).Value = ColTep(j).ToString
 
                 lastZeile = lastZeile + 1     'neue Zeile unterhalb der TepMinr-Zeile
 
@@ -282,7 +282,7 @@ Partial Public Class frmUnterlage
                         imgWidth = CInt(imgOriginal.Width * scale)
                     End If
                     imgOriginal.Dispose()
-                    Dim cellrange As Excel.Range = ExcelSheet(ResourceStrings.LookupString(47873) & 9 + abzl.RowCount + 1 + lastZeile)
+                    Dim cellrange As Excel.Range = ExcelSheet(ResourceStrings.LookupString(47873) & 9 + dgvUnterlagen.RowCount + 1 + lastZeile)
                     ' The row grows to the tallest picture plus 4, leaving 2 above and 2 below. A
                     ' 75-high picture gives a row of 79.
                     If imgHeight + 4 > height Then height = imgHeight + 4
@@ -306,11 +306,11 @@ Partial Public Class frmUnterlage
             ' the block below is skipped.
             lastZeile = lastZeile - 1     ' um den letzten Schritt wieder zurück
 
-            rng = ExcelSheet(ResourceStrings.LookupString(471414) & 9 + abzl.RowCount - 1)
+            rng = ExcelSheet(ResourceStrings.LookupString(471414) & 9 + dgvUnterlagen.RowCount - 1)
             rng.WrapText = True
             rng.VerticalAlignment = Excel.XlVAlign.xlVAlignTop
-            ExcelSheet(ResourceStrings.LookupString(471409) & 9 + abzl.RowCount - 1).HorizontalAlignment = Excel.XlHAlign.xlHAlignLeft
-            For i As Integer = 0 To abzl.RowCount - 1 ' diese Abstandhalter damit die Linien bis ganz nach unten gemacht werden
+            ExcelSheet(ResourceStrings.LookupString(471409) & 9 + dgvUnterlagen.RowCount - 1).HorizontalAlignment = Excel.XlHAlign.xlHAlignLeft
+            For i As Integer = 0 To dgvUnterlagen.RowCount - 1 ' diese Abstandhalter damit die Linien bis ganz nach unten gemacht werden
                 ' Für die Linien
                 For j As Integer = 65 To 71
                     ' 65 to 71 covers columns A to G on every table row.
@@ -321,18 +321,18 @@ Partial Public Class frmUnterlage
             Next
 
             'vertikale Rahmenlinien und Schraffur
-            ExcelSheet(ResourceStrings.LookupString(471417) & ((abzl.RowCount) - 1 + 9).ToString).BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic, RGB(0, 0, 0))
-            For i As Integer = 0 To abzl.RowCount - 1
+            ExcelSheet(ResourceStrings.LookupString(471417) & ((dgvUnterlagen.RowCount) - 1 + 9).ToString).BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic, RGB(0, 0, 0))
+            For i As Integer = 0 To dgvUnterlagen.RowCount - 1
                 ' A row is grouped under the first column that holds text, so test order matters.
                 ' Cells 0 and 1 are not trimmed, so whitespace there counts as text, while cells 2
                 ' and 3 are trimmed.
-                If abzl.Rows(i).Cells(0).Value.ToString.Length > 0 OrElse IsRowBlank(i) = True Then
+                If dgvUnterlagen.Rows(i).Cells(0).Value.ToString.Length > 0 OrElse IsRowBlank(i) = True Then
                     CollectRowGroups(ResourceStrings.LookupString(471225), i)
-                ElseIf abzl.Rows(i).Cells(1).Value.ToString.Length > 0 Then
+                ElseIf dgvUnterlagen.Rows(i).Cells(1).Value.ToString.Length > 0 Then
                     CollectRowGroups(ResourceStrings.LookupString(478520), i)
-                ElseIf abzl.Rows(i).Cells(2).Value.ToString.Trim.Length > 0 Then
+                ElseIf dgvUnterlagen.Rows(i).Cells(2).Value.ToString.Trim.Length > 0 Then
                     CollectRowGroups(ResourceStrings.LookupString(478509), i)
-                ElseIf abzl.Rows(i).Cells(3).Value.ToString.Trim.Length > 0 Then
+                ElseIf dgvUnterlagen.Rows(i).Cells(3).Value.ToString.Trim.Length > 0 Then
                     CollectRowGroups(ResourceStrings.LookupString(9679), i)
                 End If
             Next
@@ -348,12 +348,12 @@ Partial Public Class frmUnterlage
             'vertikale Rahmenlinien und Schraffur für Tep-Teilnehmer
             If lastZeile > -1 Then
                 'schraffur
-                For i As Integer = (abzl.RowCount) + 1 To (abzl.RowCount) + 1 + lastZeile
+                For i As Integer = (dgvUnterlagen.RowCount) + 1 To (dgvUnterlagen.RowCount) + 1 + lastZeile
                     For j As Integer = 65 To 71
                         ApplyCellBorders(Chr(j) & 9 + i, ResourceStrings.LookupString(331798), Excel.XlBorderWeight.xlThin)
                     Next
                 Next
-                ExcelSheet(ResourceStrings.LookupString(47873) & ((abzl.RowCount) + 1 + 9).ToString & ResourceStrings.LookupString(471396) & ((abzl.RowCount) + 1 + 9 + lastZeile).ToString).BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic, RGB(0, 0, 0))
+                ExcelSheet(ResourceStrings.LookupString(47873) & ((dgvUnterlagen.RowCount) + 1 + 9).ToString & ResourceStrings.LookupString(471396) & ((dgvUnterlagen.RowCount) + 1 + 9 + lastZeile).ToString).BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic, RGB(0, 0, 0))
             End If
 
             _excelApp.DisplayAlerts = True

@@ -9,14 +9,14 @@ Partial Public Class frmUnterlage
     Private Function IsRowBlank(ByVal rowIndex As Int32) As Boolean
         Try
             Dim isBlank As Boolean = True
-            If (abzl.Rows.Count > 0) Then
+            If (dgvUnterlagen.Rows.Count > 0) Then
                 For col As Int32 = 0 To 6 Step 1
-                    If Not String.IsNullOrEmpty(abzl.Rows(rowIndex).Cells(col).Value) Then
+                    If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(rowIndex).Cells(col).Value) Then
                         isBlank = False
                         Exit For
                     End If
                 Next
-                If Not String.IsNullOrEmpty(abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(65165)).Value) Then
+                If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(65165)).Value) Then
                     isBlank = False
                 End If
             End If
@@ -33,10 +33,10 @@ Partial Public Class frmUnterlage
     ''' </summary>
     Private Function IsRowEmptyUpTo(ByVal rowIndex As Int32, ByVal columnCount As Int32) As Boolean
         Try
-            If (abzl.Rows.Count > 0) Then
+            If (dgvUnterlagen.Rows.Count > 0) Then
                 Dim allEmpty As Boolean = True
                 For col As Int32 = columnCount - 1 To 0 Step -1
-                    If Not String.IsNullOrEmpty(abzl.Rows(rowIndex).Cells(col).Value) Then
+                    If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(rowIndex).Cells(col).Value) Then
                         allEmpty = False
                     End If
                 Next
@@ -132,10 +132,10 @@ Partial Public Class frmUnterlage
             ' earlier call carry over into the next one.
             If (valueFound = False) Then
                 If personNames IsNot Nothing AndAlso advisorNames IsNot Nothing Then
-                    If (abzl.RowCount > 0) Then
+                    If (dgvUnterlagen.RowCount > 0) Then
                         ' The match is against the current row's cell in this column. Its result
                         ' decides whether ConfigureGridColumns fills the second list.
-                        If (personNames.Contains(abzl.Rows(abzl.CurrentRow.Index).Cells(columnIndex).Value.ToString) OrElse advisorNames.Contains(abzl.Rows(abzl.CurrentRow.Index).Cells(columnIndex).Value.ToString)) Then
+                        If (personNames.Contains(dgvUnterlagen.Rows(dgvUnterlagen.CurrentRow.Index).Cells(columnIndex).Value.ToString) OrElse advisorNames.Contains(dgvUnterlagen.Rows(dgvUnterlagen.CurrentRow.Index).Cells(columnIndex).Value.ToString)) Then
                             valueFound = True
                         End If
                     End If
@@ -209,14 +209,14 @@ Partial Public Class frmUnterlage
                 absehen2 = True
             End If
             ' Hidden columns get the header layout above but no option lists.
-            If Not (abzl.Columns(columnIndex).Visible) Then Exit Sub
+            If Not (dgvUnterlagen.Columns(columnIndex).Visible) Then Exit Sub
             Dim valueFound As Boolean = False
             CurrentColumnGrid.Rows.Clear()
             NextColumnGrid.Rows.Clear()
             LoadOptionsGrid(columnIndex, CurrentColumnGrid, valueFound)
             ' For an empty grid or a blank selected row, only the current-column list is loaded
             ' and no placeholder is added.
-            If abzl.Rows.Count = 0 OrElse IsRowBlank(abzl.SelectedCells(0).RowIndex) Then Exit Sub
+            If dgvUnterlagen.Rows.Count = 0 OrElse IsRowBlank(dgvUnterlagen.SelectedCells(0).RowIndex) Then Exit Sub
 
             ' The next column's list is loaded for column 1 always. For other columns it is loaded
             ' only when the current cell matched an entry of a non-empty current list.
@@ -268,8 +268,8 @@ Partial Public Class frmUnterlage
             ' still goes to the column that was asked for.
             If (columnIndex = 5) Then columnIndex = 4
 
-            For i As Int32 = startRow To abzl.Rows.Count - 1
-                If (IsRowBlank(i) OrElse Not String.IsNullOrEmpty(abzl.Rows(i).Cells(columnIndex).Value)) Then
+            For i As Int32 = startRow To dgvUnterlagen.Rows.Count - 1
+                If (IsRowBlank(i) OrElse Not String.IsNullOrEmpty(dgvUnterlagen.Rows(i).Cells(columnIndex).Value)) Then
                     foundRow = i
                     Exit For
                 Else
@@ -283,15 +283,15 @@ Partial Public Class frmUnterlage
             If foundRow = -1 Then
                 ' The number is read from the last grid row, which after sorting holds the highest
                 ' number.
-                AddNewRow(CInt(abzl.Rows(abzl.Rows.Count - 1).Cells(ResourceStrings.LookupString(1733)).Value) + 1)
-                foundRow = abzl.Rows.Count - 1
+                AddNewRow(CInt(dgvUnterlagen.Rows(dgvUnterlagen.Rows.Count - 1).Cells(ResourceStrings.LookupString(1733)).Value) + 1)
+                foundRow = dgvUnterlagen.Rows.Count - 1
             Else
                 Dim AutoNumID As Int32 = ShiftRowNumbers(foundRow)
                 AddNewRow(AutoNumID)
 
             End If
 
-            abzl.CurrentCell = abzl.Rows(foundRow).Cells(colSpalte)
+            dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(foundRow).Cells(colSpalte)
             Return foundRow
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -315,8 +315,8 @@ Partial Public Class frmUnterlage
             ' Re-sorting ascending by the sorted column is what places a row created with a
             ' shifted number at its intended position. With 1,3,4 plus a new row numbered 2, the
             ' new row lands at index 1.
-            abzl.Sort(abzl.SortedColumn, System.ComponentModel.ListSortDirection.Ascending)
-            abzl.Update()
+            dgvUnterlagen.Sort(dgvUnterlagen.SortedColumn, System.ComponentModel.ListSortDirection.Ascending)
+            dgvUnterlagen.Update()
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -329,16 +329,16 @@ Partial Public Class frmUnterlage
     ''' touching anything.
     ''' </summary>
     Private Function ShiftRowNumbers(ByVal rowIndex As Int32) As Int32
-        If abzl.RowCount = 0 Then
+        If dgvUnterlagen.RowCount = 0 Then
             Return 0
         End If
-        Dim Nummer As Int32 = abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(1733)).Value
+        Dim Nummer As Int32 = dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(1733)).Value
 
         Try
             ' This runs bottom-up, and Nummer is read before the loop, so the returned value is
             ' the number from before the shift.
-            For i As Int32 = abzl.RowCount - 1 To rowIndex Step -1
-                abzl.Rows(i).Cells(ResourceStrings.LookupString(1733)).Value = CInt(abzl.Rows(i).Cells(ResourceStrings.LookupString(1733)).Value) + 1
+            For i As Int32 = dgvUnterlagen.RowCount - 1 To rowIndex Step -1
+                dgvUnterlagen.Rows(i).Cells(ResourceStrings.LookupString(1733)).Value = CInt(dgvUnterlagen.Rows(i).Cells(ResourceStrings.LookupString(1733)).Value) + 1
             Next
             Return Nummer
         Catch ex As Exception
@@ -354,7 +354,7 @@ Partial Public Class frmUnterlage
             ' row. If none is found, it falls back to row 0. The new row takes that row's number,
             ' so after sorting it sits at targetRow and pushes that row down.
             For i As Int32 = rowIndex To 0 Step -1
-                If String.IsNullOrEmpty(abzl.Rows(i).Cells(0).Value) OrElse IsRowBlank(i) Then
+                If String.IsNullOrEmpty(dgvUnterlagen.Rows(i).Cells(0).Value) OrElse IsRowBlank(i) Then
                     targetRow = i
                     Exit For
                 End If
@@ -363,7 +363,7 @@ Partial Public Class frmUnterlage
             AddNewRow(AutoNumID)
             FillLinkedCounts()
             ' After the sort, targetRow is the inserted row.
-            abzl.CurrentCell = abzl.Rows(targetRow).Cells(1)
+            dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(targetRow).Cells(1)
 
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -373,7 +373,7 @@ Partial Public Class frmUnterlage
     Private Sub ClearRowCells(ByVal rowIndex As Int32)
         Try
             For col As Int32 = 0 To 7
-                With abzl.Rows(rowIndex).Cells(col)
+                With dgvUnterlagen.Rows(rowIndex).Cells(col)
                     .Value = ""
                 End With
             Next
@@ -384,7 +384,7 @@ Partial Public Class frmUnterlage
 
     Private Sub OnSelectionDialogClick(ByVal sender As Object, ByVal e As EventArgs) Handles NewRowButton.Click
         Try
-            If (abzl.Rows.Count > 0) Then
+            If (dgvUnterlagen.Rows.Count > 0) Then
                 Dim key As Int32
                 Dim s1 As New lorreVel.frmAuswahl
                 With s1
@@ -407,12 +407,12 @@ Partial Public Class frmUnterlage
                 ' Key 0 inserts a row, and key 1 appends one numbered one past the last row. Any
                 ' other choice leaves the grid unchanged.
                 If key = 0 Then
-                    InsertRowBelow(abzl.CurrentCell.RowIndex, 0)
+                    InsertRowBelow(dgvUnterlagen.CurrentCell.RowIndex, 0)
                 Else
                     If key = 1 Then
-                        Dim AutoNumID As Int32 = abzl.Rows(abzl.Rows.Count - 1).Cells(ResourceStrings.LookupString(1733)).Value
+                        Dim AutoNumID As Int32 = dgvUnterlagen.Rows(dgvUnterlagen.Rows.Count - 1).Cells(ResourceStrings.LookupString(1733)).Value
                         AddNewRow(AutoNumID + 1)
-                        abzl.CurrentCell = abzl.Rows(abzl.Rows.Count - 1).Cells(0)
+                        dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(dgvUnterlagen.Rows.Count - 1).Cells(0)
                     Else
                         Exit Sub
                     End If
@@ -421,12 +421,12 @@ Partial Public Class frmUnterlage
                 ' On an empty grid, ShiftRowNumbers returns 0, so the first row is numbered 0.
                 Dim AutoNumID As Int32 = ShiftRowNumbers(0)
                 AddNewRow(AutoNumID)
-                abzl.CurrentCell = abzl.Rows(abzl.Rows.Count - 1).Cells(0)
+                dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(dgvUnterlagen.Rows.Count - 1).Cells(0)
                 ' The catalog choice is locked as soon as the first row exists.
                 CatalogComboBox.Enabled = False
             End If
             MoveToNextEditableCell(ResourceStrings.LookupString(472069))
-            abzl.Update()
+            dgvUnterlagen.Update()
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -455,14 +455,14 @@ Partial Public Class frmUnterlage
     ''' </summary>
     Private Function FindNextRowWithValue(ByVal rowIndex As Int32, ByVal columnIndex As Int32) As Int32
         Try
-            For i As Int32 = rowIndex To abzl.Rows.Count - 1
+            For i As Int32 = rowIndex To dgvUnterlagen.Rows.Count - 1
                 ' The test uses rowIndex, which is advanced by hand, rather than the loop
                 ' variable.
                 If (Not IsRowEmptyUpTo(rowIndex, 4) OrElse IsRowBlank(rowIndex)) Then
                     rowIndex = rowIndex - 1
                     Exit For
                 Else
-                    If Not String.IsNullOrEmpty(abzl.Rows(rowIndex).Cells(columnIndex).Value) Then
+                    If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(rowIndex).Cells(columnIndex).Value) Then
                         rowIndex = rowIndex + 1
                         Continue For
                     Else
@@ -470,8 +470,8 @@ Partial Public Class frmUnterlage
                     End If
                 End If
             Next
-            If (rowIndex > abzl.Rows.Count - 1) Then
-                rowIndex = abzl.Rows.Count - 1
+            If (rowIndex > dgvUnterlagen.Rows.Count - 1) Then
+                rowIndex = dgvUnterlagen.Rows.Count - 1
             End If
             Return rowIndex
 
@@ -507,50 +507,50 @@ Partial Public Class frmUnterlage
                         ' filled. If none exists, the loop leaves markerRow at -1 and the row
                         ' passed in is kept.
                         For markerRow = rowIndex To 0 Step -1
-                            If Not String.IsNullOrEmpty(abzl.Rows(markerRow).Cells(3).Value) Then
+                            If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(markerRow).Cells(3).Value) Then
                                 Exit For
                             End If
                         Next
                         If (markerRow <> -1) Then
-                            If Not String.IsNullOrEmpty(abzl.Rows(markerRow).Cells(columnIndex).Value) Then
+                            If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(markerRow).Cells(columnIndex).Value) Then
                                 rowIndex = FindNextRowWithValue(markerRow + 1, columnIndex)
                             Else
                                 rowIndex = markerRow
                             End If
                         End If
                     End If
-                    If String.IsNullOrEmpty(abzl.Rows(rowIndex).Cells(columnIndex).Value) Then
+                    If String.IsNullOrEmpty(dgvUnterlagen.Rows(rowIndex).Cells(columnIndex).Value) Then
                         ' Writing into a grid with at most one row also locks the catalog choice.
-                        If abzl.Rows.Count <= 1 Then
+                        If dgvUnterlagen.Rows.Count <= 1 Then
                             CatalogComboBox.Enabled = False
                         End If
-                        abzl.Rows(rowIndex).Cells(columnIndex).Value = value
+                        dgvUnterlagen.Rows(rowIndex).Cells(columnIndex).Value = value
                         ' Filling column 1 refreshes the count column from a lookup keyed by
                         ' another cell of the same row.
                         If (columnIndex = 1) Then
-                            abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(65165)).Value = LookupCountByProject(abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(478680)).Value).ToString
+                            dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(65165)).Value = LookupCountByProject(dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(478680)).Value).ToString
                         End If
 
-                        abzl.CurrentCell = abzl.Rows(rowIndex).Cells(columnIndex)
+                        dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(rowIndex).Cells(columnIndex)
                     Else
                         ' An occupied target cell is never overwritten. The value goes into a
                         ' newly inserted row further down instead.
                         rowIndex = FindNextEmptyRow(rowIndex + 1, columnIndex)
-                        abzl.Rows(rowIndex).Cells(columnIndex).Value = value
+                        dgvUnterlagen.Rows(rowIndex).Cells(columnIndex).Value = value
                         If (columnIndex = 1) Then
-                            abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(65165)).Value = LookupCountByProject(abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(478680)).Value).ToString
+                            dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(65165)).Value = LookupCountByProject(dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(478680)).Value).ToString
                         End If
                     End If
                     ' In the comment column, a row whose count cell is still empty gets a fixed
                     ' marker in column 8.
-                    If columnIndex = _commentColumn AndAlso String.IsNullOrEmpty(abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(65165)).Value) Then
-                        abzl.Rows(rowIndex).Cells(8).Value = ResourceStrings.LookupString(29313)
+                    If columnIndex = _commentColumn AndAlso String.IsNullOrEmpty(dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(65165)).Value) Then
+                        dgvUnterlagen.Rows(rowIndex).Cells(8).Value = ResourceStrings.LookupString(29313)
                     End If
                 End If
                 MoveToNextEditableCell(ResourceStrings.LookupString(472069))
                 ResetCellEditState()
             End With
-            abzl.Update()
+            dgvUnterlagen.Update()
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try

@@ -15,17 +15,17 @@ Partial Public Class frmUnterlage
             End If
             ' An empty grid first gets a row and a current cell, so SelectedCells(0) below has a
             ' row. This happens before the header and permission checks.
-            If abzl.Rows.Count = 0 Then
+            If dgvUnterlagen.Rows.Count = 0 Then
                 AddNewRow(ShiftRowNumbers(0))
-                abzl.CurrentCell = abzl.Rows(abzl.Rows.Count() - 1).Cells(0)
-            ElseIf abzl.SelectedCells.Count = 0 Then
+                dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(dgvUnterlagen.Rows.Count() - 1).Cells(0)
+            ElseIf dgvUnterlagen.SelectedCells.Count = 0 Then
                 Exit Sub
             End If
             ' Header clicks end here, after any first-row insertion.
             If g.RowIndex = -1 Then
                 Exit Sub
             End If
-            Dim i As Integer = abzl.SelectedCells(0).RowIndex
+            Dim i As Integer = dgvUnterlagen.SelectedCells(0).RowIndex
             Dim j As String = CallByName(CallByName(e, ResourceStrings.LookupString(472079), CallType.Get, 0),
                                          ResourceStrings.LookupString(44094), CallType.Get)
             Dim k As Integer
@@ -42,7 +42,7 @@ Partial Public Class frmUnterlage
             Else
                 CommitCellEdit(i, k, j)
             End If
-            abzl.Focus()
+            dgvUnterlagen.Focus()
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -75,11 +75,11 @@ Partial Public Class frmUnterlage
             ' An image cell keeps a marker text while column 1 of its row still has a value,
             ' otherwise it is emptied.
             If g = frmUnterlage.AttachmentType.Bilder AndAlso
-                    Not String.IsNullOrEmpty(abzl.Rows(e).Cells(1).Value) Then
-                abzl.Rows(e).Cells(g).Value = ResourceStrings.LookupString(29313)
+                    Not String.IsNullOrEmpty(dgvUnterlagen.Rows(e).Cells(1).Value) Then
+                dgvUnterlagen.Rows(e).Cells(g).Value = ResourceStrings.LookupString(29313)
 
             Else
-                abzl.Rows(e).Cells(g).Value = ""
+                dgvUnterlagen.Rows(e).Cells(g).Value = ""
             End If
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -88,7 +88,7 @@ Partial Public Class frmUnterlage
     Private Sub RefreshRowRange(e As Integer, g As frmUnterlage.AttachmentType, o As Integer)
         Try
             ' A start row past the end of the grid does nothing.
-            If e > abzl.Rows.Count - 1 Then
+            If e > dgvUnterlagen.Rows.Count - 1 Then
                 Exit Sub
             End If
             ' Rows are processed from o upward to e.
@@ -103,8 +103,8 @@ Partial Public Class frmUnterlage
 
     Private Sub MoveCellsUp(e As Integer)
         Try
-            Dim i As Integer = abzl.SelectedCells(0).RowIndex
-            Dim k As Integer = abzl.SelectedCells(0).ColumnIndex
+            Dim i As Integer = dgvUnterlagen.SelectedCells(0).RowIndex
+            Dim k As Integer = dgvUnterlagen.SelectedCells(0).ColumnIndex
             Dim j As Integer
             Dim g() As Integer
             ' The selected column decides which columns are pulled up together. Column 1 carries
@@ -127,13 +127,13 @@ Partial Public Class frmUnterlage
                         MoveRecordUp(j)
                         Continue For
                     End If
-                    abzl.Rows(j).Cells(g(k)).Value = abzl.Rows(j + 1).Cells(g(k)).Value
-                    abzl.Rows(j + 1).Cells(g(k)).Value = ""
+                    dgvUnterlagen.Rows(j).Cells(g(k)).Value = dgvUnterlagen.Rows(j + 1).Cells(g(k)).Value
+                    dgvUnterlagen.Rows(j + 1).Cells(g(k)).Value = ""
                 Next
             Next
             For j = i + e - 1 To i Step -1
                 If IsRowBlank(j + 1) Then
-                    abzl.Rows.RemoveAt(j + 1)
+                    dgvUnterlagen.Rows.RemoveAt(j + 1)
                 End If
             Next
         Catch ex As Exception
@@ -143,9 +143,9 @@ Partial Public Class frmUnterlage
 
     Private Sub CollapseBlankRows(e As Integer)
         Try
-            Dim j As Integer = abzl.SelectedCells(0).ColumnIndex
+            Dim j As Integer = dgvUnterlagen.SelectedCells(0).ColumnIndex
             ' There is nothing below to collapse when e is the last or second-to-last row.
-            If e >= abzl.Rows.Count - 1 Then
+            If e >= dgvUnterlagen.Rows.Count - 1 Then
                 Exit Sub
             End If
             ' i starts at 1 because the selected row itself is part of the shift. If e = 2, rows 3
@@ -153,25 +153,25 @@ Partial Public Class frmUnterlage
             Dim i As Integer = 1
             ' The last row is never scanned. The scan stops at a blank row, a new column 0 entry,
             ' or a row already filled in the governing column.
-            For k As Integer = e + 1 To abzl.Rows.Count - 2
+            For k As Integer = e + 1 To dgvUnterlagen.Rows.Count - 2
                 If IsRowBlank(k) OrElse
-           Not String.IsNullOrEmpty(abzl.Rows(k).Cells(0).Value) Then
+           Not String.IsNullOrEmpty(dgvUnterlagen.Rows(k).Cells(0).Value) Then
                     Exit For
                 End If
                 Select Case j
                     Case 1
-                        If Not String.IsNullOrEmpty(abzl.Rows(k).Cells(j).Value) Then
+                        If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(k).Cells(j).Value) Then
                             Exit For
                         End If
                     Case 2, 3
-                        If Not (String.IsNullOrEmpty(abzl.Rows(k).Cells(2).Value) AndAlso
-                                String.IsNullOrEmpty(abzl.Rows(k).Cells(3).Value)) Then
+                        If Not (String.IsNullOrEmpty(dgvUnterlagen.Rows(k).Cells(2).Value) AndAlso
+                                String.IsNullOrEmpty(dgvUnterlagen.Rows(k).Cells(3).Value)) Then
                             Exit For
                         End If
                     ' Columns 4 and 5 hang under column 3, so the scan stops at the next column 3
                     ' entry.
                     Case 4, 5
-                        If Not String.IsNullOrEmpty(abzl.Rows(k).Cells(3).Value) Then
+                        If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(k).Cells(3).Value) Then
                             Exit For
                         End If
                 End Select
@@ -188,17 +188,17 @@ Partial Public Class frmUnterlage
             ' A cell belongs to the nearest filled parent column in its row: column 0, then 1,
             ' then 3 for deeper columns. If a parent is filled here the selection stays, otherwise
             ' it moves up one row.
-            If e >= 1 AndAlso Not String.IsNullOrEmpty(abzl.Rows(abzl.SelectedCells(0).RowIndex).Cells(0).Value) Then
+            If e >= 1 AndAlso Not String.IsNullOrEmpty(dgvUnterlagen.Rows(dgvUnterlagen.SelectedCells(0).RowIndex).Cells(0).Value) Then
                 Exit Sub
             End If
-            If e >= 2 AndAlso Not String.IsNullOrEmpty(abzl.Rows(abzl.SelectedCells(0).RowIndex).Cells(1).Value) Then
+            If e >= 2 AndAlso Not String.IsNullOrEmpty(dgvUnterlagen.Rows(dgvUnterlagen.SelectedCells(0).RowIndex).Cells(1).Value) Then
                 Exit Sub
             End If
-            If e >= 4 AndAlso Not String.IsNullOrEmpty(abzl.Rows(abzl.SelectedCells(0).RowIndex).Cells(3).Value) Then
+            If e >= 4 AndAlso Not String.IsNullOrEmpty(dgvUnterlagen.Rows(dgvUnterlagen.SelectedCells(0).RowIndex).Cells(3).Value) Then
                 Exit Sub
             End If
-            If abzl.SelectedCells(0).RowIndex > 0 Then
-                abzl.CurrentCell = abzl.Rows(abzl.SelectedCells(0).RowIndex - 1).Cells(abzl.SelectedCells(0).ColumnIndex)
+            If dgvUnterlagen.SelectedCells(0).RowIndex > 0 Then
+                dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(dgvUnterlagen.SelectedCells(0).RowIndex - 1).Cells(dgvUnterlagen.SelectedCells(0).ColumnIndex)
             End If
 
         Catch ex As Exception
@@ -210,13 +210,13 @@ Partial Public Class frmUnterlage
              Handles DeleteRowButton.Click
         Try
             If PermissionLevel < 2 Then Exit Sub
-            If abzl.SelectedCells.Count > 0 Then
-                Dim l As Integer = abzl.SelectedCells(0).RowIndex
-                Dim i As Integer = abzl.SelectedCells(0).ColumnIndex
+            If dgvUnterlagen.SelectedCells.Count > 0 Then
+                Dim l As Integer = dgvUnterlagen.SelectedCells(0).RowIndex
+                Dim i As Integer = dgvUnterlagen.SelectedCells(0).ColumnIndex
                 Dim j As Integer = l
                 ' A fully blank row is removed at once, without confirmation.
                 If IsRowBlank(l) Then
-                    abzl.Rows.RemoveAt(l)
+                    dgvUnterlagen.Rows.RemoveAt(l)
                     Exit Sub
                 End If
                 ' Columns 0, 1 and 3 ask with one message and column 11 with another. Other
@@ -236,61 +236,61 @@ Partial Public Class frmUnterlage
                 ' at a blank row or at the next row with its own value in column i. For example,
                 ' deleting in row 3 when rows 4 and 5 are empty in that column and row 6 has a
                 ' value gives j = 5.
-                For k As Integer = l To abzl.Rows.Count - 1
-                    If IsRowBlank(k) OrElse (k <> l AndAlso Not String.IsNullOrEmpty(abzl.Rows(k).Cells(i).Value)) Then
+                For k As Integer = l To dgvUnterlagen.Rows.Count - 1
+                    If IsRowBlank(k) OrElse (k <> l AndAlso Not String.IsNullOrEmpty(dgvUnterlagen.Rows(k).Cells(i).Value)) Then
                         Exit For
                     Else
                         j = k
                     End If
                 Next
                 RefreshRowRange(l, i, j)
-                abzl.Update()
+                dgvUnterlagen.Update()
 
                 ' Walk bottom-up so that removing a row does not shift rows not yet visited. If
                 ' the selection sits on a row about to go, it moves up one row first so a
                 ' selection remains.
                 For k As Integer = j To l Step -1
                     If IsRowBlank(k) Then
-                        If abzl.SelectedCells(0).RowIndex = k AndAlso abzl.SelectedCells(0).RowIndex >
+                        If dgvUnterlagen.SelectedCells(0).RowIndex = k AndAlso dgvUnterlagen.SelectedCells(0).RowIndex >
                         0 Then
-                            abzl.CurrentCell =
-                         abzl.Rows(abzl.SelectedCells(0).RowIndex - 1).Cells(
-                         abzl.SelectedCells(0).ColumnIndex)
+                            dgvUnterlagen.CurrentCell =
+                         dgvUnterlagen.Rows(dgvUnterlagen.SelectedCells(0).RowIndex - 1).Cells(
+                         dgvUnterlagen.SelectedCells(0).ColumnIndex)
                         End If
-                        abzl.Rows.RemoveAt(k)
+                        dgvUnterlagen.Rows.RemoveAt(k)
                     End If
                 Next
 
-                If abzl.SelectedCells.Count > 0 Then
-                    If String.IsNullOrEmpty(abzl.SelectedCells(0).Value) AndAlso
-                 Not IsRowBlank(abzl.SelectedCells(0).RowIndex) Then
+                If dgvUnterlagen.SelectedCells.Count > 0 Then
+                    If String.IsNullOrEmpty(dgvUnterlagen.SelectedCells(0).Value) AndAlso
+                 Not IsRowBlank(dgvUnterlagen.SelectedCells(0).RowIndex) Then
                         ' Column 2 or 3 collapses only when its sibling column and column 1 are
                         ' both empty in the original row l.
                         Select Case i
                             Case 1
-                                CollapseBlankRows(abzl.SelectedCells(0).RowIndex)
+                                CollapseBlankRows(dgvUnterlagen.SelectedCells(0).RowIndex)
                             Case 2
-                                If String.IsNullOrEmpty(abzl.Rows(l).Cells(3).Value) AndAlso
-                            String.IsNullOrEmpty(abzl.Rows(l).Cells(1).Value) Then
-                                    CollapseBlankRows(abzl.SelectedCells(0).RowIndex)
+                                If String.IsNullOrEmpty(dgvUnterlagen.Rows(l).Cells(3).Value) AndAlso
+                            String.IsNullOrEmpty(dgvUnterlagen.Rows(l).Cells(1).Value) Then
+                                    CollapseBlankRows(dgvUnterlagen.SelectedCells(0).RowIndex)
                                 End If
                             Case 3
-                                If String.IsNullOrEmpty(abzl.Rows(l).Cells(2).Value) AndAlso
-                            String.IsNullOrEmpty(abzl.Rows(l).Cells(1).Value) Then
-                                    CollapseBlankRows(abzl.SelectedCells(0).RowIndex)
+                                If String.IsNullOrEmpty(dgvUnterlagen.Rows(l).Cells(2).Value) AndAlso
+                            String.IsNullOrEmpty(dgvUnterlagen.Rows(l).Cells(1).Value) Then
+                                    CollapseBlankRows(dgvUnterlagen.SelectedCells(0).RowIndex)
                                 End If
                             Case 4, 5
-                                CollapseBlankRows(abzl.SelectedCells(0).RowIndex)
+                                CollapseBlankRows(dgvUnterlagen.SelectedCells(0).RowIndex)
                         End Select
-                        If String.IsNullOrEmpty(abzl.Rows(abzl.SelectedCells(0).RowIndex).Cells(i).Value) Then
+                        If String.IsNullOrEmpty(dgvUnterlagen.Rows(dgvUnterlagen.SelectedCells(0).RowIndex).Cells(i).Value) Then
                             SelectPreviousRowIfEmpty(i)
                         End If
                     End If
                 Else
                     ' Rows.Count - 1 > 0 means at least two rows remain. The last row is then
                     ' selected in the same column.
-                    If abzl.Rows.Count - 1 > 0 Then
-                        abzl.CurrentCell = abzl.Rows(abzl.Rows.Count() - 1).Cells(i)
+                    If dgvUnterlagen.Rows.Count - 1 > 0 Then
+                        dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(dgvUnterlagen.Rows.Count() - 1).Cells(i)
 
                     End If
                 End If
@@ -304,7 +304,7 @@ Partial Public Class frmUnterlage
 
     Private Sub LoadRecord(e As Integer)
         Try
-            Dim i As Integer = abzl.Rows(e).Cells(ResourceStrings.LookupString(478680)).Value
+            Dim i As Integer = dgvUnterlagen.Rows(e).Cells(ResourceStrings.LookupString(478680)).Value
             Dim j As DBDaten
             j = New DBDaten(AppGlobals.FDB)
             j.HoleDaten(ResourceStrings.LookupString(472432) & i & ResourceStrings.LookupString(472401) & ProjectName & ResourceStrings.LookupString(22239), True, False)
@@ -317,8 +317,8 @@ Partial Public Class frmUnterlage
         Try
             ' Both ids are read as Integer, so an empty id cell throws and is reported by the
             ' handler.
-            Dim i As Integer = abzl.Rows(e).Cells(ResourceStrings.LookupString(478680)).Value
-            Dim j As Integer = abzl.Rows(e + 1).Cells(ResourceStrings.LookupString(478680)).Value
+            Dim i As Integer = dgvUnterlagen.Rows(e).Cells(ResourceStrings.LookupString(478680)).Value
+            Dim j As Integer = dgvUnterlagen.Rows(e + 1).Cells(ResourceStrings.LookupString(478680)).Value
             Dim k As DBDaten = New DBDaten(AppGlobals.FDB)
             ' The records linked to row e+1 in this project get row e's id in their first field.
             ' This keeps the images with the text moved up.
@@ -327,8 +327,8 @@ Partial Public Class frmUnterlage
                 k.Tabelle.Rows(m)(0) = i
             Next
             k.Speichern("", Nothing)
-            abzl.Rows(e).Cells(11).Value = abzl.Rows(e + 1).Cells(11).Value
-            abzl.Rows(e + 1).Cells(11).Value = ""
+            dgvUnterlagen.Rows(e).Cells(11).Value = dgvUnterlagen.Rows(e + 1).Cells(11).Value
+            dgvUnterlagen.Rows(e + 1).Cells(11).Value = ""
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
         End Try
@@ -338,10 +338,10 @@ Partial Public Class frmUnterlage
         Try
             ' Below level 2 the buttons keep their current state.
             If AccessLevel < 2 Or PermissionLevel < 2 Then Exit Sub
-            If abzl.Rows.Count > 0 Then
+            If dgvUnterlagen.Rows.Count > 0 Then
                 UnderlayButton.Enabled = True
                 ' Delete is enabled only for exactly one selected cell.
-                If abzl.SelectedCells.Count = 1 Then
+                If dgvUnterlagen.SelectedCells.Count = 1 Then
                     DeleteRowButton.Enabled = True
                 Else
                     DeleteRowButton.Enabled = False

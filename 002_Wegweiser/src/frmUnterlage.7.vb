@@ -9,38 +9,38 @@ Partial Public Class frmUnterlage
       Try
          Dim IstspalteLeer As Boolean
          Dim ersterZeilenLoeschcheck As Boolean
-         ersterZeilenLoeschcheck = String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
+         ersterZeilenLoeschcheck = String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(e.ColumnIndex).Value)
 
          If ersterZeilenLoeschcheck Then
             IstspalteLeer = True
          End If
 
-         If e.RowIndex > 0 And e.RowIndex <= abzl.Rows.Count - 1 Then
-            If Not String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(0).Value) _
-            Or Not String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(1).Value) _
-            Or Not String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(3).Value) Then
+         If e.RowIndex > 0 And e.RowIndex <= dgvUnterlagen.Rows.Count - 1 Then
+            If Not String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(0).Value) _
+            Or Not String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(1).Value) _
+            Or Not String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(3).Value) Then
                'Es ist mindestens ein Wert in der Zeile vorhanden
 
-               If e.ColumnIndex = 0 And String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(0).Value) Then
+               If e.ColumnIndex = 0 And String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(0).Value) Then
                   IstspalteLeer = True
                End If
 
-               If e.ColumnIndex <= 2 And String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(1).Value) And String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(0).Value) Then
+               If e.ColumnIndex <= 2 And String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(1).Value) And String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(0).Value) Then
                   IstspalteLeer = True
                End If
 
-               If e.ColumnIndex <= 3 And String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(3).Value) And String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(1).Value) And String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(0).Value) Then
+               If e.ColumnIndex <= 3 And String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(3).Value) And String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(1).Value) And String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(0).Value) Then
                   IstspalteLeer = True
                End If
 
                'Kontrolle in der letzten Spalte
                If e.RowIndex > 1 Then
                   'nur ab zweiter Zeile nach einer Zwischenüberschrift
-                  If e.ColumnIndex = 6 And String.IsNullOrEmpty(abzl.Rows(e.RowIndex - 1).Cells(1).Value) Then
+                  If e.ColumnIndex = 6 And String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex - 1).Cells(1).Value) Then
                      IstspalteLeer = True
                   End If
 
-                  If e.ColumnIndex = 6 And String.IsNullOrEmpty(abzl.Rows(e.RowIndex).Cells(1).Value) Then
+                  If e.ColumnIndex = 6 And String.IsNullOrEmpty(dgvUnterlagen.Rows(e.RowIndex).Cells(1).Value) Then
                      IstspalteLeer = True
                   End If
 
@@ -51,9 +51,9 @@ Partial Public Class frmUnterlage
          If Not IstspalteLeer Then
             ' Runs only when a row follows the edited one. For example, an edit in row 3 of 10
             ' rows updates rows 3 to 9 of that column.
-            If e.RowIndex + 1 < abzl.Rows.Count Then
-               For ii As Integer = e.RowIndex To abzl.Rows.Count - 1
-                  abzl.UpdateCellValue(e.ColumnIndex, ii)
+            If e.RowIndex + 1 < dgvUnterlagen.Rows.Count Then
+               For ii As Integer = e.RowIndex To dgvUnterlagen.Rows.Count - 1
+                  dgvUnterlagen.UpdateCellValue(e.ColumnIndex, ii)
                Next
             End If
          End If
@@ -112,13 +112,13 @@ Partial Public Class frmUnterlage
          AnzahlVorhandenerZeilen = False
 
          If e.ColumnIndex = 0 Then
-            If abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value <> _filterText Then
+            If dgvUnterlagen.Rows(e.RowIndex).Cells(e.ColumnIndex).Value <> _filterText Then
                'Gab es eine Veränderung, dann prüfe ob andere untergeordnete Unterlagen vorhanden sind
                'wenn ja und überschrieben wird, dann setze Meldung
                Dim DBDatenN As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
 
                ' Single quotes are doubled so the value can sit inside a quoted SQL literal.
-               DBDatenN.HoleDaten(ResourceStrings.LookupString(473638) & Convert.ToString(abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value).Replace("'", "''") & ResourceStrings.LookupString(22239), True, False)
+               DBDatenN.HoleDaten(ResourceStrings.LookupString(473638) & Convert.ToString(dgvUnterlagen.Rows(e.RowIndex).Cells(e.ColumnIndex).Value).Replace("'", "''") & ResourceStrings.LookupString(22239), True, False)
 
                Dim anzAltObj As Integer, anzNeuObj As Integer
 
@@ -135,7 +135,7 @@ Partial Public Class frmUnterlage
                If anzNeuObj > 0 And anzAltObj = 0 Then
                   If MsgBox(ResourceStrings.LookupString(473610), vbYesNo + vbDefaultButton1, ResourceStrings.LookupString(15481)) = vbNo Then
                      'Zellwert wird rückgängig gemacht
-                     abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _filterText
+                     dgvUnterlagen.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _filterText
                      Exit Sub
                   End If
                End If
@@ -145,23 +145,23 @@ Partial Public Class frmUnterlage
          ButtonPanel.HasChanged = True
 
          'Prüfung, ob Zeilen gelöscht werden
-         If abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot Nothing Then
-            If abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString.Trim = "" Then
+         If dgvUnterlagen.Rows(e.RowIndex).Cells(e.ColumnIndex).Value IsNot Nothing Then
+            If dgvUnterlagen.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString.Trim = "" Then
                AnzahlVorhandenerZeilen = True
-               abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _filterText
+               dgvUnterlagen.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _filterText
             End If
          Else
             AnzahlVorhandenerZeilen = True
-            abzl.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _filterText
+            dgvUnterlagen.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = _filterText
          End If
 
          ' Column 6 of a row is judged by column 1 of the row above, so an edit in column 0 or 1
          ' repaints from the previous row down. For example, an edit in row 4 repaints rows 3 to
          ' the end, columns 0 to 6.
-         If e.RowIndex < abzl.Rows.Count And e.RowIndex > 0 And e.ColumnIndex <= 1 Then
-            For jj As Integer = e.RowIndex - 1 To abzl.Rows.Count - 1
+         If e.RowIndex < dgvUnterlagen.Rows.Count And e.RowIndex > 0 And e.ColumnIndex <= 1 Then
+            For jj As Integer = e.RowIndex - 1 To dgvUnterlagen.Rows.Count - 1
                For ii As Integer = 0 To 6
-                  abzl.InvalidateCell(abzl.Rows(jj).Cells(ii))
+                  dgvUnterlagen.InvalidateCell(dgvUnterlagen.Rows(jj).Cells(ii))
                Next
             Next
          End If
@@ -215,21 +215,21 @@ Partial Public Class frmUnterlage
 
          If Editcellle Then 'Soll Zelle editiert werden (dann true)
             'gegebenenfalls prüfen ob die Zelle bereits editiert wird
-            If abzl.SelectedCells.Count = 1 AndAlso abzl.SelectedCells(0).ColumnIndex = spaltenIndex AndAlso abzl.SelectedCells(0).RowIndex = zeilenindex Then
-               abzl.BeginEdit(True)
+            If dgvUnterlagen.SelectedCells.Count = 1 AndAlso dgvUnterlagen.SelectedCells(0).ColumnIndex = spaltenIndex AndAlso dgvUnterlagen.SelectedCells(0).RowIndex = zeilenindex Then
+               dgvUnterlagen.BeginEdit(True)
             End If
          End If
 
          aktRowFix = zeilenindex
          ' Repaints every column from the given row to the end. Update then paints at once instead
          ' of waiting for the message loop.
-         For row = aktRowFix To abzl.Rows.Count - 1
-            For aktCol = 0 To abzl.ColumnCount - 1
-               abzl.InvalidateCell(abzl.Rows(row).Cells(aktCol))
+         For row = aktRowFix To dgvUnterlagen.Rows.Count - 1
+            For aktCol = 0 To dgvUnterlagen.ColumnCount - 1
+               dgvUnterlagen.InvalidateCell(dgvUnterlagen.Rows(row).Cells(aktCol))
             Next
          Next
 
-         abzl.Update()
+         dgvUnterlagen.Update()
 
       Catch ex As Exception
          lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
@@ -238,10 +238,10 @@ Partial Public Class frmUnterlage
 
    Private Sub MoveToNextEditableCell(Optional ByVal navigation As String = "sonst")
       ' With no selection, falls back to column 0 and the first cell, if there is one.
-      If abzl.SelectedCells.Count = 0 Then
+      If dgvUnterlagen.SelectedCells.Count = 0 Then
          ConfigureGridColumns(0)
-         If abzl.Rows.Count > 0 Then
-            abzl.CurrentCell = abzl.Rows(0).Cells(0)
+         If dgvUnterlagen.Rows.Count > 0 Then
+            dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(0).Cells(0)
          End If
          Exit Sub
       End If
@@ -253,8 +253,8 @@ Partial Public Class frmUnterlage
          Dim ZeilID As Integer
          Dim rowfound As Boolean : rowfound = False
 
-         aktZeile = abzl.SelectedCells(0).RowIndex
-         aktSpalte = abzl.SelectedCells(0).ColumnIndex
+         aktZeile = dgvUnterlagen.SelectedCells(0).RowIndex
+         aktSpalte = dgvUnterlagen.SelectedCells(0).ColumnIndex
 
          ZeilID = aktZeile
          SpalID = aktSpalte
@@ -265,16 +265,16 @@ Partial Public Class frmUnterlage
                ' the last row, it takes the first filled cell among columns 0 to 5 of the last
                ' row.
                Do While Not rowfound
-                  If String.IsNullOrEmpty(abzl.Rows(ZeilID).Cells(SpalID).Value) Then
+                  If String.IsNullOrEmpty(dgvUnterlagen.Rows(ZeilID).Cells(SpalID).Value) Then
                      If IsRowBlank(ZeilID) Then
                         SpalID = 0
                         rowfound = True
-                     ElseIf Not ZeilID + 1 > abzl.Rows.Count - 1 Then
+                     ElseIf Not ZeilID + 1 > dgvUnterlagen.Rows.Count - 1 Then
                         ZeilID = ZeilID + 1
                      Else
-                        ZeilID = abzl.Rows.Count - 1
+                        ZeilID = dgvUnterlagen.Rows.Count - 1
                         SpalID = 0
-                        Do While String.IsNullOrEmpty(abzl.Rows(ZeilID).Cells(SpalID).Value) And SpalID <= 4
+                        Do While String.IsNullOrEmpty(dgvUnterlagen.Rows(ZeilID).Cells(SpalID).Value) And SpalID <= 4
                            SpalID = SpalID + 1
                         Loop
                         rowfound = True
@@ -287,10 +287,10 @@ Partial Public Class frmUnterlage
                ' Right: skips empty cells up to column 5. If all of them are empty, it returns to
                ' the starting column.
                If navigation = ResourceStrings.LookupString(474063) Then
-                  Do While String.IsNullOrEmpty(abzl.Rows(ZeilID).Cells(SpalID).Value) And SpalID <= 4
+                  Do While String.IsNullOrEmpty(dgvUnterlagen.Rows(ZeilID).Cells(SpalID).Value) And SpalID <= 4
                      SpalID = SpalID + 1
                   Loop
-                  If String.IsNullOrEmpty(abzl.Rows(ZeilID).Cells(SpalID).Value) Then
+                  If String.IsNullOrEmpty(dgvUnterlagen.Rows(ZeilID).Cells(SpalID).Value) Then
                      SpalID = aktSpalte
                   Else
                      rowfound = True
@@ -301,7 +301,7 @@ Partial Public Class frmUnterlage
                ' jump to 3. From column 0 it moves up one row, using the same mapping on the start
                ' column. At row 0 it stops in column 0.
                Do While Not rowfound
-                  If String.IsNullOrEmpty(abzl.Rows(ZeilID).Cells(SpalID).Value) Then
+                  If String.IsNullOrEmpty(dgvUnterlagen.Rows(ZeilID).Cells(SpalID).Value) Then
                      If SpalID = 6 Or SpalID = 9 Then
                         SpalID = 1
                      ElseIf SpalID > 3 Then
@@ -327,7 +327,7 @@ Partial Public Class frmUnterlage
                      ' Starting in column 6 or 9, the search falls back to column 0 when the found
                      ' row has nothing in column 1.
                      If aktSpalte = 6 Or aktSpalte = 9 Then
-                        If String.IsNullOrEmpty(abzl.Rows(ZeilID).Cells(1).Value) Then
+                        If String.IsNullOrEmpty(dgvUnterlagen.Rows(ZeilID).Cells(1).Value) Then
                            SpalID = 0
                         Else
                            SpalID = aktSpalte
@@ -344,20 +344,20 @@ Partial Public Class frmUnterlage
          ' CurrentCell is reassigned only on a real move, and only then is the stored edit state
          ' cleared.
          If Not SpalID = aktSpalte Or Not ZeilID = aktZeile Then
-            abzl.CurrentCell = abzl.Rows(ZeilID).Cells(SpalID)
+            dgvUnterlagen.CurrentCell = dgvUnterlagen.Rows(ZeilID).Cells(SpalID)
             ResetCellEditState()
          End If
 
-         If Not String.IsNullOrEmpty(abzl.CurrentCell.Value) Then
+         If Not String.IsNullOrEmpty(dgvUnterlagen.CurrentCell.Value) Then
             Dim DBDatenZ As New lorreVel.DBDaten(AppGlobals.SecondaryConnection)
             Dim kopfZeile As Integer = ZeilID
             ' Searches upward for the nearest row with a column 0 value and stops at row 0. The ID
             ' is looked up by that value.
-            Do While String.IsNullOrEmpty(abzl.Rows(kopfZeile).Cells(0).Value)
+            Do While String.IsNullOrEmpty(dgvUnterlagen.Rows(kopfZeile).Cells(0).Value)
                If kopfZeile = 0 Then Exit Do
                kopfZeile = kopfZeile - 1
             Loop
-            DBDatenZ.HoleDaten(ResourceStrings.LookupString(471796) & abzl.Rows(kopfZeile).Cells(0).Value.ToString.Replace("'", "''") & ResourceStrings.LookupString(22239), True, False)
+            DBDatenZ.HoleDaten(ResourceStrings.LookupString(471796) & dgvUnterlagen.Rows(kopfZeile).Cells(0).Value.ToString.Replace("'", "''") & ResourceStrings.LookupString(22239), True, False)
             If DBDatenZ.AnzahlZeilen > 0 Then
                SelectedItemId = CInt(DBDatenZ.Tabelle.Rows(0)(ResourceStrings.LookupString(471769)).ToString)
             End If
@@ -375,10 +375,10 @@ Partial Public Class frmUnterlage
 
    Private Sub MarkChangedOnCellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
       Try
-         If abzl.Rows.Count > 0 Then
+         If dgvUnterlagen.Rows.Count > 0 Then
             ' Clicks in the document column do not mark the record changed, and neither does
             ' anything that happens before loading ends.
-            If IsLoaded AndAlso Not abzl.CurrentCell.ColumnIndex = abzl.Columns(ResourceStrings.LookupString(65165)).Index Then
+            If IsLoaded AndAlso Not dgvUnterlagen.CurrentCell.ColumnIndex = dgvUnterlagen.Columns(ResourceStrings.LookupString(65165)).Index Then
                ButtonPanel.HasChanged = True
             End If
          End If
@@ -390,25 +390,25 @@ Partial Public Class frmUnterlage
    Private Sub ShowCellEditor()
       Dim aktPos As System.Drawing.Point
       Try
-         If abzl.SelectedCells.Count = 0 Then Exit Sub
+         If dgvUnterlagen.SelectedCells.Count = 0 Then Exit Sub
 
          Dim aktZeile As Integer
          Dim aktSpalte As Integer
-         aktZeile = abzl.SelectedCells(0).RowIndex
-         aktSpalte = abzl.SelectedCells(0).ColumnIndex
+         aktZeile = dgvUnterlagen.SelectedCells(0).RowIndex
+         aktSpalte = dgvUnterlagen.SelectedCells(0).ColumnIndex
 
          If aktZeile > -1 Then
             Dim breite As Integer = 0
             Dim sichtbareZeilen As Integer
             For ii As Integer = 0 To aktSpalte - 1
-               breite = breite + abzl.Columns(ii).Width
+               breite = breite + dgvUnterlagen.Columns(ii).Width
             Next
             ' X is the sum of the widths of the columns left of the current one, counted from
             ' column 0.
-            aktPos.X = abzl.Location.X + breite
+            aktPos.X = dgvUnterlagen.Location.X + breite
 
-            If aktZeile > abzl.FirstDisplayedScrollingRowIndex Then
-               sichtbareZeilen = aktZeile - abzl.FirstDisplayedScrollingRowIndex
+            If aktZeile > dgvUnterlagen.FirstDisplayedScrollingRowIndex Then
+               sichtbareZeilen = aktZeile - dgvUnterlagen.FirstDisplayedScrollingRowIndex
             Else
                sichtbareZeilen = 0
             End If
@@ -418,24 +418,24 @@ Partial Public Class frmUnterlage
             ' + 66 + 22 + 12 = top + 100. Rows(1) exists here because the current row is at least
             ' 1.
             If sichtbareZeilen > 0 Then
-               aktPos.Y = abzl.Location.Y + abzl.Rows(1).Height * sichtbareZeilen + abzl.Rows(0).Height + 12
+               aktPos.Y = dgvUnterlagen.Location.Y + dgvUnterlagen.Rows(1).Height * sichtbareZeilen + dgvUnterlagen.Rows(0).Height + 12
             Else
-               aktPos.Y = abzl.Location.Y + abzl.Rows(0).Height + 12
+               aktPos.Y = dgvUnterlagen.Location.Y + dgvUnterlagen.Rows(0).Height + 12
             End If
 
             ' The editor is capped at 300 px or the grid height, whichever is smaller.
-            If abzl.Height < 300 Then
-               RemarksTextBox.Height = abzl.Height
+            If dgvUnterlagen.Height < 300 Then
+               RemarksTextBox.Height = dgvUnterlagen.Height
             Else
                RemarksTextBox.Height = 300
             End If
 
-            RemarksTextBox.Width = abzl.Columns(aktSpalte).Width
+            RemarksTextBox.Width = dgvUnterlagen.Columns(aktSpalte).Width
             RemarksTextBox.Location = aktPos
             RemarksTextBox.Visible = True
             _editRowIndex = aktZeile
             _editColumnIndex = aktSpalte
-            RemarksTextBox.Text = Convert.ToString(abzl.Rows(_editRowIndex).Cells(_editColumnIndex).Value)
+            RemarksTextBox.Text = Convert.ToString(dgvUnterlagen.Rows(_editRowIndex).Cells(_editColumnIndex).Value)
             ' Keeps the starting text so Escape can restore it.
             _editBoxText = RemarksTextBox.Text
             RemarksTextBox.Focus()
@@ -453,15 +453,15 @@ Partial Public Class frmUnterlage
    Private Sub CommitCellEdit(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemarksTextBox.Leave
       Try
          If RemarksTextBox.Visible Then
-            _activeCell = abzl.CurrentCell
+            _activeCell = dgvUnterlagen.CurrentCell
             _cellEditSelection(0) = RemarksTextBox.SelectionStart
             _cellEditSelection(1) = RemarksTextBox.SelectionLength
-            abzl.Rows(_editRowIndex).Cells(_editColumnIndex).Value = RemarksTextBox.Text
+            dgvUnterlagen.Rows(_editRowIndex).Cells(_editColumnIndex).Value = RemarksTextBox.Text
          End If
          _editRowIndex = -1
          _editColumnIndex = -1
          RemarksTextBox.Visible = False
-         ConfigureGridColumns(abzl.CurrentCell.ColumnIndex)
+         ConfigureGridColumns(dgvUnterlagen.CurrentCell.ColumnIndex)
 
          ButtonPanel.HasChanged = True
       Catch ex As Exception
@@ -473,8 +473,8 @@ Partial Public Class frmUnterlage
       ' The property is read late-bound by the name in resource 44523, so one handler serves both
       ' text boxes. Escape writes the same property back.
       _editBoxText = CStr(CallByName(sender, ResourceStrings.LookupString(44523), CallType.Get))
-      abzl.DefaultCellStyle.SelectionBackColor = System.Drawing.Color.LightGray
-      abzl.DefaultCellStyle.SelectionForeColor = System.Drawing.Color.White
+      dgvUnterlagen.DefaultCellStyle.SelectionBackColor = System.Drawing.Color.LightGray
+      dgvUnterlagen.DefaultCellStyle.SelectionForeColor = System.Drawing.Color.White
    End Sub
 
    ''' <summary>
@@ -499,7 +499,7 @@ Partial Public Class frmUnterlage
          Dim zielControl As System.Windows.Forms.Control
          zielControl = HeaderGroup
          If sender Is RemarksTextBox Then
-            zielControl = abzl
+            zielControl = dgvUnterlagen
          End If
 
          ' The saved text is restored before focus moves away, so the Leave handler then commits
@@ -528,16 +528,16 @@ Partial Public Class frmUnterlage
       _cellEditSelection(1) = 0
    End Sub
 
-   Private Sub CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles abzl.CellBeginEdit
+   Private Sub CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgvUnterlagen.CellBeginEdit
       Try
          ' The document column opens its dialog, and other visible columns use the pop-up editor.
          ' Both cancel the grid's own editor. Column 6 allows 5000 characters; the others use
          ' OriginalMaxLength, which must be set beforehand.
-         If abzl.Columns(abzl.CurrentCell.ColumnIndex).Name = ResourceStrings.LookupString(65165) Then
+         If dgvUnterlagen.Columns(dgvUnterlagen.CurrentCell.ColumnIndex).Name = ResourceStrings.LookupString(65165) Then
             OpenDocumentDialog()
             e.Cancel = True
-         ElseIf abzl.Columns(abzl.CurrentCell.ColumnIndex).Visible Then
-            If abzl.CurrentCell.ColumnIndex = 6 Then
+         ElseIf dgvUnterlagen.Columns(dgvUnterlagen.CurrentCell.ColumnIndex).Visible Then
+            If dgvUnterlagen.CurrentCell.ColumnIndex = 6 Then
                RemarksTextBox.MaxLength = 5000
             Else
                RemarksTextBox.MaxLength = CInt(OriginalMaxLength)
@@ -570,8 +570,8 @@ Partial Public Class frmUnterlage
 
    Private Sub HandleGridKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
       Try
-         If abzl.CurrentCell Is Nothing Then Exit Sub
-         If abzl.CurrentCell.RowIndex < 0 Then Exit Sub
+         If dgvUnterlagen.CurrentCell Is Nothing Then Exit Sub
+         If dgvUnterlagen.CurrentCell.RowIndex < 0 Then Exit Sub
 
          Select Case e.KeyCode
             Case System.Windows.Forms.Keys.Delete
@@ -590,7 +590,7 @@ Partial Public Class frmUnterlage
 
    Private Sub HandleGridKeyNavigation(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
       Try
-         If abzl.Rows.Count < 1 OrElse abzl.CurrentCell.RowIndex < 0 Then Exit Sub
+         If dgvUnterlagen.Rows.Count < 1 OrElse dgvUnterlagen.CurrentCell.RowIndex < 0 Then Exit Sub
 
          Dim navigation As String = ResourceStrings.LookupString(472069)
          If e.KeyCode = System.Windows.Forms.Keys.Tab Or e.KeyCode = System.Windows.Forms.Keys.Right Or e.KeyCode = System.Windows.Forms.Keys.Left Or e.KeyCode = System.Windows.Forms.Keys.Up Or e.KeyCode = System.Windows.Forms.Keys.Down Then
@@ -598,7 +598,7 @@ Partial Public Class frmUnterlage
             ' mode.
             If e.KeyCode = System.Windows.Forms.Keys.Down Then navigation = ResourceStrings.LookupString(474052)
             If e.KeyCode = System.Windows.Forms.Keys.Right Then navigation = ResourceStrings.LookupString(474063)
-            RefreshCellRange(abzl.CurrentCell.RowIndex, abzl.CurrentCell.ColumnIndex, False, navigation)
+            RefreshCellRange(dgvUnterlagen.CurrentCell.RowIndex, dgvUnterlagen.CurrentCell.ColumnIndex, False, navigation)
          End If
       Catch ex As Exception
          lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))

@@ -3,11 +3,11 @@ Partial Public Class frmUnterlage
 
     Private Sub OpenDocumentDialog()
         Try
-            Dim rowIndex As Integer = abzl.CurrentCell.RowIndex
+            Dim rowIndex As Integer = dgvUnterlagen.CurrentCell.RowIndex
             ' Users below access level 2 cannot open the dialog at all.
             If AccessLevel < 2 Then Exit Sub
             Dim docId As Integer = -1
-            docId = CInt(abzl.Rows(rowIndex).Cells(ResourceStrings.LookupString(478680)).Value)
+            docId = CInt(dgvUnterlagen.Rows(rowIndex).Cells(ResourceStrings.LookupString(478680)).Value)
             If docId = -1 Then
                 MsgBox(ResourceStrings.LookupString(474057), MsgBoxStyle.OkOnly)
                 Exit Sub
@@ -17,7 +17,7 @@ Partial Public Class frmUnterlage
             docForm.ExtNr = CStr(docId)
             docForm.ModID = CInt((0).ToString())
             docForm.bNurBilder = True
-            docForm.Aufruftext = ResourceStrings.LookupString(473966) & abzl.Rows(rowIndex).Cells(1).Value.ToString()
+            docForm.Aufruftext = ResourceStrings.LookupString(473966) & dgvUnterlagen.Rows(rowIndex).Cells(1).Value.ToString()
             docForm.Text = ResourceStrings.LookupString(60403)
             docForm.PrmSt = AccessLevel
             ' Fades in before the modal dialog opens and fades out after it closes, on the parent
@@ -28,7 +28,7 @@ Partial Public Class frmUnterlage
                 FadeEffect.BeginFadeIn(Me, False)
             End If
             docForm.ShowDialog()
-            Dim row As DataGridViewRow = abzl.Rows(rowIndex)
+            Dim row As DataGridViewRow = dgvUnterlagen.Rows(rowIndex)
             ' Writes the dialog's document count back into the row. Deleting is enabled only for a
             ' positive count and an access level of exactly 2.
             row.Cells(ResourceStrings.LookupString(65165)).Value = docForm.anzahlDokumente.ToString()
@@ -220,8 +220,8 @@ Partial Public Class frmUnterlage
     End Sub
 
     Private Sub ApplySelectionStyle(sender As System.Object, e As System.EventArgs)
-        abzl.DefaultCellStyle.SelectionBackColor = SystemColors.Highlight
-        abzl.DefaultCellStyle.SelectionForeColor = SystemColors.HighlightText
+        dgvUnterlagen.DefaultCellStyle.SelectionBackColor = SystemColors.Highlight
+        dgvUnterlagen.DefaultCellStyle.SelectionForeColor = SystemColors.HighlightText
     End Sub
 
     Private Sub HandleDragEnter(sender As Object, e As System.Windows.Forms.DragEventArgs) Handles DocumentsButton.DragEnter

@@ -26,7 +26,7 @@ Partial Class frmUnterlage
         Me.ThirdColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.FourthColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.DetailsGroup = New System.Windows.Forms.GroupBox()
-        Me.abzl = New System.Windows.Forms.DataGridView()
+        Me.dgvUnterlagen = New System.Windows.Forms.DataGridView()
         Me.RemarksTextBox = New System.Windows.Forms.TextBox()
         Me.NewRowButton = New System.Windows.Forms.Button()
         Me.DeleteRowButton = New System.Windows.Forms.Button()
@@ -190,15 +190,15 @@ Partial Class frmUnterlage
         Me.DetailsGroup.Name = "DetailsGroup"
         Me.DetailsGroup.TabIndex = 14
         '
-        'abzl
+        'dgvUnterlagen
         '
-        Me.abzl.AllowUserToAddRows = False
-        Me.abzl.AllowUserToDeleteRows = False
-        Me.abzl.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
-        Me.abzl.Location = New System.Drawing.Point(10, 20)
-        Me.abzl.Name = "dgv"
-        Me.abzl.Size = New System.Drawing.Size(562, 276)
-        Me.abzl.TabIndex = 15
+        Me.dgvUnterlagen.AllowUserToAddRows = False
+        Me.dgvUnterlagen.AllowUserToDeleteRows = False
+        Me.dgvUnterlagen.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.dgvUnterlagen.Location = New System.Drawing.Point(10, 20)
+        Me.dgvUnterlagen.Name = "dgv"
+        Me.dgvUnterlagen.Size = New System.Drawing.Size(562, 276)
+        Me.dgvUnterlagen.TabIndex = 15
         '
         'RemarksTextBox
         '
@@ -346,7 +346,7 @@ Partial Class frmUnterlage
         Me.CatalogGroup.Controls.Add(Me.NextColumnGrid)
         Me.NextColumnGrid.Columns.Add(Me.ThirdColumn)
         Me.NextColumnGrid.Columns.Add(Me.FourthColumn)
-        Me.DetailsGroup.Controls.Add(Me.abzl)
+        Me.DetailsGroup.Controls.Add(Me.dgvUnterlagen)
         Me.DetailsGroup.Controls.Add(Me.RemarksTextBox)
         Me.DetailsGroup.Controls.Add(Me.NewRowButton)
         Me.DetailsGroup.Controls.Add(Me.DeleteRowButton)
@@ -381,6 +381,6 @@ Partial Class frmUnterlage
 
     End Sub
 
-    Friend WithEvents abzl As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvUnterlagen As System.Windows.Forms.DataGridView
 
 End Class

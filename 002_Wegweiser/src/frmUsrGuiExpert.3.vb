@@ -403,8 +403,8 @@ Partial Public Class frmUsrGuiExpert
                 ' setting already reads as hidden.
                 My.Settings.Save()
                 ' The page is looked up by this resource key in the main form's tab collection.
-                DatabaseUpdater.RemoveTab(My.Forms.frmMain.zgw.TabPages(ResourceStrings.LookupString(276923)))
-                My.Forms.frmMain.zse.Visible = False
+                DatabaseUpdater.RemoveTab(My.Forms.frmMain.SafetyTabControl.TabPages(ResourceStrings.LookupString(276923)))
+                My.Forms.frmMain.mnuSigeAlternativ.Visible = False
             End If
         Else
             Dim r As MsgBoxResult = MsgBox(ResourceStrings.LookupString(523686), MsgBoxStyle.YesNo, ResourceStrings.LookupString(485912))
@@ -429,8 +429,8 @@ Partial Public Class frmUsrGuiExpert
                 My.Settings.showSiGeCl = False
                 MsgBox(ResourceStrings.LookupString(523340), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                 My.Settings.Save()
-                DatabaseUpdater.RemoveTab(My.Forms.frmMain.zgw.TabPages(ResourceStrings.LookupString(276093)))
-                My.Forms.frmMain.zkt.Visible = False
+                DatabaseUpdater.RemoveTab(My.Forms.frmMain.SafetyTabControl.TabPages(ResourceStrings.LookupString(276093)))
+                My.Forms.frmMain.mnuSigeClassic.Visible = False
             End If
         Else
             Dim r As MsgBoxResult = MsgBox(ResourceStrings.LookupString(523630), MsgBoxStyle.YesNo, ResourceStrings.LookupString(523642))

@@ -84,12 +84,12 @@ Public Class RecordDialogsTests
         Dim folder As String = IO.Path.GetTempPath()
         Using driver As New ModalDriver16(Sub(f)
                                               Dim dlg = DirectCast(f, frmDruckAuswahl)
-                                              dlg.xeq.Text = folder
+                                              dlg.txtVerz.Text = folder
                                               dlg.OkButton.PerformClick()
                                           End Sub)
             Using f As New frmDruckAuswahl
                 Assert.Equal(DialogResult.OK, f.ShowDialog())
-                Assert.Equal(folder, f.xeq.Text)
+                Assert.Equal(folder, f.txtVerz.Text)
             End Using
         End Using
     End Sub
@@ -117,7 +117,7 @@ Public Class RecordDialogsTests
                 Dim frm As New frmMailDatei
                 frm.Text = "Mail abgeschickt ..."
                 frm.Dateipfad = path
-                frm.zbe.Text = "Ihre Mail an uns wurde abgeschickt."
+                frm.lblErgebnis.Text = "Ihre Mail an uns wurde abgeschickt."
                 ShowAndSettle(frm)
                 Assert.True(frm.Visible)
                 frm.SaveButton.PerformClick()

@@ -125,7 +125,7 @@ Public Class RecordWindowsTests
 
     <Fact>
     Public Sub Unterlage_opens_new_from_the_overview()
-        OpensWith(New frmUnterlage With {.ObjID = Nothing, .ObjAction = 1}, "NameTextBox", "abzl", "CatalogComboBox")
+        OpensWith(New frmUnterlage With {.ObjID = Nothing, .ObjAction = 1}, "NameTextBox", "dgvUnterlagen", "CatalogComboBox")
     End Sub
 
     <Fact>
