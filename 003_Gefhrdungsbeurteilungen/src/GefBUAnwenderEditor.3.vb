@@ -78,31 +78,31 @@ Partial Public Class GefBUAnwenderEditor
         End Try
     End Sub
 
-    Private Sub ForwardToRu(sender As Object, e As EventArgs) Handles NewModuleMenuItem.Click
+    Private Sub ForwardToAddModuleNode(sender As Object, e As EventArgs) Handles NewModuleMenuItem.Click
         AddModuleNode()
     End Sub
 
-    Private Sub ForwardToSr(sender As Object, e As EventArgs) Handles StandardModuleCopyMenuItem.Click
-        sr()
+    Private Sub ForwardToCopyStandardModule(sender As Object, e As EventArgs) Handles StandardModuleCopyMenuItem.Click
+        CopyStandardModule()
     End Sub
 
-    Private Sub ForwardToSx(sender As Object, e As EventArgs) Handles UserModuleImportMenuItem.Click
-        sx()
+    Private Sub ForwardToImportUserModule(sender As Object, e As EventArgs) Handles UserModuleImportMenuItem.Click
+        ImportUserModule()
     End Sub
 
-    Private Sub ForwardToRv(sender As Object, e As EventArgs) Handles NewSectionMenuItem.Click
+    Private Sub ForwardToRVKennenneuAufnehmen(sender As Object, e As EventArgs) Handles NewSectionMenuItem.Click
         RVKennenneuAufnehmen()
     End Sub
 
-    Private Sub ForwardToRw(sender As Object, e As EventArgs) Handles NewHazardMenuItem.Click
+    Private Sub ForwardToSKenneNeuaufnehmen(sender As Object, e As EventArgs) Handles NewHazardMenuItem.Click
         SKenneNeuaufnehmen()
     End Sub
 
-    Private Sub ForwardToRx(sender As Object, e As EventArgs) Handles NewQuestionMenuItem.Click
+    Private Sub ForwardToSKMaßnahmeNeuAufnehmen(sender As Object, e As EventArgs) Handles NewQuestionMenuItem.Click
         SKMaßnahmeNeuAufnehmen()
     End Sub
 
-    Private Sub ForwardToRy(sender As Object, e As EventArgs) Handles NewMeasureMenuItem.Click
+    Private Sub ForwardToSKMaßnahmeNeu2Aufnehmen(sender As Object, e As EventArgs) Handles NewMeasureMenuItem.Click
         SKMaßnahmeNeu2Aufnehmen()
     End Sub
 
@@ -125,8 +125,8 @@ Partial Public Class GefBUAnwenderEditor
 
     End Sub
 
-    Private Sub ForwardToSo(sender As Object, e As EventArgs) Handles PasteMenuItem.Click, PasteButton.Click
-        so()
+    Private Sub ForwardToPasteNodes(sender As Object, e As EventArgs) Handles PasteMenuItem.Click, PasteButton.Click
+        PasteNodes()
     End Sub
 
     Private Sub HandleDigitKeyPress(sender As Object, e As KeyPressEventArgs) Handles EntryTextBox.KeyPress
@@ -626,7 +626,7 @@ Partial Public Class GefBUAnwenderEditor
     End Sub
 
 
-    Private Sub ForwardToTw(sender As Object, e As EventArgs) Handles RgwDeleteButton.Click
+    Private Sub ForwardToUnassignSelected(sender As Object, e As EventArgs) Handles RgwDeleteButton.Click
         UnassignSelected()
     End Sub
 

@@ -446,8 +446,8 @@ Partial Public Class GefBUAnwenderEditor
                         dth.HoleDaten(StringTable.aya(30792) & pid.ToString(), True, False)   'Kapitel selber holen um nachzuprüfen, ob disabled!)
                         If dth.AnzahlZeilen > 0 Then
                             liPass.Text = "Gefährdung zum Nummernkreis und zur Unternummer anlegen?"
-                            liPass.bez.Text = "Nummernkreis anlegen"
-                            liPass.bfa.Text = "Neue Unternummer anlegen"
+                            liPass.lblAktion.Text = "Nummernkreis anlegen"
+                            liPass.chkZusatz.Text = "Neue Unternummer anlegen"
                             hatCheckBox = True
                         End If
                     End If
@@ -477,8 +477,8 @@ Partial Public Class GefBUAnwenderEditor
 
                             If dth.AnzahlZeilen > 0 Then
                                 liPass.Text = "Gefährdung zur Unternummer anlegen?"
-                                liPass.bez.Text = "Neue Maßnahme anlegen"
-                                liPass.bfa.Text = "Neue Gefährdung anlegen"
+                                liPass.lblAktion.Text = "Neue Maßnahme anlegen"
+                                liPass.chkZusatz.Text = "Neue Gefährdung anlegen"
                                 hatCheckBox = True
                                 Exit For
                             End If
@@ -499,8 +499,8 @@ Partial Public Class GefBUAnwenderEditor
 
                         If dth.AnzahlZeilen > 0 Then
                             liPass.Text = "Gefährdung zur Unternummer anlegen?"
-                            liPass.bez.Text = "Neue Maßnahme anlegen"
-                            liPass.bfa.Text = "Neue Gefährdung anlegen"
+                            liPass.lblAktion.Text = "Neue Maßnahme anlegen"
+                            liPass.chkZusatz.Text = "Neue Gefährdung anlegen"
                             hatCheckBox = True
                         End If
                     End If
@@ -511,8 +511,8 @@ Partial Public Class GefBUAnwenderEditor
 
                     If dth.AnzahlZeilen > 0 Then
                         liPass.Text = "Neue Gefährdung anlegen?"
-                        liPass.bez.Text = "Neue Maßnahme anlegen"
-                        liPass.bfa.Text = "Neue Gefährdung anlegen"
+                        liPass.lblAktion.Text = "Neue Maßnahme anlegen"
+                        liPass.chkZusatz.Text = "Neue Gefährdung anlegen"
                         hatCheckBox = True
                     End If
 
@@ -523,11 +523,11 @@ Partial Public Class GefBUAnwenderEditor
                     If dth.AnzahlZeilen > 0 Then
                         hatCheckBox = True
                         If _selectedNodes.Count < 2 Then
-                            liPass.bez.Text = "Maßnahme(n) zur Gefährdung anlegen?"
-                            liPass.bfa.Text = "Maßnahme zur ausgewählten Gefährdung anlegen"
+                            liPass.lblAktion.Text = "Maßnahme(n) zur Gefährdung anlegen?"
+                            liPass.chkZusatz.Text = "Maßnahme zur ausgewählten Gefährdung anlegen"
                         Else
-                            liPass.bez.Text = "Maßnahme(n) zu Gefährdungen anlegen?"
-                            liPass.bfa.Text = StringTable.aya(29912)
+                            liPass.lblAktion.Text = "Maßnahme(n) zu Gefährdungen anlegen?"
+                            liPass.chkZusatz.Text = StringTable.aya(29912)
                         End If
                     End If
 
@@ -535,41 +535,41 @@ Partial Public Class GefBUAnwenderEditor
             'Abfragemaske anzeigen und schauen, was ich zurückbekomme
             Dim bool As Boolean = False
 
-            ' bfb is hidden here, so a checkbox dialog can never switch off the later
+            ' chkNichtMehrFragen is hidden here, so a checkbox dialog can never switch off the later
             ' confirmation.
             If hatCheckBox Then
-                liPass.bfb.Visible = False
+                liPass.chkNichtMehrFragen.Visible = False
                 If liPass.ShowDialog() = DialogResult.Yes Then
                     bool = True
                 Else
                     bool = False
                 End If
             Else            'Also nur wenn details abgefragt werden wollen
-                ' This dialog appears only when the level gave no checkbox dialog. Once bfb is
+                ' This dialog appears only when the level gave no checkbox dialog. Once chkNichtMehrFragen is
                 ' ticked the flag is cleared and later calls create without asking, through the
                 ' Else branch below.
                 If gEditorMasloeAbfrage = True Then
-                    liPass.bfb.Visible = True
-                    liPass.bfa.Visible = False
+                    liPass.chkNichtMehrFragen.Visible = True
+                    liPass.chkZusatz.Visible = False
                     Select Case GefBaum.SelectedNode.Level
                         Case 1
                             liPass.Text = "Gefährdung zum Nummernkreis und zur Unternummer anlegen?"
-                            liPass.bez.Text = "Nummernkreis anlegen"
+                            liPass.lblAktion.Text = "Nummernkreis anlegen"
                         Case 2
                             liPass.Text = "Gefährdung zur Unternummer anlegen?"
-                            liPass.bez.Text = "Neue Gefährdung anlegen"
+                            liPass.lblAktion.Text = "Neue Gefährdung anlegen"
                         Case 3
                             liPass.Text = "Gefährdung zur Unternummer anlegen?"
-                            liPass.bez.Text = "Neue Maßnahme anlegen "
+                            liPass.lblAktion.Text = "Neue Maßnahme anlegen "
                         Case 4
                             liPass.Text = "Neue Gefährdung anlegen?"
-                            liPass.bez.Text = "Neue Gefährdung anlegen "
+                            liPass.lblAktion.Text = "Neue Gefährdung anlegen "
                         Case 5
                             liPass.Text = "Maßnahme anlegen?"
                             If _selectedNodes.Count < 2 Then
-                                liPass.bez.Text = "Maßnahme(n) zur Gefährdung anlegen?"
+                                liPass.lblAktion.Text = "Maßnahme(n) zur Gefährdung anlegen?"
                             Else
-                                liPass.bez.Text = "Maßnahme(n) zu Gefährdungen anlegen?"
+                                liPass.lblAktion.Text = "Maßnahme(n) zu Gefährdungen anlegen?"
                             End If
                     End Select
                     If liPass.ShowDialog() = DialogResult.Yes Then
@@ -578,7 +578,7 @@ Partial Public Class GefBUAnwenderEditor
                         bool = False
                     End If
 
-                    If liPass.bfb.Checked Then
+                    If liPass.chkNichtMehrFragen.Checked Then
                         gEditorMasloeAbfrage = False
                     End If
                 Else

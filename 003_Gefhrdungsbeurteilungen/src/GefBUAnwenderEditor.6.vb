@@ -309,7 +309,7 @@ Partial Public Class GefBUAnwenderEditor
     ''' node when both are on one level, below it when the copies are one level deeper (the rule by
     ''' which ApplyNodeLevelState enables pasting). The tree then shows the target anew.
     ''' </summary>
-    Private Sub so()
+    Private Sub PasteNodes()
         Try
             If GefBaum.SelectedNode Is Nothing OrElse SelectedNodePath.Count = 0 Then Exit Sub
             Dim vater As TreeNode
@@ -330,7 +330,7 @@ Partial Public Class GefBUAnwenderEditor
     ''' Copies a module of the standard database into the company database, with everything below
     ''' it.
     ''' </summary>
-    Private Sub sr()
+    Private Sub CopyStandardModule()
         Try
             ModulWaehlenUndKopieren(SecondConnection, True)
         Catch ex As Exception
@@ -342,7 +342,7 @@ Partial Public Class GefBUAnwenderEditor
     ''' Imports a module of another user database: on SQL Server one of the databases in LiAlleDBs,
     ''' else a database file chosen in FileDialog.
     ''' </summary>
-    Private Sub sx()
+    Private Sub ImportUserModule()
         Dim quelle As DatenbankVerbindung = Nothing
         Try
             If gSQL Then

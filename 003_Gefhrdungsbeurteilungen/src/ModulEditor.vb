@@ -30,9 +30,9 @@ Public Class ModulEditor
     Friend Shared Function LoadHierarchyData() As Boolean
         Try
             'Alles reinladen 
-            j.bdy.DatenLesen("", "")
+            ModulEditorLookups.AnwenderModulTabelle.DatenLesen("", "")
             _hierarchyDatabase = New HierarchischeDatenbankDaten(Globales.Datenbank, GefBUTabelle.GefBUStammzeile,
-                                                  "Modulauswahlbaum", j.bdy)
+                                                  "Modulauswahlbaum", ModulEditorLookups.AnwenderModulTabelle)
 
             _hierarchyDatabase.DatenLesen(GefBUTabelle.GefBUStammzeile & StringTable.aya(26645), GefBUTabelle.AnwenderModul & " = " &
                               GefBUTabelle.GefBUStammzeile & StringTable.aya(26645))

@@ -19,36 +19,36 @@ Partial Class frmGefEdiLoeFrage
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.bez = New System.Windows.Forms.Label()
-        Me.bfa = New System.Windows.Forms.CheckBox()
-        Me.bfb = New System.Windows.Forms.CheckBox()
+        Me.lblAktion = New System.Windows.Forms.Label()
+        Me.chkZusatz = New System.Windows.Forms.CheckBox()
+        Me.chkNichtMehrFragen = New System.Windows.Forms.CheckBox()
         Me.btnJa = New System.Windows.Forms.Button()
         Me.btnNein = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
-        'bez
+        'lblAktion
         '
-        Me.bez.Location = New System.Drawing.Point(12, 12)
-        Me.bez.Name = "bez"
-        Me.bez.Size = New System.Drawing.Size(360, 40)
-        Me.bez.TabIndex = 0
+        Me.lblAktion.Location = New System.Drawing.Point(12, 12)
+        Me.lblAktion.Name = "lblAktion"
+        Me.lblAktion.Size = New System.Drawing.Size(360, 40)
+        Me.lblAktion.TabIndex = 0
         '
-        'bfa
+        'chkZusatz
         '
-        Me.bfa.AutoSize = True
-        Me.bfa.Location = New System.Drawing.Point(15, 58)
-        Me.bfa.Name = "bfa"
-        Me.bfa.TabIndex = 1
-        Me.bfa.UseVisualStyleBackColor = True
+        Me.chkZusatz.AutoSize = True
+        Me.chkZusatz.Location = New System.Drawing.Point(15, 58)
+        Me.chkZusatz.Name = "chkZusatz"
+        Me.chkZusatz.TabIndex = 1
+        Me.chkZusatz.UseVisualStyleBackColor = True
         '
-        'bfb
+        'chkNichtMehrFragen
         '
-        Me.bfb.AutoSize = True
-        Me.bfb.Location = New System.Drawing.Point(15, 84)
-        Me.bfb.Name = "bfb"
-        Me.bfb.TabIndex = 2
-        Me.bfb.Text = "Nicht mehr fragen"
-        Me.bfb.UseVisualStyleBackColor = True
+        Me.chkNichtMehrFragen.AutoSize = True
+        Me.chkNichtMehrFragen.Location = New System.Drawing.Point(15, 84)
+        Me.chkNichtMehrFragen.Name = "chkNichtMehrFragen"
+        Me.chkNichtMehrFragen.TabIndex = 2
+        Me.chkNichtMehrFragen.Text = "Nicht mehr fragen"
+        Me.chkNichtMehrFragen.UseVisualStyleBackColor = True
         '
         'btnJa
         '
@@ -77,9 +77,9 @@ Partial Class frmGefEdiLoeFrage
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.CancelButton = Me.btnNein
         Me.ClientSize = New System.Drawing.Size(384, 156)
-        Me.Controls.Add(Me.bez)
-        Me.Controls.Add(Me.bfa)
-        Me.Controls.Add(Me.bfb)
+        Me.Controls.Add(Me.lblAktion)
+        Me.Controls.Add(Me.chkZusatz)
+        Me.Controls.Add(Me.chkNichtMehrFragen)
         Me.Controls.Add(Me.btnJa)
         Me.Controls.Add(Me.btnNein)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -93,9 +93,9 @@ Partial Class frmGefEdiLoeFrage
 
     End Sub
 
-    Friend WithEvents bez As System.Windows.Forms.Label
-    Friend WithEvents bfa As System.Windows.Forms.CheckBox
-    Friend WithEvents bfb As System.Windows.Forms.CheckBox
+    Friend WithEvents lblAktion As System.Windows.Forms.Label
+    Friend WithEvents chkZusatz As System.Windows.Forms.CheckBox
+    Friend WithEvents chkNichtMehrFragen As System.Windows.Forms.CheckBox
     Friend WithEvents btnJa As System.Windows.Forms.Button
     Friend WithEvents btnNein As System.Windows.Forms.Button
 End Class

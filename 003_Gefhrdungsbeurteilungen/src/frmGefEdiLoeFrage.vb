@@ -1,6 +1,6 @@
 ''' <summary>
-''' Rückfrage des Modul-Editors vor dem Löschen (GefBUAnwenderEditor.EditSelectedNode): Frage in bez, eine
-''' Zusatzangabe in bfa und "nicht mehr fragen" in bfb. Ja gibt DialogResult.Yes, Nein DialogResult.No.
+''' Rückfrage des Modul-Editors vor dem Löschen (GefBUAnwenderEditor.EditSelectedNode): Frage in lblAktion, eine
+''' Zusatzangabe in chkZusatz und "nicht mehr fragen" in chkNichtMehrFragen. Ja gibt DialogResult.Yes, Nein DialogResult.No.
 ''' </summary>
 Public Class frmGefEdiLoeFrage
 

@@ -322,7 +322,7 @@ Partial Public Class frmGefährdungsfenster
                     Continue For
                 End If
                 Dim Werte As New List(Of String)
-                Werte = afm(CInt(Zeile(StringTable.aya(6900))))
+                Werte = LiesKapitelWerte(CInt(Zeile(StringTable.aya(6900))))
                 ' Exactly nine values are expected. The first eight go to the columns in this
                 ' order, and the ninth is the number compared with vergleichsNr.
                 If Werte.Count = 9 Then

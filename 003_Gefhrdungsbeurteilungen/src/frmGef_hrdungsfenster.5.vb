@@ -594,7 +594,7 @@ Partial Public Class frmGefährdungsfenster
     ''' Opens the report designer on empty tables that carry the column layout the reports expect,
     ''' so no data is read from the database.
     ''' </summary>
-    Private Sub OnDesignReportClick(sender As Object, e As EventArgs) Handles bla.Click
+    Private Sub OnDesignReportClick(sender As Object, e As EventArgs) Handles btnBerichtEntwerfen.Click
         Dim criteria As List(Of String) = New List(Of String)()
 
         Try

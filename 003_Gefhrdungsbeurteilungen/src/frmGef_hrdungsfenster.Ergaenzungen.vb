@@ -312,7 +312,7 @@ Partial Public Class frmGefährdungsfenster
     ''' LookupCodeValue): die acht Spalten, in die FillDetailColumns sie schreibt, und als neunte die
     ''' Nummer, die mit vergleichsNr verglichen wird. Ohne genau eine Zeile bleibt die Liste leer.
     ''' </summary>
-    Private Function afm(ByVal id As Integer) As List(Of String)
+    Private Function LiesKapitelWerte(ByVal id As Integer) As List(Of String)
         Dim werte As New List(Of String)
         Try
             Dim db As New lorreVel.DBDaten(DATBAUNEU)

@@ -28,7 +28,7 @@ Partial Class frmGefährdungsfenster
     Friend WithEvents bkiInformation As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents OutputButton As System.Windows.Forms.ToolStripDropDownButton
-    Friend WithEvents bla As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnBerichtEntwerfen As System.Windows.Forms.ToolStripButton
     Friend WithEvents HeaderPanel As System.Windows.Forms.Panel
     Friend WithEvents pnlUnternehmensname As System.Windows.Forms.Panel
     Friend WithEvents lblUnternehmensname As System.Windows.Forms.Label
@@ -103,7 +103,7 @@ Partial Class frmGefährdungsfenster
         Me.RelatedOperatingInstructionsItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SeparatorItem1 = New System.Windows.Forms.ToolStripSeparator()
         Me.ModulePrintItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.bla = New System.Windows.Forms.ToolStripButton()
+        Me.btnBerichtEntwerfen = New System.Windows.Forms.ToolStripButton()
         Me.HeaderPanel = New System.Windows.Forms.Panel()
         Me.pnlUnternehmensname = New System.Windows.Forms.Panel()
         Me.lblUnternehmensname = New System.Windows.Forms.Label()
@@ -203,7 +203,7 @@ Partial Class frmGefährdungsfenster
         'MainToolStrip
         '
         Me.MainToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.MainToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNeuosichtiger, Me.ToolStripSeparator1, Me.bkiKettung, Me.bkiTBAnsehen, Me.bkiInformation, Me.ToolStripSeparator2, Me.OutputButton, Me.bla})
+        Me.MainToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNeuosichtiger, Me.ToolStripSeparator1, Me.bkiKettung, Me.bkiTBAnsehen, Me.bkiInformation, Me.ToolStripSeparator2, Me.OutputButton, Me.btnBerichtEntwerfen})
         Me.MainToolStrip.Location = New System.Drawing.Point(0, 0)
         Me.MainToolStrip.Name = "MainToolStrip"
         Me.MainToolStrip.Size = New System.Drawing.Size(1184, 25)
@@ -294,11 +294,11 @@ Partial Class frmGefährdungsfenster
         Me.ModulePrintItem.Size = New System.Drawing.Size(259, 22)
         Me.ModulePrintItem.Text = "Module drucken"
         '
-        'bla
+        'btnBerichtEntwerfen
         '
-        Me.bla.Name = "bla"
-        Me.bla.Size = New System.Drawing.Size(90, 22)
-        Me.bla.Text = "Berichtsentwurf"
+        Me.btnBerichtEntwerfen.Name = "btnBerichtEntwerfen"
+        Me.btnBerichtEntwerfen.Size = New System.Drawing.Size(90, 22)
+        Me.btnBerichtEntwerfen.Text = "Berichtsentwurf"
         '
         'HeaderPanel
         '
