@@ -165,7 +165,7 @@ HilfeEnde:
     ''' A match opens one fixed destination. Any exception returns False, so the caller falls back
     ''' to its per-type handling.
     ''' </summary>
-    Private Shared Function hq(ByRef e As Control) As Boolean
+    Private Shared Function OpenFixedHelpForControl(ByRef e As Control) As Boolean
         Dim lvBtnArr, lvTbxArr, lvAlleArr As String
         Dim i As Integer
         Dim blHelp As Boolean = False
@@ -204,10 +204,10 @@ HilfeEnde:
                 pdfNamedDest(u.me(26138))
             End If
         Catch ex As Exception
-            hq = False
+            OpenFixedHelpForControl = False
             Exit Function
         End Try
-        hq = blHelp
+        OpenFixedHelpForControl = blHelp
     End Function
 
     ''' <summary>
@@ -225,7 +225,7 @@ HilfeEnde:
             For Each ctl In ctrls
                 If ctl.Focused Then
                     If e.KeyCode = Keys.F1 Then
-                        blBtnHelp = hq(ctl)
+                        blBtnHelp = OpenFixedHelpForControl(ctl)
                         If Not blBtnHelp Then
                             Select Case ctl.GetType
                                 Case GetType(Button)
@@ -268,7 +268,7 @@ HilfeEnde:
                                     If ctl.Name.StartsWith(u.me(26202)) Then
                                         pdfNamedDest(frm.Name.ToString() + u.me(24996))
                                     Else
-                                        pdfNamedDest(hr(frm, ctl))
+                                        pdfNamedDest(TabHelpDestination(frm, ctl))
                                     End If
                                     blBtnHelp = True
                             End Select
@@ -295,7 +295,7 @@ HilfeEnde:
     ''' Climbs the parents to the nearest TabControl and returns the form name plus the selected tab
     ''' name. Without one, the default value is returned.
     ''' </summary>
-    Private Shared Function hr(e As Form, o As Control) As String
+    Private Shared Function TabHelpDestination(e As Form, o As Control) As String
         Dim lv As String = u.me(25023)
         Dim ctlh As Control = o
         Dim hlp As String = lv
@@ -310,7 +310,7 @@ HilfeEnde:
         If Debugger.IsAttached Then
             Console.WriteLine(u.me(24961) + hlp)
         End If
-        hr = hlp
+        TabHelpDestination = hlp
     End Function
 
     'Film anschauen

@@ -29,7 +29,7 @@ Public Class clsBraverioIni
                 ' iniWrtbl becomes True only when the file is not read-only and a test file can be
                 ' written in the same folder.
                 If Not fiBraverioIni.IsReadOnly Then
-                    If hs(strBraverioPath) Then
+                    If HasWritePermission(strBraverioPath) Then
                         SQLWerte.iniWrtbl = True
                     End If
                 End If
@@ -73,7 +73,7 @@ Public Class clsBraverioIni
     ''' Probes write permission by creating, writing and deleting TstWrtPerms.txt in strPt. Any
     ''' failure returns False. A test file left over from an earlier run is deleted first.
     ''' </summary>
-    Private Shared Function hs(strPt As String) As Boolean
+    Private Shared Function HasWritePermission(strPt As String) As Boolean
         Dim blRet As Boolean
         ' The file name is appended by plain concatenation, so the folder must end with a
         ' separator.
@@ -155,7 +155,7 @@ Public Class clsBraverioIni
                         ' 3 csDelim1 matches and iChkDepth 4 probes subfolders with at most 6
                         ' matches.
                         If System.Text.RegularExpressions.Regex.Matches(strPf, csDelim1).Count < dslSrce + iChkDepth Then
-                            If hs(strPf) Then
+                            If HasWritePermission(strPf) Then
                                 Continue For
                             Else
                                 ' Stops at the first folder that cannot be written.
@@ -229,7 +229,7 @@ Public Class clsBraverioIni
                             ' Same depth rule as chkPathAdmits: the start folder itself is not
                             ' probed.
                             If System.Text.RegularExpressions.Regex.Matches(strPf, csDelim1).Count < dslSrce + iChkDepth Then
-                                If hs(strPf) Then
+                                If HasWritePermission(strPf) Then
                                     Continue For
                                 Else
                                     strRet = csCHUSNO & strPf

@@ -20,11 +20,11 @@ Public Class clsWINGIS
             Dim liIdents As New List(Of String)
             Dim liAlreadyInDB As New List(Of String)
             Dim liImportsExt As New List(Of GStoff)
-            fw(fu(strFiles), DATVerb)
-            liIdents = ft(strFiles)
-            liAlreadyInDB = fv(liIdents, DATVerb)
+            ApplyStoredCounts(ExtractGStoffe(strFiles), DATVerb)
+            liIdents = ExtractNames(strFiles)
+            liAlreadyInDB = FindStoredNames(liIdents, DATVerb)
             '--------------------
-            _iNames = fx(liAlreadyInDB, liIdents)
+            _iNames = CompareStoredCount(liAlreadyInDB, liIdents)
             ' Cancelling here returns before anything is written.
             strTrennzeichen = askUsr(_mfull, _iNames)
             If strTrennzeichen = 0 Then
@@ -53,8 +53,8 @@ Public Class clsWINGIS
     ''' "!Ab;!" gives "Ab". Chunks without a match are skipped, so positions need not line up with
     ''' objContent. An exception ends the whole loop with the names collected so far.
     ''' </summary>
-    Private Shared Function ft(ByVal objContent() As String) As List(Of String)
-        ft = New List(Of String)
+    Private Shared Function ExtractNames(ByVal objContent() As String) As List(Of String)
+        ExtractNames = New List(Of String)
         Try
             For i = 0 To objContent.Count - 1
                 Dim reGsName As New Text.RegularExpressions.Regex("!.*!")
@@ -64,7 +64,7 @@ Public Class clsWINGIS
                     Dim strTemp As String = reGsName.Matches(objContent(i))(0).ToString
                     strTemp = strTemp.Replace("!", "")
                     strTemp = strTemp.Substring(0, strTemp.Length - 1)
-                    ft.Add(strTemp)
+                    ExtractNames.Add(strTemp)
                 End If
             Next i
         Catch ex As Exception
@@ -72,11 +72,11 @@ Public Class clsWINGIS
         End Try
     End Function
     ''' <summary>
-    ''' Uses the same extraction as ft and makes one GStoff per name, starting as new, not stored,
+    ''' Uses the same extraction as ExtractNames and makes one GStoff per name, starting as new, not stored,
     ''' count 0 and stat 3.
     ''' </summary>
-    Private Shared Function fu(ByVal objContent() As String) As List(Of GStoff)
-        fu = New List(Of GStoff)
+    Private Shared Function ExtractGStoffe(ByVal objContent() As String) As List(Of GStoff)
+        ExtractGStoffe = New List(Of GStoff)
         Dim clsGs As GStoff
         Try
             For i = 0 To objContent.Count - 1
@@ -93,7 +93,7 @@ Public Class clsWINGIS
                     clsGs.ext = False
                     clsGs.cnt = 0
                     clsGs.stat = 3
-                    fu.Add(clsGs)
+                    ExtractGStoffe.Add(clsGs)
                 End If
             Next i
         Catch ex As Exception
@@ -104,8 +104,8 @@ Public Class clsWINGIS
     ''' Returns each name from liIdents that equals at least one stored U_BEZ under a DataTable
     ''' filter. Single quotes are doubled for the filter, and an empty table gives an empty list.
     ''' </summary>
-    Private Shared Function fv(ByVal liIdents As List(Of String), ByVal DATVerb As DatenbankVerbindung) As List(Of String)
-        fv = New List(Of String)
+    Private Shared Function FindStoredNames(ByVal liIdents As List(Of String), ByVal DATVerb As DatenbankVerbindung) As List(Of String)
+        FindStoredNames = New List(Of String)
 
         Dim objDbDaten As New DBDaten(DATVerb)
 
@@ -117,7 +117,7 @@ Public Class clsWINGIS
                 For i = 0 To liIdents.Count - 1
                     Dim liGsFound() As DataRow = objDbDaten.Tabelle.Select("U_BEZ = '" & liIdents(i).Replace("'", "''") & "'")
                     If liGsFound.Count > 0 Then
-                        fv.Add(liIdents(i))
+                        FindStoredNames.Add(liIdents(i))
                     End If
                 Next i
             End If
@@ -131,7 +131,7 @@ Public Class clsWINGIS
     ''' number of matching rows and stat is their shared ID_GEFSTOFF, or -1 when the IDs differ.
     ''' Names not found keep their stat.
     ''' </summary>
-    Private Shared Function fw(ByVal objGsToffDifferent As List(Of GStoff), ByVal DATVerb As DatenbankVerbindung) As List(Of GStoff)
+    Private Shared Function ApplyStoredCounts(ByVal objGsToffDifferent As List(Of GStoff), ByVal DATVerb As DatenbankVerbindung) As List(Of GStoff)
         Dim liFirstsFound As List(Of String) = New List(Of String)
         Dim objDbDaten As New DBDaten(DATVerb)
         Dim liAlreadyInDB As List(Of GStoff) = New List(Of GStoff)
@@ -168,7 +168,7 @@ Public Class clsWINGIS
     ''' names in the file, else that count. For example, 4 names with 1 stored gives 1, and all 4
     ''' stored gives -1. askUsr branches on exactly these cases.
     ''' </summary>
-    Private Shared Function fx(ByVal liAlreadyInDB As List(Of String), ByVal liGround As List(Of String)) As Integer
+    Private Shared Function CompareStoredCount(ByVal liAlreadyInDB As List(Of String), ByVal liGround As List(Of String)) As Integer
 
         Try
 
@@ -178,11 +178,11 @@ Public Class clsWINGIS
             For i = 0 To liAlreadyInDB.Count - 1
                 Dim isCnt As Boolean = liGround.Contains(liAlreadyInDB(i))
                 If isCnt Then
-                    fx += 1
+                    CompareStoredCount += 1
                     Continue For
                 End If
             Next i
-            If fx = liGround.Count Then Return -1
+            If CompareStoredCount = liGround.Count Then Return -1
 
         Catch ex As Exception
 
@@ -199,9 +199,9 @@ Public Class clsWINGIS
             Dim liAttribut As List(Of String) = New List(Of String)
             Dim astrP() As String = Split(wxomwAttListe, vbTab)
             Dim bDouble As Boolean = False
-            ' A record counts as already stored when its name, taken as ft takes it, equals a
+            ' A record counts as already stored when its name, taken as ExtractNames takes it, equals a
             ' stored name.
-            Dim liOwnName As List(Of String) = ft(New String() {_gStoff})
+            Dim liOwnName As List(Of String) = ExtractNames(New String() {_gStoff})
             For Each strExt In _liGsNamesExt
                 If liOwnName.Contains(strExt) Then bDouble = True : Exit For
             Next
@@ -598,7 +598,7 @@ Public Class clsWINGIS
     End Function
 
     ''' <summary>
-    ''' Per-name state set by fu and changed by fw.
+    ''' Per-name state set by ExtractGStoffe and changed by ApplyStoredCounts.
     ''' </summary>
     Public Class GStoff
         Private _strName As String
