@@ -26,7 +26,7 @@ Partial Public Class AmsConstructionForm
     Friend WithEvents _infoLabelThree As System.Windows.Forms.Label
     Friend WithEvents _infoLabelFour As System.Windows.Forms.Label
     Friend WithEvents _infoLabelFive As System.Windows.Forms.Label
-    ' Friend WithEvents _inputBox As System.Windows.Forms.TextBox : InputBox (AmsConstructionForm.2.vb) defines _InputBox
+    ' Friend WithEvents _inputBox As System.Windows.Forms.TextBox : InputBox (AmsConstructionForm.Fields.vb) defines _InputBox
     Friend WithEvents _infoLabelSix As System.Windows.Forms.Label
     Friend WithEvents _infoLabelSeven As System.Windows.Forms.Label
     Friend WithEvents _infoLabelEight As System.Windows.Forms.Label

@@ -133,7 +133,7 @@ Module AppGlobals
         GefBuWk = 41
         PSAPruefung = 42
         Betriebsanweisung = 43
-        ' Tabs of the overview menu (frmMain.20/.25, HazardAssessmentActions) that no page of this version carries
+        ' Tabs of the overview menu (frmMain.Menus/.MenuHandlers, HazardAssessmentActions) that no page of this version carries
         Betrieb = 44
         Akte = 45
         Dokument = 46
@@ -233,7 +233,7 @@ Module AppGlobals
     ''' every form.
     ''' </summary>
     Public Class TableNames
-        ' The choice a briefing's ShowChoiceDialog remembers for the following rows (frmMain.11)
+        ' The choice a briefing's ShowChoiceDialog remembers for the following rows (frmMain.CellActions)
         Public Shared InstructionDialogResult As DialogResult
         ' Im Tabellen-Bereich Gefährdungsbeurteilungen
         Public Const TradesTable As String = "SGPGewerke"

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Records a due inspection of a work equipment or PPE item (the appointment's inspection
-''' obligation). The callers (frmTermine.5, frmMain.11, frmArbeitsmittel.4/.5, PsaForm.3) choose it
+''' obligation). The callers (frmTermine.Handlers, frmMain.CellActions, frmArbeitsmittel.SpellingAndLayout/.PrintOptions, PsaForm.Grid) choose it
 ''' or frmPruefgBp by the configured inspection mode for the same job: it is frmPruefgBp under its
 ''' older member names. ID is the appointment key (frmPruefgBp.TerminID) and bAmType tells a work
 ''' equipment (True, the default) from a PPE item (frmPruefgBp.bPsa). JvCboNavII1 holds the rows the

@@ -75,7 +75,7 @@ Partial Public Class frmMain
 #Region "Module editors, inspection dates, logout, the SQL database and the take-along folder"
 
     ''' <summary>
-    ''' The module editor of the active tab, the one frmMain.25 takes the tab's rights from: on the
+    ''' The module editor of the active tab, the one frmMain.MenuHandlers takes the tab's rights from: on the
     ''' hazard assessments the kept dlgGefEditor, set up as 003's frmGefModAuswahl sets up its
     ''' editor, with the rights GetAccessLevel gives it as its own (Prmst); on the classic and
     ''' alternative plans frmSigeModuleditor, on the classic 2.0 plans frmSigeCL2Moduleditor.
@@ -102,7 +102,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' The inspection dates of the equipment or the PPE on the main grid, as the overview opens
-    ''' them on its rows (frmUeber.22): no single item (-1), every row of the grid.
+    ''' them on its rows (frmUeber.TabActions): no single item (-1), every row of the grid.
     ''' </summary>
     Private Sub btnPrueftermine_Click(sender As Object, e As EventArgs) Handles btnPrueftermine.Click
         If AppGlobals.ActiveTab <> AppGlobals.SelectedTabNames.Arbeitsmittel AndAlso AppGlobals.ActiveTab <> AppGlobals.SelectedTabNames.PSA Then Exit Sub
@@ -146,7 +146,7 @@ Partial Public Class frmMain
 
 #Region "Übersichten"
 
-    ''' <summary>The overview of a tab, as the menu handlers of frmMain.20/.25 open it.</summary>
+    ''' <summary>The overview of a tab, as the menu handlers of frmMain.Menus/.MenuHandlers open it.</summary>
     Private Sub OpenOverview(ByVal tab As AppGlobals.SelectedTabNames)
         PrintHelpers.OpenTabForm(tab, Me, 0)
         BuildTable()

@@ -2,7 +2,7 @@
 ''' Sign-in of a program user at the SQL sign-in database (AppGlobals.DataConnection): name and
 ''' password are checked against tblUsers; on success JVDB.gSQLAktUserID and gSQLAktName hold the
 ''' user and the dialog ends with OK. Callers: frmMain (EnsureSqlLogin, database choice),
-''' DatabaseMaintenance.21, frmSqlServerAuswahl after a database change.
+''' DatabaseMaintenance.DatabaseSelection, frmSqlServerAuswahl after a database change.
 ''' </summary>
 Public Class frmSQLLogin
 

@@ -2,7 +2,7 @@ Partial Class frmTermineHeuteKonfig
     Inherits System.Windows.Forms.Form
 
     'The controls of the window as its code names them (the two designer files and
-    'frmTermineHeuteKonfig.2.vb declare them); frmTermineHeuteKonfig.vb declares another
+    'frmTermineHeuteKonfig.Load.vb declare them); frmTermineHeuteKonfig.vb declares another
     'version's names of the same controls.
 
     Public Sub New()

@@ -2,7 +2,7 @@ Imports lorreVel
 
 ''' <summary>
 ''' What frmUeber's code uses and nothing declares: the function filter with its extra group, the
-''' "show all" box, the forward, files and no-preview buttons, the extended options of frmUeber.13 (created and placed by
+''' "show all" box, the forward, files and no-preview buttons, the extended options of frmUeber.Columns (created and placed by
 ''' ErgaenzeSteuerelemente, which the constructor calls after InitializeComponent), the id list
 ''' of marked rows, and the grid loaders of the task overview and the subcontractors.
 ''' </summary>
@@ -40,7 +40,7 @@ Partial Public Class frmUeber
         ListFlowPanel.Controls.Add(btn_btnWeiter)
         ListFlowPanel.Controls.Add(btnFiles)
         ListFlowPanel.Controls.Add(CancelActionButton)
-        ' The extended options (frmUeber.13): a group nothing shows, with the box for the period
+        ' The extended options (frmUeber.Columns): a group nothing shows, with the box for the period
         ' columns and the box that keeps whether the copy group shows (read into showGrpBxCopy on
         ' close, set from it on load).
         ExtendedOptionsPanel = New System.Windows.Forms.GroupBox With {.Name = "ExtendedOptionsPanel", .Text = "erweitert", .Size = New Size(175, 64), .Visible = False}

@@ -133,16 +133,16 @@ Partial Public Class frmWwDebug
   ''' Starts False on every new instance of the form, so a fresh window never sees a value set by an
   ''' earlier one.
   ''' </summary>
-  ' Private _flagSet As Boolean : declared in frmWwDebug.2.vb
+  ' Private _flagSet As Boolean : declared in frmWwDebug.Fields.vb
 
-  ' Private _dbData As lorreVel.DBDaten : declared in frmWwDebug.2.vb
+  ' Private _dbData As lorreVel.DBDaten : declared in frmWwDebug.Fields.vb
   Private _jvDate As lorreVel.jvDatum
 
   ''' <summary>
   ''' Not WithEvents, so no Handles clause can target it; its events need AddHandler, and
   ''' RemoveHandler before the field is replaced.
   ''' </summary>
-  ' Private _comboBox As ComboBox : declared in frmWwDebug.2.vb
+  ' Private _comboBox As ComboBox : declared in frmWwDebug.Fields.vb
 
   ''' <summary>
   ''' A PrintDocument raises PrintPage once per page until the handler sets HasMorePages to False;

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Program settings: the start with the SQL server (My.Settings.gUsrSqlStart; DatabaseUpdater.6
+''' Program settings: the start with the SQL server (My.Settings.gUsrSqlStart; DatabaseUpdater.SqlServerSetup
 ''' opens the window with bOnlygUsrSqlStart to offer only that) and, on the report tab, the AMS
 ''' number (My.Settings.appAmsNr; AmsConstructionForm opens it there).
 ''' </summary>

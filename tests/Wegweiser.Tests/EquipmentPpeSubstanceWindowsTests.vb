@@ -51,7 +51,7 @@ Public Class EquipmentPpeSubstanceWindowsTests
         End Using
     End Sub
 
-    ''' <summary>The inspection types as the overview creates them for a new entry (frmUeber.14): the
+    ''' <summary>The inspection types as the overview creates them for a new entry (frmUeber.NewEntry): the
     ''' font binding and the stored window size let them open at a usable size.</summary>
     <Theory>
     <InlineData(GetType(frmArbeitsmittelpruefung))>
@@ -86,7 +86,7 @@ Public Class EquipmentPpeSubstanceWindowsTests
         End Using
     End Sub
 
-    ''' <summary>The quantity editor as the main window opens it after a substance was saved (frmMain.23).</summary>
+    ''' <summary>The quantity editor as the main window opens it after a substance was saved (frmMain.EditAndDelete).</summary>
     <Fact>
     Public Sub GefahrstoffMenge_opens_after_the_substance()
         Using closer As New ModalCloser, frm As New frmGefahrstoffMenge

@@ -2,7 +2,7 @@ Imports Wegweiser
 
 ''' <summary>
 ''' The record windows (sites, objects, subcontractors, notices, accidents, documents, users), each opened the way its caller opens it (editors modal with ObjID Nothing
-''' and ObjAction 1 as frmUeber.14 creates them, frmDokuVerwaltung as frmBaustelle does, frmTermine
+''' and ObjAction 1 as frmUeber.NewEntry creates them, frmDokuVerwaltung as frmBaustelle does, frmTermine
 ''' and frmTermineHeuteKonfig with New and ShowDialog as the main window's menu items do), checked
 ''' for its controls, then closed. No company database is here: loading ends at that host and the
 ''' window shows its own message, which the driver closes. Then the rules the document and

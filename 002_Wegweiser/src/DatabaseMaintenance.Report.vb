@@ -58,8 +58,8 @@ Partial Module DatabaseMaintenance
     ''' overviews' rating (GetRecordStatus, GetValidityState; frmMain paints 1 to 3 as levels and keeps
     ''' the highest): 0 none/White/KNI/Form, 1 valid/Green/iO/Attest, 2 Mitarbeiter/Orange/Yellow/GelF/
     ''' KindTwo (text 3710, icon vxz), 3 expired/Red/Due/kP/Letter (text 2401, icon vxx); the PSA status
-    ''' (PsaForm.3's comments: 0 never tested, 1 refused, 2 released, 3 in work) and the icon files the
-    ''' reports give it (frmArbeitsmittel.5 by number: 0 153510, 1 153130, 2 153148, 3 153280).
+    ''' (PsaForm.Grid's comments: 0 never tested, 1 refused, 2 released, 3 in work) and the icon files the
+    ''' reports give it (frmArbeitsmittel.PrintOptions by number: 0 153510, 1 153130, 2 153148, 3 153280).
     ''' </summary>
     Public Enum ReportSection
         Id = 0

@@ -9,7 +9,7 @@ Partial Public Class AmsConstructionForm
     Friend WithEvents OkButton As Button
     Friend WithEvents SettingsButton As Button
 
-    ' The step pages: page 0 the overview, pages 1 to 11 one AMS step each (AmsConstructionForm.3 fills StepPanelN
+    ' The step pages: page 0 the overview, pages 1 to 11 one AMS step each (AmsConstructionForm.ControlGroups fills StepPanelN
     ' with the step's items; ConfigureGrid finds the step's grid on page N by its name).
     Friend WithEvents MainTabControl As TabControl
     Friend WithEvents StepPanel1 As Panel

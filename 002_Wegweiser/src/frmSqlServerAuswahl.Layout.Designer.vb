@@ -19,7 +19,7 @@ Partial Public Class frmSqlServerAuswahl
     Friend WithEvents btnWwDBErstellen As Button
 
     ' The designer code the constructor (frmSqlServerAuswahl.vb) calls, written with the live control set
-    ' (frmSqlServerAuswahl.designer.vb, .2.vb and the fields above); the older fields of frmSqlServerAuswahl.vb
+    ' (frmSqlServerAuswahl.designer.vb, .Load.vb and the fields above); the older fields of frmSqlServerAuswahl.vb
     ' line up one to one with it and give the pages: server/connection, licences, AMS, SQL code.
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()

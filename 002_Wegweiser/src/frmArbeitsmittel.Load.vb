@@ -7,7 +7,7 @@
 ''' </summary>
 Partial Class frmArbeitsmittel
 
-    ' Created by InitializeComponent (frmArbeitsmittel.2.designer.vb) and declared nowhere.
+    ' Created by InitializeComponent (frmArbeitsmittel.Layout.Designer.vb) and declared nowhere.
     Friend WithEvents Bildanzeigen As System.Windows.Forms.PictureBox
     Friend WithEvents btnBeschreibungDel1 As System.Windows.Forms.Button
     Friend WithEvents txtUnterseiten As System.Windows.Forms.TextBox

@@ -1,5 +1,5 @@
 Partial Class frmSgpClsSeldarioAblaufPlan
-    ' The controls the schedule's pieces use (frmSgpClsSeldarioAblaufPlan.Designer.vb and .2.vb),
+    ' The controls the schedule's pieces use (frmSgpClsSeldarioAblaufPlan.Designer.vb and .Load.vb),
     ' laid out plainly: scale, zoom and actions on top, the rows on the left, the time header
     ' and the bars on the right. The row, header and bar templates stay hidden; the pieces copy
     ' them. The context menu's items in the order of the older version's menu.

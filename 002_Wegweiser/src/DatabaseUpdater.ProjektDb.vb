@@ -68,7 +68,7 @@ Partial Module DatabaseUpdater
         feld.SelectionStart = Math.Min(pos, neu.Length)
     End Sub
 
-    ''' <summary>Server name and database path the debug start writes into the settings (DatabaseUpdater.6).</summary>
+    ''' <summary>Server name and database path the debug start writes into the settings (DatabaseUpdater.SqlServerSetup).</summary>
     Public strHlpSqlServerName As String = ""
     Public strHlpSQLDBPfad As String = ""
 

@@ -1,5 +1,5 @@
 ' The window's InitializeComponent (BeginProcessForm.Designer.vb calls it, no piece had it): the controls
-' of the live set (BeginProcessForm.2.Designer.vb, BeginProcessForm.vb) and those the code names, laid out plainly.
+' of the live set (BeginProcessForm.Fields.Designer.vb, BeginProcessForm.vb) and those the code names, laid out plainly.
 Partial Class BeginProcessForm
 
     Friend WithEvents ExtraMenuStrip As System.Windows.Forms.MenuStrip

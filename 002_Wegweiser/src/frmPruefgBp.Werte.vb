@@ -1,8 +1,8 @@
 ''' <summary>
 ''' The query texts and column names that frmPruefgBp.vb uses and that exist nowhere. Each is the
 ''' hidden string that the neighbouring windows use for the same thing: the inspection record by its
-''' key as frmArbeitsmittel.2 loads it, the equipment and PPE key columns as PrintHelpers reads them,
-''' the employee by key and its name columns as frmArbeitsmittel.4 reads them.
+''' key as frmArbeitsmittel.Report loads it, the equipment and PPE key columns as PrintHelpers reads them,
+''' the employee by key and its name columns as frmArbeitsmittel.SpellingAndLayout reads them.
 ''' </summary>
 Partial Class frmPruefgBp
 

@@ -1,5 +1,5 @@
 Partial Class TreeForm
-    ' The controls the plan tree's pieces use (TreeForm.2.designer.vb, TreeForm.vb and the
+    ' The controls the plan tree's pieces use (TreeForm.Fields.Designer.vb, TreeForm.vb and the
     ' Handles clauses below), laid out plainly: the tree on the left with its buttons, the entry's
     ' texts and lists in the middle, notes, list choice and the date rows on the right.
     Friend WithEvents RefreshButton As System.Windows.Forms.Button

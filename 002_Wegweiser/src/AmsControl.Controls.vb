@@ -1,5 +1,5 @@
 ' The members of AmsControl that AmsConstructionForm uses and the control's designer lacks: the
-' item's title as a check box (AmsConstructionForm.3 sets its caption and tooltip) and two links with their
+' item's title as a check box (AmsConstructionForm.ControlGroups sets its caption and tooltip) and two links with their
 ' icons (cleared and disabled per item there). They sit over the title label and between the buttons and
 ' the document check box.
 Partial Class AmsControl

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The controls that the handlers of the hazardous substance window name (Handles clauses in
-''' frmGefahrstoff.2/.3/.4) and that no designer code creates. InitializeJoinedControls creates them
+''' frmGefahrstoff.Record/.Handlers/.Files) and that no designer code creates. InitializeJoinedControls creates them
 ''' and lays them out plainly in a row at the bottom; the constructors call it after
 ''' InitializeComponent.
 ''' </summary>
