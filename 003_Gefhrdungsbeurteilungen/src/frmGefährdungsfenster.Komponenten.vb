@@ -1,4 +1,4 @@
-' Steuerelemente des Gefährdungsfensters, die der Code liest und die frmGef_hrdungsfenster.designer.vb
+' Steuerelemente des Gefährdungsfensters, die der Code liest und die frmGefährdungsfenster.Designer.vb
 ' nicht deklariert, und InitializeComponent für alle: oben die Werkzeugleiste, darunter die Kopfzeile,
 ' links der Baum, rechts die Maßnahmenfelder.
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
