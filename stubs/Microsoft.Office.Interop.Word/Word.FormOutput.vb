@@ -1,5 +1,5 @@
 ' Stand-in for Word automation (namespace Microsoft.Office.Interop.Word), which can't be had here:
-' what the program's form output, mail merge and print code use beside Word.003.vb's document model.
+' what the program's form output, mail merge and print code use beside Word.DocumentModel.vb's document model.
 ' There is no Word behind it, so opening a document ends with the host's "not available" error,
 ' as adding one does; the members below only carry what the callers set.
 Imports System.Runtime.InteropServices
