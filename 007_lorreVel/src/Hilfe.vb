@@ -63,7 +63,7 @@ Public Class Hilfe
         If Debugger.IsAttached Or gCnstBeta Then
             Select Case 1 '1=Copy, 2=Adobe
                 Case 1
-                    px.Clipboard.SetText(nDest)
+                    My.Computer.Clipboard.SetText(nDest)
                     If (MsgBox(u.me(26104) + nDest, MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel) Then Exit Sub
                 Case 2
                     If (MsgBox(u.me(26065) + strHelpFN + u.me(25892) + lvNamePfad + u.me(25898) + nDest + u.me(25907) + lvName, MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel) Then Exit Sub

@@ -30,16 +30,3 @@ Friend Module rv
     End Property
 
 End Module
-
-''' <summary>
-''' The computer's services that Hilfe uses: the clipboard, as My.Computer gives it.
-''' </summary>
-Friend NotInheritable Class px
-
-    Public Shared ReadOnly Property Clipboard As Microsoft.VisualBasic.MyServices.ClipboardProxy
-        Get
-            Return My.Computer.Clipboard
-        End Get
-    End Property
-
-End Class
