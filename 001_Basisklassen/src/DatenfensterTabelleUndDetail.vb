@@ -281,8 +281,7 @@ Partial Public Class DatenfensterTabelleUndDetail
 
    ''' <summary> Werte prüfen und Fenster schließen </summary>
    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnÜbernehmen.Click, btnBeenden.Click
-      Dim result As Boolean = SpeichernNotwendig()
-      If result Then
+      If SpeichernNotwendig() Then
          ' Late-bound access on sender. The caption must match the one set in ButtonsDefinieren.
          If sender.text = "Übernehmen" Or sender.name = "dgvDaten" Then
             Try

@@ -417,8 +417,7 @@ Partial Public Class AmsConstructionForm
     Private Sub HandleRowHeaderClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles StepGrid1.RowHeaderMouseClick, StepGrid2.RowHeaderMouseClick, StepGrid3.RowHeaderMouseClick, StepGrid4.RowHeaderMouseClick, StepGrid5.RowHeaderMouseClick, FifthGrid.RowHeaderMouseClick, StepGrid7.RowHeaderMouseClick, MainGrid.RowHeaderMouseClick, SecondGrid.RowHeaderMouseClick, ThirdGrid.RowHeaderMouseClick, FourthGrid.RowHeaderMouseClick
         Dim vgTab As DataGridView = CType(MainTabControl.TabPages(MainTabControl.SelectedIndex).Controls(ResourceStrings.LookupString(122522) & CStr(MainTabControl.SelectedIndex)), DataGridView)
         If vgTab Is Nothing Then Exit Sub
-        Dim m1 As Boolean = (e.RowIndex < (vgTab.Rows.Count - 1))
-        If Not m1 Then Exit Sub
+        If Not (e.RowIndex < (vgTab.Rows.Count - 1)) Then Exit Sub
 
         ' The row is selected and focused before the prompt, so the user sees which row the
         ' confirmation refers to.

@@ -217,8 +217,7 @@ Partial Public Class BeginProcessForm
 
             Dim Zeile As Integer
             Zeile = DataGrid.RowSel
-            Dim mgh As Boolean = _mode = DatabaseUpdater.HighlightKind.Crossed
-            If mgh Then
+            If _mode = DatabaseUpdater.HighlightKind.Crossed Then
                 If PermissionLevel < 2 Then
 
                     Exit Sub

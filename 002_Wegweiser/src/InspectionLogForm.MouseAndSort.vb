@@ -276,8 +276,7 @@ Partial Public Class InspectionLogForm
             ' row that fails gets the message, is selected at column 7 and put into edit mode, and
             ' the move is abandoned.
             For higi = 0 To ziff
-                Dim iexe As Boolean = TryBeginEdit(higi, False)
-                If Not iexe Then
+                If Not TryBeginEdit(higi, False) Then
                     MsgBox(ResourceStrings.LookupString(58617), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     DataGrid.Focus()
                     DataGrid.Row = higi
@@ -313,8 +312,7 @@ Partial Public Class InspectionLogForm
             Dim ziff As Integer = DataGrid.Rows.Count - 1
             Dim higi As Integer
             For higi = 0 To ziff
-                Dim iexe As Boolean = TryBeginEdit(higi, False)
-                If Not iexe Then
+                If Not TryBeginEdit(higi, False) Then
                     MsgBox(ResourceStrings.LookupString(58617), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
                     DataGrid.Focus()
                     DataGrid.Row = higi

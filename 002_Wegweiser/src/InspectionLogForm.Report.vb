@@ -573,8 +573,7 @@ Partial Public Class InspectionLogForm
             If DataGrid.Editor IsNot Nothing Then
 
                 ' If nothing is selected the value stored is an empty string.
-                Dim parit As Boolean = CType(DataGrid.Editor, System.Windows.Forms.ComboBox).SelectedItem IsNot Nothing
-                If parit Then
+                If CType(DataGrid.Editor, System.Windows.Forms.ComboBox).SelectedItem IsNot Nothing Then
                     wert = CType(DataGrid.Editor, System.Windows.Forms.ComboBox).SelectedItem.ToString
                 Else
                     wert = ""

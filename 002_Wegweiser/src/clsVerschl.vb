@@ -233,8 +233,7 @@ Public Class clsVerschl
     Dim schlüssel As String
     schlüssel = My.Settings.gUnserHashWort
     Try
-      Dim rc As Boolean = String.Equals(eingabe, "")
-      If rc Then Return ""
+      If String.Equals(eingabe, "") Then Return ""
       'Die Schlüssel müssen binär gespeichert sein!
       'Der zu verschlüsselnde Text wird in Base64 gespeichert
       'und um den benötigten InitCode gekürzt.
@@ -273,8 +272,7 @@ Public Class clsVerschl
     TextEntschluesseln = ""
     Dim schlüssel As String
     schlüssel = My.Settings.gUnserHashWort
-    Dim rc As Boolean = String.Equals(eingabe, "")
-    If rc Then Exit Function
+    If String.Equals(eingabe, "") Then Exit Function
     Try
       Dim myRijndael As RijndaelManaged = New RijndaelManaged
       'Das InitCodeSize muss mit dem ersten Byte-Array des Codes übereinstimmen

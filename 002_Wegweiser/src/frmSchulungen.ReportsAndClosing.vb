@@ -309,8 +309,7 @@ Partial Public Class frmSchulungen
     Private Sub OnFormClosing(sender As System.Object, e As FormClosingEventArgs)
         My.Settings.frmSchulungen = Location
         My.Settings.Save()
-        Dim cLcB As Boolean = Not ButtonBar.CloseNachricht()
-        If cLcB Then
+        If Not ButtonBar.CloseNachricht() Then
             e.Cancel = True
             Exit Sub
         End If
@@ -339,8 +338,7 @@ Partial Public Class frmSchulungen
     ''' only when IsSaved is True.
     ''' </summary>
     Public Sub Schliessen()
-        Dim cLcB As Boolean = ButtonBar.HasChanged
-        If cLcB Then
+        If ButtonBar.HasChanged Then
             Dim saved As Boolean = SaveRecord()
         End If
         If IsSaved Then
@@ -394,8 +392,7 @@ Partial Public Class frmSchulungen
     Private Sub OnCourseIndexChanged()
         Try
             Dim sF As Boolean = False
-            Dim cLcB As Boolean = ButtonBar.HasChanged
-            If cLcB Then
+            If ButtonBar.HasChanged Then
                 If ButtonBar.btnOK.Enabled Then
                     Dim mb As MsgBoxResult = MsgBox("Datensatz wirklich ändern ohne zu sichern ?",
                          MsgBoxStyle.YesNo, "Daten wurden geändert")

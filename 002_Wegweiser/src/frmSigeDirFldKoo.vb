@@ -145,8 +145,7 @@ Public Class frmSigeDirFldKoo
         Try
             Dim FontDialog As New FontDialog
             FontDialog.Font = TextEditor.SelectionFont
-            Dim result As Boolean = FontDialog.ShowDialog() = DialogResult.OK
-            If result Then
+            If FontDialog.ShowDialog() = DialogResult.OK Then
                 TextEditor.SelectionFont = FontDialog.Font
             End If
         Catch ex As Exception

@@ -45,8 +45,7 @@ Partial Public Class frmSigeModuleditor
                     ' An empty or non-numeric value here does not abort the import: TryParse fails
                     ' and the fallback below stores -1. DBNull also turns into an empty string and
                     ' ends up as -1.
-                    Dim ok As Boolean = Integer.TryParse(ds.Item(ResourceStrings.LookupString(444432)).ToString, uebknId)
-                    If Not ok Then uebknId = -1
+                    If Not Integer.TryParse(ds.Item(ResourceStrings.LookupString(444432)).ToString, uebknId) Then uebknId = -1
                     ' The new row must exist before its children are imported, because its
                     ' returned id becomes their parent id.
                     Dim neuId As Integer = InsertRecord(ResourceStrings.LookupString(7962),
@@ -118,8 +117,7 @@ Partial Public Class frmSigeModuleditor
                 db.HoleDaten(ResourceStrings.LookupString(164259) & als, True, False)
                 For Each ds As DataRow In db.Tabelle.Rows
                     Dim uebknId As Integer
-                    Dim ok As Boolean = Integer.TryParse(ds.Item(ResourceStrings.LookupString(97785)).ToString, uebknId)
-                    If Not ok Then uebknId = -1
+                    If Not Integer.TryParse(ds.Item(ResourceStrings.LookupString(97785)).ToString, uebknId) Then uebknId = -1
                     Dim neuId As Integer = InsertRecord(ResourceStrings.LookupString(7964),
                                                         bis,
                                                         ds.Item(ResourceStrings.LookupString(58912)).ToString,

@@ -25,8 +25,7 @@ Partial Public Class frmSqlServerAuswahl
             Testallesda = True
             ' FDB is created only when it does not exist yet. An existing connection object is
             ' reused.
-            Dim dbv As Boolean = AppGlobals.FDB Is Nothing
-            If dbv Then AppGlobals.FDB = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
+            If AppGlobals.FDB Is Nothing Then AppGlobals.FDB = New DatenbankVerbindung(ResourceStrings.LookupString(33196))
 
             ' FDB is reused for three databases, so it is disconnected before each new Verbinden
             ' call.

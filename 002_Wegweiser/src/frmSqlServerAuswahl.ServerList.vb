@@ -164,8 +164,7 @@ Partial Public Class frmSqlServerAuswahl
   Private Sub OnLicenseCellClick(sender As Object, e As DataGridViewCellEventArgs) Handles ResultsGrid.CellClick
     Try
       ' RowIndex -1 is the header row and is ignored.
-      Dim blCol As Boolean = (e.ColumnIndex = 4 And e.RowIndex > -1)
-      If blCol Then
+      If (e.ColumnIndex = 4 And e.RowIndex > -1) Then
         Dim listpath As String = clsLicense.getIniPath(True)
         ' Leaves before asking anything when the list file cannot be written.
         If Not clsLicense.chkIniCanWrite(listpath.ToString) Then

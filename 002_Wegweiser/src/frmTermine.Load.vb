@@ -34,8 +34,7 @@ Partial Public Class frmTermine
             Dim Arr As New List(Of String)
             Dim msg As String
             ' In debug mode, every load of this form is counted under the form's name.
-            Dim lSuch As Boolean = DatabaseUpdater.DebugMode
-            If lSuch Then
+            If DatabaseUpdater.DebugMode Then
                 DatabaseUpdater.IncrementEntryCount(Me.Name)
             End If
             ' The form centers itself on its parent only when HasParentForm reports no parent.

@@ -111,8 +111,7 @@ ff:
 
             Dim stmp As String
 
-            Dim etmp As Boolean = PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Untersuchgruppe
-            If Not etmp Then
+            If Not (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Untersuchgruppe) Then
                 stmp = ResourceStrings.LookupString(538442)
             Else
                 stmp = ResourceStrings.LookupString(538467)

@@ -8,8 +8,7 @@ Partial Public Class frmUeber
         Dim R As Integer
         Try
             ' No new record is created from the Betriebsanweisung tab. Only a message is shown.
-            Dim msg As Boolean = PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Betriebsanweisung
-            If Not msg Then
+            If Not (PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.Betriebsanweisung) Then
                 Dim frmNew As Form = Nothing
                 Dim Result As DialogResult
                 Dim RSel As Integer
@@ -417,8 +416,7 @@ Partial Public Class frmUeber
         Try
             ' The update runs only when maFktFilter matches this resource string and the combo box
             ' is not at index 6.
-            Dim msg As Boolean = Me.maFktFilter = ResourceStrings.LookupString(3687)
-            If msg Then
+            If Me.maFktFilter = ResourceStrings.LookupString(3687) Then
                 If Me.SelectionComboBox.SelectedIndex <> 6 Then
                     Dim SigeId As Long
                     ' TryParse lets through only a single numeric id. A joined multi-row selection

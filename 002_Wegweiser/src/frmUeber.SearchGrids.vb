@@ -330,8 +330,7 @@ Partial Public Class frmUeber
             'dbU As DBDaten
             Dim dbU As New DBDaten(AppGlobals.FDB)
             'AMV As Boolean
-            Dim AMV As Boolean = intPersID <> 0
-            If AMV Then
+            If intPersID <> 0 Then
                 Dim strSQLAMV As String = ""
                 Dim bez1 As String
                 If PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.AMVUntersuchung Then

@@ -35,8 +35,7 @@ Partial Public Class frmUnfallstatistik
         Handles SearchLabel.TextChanged
         Dim tri As Integer = 38
         With SearchLabel
-            Dim t1 As Boolean = LCase(.Text).Contains(ResourceStrings.LookupString(218471))
-            If t1 Then
+            If LCase(.Text).Contains(ResourceStrings.LookupString(218471)) Then
                 ' Assigning .Text raises TextChanged again, so the shortened text must come in
                 ' under its threshold or truncation repeats. Labels containing the key string may
                 ' reach 53 characters and keep 49; others may reach 42 and keep 38.
@@ -52,8 +51,7 @@ Partial Public Class frmUnfallstatistik
     End Sub
     Private Sub ApplyDateFormatOnClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
         Handles ReportDatePicker.MouseDown
-        Dim b0 As Boolean = LeadingDate.Datum.Format = DateTimePickerFormat.Custom And ReportDatePicker.Format = DateTimePickerFormat.Custom
-        If b0 Then
+        If LeadingDate.Datum.Format = DateTimePickerFormat.Custom And ReportDatePicker.Format = DateTimePickerFormat.Custom Then
             ' Leaving Custom format makes the check false next time, so only the first of
             ' MouseDown, Enter or MouseUp applies the date.
             ReportDatePicker.Format = DateTimePickerFormat.Time
@@ -69,8 +67,7 @@ Partial Public Class frmUnfallstatistik
     End Sub
     Private Sub ApplyDateFormatAndShow(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles ReportDatePicker.Enter
-        Dim b1 As Boolean = LeadingDate.Datum.Format = DateTimePickerFormat.Custom And ReportDatePicker.Format = DateTimePickerFormat.Custom
-        If b1 Then
+        If LeadingDate.Datum.Format = DateTimePickerFormat.Custom And ReportDatePicker.Format = DateTimePickerFormat.Custom Then
             ReportDatePicker.Format = DateTimePickerFormat.Time
             ReportDatePicker.CustomFormat = ResourceStrings.LookupString(477291)
             Dim dt As String = CStr(LeadingDate.Datum.Value.Day) & ResourceStrings.LookupString(22237) & LeadingDate.Datum.Value.Month _
@@ -82,8 +79,7 @@ Partial Public Class frmUnfallstatistik
     End Sub
     Private Sub ApplyDateFormatAndUpdate(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
         Handles ReportDatePicker.MouseUp
-        Dim b1 As Boolean = LeadingDate.Datum.Format = DateTimePickerFormat.Custom And ReportDatePicker.Format = DateTimePickerFormat.Custom
-        If b1 Then
+        If LeadingDate.Datum.Format = DateTimePickerFormat.Custom And ReportDatePicker.Format = DateTimePickerFormat.Custom Then
             ReportDatePicker.Format = DateTimePickerFormat.Time
             Dim dt As String = CStr(LeadingDate.Datum.Value.Day) & ResourceStrings.LookupString(22237) & LeadingDate.Datum.Value.Month _
                 & ResourceStrings.LookupString(22237) & LeadingDate.Datum.Value.Year & ResourceStrings.LookupString(477269)

@@ -9,8 +9,7 @@ Partial Public Class frmUsrGuiExpert
     ''' CInt on the panel Tag gives 0 when Tag is Nothing, and throws for non-numeric text.
     ''' </summary>
     Private Sub OnRadioButtonClicked(ByVal e As Object, ByVal g As System.EventArgs)
-        Dim le As Boolean = Not _enableNext
-        If le Then
+        If Not _enableNext Then
             Dim rb As RadioButton = CType(e, RadioButton)
             Dim grp As GroupBox = CType(rb.Parent, GroupBox)
             Dim pnl As GuiOptionPanel = CType(grp.Parent, GuiOptionPanel)
@@ -390,8 +389,7 @@ Partial Public Class frmUsrGuiExpert
     Private Sub ConfirmSiGeAlChange(ByVal e As System.Object, ByVal g As System.EventArgs) Handles SgpAlVisButton.Click
         ' The button acts only while its Tag holds this text, which UpdateButtonTags sets on one
         ' page. Tag must be set before any click, because a Nothing Tag makes ToString throw.
-        Dim le As Boolean = SgpAlVisButton.Tag.ToString() <> ResourceStrings.LookupString(487627)
-        If le Then Exit Sub
+        If SgpAlVisButton.Tag.ToString() <> ResourceStrings.LookupString(487627) Then Exit Sub
         Dim id As Boolean = My.Settings.showSiGeAl
         ' A True setting means the module is shown, so this branch offers to hide it.
         If id Then
@@ -420,10 +418,8 @@ Partial Public Class frmUsrGuiExpert
     ''' main-form control.
     ''' </summary>
     Private Sub ConfirmSiGeClChange(ByVal e As System.Object, ByVal g As System.EventArgs) Handles SgpClVisButton.Click
-        Dim le As Boolean = SgpClVisButton.Tag.ToString() <> ResourceStrings.LookupString(487627)
-        If le Then Exit Sub
-        Dim id As Boolean = My.Settings.showSiGeCl
-        If id Then
+        If SgpClVisButton.Tag.ToString() <> ResourceStrings.LookupString(487627) Then Exit Sub
+        If My.Settings.showSiGeCl Then
             Dim r As MsgBoxResult = MsgBox(ResourceStrings.LookupString(523545), MsgBoxStyle.YesNo, ResourceStrings.LookupString(523642))
             If r = MsgBoxResult.Yes Then
                 My.Settings.showSiGeCl = False
@@ -447,8 +443,7 @@ Partial Public Class frmUsrGuiExpert
     ''' makes this line throw.
     ''' </summary>
     Private Sub UpdateButtonTags(ByVal e As Object, ByVal g As System.EventArgs) Handles WizardTabs.SelectedIndexChanged
-        Dim le As Boolean = WizardTabs.SelectedTab.TabIndex = 3
-        If le Then
+        If WizardTabs.SelectedTab.TabIndex = 3 Then
             SgpAlVisButton.Tag = ResourceStrings.LookupString(487627)
             SgpClVisButton.Tag = ResourceStrings.LookupString(487627)
         Else
