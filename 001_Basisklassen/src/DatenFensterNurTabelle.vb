@@ -513,8 +513,7 @@ Public Class DatenFensterNurTabelle
 
     Private Sub txtEinfügeText_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtEinfügeText.KeyUp
         Try
-            ' 13 is the Enter key code.
-            If e.KeyValue = 13 Then
+            If e.KeyValue = Keys.Enter Then
                 'Bei Enter neue Zeile einfügen
                 btnHinzufügen_Click(sender, e)
             Else

@@ -360,7 +360,7 @@ Partial Public Class PsaForm
                 ' grid is then reloaded below.
                 For lrow As Integer = 0 To anzrows
 
-                    Objektname = CStr(PsaGrid.SelectedRows.Item(lrow).Cells(ResourceStrings.LookupString(13887)).Value.ToString)
+                    Objektname = PsaGrid.SelectedRows.Item(lrow).Cells(ResourceStrings.LookupString(13887)).Value.ToString
 
                     If MsgBox(ResourceStrings.LookupString(388558) + Objektname + ResourceStrings.LookupString(154674), MsgBoxStyle.YesNo, ResourceStrings.LookupString(388415)) = MsgBoxResult.Yes Then
                         Dim TmpDb1 As New DBDaten(AppGlobals.FDB)

@@ -224,7 +224,7 @@ Partial Public Class frmMain
 
             Else
                 'Dataview einer Arbeitsmittel-Liste Holen
-                dt.HoleDaten("SELECT * FROM dbo.Arbeitsmittel INNER JOIN dbo.ArbeitsmittelListen ON ArbeitsmittelListen.ID = Arbeitsmittel.ArbeitsmittelListenID WHERE ArbeitsmittelListen.ID = " & NavigationTree.SelectedNode.Tag.ToString.ToString, True, False)
+                dt.HoleDaten("SELECT * FROM dbo.Arbeitsmittel INNER JOIN dbo.ArbeitsmittelListen ON ArbeitsmittelListen.ID = Arbeitsmittel.ArbeitsmittelListenID WHERE ArbeitsmittelListen.ID = " & NavigationTree.SelectedNode.Tag.ToString, True, False)
 
                 ' The list must return at least one row. Otherwise this throws, and the Try
                 ' reports it through jvErr with the grid left unbound.

@@ -411,7 +411,7 @@ Partial Public Class frmSiGeAlternativTeil1
     ''' edited name.
     ''' </summary>
     Private Sub OnTreeKeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles SearchTextBox.KeyPress
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ControlChars.Cr Then
             e.KeyChar = Chr(48)
             e.Handled = True
             If NodeTreeView.SelectedNode IsNot Nothing Then

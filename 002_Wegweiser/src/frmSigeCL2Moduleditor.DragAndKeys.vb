@@ -60,7 +60,7 @@ Partial Public Class frmSigeCL2Moduleditor
     Private Sub HandleLabelKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles InputTextBox.KeyPress
         ' Enter is swallowed, so it is not inserted and does not beep. Moving focus to the tree
         ' raises Leave, which commits the label.
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ControlChars.Cr Then
             e.KeyChar = ChrW(48)
             e.Handled = True
             ModuleTree.Focus() 'Fokus zum Baum

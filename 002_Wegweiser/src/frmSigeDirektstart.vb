@@ -127,19 +127,19 @@ Public Class frmSigeDirektstart
                 ' Each child view is built with the final ObjID and right. For a new record,
                 ' NewObjID must run first, or the views would get -1.
                 fDirKopf = New frmSiGeDirektKopf(ObjID, berechtigung)
-                fDirKopf.MdiParent = CType(Me, Form)
+                fDirKopf.MdiParent = Me
                 fDirKopf.Show()
 
 
                 fDirKoord = New frmSigeDirKoord(ObjID, berechtigung)
-                fDirKoord.MdiParent = CType(Me, Form)
+                fDirKoord.MdiParent = Me
                 ' When coordination raises Neuladen, the planning view reloads so it shows the
                 ' changed data.
                 AddHandler fDirKoord.Neuladen, AddressOf LadeDoku
                 fDirKoord.Show()
 
                 fDirDoku = New frmSigeDirDoku(ObjID, berechtigung)
-                fDirDoku.MdiParent = CType(Me, Form)
+                fDirDoku.MdiParent = Me
                 fDirDoku.Show()
 
                 ' Begehungsbereich/Begehungpersonen: Auswahl für SigeDirekt laden
@@ -155,7 +155,7 @@ Public Class frmSigeDirektstart
                 ' The selection view works on this object's ID and right, set before Show.
                 fSgpBegProWahl.HauptNr = ObjID 'Die Objekt id wird übergeben an die Begehungsform 
                 fSgpBegProWahl.Begartpara = 2
-                fSgpBegProWahl.MdiParent = CType(Me, Form)
+                fSgpBegProWahl.MdiParent = Me
                 fSgpBegProWahl.PermissionLevel = berechtigung
                 fSgpBegProWahl.pnlBegehungsbereiche.Visible = True
 

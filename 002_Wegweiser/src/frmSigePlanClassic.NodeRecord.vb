@@ -44,7 +44,7 @@ Partial Public Class frmSigePlanClassic
     Private Sub ConvertEnterKeyAndFocusTree(sender As Object, e As KeyPressEventArgs) Handles MainTextBox.KeyPress
         ' Enter is swallowed and focus moves to the tree. That raises Leave on the box, which runs
         ' the rename check.
-        If Asc(e.KeyChar) = 13 Then
+        If e.KeyChar = ControlChars.Cr Then
             e.KeyChar = ChrW(48)
             e.Handled = True
             PlanTree.Focus()

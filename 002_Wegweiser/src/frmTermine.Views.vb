@@ -664,12 +664,12 @@ Partial Public Class frmTermine
                     If Me.EntriesGrid.SelectedRows(i).Cells(1).Value Is Nothing Then
                         gzT = ""
                     Else
-                        gzT = CStr(Me.EntriesGrid.SelectedRows(i).Cells(1).Value.ToString)
+                        gzT = Me.EntriesGrid.SelectedRows(i).Cells(1).Value.ToString
                     End If
                     If Me.EntriesGrid.SelectedRows(i).Cells(2).Value Is Nothing Then
                         gzT2 = ""
                     Else
-                        gzT2 = CStr(Me.EntriesGrid.SelectedRows(i).Cells(2).Value.ToString)
+                        gzT2 = Me.EntriesGrid.SelectedRows(i).Cells(2).Value.ToString
                     End If
                     If Me.EntriesGrid.SelectedRows(i).Cells(4).Value IsNot Nothing Then
                         gzT10 = ResourceStrings.LookupString(484627)
@@ -678,9 +678,9 @@ Partial Public Class frmTermine
                     End If
                     ' Cells 5, 3 and 6 must hold a value. Nothing there throws and ends the export
                     ' in the Catch.
-                    gzT4 = CStr(Me.EntriesGrid.SelectedRows(i).Cells(5).Value.ToString)
-                    gzT3 = CStr(Me.EntriesGrid.SelectedRows(i).Cells(3).Value.ToString)
-                    gzT5 = CStr(Me.EntriesGrid.SelectedRows(i).Cells(6).Value.ToString)
+                    gzT4 = Me.EntriesGrid.SelectedRows(i).Cells(5).Value.ToString
+                    gzT3 = Me.EntriesGrid.SelectedRows(i).Cells(3).Value.ToString
+                    gzT5 = Me.EntriesGrid.SelectedRows(i).Cells(6).Value.ToString
 
                     z = ""
                     If Me.EntriesGrid.Columns.Contains(ResourceStrings.LookupString(136186)) Then
@@ -688,7 +688,7 @@ Partial Public Class frmTermine
                             If Me.EntriesGrid.SelectedRows(i).Cells(ResourceStrings.LookupString(136186)).Value Is Nothing Then
                                 z = ""
                             Else
-                                z = CStr(Me.EntriesGrid.SelectedRows(i).Cells(ResourceStrings.LookupString(136186)).Value.ToString)
+                                z = Me.EntriesGrid.SelectedRows(i).Cells(ResourceStrings.LookupString(136186)).Value.ToString
                             End If
                         End If
                     End If

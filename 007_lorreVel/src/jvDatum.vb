@@ -92,8 +92,8 @@ Public Class jvDatum
 
         Try
             If Tastensperren = True Then
-                ' With typing locked, only character code 46 reaches DatumKP.
-                If Asc(e.KeyChar) <> 46 Then
+                ' With typing locked, only the full stop reaches DatumKP.
+                If e.KeyChar <> "."c Then
                     e.Handled = True
                     Exit Sub
                 End If
