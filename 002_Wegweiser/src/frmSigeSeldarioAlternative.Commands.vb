@@ -80,11 +80,11 @@ Partial Public Class frmSigeSeldarioAlternative
 
    End Sub
 
-   Private Sub OnDeleteClick(sender As Object, e As EventArgs) Handles abef.Click
+   Private Sub OnDeleteClick(sender As Object, e As EventArgs) Handles mnuLoeschen.Click
       DeleteSelected()
    End Sub
 
-   Private Sub ShowInfoMessage(sender As Object, e As EventArgs) Handles abee.Click
+   Private Sub ShowInfoMessage(sender As Object, e As EventArgs) Handles mnuInfo.Click
       Try
          MsgBox(LookupString(70290), MsgBoxStyle.Information, LookupString(29299))
       Catch ex As Exception
@@ -93,7 +93,7 @@ Partial Public Class frmSigeSeldarioAlternative
 
    End Sub
 
-   Private Sub CopySelection(sender As Object, e As EventArgs) Handles abfk.Click
+   Private Sub CopySelection(sender As Object, e As EventArgs) Handles mnuKopieren.Click
       Try
          Dim currentBar As GanttBar = Groups(ContextGroupIndex).entries(ContextBarIndex)
          SelectBar(currentBar, True)
@@ -110,7 +110,7 @@ Partial Public Class frmSigeSeldarioAlternative
    End Sub
 
 
-   Private Sub PasteEntries(sender As Object, e As EventArgs) Handles abfl.Click
+   Private Sub PasteEntries(sender As Object, e As EventArgs) Handles mnuEinfuegen.Click
       Try
          ' Only the first copied bar's row is compared. Pasting into that row is refused.
          Dim sameRow As Boolean = ContextGroupIndex = TimeSpanItems(0).rowIndex
@@ -173,7 +173,7 @@ Partial Public Class frmSigeSeldarioAlternative
       End Try
    End Sub
 
-   Private Sub HandleSelectionChanged(sender As Object, e As EventArgs) Handles abfm.Click
+   Private Sub HandleSelectionChanged(sender As Object, e As EventArgs) Handles mnuBalkenAuswaehlen.Click
       Try
          If ContextBarIndex > -1 Then
             SelectBar(Groups(ContextGroupIndex).entries(ContextBarIndex), True)
@@ -184,11 +184,11 @@ Partial Public Class frmSigeSeldarioAlternative
 
    End Sub
 
-   Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles abfn.Click
+   Private Sub OnRefreshClick(sender As Object, e As EventArgs) Handles mnuAuswahlAufheben.Click
       ClearBarSelection()
    End Sub
 
-   Private Sub PickColor(sender As Object, e As EventArgs) Handles abfo.Click
+   Private Sub PickColor(sender As Object, e As EventArgs) Handles mnuFarbeWaehlen.Click
       ' There is no error handler here, so an invalid context index throws out of the click
       ' handler.
       Dim currentBar As GanttBar = Groups(ContextGroupIndex).entries(ContextBarIndex)
@@ -226,7 +226,7 @@ Partial Public Class frmSigeSeldarioAlternative
    End Sub
 
 
-   Private Sub OnApplyColorClick(sender As Object, e As EventArgs) Handles abeg.Click
+   Private Sub OnApplyColorClick(sender As Object, e As EventArgs) Handles mnuFarbeUebernehmen.Click
       ApplyColorToSelection()
    End Sub
 
@@ -386,7 +386,7 @@ Partial Public Class frmSigeSeldarioAlternative
       End Try
    End Sub
 
-   Private Sub FocusLastRow(sender As Object, e As EventArgs) Handles abei.Click
+   Private Sub FocusLastRow(sender As Object, e As EventArgs) Handles mnuLetzteZeile.Click
       Try
          Nachunten()
          ' An empty Groups list makes the index -1, and the resulting exception is reported. The

@@ -1,14 +1,14 @@
 Partial Class frmSigeSeldarioAlternative
 
-    Friend WithEvents abee As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents abef As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents abeg As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents abei As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents abfk As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents abfl As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents abfm As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents abfn As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents abfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLoeschen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFarbeUebernehmen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLetzteZeile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuKopieren As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEinfuegen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBalkenAuswaehlen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAuswahlAufheben As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFarbeWaehlen As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cboGewerk As System.Windows.Forms.ComboBox
 
 End Class
@@ -44,15 +44,15 @@ Partial Class frmSigeSeldarioAlternative
         Me.CaptionOneLabel = New System.Windows.Forms.Label()
         Me.CaptionTwoLabel = New System.Windows.Forms.Label()
         Me.ColorPicker = New System.Windows.Forms.ColorDialog()
-        Me.abee = New System.Windows.Forms.ToolStripMenuItem()
-        Me.abef = New System.Windows.Forms.ToolStripMenuItem()
-        Me.abeg = New System.Windows.Forms.ToolStripMenuItem()
-        Me.abei = New System.Windows.Forms.ToolStripMenuItem()
-        Me.abfk = New System.Windows.Forms.ToolStripMenuItem()
-        Me.abfl = New System.Windows.Forms.ToolStripMenuItem()
-        Me.abfm = New System.Windows.Forms.ToolStripMenuItem()
-        Me.abfn = New System.Windows.Forms.ToolStripMenuItem()
-        Me.abfo = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuInfo = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuLoeschen = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFarbeUebernehmen = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuLetzteZeile = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuKopieren = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuEinfuegen = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuBalkenAuswaehlen = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuAuswahlAufheben = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFarbeWaehlen = New System.Windows.Forms.ToolStripMenuItem()
         Me.cboGewerk = New System.Windows.Forms.ComboBox()
         Me.PanelTimeline = New System.Windows.Forms.Panel()
         Me.LabelCurrentRange = New System.Windows.Forms.Label()
@@ -128,24 +128,24 @@ Partial Class frmSigeSeldarioAlternative
         Me.CaptionTwoLabel.Text = "CaptionTwoLabel"
         Me.CaptionTwoLabel.Location = New System.Drawing.Point(10, 252)
         Me.CaptionTwoLabel.Size = New System.Drawing.Size(120, 20)
-        Me.abee.Name = "abee"
-        Me.abee.Text = "abee"
-        Me.abef.Name = "abef"
-        Me.abef.Text = "abef"
-        Me.abeg.Name = "abeg"
-        Me.abeg.Text = "abeg"
-        Me.abei.Name = "abei"
-        Me.abei.Text = "abei"
-        Me.abfk.Name = "abfk"
-        Me.abfk.Text = "abfk"
-        Me.abfl.Name = "abfl"
-        Me.abfl.Text = "abfl"
-        Me.abfm.Name = "abfm"
-        Me.abfm.Text = "abfm"
-        Me.abfn.Name = "abfn"
-        Me.abfn.Text = "abfn"
-        Me.abfo.Name = "abfo"
-        Me.abfo.Text = "abfo"
+        Me.mnuInfo.Name = "mnuInfo"
+        Me.mnuInfo.Text = "abee"
+        Me.mnuLoeschen.Name = "mnuLoeschen"
+        Me.mnuLoeschen.Text = "abef"
+        Me.mnuFarbeUebernehmen.Name = "mnuFarbeUebernehmen"
+        Me.mnuFarbeUebernehmen.Text = "abeg"
+        Me.mnuLetzteZeile.Name = "mnuLetzteZeile"
+        Me.mnuLetzteZeile.Text = "abei"
+        Me.mnuKopieren.Name = "mnuKopieren"
+        Me.mnuKopieren.Text = "abfk"
+        Me.mnuEinfuegen.Name = "mnuEinfuegen"
+        Me.mnuEinfuegen.Text = "abfl"
+        Me.mnuBalkenAuswaehlen.Name = "mnuBalkenAuswaehlen"
+        Me.mnuBalkenAuswaehlen.Text = "abfm"
+        Me.mnuAuswahlAufheben.Name = "mnuAuswahlAufheben"
+        Me.mnuAuswahlAufheben.Text = "abfn"
+        Me.mnuFarbeWaehlen.Name = "mnuFarbeWaehlen"
+        Me.mnuFarbeWaehlen.Text = "abfo"
         Me.cboGewerk.Name = "cboGewerk"
         Me.cboGewerk.Location = New System.Drawing.Point(720, 4)
         Me.cboGewerk.Size = New System.Drawing.Size(160, 22)
@@ -182,7 +182,7 @@ Partial Class frmSigeSeldarioAlternative
         Me.HeaderPanel.Controls.Add(Me.NameLabel)
         Me.HeaderPanel.Controls.Add(Me.PathLabel)
         Me.HeaderPanel.Controls.Add(Me.SizeLabel)
-        Me.ItemMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.abee, Me.abef, Me.abeg, Me.abei, Me.abfk, Me.abfl, Me.abfm, Me.abfn, Me.abfo})
+        Me.ItemMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuInfo, Me.mnuLoeschen, Me.mnuFarbeUebernehmen, Me.mnuLetzteZeile, Me.mnuKopieren, Me.mnuEinfuegen, Me.mnuBalkenAuswaehlen, Me.mnuAuswahlAufheben, Me.mnuFarbeWaehlen})
         Me.PanelTimeline.Controls.Add(Me.LabelDummyBar)
         Me.ClientSize = New System.Drawing.Size(1200, 700)
         Me.Name = "frmSigeSeldarioAlternative"
