@@ -422,14 +422,8 @@ Partial Public Class frmMain
 
 #Region "Names other windows use for frmMain's members"
 
-    ''' <summary>The tree under the names other windows use for it.</summary>
+    ''' <summary>The tree under the name other windows use for it.</summary>
     Friend ReadOnly Property OrgTreeView As TreeView
-        Get
-            Return NavigationTree
-        End Get
-    End Property
-
-    Friend ReadOnly Property TreeView1 As TreeView
         Get
             Return NavigationTree
         End Get

@@ -218,7 +218,7 @@ Public Class frmOrgaEinheit
             If Not AltWert = ATxt Then           'Ändert sich bei edit der Bezeichnung?
 
                 frmMain.AktKnotenaktualisieren()
-                frmMain.TreeView1.Text = NameBox.Text          'Changed Node Text
+                frmMain.NavigationTree.Text = NameBox.Text          'Changed Node Text
 
             End If
 
