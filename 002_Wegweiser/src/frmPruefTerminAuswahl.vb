@@ -368,16 +368,10 @@ Public Class frmPruefTerminAuswahl
                         sqlHauptdaten &= " AND Datum >= " & strFormatVon & " AND Datum <= " & strFormatBis
                     End If
                     If Me.FromDate.Datum.Format = DateTimePickerFormat.Short And Me.ToDate.Datum.Format <> DateTimePickerFormat.Short Then
-                        Dim strMon As String = Me.FromDate.Datum.Value.Month.ToString
-                        Dim strYea As String = Me.FromDate.Datum.Value.Year.ToString
-                        Dim strFormatVon As String = "#" & strMon & "/" & Me.FromDate.Datum.Value.Day.ToString & "/" & strYea & "#"
-                        sqlHauptdaten &= " AND Datum >= " & strFormatVon
+                        sqlHauptdaten &= " AND Datum >= " & wandleDatInStrFuerAccess(Me.FromDate.Datum.Value)
                     End If
                     If Me.FromDate.Datum.Format <> DateTimePickerFormat.Short And Me.ToDate.Datum.Format = DateTimePickerFormat.Short Then
-                        Dim strMon As String = Me.ToDate.Datum.Value.Month.ToString
-                        Dim strYea As String = Me.ToDate.Datum.Value.Year.ToString
-                        Dim strFormatVon As String = "#" & strMon & "/" & Me.ToDate.Datum.Value.Day.ToString & "/" & strYea & "#"
-                        sqlHauptdaten &= " AND Datum <= " & strFormatVon
+                        sqlHauptdaten &= " AND Datum <= " & wandleDatInStrFuerAccess(Me.ToDate.Datum.Value)
                     End If
 
                     Dim firstDB As New lorreVel.DBDaten(AppGlobals.FDB)
@@ -455,16 +449,10 @@ Public Class frmPruefTerminAuswahl
                             sqlHauptdaten &= " AND Datum >= " & strFormatVon & " AND Datum <= " & strFormatBis
                         End If
                         If Me.FromDate.Datum.Format = DateTimePickerFormat.Short And Me.ToDate.Datum.Format <> DateTimePickerFormat.Short Then
-                            Dim strMon As String = Me.FromDate.Datum.Value.Month.ToString
-                            Dim strYea As String = Me.FromDate.Datum.Value.Year.ToString
-                            Dim strFormatVon As String = "#" & strMon & "/" & Me.FromDate.Datum.Value.Day.ToString & "/" & strYea & "#"
-                            sqlHauptdaten &= " AND Datum >= " & strFormatVon
+                            sqlHauptdaten &= " AND Datum >= " & wandleDatInStrFuerAccess(Me.FromDate.Datum.Value)
                         End If
                         If Me.FromDate.Datum.Format <> DateTimePickerFormat.Short And Me.ToDate.Datum.Format = DateTimePickerFormat.Short Then
-                            Dim strMon As String = Me.ToDate.Datum.Value.Month.ToString
-                            Dim strYea As String = Me.ToDate.Datum.Value.Year.ToString
-                            Dim strFormatVon As String = "#" & strMon & "/" & Me.ToDate.Datum.Value.Day.ToString & "/" & strYea & "#"
-                            sqlHauptdaten &= " AND Datum <= " & strFormatVon
+                            sqlHauptdaten &= " AND Datum <= " & wandleDatInStrFuerAccess(Me.ToDate.Datum.Value)
                         End If
                         f1DB.HoleDaten("SELECT * FROM PSA_Liste_View WHERE " & sqlHauptdaten, True, False)
                         For Each dBZeile As DataRow In f1DB.Tabelle.Rows
