@@ -40,7 +40,7 @@ Public Class frmMblQrCode
     End Sub
 
     Private Sub ConfirmButton_Click(sender As Object, e As EventArgs) Handles ConfirmButton.Click
-        DialogResult = DialogResult.OK
+        DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub
     Private Sub PrivacyLink_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles PrivacyLink.LinkClicked
@@ -50,7 +50,7 @@ Public Class frmMblQrCode
     End Sub
 
     Private Sub DismissButton_Click(sender As Object, e As EventArgs) Handles DismissButton.Click
-        DialogResult = DialogResult.Cancel
+        DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 End Class

@@ -173,4 +173,15 @@ Public Class RecordDialogsTests
                      frmMailDatei.Vermerk(New Date(2024, 3, 5, 14, 7, 0), "Meldung senden", "gespeichert"))
     End Sub
 
+    ''' <summary>The mobile customer's transfer goes ahead (OK) only through "Verbinden"; "Abbrechen" cancels it.</summary>
+    <Theory>
+    <InlineData("DismissButton", DialogResult.OK)>
+    <InlineData("ConfirmButton", DialogResult.Cancel)>
+    Public Sub MblQrCode_answers_the_button_the_user_clicks(button As String, expected As DialogResult)
+        Using driver As New ModalDriver16(Sub(f) CType(FindControl(f, button), Button).PerformClick()),
+              frm As New frmMblQrCode
+            Assert.Equal(expected, frm.ShowDialog())
+        End Using
+    End Sub
+
 End Class
