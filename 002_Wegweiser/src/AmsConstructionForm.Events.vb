@@ -434,7 +434,7 @@ Partial Public Class AmsConstructionForm
 
     Partial Private Class FileRenamer
         Shared Function RunChecks() As Boolean
-            Dim blback As Boolean = True
+            Dim blback As Boolean = False
             Try
                 ' Declining leaves through Exit Function, which returns False because the
                 ' function's own return variable is never set.

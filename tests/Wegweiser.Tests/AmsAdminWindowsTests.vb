@@ -40,6 +40,41 @@ Public Class AmsAdminWindowsTests
         End Using
     End Sub
 
+    ''' <summary>Clicks OK in each modal window.</summary>
+    Private NotInheritable Class OkAnswerer
+        Inherits ModalTimer
+        Protected Overrides Sub Tick()
+            For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToList()
+                frm.Controls.OfType(Of Button).First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Replace("&", "") = "OK").PerformClick()
+            Next
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The window's retry button checks the template folder before it renames the files; with the folder
+    ''' missing the checks fail, so the window stays open instead of closing with Retry.
+    ''' </summary>
+    <Fact>
+    Public Sub AmsConstruction_retry_stays_open_when_the_template_folder_is_missing()
+        Dim frm As New AmsConstructionForm
+        AddHandler frm.FormClosing, Sub(sender, e) e.Cancel = (e.CloseReason = CloseReason.ApplicationExitCall)
+        Dim saved As String = DatabaseUpdater.TemplatesPath
+        Try
+            Using closer As New ModalCloser
+                Shown(frm)
+            End Using
+            DatabaseUpdater.TemplatesPath = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+            Using answerer As New OkAnswerer
+                GetType(AmsConstructionForm).GetMethod("OnRetryClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {frm, EventArgs.Empty})
+            End Using
+            Assert.True(frm.Visible)
+            Assert.NotEqual(DialogResult.Retry, frm.DialogResult)
+        Finally
+            DatabaseUpdater.TemplatesPath = saved
+            frm.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>The main window's help menu opens the program information.</summary>
     <Fact>
     Public Sub Info_opens_with_the_program_version()
