@@ -524,18 +524,18 @@ Partial Public Class frmMain
 
             If AppGlobals.FDB IsNot Nothing Then
                 If AppGlobals.FDB.IstVerbunden Then
-                    ' Counts are synced before Trennen while FDB is still connected.
-                    DatabaseUpdater.SyncCountsToFile()
-                    AppGlobals.FDB.Trennen()
                     Dim ObAlleWa As Boolean = True
-                    ' Cancel keeps the form open and re-enables zgi. ReplaceUpdateFile then runs
-                    ' only after OK.
+                    ' Cancel keeps the form open, still connected, and re-enables zgi. The rest
+                    ' runs only after OK.
                     If MsgBox(ResourceStrings.LookupString(296560), MsgBoxStyle.OkCancel, ResourceStrings.LookupString(29299)) = MsgBoxResult.Cancel Then
                         e.Cancel = True
                         Me.Cursor = Cursors.Default
                         zgi.Enabled = True
                         Exit Sub
                     End If
+                    ' Counts are synced before Trennen while FDB is still connected.
+                    DatabaseUpdater.SyncCountsToFile()
+                    AppGlobals.FDB.Trennen()
                     DatabaseUpdater.ReplaceUpdateFile()
 
                 End If

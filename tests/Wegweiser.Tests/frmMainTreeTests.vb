@@ -102,4 +102,24 @@ Public Class frmMainTreeTests
         End Try
     End Sub
 
+    ''' <summary>Cancel at the closing question keeps the window open with its company database still connected.</summary>
+    <Fact>
+    Public Sub Cancelling_the_close_keeps_the_database_connected()
+        Dim fdb = AppGlobals.FDB
+        Using db As New RecordingDatabase(), closer As New ModalCloser
+            Dim main As frmMain = OpenMain()
+            AppGlobals.FDB = db.Verbindung()
+            GetType(lorreVel.DatenbankVerbindung).GetField("ist_Verbunden", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(AppGlobals.FDB, True)
+            Try
+                main.Close()
+                Settle()
+                Assert.True(main.Visible)
+                Assert.Equal(ConnectionState.Open, db.State)
+            Finally
+                AppGlobals.FDB = fdb
+                main.Close()
+            End Try
+        End Using
+    End Sub
+
 End Class
