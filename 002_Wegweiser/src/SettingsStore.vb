@@ -267,6 +267,7 @@ Module SettingsStore
             QualificationReminder = My.Settings.TerminQualifikationen
             ArbmedReminder = My.Settings.TerminArbmed
             SuitabilityReminder = My.Settings.TerminEignung
+            DocumentReminder = My.Settings.TerminDokumente
             DocPath = My.Settings.docpath
             DbPath = My.Settings.dbpath
 

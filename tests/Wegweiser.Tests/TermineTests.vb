@@ -53,4 +53,22 @@ Public Class TermineTests
         End Try
     End Sub
 
+    ''' <summary>The documents' reminder that the appointment settings save is there again at the next start.</summary>
+    <Fact>
+    Public Sub The_document_reminder_is_read_back_at_the_next_start()
+        Dim saved As Boolean = Wegweiser.My.Settings.TerminDokumente
+        Try
+            Using closer As New ModalCloser
+                Wegweiser.SettingsStore.DocumentReminder = Not saved
+                Wegweiser.SettingsStore.SaveSettings()
+                Wegweiser.SettingsStore.DocumentReminder = saved
+                Wegweiser.SettingsStore.LoadSettings()
+                Assert.Equal(Not saved, Wegweiser.SettingsStore.DocumentReminder)
+            End Using
+        Finally
+            Wegweiser.My.Settings.TerminDokumente = saved
+            Wegweiser.My.Settings.Save()
+        End Try
+    End Sub
+
 End Class
