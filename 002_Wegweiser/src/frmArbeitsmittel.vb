@@ -52,11 +52,11 @@ Partial Public Class frmArbeitsmittel
                 ' Rows with 3 in this column get a prefix before their text. CreateReport copies
                 ' this prefixed text into the report.
                 If CInt(row(ResourceStrings.LookupString(49628))) = 3 Then row(ResourceStrings.LookupString(13887)) = ResourceStrings.LookupString(152202) & row(ResourceStrings.LookupString(13887)).ToString()
-                ' Rows whose ID is not in UInts are deleted. When _includeHistory is False, UInts
-                ' stays empty, so every row is deleted. For a loaded (Unchanged) row, Delete only
+                ' With _includeHistory, rows whose ID is not in UInts are deleted; without it every
+                ' row stays. For a loaded (Unchanged) row, Delete only
                 ' marks it Deleted, so this For Each keeps running, and the grid's default view
                 ' hides the marked rows.
-                If Not UInts.Contains(CInt(row(ResourceStrings.LookupString(227)))) Then row.Delete()
+                If _includeHistory AndAlso Not UInts.Contains(CInt(row(ResourceStrings.LookupString(227)))) Then row.Delete()
             Next
 
             ' CreateReport builds its sort clause from SortColumn and SortDirection, so whichever
