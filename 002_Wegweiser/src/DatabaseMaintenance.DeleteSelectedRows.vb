@@ -168,13 +168,17 @@ Partial Module DatabaseMaintenance
                     If erg = enumLöschAuswahl.LoOhneAbfrage Then
 
                         Dim rsList = New DBDaten(AppGlobals.FDB)
-                        ' Inhalt and abue start with the ID of selected row 0, so the loop that
-                        ' appends the rest starts at index 1. Example: selected IDs 5, 8 and 12
-                        ' with only 8 locked give 5, then 12, and each later ID is preceded by the
-                        ' separator string. The literal 3 and date1 go into the prefix ahead of
-                        ' every ID.
-                        Dim Inhalt = ResourceStrings.LookupString(634366) & 3 & ResourceStrings.LookupString(634334) & date1 & ResourceStrings.LookupString(634316) & e.SelectedRows(0).Cells(ResourceStrings.LookupString(14053)).Value.ToString
-                        Dim abue = ResourceStrings.LookupString(634150) & e.SelectedRows(0).Cells(ResourceStrings.LookupString(14053)).Value.ToString
+                        ' Inhalt and abue start with the ID of the first selected row that is not
+                        ' locked, so the loop that appends the rest starts after it. Example:
+                        ' selected IDs 5, 8 and 12 with only 5 locked give 8, then 12, and each
+                        ' later ID is preceded by the separator string. The literal 3 and date1 go
+                        ' into the prefix ahead of every ID.
+                        Dim erste As Integer = 0
+                        While erste < e.SelectedRows.Count - 1 AndAlso Einträge.ContainsKey(CInt(e.SelectedRows(erste).Cells(ResourceStrings.LookupString(14053)).Value))
+                            erste += 1
+                        End While
+                        Dim Inhalt = ResourceStrings.LookupString(634366) & 3 & ResourceStrings.LookupString(634334) & date1 & ResourceStrings.LookupString(634316) & e.SelectedRows(erste).Cells(ResourceStrings.LookupString(14053)).Value.ToString
+                        Dim abue = ResourceStrings.LookupString(634150) & e.SelectedRows(erste).Cells(ResourceStrings.LookupString(14053)).Value.ToString
 
                         ' Holen aller Einträge
                         If Einträge.Count = 1 Then
@@ -248,7 +252,7 @@ Partial Module DatabaseMaintenance
                             End If
                         End If
                         ' Schleife zum zusammmenbauen des SQL Satz für das Kennzeichnen der Daten als gelöscht
-                        For i = 1 To e.SelectedRows.Count - 1
+                        For i = erste + 1 To e.SelectedRows.Count - 1
 
                             If Einträge.ContainsKey(CInt(e.SelectedRows(i).Cells(ResourceStrings.LookupString(14053)).Value)) = False Then
                                 Inhalt = Inhalt & ResourceStrings.LookupString(19217) & e.SelectedRows(i).Cells(ResourceStrings.LookupString(14053)).Value.ToString
