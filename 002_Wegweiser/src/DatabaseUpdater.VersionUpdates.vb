@@ -53,10 +53,11 @@ Partial Module DatabaseUpdater
 
                 Dim appVersion As Version = My.Application.Info.Version
 
-                ' The loop ends only when vers(1) reaches the running application's minor version.
-                ' The 24, 25 and 26 branches raise vers(1) so that the next pass runs the
-                ' following step, e.g. 26.1 -> 26.2 -> 26.3.
+                ' The loop ends when vers(1) reaches the running application's minor version or a
+                ' pass does not raise it. The 24, 25 and 26 branches raise vers(1) so that the next
+                ' pass runs the following step, e.g. 26.1 -> 26.2 -> 26.3.
                 Do While appVersion.Minor > CInt(vers(1))
+                    Dim vorher As String = vers(1)
 
                     Select Case vers(0)
                         Case "22"
@@ -139,6 +140,9 @@ Partial Module DatabaseUpdater
                             ' Reached when the stored major has no branch here.
                             MsgBox("Version [" & vers(0) & "] unbekannt." & vbNewLine & "Bitte informieren Sie den Support !")
                     End Select
+                    ' A pass that leaves the minor where it was (a single step, a failed step, an
+                    ' unknown major or minor) ends the loop.
+                    If vers(1) = vorher Then Exit Do
 
                 Loop
 
