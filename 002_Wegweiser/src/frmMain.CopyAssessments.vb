@@ -25,7 +25,7 @@ Partial Public Class frmMain
                     ' DBNull in the first row stops the whole move with a message, before any
                     ' record is touched.
                     clsSicherheitsCheck.HoleDaten("Select TeilnehmerTabBaustelleID from BG_Teilnehmer_Tab_Baustelle Where TeilnehmerTabBaustelleID = " & NavigationTree.SelectedNode.Tag.ToString, True, False)
-                    If clsSicherheitsCheck.Tabelle.Rows(0)("ID") Is DBNull.Value Then
+                    If clsSicherheitsCheck.Tabelle.Rows(0)("TeilnehmerTabBaustelleID") Is DBNull.Value Then
                         MsgBox("Die Baustelle der Unterlage mus für diesen Vorgang noch hinzugefügt werden!", vbInformation, "Übernehmen Firmenveranwortung")
                         Exit Sub
                     End If
@@ -186,7 +186,7 @@ Partial Public Class frmMain
                     For i = 0 To ids.Count - 1
                         dbdaten.HoleDaten("Select * from BG_Unterweisungen_Aushang Where ID = " & ids(i), True, False)
                         If dbdaten.AnzahlZeilen = 1 Then
-                            dbdaten.Tabelle.Rows(0)("vpTeilnehmerBaustellenID") = clsSicherheitsCheck2.Tabelle.Rows(0)("ID").ToString
+                            dbdaten.Tabelle.Rows(0)("vpTeilnehmerBaustellenID") = clsSicherheitsCheck2.Tabelle.Rows(0)("TeilnehmerTabBaustelleID").ToString
                             DatabaseUpdater.CopiedTargetIds.Add(Integer.Parse(ids(i)))
                             DatabaseUpdater.CopiedSourceIds.Add(Integer.Parse(DirectCast(NavigationTree.SelectedNode.Tag, String)))
                         End If
@@ -245,7 +245,7 @@ Partial Public Class frmMain
                         dbdaten.HoleDaten("Select * from SiGeplanDirekt_fragen Where GO_FragenSiGeplanID = " & ids(i), True, False)
 
                         If dbdaten.AnzahlZeilen = 1 Then
-                            dbdaten.Tabelle.Rows(0)("TeilnehmertabID") = clsSicherheitsCheck2.Tabelle.Rows(0)("ID").ToString
+                            dbdaten.Tabelle.Rows(0)("TeilnehmertabID") = clsSicherheitsCheck2.Tabelle.Rows(0)("TeilnehmerTabBaustelleID").ToString
                             DatabaseUpdater.CopiedTargetIds.Add(Int32.Parse(ids(i)))
                             DatabaseUpdater.CopiedSourceIds.Add(Int32.Parse(DirectCast(NavigationTree.SelectedNode.Tag, String)))
                         End If
@@ -258,7 +258,7 @@ Partial Public Class frmMain
                     For i = 0 To ids.Count - 1
                         dbdaten.HoleDaten("Select * from BG_Fragen Where ID = " & ids(i), True, False)
                         If dbdaten.AnzahlZeilen = 1 Then
-                            dbdaten.Tabelle.Rows(0)("TeilnehmertabID") = clsSicherheitsCheck2.Tabelle.Rows(0)("ID").ToString
+                            dbdaten.Tabelle.Rows(0)("TeilnehmertabID") = clsSicherheitsCheck2.Tabelle.Rows(0)("TeilnehmerTabBaustelleID").ToString
                             DatabaseUpdater.CopiedTargetIds.Add(Int32.Parse(ids(i)))
                             DatabaseUpdater.CopiedSourceIds.Add(Int32.Parse(DirectCast(NavigationTree.SelectedNode.Tag, String)))
                         End If
@@ -270,7 +270,7 @@ Partial Public Class frmMain
                     For i = 0 To ids.Count - 1
                         dbdaten.HoleDaten("Select * from BG_Fragen_Unterlagen Where ID = " & ids(i), True, False)
                         If dbdaten.AnzahlZeilen = 1 Then
-                            dbdaten.Tabelle.Rows(0)("BG_TN_Baus_ID") = clsSicherheitsCheck2.Tabelle.Rows(0)("ID").ToString
+                            dbdaten.Tabelle.Rows(0)("BG_TN_Baus_ID") = clsSicherheitsCheck2.Tabelle.Rows(0)("TeilnehmerTabBaustelleID").ToString
                             DatabaseUpdater.CopiedTargetIds.Add(Int32.Parse(ids(i)))
                             DatabaseUpdater.CopiedSourceIds.Add(Int32.Parse(DirectCast(NavigationTree.SelectedNode.Tag, String)))
                         End If
