@@ -321,7 +321,9 @@ Partial Public Class BeginProcessForm
                                     Next
                                     sql = sql & ResourceStrings.LookupString(60405) & idListe & ResourceStrings.LookupString(54824)
                                 Else
-                                    sql = ""
+                                    ' No hazard of this entry fits the filter, so it gets no
+                                    ' rows.
+                                    Continue For
                                 End If
                             End If
                         End If
