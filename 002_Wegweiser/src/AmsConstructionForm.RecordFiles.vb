@@ -92,7 +92,7 @@ Partial Public Class AmsConstructionForm
                             ' Chain: prefix to a row, its id to a variable row, that row's value
                             ' to a second row, whose column gives the new prefix, which leads to
                             ' the id used for the label.
-                            rowsVC = odbVC.Tabelle.Select(ResourceStrings.LookupString(108976) & teilP & ResourceStrings.LookupString(22239))
+                            rowsVC = odbVC.Tabelle.Select(ResourceStrings.LookupString(108976) & teilP.Replace("'", "''") & ResourceStrings.LookupString(22239))
                             rowsVariables = odbVariables.Tabelle.Select(ResourceStrings.LookupString(108984) & rowsVC(0).Item(ResourceStrings.LookupString(108960)).ToString)
                             dstP = rowsVariables(0).Item(ResourceStrings.LookupString(108969)).ToString
                             rowsVC = odbVC.Tabelle.Select(ResourceStrings.LookupString(108948) & dstP & ResourceStrings.LookupString(22239))
@@ -123,6 +123,11 @@ Partial Public Class AmsConstructionForm
                                 Case ResourceStrings.LookupString(108626)
                                     extNr = AmsConstructionForm.ComposeExtCode(ResourceStrings.LookupString(108995))
                                     dstP = ResourceStrings.LookupString(123694)
+                                Case Else
+                                    ' A flagged row with none of the fixed prefixes has no
+                                    ' prefix to take, so it is left as it is.
+                                    schalter = False
+                                    Continue For
                             End Select
                         End If
                         ' A failed rename is ignored, and the record below is updated either way.
@@ -290,7 +295,7 @@ Partial Public Class AmsConstructionForm
                         Dim ser As String = r.Item(ResourceStrings.LookupString(80282)).ToString
                         ' Only the first matching row is changed; no match throws and ends the
                         ' run.
-                        odb2.HoleDaten(ResourceStrings.LookupString(110115) & ser & ResourceStrings.LookupString(22239), True)
+                        odb2.HoleDaten(ResourceStrings.LookupString(110115) & ser.Replace("'", "''") & ResourceStrings.LookupString(22239), True)
                         odb2.Tabelle.Rows(0).Item(ResourceStrings.LookupString(114733)) = 39102
                         odb2.Speichern("")
                         ergeb = True
