@@ -265,9 +265,8 @@ Public Class frmBaustelle
             If Not DatabaseMaintenance.HasExistingLock("tblBaustelle", c.vbSpl.TblBaustelle, ObjID) Then
                 MsgBox("Das Objekt steht nicht zur verfügung!", MsgBoxStyle.Information, "Objektanzeige")
                 bolAbbr = True
-                Exit Sub
             End If
-            eTrans = DatabaseMaintenance.AcquireRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, CInt(ObjID), "Baustelle", _accessLevel, True)
+            If Not bolAbbr Then eTrans = DatabaseMaintenance.AcquireRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, CInt(ObjID), "Baustelle", _accessLevel, True)
             If eTrans = DatabaseMaintenance.LockResult.CANCLE Then bolAbbr = True
             If bolAbbr = True Then
                 ' If the new lock was refused, ObjID and the combo go back to the previous record,

@@ -750,7 +750,7 @@ Public Class frmPSApruefung
             ' any lock.
             If id1 = CInt(ObjID) Then Exit Sub
             'Daten neu laden
-            If Not DatabaseMaintenance.HasExistingLock("Nachladen", "PK_WzKontrolle", ObjID) Then
+            If Not DatabaseMaintenance.HasExistingLock("tblWzKontrolle", "PK_WzKontrolle", ObjID) Then
                 MsgBox("Keine Berechtigung -Programm wird beendet!", vbInformation, "Information")
                 Fr = True
             End If
