@@ -741,7 +741,7 @@ Friend Module PrintHelpers
                             CType(editor, frmMitarbeiter_II).JvCboNavII1.jvCboNavLst.Add(New clsJvGlobe.clsDtNavLst(CInt(row.Cells(Res.LookupString(14053)).Value.ToString), row.Cells(Res.LookupString(12576)).Value.ToString & Res.LookupString(10201) & row.Cells(Res.LookupString(12600)).Value.ToString))
                             seenIds.Add(CInt(row.Cells(Res.LookupString(14053)).Value.ToString))
                         End If
-                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelOne.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(81017)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(81017)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(14053)).Value.ToString))
+                        If row.Cells(Res.LookupString(273722)).Value.ToString.Contains(Res.LookupString(326360)) Or My.Forms.frmMain.LabelOne.Text.Contains(Res.LookupString(30952)) Then DatabaseUpdater.ReadOnlyIds.Add(CInt(row.Cells(Res.LookupString(81017)).Value.ToString)) Else If DatabaseUpdater.ReadOnlyIds.Contains(CInt(row.Cells(Res.LookupString(81017)).Value.ToString)) = True Then DatabaseUpdater.ReadOnlyIds.Remove(CInt(row.Cells(Res.LookupString(81017)).Value.ToString))
                     Next
                     ' Edit passes ObjAction 2 with recordId, and Neu passes 1 with no id. Any
                     ' other objAction leaves the editor's defaults.
