@@ -247,6 +247,7 @@ Partial Public Class frmGefahrstoff
                 If DatabaseUpdater.FixedDocPath = False Then
                     DatabaseUpdater.ReportFolderPath = DocumentTools.GetDirectoryPart(odDoc.FileName)
                 End If
+                ActionButtons.HasChanged = True
             Else
                 MsgBox(ResourceStrings.LookupString(236328), MsgBoxStyle.Information, ResourceStrings.LookupString(29299))
             End If
