@@ -88,16 +88,18 @@ Partial Public Class frmMitarbeiter_II
                 .BildVerwaltung = True
 
                 Dim dpath As String = ""
-                If DatabaseUpdater.UseCustomDataPath Then
-                    dpath = DatabaseUpdater.ResolvedPath
-                    If Not dpath.EndsWith(ResourceStrings.LookupString(22235)) Then dpath = dpath & ResourceStrings.LookupString(22235)
-                    dpath = dpath & ResourceStrings.LookupString(159363)
-                Else
-                    dpath = _auxRecord.Tabelle.Rows(0)(ResourceStrings.LookupString(59683)).ToString
-                    If Not dpath.EndsWith(ResourceStrings.LookupString(22235)) Then dpath = dpath & ResourceStrings.LookupString(22235)
-                End If
+                If _auxRecord.AnzahlZeilen > 0 Then
+                    If DatabaseUpdater.UseCustomDataPath Then
+                        dpath = DatabaseUpdater.ResolvedPath
+                        If Not dpath.EndsWith(ResourceStrings.LookupString(22235)) Then dpath = dpath & ResourceStrings.LookupString(22235)
+                        dpath = dpath & ResourceStrings.LookupString(159363)
+                    Else
+                        dpath = _auxRecord.Tabelle.Rows(0)(ResourceStrings.LookupString(59683)).ToString
+                        If Not dpath.EndsWith(ResourceStrings.LookupString(22235)) Then dpath = dpath & ResourceStrings.LookupString(22235)
+                    End If
 
-                dpath = dpath & _auxRecord.Tabelle.Rows(0)(ResourceStrings.LookupString(59691)).ToString
+                    dpath = dpath & _auxRecord.Tabelle.Rows(0)(ResourceStrings.LookupString(59691)).ToString
+                End If
             End With
             FadeEffect.BeginFadeIn(Me, False)
             DokForm.ShowDialog()
