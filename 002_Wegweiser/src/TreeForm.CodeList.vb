@@ -138,7 +138,7 @@ Partial Public Class TreeForm
         Try
 
             GetOrganizationNumber = -1
-            Dim strSql As String = "SELECT MIN(ID) AS ID FROM tblOrg WHERE Tiefe=0" & SgpId
+            Dim strSql As String = "SELECT MIN(ID) AS ID FROM tblOrg WHERE Tiefe=0"
             Dim Dat As New DBDaten(AppGlobals.FDB)
             Dim bok As Boolean = Dat.HoleDaten(strSql, True, False)
             If Dat.AnzahlZeilen > 0 Then GetOrganizationNumber = DirectCast(Dat.Tabelle.Rows(0)(0), Integer)
