@@ -235,7 +235,7 @@ Partial Module DatabaseMaintenance
                 Return False
             End If
             rs.pfcSqlCmd(ResourceStrings.LookupString(639196) & Bezeichng & ResourceStrings.LookupString(14645), False)
-            rs.pfcSqlCmd(ResourceStrings.LookupString(639180) & Bezeichng & ResourceStrings.LookupString(22239), False)
+            rs.pfcSqlCmd(ResourceStrings.LookupString(639180) & Bezeichng.Replace("'", "''") & ResourceStrings.LookupString(22239), False)
             ' Cached keys are refreshed before the in-memory access lists are trimmed.
             RefreshCachedKeys()
             If AppGlobals.MenuAccessLevels.ContainsKey(Bezeichng) Then AppGlobals.MenuAccessLevels.Remove(Bezeichng)
