@@ -146,7 +146,7 @@ Public Module Globales
     End Sub
 
     Public Function Nachfrage(ByVal Text As String) As System.Windows.Forms.DialogResult
-        Return MsgBox(Text, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Hinweis")
+        Return MsgBox(Text, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "Hinweis")
     End Function
 
     ''' <summary>
