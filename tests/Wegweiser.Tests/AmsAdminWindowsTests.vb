@@ -40,16 +40,6 @@ Public Class AmsAdminWindowsTests
         End Using
     End Sub
 
-    ''' <summary>Clicks OK in each modal window.</summary>
-    Private NotInheritable Class OkAnswerer
-        Inherits ModalTimer
-        Protected Overrides Sub Tick()
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToList()
-                frm.Controls.OfType(Of Button).First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Replace("&", "") = "OK").PerformClick()
-            Next
-        End Sub
-    End Class
-
     ''' <summary>
     ''' The window's retry button checks the template folder before it renames the files; with the folder
     ''' missing the checks fail, so the window stays open instead of closing with Retry.
@@ -64,7 +54,7 @@ Public Class AmsAdminWindowsTests
                 Shown(frm)
             End Using
             DatabaseUpdater.TemplatesPath = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
-            Using answerer As New OkAnswerer
+            Using answerer As New DialogAnswer(Sub(f) f.Controls.OfType(Of Button).First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Replace("&", "") = "OK").PerformClick())
                 GetType(AmsConstructionForm).GetMethod("OnRetryClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, {frm, EventArgs.Empty})
             End Using
             Assert.True(frm.Visible)

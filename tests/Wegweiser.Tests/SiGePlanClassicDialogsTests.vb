@@ -4,24 +4,6 @@
 ''' </summary>
 Public Class SiGePlanClassicDialogsTests
 
-    ''' <summary>Answers each modal window the test code opens with the given button.</summary>
-    Private NotInheritable Class DialogAnswer
-        Inherits ModalTimer
-        Private ReadOnly _answer As Action(Of Form)
-        Public Seen As Form
-        Public Sub New(answer As Action(Of Form))
-            _answer = answer
-        End Sub
-        Protected Overrides Sub Tick()
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                If frm.Modal And frm IsNot Seen Then
-                    Seen = frm
-                    _answer(frm)
-                End If
-            Next
-        End Sub
-    End Class
-
     ''' <summary>
     ''' TreeForm asks with this notice before it copies the trade times into the activities, and
     ''' goes on only when the answer is not Cancel; "nicht wieder anzeigen" switches the notice off.

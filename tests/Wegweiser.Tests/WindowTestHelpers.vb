@@ -129,3 +129,21 @@ Friend NotInheritable Class ModalCloser
         Next
     End Sub
 End Class
+
+''' <summary>Answers each modal window the test code opens with the given action (a button's click).</summary>
+Friend NotInheritable Class DialogAnswer
+    Inherits ModalTimer
+    Private ReadOnly _answer As Action(Of Form)
+    Public Seen As Form
+    Public Sub New(answer As Action(Of Form))
+        _answer = answer
+    End Sub
+    Protected Overrides Sub Tick()
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If frm.Modal And frm IsNot Seen Then
+                Seen = frm
+                _answer(frm)
+            End If
+        Next
+    End Sub
+End Class
