@@ -53,9 +53,8 @@ Partial Public Class frmArbeitsmittel
                 ' this prefixed text into the report.
                 If CInt(row(ResourceStrings.LookupString(49628))) = 3 Then row(ResourceStrings.LookupString(13887)) = ResourceStrings.LookupString(152202) & row(ResourceStrings.LookupString(13887)).ToString()
                 ' With _includeHistory, rows whose ID is not in UInts are deleted; without it every
-                ' row stays. For a loaded (Unchanged) row, Delete only
-                ' marks it Deleted, so this For Each keeps running, and the grid's default view
-                ' hides the marked rows.
+                ' row stays. For a loaded (Unchanged) row, Delete only marks it Deleted, so this
+                ' For Each keeps running, and the grid's default view hides the marked rows.
                 If _includeHistory AndAlso Not UInts.Contains(CInt(row(ResourceStrings.LookupString(227)))) Then row.Delete()
             Next
 
