@@ -311,6 +311,7 @@ Public Class DatenFensterNurTabelle
             Return Erg
         Catch ex As Exception
             Globales.Fehlermeldung(ex, ToString, "Speichern")
+            Globales.Datenbank.CancelTransaction()
             Return False
         Finally
             Cursor = Cursors.Default

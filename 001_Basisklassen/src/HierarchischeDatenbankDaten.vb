@@ -127,6 +127,7 @@ Public Class HierarchischeDatenbankDaten
             Return Erfolgreich
         Catch Exc As Exception
             Fehlermeldung(Exc, "HierarchischeDatenbankDaten", "Leeren")
+            Datenbank.CancelTransaction()
         End Try
     End Function
 

@@ -354,7 +354,7 @@ Public Class Voreinstellungen
             ' committed only after the last row.
             For Each AlterDs As DataRow In AlteDaten.DatenZeilen
                 Erfolg = NeueDaten.DatensatzEinfügen(AlterDs, Nothing, True)
-                If Erfolg = False Then Return False
+                If Erfolg = False Then Globales.Datenbank.CancelTransaction() : Return False
                 _FortschrittsFenster.Inkrementieren(1)
             Next
             If Globales.Datenbank.CommitTransaction = True Then
@@ -377,6 +377,7 @@ Public Class Voreinstellungen
 
         Catch ex As Exception
             Fehlermeldung(ex, "AltDaten", "TabelleÜbernehmen")
+            Globales.Datenbank.CancelTransaction()
             _FortschrittsFenster.Fehlgeschlagen("fehlgeschlagen")
             Return False
         End Try
