@@ -529,8 +529,7 @@ Partial Public Class frmGefährdungsfenster
                 End If
             End If
 
-            ' Without exactly one row for SoderA 0, the boxes keep their previous Checked state
-            ' while their Tags stay 0.
+            ' Without exactly one row both boxes are cleared, and their Tags stay 0.
             If mdb.Rows.Count = 1 Then
                 Dim ckrb As Boolean
                 ' DBNull counts as unchecked.
@@ -548,6 +547,9 @@ Partial Public Class frmGefährdungsfenster
                 Else
                     chkBetriebsa.Checked = False
                 End If
+            Else
+                chkUnterw.Checked = False
+                chkBetriebsa.Checked = False
             End If
 
         Catch ex As Exception
