@@ -1484,9 +1484,9 @@ Public Class clsWeb
                 outTxt = httpWebRqDel2(cldUser, pw, cldSrvUri)
             End If
 
-            ' Local cleanup and database updates run only when the cloud delete text does not
-            ' start with "HTTP Web Fehler:".
-            If Not (outTxt.StartsWith("HTTP Web Fehler:")) Then
+            ' Local cleanup and database updates run only when the cloud delete succeeded (204,
+            ' or "OK" for a folder already gone) or no job names a folder to delete.
+            If outTxt = "OK" Or outTxt.Contains(": Pfad erfolgreich gelöscht! ") Or outTxt = cDavErrNoMOI Then
 
                 If cstHands.Tabelle.Rows.Count > 0 Then
 
