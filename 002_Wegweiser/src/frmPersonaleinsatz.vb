@@ -510,7 +510,7 @@ Public Class frmPersonaleinsatz
                     Gespeichert = False
                     Exit Sub
                 End If
-                Call dbPersonal.HoleDaten("SELECT * FROM Personal", True, False)
+                Call dbPersonal.HoleDaten("SELECT * FROM Personal WHERE ID = -1", True, False)
                 Dim Row As DataRow = dbPersonal.Tabelle.NewRow()
                 ' New people start with the report flag set.
                 Row("Report") = True
