@@ -137,6 +137,10 @@ Partial Public Class frmSchulungen
                             ElseIf foundRows(0)(ResourceStrings.LookupString(347999)).ToString = ResourceStrings.LookupString(347764) Then
                                 participantText = ResourceStrings.LookupString(367941) & foundRows(0)(ResourceStrings.LookupString(12576)).ToString
                                 participantName = ResourceStrings.LookupString(370123) & foundRows(0)(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & foundRows(0)(ResourceStrings.LookupString(12576)).ToString
+                            Else
+                                ' Any other salutation gets the same text as an empty one.
+                                participantText = ResourceStrings.LookupString(367993) & foundRows(0)(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & foundRows(0)(ResourceStrings.LookupString(12576)).ToString
+                                participantName = foundRows(0)(ResourceStrings.LookupString(12600)).ToString & ResourceStrings.LookupString(29325) & foundRows(0)(ResourceStrings.LookupString(12576)).ToString
                             End If
                         End If
                         xlWSI1.Range(ResourceStrings.LookupString(197431) & row.ToString).Value = participantText

@@ -91,7 +91,8 @@ Partial Public Class frmSchulungen
                 ParentObjectId = CStr(OrgId)
             End If
             ' Only a zero result from Speichern leads on to reading the new id and taking the
-            ' record lock. CInt throws if the id is not numeric.
+            ' record lock; any other result ends the save as failed. CInt throws if the id is not
+            ' numeric.
             If Database.Speichern(Me.Name, Nothing) = 0 Then
                 If ObjID = vbNullString Then
                     rwCurr = Database.Tabelle.Rows(iCpy)
@@ -100,6 +101,8 @@ Partial Public Class frmSchulungen
                     SaveResult = DatabaseMaintenance.AcquireRecordLock(ResourceStrings.LookupString(80083), ResourceStrings.LookupString(371666), CInt(ObjID), ResourceStrings.LookupString(370651), ParameterState, True)
 
                 End If
+            Else
+                IsSaved = False : Return myReturn
             End If
 
             If ObjID = vbNullString Then
