@@ -432,8 +432,8 @@ Partial Public Class frmSgpClsVisu
                 Dim sePV As New ScrollEventArgs(ScrollEventType.ThumbPosition, vert, ScrollOrientation.VerticalScroll)
                 Scrollbalkenneu.Vertikalscrollen(sePV, PlanPanel2, ScrollablePanel)
 
-                Dim sePH As New ScrollEventArgs(ScrollEventType.EndScroll, vert, ScrollOrientation.HorizontalScroll)
-                Scrollbalkenneu.Horizontalscrollen(sePH, PlanPanel2, ScrollablePanel)
+                Dim sePH As New ScrollEventArgs(ScrollEventType.EndScroll, vert, ScrollOrientation.VerticalScroll)
+                Scrollbalkenneu.Vertikalscrollen(sePH, PlanPanel2, ScrollablePanel)
 
                 PlanPanel2.VerticalScroll.Value = vert
                 ScrollablePanel.VerticalScroll.Value = vert

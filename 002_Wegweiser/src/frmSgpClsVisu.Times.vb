@@ -447,6 +447,12 @@ Partial Public Class frmSgpClsVisu
         Catch ex As Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
             Zaehler = Zaehler
+            ' The panels suspended and hidden at the start are shown again after an error.
+            ScrollablePanel.ResumeLayout()
+            ScrollablePanel.Visible = True
+            TimelineHeaderPanel2.ResumeLayout()
+            TimelineHeaderPanel2.Visible = True
+            KoordinationPanel.ResumeLayout()
         End Try
 
     End Sub

@@ -74,6 +74,21 @@ Public Class SiGePlanClassicWindowsTests
         End Using
     End Sub
 
+    ''' <summary>The plan window loads the chart when it is first shown; a plan it can't read still leaves the chart's panels shown.</summary>
+    <Fact>
+    Public Sub Visu_shows_its_chart_panels_again_when_building_the_times_fails()
+        Using closer As New ModalCloser, host As frmSgpClsStart = NewPlanOfSite()
+            ShowAndSettle(host)
+            Dim visu As New frmSgpClsVisu(host.ObjID, 2)
+            visu.MdiParent = host
+            visu.AutoSize = False
+            ShowAndSettle(visu)
+            visu.Laden()
+            Settle()
+            Assert.True(visu.ScrollablePanel.Visible And visu.TimelineHeaderPanel2.Visible, String.Join(" | ", closer.Seen))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub InspectionLog_opens_from_the_overview_with_its_grid()
         Using closer As New ModalCloser, frm As New InspectionLogForm
