@@ -96,9 +96,8 @@ Partial Public Class frmSiGeAlternativTeil1
                    o1.Tabelle.Rows.Add(z2)
                    o1.Speichern("", Nothing)
                    bGanzAnders = True
-                   ' As above, row 0 is the new row only if the preceding query returned nothing;
-                   ' this path reads the key from a different column.
-                   kn = CInt(o1.Tabelle.Rows(0).Item(ResourceStrings.LookupString(83502)).ToString())
+                   ' As above, row 0 is the new row only if the preceding query returned nothing.
+                   kn = CInt(o1.Tabelle.Rows(0).Item(ResourceStrings.LookupString(92148)).ToString())
                     nn = AddTreeNode(ResourceStrings.LookupString(108897), z2.Item(ResourceStrings.LookupString(92085)).ToString & ResourceStrings.LookupString(46737) & z2.Item(ResourceStrings.LookupString(92091)).ToString, kn, n, BaumBezug.Kind)
                     If o2.Verbindung.DBType.ToUpper = ResourceStrings.LookupString(33196) Then
                         o3.pfcSqlCmd(ResourceStrings.LookupString(408872) & kn & ResourceStrings.LookupString(401881) & o.Verbindung.Servername & ResourceStrings.LookupString(185656) & My.Application.Info.Version.Major & ResourceStrings.LookupString(83655) & s & ResourceStrings.LookupString(87577), False)

@@ -731,7 +731,7 @@ Partial Public Class frmSiGePlanClassic2
 
           If ZoomFactor < _planState.ScaleLabels(_planState.ScaleLabelCount).Left + _planState.ScaleLabels(_planState.ScaleLabelCount).Width Then ZoomFactor = _planState.ScaleLabels(_planState.ScaleLabelCount).Left + _planState.ScaleLabels(_planState.ScaleLabelCount).Width
 
-          If _planState.ScaleLabelCount > _arrayCapacity - 1 Then ExpandBuffers()
+          If _planState.ScaleLabelCount + 1 > _arrayCapacity - 1 Then ExpandBuffers()
           _planState.ScaleLabelCount += 1
           _planState.ScaleLines(_planState.ScaleLineCount).Wertegeben(d2, lab1rechts8, d4 - d2 + 1, lab1unten8 - lab1rechts8)
           _planState.ScaleLines(_planState.ScaleLineCount).Color = Color.Black

@@ -201,7 +201,7 @@ Partial Public Class frmSigeCL2Moduleditor
             ' Converts the cursor height into a row of the visible list. For example, with Y 32,
             ' ItemHeight 16 and TopIndex 2 the row is 4. A row past the last item gets the "Keine
             ' BTyp vorhanden" tip.
-            Dim index As Integer = CInt(e.Y / ModuleListBox.ItemHeight + ModuleListBox.TopIndex)
+            Dim index As Integer = e.Y \ ModuleListBox.ItemHeight + ModuleListBox.TopIndex
             If index < ModuleListBox.Items.Count Then
                 ' MouseMove fires continuously. The tip is only set again when the row changes, so
                 ' it is not reset on every pixel.
@@ -343,9 +343,8 @@ Partial Public Class frmSigeCL2Moduleditor
         Try
             Dim bRetvalue As String
             Dim index As Integer
-            ' Same row calculation as the module list. Here the quotient is rounded before
-            ' TopIndex is added.
-            index = CInt(e.Y / PrimaryListBox.ItemHeight) + PrimaryListBox.TopIndex
+            ' Same row calculation as the module list.
+            index = e.Y \ PrimaryListBox.ItemHeight + PrimaryListBox.TopIndex
             If index < PrimaryListBox.Items.Count Then
                 If Me._lastListHoverIndex <> index Then
                     bRetvalue = DirectCast(PrimaryListBox.Items(index), AppGlobals.ComboItem).DisplayText

@@ -268,6 +268,8 @@ Partial Public Class frmSigeCL2Moduleditor
                     ' and is applied anyway.
                     Me.ModuleTree.SelectedNode.Text = Mid(Me.ModuleTree.SelectedNode.Text, 1, 8) & InputTextBox.Text
                 Else
+                    ' Other nodes take the input as their whole text, up to 254 characters.
+                    iDefLen = 254
                     If InputTextBox.Text.Length > iDefLen Then
                         MsgBox(ResourceStrings.LookupString(176376) & CStr(iDefLen) & ResourceStrings.LookupString(176188), MsgBoxStyle.Exclamation, ResourceStrings.LookupString(29299))
                     End If

@@ -183,6 +183,8 @@ Partial Public Class frmSigeModuleditor
                     ' not shorten the text.
                     ModuleTree.SelectedNode.Text = Mid(ModuleTree.SelectedNode.Text, 1, 8) & NameTextBox.Text
                 Else
+                    ' Other nodes take the input as their whole text, up to 254 characters.
+                    maxLength = 254
                     If NameTextBox.Text.Length > maxLength Then MsgBox(ResourceStrings.LookupString(176376) & maxLength & ResourceStrings.LookupString(176188), vbExclamation, ResourceStrings.LookupString(29299))
                     ModuleTree.SelectedNode.Text = NameTextBox.Text
                 End If

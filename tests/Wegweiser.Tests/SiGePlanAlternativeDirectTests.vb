@@ -36,6 +36,18 @@ Public Class SiGePlanAlternativeDirectTests
     End Sub
 
     <Fact>
+    Public Sub Classic_2_module_list_tip_names_the_row_under_the_pointer()
+        Using closer As New ModalCloser, frm As New frmSigeCL2Moduleditor
+            ShowAndSettle(frm)
+            frm.ModuleListBox.Items.AddRange({New AppGlobals.ComboItem(1, "Erste"), New AppGlobals.ComboItem(2, "Zweite")})
+            ' The pointer in the lower half of the first row.
+            Dim move As New MouseEventArgs(MouseButtons.None, 0, 5, frm.ModuleListBox.ItemHeight * 3 \ 4, 0)
+            GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.ModuleListBox, {move})
+            Assert.Equal("Erste", frm.HelpToolTip.GetToolTip(frm.ModuleListBox))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Module_choice_opens_as_the_editor_opens_it()
         Using closer As New ModalCloser, dlg As New frmSigeModulEin
             dlg.Text = "Kapitel"
