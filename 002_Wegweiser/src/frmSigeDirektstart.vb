@@ -439,7 +439,7 @@ Public Class frmSigeDirektstart
             End If
 
             'Übergabe an die Begehungsform 
-            Dim sqlQuery As String = "SELECT  D.Code AS Dokumenttyp, D.Nr , D.BefID, B.Begehungs_Nr AS Begehung," &
+            Dim sqlQuery As String = "SELECT  D.Code AS Dokumenttyp, D.Nr , D.BefID, B.Begehungs_Nr AS Begehung, B.Datum, B.Uhrzeit," &
                                 " B.Name ||' - Begehung '|| B.Begehungs_Nr AS Name "
             sqlQuery &= " FROM Dok_Det as D  " &
                             " LEFT JOIN Dok_BefKopf as B on B.ID = D.BefID"
@@ -469,7 +469,7 @@ Public Class frmSigeDirektstart
                         If mitKomma Then sqlUpdate &= ", "
                         sqlUpdate &= "Uhrzeit = time('now')"
                     End If
-                    sqlUpdate = sqlUpdate & " WHERE ID = " & BegDaten.Tabelle.Rows(zeile).Item("SD_ID").ToString
+                    sqlUpdate = sqlUpdate & " WHERE ID = " & BegDaten.Tabelle.Rows(zeile).Item("BefID").ToString
                     Korrektur.HoleDaten(sqlUpdate, True, False)
                 End If
             Next

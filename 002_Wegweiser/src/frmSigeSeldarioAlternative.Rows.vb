@@ -191,8 +191,8 @@ Partial Public Class frmSigeSeldarioAlternative
                 Next
 
                 Groups.RemoveAt(posi)
-                ' After removal the new first row cannot move further up.
-                Groups(0).upButton.Enabled = False
+                ' After removal the new first row, if any is left, cannot move further up.
+                If Groups.Count > 0 Then Groups(0).upButton.Enabled = False
                 ' DragStartY serves here as the number of scale lines; each one loses one row
                 ' height.
                 For i = 0 To DragStartY - 1
