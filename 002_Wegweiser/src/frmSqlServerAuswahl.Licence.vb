@@ -11,10 +11,10 @@ Partial Public Class frmSqlServerAuswahl
 
             Dim newPath As String = InputBox(ResourceStrings.LookupString(416355), ResourceStrings.LookupString(416710), AmsPathTextBox.Text)
             ' InputBox returns an empty string when cancelled, so the exit below also covers
-            ' cancel.
+            ' cancel. The old path is put back there, and after a failed check at the end.
             DatabaseUpdater.InstallPath = newPath
 
-            If DatabaseUpdater.InstallPath = "" Then Exit Sub
+            If DatabaseUpdater.InstallPath = "" Then DatabaseUpdater.InstallPath = oldPath : Exit Sub
 
             rc = True
 
@@ -62,11 +62,13 @@ Partial Public Class frmSqlServerAuswahl
                     End If
 
                 Else
-                    ' A path rejected by IsInstallPathValid leaves InstallPath empty.
+                    ' A path rejected by IsInstallPathValid is not kept: rc False puts the old
+                    ' path back below.
                     DatabaseUpdater.InstallPath = ""
                     rc = False
                 End If
             End If
+            If Not rc Then DatabaseUpdater.InstallPath = oldPath
 
         Catch ex As Exception
             clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
