@@ -161,7 +161,7 @@ Partial Public Class frmUeber
                                 frmNew = New frmSigePlanStart
                                 CType(frmNew, frmSigePlanStart).ObjID = Nothing
                                 CType(frmNew, frmSigePlanStart).ObjAction = EditMode.eNew
-                                PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.SiGePlanAlternative
+                                PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.SiGePlanClassic
                             End If
 
                             If My.Forms.frmMain.SafetyTabControl.SelectedIndex = 1 Then

@@ -184,6 +184,24 @@ Public Class RecordWindowsTests
         frm.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Outside the overview, Neu on the SiGe plan tab opens the start window that the main window's
+    ''' plan tabs show (the first: classic), and the overview reloads that tab's list afterwards.
+    ''' </summary>
+    <Fact>
+    Public Sub Ueber_new_plan_from_the_first_plan_tab_reloads_the_classic_list()
+        Dim tab As AppGlobals.SelectedTabNames = PrintHelpers.CurrentTab
+        PrintHelpers.CurrentTab = AppGlobals.SelectedTabNames.SiGePlanClassic
+        Using driver As New WindowDriver16(Of frmSigePlanStart)(Sub(f) Return), frm As New frmUeber With {.OverViewProcess = False}
+            Wegweiser.My.MyProject.Forms.frmMain.SafetyTabControl.SelectedIndex = 0
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.ApplyButton, {EventArgs.Empty})
+            Assert.True(driver.Checked, String.Join(" | ", driver.Seen))
+            Assert.Equal(AppGlobals.SelectedTabNames.SiGePlanClassic, PrintHelpers.CurrentTab)
+        End Using
+        Wegweiser.My.MyProject.Forms.frmMain = Nothing
+        PrintHelpers.CurrentTab = tab
+    End Sub
+
     <Fact>
     Public Sub UserGroupRightsForm_opens_as_the_group_window_opens_it()
         Dim frm As New UserGroupRightsForm
