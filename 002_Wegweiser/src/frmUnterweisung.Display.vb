@@ -445,9 +445,8 @@ Partial Public Class frmUnterweisung
                     If DatabaseUpdater._excludedIds.Contains(CInt(MainData.Tabelle.Rows(0)(ResourceStrings.LookupString(81310)).ToString)) Then vgo = 0
                     If DatabaseUpdater._primaryIds.Contains(CInt(MainData.Tabelle.Rows(0)(ResourceStrings.LookupString(81310)).ToString)) Then vgo = 1
                 End If
-                ' ParentPrmSt is only ever lowered, here and at the status check, and never reset,
-                ' so a restriction from an earlier load carries over to later records shown in
-                ' this form.
+                ' ParentPrmSt is only lowered here and at the status check. Switching records in
+                ' the navigator sets it back to Mode before the next record is shown.
                 If vgo < ParentPrmSt Then ParentPrmSt = vgo
             End If
 

@@ -202,7 +202,7 @@ Restart:
 						Dim DoIt As Boolean = True
 						dbZuordnung.HoleDaten("Select * from GSUOrg where GSNr=" & Ids(i) & " AND UOrgNr=" & OrgUnit, True)
 						If dbZuordnung.AnzahlZeilen > 0 Then
-							Dim GSName As String = liesFirmenname()(Integer.Parse(Ids(i)))
+							Dim GSName As String = LiesGefahrstoffName(CInt(Ids(i)))
 							MsgBox("Der Gefahrstoff """ & GSName & """ wurde dieser Organisationseinheit bereits hinzugefügt! Eine weitere Zuordnung zu dieser Einheit ist nicht möglich!", vbOKOnly, "Doppelte Zuordnung")
 							DoIt = False
 							GoTo Restart
