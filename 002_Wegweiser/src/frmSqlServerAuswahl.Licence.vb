@@ -64,7 +64,6 @@ Partial Public Class frmSqlServerAuswahl
                 Else
                     ' A path rejected by IsInstallPathValid is not kept: rc False puts the old
                     ' path back below.
-                    DatabaseUpdater.InstallPath = ""
                     rc = False
                 End If
             End If

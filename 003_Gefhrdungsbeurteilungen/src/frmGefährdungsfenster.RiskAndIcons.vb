@@ -520,12 +520,9 @@ Partial Public Class frmGefährdungsfenster
                 AdditionalRegulationsTextBox.Visible = True
 
                 ' The text is set only when exactly one row is found. Otherwise the text box keeps
-                ' its previous content and both boxes are cleared.
+                ' its previous content, and the boxes are cleared below.
                 If mdb.Rows.Count = 1 Then
                     AdditionalRegulationsTextBox.Text = mdb.Rows(0).Item(StringTable.aya(6073)).ToString
-                Else
-                    chkUnterw.Checked = False
-                    chkBetriebsa.Checked = False
                 End If
             End If
 
