@@ -18,6 +18,17 @@ Public Class SiGePlanClassicWindowsTests
         Return frm
     End Function
 
+    ''' <summary>The chart window as the plan window creates it, shown inside the plan window.</summary>
+    Private Shared Function VisuIn(host As frmSgpClsStart) As frmSgpClsVisu
+        Dim visu As New frmSgpClsVisu(host.ObjID, 2)
+        visu.MdiParent = host
+        ' Mono lays out an auto-sized maximized child with anchored panels over and over for a
+        ' minute; the window's own sizes are the same without it.
+        visu.AutoSize = False
+        ShowAndSettle(visu)
+        Return visu
+    End Function
+
     <Fact>
     Public Sub SgpClsStart_opens_for_a_new_plan_of_a_site_with_its_tabs_and_the_inspection_log()
         Using closer As New ModalCloser, frm As frmSgpClsStart = NewPlanOfSite()
@@ -63,12 +74,7 @@ Public Class SiGePlanClassicWindowsTests
     Public Sub Visu_opens_inside_the_plan_window_with_its_chart_panels()
         Using closer As New ModalCloser, host As frmSgpClsStart = NewPlanOfSite()
             ShowAndSettle(host)
-            Dim visu As New frmSgpClsVisu(host.ObjID, 2)
-            visu.MdiParent = host
-            ' Mono lays out an auto-sized maximized child with anchored panels over and over for
-            ' a minute; the window's own sizes are the same without it.
-            visu.AutoSize = False
-            ShowAndSettle(visu)
+            Dim visu As frmSgpClsVisu = VisuIn(host)
             Assert.True(visu.Visible)
             Assert.True(visu.PlanPanel2.Visible And visu.ScrollablePanel.Visible And visu.DocumentationButton2.Visible)
         End Using
@@ -79,10 +85,7 @@ Public Class SiGePlanClassicWindowsTests
     Public Sub Visu_shows_its_chart_panels_again_when_building_the_times_fails()
         Using closer As New ModalCloser, host As frmSgpClsStart = NewPlanOfSite()
             ShowAndSettle(host)
-            Dim visu As New frmSgpClsVisu(host.ObjID, 2)
-            visu.MdiParent = host
-            visu.AutoSize = False
-            ShowAndSettle(visu)
+            Dim visu As frmSgpClsVisu = VisuIn(host)
             visu.Laden()
             Settle()
             Assert.True(visu.ScrollablePanel.Visible And visu.TimelineHeaderPanel2.Visible, String.Join(" | ", closer.Seen))
