@@ -537,18 +537,20 @@ Public Class DatenFensterNurTabelle
     Public Sub MehrfacheZeilenEliminieren(ByVal Spalte As String)
         Dim Marker As Short
         Try
-            ' The list holds all values of the column joined with commas, plus a trailing comma so
-            ' every entry ends in one.
-            Dim Liste As String = DBDaten.WerteListe(Spalte) & ","
+            ' The list holds all values of the column joined with ", ", framed by a leading ", "
+            ' and a trailing comma so every entry stands between a ", " and a comma.
+            Dim Liste As String = ", " & DBDaten.WerteListe(Spalte) & ","
             Dim TmpListenEintrag As String
 
             For Each Zeile As DataGridViewRow In dgvDaten.Rows
-                TmpListenEintrag = Zeile.Cells(Spalte).Value & ","
-                ' Removes one occurrence of this row's value. If the value still occurs, the row
-                ' is a duplicate and is removed. With "A,B,A," and a row holding A, the list
-                ' becomes "B,A,", which still contains "A,", so that row goes.
+                TmpListenEintrag = ", " & Zeile.Cells(Spalte).Value & ","
+                ' Removes one occurrence of this row's value, keeping the comma after it. If the
+                ' value still occurs, the row is a duplicate and is removed. With ", A, B, A," and
+                ' a row holding A, the list becomes ", B, A,", which still contains ", A,", so that
+                ' row goes; a row holding BA does not match ", A,". An empty value is not in the
+                ' list and stays.
                 Marker = Liste.IndexOf(TmpListenEintrag)
-                Liste = Liste.Remove(Marker, TmpListenEintrag.Length)
+                If Marker > -1 Then Liste = Liste.Remove(Marker, TmpListenEintrag.Length - 1)
                 If Liste.Contains(TmpListenEintrag) Then
                     dgvDaten.Rows.Remove(Zeile)
                 End If

@@ -3007,11 +3007,11 @@ Public Class DatenbankDaten
         Try
             Dim ix As Short
 
-            Dim Duplikate As String = WerteListe(Spalte) & ","
+            Dim Duplikate As String = ", " & WerteListe(Spalte) & ","
             For Each Zeile As DataRow In _dtDaten.Select()
-                Dim Suchwert As String = Zeile(Spalte) & ","
+                Dim Suchwert As String = ", " & Zeile(Spalte) & ","
                 ix = Duplikate.IndexOf(Suchwert)
-                Duplikate = Duplikate.Remove(ix, Suchwert.Length)
+                If ix > -1 Then Duplikate = Duplikate.Remove(ix, Suchwert.Length - 1)
                 If Duplikate.Contains(Suchwert) Then
                     _dtDaten.Rows.Remove(Zeile)
                 End If

@@ -194,7 +194,7 @@ Public Module Globales
             PicBox.Visible = True
         End If
     End Sub
-    Public Sub BildAnzeigen(ByVal Image As Image, ByVal DateiName As String, Optional ByVal DateiAngabeIstMitPfad As Boolean = False)
+    Public Sub BildAnzeigen(ByRef Image As Image, ByVal DateiName As String, Optional ByVal DateiAngabeIstMitPfad As Boolean = False)
         Dim BildPfad As String = Bildermitteln(DateiName, DateiAngabeIstMitPfad)
         Image = Nothing
         If BildPfad <> "" Then

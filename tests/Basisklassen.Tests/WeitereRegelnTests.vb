@@ -41,6 +41,25 @@ Public Class WeitereRegelnTests
     End Sub
 
     <Fact>
+    Public Sub BildAnzeigen_GibtDasBildDerDateiAnDenAufruferZurück()
+        Dim Datei = Path.Combine(Path.GetTempPath(), "Bild" & Guid.NewGuid.ToString("N") & ".png")
+        Using Vorlage As New Bitmap(3, 2)
+            Vorlage.Save(Datei, Imaging.ImageFormat.Png)
+        End Using
+        Try
+            Dim Bild As Image = Nothing
+
+            Globales.BildAnzeigen(Bild, Datei, True)
+
+            Assert.NotNull(Bild)
+            Assert.Equal(New Size(3, 2), Bild.Size)
+            Bild.Dispose()
+        Finally
+            File.Delete(Datei)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SicherungsKopie_OhnePunktImNamenSchlägtGemeldetFehl()
         Using M As New Meldungen
             Assert.False(DBTools.SicherungsKopieErstellen(Path.Combine(Path.GetTempPath(), "ohneEndung")))
