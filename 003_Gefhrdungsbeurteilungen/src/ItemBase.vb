@@ -118,7 +118,7 @@ Friend MustInherit Class ItemBase
             Dim row As DataRow = ModulEditor.HierarchyDatabase.DatenViewZeile(_selectedId.ToString)
             Globales.Datenbank.BeginTransaction()
 
-            If Not ModulEditor.HierarchyDatabase.DatensatzLöschen(row) Then Return False
+            If Not ModulEditor.HierarchyDatabase.DatensatzLöschen(row) Then Globales.Datenbank.CancelTransaction() : Return False
 
             ' Returns True only after a successful commit.
             If Globales.Datenbank.CommitTransaction Then
@@ -126,6 +126,7 @@ Friend MustInherit Class ItemBase
             End If
         Catch ex As Exception
             Globales.Fehlermeldung(ex, StringTable.aya(7910), StringTable.aya(23936))
+            Globales.Datenbank.CancelTransaction()
         End Try
 
     End Function
