@@ -333,14 +333,15 @@ Partial Public Class BeginProcessForm
                         sql = sql.Replace(ResourceStrings.LookupString(164545), ResourceStrings.LookupString(164553))
                         sql &= ResourceStrings.LookupString(165012)
                         dbGefaehrdung.HoleDaten(sql, True, False)
+                        ' An entry whose final query finds no hazard gets no group row.
+                        If dbGefaehrdung.Tabelle.Rows.Count = 0 Then Continue For
                         row = DataGrid.Rows.Add
                         If PermissionLevel < 2 Then row.AllowEditing = False
                         row.IsNode = True
                         row.Node.Level = 2
                         row.AllowEditing = False
                         row.Height = RowHeight
-                        ' The group caption comes from the first result row, so the final query
-                        ' must return at least one row.
+                        ' The group caption comes from the first result row.
                         row(2) = dbGefaehrdung.Tabelle.Rows(0)(ResourceStrings.LookupString(65219))
                         For Each drGef As DataRow In dbGefaehrdung.Tabelle.Rows
                             ' A hazard ID appears only once in the whole tree. If it was already

@@ -165,6 +165,32 @@ Public Class SiGePlanAlternativeDirectTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The measure fill holds the grid's drawing while it adds rows. A fill that fails (here
+    ''' nothing is selected) is reported and lets the grid lay out and draw again.
+    ''' </summary>
+    <Fact>
+    Public Sub Inspection_grid_draws_again_after_a_failed_measure_fill()
+        Using closer As New ModalCloser, frm As New BeginProcessForm
+            frm.HauptNr = 7
+            frm.BegartPara = 1
+            frm.Hauptname = "frmUeber"
+            frm.PermissionLevel = 2
+            frm.meShow = False
+            ShowAndSettle(frm)
+            Dim grid As Control = FindControl(frm, "DataGrid")
+            closer.Seen.Clear()
+
+            GetType(BeginProcessForm).GetMethod("FillMeasureGrid", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, New Object() {False})
+            Dim probe As New Panel With {.Dock = DockStyle.Fill}
+            grid.Controls.Add(probe)
+            grid.PerformLayout()
+
+            Assert.NotEmpty(closer.Seen)
+            Assert.Equal(grid.ClientSize, probe.Size)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Alternative_plan_opens_from_the_overview_and_answers_for_a_plan_it_cannot_find()
         Using closer As New ModalCloser, frm As New frmSigeAlternativeStart
