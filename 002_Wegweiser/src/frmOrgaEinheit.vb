@@ -106,8 +106,8 @@ Public Class frmOrgaEinheit
 
     Public Sub Schliessen()
 
-        ' RstOk starts True, so closing without changes succeeds. A failed name check leaves it
-        ' False and keeps the form open.
+        ' RstOk starts True, so closing without changes succeeds. A failed name check or a failed
+        ' save leaves it False and keeps the form open.
         If TwoButtons.HasChanged Then                'Wurde eine Änderung vorgenommen ?
             SpeichernRst()
         End If
@@ -226,6 +226,7 @@ Public Class frmOrgaEinheit
 
         Catch ex As System.Exception
             lorreVel.clsJvErr.jvErr(ex, True, "", "", False, "frmOrgaEinheit_Load")
+            RstOk = False
         End Try
     End Sub
 

@@ -171,7 +171,7 @@ Partial Public Class frmUnterweisung
     ''' Returns 0 only when every check passed and the assignment dialog closed with OK. 1 means no
     ''' mode was chosen or CancelButton.Tag is not the level from string 366170, so no dialog
     ''' opened. 2 means no visible row is checked or saving failed. 3 means the user declined to
-    ''' save, declined the warning, or left the dialog without OK.
+    ''' save, declined the warning, left the dialog without OK, or building the dialog failed.
     ''' </summary>
     Private Function CheckAssignmentState() As Integer
         Dim chkCtr As Integer
@@ -279,6 +279,8 @@ Partial Public Class frmUnterweisung
 
             Catch ex As Exception
                 clsJvErr.jvErr(ex, True, , , , ResourceStrings.LookupString(29313))
+                FadeEffect.BeginFadeOut(Me)
+                CheckAssignmentState = 3
             End Try
         End If
     End Function

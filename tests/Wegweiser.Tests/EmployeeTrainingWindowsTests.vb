@@ -185,6 +185,32 @@ Public Class EmployeeTrainingWindowsTests
         Assert.Equal(zusatz, rest)
     End Sub
 
+    ''' <summary>
+    ''' Confirming an instruction first hands its proof to the checked participants. When building
+    ''' that hand-over fails (here the participant's flag cell holds no number), the error is
+    ''' reported, confirming is blocked (3) and the window is no longer dimmed.
+    ''' </summary>
+    <Fact>
+    Public Sub An_instruction_is_not_confirmed_when_handing_on_its_proof_fails()
+        Dim steuerelement As Control = Nothing
+        Using closer As New ModalCloser, frm As frmUnterweisung = CType(OpenAsTheProgramDoes("frmUnterweisung", steuerelement), frmUnterweisung)
+            ShowAndSettle(frm)
+            frm.ObjID = "5"
+            frm.DialogButtons.HasChanged = False
+            frm.CancelButton.Tag = ResourceStrings.LookupString(366170)
+            frm.ModeComboBox.Items.Add(New AppGlobals.ComboItem(4, "Unterweisung"))
+            frm.ModeComboBox.SelectedIndex = 0
+            frm.EntriesGrid.Rows.Add("Muster, Max", 1)
+            closer.Seen.Clear()
+
+            Dim state = GetType(frmUnterweisung).GetMethod("CheckAssignmentState", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, Nothing)
+
+            Assert.NotEmpty(closer.Seen)
+            Assert.Equal(3, CInt(state))
+            Assert.Empty(frm.OwnedForms)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub An_assignment_dialog_for_measures_returns_only_the_checked_participants()
         Using closer As New ModalCloser, dlg As New frmUnterwNachweisVergabe With {.frmType = 1}

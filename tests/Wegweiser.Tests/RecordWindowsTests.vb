@@ -237,6 +237,28 @@ Public Class RecordWindowsTests
         OpensWith(New frmOrgaEinheit, "CommentBox", "DocumentsButton")
     End Sub
 
+    ''' <summary>
+    ''' Closing a changed unit saves it first. Here the save cannot reach the company database: the
+    ''' error is reported and the window stays open with the edits; it does not try to close with OK.
+    ''' </summary>
+    <Fact>
+    Public Sub OrgaEinheit_stays_open_when_its_save_fails()
+        Using closer As New ModalCloser, frm As New frmOrgaEinheit
+            ShowAndSettle(frm)
+            Dim closing As Boolean
+            AddHandler frm.FormClosing, Sub() closing = True
+            frm.NameBox.Text = "Lager"
+            frm.TwoButtons.HasChanged = True
+
+            frm.Schliessen()
+            Settle()
+
+            Assert.NotEmpty(closer.Seen)
+            Assert.False(closing, String.Join(" | ", closer.Seen))
+            Assert.True(frm.Visible)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BaumOERechte_opens()
         OpensWith(New frmBaumOERechte, "dgvOERechte", "rbGruppe", "rbUser")
