@@ -207,12 +207,12 @@ Module SettingsStore
 
             ' DB-Liste ablegen
             Dim anzahl As Integer = MaxDatabases
-            ' Writes at most MaxDatabases slots, Datenbank0..Datenbank7 by default. Higher slots
-            ' keep whatever an earlier save wrote, and LoadSettings reads them back.
+            ' Writes all MaxDatabases slots, Datenbank0..Datenbank7 by default. Slots past the
+            ' end of the list are emptied, so LoadSettings does not read back removed entries.
             If DatabaseList.Count < MaxDatabases Then anzahl = DatabaseList.Count
 
-            For ii As Integer = 0 To anzahl - 1
-                My.Settings("Datenbank" & CStr(ii)) = DatabaseList(ii)
+            For ii As Integer = 0 To MaxDatabases - 1
+                My.Settings("Datenbank" & CStr(ii)) = If(ii < anzahl, DatabaseList(ii), "")
             Next
 
             My.Settings.globUserDataPath = DatabaseUpdater.DataFolderPath

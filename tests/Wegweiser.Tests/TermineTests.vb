@@ -71,4 +71,39 @@ Public Class TermineTests
         End Try
     End Sub
 
+    ''' <summary>A database taken off the list of known databases stays off it at the next start.</summary>
+    <Fact>
+    Public Sub A_removed_database_is_not_read_back_at_the_next_start()
+        Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "Datenbanken" & Guid.NewGuid.ToString("N"))).FullName
+        Dim kept As String = IO.Path.Combine(folder, "Bau.mdf"), removed As String = IO.Path.Combine(folder, "Lager.mdf")
+        IO.File.WriteAllText(kept, "")
+        IO.File.WriteAllText(removed, "")
+        Dim resolved As Boolean = Wegweiser.DatabaseUpdater.AlreadyResolved, reportTag As String = Wegweiser.AppGlobals.ReportTag
+        Dim slots = Enumerable.Range(0, Wegweiser.SettingsStore.MaxDatabases).Select(Function(i) Wegweiser.My.Settings("Datenbank" & i)).ToList()
+        Try
+            Using closer As New ModalCloser
+                Wegweiser.DatabaseUpdater.AlreadyResolved = False
+                ' The current database, which the start has set, heads the list.
+                Wegweiser.AppGlobals.ReportTag = kept
+                Wegweiser.SettingsStore.DatabaseList = New ArrayList From {kept, removed}
+                Wegweiser.SettingsStore.SaveSettings()
+                Wegweiser.SettingsStore.DatabaseList.Remove(removed)
+                Wegweiser.SettingsStore.SaveSettings()
+
+                Wegweiser.SettingsStore.LoadSettings()
+
+                Assert.Empty(closer.Seen)
+                Assert.Equal({kept}, Wegweiser.SettingsStore.DatabaseList.Cast(Of String))
+            End Using
+        Finally
+            For i As Integer = 0 To slots.Count - 1
+                Wegweiser.My.Settings("Datenbank" & i) = slots(i)
+            Next
+            Wegweiser.My.Settings.Save()
+            Wegweiser.DatabaseUpdater.AlreadyResolved = resolved
+            Wegweiser.AppGlobals.ReportTag = reportTag
+            IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class

@@ -1527,6 +1527,102 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property Datenbank0() As String
+            Get
+                Return CType(Me("Datenbank0"), String)
+            End Get
+            Set(value As String)
+                Me("Datenbank0") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property Datenbank1() As String
+            Get
+                Return CType(Me("Datenbank1"), String)
+            End Get
+            Set(value As String)
+                Me("Datenbank1") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property Datenbank2() As String
+            Get
+                Return CType(Me("Datenbank2"), String)
+            End Get
+            Set(value As String)
+                Me("Datenbank2") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property Datenbank3() As String
+            Get
+                Return CType(Me("Datenbank3"), String)
+            End Get
+            Set(value As String)
+                Me("Datenbank3") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property Datenbank4() As String
+            Get
+                Return CType(Me("Datenbank4"), String)
+            End Get
+            Set(value As String)
+                Me("Datenbank4") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property Datenbank5() As String
+            Get
+                Return CType(Me("Datenbank5"), String)
+            End Get
+            Set(value As String)
+                Me("Datenbank5") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property Datenbank6() As String
+            Get
+                Return CType(Me("Datenbank6"), String)
+            End Get
+            Set(value As String)
+                Me("Datenbank6") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property Datenbank7() As String
+            Get
+                Return CType(Me("Datenbank7"), String)
+            End Get
+            Set(value As String)
+                Me("Datenbank7") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("0")> _
         Public Property MainTreeWidth() As Integer
             Get
