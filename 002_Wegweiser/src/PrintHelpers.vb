@@ -986,9 +986,10 @@ Friend Module PrintHelpers
                 Case AppGlobals.SelectedTabNames.Betriebsanweisung
                     If My.Forms.frmMain.objID = Nothing Then MsgBox(Res.LookupString(579087), , Res.LookupString(579153)) : Return result
                     Dim fileName As String = ""
-                    ' For Neu no editor is built in this branch. Only Edit fills the document
-                    ' navigation list.
+                    ' Neu opens the editor with an empty document navigation list. Only Edit
+                    ' fills it.
                     If My.Forms.frmMain.objAction = frmMain.objActionEnum.Neu Then
+                        editor = New frmDokumente
                     Else
                         DatabaseUpdater.ReadOnlyIds.Clear()
                         editor = New frmDokumente

@@ -75,7 +75,7 @@ Partial Public Class frmMain
                             ' Unlike the other tabs, this case adds nothing to the Copied
                             ' lists. It saves only when the target company has a Kunden row.
                             Dim dbQuelldatenFirma As New lorreVel.DBDaten(AppGlobals.FDB)
-                            dbQuelldatenFirma.HoleDaten("Select ID from Kunden Where Firmen_Nummer = " & CInt(NavigationTree.SelectedNode.Tag), True, False)
+                            dbQuelldatenFirma.HoleDaten("Select ID, KundenGruppenID, Firmen_Nummer from Kunden Where Firmen_Nummer = " & CInt(NavigationTree.SelectedNode.Tag), True, False)
                             If dbQuelldatenFirma.AnzahlZeilen > 0 Then
                                 ' The customer group decides the link target. Groups 5 and 8
                                 ' point TABELLE/TABELLEID at the Kunden row's ID. Every other

@@ -58,7 +58,8 @@ Partial Public Class frmMain
 
         ' Mode 2 is the default. The node colour checks below can only lower it to 1 or cancel the
         ' action, and they run only after DatabaseUpdater.AlreadyResolved and only when the tree
-        ' has nodes.
+        ' has nodes. Without a selected node there is no unit, and nothing opens.
+        If NavigationTree.SelectedNode Is Nothing Then Exit Sub
         Dim Modus As Integer = 2
         If DatabaseUpdater.AlreadyResolved Then
             If NavigationTree.Nodes.Count > 0 Then
@@ -89,6 +90,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub EditFunctionForUnitSecond(ByVal sender As Object, ByVal e As System.EventArgs)
 
+        If NavigationTree.SelectedNode Is Nothing Then Exit Sub
         Dim Modus As Integer = 2
         If DatabaseUpdater.AlreadyResolved Then
             If NavigationTree.Nodes.Count > 0 Then
