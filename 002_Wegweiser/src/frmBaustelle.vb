@@ -542,7 +542,7 @@ Public Class frmBaustelle
         End If
 
         'Löschen des Sperreintrages aus der Tabelle tblBelegung
-        If ObjID <> Nothing Then
+        If ObjID <> Nothing AndAlso Not e.Cancel Then
             Call DatabaseMaintenance.ClearRecordLock("tblBaustelle", c.vbSpl.TblBaustelle, ObjID)
         End If
 

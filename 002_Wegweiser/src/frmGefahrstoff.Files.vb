@@ -369,8 +369,8 @@ Partial Public Class frmGefahrstoff
         ' below 2.
         If _dropCount < 2 Then Exit Sub
 
-        ' Dropped files are attached to ObjID, so an unsaved record is saved first. Answering No
-        ' refuses the drop.
+        ' Dropped files are attached to ObjID, so an unsaved record is saved first. Answering No,
+        ' or a save that gives the record no ID, refuses the drop.
         If ObjID = Nothing Then
             Dim result As MsgBoxResult = MsgBox(ResourceStrings.LookupString(236404), MsgBoxStyle.YesNo, ResourceStrings.LookupString(15784))
             If result = MsgBoxResult.Yes Then
@@ -378,6 +378,7 @@ Partial Public Class frmGefahrstoff
             Else
                 Exit Sub
             End If
+            If ObjID = Nothing Then Exit Sub
         End If
 
         ' Only file lists are accepted. Other data keeps the default effect and cannot be dropped.

@@ -551,6 +551,7 @@ Public Class frmPersonaleinsatz
 
                 dbPersonal.Tabelle.Rows(0)("report") = False
             End If
+            Call dbPersonal.Speichern(Me.Name, Nothing)
 
             ' Same delete-then-insert rule as for qualifications, keyed on PersonalID.
             dbEig.pfcSqlCmd("DELETE FROM PersonalUNWSP WHERE PersonalID = " & CInt(ObjID), False)

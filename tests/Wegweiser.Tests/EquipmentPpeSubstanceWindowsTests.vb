@@ -51,6 +51,28 @@ Public Class EquipmentPpeSubstanceWindowsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Files dropped on a substance are filed under its ID, so a new substance is saved first when the
+    ''' user agrees. A save that gives it no ID (here no company database) refuses the drop.
+    ''' </summary>
+    <Fact>
+    Public Sub Gefahrstoff_refuses_dropped_files_when_saving_the_new_substance_fails()
+        Dim agree As Action(Of Form) = Sub(f)
+                                           Dim yes = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.Text.Replace("&", "") = "Yes")
+                                           If yes IsNot Nothing Then yes.PerformClick() Else f.Close()
+                                       End Sub
+        Using answer As New DialogAnswer(agree), frm As New frmGefahrstoff("12")
+            frm.ObjID = Nothing
+            ShowAndSettle(frm)
+            Dim drag As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {"/tmp/Datenblatt.pdf"}), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+
+            GetType(Control).GetMethod("OnDragEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.DropTargetButton, New Object() {drag})
+
+            Assert.Null(frm.ObjID)
+            Assert.Equal(DragDropEffects.None, drag.Effect)
+        End Using
+    End Sub
+
     ''' <summary>The inspection types as the overview creates them for a new entry (frmUeber.NewEntry): the
     ''' font binding and the stored window size let them open at a usable size.</summary>
     <Theory>
