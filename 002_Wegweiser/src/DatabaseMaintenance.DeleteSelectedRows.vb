@@ -689,11 +689,11 @@ Partial Module DatabaseMaintenance
                             If CInt(e.SelectedRows(i).Cells(ResourceStrings.LookupString(16272)).Value) = 1 Then
                                 MsgBox(ResourceStrings.LookupString(627810) & e.SelectedRows(i).Cells(ResourceStrings.LookupString(12567)).Value.ToString & ResourceStrings.LookupString(627807), MsgBoxStyle.Exclamation, ResourceStrings.LookupString(29299))
                                 ' Entries whose flag column holds 1 get a warning and go into
-                                ' Einträge with an empty owner. They are then handed to the
-                                ' overload with the locked IDs and also count in Einträge.Count.
-                                ' The Length check further down keeps the owner message from
-                                ' appearing for them.
-                                Einträge.Add(CInt(e.SelectedRows(i).Cells(ResourceStrings.LookupString(54450)).Value), "")
+                                ' Einträge with an empty owner, unless a lock already put them
+                                ' there. They are then handed to the overload with the locked IDs
+                                ' and also count in Einträge.Count. The Length check further down
+                                ' keeps the owner message from appearing for them.
+                                If Not Einträge.ContainsKey(CInt(e.SelectedRows(i).Cells(ResourceStrings.LookupString(54450)).Value)) Then Einträge.Add(CInt(e.SelectedRows(i).Cells(ResourceStrings.LookupString(54450)).Value), "")
                             End If
 
                         End If

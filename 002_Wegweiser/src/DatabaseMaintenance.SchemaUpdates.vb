@@ -180,9 +180,10 @@ Partial Module DatabaseMaintenance
                 If Not DBNeu.HoleDaten(ResourceStrings.LookupString(641590) & de.Key & ResourceStrings.LookupString(2922) & de.Value & ResourceStrings.LookupString(640458), False, False) Then Return bDSVorhanden
                 pZD = 0
                 For Each dr As DataRow In Db.Tabelle.Rows
-                    ' Z bounds the columns filled per row. For the two tables below, the last two
-                    ' target columns are skipped, e.g. 10 target columns give i = 0 to 7.
-                    Dim Z As Integer = Db.Tabelle.Columns.Count - 1
+                    ' Z bounds the columns filled per row, at most the smaller column count of the
+                    ' two tables. For the two tables below, the last two target columns are
+                    ' skipped, e.g. 10 target columns give i = 0 to 7.
+                    Dim Z As Integer = Math.Min(Db.Tabelle.Columns.Count, DBNeu.Tabelle.Columns.Count) - 1
                     If de.Key.ToUpper = ResourceStrings.LookupString(641575) Or de.Key.ToUpper = ResourceStrings.LookupString(641568) Then
                         Z = DBNeu.Tabelle.Columns.Count - 3
                     End If

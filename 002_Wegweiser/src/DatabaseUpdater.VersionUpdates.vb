@@ -232,7 +232,8 @@ Partial Module DatabaseUpdater
 
     ''' <summary>
     ''' Runs the per-version steps against the export database, re-reading VersionsID after each
-    ''' step. The loop ends only when the stored minor reaches the application's minor.
+    ''' step. The loop ends when the stored minor reaches the application's minor or a step leaves
+    ''' it where it was.
     ''' </summary>
     Public Function RunVersionUpdates() As Boolean
 
@@ -258,6 +259,7 @@ Partial Module DatabaseUpdater
             Dim appVersion As Version = My.Application.Info.Version
 
             Do While appVersion.Minor > zzDBV.Width
+                Dim vorher As Integer = zzDBV.Width
 
                 ApplyVersionUpdate(zzDBV)
 
@@ -268,6 +270,7 @@ Partial Module DatabaseUpdater
                 zzDBV.Id = CInt(vers(0))
                 zzDBV.Width = CInt(vers(1))
                 zzDBV.Height = CInt(vers(2))
+                If zzDBV.Width = vorher Then Exit Do
 
             Loop
 

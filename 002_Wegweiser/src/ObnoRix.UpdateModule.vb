@@ -708,8 +708,8 @@ Partial Module DatabaseMaintenance
                 Dim lookupId As Long = 0
                 ' A value that does not parse leaves lookupId at 0, so the lookup runs with 0.
                 Long.TryParse(dta(ResourceStrings.LookupString(135745)).ToString, lookupId)
-                ' Reloading sva with a filtered query replaces sva.Tabelle, so after this loop sva
-                ' holds only the rows of the last lookup, not the full set loaded earlier.
+                ' Reloading sva with a filtered query replaces sva.Tabelle, so the full set is
+                ' loaded again before its references are rewritten.
                 sva.HoleDaten(ResourceStrings.LookupString(644551) & lookupId.ToString, True, False)
                 If sva.AnzahlZeilen > 0 Then
                     dtrn(ResourceStrings.LookupString(49603)) = 1
@@ -759,6 +759,7 @@ Partial Module DatabaseMaintenance
             Next
             sfc.Speichern("", Nothing)
 
+            sva.HoleDaten(ResourceStrings.LookupString(118235), True, False)
             For Each dta As DataRow In sva.Tabelle.Rows
 
                 ProgressForm.ProgressBar.Value += 1
