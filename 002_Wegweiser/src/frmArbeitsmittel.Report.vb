@@ -205,8 +205,9 @@ Partial Class frmArbeitsmittel
                     ' Each detail column's share of MittelbalkenBreite is proportional to its
                     ' width against the sum of the landscape widths. Example: landscape widths 2
                     ' and 3 give a sum of 5, so the width-2 column gets CInt(181.01 / 5 * 2) =
-                    ' CInt(72.404) = 72.
-                    mitarbeiter.Add(ResourceStrings.LookupString(152891) & DirectCast(_HashMapping(ResourceStrings.LookupString(152872)), Integer) & ResourceStrings.LookupString(49170) & JJ, CInt((MittelbalkenBreite / Spalte_NichtPruefpflichtig) * hshIdxHauptTitel(UWspalteReferenztabellenIdx.Item(JJ)).Width))
+                    ' CInt(72.404) = 72. With no landscape entry the sum is 0, and so is every
+                    ' width.
+                    mitarbeiter.Add(ResourceStrings.LookupString(152891) & DirectCast(_HashMapping(ResourceStrings.LookupString(152872)), Integer) & ResourceStrings.LookupString(49170) & JJ, If(Spalte_NichtPruefpflichtig = 0, 0, CInt((MittelbalkenBreite / Spalte_NichtPruefpflichtig) * hshIdxHauptTitel(UWspalteReferenztabellenIdx.Item(JJ)).Width)))
                     mitarbeiter.Add(ResourceStrings.LookupString(152891) & DirectCast(_HashMapping(ResourceStrings.LookupString(152872)), Integer) & ResourceStrings.LookupString(32980) & JJ, hshIdxHauptTitel(UWspalteReferenztabellenIdx.Item(JJ)).Landscape)
                 Else
                     mitarbeiter.Add(ResourceStrings.LookupString(152891) & DirectCast(_HashMapping(ResourceStrings.LookupString(152872)), Integer) & ResourceStrings.LookupString(152845) & JJ, String.Empty)

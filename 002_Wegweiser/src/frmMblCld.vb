@@ -272,9 +272,10 @@ Public Class frmMblCld
                     testResult = lorreVel.clsWeb.httpWebRqHead(UserNameTextBox.Text, PasswordTextBox.Text, UrlTextBox.Text & "Mbl_FNr")
                 End If
 
-                ' A result starting with "*" counts as a successful connection. Only then is a
-                ' status of 2 raised to 3.
+                ' A result starting with "*" counts as a successful connection, also after the
+                ' status message below replaces it. Only then is a status of 2 raised to 3.
                 If testResult.StartsWith("*") Then
+                    ructBl = True
                     Dim WweMk As New lorreVel.DBDaten(AppGlobals.FDB)
                     WweMk.HoleDaten("Select * From CldSpeicher S Where S.iDB=" & CInt(ObjID).ToString() & " And S.iStatus=2", True, False)
                     If WweMk.Tabelle.Rows.Count > 0 Then

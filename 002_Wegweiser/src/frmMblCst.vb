@@ -314,7 +314,7 @@ Public Class frmMblCst
             frmDB.HoleDaten("SELECT * FROM tblTempMainId WHERE Id = " & CInt(ObjID), True, False)
             ' An empty IstIntern marks the server route, and only that route asks the web service
             ' about pairing. Once the record is paired, IstIntern is set to 1 or 0, so this test
-            ' no longer sees it as empty.
+            ' no longer sees it as empty, and the pairing is read from the record's CloudDevice.
             If frmDB.Tabelle.Rows(0).Item("IstIntern").ToString = "" Then
                 Srvway = True
                 rslt = lorreVel.clsWeb.mblChkCstIsPaired(AppGlobals.FDB, CInt(ObjID))
@@ -334,6 +334,8 @@ Public Class frmMblCst
                         End If
                     End If
                 End If
+            Else
+                isPaired = mblChkCstIsPaired(CInt(ObjID))
             End If
             ' Codes 4 and 5 from the web check are kept as they are. Codes 0 to 3 are replaced by
             ' the pairing state: not paired on the server route gives 3, not paired otherwise

@@ -574,16 +574,16 @@ Partial Public Class frmSgpClsVisu
 
             End If
 
-            ' The arrow-key step is one unit of the current scale: 1 day for Fine, 7 for Medium,
-            ' 30 for Coarse. It stays 0 in any other mode.
+            ' The arrow-key step is one unit of the current scale: 30 days for Fine (the month
+            ' scale), 7 for Medium, 1 for Coarse (the day scale). It stays 0 in any other mode.
             Dim nPR As Integer
             Select Case _viewMode
                 Case DatabaseUpdater.SelectionKind.Fine
-                    nPR = 1
+                    nPR = 30
                 Case DatabaseUpdater.SelectionKind.Medium
                     nPR = 7
                 Case DatabaseUpdater.SelectionKind.Coarse
-                    nPR = 30
+                    nPR = 1
             End Select
 
             If _selectedBars.Count > 0 Then
