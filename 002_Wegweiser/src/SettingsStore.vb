@@ -206,13 +206,10 @@ Module SettingsStore
             End If
 
             ' DB-Liste ablegen
-            Dim anzahl As Integer = MaxDatabases
             ' Writes all MaxDatabases slots, Datenbank0..Datenbank7 by default. Slots past the
             ' end of the list are emptied, so LoadSettings does not read back removed entries.
-            If DatabaseList.Count < MaxDatabases Then anzahl = DatabaseList.Count
-
             For ii As Integer = 0 To MaxDatabases - 1
-                My.Settings("Datenbank" & CStr(ii)) = If(ii < anzahl, DatabaseList(ii), "")
+                My.Settings("Datenbank" & CStr(ii)) = If(ii < DatabaseList.Count, DatabaseList(ii), "")
             Next
 
             My.Settings.globUserDataPath = DatabaseUpdater.DataFolderPath

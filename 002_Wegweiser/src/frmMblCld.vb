@@ -272,8 +272,8 @@ Public Class frmMblCld
                     testResult = lorreVel.clsWeb.httpWebRqHead(UserNameTextBox.Text, PasswordTextBox.Text, UrlTextBox.Text & "Mbl_FNr")
                 End If
 
-                ' A result starting with "*" counts as a successful connection, also after the
-                ' status message below replaces it. Only then is a status of 2 raised to 3.
+                ' A result starting with "*" counts as a successful connection; the status message
+                ' below then replaces it. Only then is a status of 2 raised to 3.
                 If testResult.StartsWith("*") Then
                     ructBl = True
                     Dim WweMk As New lorreVel.DBDaten(AppGlobals.FDB)
@@ -296,9 +296,6 @@ Public Class frmMblCld
                 Call subNeuGrunddaten()
 
                 MsgBox(testResult, vbInformation, CheckConnectionButton.Text)
-                If testResult.StartsWith("*") Then
-                    ructBl = True
-                End If
             End If
 
         Catch ex As Exception
