@@ -57,11 +57,7 @@ Public Class EquipmentPpeSubstanceWindowsTests
     ''' </summary>
     <Fact>
     Public Sub Gefahrstoff_refuses_dropped_files_when_saving_the_new_substance_fails()
-        Dim agree As Action(Of Form) = Sub(f)
-                                           Dim yes = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.Text.Replace("&", "") = "Yes")
-                                           If yes IsNot Nothing Then yes.PerformClick() Else f.Close()
-                                       End Sub
-        Using answer As New DialogAnswer(agree), frm As New frmGefahrstoff("12")
+        Using answerer As New YesAnswerer, frm As New frmGefahrstoff("12")
             frm.ObjID = Nothing
             ShowAndSettle(frm)
             Dim drag As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {"/tmp/Datenblatt.pdf"}), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)

@@ -269,19 +269,6 @@ Public Class RecordWindowsTests
         OpensWith(New frmSqlPwNeu With {.AltPW = "", .Anwender = "test"}, "OldPwBox", "NewPwBox2")
     End Sub
 
-    ''' <summary>Answers every message box with its Yes button, or closes it when it has none.</summary>
-    Private NotInheritable Class YesAnswerer
-        Inherits ModalTimer
-        Public ReadOnly Seen As New List(Of Form)
-        Protected Overrides Sub Tick()
-            For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not Seen.Contains(f)).ToList()
-                Seen.Add(frm)
-                Dim ja As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.Text.Replace("&", "") = "Yes")
-                If ja IsNot Nothing Then ja.PerformClick() Else frm.Close()
-            Next
-        End Sub
-    End Class
-
     <Fact>
     Public Sub SqlPwNeu_closes_unchanged_when_the_user_confirms_after_a_wrong_old_password()
         Using frm As New frmSqlPwNeu With {.AltPW = "alt", .Anwender = "test"}

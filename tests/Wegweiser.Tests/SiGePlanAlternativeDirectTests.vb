@@ -128,15 +128,14 @@ Public Class SiGePlanAlternativeDirectTests
         End Using
     End Sub
 
+    ''' <summary>The inspection window as the overview creates it for inspection 7 (frmUeber's OpenSelectedRecord).</summary>
+    Private Shared Function InspectionAsTheOverviewCreatesIt() As BeginProcessForm
+        Return New BeginProcessForm With {.HauptNr = 7, .BegartPara = 1, .Hauptname = "frmUeber", .PermissionLevel = 2, .meShow = False}
+    End Function
+
     <Fact>
     Public Sub Inspection_opens_as_the_overview_opens_it()
-        Using closer As New ModalCloser, frm As New BeginProcessForm
-            frm.HauptNr = 7
-            frm.BegartPara = 1
-            frm.Hauptname = "frmUeber"
-            frm.PermissionLevel = 2
-            frm.meShow = False
-            ShowAndSettle(frm)
+        Using closer As New ModalCloser, frm As BeginProcessForm = Shown(InspectionAsTheOverviewCreatesIt())
             Assert.True(frm.Visible, String.Join(" | ", closer.Seen))
             Assert.NotNull(FindControl(frm, "DataGrid"))
             Assert.True(frm.PairButtons.Visible)
@@ -149,13 +148,7 @@ Public Class SiGePlanAlternativeDirectTests
     ''' </summary>
     <Fact>
     Public Sub Inspection_stays_open_with_its_changes_when_the_save_fails()
-        Using closer As New ModalCloser, frm As New BeginProcessForm
-            frm.HauptNr = 7
-            frm.BegartPara = 1
-            frm.Hauptname = "frmUeber"
-            frm.PermissionLevel = 2
-            frm.meShow = False
-            ShowAndSettle(frm)
+        Using closer As New ModalCloser, frm As BeginProcessForm = Shown(InspectionAsTheOverviewCreatesIt())
             frm.PairButtons.HasChanged = True
 
             frm.PairButtons.btnOK.PerformClick()
@@ -171,13 +164,7 @@ Public Class SiGePlanAlternativeDirectTests
     ''' </summary>
     <Fact>
     Public Sub Inspection_grid_draws_again_after_a_failed_measure_fill()
-        Using closer As New ModalCloser, frm As New BeginProcessForm
-            frm.HauptNr = 7
-            frm.BegartPara = 1
-            frm.Hauptname = "frmUeber"
-            frm.PermissionLevel = 2
-            frm.meShow = False
-            ShowAndSettle(frm)
+        Using closer As New ModalCloser, frm As BeginProcessForm = Shown(InspectionAsTheOverviewCreatesIt())
             Dim grid As Control = FindControl(frm, "DataGrid")
             closer.Seen.Clear()
 

@@ -130,6 +130,19 @@ Friend NotInheritable Class ModalCloser
     End Sub
 End Class
 
+''' <summary>Answers every message box with its Yes button, or closes it when it has none.</summary>
+Friend NotInheritable Class YesAnswerer
+    Inherits ModalTimer
+    Public ReadOnly Seen As New List(Of Form)
+    Protected Overrides Sub Tick()
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible AndAlso Not Seen.Contains(f)).ToList()
+            Seen.Add(frm)
+            Dim ja As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.Text.Replace("&", "") = "Yes")
+            If ja IsNot Nothing Then ja.PerformClick() Else frm.Close()
+        Next
+    End Sub
+End Class
+
 ''' <summary>Answers each modal window the test code opens with the given action (a button's click).</summary>
 Friend NotInheritable Class DialogAnswer
     Inherits ModalTimer
