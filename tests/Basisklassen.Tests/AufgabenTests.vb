@@ -72,6 +72,29 @@ Public Class AufgabenTests
         End Using
     End Sub
 
+    ''' <summary>Das Fenster wird ohne Meldung ganz aufgebaut, und Return in einem Eingabefeld drückt den
+    ''' Standardknopf der Fußleiste einmal: beim Drücken übergeht das Fenster ihn, beim Loslassen drückt
+    ''' KeyUp ihn.</summary>
+    <Fact>
+    Public Sub Return_DrücktDenStandardknopfEinmal()
+        Using M As New Meldungen, Fenster As New ASBasisFenster
+            Dim Klicks As Integer
+            Dim Knopf As New TsButton("OK", "", "", Fenster.Fußleiste)
+            AddHandler Knopf.Click, Sub() Klicks += 1
+            Dim Feld As New TextBox
+            Fenster.Controls.Add(Feld)
+            Fenster.AcceptButton = Knopf
+            Fenster.Show()
+            Feld.Focus()
+
+            Feld.PreProcessMessage(Message.Create(Feld.Handle, &H100, New IntPtr(Keys.Return), IntPtr.Zero))
+            GetType(Control).GetMethod("ProcessKeyMessage", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Feld, {Message.Create(Feld.Handle, &H101, New IntPtr(Keys.Return), IntPtr.Zero)})
+
+            Assert.Equal(1, Klicks)
+            Assert.Empty(M.Texte)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(True)>
     <InlineData(False)>
