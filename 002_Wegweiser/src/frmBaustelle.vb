@@ -678,7 +678,7 @@ Public Class frmBaustelle
         ' For read-only users no drop effect is set here.
         If _bearbeitungsRecht < 2 Then Exit Sub
         ' Documents are tied to ObjID, so a new record has to be saved before files can be
-        ' attached.
+        ' attached. A save that gives the record no ID refuses the drop.
         If ObjID = Nothing Then
             Dim DialogResult As MsgBoxResult = MsgBox(prZusNotSaved, MsgBoxStyle.YesNo, prNeuerSatz)
             If DialogResult = MsgBoxResult.Yes Then
@@ -686,6 +686,7 @@ Public Class frmBaustelle
             Else
                 Exit Sub
             End If
+            If ObjID = Nothing Then Exit Sub
         End If
 
         ' Only file lists from Explorer are accepted.

@@ -661,7 +661,7 @@ Public Class clsWeb
             If msg.IndexOf(": ") - msg.IndexOf("401") - 1 = -1 Then
                 outMsg = msg & ": !!Achtung kein/falsches Passwort -Nr. erkannt!!"
             Else
-                outMsg = msg.Substring(msg.IndexOf("401"))
+                outMsg = msg.Substring(Math.Max(0, msg.IndexOf("401")))
             End If
 
             If Not outMsg.StartsWith("HTTP Web Fehler:") Then outMsg = "Kein HTTP Web Fehler erkannt: " & outMsg
@@ -1370,7 +1370,7 @@ Public Class clsWeb
             If msg.IndexOf(": ") - msg.IndexOf("401") - 1 = -1 Then
                 outMsg = "Kein HTTP Web Fehler erkannt: " & msg & ": !!Achtung kein/falsches Passwort -Nr. erkannt!!" & addMsg
             Else
-                outMsg = msg.Substring(msg.IndexOf("401"))
+                outMsg = msg.Substring(Math.Max(0, msg.IndexOf("401")))
             End If
 
         Catch ex As System.Exception

@@ -113,6 +113,22 @@ Public Class RecordWindowsTests
         OpensWith(New frmBaustelle With {.ObjID = Nothing, .ObjAction = 1}, "SiteStreetBox", "SitePostalCodeBox", "SiteCityBox")
     End Sub
 
+    ''' <summary>Files dropped on a new site are refused when the save the user agreed to gives it no ID (here
+    ''' its name is only a blank), since the documents would belong to no record.</summary>
+    <Fact>
+    Public Sub Baustelle_refuses_dropped_files_when_saving_the_new_site_fails()
+        Using answerer As New YesAnswerer, frm As New frmBaustelle With {.ObjID = Nothing, .ObjAction = 1}
+            ShowAndSettle(frm)
+            frm.SiteNameBox.Text = " "
+            Dim drag As New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {"/tmp/Lageplan.pdf"}), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+
+            GetType(Control).GetMethod("OnDragEnter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.DocumentsButton, New Object() {drag})
+
+            Assert.Null(frm.ObjID)
+            Assert.Equal(DragDropEffects.None, drag.Effect)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Nachunternehmer_opens_new_for_an_org_unit()
         OpensWith(New frmNachunternehmer("12") With {.ObjID = Nothing, .ObjAction = 1}, "DesignationBox", "ZipBox", "CityBox")

@@ -111,4 +111,29 @@ Public Class JobTests
         End Try
     End Sub
 
+    ''' <summary>A cloud request that the server answers with an error other than 401 gives a status text
+    ''' that names that error, with the hint that goes with it.</summary>
+    <Fact>
+    Public Sub WebRequestAnsweredWithAnErrorNamesTheError()
+        Dim frei As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        frei.Start()
+        Dim port As Integer = CType(frei.LocalEndpoint, Net.IPEndPoint).Port
+        frei.Stop()
+        Using server As New Net.HttpListener
+            server.Prefixes.Add("http://localhost:" & port & "/")
+            server.Start()
+            Dim antwort = Threading.Tasks.Task.Run(Sub()
+                                                       Dim anfrage = server.GetContext()
+                                                       anfrage.Response.StatusCode = 404
+                                                       anfrage.Response.Close()
+                                                   End Sub)
+
+            Dim status As String = clsWeb.httpWebRqHead("nutzer", "kennwort", "http://localhost:" & port & "/kunde.json")
+
+            antwort.Wait(5000)
+            Assert.Contains("(404)", status)
+            Assert.Contains("Baustellenadresse", status)
+        End Using
+    End Sub
+
 End Class
