@@ -542,7 +542,7 @@ Public Class DatenFensterNurTabelle
             Dim Liste As String = ", " & DBDaten.WerteListe(Spalte) & ","
             Dim TmpListenEintrag As String
 
-            For Each Zeile As DataGridViewRow In dgvDaten.Rows
+            For Each Zeile As DataGridViewRow In dgvDaten.Rows.Cast(Of DataGridViewRow).ToList
                 TmpListenEintrag = ", " & Zeile.Cells(Spalte).Value & ","
                 ' Removes one occurrence of this row's value, keeping the comma after it. If the
                 ' value still occurs, the row is a duplicate and is removed. With ", A, B, A," and

@@ -110,7 +110,8 @@ Public Class HierarchischeDatenbankDaten
     ''' <summary>
     ''' Deletes only root rows, those with DBNull in the parent column; their descendants go through
     ''' the recursion in DatensatzLöschen. All of it runs in one transaction. The result is the
-    ''' commit result, and False after an exception.
+    ''' commit result, and False after a failed deletion, which cancels the transaction, or an
+    ''' exception.
     ''' </summary>
     Public Overrides Function Leeren(Optional MitFehlerMeldungFallsNichtErfolgreich As Boolean = True) As Boolean
         Try
@@ -120,6 +121,7 @@ Public Class HierarchischeDatenbankDaten
             For Each Zeile As DataRow In DatenZeilen()
                 If IsDBNull(Zeile(_VerweisSpaltenName)) Then
                     Erfolgreich = DatensatzLöschen(Zeile)
+                    If Not Erfolgreich Then Datenbank.CancelTransaction() : Return False
                 End If
             Next
 

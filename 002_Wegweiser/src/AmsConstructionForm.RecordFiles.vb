@@ -130,10 +130,13 @@ Partial Public Class AmsConstructionForm
                                     Continue For
                             End Select
                         End If
-                        ' A failed rename is ignored, and the record below is updated either way.
+                        ' A failed rename leaves the row as it is, so the record keeps naming the
+                        ' file that is there.
                         Try
                             My.Computer.FileSystem.RenameFile(orgP, dstP & ResourceStrings.LookupString(34798) & r.Item(ResourceStrings.LookupString(80282)).ToString)
                         Catch ex As Exception
+                            schalter = False
+                            Continue For
                         End Try
                         ' The row is fetched again by id, so the write goes through its own query
                         ' rather than the loop's table.

@@ -180,10 +180,9 @@ Partial Module DatabaseMaintenance
                 If Not DBNeu.HoleDaten(ResourceStrings.LookupString(641590) & de.Key & ResourceStrings.LookupString(2922) & de.Value & ResourceStrings.LookupString(640458), False, False) Then Return bDSVorhanden
                 pZD = 0
                 For Each dr As DataRow In Db.Tabelle.Rows
-                    ' Z bounds the columns filled per row, at most the smaller column count of the
-                    ' two tables. For the two tables below, the last two target columns are
-                    ' skipped, e.g. 10 target columns give i = 0 to 7.
-                    Dim Z As Integer = Math.Min(Db.Tabelle.Columns.Count, DBNeu.Tabelle.Columns.Count) - 1
+                    ' Z bounds the target columns filled per row. For the two tables below, the
+                    ' last two target columns are skipped, e.g. 10 target columns give i = 0 to 7.
+                    Dim Z As Integer = DBNeu.Tabelle.Columns.Count - 1
                     If de.Key.ToUpper = ResourceStrings.LookupString(641575) Or de.Key.ToUpper = ResourceStrings.LookupString(641568) Then
                         Z = DBNeu.Tabelle.Columns.Count - 3
                     End If
@@ -203,10 +202,10 @@ Partial Module DatabaseMaintenance
                         End Try
 
                         s4 = DBNeu.Tabelle.Columns(i).DataType.Name
-                        ' For columns whose type has this name, a null source value is stored as
-                        ' False.
+                        ' For columns whose type has this name, a null or missing source value is
+                        ' stored as False.
                         If String.Equals(s4, ResourceStrings.LookupString(641557)) Then
-                            If dr.Item(i) Is DBNull.Value Then
+                            If drn.Item(i) Is DBNull.Value Then
                                 drn.Item(i) = False
                             End If
                         End If
@@ -214,9 +213,9 @@ Partial Module DatabaseMaintenance
                             ' Cleaning is skipped for two tables and applies only to this type, at
                             ' index 1 or at names with the listed endings. A True result means a
                             ' value was changed, so the report file must be kept.
-                            If String.Equals(s4, ResourceStrings.LookupString(478670)) And (i = 1 Or Db.Tabelle.Columns(i).ColumnName.EndsWith(ResourceStrings.LookupString(9775)) Or Db.Tabelle.Columns(i).ColumnName.ToUpper.EndsWith(ResourceStrings.LookupString(641565))) Then
+                            If String.Equals(s4, ResourceStrings.LookupString(478670)) And (i = 1 Or DBNeu.Tabelle.Columns(i).ColumnName.EndsWith(ResourceStrings.LookupString(9775)) Or DBNeu.Tabelle.Columns(i).ColumnName.ToUpper.EndsWith(ResourceStrings.LookupString(641565))) Then
                                 s3 = drn.Item(i).ToString
-                                If StripForbiddenChars(de.Key, s3, sw, Db.Tabelle.Columns(i).ColumnName) Then
+                                If StripForbiddenChars(de.Key, s3, sw, DBNeu.Tabelle.Columns(i).ColumnName) Then
                                     drn.Item(i) = s3
                                     bImportOrdner = True
                                 End If

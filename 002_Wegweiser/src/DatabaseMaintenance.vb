@@ -462,6 +462,7 @@ Partial Module DatabaseMaintenance
             result = True
         Catch ex As Exception
             MsgBox(ResourceStrings.LookupString(17691) + sourcePath + ResourceStrings.LookupString(579931))
+            Return False
         End Try
         Try
             If AppGlobals.FDB.IstVerbunden = False Then

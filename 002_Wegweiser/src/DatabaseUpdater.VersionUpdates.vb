@@ -435,12 +435,14 @@ Partial Module DatabaseUpdater
 
         Try
             Dim updInst As New DBDaten(AppGlobals.FDB)
+            updInst.HoleDaten("SELECT * FROM FreigAktMass", True, False)
 
             Dim Aendern = updInst.Tabelle.Columns.Contains("Sachg1PdfDatei")
 
             If Aendern Then updInst.pfcSqlCmd("ALTER TABLE FreigAktMass DROP COLUMN Sachg1PdfDatei", False)
             If updInst.Tabelle.Columns.Contains("Sachg1BMPDatei") Then updInst.pfcSqlCmd("ALTER TABLE FreigAktMass DROP COLUMN Sachg1BMPDatei", False)
 
+            updInst.HoleDaten("SELECT * FROM Manf_FahrzeugTyp", True, False)
             If updInst.Tabelle.Columns.Contains("AvaAuftrag") Then updInst.pfcSqlCmd("ALTER TABLE Manf_FahrzeugTyp DROP COLUMN AvaAuftrag", False)
 
         Catch ex As Exception

@@ -1553,10 +1553,13 @@ Friend Module PrintHelpers
             ' from here. The Word instance is not tracked and is not closed here.
             If _stopRequested Then
                 For Each processId As Integer In _printProcessIds
-                    ' GetProcessById throws when the process has already ended. That leaves this
-                    ' loop through the general Catch, and the Excel shutdown below is skipped.
-                    Dim printProcess As Process = Process.GetProcessById(processId)
-                    If Not printProcess.HasExited Then printProcess.Kill()
+                    ' GetProcessById throws when the process has already ended; there is then
+                    ' nothing to kill.
+                    Try
+                        Dim printProcess As Process = Process.GetProcessById(processId)
+                        If Not printProcess.HasExited Then printProcess.Kill()
+                    Catch ex As ArgumentException
+                    End Try
                 Next
                 ' _excelApp is non-Nothing only while PrintWithExcel is between creating the
                 ' instance and its Finally block, so this branch only runs when a stop arrives

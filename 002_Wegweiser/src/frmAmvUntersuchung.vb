@@ -567,7 +567,7 @@ Public Class frmAmvUntersuchung
         If Not Me.ActionButtonPanel.CloseNachricht() Then
             e.Cancel = True
         End If
-        If ObjID <> Nothing AndAlso Not e.Cancel Then DatabaseMaintenance.ClearRecordLock(AppGlobals.tbMitarbeiter, AppGlobals.clAmvUntersId, ObjID)
+        If ObjID <> Nothing AndAlso Not e.Cancel Then DatabaseMaintenance.ClearRecordLock(AppGlobals.tbAmvUntersuchung, AppGlobals.clAmvUntersId, ObjID)
         Dim iHoehe As Integer
         iHoehe = Me.Height
         ' The stored height is always the full Vorsorge-mode height. A non-Vorsorge form that is
@@ -911,7 +911,7 @@ Public Class frmAmvUntersuchung
 
             ' The lock on the previous record is released only after the lock on the new one has
             ' been obtained. If the switch is cancelled, the old lock stays in place.
-            DatabaseMaintenance.ClearRecordLock(AppGlobals.tbMitarbeiter, AppGlobals.clAmvUntersId, tempindex.ToString)
+            DatabaseMaintenance.ClearRecordLock(AppGlobals.tbAmvUntersuchung, AppGlobals.clAmvUntersId, tempindex.ToString)
 
             DatabaseUpdater.ControlHighlighter.InitializeControlHandlers(Me.Controls, True)
 

@@ -193,6 +193,13 @@ Public Class frmGefahrstoffMenge
 
             row = Nothing
             datrow = row
+            ' A substance without a stored row for this unit gets one, keyed like the rows that
+            ' assigning a substance to a unit adds.
+            If DtDbUHFmU.AnzahlZeilen = 0 Then
+                DtDbUHFmU.Tabelle.Rows.Add(DtDbUHFmU.Tabelle.NewRow)
+                DtDbUHFmU.Tabelle.Rows(0).Item(ResourceStrings.LookupString(1777)) = UorgZugeordnet
+                DtDbUHFmU.Tabelle.Rows(0).Item(ResourceStrings.LookupString(241406)) = ObjID
+            End If
 
             ' Only direct children of the form whose type name is JvTextBox or JvMemo are written.
             ' The column name is the control name from its fourth character on, so "txtMenge" maps

@@ -490,6 +490,9 @@ Partial Public Class frmSiGePlanClassic2
         SelectedLabel.Visible = False
       End If
 
+      RemoveHandler _planState.Panel2.MouseDown, AddressOf OnCanvasMouseDown
+      RemoveHandler _planState.Panel2.MouseMove, AddressOf ResizeSelection
+      RemoveHandler _planState.Panel2.MouseUp, AddressOf SelectBarsInArea
       AddHandler _planState.Panel2.MouseDown, AddressOf OnCanvasMouseDown
       AddHandler _planState.Panel2.MouseMove, AddressOf ResizeSelection
       AddHandler _planState.Panel2.MouseUp, AddressOf SelectBarsInArea

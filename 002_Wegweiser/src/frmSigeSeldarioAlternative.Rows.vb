@@ -89,10 +89,10 @@ Partial Public Class frmSigeSeldarioAlternative
                     End If
                 End If
 
-                ' A value of 0 deletes the row outright. Otherwise the row is deleted only if the
-                ' second question at 75 was confirmed; if not, it is kept and field 91846 is set
-                ' to 0.
-                If CInt(Daten(ResourceStrings.LookupString(91868)).ToString) = 0 Then
+                ' A value of 0, or none, deletes the row outright. Otherwise the row is deleted only
+                ' if the second question at 75 was confirmed; if not, it is kept and field 91846 is
+                ' set to 0.
+                If Daten(ResourceStrings.LookupString(91868)) Is DBNull.Value OrElse CInt(Daten(ResourceStrings.LookupString(91868)).ToString) = 0 Then
                     Datenbank.Tabelle.Rows(0).Delete()
                 Else
                     If Abm Then

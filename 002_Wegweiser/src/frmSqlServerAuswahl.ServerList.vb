@@ -576,8 +576,8 @@ Partial Public Class frmSqlServerAuswahl
           End If
         End If
       Catch ex As Exception
-        ' An exception leaves erg as it was, which is True unless a branch above has already set
-        ' it.
+        ' An exception counts as not compatible.
+        erg = False
         lorreVel.clsJvErr.jvErr(ex, True, "", "", False, ResourceStrings.LookupString(29313))
       Finally
         ' Anmelde Algorithmus vom Hauptserver zurückkehren

@@ -371,7 +371,7 @@ Partial Public Class frmUeber
                 If drv.Cells(ResourceStrings.LookupString(386565)).Value Is DBNull.Value Then
                     neuDRV(ResourceStrings.LookupString(535897)) = ResourceStrings.LookupString(29325)
                 Else
-                    neuDRV(ResourceStrings.LookupString(535897)) = drv.Cells(ResourceStrings.LookupString(587700)).Value
+                    neuDRV(ResourceStrings.LookupString(535897)) = drv.Cells(ResourceStrings.LookupString(386565)).Value
                 End If
 
                 If drv.Cells(ResourceStrings.LookupString(80634)).Value Is DBNull.Value Then

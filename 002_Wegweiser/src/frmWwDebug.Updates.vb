@@ -564,9 +564,8 @@ Partial Public Class frmWwDebug
                     If imp.Length = 2 Then
                         Ausgabe = ResourceStrings.LookupString(498625)
                     Else
-                        ' Substring(0, 8) throws for names shorter than 8 characters; the outer
-                        ' handler then reports the sentinel case.
-                        If IsNumeric(imp.ToString.Substring(0, 8)) Then
+                        ' A name shorter than 8 characters is tested whole.
+                        If IsNumeric(imp.ToString.Substring(0, Math.Min(8, imp.Length))) Then
                             Ausgabe = ResourceStrings.LookupString(498638)
                         Else
 
